@@ -1,0 +1,10 @@
+Imports MireVia.MessagingService
+
+Namespace Classes.ContextMenuHelper.Interfaces
+    ''' <summary>
+    ''' Tags an object with the messaging target type it refers to.
+    ''' </summary>
+    Public Interface ITargetedObject
+        Property TargetType As MessagingService.Constants.TargetTypes
+    End Interface
+End Namespace

@@ -1,0 +1,81 @@
+Namespace Commands.RemoteConnections
+''' <summary>
+''' Shows the tunnel's status text in a dialog, or tells the user the tunnel for that device or tag
+''' has not been started.
+''' </summary>
+Public Class ShowTunnelStatusCommand
+    Inherits ActiveTunnelCommandBase
+
+    Private ReadOnly _windowService As IxbeDor.Services.WindowService.Interfaces.IWindowService
+
+    Public Sub New(tunnelManager As MireVia.RemoteConnections.Tunnels.Interfaces.ITunnelManager, windowService As IxbeDor.Services.WindowService.Interfaces.IWindowService)
+        MyBase.New(tunnelManager)
+
+        _windowService = windowService
+    End Sub
+
+    Public Overrides ReadOnly Property CommandName As String
+        Get
+            Return "Show Tunnel Status"
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property CommandKey As Guid
+        Get
+            Return IxbeDor.Classes.Constants.ShowTunnelStatusCommandGuid
+        End Get
+    End Property
+
+    Public Overrides Sub Execute(parameter As Object)
+        If TypeOf parameter Is EvvaLin.Models.Computer Then
+            ShowTunnelStatusAction(DirectCast(parameter, EvvaLin.Models.Computer))
+            Return
+        End If
+
+        If TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) Then
+            ' Only the first computer is shown. An empty collection makes First throw here, with
+            ' no Try around it.
+            ShowTunnelStatusAction(DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Computer)).First())
+            Return
+        End If
+
+        ' Other parameter types, including Nothing, are ignored without any dialog.
+        If TypeOf parameter Is String Then
+            ShowTunnelStatusAction(DirectCast(parameter, String))
+        End If
+    End Sub
+
+    Private Sub ShowTunnelStatusAction(tunnelTag As String)
+
+        ' ContainsKey comes first, so a missing tag produces the "Tunnel Not Started" dialog
+        ' rather than an exception.
+        If TunnelsManager.Tunnels.ContainsKey(tunnelTag) Then
+            ' Only the cast and the status dialog are inside the Try; the ContainsKey test is not.
+            Try
+                _windowService.ShowDialog(DirectCast(TunnelsManager.Tunnels(tunnelTag), clsTunnel).TunnelStatus, MireVia.Localization.LocalizationService.Instance.GetString("ComputerScreen", "TunnelStatus", True), IxbeDor.Services.WindowService.Enums.DialogButtons.OK)
+            Catch exception As Exception
+                g_Logger.LogEvent($"Unable to perform {CommandName} command as an error occured in {NameOf(ShowTunnelStatusAction)}(String). Message: {exception.Message}", EventLogEntryType.Error, 1, False)
+            End Try
+
+        Else
+            _windowService.ShowDialog("Tunnel has not been started for this device.", "Tunnel Not Started", IxbeDor.Services.WindowService.Enums.DialogButtons.OK)
+        End If
+    End Sub
+
+    Private Sub ShowTunnelStatusAction(model As EvvaLin.Models.Computer)
+        ' The tag uses modTunnels.TunnelID and modMain.objConfig.Username instead of the base
+        ' TunnelId and UserName. It must equal the tag the tunnel was stored under for ContainsKey
+        ' to succeed.
+        Dim tunnelTag As String = MireVia.RemoteConnections.Tunnels.TunnelTools.GetTunnelTag(modTunnels.TunnelID, modMain.objConfig.Username, model.ComputerName, Convert.ToInt32(model.Id))
+        If TunnelsManager.Tunnels.ContainsKey(tunnelTag) Then
+            Try
+                _windowService.ShowDialog(DirectCast(TunnelsManager.Tunnels(tunnelTag), clsTunnel).TunnelStatus, MireVia.Localization.LocalizationService.Instance.GetString("ComputerScreen", "TunnelStatus", True), IxbeDor.Services.WindowService.Enums.DialogButtons.OK)
+            Catch exception As Exception
+                g_Logger.LogEvent($"Unable to perform {CommandName} command as an error occured in {NameOf(ShowTunnelStatusAction)}(EvvaLin.Models.Computer). Message: {exception.Message}", EventLogEntryType.Error, 1, False)
+            End Try
+        Else
+            _windowService.ShowDialog($"Tunnel for computer {model.ComputerName} ({model.Id}) has not been started.", "Tunnel Not Started", IxbeDor.Services.WindowService.Enums.DialogButtons.OK)
+        End If
+    End Sub
+End Class
+End Namespace

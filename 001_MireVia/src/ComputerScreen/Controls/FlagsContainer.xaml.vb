@@ -1,0 +1,4 @@
+Namespace ComputerScreen.Controls
+    Partial Public Class FlagsContainer
+    End Class
+End Namespace

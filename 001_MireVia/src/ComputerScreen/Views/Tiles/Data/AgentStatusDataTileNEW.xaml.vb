@@ -1,0 +1,11 @@
+Imports System.Windows.Controls
+
+Namespace ComputerScreen.Views.Tiles.Data
+
+''' <summary>
+''' Adds nothing to CustomTile; exists as the partial class named by the XAML x:Class.
+''' </summary>
+Public Class AgentStatusDataTileNEW : Inherits IxbeDor.Classes.CustomTile
+    
+End Class
+End Namespace

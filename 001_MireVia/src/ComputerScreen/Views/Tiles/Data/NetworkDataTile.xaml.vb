@@ -1,0 +1,9 @@
+Namespace ComputerScreen.Views.Tiles.Data
+
+''' <summary>
+''' Adds nothing to CustomTile; exists as the partial class named by the XAML x:Class.
+''' </summary>
+Public Class NetworkDataTile : Inherits IxbeDor.Classes.CustomTile
+    
+End Class
+End Namespace

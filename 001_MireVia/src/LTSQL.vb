@@ -1,0 +1,29 @@
+Module LTSQL
+    Public Function DoSQLQuery(UserName As String, Password As String, Server As String, Data As String) As System.Data.DataSet
+        Dim post As New System.Collections.Specialized.NameValueCollection()
+        post.Add("u", UserName)
+        Dim ssha = New System.Security.Cryptography.SHA1CryptoServiceProvider()
+        Dim crypt As New EvvaLinSecurity(Password)
+        Dim cdata = crypt.Encrypt(Data)
+        Dim verify = Convert.ToBase64String(ssha.ComputeHash(System.Text.Encoding.ASCII.GetBytes(cdata)))
+        post.Add("v", crypt.Encrypt(verify))
+        post.Add("d", cdata)
+        Try
+            Dim wclient As New System.Net.WebClient
+            Dim response = wclient.UploadValues("http://" & Server & "/EvvaLin/ltsql.aspx", "POST", post)
+            wclient.Dispose()
+            If IsNothing(response) Then
+                Return Nothing
+            End If
+
+            Dim issue = System.Text.Encoding.ASCII.GetString(response)
+            issue = crypt.Decrypt(issue)
+            Dim ds As New System.Data.DataSet
+            ds.ReadXml(New IO.StringReader(issue))
+            Return ds
+        Catch ex As Exception
+
+        End Try
+        Return Nothing
+    End Function
+End Module

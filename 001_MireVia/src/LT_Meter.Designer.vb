@@ -1,0 +1,25 @@
+Partial Public Class LT_Meter
+    Inherits System.Windows.Forms.UserControl
+
+    'LT_Meter overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If components IsNot Nothing Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        '
+        'LT_Meter
+        '
+        components = New System.ComponentModel.Container()
+    End Sub
+
+End Class

@@ -1,0 +1,93 @@
+Imports EvvaLin.Interfaces
+Imports EvvaLin
+
+Public Module LocationInfoImplementation
+  ''' <summary>
+  ''' Always returns a LocationInfo2. A missing location or a query error is logged rather than
+  ''' thrown, and LocationID comes from the argument rather than the row.
+  ''' </summary>
+  Public Function GetLocationInfo(ByVal ID As Integer, db As Interfaces.IDb) As LocationInfo2
+    Dim tmp As New LocationInfo2
+    Try
+
+      Dim sSQL As String = "SELECT `ClientID`, `locations`.`Name`, `Address`, `Address2`, `City`, " &
+        "`State`, `Zip`, `Phone`, `Country`, `Fax`, `ContactID`, `PasswordID`, `Comments`, " &
+        "locations.`Router`, locations.`RouterPort`, locations.`Last_Date`, locations.`Last_User`, `Data1`, `Data2` " &
+        "FROM `locations` LEFT JOIN `Routers` ON Locations.`Router` = Routers.`Routerid` " &
+        "WHERE `LocationID` = " & ID
+
+
+      Using dTable As DataSet = db.ExecuteDataSet(sSQL, False)
+
+            If Not dTable Is Nothing AndAlso dTable.Tables.Count > 0 AndAlso dTable.Tables(0).Rows.Count > 0 Then
+                For Each DR As DataRow In dTable.Tables(0).Rows()
+                    ' If appear not to have problems, then do the assignments
+                    tmp.LocationID = ID
+                    ' ClientID is read unconditionally; every later column except Data1 and Data2
+                    ' is optional and skipped when null.
+                    tmp.ClientID = CType(DR.Item("ClientID"), Integer)
+                    If Not DR.IsNull("Name") Then
+                        tmp.Name = DR.Item("Name").ToString
+                    End If
+                    If Not DR.IsNull("Address") Then
+                        tmp.Address = DR.Item("Address").ToString
+                    End If
+                    If Not DR.IsNull("Address2") Then
+                        tmp.Address2 = DR.Item("Address2").ToString
+                    End If
+                    If Not DR.IsNull("City") Then
+                        tmp.City = DR.Item("City").ToString
+                    End If
+                    If Not DR.IsNull("State") Then
+                        tmp.State = DR.Item("State").ToString
+                    End If
+                    If Not DR.IsNull("Zip") Then
+                        tmp.Zipcode = DR.Item("Zip").ToString
+                    End If
+                    If Not DR.IsNull("Phone") Then
+                        tmp.Phone = DR.Item("Phone").ToString
+                    End If
+                    If Not DR.IsNull("Country") Then
+                        tmp.Country = DR.Item("Country").ToString
+                    End If
+                    If Not DR.IsNull("Fax") Then
+                        tmp.Fax = DR.Item("Fax").ToString
+                    End If
+                    If Not DR.IsNull("ContactID") Then
+                        tmp.ContactID = CType(DR.Item("ContactID"), Integer)
+                    End If
+                    If Not DR.IsNull("PasswordID") Then
+                        tmp.PasswordID = CType(DR.Item("PasswordID"), Integer)
+                    End If
+                    If Not DR.IsNull("Comments") Then
+                        tmp.Comments = DR.Item("Comments").ToString
+                    End If
+                    If Not DR.IsNull("Router") Then
+                        tmp.Router = DR.Item("Router").ToString
+                    End If
+                    If Not DR.IsNull("RouterPort") Then
+                        tmp.RouterPort = CType(DR.Item("RouterPort"), Integer)
+                    End If
+                    Try
+                        ' Without an '@', IndexOf returns -1 and Substring throws. The error is
+                        ' logged, and Last_Date, which is assigned after it, stays unset.
+                        tmp.Last_User = DR.Item("Last_User").ToString.Substring(0, DR.Item("Last_User").ToString.IndexOf("@"c))
+                        tmp.Last_Date = DR.Item("Last_Date")
+                    Catch ex As Exception
+                        LogEvent(String.Format("Error getting Last_User or Last_Date in GetLocationInfo: {0}", ex.Message))
+                    End Try
+                    ' Data1 and Data2 have no null guards. A conversion failure lands in the outer
+                    ' Catch, which logs it and returns the fields filled so far.
+                    tmp.Data1 = CType(DR.Item("Data1"), Integer)
+                    tmp.Data2 = CType(DR.Item("Data2"), Integer)
+                Next
+            Else
+                LogEvent("Plugin Load location Not Found: " & ID)
+            End If
+        End Using
+    Catch ex As Exception
+      LogEvent("Plugin error Load Location Into Plugin " & ex.Message)
+    End Try
+    Return tmp
+  End Function
+End Module

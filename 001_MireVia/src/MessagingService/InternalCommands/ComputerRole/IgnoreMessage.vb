@@ -1,0 +1,20 @@
+Imports EvvaLinCommon
+
+Namespace MessagingService.InternalCommands.ComputerRole
+    ''' <summary>
+    ''' Same arguments as ApplyMessage; only the command id tells them apart.
+    ''' </summary>
+    Public Class IgnoreMessage
+        Inherits ComputerRoleInternalCommandMessageBase
+
+        Public Overrides ReadOnly Property InternalCommandId As ManagedEnums.InternalCommandIDs
+            Get
+                Return ManagedEnums.InternalCommandIDs.ComputerRoleIgnore
+            End Get
+        End Property
+
+        Public Sub New(ByVal ComputerId As Integer, ByVal RoleDefinitionId As Integer)
+            MyBase.New(ComputerId, RoleDefinitionId)
+        End Sub
+    End Class
+End Namespace

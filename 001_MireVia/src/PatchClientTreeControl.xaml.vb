@@ -1,0 +1,14 @@
+Public Class PatchClientTreeControl
+
+    ''' <summary>
+    ''' No constructor arguments; its DataContext comes from the XAML or the parent element.
+    ''' </summary>
+    Sub New()
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+
+    End Sub
+
+End Class

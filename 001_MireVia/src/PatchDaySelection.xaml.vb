@@ -1,0 +1,7 @@
+''' <summary>
+''' Interaction logic for PatchDaySelection.xaml
+''' </summary>
+Partial Public Class PatchDaySelection
+
+
+End Class

@@ -1,0 +1,16 @@
+Imports IxbeDor.WizardControl
+
+Namespace ViewModels
+    Public Class PMWizardPatchGroupsPageViewModel
+        Inherits WizardPageBase
+
+        ''' <summary>
+        ''' Middle page: Finish hidden, Previous shown, Next left as is.
+        ''' </summary>
+        Public Sub New()
+            Title = "Patch Groups"
+            FinishAction.IsVisible = False
+            PrevAction.IsVisible = True
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,17 @@
+Imports IxbeDor.WizardControl
+
+Namespace ViewModels
+    Public Class PMWizardPatchPoliciesPageViewModel
+        Inherits WizardPageBase
+
+        ''' <summary>
+        ''' Middle page: Finish hidden, Previous shown, Next left as is.
+        ''' </summary>
+        Public Sub New()
+            Title = "Patch Policies"
+            FinishAction.IsVisible = False
+            PrevAction.IsVisible = True
+        End Sub
+    End Class
+
+End Namespace

@@ -1,0 +1,14 @@
+Option Strict On
+Imports System.Windows.Controls
+Imports MireVia.Classes
+Imports MireVia.Classes.Utilities
+Imports EvvaLin.Interpreter
+
+
+
+Namespace Views.Tiles.Data
+Partial Public Class AgentStatusDataTile
+    Inherits CustomTile
+
+End Class
+End Namespace

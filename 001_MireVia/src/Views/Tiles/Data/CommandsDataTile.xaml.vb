@@ -1,0 +1,14 @@
+Option Strict On
+Imports MireVia.Classes
+Imports MireVia.Interfaces
+Imports EvvaLin.Data
+Imports DevExpress.XtraPivotGrid.Utils
+Imports DevExpress.XtraPivotGrid
+
+
+Namespace Views.Tiles.Data
+Partial Public Class CommandsDataTile
+    Inherits CustomTile
+
+End Class
+End Namespace

@@ -1,0 +1,11 @@
+Option Strict On
+Imports MireVia.Classes
+Imports MireVia.Classes.Utilities
+
+
+Namespace Views.Tiles.Data
+Partial Public Class DetectedRolesDataTile
+    Inherits CustomTile
+
+End Class
+End Namespace

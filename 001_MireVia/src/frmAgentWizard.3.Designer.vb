@@ -1,0 +1,84 @@
+Partial Class frmAgentWizard
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents pnlAlertStyle As System.Windows.Forms.Panel
+    Friend WithEvents pnlMessage_Bottom As System.Windows.Forms.Panel
+    Friend WithEvents Label60 As System.Windows.Forms.Label
+    Friend WithEvents pnlMessage_Top As System.Windows.Forms.Panel
+    Friend WithEvents pnlMessage_Mid As System.Windows.Forms.Panel
+    Friend WithEvents pnlFinish_Bottom As System.Windows.Forms.Panel
+    Friend WithEvents Label61 As System.Windows.Forms.Label
+    Friend WithEvents pnlFinish_Top As System.Windows.Forms.Panel
+    Friend WithEvents rbMME As System.Windows.Forms.RadioButton
+    Friend WithEvents rbMMW As System.Windows.Forms.RadioButton
+
+    Friend WithEvents tabWMI As System.Windows.Forms.TabPage
+    Friend WithEvents pnlWMI_Top As System.Windows.Forms.Panel
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Label62 As System.Windows.Forms.Label
+    Friend WithEvents Label63 As System.Windows.Forms.Label
+    Friend WithEvents Label64 As System.Windows.Forms.Label
+    Friend WithEvents pnlWMI_Bot As System.Windows.Forms.Panel
+    Friend WithEvents btnWMIBack As System.Windows.Forms.Button
+    Friend WithEvents Label65 As System.Windows.Forms.Label
+    Friend WithEvents btnWMINext As System.Windows.Forms.Button
+    Friend WithEvents tabEXE As System.Windows.Forms.TabPage
+    Friend WithEvents pnlEXE_Top As System.Windows.Forms.Panel
+    Friend WithEvents Panel6 As System.Windows.Forms.Panel
+    Friend WithEvents Label66 As System.Windows.Forms.Label
+    Friend WithEvents Label67 As System.Windows.Forms.Label
+    Friend WithEvents Label68 As System.Windows.Forms.Label
+    Friend WithEvents pnlEXE_Bottom As System.Windows.Forms.Panel
+    Friend WithEvents btnEXEBack As System.Windows.Forms.Button
+    Friend WithEvents Label69 As System.Windows.Forms.Label
+    Friend WithEvents btnEXENext As System.Windows.Forms.Button
+    Friend WithEvents btnWMITest As System.Windows.Forms.Button
+    Friend WithEvents cbxWMIQuery As System.Windows.Forms.ComboBox
+    Friend WithEvents cbxExeToRun As System.Windows.Forms.ComboBox
+    Friend WithEvents cbxPerfPresets As System.Windows.Forms.ComboBox
+    Friend WithEvents Label70 As System.Windows.Forms.Label
+    Friend WithEvents txtEXEArgs As System.Windows.Forms.TextBox
+    Friend WithEvents Label71 As System.Windows.Forms.Label
+    Friend WithEvents rbMNW As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents cbxSNMPGroup As System.Windows.Forms.ComboBox
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents Panel8 As System.Windows.Forms.Panel
+    Friend WithEvents cbxSNMPCheck As System.Windows.Forms.ComboBox
+    Friend WithEvents Label76 As System.Windows.Forms.Label
+    Friend WithEvents Panel7 As System.Windows.Forms.Panel
+    Friend WithEvents cbxSNMPModel As System.Windows.Forms.ComboBox
+    Friend WithEvents Label75 As System.Windows.Forms.Label
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents cbxSNMPMan As System.Windows.Forms.ComboBox
+    Friend WithEvents Label74 As System.Windows.Forms.Label
+    Friend WithEvents Label78 As System.Windows.Forms.Label
+    Friend WithEvents Label77 As System.Windows.Forms.Label
+    Friend WithEvents txtNetHost As System.Windows.Forms.ComboBox
+
+    Friend WithEvents AlertTemplateSelector As Controls.ucAlertTemplateSelector
+    Friend WithEvents pnlAlertFreq As System.Windows.Forms.Panel
+    Friend WithEvents cbxAlertFreq As System.Windows.Forms.ComboBox
+    Friend WithEvents Label72 As System.Windows.Forms.Label
+    Friend WithEvents Label79 As System.Windows.Forms.Label
+    Friend WithEvents txtAlertMessageFailure As System.Windows.Forms.TextBox
+    Friend WithEvents Label80 As System.Windows.Forms.Label
+    Friend WithEvents Panel26 As System.Windows.Forms.Panel
+    Friend WithEvents txtSubjectFailure As System.Windows.Forms.TextBox
+    Friend WithEvents Label81 As System.Windows.Forms.Label
+    Friend WithEvents txtAlertMessage As System.Windows.Forms.TextBox
+    Friend WithEvents lblAlertMessage As System.Windows.Forms.Label
+    Friend WithEvents Panel25 As System.Windows.Forms.Panel
+    Friend WithEvents txtSubjectSuccess As System.Windows.Forms.TextBox
+    Friend WithEvents Label82 As System.Windows.Forms.Label
+    Friend WithEvents Panel27 As System.Windows.Forms.Panel
+    Friend WithEvents cbxReportCategory As System.Windows.Forms.ComboBox
+    Friend WithEvents Label83 As System.Windows.Forms.Label
+    Friend WithEvents PanelRemoteMonitorTicketCategory As System.Windows.Forms.Panel
+    Friend WithEvents ComboBoxRemoteMonitorTicketCategory As System.Windows.Forms.ComboBox
+    Friend WithEvents Label84 As System.Windows.Forms.Label
+    Friend WithEvents UcComparerData1 As MireVia.ucComparerData
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmTicket
+    Inherits System.Windows.Forms.Form
+
+End Class
