@@ -1,0 +1,3563 @@
+-- Schema draft for the Control Center's MySQL/MariaDB database, reconstructed from the
+-- client code only (SQL literals, EF6 models, VB conversions). Column types are guesses.
+-- Load into MariaDB/MySQL started with lower_case_table_names=1 (the code mixes table-name
+-- case) and a non-strict sql_mode (zero dates, implicit defaults). Generated; see db-notes.md.
+SET NAMES utf8;
+SET SESSION sql_mode = '';
+CREATE DATABASE IF NOT EXISTS `evvalin` DEFAULT CHARACTER SET utf8;
+USE `evvalin`;
+
+-- advancedconfig: 001_MireVia/src/AdvancedSettingsForm.vb (R/W, 3 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `advancedconfig` (
+  `ConfigID` INT NOT NULL AUTO_INCREMENT,
+  `HeartbeatForceFasTalk` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ConfigID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- agentcomputerdata: 001_MireVia/src/modMessageParser.vb (R/W, 6 SQL refs in 5 files)
+CREATE TABLE IF NOT EXISTS `agentcomputerdata` (
+  `BackupServer` VARCHAR(255) NOT NULL DEFAULT '',
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `FTPUser` VARCHAR(255) NOT NULL DEFAULT '',
+  `Indicator` VARCHAR(255) NOT NULL DEFAULT '',
+  `Master` VARCHAR(255) NOT NULL DEFAULT '',
+  `NoAlerts` VARCHAR(255) NOT NULL DEFAULT '',
+  `ProxyPassword` VARCHAR(255) NOT NULL DEFAULT '',
+  `ProxyServer` VARCHAR(255) NOT NULL DEFAULT '',
+  `Reliablity` VARCHAR(255) NOT NULL DEFAULT '',
+  `UpTimeEnd` VARCHAR(255) NOT NULL DEFAULT '',
+  `UpTimeStart` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- agentdefaults: 001_MireVia/src/frmDBAgentSelection.vb (R, 3 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `agentdefaults` (
+  `AgentDefaultID` INT NOT NULL AUTO_INCREMENT,
+  `AlertAction` INT NOT NULL DEFAULT 0,
+  `AlertMessage` TEXT NULL,
+  `AlertStyle` INT NOT NULL DEFAULT 0,
+  `Changed` INT NOT NULL DEFAULT 0,
+  `CheckAction` INT NOT NULL DEFAULT 0,
+  `Comparor` INT NOT NULL DEFAULT 0,
+  `DataIn` INT NOT NULL DEFAULT 0,
+  `DataOut` INT NOT NULL DEFAULT 0,
+  `Description` TEXT NULL,
+  `IDField` VARCHAR(255) NOT NULL DEFAULT '',
+  `Interval` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `What` INT NOT NULL DEFAULT 0,
+  `Where` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`AgentDefaultID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- agentgroups: 001_MireVia/src/frmAgentWizard.7.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `agentgroups` (
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `GroupID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- agentignore: 001_MireVia/src/frmOutput.21.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `agentignore` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- agents: 001_MireVia/src/frmAgentsList.vb (R/W, 49 SQL refs in 29 files, EF Monitor)
+CREATE TABLE IF NOT EXISTS `agents` (
+  `AgentID` INT NOT NULL AUTO_INCREMENT,
+  `AgentDefaultGUID` VARCHAR(255) NOT NULL DEFAULT '',
+  `AlertAction` INT NOT NULL DEFAULT 0,
+  `AlertMessage` VARCHAR(255) NOT NULL DEFAULT '',
+  `AlertStyle` INT NOT NULL DEFAULT 0,
+  `Changed` INT NOT NULL DEFAULT 0,
+  `CheckAction` INT NOT NULL DEFAULT 0,
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `Comparor` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `ContactID` INT NOT NULL DEFAULT 0,
+  `DataIn` VARCHAR(255) NOT NULL DEFAULT '',
+  `DataOut` VARCHAR(255) NOT NULL DEFAULT '',
+  `DeviceId` INT NOT NULL DEFAULT 0,
+  `DriveID` VARCHAR(255) NOT NULL DEFAULT '',
+  `FailCount` INT NOT NULL DEFAULT 0,
+  `Flags` INT NOT NULL DEFAULT 0,
+  `GUID` VARCHAR(255) NOT NULL DEFAULT '',
+  `IDField` VARCHAR(255) NOT NULL DEFAULT '',
+  `interval` INT NOT NULL DEFAULT 0,
+  `last_date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
+  `LastFailed` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `LastScan` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `LocID` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `ReportCategory` INT NOT NULL DEFAULT 0,
+  `TicketCategory` INT NOT NULL DEFAULT 0,
+  `WarningCount` INT NOT NULL DEFAULT 0,
+  `What` VARCHAR(255) NOT NULL DEFAULT '',
+  `Where` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`AgentID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- alerts: 001_MireVia/src/modCommands.6.vb (R/W, 20 SQL refs in 8 files, EF Alert)
+CREATE TABLE IF NOT EXISTS `alerts` (
+  `AlertID` INT NOT NULL AUTO_INCREMENT,
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `AlertDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `FieldName` VARCHAR(255) NOT NULL DEFAULT '',
+  `LocationID` INT NOT NULL DEFAULT 0,
+  `Message` VARCHAR(255) NOT NULL DEFAULT '',
+  `Severity` INT NOT NULL DEFAULT 0,
+  `Source` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`AlertID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- alerttemplate: 001_MireVia/src/frmAgentsList.vb (R/W, 19 SQL refs in 9 files)
+CREATE TABLE IF NOT EXISTS `alerttemplate` (
+  `AlertActionID` INT NOT NULL DEFAULT 0,
+  `Comment` TEXT NULL,
+  `GUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Permission` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- alerttemplates: 001_MireVia/src/modAlerts.vb (R/W, 10 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `alerttemplates` (
+  `AlertAction` INT NOT NULL DEFAULT 0,
+  `AlertActionID` INT NOT NULL DEFAULT 0,
+  `AlertID` INT NOT NULL DEFAULT 0,
+  `ContactID` INT NOT NULL DEFAULT 0,
+  `DayOfWeek` INT NOT NULL DEFAULT 0,
+  `GUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `Message` TEXT NULL,
+  `ScriptID` INT NOT NULL DEFAULT 0,
+  `TimeEnd` VARCHAR(255) NOT NULL DEFAULT '',
+  `TimeStart` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Trump` INT NOT NULL DEFAULT 0,
+  `UserID` INT NOT NULL DEFAULT 0,
+  `WarningAction` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- antivirustemplatepolicy: 001_MireVia/src/frmTemplate.4.vb (R/W, 3 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `antivirustemplatepolicy` (
+  `TemplatePolicyId` INT NOT NULL AUTO_INCREMENT,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`TemplatePolicyId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- antivirustemplatepolicydata: 001_MireVia/src/frmTemplate.4.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `antivirustemplatepolicydata` (
+  `TemplatePolicyId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- applicationblacklist: 001_MireVia/src/modCommands.6.vb (R/W, 5 SQL refs in 3 files, EF ApplicationBlackList)
+CREATE TABLE IF NOT EXISTS `applicationblacklist` (
+  `Name` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- applicationwhitelist: 001_MireVia/src/modCommands.6.vb (R/W, 4 SQL refs in 2 files, EF ApplicationWhiteList)
+CREATE TABLE IF NOT EXISTS `applicationwhitelist` (
+  `Name` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- approvalpolicies: 001_MireVia/src/ViewModels/PatchManagerViewModel.vb (R, 4 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `approvalpolicies` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `RequiresApproval` INT NOT NULL DEFAULT 0,
+  `StageDelay` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- auditactions: 001_MireVia/src/clsPluginHost.vb (R/W, 5 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `auditactions` (
+  `ActionID` INT NOT NULL DEFAULT 0,
+  `Level` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- auditactions_plugins: 001_MireVia/src/clsPluginHost.vb (R/W, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `auditactions_plugins` (
+  `ActionID` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `SourceIdentifier` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- authlinkedaccounts: 001_MireVia/src/SSO/Helpers/DatabaseAccess.vb (R/W, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `authlinkedaccounts` (
+  `ServiceId` INT NOT NULL DEFAULT 0,
+  `UserId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- authpendingusers: 001_MireVia/src/SSO/Helpers/DatabaseAccess.vb (R/W, 7 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `authpendingusers` (
+  `LastInvitationSubmission` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ServiceId` INT NOT NULL DEFAULT 0,
+  `UserId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- authservices: 001_MireVia/src/SSO/Helpers/DatabaseAccess.vb (R/W, 4 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `authservices` (
+  `ServiceId` INT NOT NULL AUTO_INCREMENT,
+  `AllowLocal` TINYINT NOT NULL DEFAULT 0,
+  `ClientId` INT NOT NULL DEFAULT 0,
+  `EnabledDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `LastUpdate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ServiceGuid` VARCHAR(64) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ServiceId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- authuserfolders: 001_MireVia/src/SSO/Helpers/DatabaseAccess.vb (R/W, 5 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `authuserfolders` (
+  `FolderId` INT NOT NULL DEFAULT 0,
+  `ServiceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- autoagentsoverrides: 001_MireVia/src/frmAgents.4.vb (R, 3 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `autoagentsoverrides` (
+  `AgentDefaultGuid` VARCHAR(64) NOT NULL DEFAULT '',
+  `AgentId` INT NOT NULL DEFAULT 0,
+  `TargetId` INT NOT NULL DEFAULT 0,
+  `TargetType` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- autofixignore: 001_MireVia/src/frmOutput.21.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `autofixignore` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- autogeneratedagents: 001_MireVia/src/frmAgents.4.vb (R, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `autogeneratedagents` (
+  `AgentDefaultGuid` VARCHAR(64) NOT NULL DEFAULT '',
+  `AlterationInstructions` VARCHAR(255) NOT NULL DEFAULT '',
+  `GenerationMethod` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- autostartup: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Normal/StartupNormalDataTileViewModel.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `autostartup` (
+  `AutoStartID` INT NOT NULL AUTO_INCREMENT,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`AutoStartID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- autostartupdefs: 001_MireVia/src/frmScripts.3.vb (R, 4 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `autostartupdefs` (
+  `AUTODEFID` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- availableapps: 001_MireVia/src/modExpansion.vb (R/W, 15 SQL refs in 8 files)
+CREATE TABLE IF NOT EXISTS `availableapps` (
+  `AppID` INT NOT NULL AUTO_INCREMENT,
+  `AddReg` LONGBLOB NULL,
+  `Arguments` VARCHAR(255) NOT NULL DEFAULT '',
+  `description` TEXT NULL,
+  `Filename` VARCHAR(255) NOT NULL DEFAULT '',
+  `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `postinstall` VARCHAR(255) NOT NULL DEFAULT '',
+  `Uninstall` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`AppID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- cachecontrol: 001_MireVia/src/clsCache.vb (R/W, 8 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `cachecontrol` (
+  `ID` INT NOT NULL DEFAULT 0,
+  `Apps` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `AuditActions` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `CCommands` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `CMenus` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Clients` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Computers` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Config` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ConfigOutlook` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Contacts` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ControlCenterConfig` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `DataViewFolders` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Dataviews` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Functions` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Groups` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Huds` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Links` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Locations` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Permissions` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Properties` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Redirectors` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `RemoteCommands` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ReportFolders` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Reports` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Schedules` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Scriptfolders` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Scripts` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `SensorChecks` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Templates` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `TicketCategory` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `TicketData` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `TimeCategory` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Userfolders` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Users` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `VirusScanners` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Spare1` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Spare2` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Spare3` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Spare4` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Spare5` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+-- clsCache.vb inserts VALUES (1, Now() x39) without a column list: keep exactly 40 columns.
+-- The 34 names are the ones clsCache reads; Spare1-5 stand for 5 names the code never reads.
+
+-- cim_formfactor: 001_MireVia/src/frmOutput.16.vb (R, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `cim_formfactor` (
+  `Description` TEXT NULL,
+  `FormFactor` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- cim_memorytype: 001_MireVia/src/frmOutput.16.vb (R, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `cim_memorytype` (
+  `Description` TEXT NULL,
+  `MemoryType` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- cim_processorfamily: 001_MireVia/src/frmOutput.23.vb (R, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `cim_processorfamily` (
+  `id` INT NOT NULL AUTO_INCREMENT,
+  `Value` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- cim_sensortype: 001_MireVia/src/frmOutput.16.vb (R, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `cim_sensortype` (
+  `DeviceType` INT NOT NULL DEFAULT 0,
+  `Indicator` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- clients: 001_MireVia/src/frmClients.6.vb (R/W, 155 SQL refs in 71 files)
+CREATE TABLE IF NOT EXISTS `clients` (
+  `ClientID` INT NOT NULL AUTO_INCREMENT,
+  `Address1` VARCHAR(255) NOT NULL DEFAULT '',
+  `Address2` VARCHAR(255) NOT NULL DEFAULT '',
+  `City` VARCHAR(255) NOT NULL DEFAULT '',
+  `Comment` TEXT NULL,
+  `Company` VARCHAR(255) NOT NULL DEFAULT '',
+  `Country` VARCHAR(255) NOT NULL DEFAULT '',
+  `ExternalID` INT NOT NULL DEFAULT 0,
+  `Fax` VARCHAR(255) NOT NULL DEFAULT '',
+  `FirstName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Flags` INT NOT NULL DEFAULT 0,
+  `GUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
+  `LastName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Permissions` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Phone` VARCHAR(255) NOT NULL DEFAULT '',
+  `saddr` VARCHAR(255) NOT NULL DEFAULT '',
+  `Score` INT NOT NULL DEFAULT 0,
+  `State` INT NOT NULL DEFAULT 0,
+  `SupportMins` INT NOT NULL DEFAULT 0,
+  `TrayTicketCategory` INT NOT NULL DEFAULT 0,
+  `Zip` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ClientID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- commands: 001_MireVia/src/frmRegEdit.vb (R/W, 29 SQL refs in 15 files)
+CREATE TABLE IF NOT EXISTS `commands` (
+  `cmdid` INT NOT NULL AUTO_INCREMENT,
+  `Command` INT NOT NULL DEFAULT 0,
+  `CommandID` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `FastTalk` INT NOT NULL DEFAULT 0,
+  `output` TEXT NULL,
+  `Parameters` TEXT NULL,
+  `Status` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`cmdid`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- computercollectedsnmp: 001_MireVia/src/frmOutput.23.vb (R, 2 SQL refs in 2 files, EF ComputerCollectedSnmp)
+CREATE TABLE IF NOT EXISTS `computercollectedsnmp` (
+  `CollectedValue` VARCHAR(255) NOT NULL DEFAULT '',
+  `ComputerId` INT NOT NULL DEFAULT 0,
+  `InterpretAs` INT NOT NULL DEFAULT 0,
+  `LastUpdate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `OIDKey` VARCHAR(255) NOT NULL DEFAULT '',
+  `OIDName` VARCHAR(255) NOT NULL DEFAULT '',
+  `ValueAverage` DOUBLE NOT NULL DEFAULT 0,
+  `ValueCount` INT NOT NULL DEFAULT 0,
+  `ValueLast` DOUBLE NOT NULL DEFAULT 0,
+  `ValueMax` DOUBLE NOT NULL DEFAULT 0,
+  `ValueMin` DOUBLE NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- computerconfig: 001_MireVia/src/frmSPWizard.3.vb (R, 13 SQL refs in 9 files)
+CREATE TABLE IF NOT EXISTS `computerconfig` (
+  `ComputerID` INT NOT NULL AUTO_INCREMENT,
+  `AddRemDesc` VARCHAR(255) NOT NULL DEFAULT '',
+  `AllowVNCDisable` INT NOT NULL DEFAULT 0,
+  `AVPolicies` VARCHAR(255) NOT NULL DEFAULT '',
+  `BackupPass` VARCHAR(255) NOT NULL DEFAULT '',
+  `BackupTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `BackupUser` VARCHAR(255) NOT NULL DEFAULT '',
+  `BalloonTipTitleText` TEXT NULL,
+  `CachePassword` VARCHAR(255) NOT NULL DEFAULT '',
+  `CacheSoftware` INT NOT NULL DEFAULT 0,
+  `CacheUsername` VARCHAR(255) NOT NULL DEFAULT '',
+  `ChatTitle` VARCHAR(255) NOT NULL DEFAULT '',
+  `Debuging` INT NOT NULL DEFAULT 0,
+  `DefaultCultureCode` VARCHAR(255) NOT NULL DEFAULT '',
+  `DisablePoweredBy` INT NOT NULL DEFAULT 0,
+  `EnableRSS` INT NOT NULL DEFAULT 0,
+  `FileExpMessage` TEXT NULL,
+  `HeartbeatEnable` TINYINT NOT NULL DEFAULT 0,
+  `HelpURL` VARCHAR(255) NOT NULL DEFAULT '',
+  `InterruptUserWithChat` INT NOT NULL DEFAULT 0,
+  `NasDrive` VARCHAR(255) NOT NULL DEFAULT '',
+  `NewMessageText` TEXT NULL,
+  `PatchTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ProxyUsername` VARCHAR(255) NOT NULL DEFAULT '',
+  `RebootMode` INT NOT NULL DEFAULT 0,
+  `RegEditMode` INT NOT NULL DEFAULT 0,
+  `ReportFreq` INT NOT NULL DEFAULT 0,
+  `RestartLogoffMessage` TEXT NULL,
+  `RSSFeedAddress2` VARCHAR(255) NOT NULL DEFAULT '',
+  `RSSFeedAddress4` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScheduleID` INT NOT NULL DEFAULT 0,
+  `ScreenShotMessage` TEXT NULL,
+  `ScreenShotMode` INT NOT NULL DEFAULT 0,
+  `ServerAddress` VARCHAR(255) NOT NULL DEFAULT '',
+  `ShowCustom` INT NOT NULL DEFAULT 0,
+  `ShowHelp` INT NOT NULL DEFAULT 0,
+  `ShowTicket` INT NOT NULL DEFAULT 0,
+  `SoftwareTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `SSLPolicy` INT NOT NULL DEFAULT 0,
+  `SystemMessageTitle` VARCHAR(255) NOT NULL DEFAULT '',
+  `TempDir` VARCHAR(255) NOT NULL DEFAULT '',
+  `TicketSubjectName` VARCHAR(255) NOT NULL DEFAULT '',
+  `TrayIcon` LONGBLOB NULL,
+  `TrayText` TEXT NULL,
+  `UpdateTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `VerifyLookupEmail` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ComputerID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- computerconfigproperties: 001_MireVia/src/frmOutput.19.vb (R, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `computerconfigproperties` (
+  `ComputerId` INT NOT NULL DEFAULT 0,
+  `PropertyName` VARCHAR(255) NOT NULL DEFAULT '',
+  `PropertyValue` TEXT NULL
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- computerpatchcompliancestats: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Normal/PatchingNormalDataTileViewModel.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `computerpatchcompliancestats` (
+  `ComputerID` INT NOT NULL AUTO_INCREMENT,
+  `LastPatched` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ComputerID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- computerpatchingstats: 001_MireVia/src/PatchManagerDevicesListSource.vb (R/W, 3 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `computerpatchingstats` (
+  `computerid` INT NOT NULL AUTO_INCREMENT,
+  `DaytimePatching` INT NOT NULL DEFAULT 0,
+  `JobsRunning` INT NOT NULL DEFAULT 0,
+  `LastPatchJobFailed` INT NOT NULL DEFAULT 0,
+  `MissingBaseline` INT NOT NULL DEFAULT 0,
+  `NoPatchInventory` INT NOT NULL DEFAULT 0,
+  `OutOfDateWUA` INT NOT NULL DEFAULT 0,
+  `overallcompliance` DOUBLE NOT NULL DEFAULT 0,
+  `PendingReboot` INT NOT NULL DEFAULT 0,
+  `Stage` INT NOT NULL DEFAULT 0,
+  `vPro` INT NOT NULL DEFAULT 0,
+  `WOL` INT NOT NULL DEFAULT 0,
+  `WSUSEnabled` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`computerid`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- computerroledefinitions: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Normal/RolesNormalDataTileViewModel.vb (R, 3 SQL refs in 1 files, EF ComputerRoleDefinition)
+CREATE TABLE IF NOT EXISTS `computerroledefinitions` (
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `CurrentlyDetected` TINYINT(1) NOT NULL DEFAULT 0,
+  `ProductKey` VARCHAR(255) NOT NULL DEFAULT '',
+  `RoleDefinitionId` INT NOT NULL DEFAULT 0,
+  `SerialKey` VARCHAR(255) NOT NULL DEFAULT '',
+  `Type` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- computers: 001_MireVia/src/ucClientSummary.vb (R/W, 250 SQL refs in 113 files, EF Computer)
+CREATE TABLE IF NOT EXISTS `computers` (
+  `Address` VARCHAR(255) NOT NULL DEFAULT '',
+  `Assetdate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `AssetTag` VARCHAR(255) NOT NULL DEFAULT '',
+  `bandwidth` INT NOT NULL DEFAULT 0,
+  `BiosFlash` VARCHAR(255) NOT NULL DEFAULT '',
+  `BiosMFG` VARCHAR(255) NOT NULL DEFAULT '',
+  `BiosName` VARCHAR(255) NOT NULL DEFAULT '',
+  `BiosVer` VARCHAR(255) NOT NULL DEFAULT '',
+  `BrowseList` VARCHAR(255) NOT NULL DEFAULT '',
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `CollectionTemplate` INT NOT NULL DEFAULT 0,
+  `Comment` VARCHAR(255) NOT NULL DEFAULT '',
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `ContactID` INT NOT NULL DEFAULT 0,
+  `CPUUsage` INT NOT NULL DEFAULT 0,
+  `CurrentPwrProfile` VARCHAR(255) NOT NULL DEFAULT '',
+  `DataIn` BIGINT NOT NULL DEFAULT 0,
+  `DataOut` BIGINT NOT NULL DEFAULT 0,
+  `DateAdded` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `DefaultRedirector` INT NOT NULL DEFAULT 0,
+  `DistributedApps` VARCHAR(255) NOT NULL DEFAULT '',
+  `DMA` VARCHAR(255) NOT NULL DEFAULT '',
+  `DNSInfo` VARCHAR(255) NOT NULL DEFAULT '',
+  `Domain` VARCHAR(255) NOT NULL DEFAULT '',
+  `FeatureFlags` INT NOT NULL DEFAULT 0,
+  `Flags` INT NOT NULL DEFAULT 0,
+  `IdleTime` INT NOT NULL DEFAULT 0,
+  `IRQ` VARCHAR(255) NOT NULL DEFAULT '',
+  `LastContact` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `LastInventory` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `LastUserName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Licenses` VARCHAR(255) NOT NULL DEFAULT '',
+  `LicensesInUse` VARCHAR(255) NOT NULL DEFAULT '',
+  `LocalAddress` VARCHAR(255) NOT NULL DEFAULT '',
+  `LocationID` INT NOT NULL DEFAULT 0,
+  `MAC` VARCHAR(255) NOT NULL DEFAULT '',
+  `ManagementIP` VARCHAR(255) NOT NULL DEFAULT '',
+  `ManagementPort` INT NOT NULL DEFAULT 0,
+  `Memory` VARCHAR(255) NOT NULL DEFAULT '',
+  `MemoryAvail` INT NOT NULL DEFAULT 0,
+  `Modems` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Nic` VARCHAR(255) NOT NULL DEFAULT '',
+  `OS` VARCHAR(255) NOT NULL DEFAULT '',
+  `Parallel` VARCHAR(255) NOT NULL DEFAULT '',
+  `Password` VARCHAR(255) NOT NULL DEFAULT '',
+  `PCDate` VARCHAR(255) NOT NULL DEFAULT '',
+  `Permissions` VARCHAR(255) NOT NULL DEFAULT '',
+  `Ports` VARCHAR(255) NOT NULL DEFAULT '',
+  `PowerProfiles` VARCHAR(255) NOT NULL DEFAULT '',
+  `Processors` VARCHAR(255) NOT NULL DEFAULT '',
+  `RouterAddress` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScoreCPU` DECIMAL(18,4) NOT NULL DEFAULT 0,
+  `ScoreD3D` DECIMAL(18,4) NOT NULL DEFAULT 0,
+  `ScoreDisk` DECIMAL(18,4) NOT NULL DEFAULT 0,
+  `ScoreGraphics` DECIMAL(18,4) NOT NULL DEFAULT 0,
+  `ScoreMemory` DECIMAL(18,4) NOT NULL DEFAULT 0,
+  `SCSI` VARCHAR(255) NOT NULL DEFAULT '',
+  `Serial` VARCHAR(255) NOT NULL DEFAULT '',
+  `ServiceVersion` VARCHAR(255) NOT NULL DEFAULT '',
+  `Shares` VARCHAR(255) NOT NULL DEFAULT '',
+  `SNMPCommunity` VARCHAR(255) NOT NULL DEFAULT '',
+  `SNMPSysInfo` VARCHAR(255) NOT NULL DEFAULT '',
+  `Sound` VARCHAR(255) NOT NULL DEFAULT '',
+  `Tape` VARCHAR(255) NOT NULL DEFAULT '',
+  `tempfiles` BIGINT NOT NULL DEFAULT 0,
+  `TimeZone` INT NOT NULL DEFAULT 0,
+  `TotalMemory` INT NOT NULL DEFAULT 0,
+  `Tracker` VARCHAR(255) NOT NULL DEFAULT '',
+  `Tweaks` VARCHAR(255) NOT NULL DEFAULT '',
+  `UPS` VARCHAR(255) NOT NULL DEFAULT '',
+  `UpTime` BIGINT NOT NULL DEFAULT 0,
+  `USB` VARCHAR(255) NOT NULL DEFAULT '',
+  `UserAccounts` VARCHAR(255) NOT NULL DEFAULT '',
+  `Username` VARCHAR(255) NOT NULL DEFAULT '',
+  `Version` VARCHAR(255) NOT NULL DEFAULT '',
+  `Video` VARCHAR(255) NOT NULL DEFAULT '',
+  `VirusAP` INT NOT NULL DEFAULT 0,
+  `VirusDefs` VARCHAR(255) NOT NULL DEFAULT '',
+  `VirusScanner` VARCHAR(255) NOT NULL DEFAULT '',
+  `WinDir` VARCHAR(255) NOT NULL DEFAULT '',
+  `WindowsUpdate` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- config: 001_MireVia/src/Commands/Computer/RemoteAgent/ForceRemoteAgentUpdateCommand.vb (R/W, 35 SQL refs in 13 files, EF Config)
+CREATE TABLE IF NOT EXISTS `config` (
+  `AgentIP` VARCHAR(255) NOT NULL DEFAULT '',
+  `ClientVersion` INT NOT NULL DEFAULT 0,
+  `DownloadURL` VARCHAR(255) NOT NULL DEFAULT '',
+  `DynamicClients` INT NOT NULL DEFAULT 0,
+  `DynamicPhones` INT NOT NULL DEFAULT 0,
+  `DynamicTablets` INT NOT NULL DEFAULT 0,
+  `ElnoLin` VARCHAR(255) NOT NULL DEFAULT '',
+  `FinishMessage` VARCHAR(255) NOT NULL DEFAULT '',
+  `LastUpdate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `License` VARCHAR(255) NOT NULL DEFAULT '',
+  `LinuxClientVersion` VARCHAR(255) NOT NULL DEFAULT '',
+  `LocalElnoLin` VARCHAR(255) NOT NULL DEFAULT '',
+  `MacClientVersion` VARCHAR(255) NOT NULL DEFAULT '',
+  `MailPass` VARCHAR(255) NOT NULL DEFAULT '',
+  `MailServer` VARCHAR(255) NOT NULL DEFAULT '',
+  `MailUser` VARCHAR(255) NOT NULL DEFAULT '',
+  `MajorVersion` INT NOT NULL DEFAULT 0,
+  `MessageFooter` VARCHAR(255) NOT NULL DEFAULT '',
+  `MinorVersion` INT NOT NULL DEFAULT 0,
+  `OldSystemPassword` VARCHAR(255) NOT NULL DEFAULT '',
+  `RedirHostName` VARCHAR(255) NOT NULL DEFAULT '',
+  `RedirPasscode` INT NOT NULL DEFAULT 0,
+  `RedirPort` INT NOT NULL DEFAULT 0,
+  `SiteName` VARCHAR(255) NOT NULL DEFAULT '',
+  `SubjectFilter` VARCHAR(255) NOT NULL DEFAULT '',
+  `SupportEmail` VARCHAR(255) NOT NULL DEFAULT '',
+  `SupportMessage` VARCHAR(255) NOT NULL DEFAULT '',
+  `SystemPassword` VARCHAR(255) NOT NULL DEFAULT '',
+  `UpdateName` VARCHAR(255) NOT NULL DEFAULT '',
+  `VerifierData` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- configbackup: 001_MireVia/src/modMessageParser.vb (R, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `configbackup` (
+  `BackupServer` VARCHAR(255) NOT NULL DEFAULT '',
+  `CacheDir` VARCHAR(255) NOT NULL DEFAULT '',
+  `CachePassword` VARCHAR(255) NOT NULL DEFAULT '',
+  `FTPPass` VARCHAR(255) NOT NULL DEFAULT '',
+  `FTPServer` VARCHAR(255) NOT NULL DEFAULT '',
+  `FTPUser` VARCHAR(255) NOT NULL DEFAULT '',
+  `ProxyPassword` VARCHAR(255) NOT NULL DEFAULT '',
+  `ProxyServer` VARCHAR(255) NOT NULL DEFAULT '',
+  `ProxyUsername` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- configoutlook: 001_MireVia/src/clsCache.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `configoutlook` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- contactcomputers: 001_MireVia/src/clients.vb (R/W, 4 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `contactcomputers` (
+  `ComputerId` INT NOT NULL DEFAULT 0,
+  `ContactId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- contactpasswordtokens: 003_EvvaLinData/src/Models/ContactPasswordToken.vb (R, EF model ContactPasswordToken)
+CREATE TABLE IF NOT EXISTS `contactpasswordtokens` (
+  `ContactID` INT NOT NULL DEFAULT 0,
+  `Email` VARCHAR(255) NOT NULL DEFAULT '',
+  `Token` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- contactpwtoken: 003_EvvaLinData/src/Interfaces/Repositories/ContactPasswordTokenRepository.vb (R/W, 3 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `contactpwtoken` (
+  `ContactID` INT NOT NULL DEFAULT 0,
+  `Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Email` VARCHAR(255) NOT NULL DEFAULT '',
+  `Token` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- contacts: 001_MireVia/src/clsPlugin.vb (R/W, 99 SQL refs in 56 files)
+CREATE TABLE IF NOT EXISTS `contacts` (
+  `ContactID` INT NOT NULL AUTO_INCREMENT,
+  `Address1` VARCHAR(255) NOT NULL DEFAULT '',
+  `address2` VARCHAR(255) NOT NULL DEFAULT '',
+  `aim` VARCHAR(255) NOT NULL DEFAULT '',
+  `cell` VARCHAR(255) NOT NULL DEFAULT '',
+  `City` VARCHAR(255) NOT NULL DEFAULT '',
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `ContactFlags` INT NOT NULL DEFAULT 0,
+  `Email` VARCHAR(255) NOT NULL DEFAULT '',
+  `emailpassword` VARCHAR(255) NOT NULL DEFAULT '',
+  `ExternalID` INT NOT NULL DEFAULT 0,
+  `Fax` VARCHAR(255) NOT NULL DEFAULT '',
+  `FirstName` VARCHAR(255) NOT NULL DEFAULT '',
+  `GUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `icq` VARCHAR(255) NOT NULL DEFAULT '',
+  `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
+  `LastName` VARCHAR(255) NOT NULL DEFAULT '',
+  `LocationID` INT NOT NULL DEFAULT 0,
+  `msn` VARCHAR(255) NOT NULL DEFAULT '',
+  `NetBiosName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Pager` VARCHAR(255) NOT NULL DEFAULT '',
+  `password` VARCHAR(255) NOT NULL DEFAULT '',
+  `Phone` VARCHAR(255) NOT NULL DEFAULT '',
+  `State` INT NOT NULL DEFAULT 0,
+  `WebSecurity` VARCHAR(255) NOT NULL DEFAULT '',
+  `Zip` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ContactID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- controlcenterconfig: 001_MireVia/src/modNavigation.vb (R/W, 7 SQL refs in 6 files)
+CREATE TABLE IF NOT EXISTS `controlcenterconfig` (
+  `AgentFail` INT NOT NULL DEFAULT 0,
+  `AgentOK` INT NOT NULL DEFAULT 0,
+  `AgentWarning` INT NOT NULL DEFAULT 0,
+  `Alert1` INT NOT NULL DEFAULT 0,
+  `Alert2` INT NOT NULL DEFAULT 0,
+  `Alert3` INT NOT NULL DEFAULT 0,
+  `Alert4` INT NOT NULL DEFAULT 0,
+  `AutoFastTalk` INT NOT NULL DEFAULT 0,
+  `CPUBar` VARCHAR(255) NOT NULL DEFAULT '',
+  `DriveFree` INT NOT NULL DEFAULT 0,
+  `DriveUsed` INT NOT NULL DEFAULT 0,
+  `GlobalRedirector` INT NOT NULL DEFAULT 0,
+  `HighPriority` INT NOT NULL DEFAULT 0,
+  `ICON` LONGBLOB NULL,
+  `LinkDirectory` VARCHAR(255) NOT NULL DEFAULT '',
+  `LoadWord` INT NOT NULL DEFAULT 0,
+  `LoginTitle` VARCHAR(255) NOT NULL DEFAULT '',
+  `MasterMenu` VARCHAR(255) NOT NULL DEFAULT '',
+  `MEMBar` VARCHAR(255) NOT NULL DEFAULT '',
+  `MissingDrive` VARCHAR(255) NOT NULL DEFAULT '',
+  `NavigationMenu` VARCHAR(255) NOT NULL DEFAULT '',
+  `NavOffline` INT NOT NULL DEFAULT 0,
+  `NoNetworkTree` VARCHAR(255) NOT NULL DEFAULT '',
+  `NoUpdate` INT NOT NULL DEFAULT 0,
+  `NoWebCheck` INT NOT NULL DEFAULT 0,
+  `OpenTicket` INT NOT NULL DEFAULT 0,
+  `PassEmailMSG` VARCHAR(255) NOT NULL DEFAULT '',
+  `PopupMSG` VARCHAR(255) NOT NULL DEFAULT '',
+  `Reserved2` VARCHAR(255) NOT NULL DEFAULT '',
+  `SavePass` VARCHAR(255) NOT NULL DEFAULT '',
+  `SaveWarning` INT NOT NULL DEFAULT 0,
+  `ShowFastTalk` TINYINT NOT NULL DEFAULT 0,
+  `ShowPasswords` TINYINT NOT NULL DEFAULT 0,
+  `ShowToolTips` TINYINT NOT NULL DEFAULT 0,
+  `TechCenterWaste` INT NOT NULL DEFAULT 0,
+  `TechCenterWork` INT NOT NULL DEFAULT 0,
+  `TicketOld` VARCHAR(255) NOT NULL DEFAULT '',
+  `TicketOverDue` VARCHAR(255) NOT NULL DEFAULT '',
+  `TicketUpdated` VARCHAR(255) NOT NULL DEFAULT '',
+  `TimerActive` INT NOT NULL DEFAULT 0,
+  `TipFile` LONGTEXT NULL,
+  `Title` VARCHAR(255) NOT NULL DEFAULT '',
+  `UpdateStatus` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- customcommands: 001_MireVia/src/frmCustomCommands.vb (R/W, 19 SQL refs in 11 files)
+CREATE TABLE IF NOT EXISTS `customcommands` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `AppID` INT NOT NULL DEFAULT 0,
+  `Command` INT NOT NULL DEFAULT 0,
+  `DataToSend` VARCHAR(255) NOT NULL DEFAULT '',
+  `ExtraField` VARCHAR(255) NOT NULL DEFAULT '',
+  `Local` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `OutPutFile` LONGTEXT NULL,
+  `Parameters` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- custommenus: 001_MireVia/src/modExpansion.vb (R, 7 SQL refs in 4 files)
+CREATE TABLE IF NOT EXISTS `custommenus` (
+  `MenuID` INT NOT NULL AUTO_INCREMENT,
+  `Args` VARCHAR(255) NOT NULL DEFAULT '',
+  `Filename` VARCHAR(255) NOT NULL DEFAULT '',
+  `GUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `MenuLocation` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`MenuID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- databasealerts: 001_MireVia/src/frmDAgents.3.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `databasealerts` (
+  `AgentID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- databasealertsignored: 001_MireVia/src/frmViewAlert.vb (R/W, 2 SQL refs in 2 files, EF IgnoredAlert)
+CREATE TABLE IF NOT EXISTS `databasealertsignored` (
+  `AlertId` INT NOT NULL AUTO_INCREMENT,
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `AlertTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `FieldName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Result` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`AlertId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- databasefails: 001_MireVia/src/frmAgentsList.vb (R/W, 5 SQL refs in 4 files)
+CREATE TABLE IF NOT EXISTS `databasefails` (
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- datacache: 001_MireVia/src/frmRegEdit.vb (R/W, 4 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `datacache` (
+  `CacheType` INT NOT NULL DEFAULT 0,
+  `computerID` INT NOT NULL DEFAULT 0,
+  `Data` LONGTEXT NULL,
+  `DateAdded` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- datacollectors: 001_MireVia/src/ucGraph.vb (R, 5 SQL refs in 4 files)
+CREATE TABLE IF NOT EXISTS `datacollectors` (
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `MaxValue` TEXT NULL,
+  `UnitName` VARCHAR(255) NOT NULL DEFAULT '',
+  `ValueName` VARCHAR(255) NOT NULL DEFAULT '',
+  `YValueID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- dataviewfolders: 001_MireVia/src/frmDataviewCreator.5.vb (R/W, 5 SQL refs in 4 files)
+CREATE TABLE IF NOT EXISTS `dataviewfolders` (
+  `FolderID` INT NOT NULL AUTO_INCREMENT,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`FolderID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- dataviews: 001_MireVia/src/frmDataView.vb (R/W, 17 SQL refs in 10 files)
+CREATE TABLE IF NOT EXISTS `dataviews` (
+  `ClientLink` VARCHAR(255) NOT NULL DEFAULT '',
+  `ColumnList` TEXT NULL,
+  `ComputerLink` VARCHAR(255) NOT NULL DEFAULT '',
+  `DataViewID` INT NOT NULL DEFAULT 0,
+  `FieldList` TEXT NULL,
+  `FilterControl` VARCHAR(255) NOT NULL DEFAULT '',
+  `FolderID` INT NOT NULL DEFAULT 0,
+  `FormatControl` VARCHAR(255) NOT NULL DEFAULT '',
+  `GroupField` VARCHAR(255) NOT NULL DEFAULT '',
+  `GUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `HiddenList` TEXT NULL,
+  `IconControl` VARCHAR(255) NOT NULL DEFAULT '',
+  `ID` INT NOT NULL DEFAULT 0,
+  `IDColumn` VARCHAR(255) NOT NULL DEFAULT '',
+  `LocationLink` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `SortField` VARCHAR(255) NOT NULL DEFAULT '',
+  `SortOrder` INT NOT NULL DEFAULT 0,
+  `SQLBody` TEXT NULL,
+  `SQLWhere` VARCHAR(255) NOT NULL DEFAULT '',
+  `SystemPermission` BIGINT NOT NULL DEFAULT 0,
+  `SystemPermissionHigh` BIGINT NOT NULL DEFAULT 0,
+  `UserClassName` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- dbaseagentcontrol: 001_MireVia/src/frmMain.24.vb (R/W, 32 SQL refs in 20 files)
+CREATE TABLE IF NOT EXISTS `dbaseagentcontrol` (
+  `Command` INT NOT NULL DEFAULT 0,
+  `Parameters` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- dbaseagentstats: 001_MireVia/src/frmServerStatus.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `dbaseagentstats` (
+  `name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Source` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- defragmentation: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Maximized/HardwareMaximizedDataTileViewModel.vb (R, 1 SQL refs in 1 files, EF Defragmentation)
+CREATE TABLE IF NOT EXISTS `defragmentation` (
+  `driveid` INT NOT NULL AUTO_INCREMENT,
+  `AvgFileSize` INT NOT NULL DEFAULT 0,
+  `AvgFragFile` INT NOT NULL DEFAULT 0,
+  `ClusterSize` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `ExcessFileFrag` INT NOT NULL DEFAULT 0,
+  `ExcessFolderFrag` INT NOT NULL DEFAULT 0,
+  `FileFrag` INT NOT NULL DEFAULT 0,
+  `FragFolders` INT NOT NULL DEFAULT 0,
+  `FreeFrag` INT NOT NULL DEFAULT 0,
+  `FreePercent` INT NOT NULL DEFAULT 0,
+  `FreeSpace` DECIMAL(18,4) NOT NULL DEFAULT 0,
+  `MFTFrag` INT NOT NULL DEFAULT 0,
+  `MFTPercent` INT NOT NULL DEFAULT 0,
+  `MFTrecords` INT NOT NULL DEFAULT 0,
+  `MFTSize` INT NOT NULL DEFAULT 0,
+  `PageFileFrag` INT NOT NULL DEFAULT 0,
+  `PageFileSize` INT NOT NULL DEFAULT 0,
+  `TotalFiles` INT NOT NULL DEFAULT 0,
+  `TotalFolders` INT NOT NULL DEFAULT 0,
+  `TotalFrag` INT NOT NULL DEFAULT 0,
+  `TotalFragFiles` INT NOT NULL DEFAULT 0,
+  `UsedSpace` DECIMAL(18,4) NOT NULL DEFAULT 0,
+  `Volumesize` DECIMAL(18,4) NOT NULL DEFAULT 0,
+  PRIMARY KEY (`driveid`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- dependancy: 003_EvvaLinData/src/Models/Dependency.vb (R, EF model Dependency)
+CREATE TABLE IF NOT EXISTS `dependancy` (
+  `DependancyID` INT NOT NULL AUTO_INCREMENT,
+  `AltURL` VARCHAR(255) NOT NULL DEFAULT '',
+  `Bit3264` INT NOT NULL DEFAULT 0,
+  `DepType` INT NOT NULL DEFAULT 0,
+  `Filename` VARCHAR(255) NOT NULL DEFAULT '',
+  `FileSource` LONGBLOB NULL,
+  `GUID` CHAR(36) NOT NULL DEFAULT '',
+  `Location` VARCHAR(255) NOT NULL DEFAULT '',
+  `MaxOS` DECIMAL(18,4) NOT NULL DEFAULT 0,
+  `MD5Hash` VARCHAR(255) NOT NULL DEFAULT '',
+  `MinOS` DECIMAL(18,4) NOT NULL DEFAULT 0,
+  `OS` VARCHAR(255) NOT NULL DEFAULT '',
+  `Process` VARCHAR(255) NOT NULL DEFAULT '',
+  `Service` VARCHAR(255) NOT NULL DEFAULT '',
+  `Version` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`DependancyID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- devicelibrary: 001_MireVia/src/frmProbeControlCenter.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `devicelibrary` (
+  `DeviceName` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- documents: 001_MireVia/src/frmLocation.6.vb (R, 14 SQL refs in 5 files)
+CREATE TABLE IF NOT EXISTS `documents` (
+  `DocumentID` INT NOT NULL AUTO_INCREMENT,
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `Data` LONGTEXT NULL,
+  `Filename` VARCHAR(255) NOT NULL DEFAULT '',
+  `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
+  `lastedit` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  PRIMARY KEY (`DocumentID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- drives: 001_MireVia/src/modCommands.6.vb (R/W, 9 SQL refs in 5 files, EF Drive)
+CREATE TABLE IF NOT EXISTS `drives` (
+  `DriveID` INT NOT NULL AUTO_INCREMENT,
+  `BackupFlag` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `FileSystem` VARCHAR(255) NOT NULL DEFAULT '',
+  `Free` INT NOT NULL DEFAULT 0,
+  `Internal` TINYINT(1) NOT NULL DEFAULT 0,
+  `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Letter` VARCHAR(255) NOT NULL DEFAULT '',
+  `Missing` TINYINT(1) NOT NULL DEFAULT 0,
+  `Model` VARCHAR(255) NOT NULL DEFAULT '',
+  `Size` INT NOT NULL DEFAULT 0,
+  `SmartStatus` VARCHAR(255) NOT NULL DEFAULT '',
+  `SSD` TINYINT(1) NOT NULL DEFAULT 0,
+  `VolumeName` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`DriveID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- eventblacklist: 001_MireVia/src/modCommands.6.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `eventblacklist` (
+  `Category` INT NOT NULL DEFAULT 0,
+  `EventID` INT NOT NULL DEFAULT 0,
+  `EventType` INT NOT NULL DEFAULT 0,
+  `LogName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Message` TEXT NULL,
+  `Source` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- eventlogs: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Normal/LogsNormalDataTileViewModel.vb (R, 7 SQL refs in 4 files, EF EventLog)
+CREATE TABLE IF NOT EXISTS `eventlogs` (
+  `BlackListId` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `EventID` INT NOT NULL DEFAULT 0,
+  `EventType` INT NOT NULL DEFAULT 0,
+  `Last_date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `LogName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Message` VARCHAR(255) NOT NULL DEFAULT '',
+  `Source` VARCHAR(255) NOT NULL DEFAULT '',
+  `TimeGen` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00'
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- extrafield: 001_MireVia/src/modExpansion.vb (R, 33 SQL refs in 9 files, EF ExtraField)
+CREATE TABLE IF NOT EXISTS `extrafield` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `Collapsed` INT NOT NULL DEFAULT 0,
+  `EditPermissions` VARCHAR(255) NOT NULL DEFAULT '',
+  `Fill` VARCHAR(255) NOT NULL DEFAULT '',
+  `Form` INT NOT NULL DEFAULT 0,
+  `FType` INT NOT NULL DEFAULT 0,
+  `IsEncrypted` TINYINT(1) NOT NULL DEFAULT 0,
+  `IsHidden` TINYINT(1) NOT NULL DEFAULT 0,
+  `IsPassword` TINYINT(1) NOT NULL DEFAULT 0,
+  `IsRestricted` TINYINT(1) NOT NULL DEFAULT 0,
+  `LtGuid` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `NoBreak` INT NOT NULL DEFAULT 0,
+  `Section` VARCHAR(255) NOT NULL DEFAULT '',
+  `Sort` INT NOT NULL DEFAULT 0,
+  `UnEditable` INT NOT NULL DEFAULT 0,
+  `ViewPermissions` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- extrafielddata: 001_MireVia/src/ucExtraDataFields.vb (R/W, 10 SQL refs in 4 files, EF ExtraFieldData)
+CREATE TABLE IF NOT EXISTS `extrafielddata` (
+  `ExtraFieldID` INT NOT NULL DEFAULT 0,
+  `ID` INT NOT NULL DEFAULT 0,
+  `Value` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- favoritecategoryitems: 001_MireVia/src/ControlCenterDAL.vb (R/W, 6 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `favoritecategoryitems` (
+  `AdditionalIdentifier` VARCHAR(255) NOT NULL DEFAULT '',
+  `ItemGuid` VARCHAR(64) NOT NULL DEFAULT '',
+  `Order` INT NOT NULL DEFAULT 0,
+  `UserId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- filelibrary: 001_MireVia/src/ControlCenterDAL.vb (R/W, 6 SQL refs in 2 files, EF FileLibraryFile)
+CREATE TABLE IF NOT EXISTS `filelibrary` (
+  `FileId` INT NOT NULL AUTO_INCREMENT,
+  `Description` VARCHAR(255) NOT NULL DEFAULT '',
+  `FileData` LONGBLOB NULL,
+  `FileName` VARCHAR(255) NOT NULL DEFAULT '',
+  `FileType` VARCHAR(255) NOT NULL DEFAULT '',
+  `GUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `MD5` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`FileId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- founddevice: 001_MireVia/src/frmMain.17.vb (R/W, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `founddevice` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `IpAddress` VARCHAR(255) NOT NULL DEFAULT '',
+  `LastUpdate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `LocationId` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- functions: 001_MireVia/src/ucScriptManager.2.vb (R, 3 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `functions` (
+  `functionid` INT NOT NULL AUTO_INCREMENT,
+  `Description` TEXT NULL,
+  `FunctionFlag` INT NOT NULL DEFAULT 0,
+  `FunctionType` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Parameters` INT NOT NULL DEFAULT 0,
+  `ParamNames` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`functionid`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- groupagents: 001_MireVia/src/modExpansion.vb (R/W, 30 SQL refs in 14 files)
+CREATE TABLE IF NOT EXISTS `groupagents` (
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `AlertAction` INT NOT NULL DEFAULT 0,
+  `AlertMessage` TEXT NULL,
+  `AlertStyle` INT NOT NULL DEFAULT 0,
+  `Category` INT NOT NULL DEFAULT 0,
+  `CheckAction` INT NOT NULL DEFAULT 0,
+  `Comparor` INT NOT NULL DEFAULT 0,
+  `ContactID` INT NOT NULL DEFAULT 0,
+  `DataCollector` VARCHAR(255) NOT NULL DEFAULT '',
+  `DataIn` INT NOT NULL DEFAULT 0,
+  `DataOut` INT NOT NULL DEFAULT 0,
+  `GroupID` INT NOT NULL DEFAULT 0,
+  `GUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `IDField` VARCHAR(255) NOT NULL DEFAULT '',
+  `interval` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScriptID` INT NOT NULL DEFAULT 0,
+  `ScriptTarget` INT NOT NULL DEFAULT 0,
+  `SearchID` INT NOT NULL DEFAULT 0,
+  `TicketCategory` INT NOT NULL DEFAULT 0,
+  `What` INT NOT NULL DEFAULT 0,
+  `Where` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- groupagentscontrol: 001_MireVia/src/frmAgentsList.vb (R, 8 SQL refs in 6 files)
+CREATE TABLE IF NOT EXISTS `groupagentscontrol` (
+  `GroupAgentID` INT NOT NULL AUTO_INCREMENT,
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `NotGroupMaintained` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`GroupAgentID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- groupagentscontroldevices: 001_MireVia/src/GroupMonitorData.vb (R, 3 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `groupagentscontroldevices` (
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `GroupAgentID` INT NOT NULL DEFAULT 0,
+  `NotGroupMaintained` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- groupbackupjobs: 001_MireVia/src/Commands/Searches/DeleteSearchCommand.vb (R/W, 3 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `groupbackupjobs` (
+  `GroupId` INT NOT NULL DEFAULT 0,
+  `GroupJobID` INT NOT NULL DEFAULT 0,
+  `SearchID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- groupdagents: 001_MireVia/src/modExpansion.vb (R/W, 18 SQL refs in 7 files)
+CREATE TABLE IF NOT EXISTS `groupdagents` (
+  `GroupDAgentID` INT NOT NULL AUTO_INCREMENT,
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `AlertAction` INT NOT NULL DEFAULT 0,
+  `ContactID` INT NOT NULL DEFAULT 0,
+  `GroupID` INT NOT NULL DEFAULT 0,
+  `ScriptID` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`GroupDAgentID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- groupscripts: 001_MireVia/src/modExpansion.vb (R/W, 19 SQL refs in 7 files)
+CREATE TABLE IF NOT EXISTS `groupscripts` (
+  `DisableTimeZone` INT NOT NULL DEFAULT 0,
+  `DistributionWindowAmount` VARCHAR(255) NOT NULL DEFAULT '',
+  `DistributionWindowType` INT NOT NULL DEFAULT 0,
+  `EffectiveStartDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ExcludeTimeEnd` VARCHAR(255) NOT NULL DEFAULT '',
+  `ExcludeTimeStart` VARCHAR(255) NOT NULL DEFAULT '',
+  `GroupID` INT NOT NULL DEFAULT 0,
+  `GroupScriptGuid` VARCHAR(64) NOT NULL DEFAULT '',
+  `GScriptID` INT NOT NULL DEFAULT 0,
+  `IncludeSubGroups` VARCHAR(255) NOT NULL DEFAULT '',
+  `Interval` INT NOT NULL DEFAULT 0,
+  `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
+  `OfflineOnly` INT NOT NULL DEFAULT 0,
+  `Parameters` INT NOT NULL DEFAULT 0,
+  `Priority` INT NOT NULL DEFAULT 0,
+  `Repeat` INT NOT NULL DEFAULT 0,
+  `RepeatAmount` INT NOT NULL DEFAULT 0,
+  `RepeatStopAfter` INT NOT NULL DEFAULT 0,
+  `RepeatType` INT NOT NULL DEFAULT 0,
+  `RunScriptOnProbe` VARCHAR(255) NOT NULL DEFAULT '',
+  `RunTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ScheduleDayofWeek` INT NOT NULL DEFAULT 0,
+  `ScheduleType` INT NOT NULL DEFAULT 0,
+  `ScheduleWeekofMonth` INT NOT NULL DEFAULT 0,
+  `ScriptID` INT NOT NULL DEFAULT 0,
+  `ScriptTarget` INT NOT NULL DEFAULT 0,
+  `ScriptType` INT NOT NULL DEFAULT 0,
+  `SearchID` INT NOT NULL DEFAULT 0,
+  `SkipOffline` INT NOT NULL DEFAULT 0,
+  `WakeOffline` INT NOT NULL DEFAULT 0,
+  `WakeScript` TEXT NULL
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_agentdata: 001_MireVia/src/ucGraph.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_agentdata` (
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `EventDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `VALUE` TEXT NULL
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_agentdatadaily: 001_MireVia/src/ucGraph.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_agentdatadaily` (
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `EventDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `VALUE` TEXT NULL
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_agentdatamonthly: 001_MireVia/src/ucGraph.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_agentdatamonthly` (
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `YEAR` INT NOT NULL DEFAULT 0,
+  `MONTH` INT NOT NULL DEFAULT 0,
+  `VALUE` TEXT NULL
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_agentdataweekly: 001_MireVia/src/ucGraph.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_agentdataweekly` (
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `YEAR` INT NOT NULL DEFAULT 0,
+  `WEEK` INT NOT NULL DEFAULT 0,
+  `VALUE` TEXT NULL
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_agentdatayearly: 001_MireVia/src/ucGraph.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_agentdatayearly` (
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `YEAR` INT NOT NULL DEFAULT 0,
+  `VALUE` TEXT NULL
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_agenthistory: 001_MireVia/src/frmAgents.4.vb (R/W, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `h_agenthistory` (
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `EventDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `failed` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_agents: 001_MireVia/src/frmAgentsList.vb (R, 8 SQL refs in 5 files, EF MonitorHistory)
+CREATE TABLE IF NOT EXISTS `h_agents` (
+  `AgentID` INT NOT NULL AUTO_INCREMENT,
+  `AgentStarted` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Checks` INT NOT NULL DEFAULT 0,
+  `Fails` INT NOT NULL DEFAULT 0,
+  `FailureRate` DOUBLE NOT NULL DEFAULT 0,
+  `LastComputerID` INT NOT NULL DEFAULT 0,
+  `LastFailData` VARCHAR(255) NOT NULL DEFAULT '',
+  `LastFailDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `LastSuccessData` VARCHAR(255) NOT NULL DEFAULT '',
+  `LastSuccessDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `LastWarningData` VARCHAR(255) NOT NULL DEFAULT '',
+  `LastWarningDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  PRIMARY KEY (`AgentID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_commands: 001_MireVia/src/ucScriptManager.3.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_commands` (
+  `cmdID` INT NOT NULL DEFAULT 0,
+  `Command` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_computerstatsdaily: 001_MireVia/src/ucGraph.vb (R, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_computerstatsdaily` (
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `CPU` INT NOT NULL DEFAULT 0,
+  `DataIn` INT NOT NULL DEFAULT 0,
+  `DataOut` INT NOT NULL DEFAULT 0,
+  `EventDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `MEM` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_computerstatsmonthly: 001_MireVia/src/ucGraph.vb (R, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_computerstatsmonthly` (
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `CPU` INT NOT NULL DEFAULT 0,
+  `DataIn` INT NOT NULL DEFAULT 0,
+  `DataOut` INT NOT NULL DEFAULT 0,
+  `MEM` VARCHAR(255) NOT NULL DEFAULT '',
+  `YEAR` INT NOT NULL DEFAULT 0,
+  `MONTH` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_computerstatsweekly: 001_MireVia/src/ucGraph.vb (R, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_computerstatsweekly` (
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `CPU` INT NOT NULL DEFAULT 0,
+  `DataIn` INT NOT NULL DEFAULT 0,
+  `DataOut` INT NOT NULL DEFAULT 0,
+  `MEM` VARCHAR(255) NOT NULL DEFAULT '',
+  `YEAR` INT NOT NULL DEFAULT 0,
+  `WEEK` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_computerstatsyearly: 001_MireVia/src/ucGraph.vb (R, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_computerstatsyearly` (
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `CPU` INT NOT NULL DEFAULT 0,
+  `DataIn` INT NOT NULL DEFAULT 0,
+  `DataOut` INT NOT NULL DEFAULT 0,
+  `MEM` VARCHAR(255) NOT NULL DEFAULT '',
+  `YEAR` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_drivestatsdaily: 001_MireVia/src/ucGraph.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_drivestatsdaily` (
+  `DriveID` INT NOT NULL DEFAULT 0,
+  `EventDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Frag` VARCHAR(255) NOT NULL DEFAULT '',
+  `Free` BIGINT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_drivestatsmonthly: 001_MireVia/src/ucGraph.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_drivestatsmonthly` (
+  `DriveID` INT NOT NULL DEFAULT 0,
+  `Frag` VARCHAR(255) NOT NULL DEFAULT '',
+  `Free` BIGINT NOT NULL DEFAULT 0,
+  `YEAR` INT NOT NULL DEFAULT 0,
+  `MONTH` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_drivestatsweekly: 001_MireVia/src/ucGraph.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_drivestatsweekly` (
+  `DriveID` INT NOT NULL DEFAULT 0,
+  `Frag` VARCHAR(255) NOT NULL DEFAULT '',
+  `Free` BIGINT NOT NULL DEFAULT 0,
+  `YEAR` INT NOT NULL DEFAULT 0,
+  `WEEK` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_drivestatsyearly: 001_MireVia/src/ucGraph.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_drivestatsyearly` (
+  `DriveID` INT NOT NULL DEFAULT 0,
+  `Frag` VARCHAR(255) NOT NULL DEFAULT '',
+  `Free` BIGINT NOT NULL DEFAULT 0,
+  `YEAR` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_eventlogs: 001_MireVia/src/frmOutput.11.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_eventlogs` (
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `EventID` INT NOT NULL DEFAULT 0,
+  `LogName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Source` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_locationstats: 001_MireVia/src/Commands/Location/LocationDeleteCommand.vb (R/W, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_locationstats` (
+  `LocationID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_patching: 001_MireVia/src/modPatch.vb (R/W, 2 SQL refs in 2 files, EF HotfixHistory)
+CREATE TABLE IF NOT EXISTS `h_patching` (
+  `HisId` INT NOT NULL AUTO_INCREMENT,
+  `CmdID` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `FinishedDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Install` INT NOT NULL DEFAULT 0,
+  `Patches` VARCHAR(255) NOT NULL DEFAULT '',
+  `QueuedDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Result` VARCHAR(255) NOT NULL DEFAULT '',
+  `Success` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`HisId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_probecollectedsnmp: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_probecollectedsnmp` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_probecommands: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Maximized/NetworkProbeMaximizedDataTileViewModel.10.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_probecommands` (
+  `CmdID` INT NOT NULL DEFAULT 0,
+  `DateExecuted` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `DateFinished` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `OutPut` TEXT NULL,
+  `User` TINYINT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_probehistory: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_probehistory` (
+  `DeviceID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_probeinternal_datainterfaces: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_probeinternal_datainterfaces` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_probeinternal_hcsampledinterface: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_probeinternal_hcsampledinterface` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_probeinternal_hostedresources: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_probeinternal_hostedresources` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_probeinternal_ifmib: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_probeinternal_ifmib` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_probeinternal_printererrors: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_probeinternal_printererrors` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_probeinternal_printermarkers: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_probeinternal_printermarkers` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_probeinternal_printermarkersupplies: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_probeinternal_printermarkersupplies` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_probeinternal_sampledinterface: 001_MireVia/src/ucGraph.vb (R/W, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `h_probeinternal_sampledinterface` (
+  `DeviceID` INT NOT NULL DEFAULT 0,
+  `ifInOctects` VARCHAR(255) NOT NULL DEFAULT '',
+  `ifOutOctects` VARCHAR(255) NOT NULL DEFAULT '',
+  `InterfaceIndex` INT NOT NULL DEFAULT 0,
+  `LastUpdate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00'
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_probeinternal_storageareas: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_probeinternal_storageareas` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_probeinternal_systeminfo: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_probeinternal_systeminfo` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_redirector: 001_MireVia/src/modTunnels.vb (R/W, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `h_redirector` (
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `Duration` INT NOT NULL DEFAULT 0,
+  `EndTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Reason` VARCHAR(255) NOT NULL DEFAULT '',
+  `RedirName` VARCHAR(255) NOT NULL DEFAULT '',
+  `RemoteIP` VARCHAR(255) NOT NULL DEFAULT '',
+  `StartTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `UserID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_scripts: 001_MireVia/src/ucScriptDebug.vb (R, 12 SQL refs in 7 files, EF h_scripts)
+CREATE TABLE IF NOT EXISTS `h_scripts` (
+  `HisID` INT NOT NULL AUTO_INCREMENT,
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `FinishStatus` INT NOT NULL DEFAULT 0,
+  `HistoryDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Message` VARCHAR(255) NOT NULL DEFAULT '',
+  `RunByUser` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScriptID` INT NOT NULL DEFAULT 0,
+  `ScriptStatus` INT NOT NULL DEFAULT 0,
+  `StartedDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `StepID` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`HisID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- h_users: 001_MireVia/src/clsAuditing.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `h_users` (
+  `AuditAction` INT NOT NULL DEFAULT 0,
+  `ID` INT NOT NULL DEFAULT 0,
+  `Message` TEXT NULL,
+  `Undo` VARCHAR(255) NOT NULL DEFAULT '',
+  `UserID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- heartbeatcomputers: 001_MireVia/src/ComputerScreen/Classes/GeneralComputerInfo.vb (R, 3 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `heartbeatcomputers` (
+  `ComputerID` INT NOT NULL AUTO_INCREMENT,
+  `LastHeartbeatTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `RunLevel` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ComputerID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- hotfix: 001_MireVia/src/modCommands.6.vb (R/W, 27 SQL refs in 11 files, EF Hotfix)
+CREATE TABLE IF NOT EXISTS `hotfix` (
+  `HotFixID` VARCHAR(255) NOT NULL DEFAULT '',
+  `Approved` INT NOT NULL DEFAULT 0,
+  `CmdID` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `Failed` INT NOT NULL DEFAULT 0,
+  `FinishedDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `InstallDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Installed` INT NOT NULL DEFAULT 0,
+  `InstallType` INT NOT NULL DEFAULT 0,
+  `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `os` VARCHAR(255) NOT NULL DEFAULT '',
+  `Pushed` INT NOT NULL DEFAULT 0,
+  `QueuedDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `stage` INT NOT NULL DEFAULT 0,
+  `Success` INT NOT NULL DEFAULT 0,
+  `version` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`HotFixID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- hotfixcompliancedata: 001_MireVia/src/PatchManagerDevicesListSource.vb (R, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `hotfixcompliancedata` (
+  `Compliance` VARCHAR(255) NOT NULL DEFAULT '',
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `FailedCount` INT NOT NULL DEFAULT 0,
+  `Last_Updated` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `NotAttemptedCount` INT NOT NULL DEFAULT 0,
+  `SuccessCount` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- hotfixdata: 001_MireVia/src/frmScripts.3.vb (R/W, 15 SQL refs in 9 files, EF HotfixData)
+CREATE TABLE IF NOT EXISTS `hotfixdata` (
+  `ApprovalPolicyCount` INT NOT NULL DEFAULT 0,
+  `Bulletin` VARCHAR(255) NOT NULL DEFAULT '',
+  `Category` INT NOT NULL DEFAULT 0,
+  `CategoryName` VARCHAR(255) NOT NULL DEFAULT '',
+  `CommunityApproved` INT NOT NULL DEFAULT 0,
+  `CVSS` DOUBLE NOT NULL DEFAULT 0,
+  `Date_Added` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Description` VARCHAR(255) NOT NULL DEFAULT '',
+  `Discovered` INT NOT NULL DEFAULT 0,
+  `DownloadURL` VARCHAR(255) NOT NULL DEFAULT '',
+  `EvvaLinApproved` INT NOT NULL DEFAULT 0,
+  `FileName` VARCHAR(255) NOT NULL DEFAULT '',
+  `HotFixID` VARCHAR(255) NOT NULL DEFAULT '',
+  `Ignore` INT NOT NULL DEFAULT 0,
+  `IsThirdParty` TINYINT NOT NULL DEFAULT 0,
+  `kbID` VARCHAR(255) NOT NULL DEFAULT '',
+  `LTProductKey` VARCHAR(255) NOT NULL DEFAULT '',
+  `Manufacturer` VARCHAR(255) NOT NULL DEFAULT '',
+  `Missing` INT NOT NULL DEFAULT 0,
+  `OS` VARCHAR(255) NOT NULL DEFAULT '',
+  `PatchType` VARCHAR(255) NOT NULL DEFAULT '',
+  `Restart` INT NOT NULL DEFAULT 0,
+  `Severity` VARCHAR(255) NOT NULL DEFAULT '',
+  `SupportURL` VARCHAR(255) NOT NULL DEFAULT '',
+  `Switches` VARCHAR(255) NOT NULL DEFAULT '',
+  `Title` VARCHAR(255) NOT NULL DEFAULT '',
+  `Uninstall` INT NOT NULL DEFAULT 0,
+  `UserApproved` INT NOT NULL DEFAULT 0,
+  `Version` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- hotfixgroups: 001_MireVia/src/modCommands.6.vb (R/W, 6 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `hotfixgroups` (
+  `Approved` TINYINT NOT NULL DEFAULT 0,
+  `GroupID` INT NOT NULL DEFAULT 0,
+  `HotFixID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- hotfixscripts: 001_MireVia/src/modCommands.6.vb (R, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `hotfixscripts` (
+  `HotfixID` INT NOT NULL DEFAULT 0,
+  `ScriptGUID` VARCHAR(64) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- hudmain: 001_MireVia/src/ControlCenterDAL.vb (R/W, 13 SQL refs in 5 files)
+CREATE TABLE IF NOT EXISTS `hudmain` (
+  `HudID` INT NOT NULL AUTO_INCREMENT,
+  `Enabled` TINYINT NOT NULL DEFAULT 0,
+  `GUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `Icon` LONGBLOB NULL,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `ReadPermission` VARCHAR(255) NOT NULL DEFAULT '',
+  `Section1HW` VARCHAR(255) NOT NULL DEFAULT '',
+  `Section2HW` VARCHAR(255) NOT NULL DEFAULT '',
+  `SectionType` INT NOT NULL DEFAULT 0,
+  `ShowInToolbar` TINYINT NOT NULL DEFAULT 0,
+  `WindowTitle` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`HudID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- huduser: 001_MireVia/src/ControlCenterDAL.vb (R/W, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `huduser` (
+  `HUDID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- igniteguids: 001_MireVia/src/ucExtraDataFields.vb (R, 1 SQL refs in 1 files, EF IgniteGuid)
+CREATE TABLE IF NOT EXISTS `igniteguids` (
+  `GUID` VARCHAR(255) NOT NULL DEFAULT '',
+  `Type` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`GUID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- ind_config: 001_MireVia/src/IndicatorService.vb (R/W, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `ind_config` (
+  `ConfigID` INT NOT NULL AUTO_INCREMENT,
+  `ComputerIdentifier` VARCHAR(255) NOT NULL DEFAULT '',
+  `ControlCenterVersion` VARCHAR(255) NOT NULL DEFAULT '',
+  `UserID` INT NOT NULL DEFAULT 0,
+  `WPFRenderScore` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ConfigID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- ind_connection: 001_MireVia/src/IndicatorService.vb (R/W, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `ind_connection` (
+  `ConnectionID` INT NOT NULL AUTO_INCREMENT,
+  `ConfigID` INT NOT NULL DEFAULT 0,
+  `ExternalIP` VARCHAR(255) NOT NULL DEFAULT '',
+  `LocalIP` VARCHAR(255) NOT NULL DEFAULT '',
+  `SessionIdentifier` VARCHAR(255) NOT NULL DEFAULT '',
+  `TZOffset` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ConnectionID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- ind_data: 001_MireVia/src/IndicatorService.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `ind_data` (
+  `ActivityId` INT NOT NULL DEFAULT 0,
+  `ConnectionId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- infocategories: 003_EvvaLinData/src/Models/DataModels.vb (R, EF model InfoCategory)
+CREATE TABLE IF NOT EXISTS `infocategories` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `CategoryName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Description` VARCHAR(255) NOT NULL DEFAULT '',
+  `Image` VARCHAR(255) NOT NULL DEFAULT '',
+  `Keywords` VARCHAR(255) NOT NULL DEFAULT '',
+  `ListHide` INT NOT NULL DEFAULT 0,
+  `Related` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- infocategory: 001_MireVia/src/frmLocation.5.vb (R, 13 SQL refs in 10 files)
+CREATE TABLE IF NOT EXISTS `infocategory` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `Action` INT NOT NULL DEFAULT 0,
+  `Category` INT NOT NULL DEFAULT 0,
+  `CategoryName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Description` TEXT NULL,
+  `Finish` VARCHAR(255) NOT NULL DEFAULT '',
+  `Infobase` VARCHAR(255) NOT NULL DEFAULT '',
+  `Keywords` VARCHAR(255) NOT NULL DEFAULT '',
+  `Last` VARCHAR(255) NOT NULL DEFAULT '',
+  `ListHide` VARCHAR(255) NOT NULL DEFAULT '',
+  `Priority` INT NOT NULL DEFAULT 0,
+  `Project` VARCHAR(255) NOT NULL DEFAULT '',
+  `Request` VARCHAR(255) NOT NULL DEFAULT '',
+  `Ticket` TINYINT NOT NULL DEFAULT 0,
+  `Time` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Total` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- informationbase: 001_MireVia/src/frmTicket.6.vb (R/W, 9 SQL refs in 7 files)
+CREATE TABLE IF NOT EXISTS `informationbase` (
+  `Article` INT NOT NULL DEFAULT 0,
+  `Author` VARCHAR(255) NOT NULL DEFAULT '',
+  `Category` INT NOT NULL DEFAULT 0,
+  `ClientLimited` INT NOT NULL DEFAULT 0,
+  `Data` LONGTEXT NULL,
+  `DateUpdated` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ID` INT NOT NULL DEFAULT 0,
+  `Importance` INT NOT NULL DEFAULT 0,
+  `Keywords` VARCHAR(255) NOT NULL DEFAULT '',
+  `Rating` VARCHAR(255) NOT NULL DEFAULT '',
+  `SubCategory` INT NOT NULL DEFAULT 0,
+  `Title` VARCHAR(255) NOT NULL DEFAULT '',
+  `Views` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- inv_bios: 001_MireVia/src/frmOutput.23.vb (R, 2 SQL refs in 2 files, EF InventoryBios)
+CREATE TABLE IF NOT EXISTS `inv_bios` (
+  `ComputerID` INT NOT NULL AUTO_INCREMENT,
+  `ACPISupport` INT NOT NULL DEFAULT 0,
+  `AGPSupport` INT NOT NULL DEFAULT 0,
+  `APMSupport` INT NOT NULL DEFAULT 0,
+  `BIOSChar` INT NOT NULL DEFAULT 0,
+  `BIOSDate` VARCHAR(255) NOT NULL DEFAULT '',
+  `BIOSSize` INT NOT NULL DEFAULT 0,
+  `BIOSVendor` VARCHAR(255) NOT NULL DEFAULT '',
+  `BIOSVersion` VARCHAR(255) NOT NULL DEFAULT '',
+  `DateUpdated` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `DMIVersion` INT NOT NULL DEFAULT 0,
+  `EMBCTLVersion` DECIMAL(18,4) NOT NULL DEFAULT 0,
+  `ESCDSupport` INT NOT NULL DEFAULT 0,
+  `I2OBootSupport` INT NOT NULL DEFAULT 0,
+  `NetBootSupport` INT NOT NULL DEFAULT 0,
+  `PCISupport` INT NOT NULL DEFAULT 0,
+  `PCMCIASupport` INT NOT NULL DEFAULT 0,
+  `Portable` INT NOT NULL DEFAULT 0,
+  `PowerOnReason` INT NOT NULL DEFAULT 0,
+  `SmartBattery` INT NOT NULL DEFAULT 0,
+  `SMBiosVersion` DECIMAL(18,4) NOT NULL DEFAULT 0,
+  `SYSBIOSVersion` DECIMAL(18,4) NOT NULL DEFAULT 0,
+  `UEFISupport` INT NOT NULL DEFAULT 0,
+  `USBLegacySupport` INT NOT NULL DEFAULT 0,
+  `VirtualMachine` INT NOT NULL DEFAULT 0,
+  `VLVESASupport` INT NOT NULL DEFAULT 0,
+  `VMhost` VARCHAR(255) NOT NULL DEFAULT '',
+  `VMName` VARCHAR(255) NOT NULL DEFAULT '',
+  `VMType` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ComputerID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- inv_chassis: 001_MireVia/src/frmOutput.22.vb (R, 5 SQL refs in 4 files, EF InventoryChassis)
+CREATE TABLE IF NOT EXISTS `inv_chassis` (
+  `ComputerID` INT NOT NULL AUTO_INCREMENT,
+  `AssetTag` VARCHAR(255) NOT NULL DEFAULT '',
+  `ChassisLock` INT NOT NULL DEFAULT 0,
+  `ChassisType` VARCHAR(255) NOT NULL DEFAULT '',
+  `DateUpdated` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Family` VARCHAR(255) NOT NULL DEFAULT '',
+  `HeightUnits` INT NOT NULL DEFAULT 0,
+  `Manufacturer` VARCHAR(255) NOT NULL DEFAULT '',
+  `MBManufacturer` VARCHAR(255) NOT NULL DEFAULT '',
+  `MBProduct` VARCHAR(255) NOT NULL DEFAULT '',
+  `MBSerialNumber` VARCHAR(255) NOT NULL DEFAULT '',
+  `MBVersion` VARCHAR(255) NOT NULL DEFAULT '',
+  `PowerSupplyBootState` INT NOT NULL DEFAULT 0,
+  `ProductName` VARCHAR(255) NOT NULL DEFAULT '',
+  `SerialNumber` VARCHAR(255) NOT NULL DEFAULT '',
+  `SKUNumber` VARCHAR(255) NOT NULL DEFAULT '',
+  `SystemBootState` INT NOT NULL DEFAULT 0,
+  `ThermalBootState` INT NOT NULL DEFAULT 0,
+  `UUID` VARCHAR(255) NOT NULL DEFAULT '',
+  `Version` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ComputerID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- inv_devices: 001_MireVia/src/frmOutput.16.vb (R, 9 SQL refs in 3 files, EF InventoryDevice)
+CREATE TABLE IF NOT EXISTS `inv_devices` (
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `DateUpdated` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `DeviceType` VARCHAR(255) NOT NULL DEFAULT '',
+  `DriverDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `DriverFile` VARCHAR(255) NOT NULL DEFAULT '',
+  `DriverName` VARCHAR(255) NOT NULL DEFAULT '',
+  `DriverVersion` VARCHAR(255) NOT NULL DEFAULT '',
+  `Manufacturer` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `PNPDeviceID` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- inv_memoryslots: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Normal/HardwareNormalDataTileViewModel.vb (R, 5 SQL refs in 3 files, EF InventoryMemorySlot)
+CREATE TABLE IF NOT EXISTS `inv_memoryslots` (
+  `SlotHandle` INT NOT NULL AUTO_INCREMENT,
+  `AssetTag` VARCHAR(255) NOT NULL DEFAULT '',
+  `Bank` VARCHAR(255) NOT NULL DEFAULT '',
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `DataWidth` INT NOT NULL DEFAULT 0,
+  `DateUpdated` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `FormFactor` INT NOT NULL DEFAULT 0,
+  `Manufacturer` VARCHAR(255) NOT NULL DEFAULT '',
+  `MemoryType` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `PartNumber` VARCHAR(255) NOT NULL DEFAULT '',
+  `SerialNumber` VARCHAR(255) NOT NULL DEFAULT '',
+  `Size` INT NOT NULL DEFAULT 0,
+  `Speed` INT NOT NULL DEFAULT 0,
+  `TotalWidth` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`SlotHandle`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- inv_networkcard: 001_MireVia/src/frmOutput.16.vb (R, 4 SQL refs in 3 files, EF InventoryNetworkCard)
+CREATE TABLE IF NOT EXISTS `inv_networkcard` (
+  `AdapterType` VARCHAR(255) NOT NULL DEFAULT '',
+  `BytesRec` BIGINT NOT NULL DEFAULT 0,
+  `BytesSent` BIGINT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `DateUpdated` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Description` VARCHAR(255) NOT NULL DEFAULT '',
+  `DHCPEnabled` INT NOT NULL DEFAULT 0,
+  `Gateway` VARCHAR(255) NOT NULL DEFAULT '',
+  `IPAddress` VARCHAR(255) NOT NULL DEFAULT '',
+  `IPv6` VARCHAR(255) NOT NULL DEFAULT '',
+  `MAC` VARCHAR(255) NOT NULL DEFAULT '',
+  `MTU` INT NOT NULL DEFAULT 0,
+  `NetMask` VARCHAR(255) NOT NULL DEFAULT '',
+  `PNPDeviceID` VARCHAR(255) NOT NULL DEFAULT '',
+  `RoutingEnabled` INT NOT NULL DEFAULT 0,
+  `Speed` INT NOT NULL DEFAULT 0,
+  `Status` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- inv_operatingsystem: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Maximized/SystemMaximizedDataTileViewModel.vb (R, 2 SQL refs in 2 files, EF InventoryOperatingSystem)
+CREATE TABLE IF NOT EXISTS `inv_operatingsystem` (
+  `computerid` INT NOT NULL AUTO_INCREMENT,
+  `BaseFolder` VARCHAR(255) NOT NULL DEFAULT '',
+  `DateUpdated` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Domain` VARCHAR(255) NOT NULL DEFAULT '',
+  `DomainController` INT NOT NULL DEFAULT 0,
+  `InstallDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Licensed` INT NOT NULL DEFAULT 0,
+  `MajorVersion` INT NOT NULL DEFAULT 0,
+  `MediaCenter` INT NOT NULL DEFAULT 0,
+  `MiniorVersion` INT NOT NULL DEFAULT 0,
+  `MinorVersion` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `NET_Version` VARCHAR(255) NOT NULL DEFAULT '',
+  `NoGUI` INT NOT NULL DEFAULT 0,
+  `ProductInfo` INT NOT NULL DEFAULT 0,
+  `ProductType` INT NOT NULL DEFAULT 0,
+  `Server` INT NOT NULL DEFAULT 0,
+  `ServicePack` DECIMAL(18,4) NOT NULL DEFAULT 0,
+  `ServicePackName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Starter` INT NOT NULL DEFAULT 0,
+  `Suite` INT NOT NULL DEFAULT 0,
+  `SystemDrive` VARCHAR(255) NOT NULL DEFAULT '',
+  `Tablet` INT NOT NULL DEFAULT 0,
+  `Version` VARCHAR(255) NOT NULL DEFAULT '',
+  `64Bit` TINYINT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`computerid`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- inv_probefansensor: 001_MireVia/src/frmOutput.16.vb (R, 2 SQL refs in 2 files, EF InventoryProbeFanSensor)
+CREATE TABLE IF NOT EXISTS `inv_probefansensor` (
+  `ComputerId` INT NOT NULL DEFAULT 0,
+  `DeviceType` INT NOT NULL DEFAULT 0,
+  `MaxValue` DECIMAL(18,4) NOT NULL DEFAULT 0,
+  `Monitor` VARCHAR(255) NOT NULL DEFAULT '',
+  `Sensor` VARCHAR(255) NOT NULL DEFAULT '',
+  `SensorID` INT NOT NULL DEFAULT 0,
+  `Value` DECIMAL(18,4) NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- inv_processor: 001_MireVia/src/frmOutput.23.vb (R, 3 SQL refs in 3 files, EF InventoryProcessor)
+CREATE TABLE IF NOT EXISTS `inv_processor` (
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `Cores` INT NOT NULL DEFAULT 0,
+  `DateUpdated` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `DEP` INT NOT NULL DEFAULT 0,
+  `Enabled` INT NOT NULL DEFAULT 0,
+  `family` INT NOT NULL DEFAULT 0,
+  `HardwareThread` INT NOT NULL DEFAULT 0,
+  `L1Cache` INT NOT NULL DEFAULT 0,
+  `L2Cache` INT NOT NULL DEFAULT 0,
+  `L3Cache` INT NOT NULL DEFAULT 0,
+  `Manufacturer` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `PartNumber` VARCHAR(255) NOT NULL DEFAULT '',
+  `PowerControl` INT NOT NULL DEFAULT 0,
+  `ProcessorHandle` INT NOT NULL DEFAULT 0,
+  `SerialNumber` VARCHAR(255) NOT NULL DEFAULT '',
+  `SixityFourBit` INT NOT NULL DEFAULT 0,
+  `Socket` VARCHAR(255) NOT NULL DEFAULT '',
+  `Speed` INT NOT NULL DEFAULT 0,
+  `Threads` INT NOT NULL DEFAULT 0,
+  `Virutalization` INT NOT NULL DEFAULT 0,
+  `64bit` TINYINT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- inv_systemslots: 001_MireVia/src/frmOutput.16.vb (R, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `inv_systemslots` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `Computerid` INT NOT NULL DEFAULT 0,
+  `HotPlug` INT NOT NULL DEFAULT 0,
+  `InUse` VARCHAR(255) NOT NULL DEFAULT '',
+  `Length` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `PowerMgmt` INT NOT NULL DEFAULT 0,
+  `Type` INT NOT NULL DEFAULT 0,
+  `BusWidth` VARCHAR(255) NOT NULL DEFAULT '',
+  `3.3Volts` INT NOT NULL DEFAULT 0,
+  `5.0Volts` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- inv_videocard: 001_MireVia/src/frmOutput.16.vb (R, 3 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `inv_videocard` (
+  `AdapterDAC` VARCHAR(255) NOT NULL DEFAULT '',
+  `Architecture` VARCHAR(255) NOT NULL DEFAULT '',
+  `BitsPerPixel` VARCHAR(255) NOT NULL DEFAULT '',
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `Memory` INT NOT NULL DEFAULT 0,
+  `MemoryType` INT NOT NULL DEFAULT 0,
+  `Mode` INT NOT NULL DEFAULT 0,
+  `PNPDeviceID` INT NOT NULL DEFAULT 0,
+  `VideoProcessor` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- ipservices: 001_MireVia/src/frmOutput.21.vb (R, 5 SQL refs in 3 files, EF IPServices)
+CREATE TABLE IF NOT EXISTS `ipservices` (
+  `description` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `port` INT NOT NULL DEFAULT 0,
+  `protocol` INT NOT NULL DEFAULT 0,
+  `What` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- licensemanagement: 001_MireVia/src/frmLicense.vb (R/W, 5 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `licensemanagement` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `LicenseCount` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `ProductKeyID` INT NOT NULL DEFAULT 0,
+  `SearchString` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- links: 001_MireVia/src/frmMain.14.vb (R/W, 7 SQL refs in 5 files)
+CREATE TABLE IF NOT EXISTS `links` (
+  `LinkID` INT NOT NULL AUTO_INCREMENT,
+  `Category` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `URL` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`LinkID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- localizationresources: 003_EvvaLinData/src/Models/Localization.vb (R, EF model LocalizationResource)
+CREATE TABLE IF NOT EXISTS `localizationresources` (
+  `Category` VARCHAR(255) NOT NULL DEFAULT '',
+  `CultureCode` VARCHAR(255) NOT NULL DEFAULT '',
+  `Key` VARCHAR(255) NOT NULL DEFAULT '',
+  `Value` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- localizations: 003_EvvaLinData/src/Models/Localization.vb (R, EF model Localization)
+CREATE TABLE IF NOT EXISTS `localizations` (
+  `Category` VARCHAR(255) NOT NULL DEFAULT '',
+  `Description` VARCHAR(255) NOT NULL DEFAULT '',
+  `Key` VARCHAR(255) NOT NULL DEFAULT '',
+  `Note` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- locationbookmarks: 001_MireVia/src/ucInterfaceSampledDataGraph.vb (R/W, 5 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `locationbookmarks` (
+  `BookmarkId` INT NOT NULL AUTO_INCREMENT,
+  `BookmarkData` LONGTEXT NULL,
+  `BookmarkName` VARCHAR(255) NOT NULL DEFAULT '',
+  `BookmarkType` INT NOT NULL DEFAULT 0,
+  `LocationID` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`BookmarkId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- locations: 001_MireVia/src/ControlCenterDAL.vb (R/W, 120 SQL refs in 66 files, EF Location)
+CREATE TABLE IF NOT EXISTS `locations` (
+  `LocationID` INT NOT NULL AUTO_INCREMENT,
+  `Address` VARCHAR(255) NOT NULL DEFAULT '',
+  `Address2` VARCHAR(255) NOT NULL DEFAULT '',
+  `AlertAction` INT NOT NULL DEFAULT 0,
+  `AlertMessage` VARCHAR(255) NOT NULL DEFAULT '',
+  `City` VARCHAR(255) NOT NULL DEFAULT '',
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `Comments` VARCHAR(255) NOT NULL DEFAULT '',
+  `ContactID` INT NOT NULL DEFAULT 0,
+  `Country` VARCHAR(255) NOT NULL DEFAULT '',
+  `Data1` INT NOT NULL DEFAULT 0,
+  `Data2` INT NOT NULL DEFAULT 0,
+  `DestinationID` INT NOT NULL DEFAULT 0,
+  `Fax` VARCHAR(255) NOT NULL DEFAULT '',
+  `GroupID` INT NOT NULL DEFAULT 0,
+  `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
+  `MaintenanceID` INT NOT NULL DEFAULT 0,
+  `MaintWindowApplied` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `PasswordID` INT NOT NULL DEFAULT 0,
+  `Phone` VARCHAR(255) NOT NULL DEFAULT '',
+  `ProbeID` INT NOT NULL DEFAULT 0,
+  `Router` VARCHAR(255) NOT NULL DEFAULT '',
+  `RouterPort` INT NOT NULL DEFAULT 0,
+  `SCDrive` VARCHAR(255) NOT NULL DEFAULT '',
+  `SCExtra1` VARCHAR(255) NOT NULL DEFAULT '',
+  `SCExtra2` VARCHAR(255) NOT NULL DEFAULT '',
+  `Schedule` INT NOT NULL DEFAULT 0,
+  `SCPassword` VARCHAR(255) NOT NULL DEFAULT '',
+  `SCRouterAddress` VARCHAR(255) NOT NULL DEFAULT '',
+  `SCUsername` VARCHAR(255) NOT NULL DEFAULT '',
+  `SNMPCommunity` VARCHAR(255) NOT NULL DEFAULT '',
+  `State` VARCHAR(255) NOT NULL DEFAULT '',
+  `TemplateID` INT NOT NULL DEFAULT 0,
+  `TrayTicketCategory` INT NOT NULL DEFAULT 0,
+  `Zip` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`LocationID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- lookupdevicecode: 001_MireVia/src/frmProbeControlCenter.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `lookupdevicecode` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- lookupiananumbers: 001_MireVia/src/frmProbeControlCenter.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `lookupiananumbers` (
+  `Name` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- lt_loadedoids: 001_MireVia/src/frmProbeControlCenter.vb (R/W, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `lt_loadedoids` (
+  `OID` INT NOT NULL DEFAULT 0,
+  `OIDAccessType` INT NOT NULL DEFAULT 0,
+  `OIDDescription` TEXT NULL,
+  `OIDFullName` VARCHAR(255) NOT NULL DEFAULT '',
+  `OIDModules` VARCHAR(255) NOT NULL DEFAULT '',
+  `OIDName` VARCHAR(255) NOT NULL DEFAULT '',
+  `OIDSyntax` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- lt_newsusers: 001_MireVia/src/ucLTNewsItem.vb (R/W, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `lt_newsusers` (
+  `NewsID` INT NOT NULL DEFAULT 0,
+  `NewsPostDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `UserID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- lt_patchinformation: 001_MireVia/src/clsCache.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `lt_patchinformation` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- lt_scriptdebugging: 001_MireVia/src/frmScripts.5.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `lt_scriptdebugging` (
+  `DebuggingInformation` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScriptId` INT NOT NULL DEFAULT 0,
+  `UserId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- lt_scripts: 001_MireVia/src/modExpansion.vb (R, 43 SQL refs in 22 files, EF LT_Script)
+CREATE TABLE IF NOT EXISTS `lt_scripts` (
+  `ScriptID` INT NOT NULL AUTO_INCREMENT,
+  `ComputerScript` INT NOT NULL DEFAULT 0,
+  `EditPermission` VARCHAR(255) NOT NULL DEFAULT '',
+  `FolderID` INT NOT NULL DEFAULT 0,
+  `FunctionScript` INT NOT NULL DEFAULT 0,
+  `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
+  `LicenseData` LONGBLOB NULL,
+  `LocationScript` INT NOT NULL DEFAULT 0,
+  `MaintenanceScript` INT NOT NULL DEFAULT 0,
+  `Parameters` VARCHAR(255) NOT NULL DEFAULT '',
+  `Permission` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScriptData` LONGBLOB NULL,
+  `ScriptFlags` INT NOT NULL DEFAULT 0,
+  `ScriptGuid` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScriptName` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScriptNotes` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScriptVersion` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ScriptID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- mactable: 001_MireVia/src/modMessageParser.vb (R, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `mactable` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `Company` VARCHAR(255) NOT NULL DEFAULT '',
+  `MAC` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- maintenancemode: 001_MireVia/src/modMessageParser.vb (R/W, 9 SQL refs in 6 files)
+CREATE TABLE IF NOT EXISTS `maintenancemode` (
+  `CacheDir` VARCHAR(255) NOT NULL DEFAULT '',
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `ConfigBackup` VARCHAR(255) NOT NULL DEFAULT '',
+  `Durration` INT NOT NULL DEFAULT 0,
+  `FTPPass` VARCHAR(255) NOT NULL DEFAULT '',
+  `FTPServer` VARCHAR(255) NOT NULL DEFAULT '',
+  `Mode` INT NOT NULL DEFAULT 0,
+  `ProxyUsername` VARCHAR(255) NOT NULL DEFAULT '',
+  `TempDir` VARCHAR(255) NOT NULL DEFAULT '',
+  `TimeStart` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `UserID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- maintenancewindow: 001_MireVia/src/modMaintenanceWindows.vb (R/W, 9 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `maintenancewindow` (
+  `Comment` TEXT NULL,
+  `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
+  `MaintenanceID` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Permission` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- maintenancewindows: 001_MireVia/src/modMaintenanceWindows.vb (R/W, 9 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `maintenancewindows` (
+  `DayOfWeek` INT NOT NULL DEFAULT 0,
+  `Duration` INT NOT NULL DEFAULT 0,
+  `MaintenanceID` INT NOT NULL DEFAULT 0,
+  `Mode` INT NOT NULL DEFAULT 0,
+  `TimeStart` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `WindowID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- mastergroups: 001_MireVia/src/frmMain.24.vb (R/W, 185 SQL refs in 32 files, EF MasterGroup)
+CREATE TABLE IF NOT EXISTS `mastergroups` (
+  `GroupID` INT NOT NULL AUTO_INCREMENT,
+  `AutoJoinScript` INT NOT NULL DEFAULT 0,
+  `Children` VARCHAR(255) NOT NULL DEFAULT '',
+  `ContactJoin` VARCHAR(255) NOT NULL DEFAULT '',
+  `Control` INT NOT NULL DEFAULT 0,
+  `ControlID` INT NOT NULL DEFAULT 0,
+  `Depth` INT NOT NULL DEFAULT 0,
+  `FullName` VARCHAR(255) NOT NULL DEFAULT '',
+  `GroupType` INT NOT NULL DEFAULT 0,
+  `GUID` VARCHAR(255) NOT NULL DEFAULT '',
+  `LimitToParent` INT NOT NULL DEFAULT 0,
+  `MaintenanceID` INT NOT NULL DEFAULT 0,
+  `MaintWindowApplied` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Master` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `NetworkJoin` VARCHAR(255) NOT NULL DEFAULT '',
+  `Notes` VARCHAR(255) NOT NULL DEFAULT '',
+  `ParentID` INT NOT NULL DEFAULT 0,
+  `Parents` VARCHAR(255) NOT NULL DEFAULT '',
+  `Permissions` INT NOT NULL DEFAULT 0,
+  `Priority` INT NOT NULL DEFAULT 0,
+  `Template` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`GroupID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- mobileconfig: 003_EvvaLinData/src/Models/MobileConfig.vb (R, EF model MobileConfig)
+CREATE TABLE IF NOT EXISTS `mobileconfig` (
+  `APNSCert` VARCHAR(255) NOT NULL DEFAULT '',
+  `ClientFrontPageSignup` INT NOT NULL DEFAULT 0,
+  `IosIdentifier` VARCHAR(255) NOT NULL DEFAULT '',
+  `IosOrganization` VARCHAR(255) NOT NULL DEFAULT '',
+  `KeyPair` LONGBLOB NULL,
+  `KeyPass` VARCHAR(255) NOT NULL DEFAULT '',
+  `MajorVersion` INT NOT NULL DEFAULT 0,
+  `MinorVersion` INT NOT NULL DEFAULT 0,
+  `ServerCert` VARCHAR(255) NOT NULL DEFAULT '',
+  `SignUpPreCode` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- mobiledeviceinfo: 001_MireVia/src/frmScripts.4.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `mobiledeviceinfo` (
+  `deviceName` VARCHAR(255) NOT NULL DEFAULT '',
+  `mobileid` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- mobiledevices: 001_MireVia/src/modMessageParser.vb (R, 3 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `mobiledevices` (
+  `MobileId` INT NOT NULL AUTO_INCREMENT,
+  `ClientId` INT NOT NULL DEFAULT 0,
+  `ContactId` INT NOT NULL DEFAULT 0,
+  `DeviceType` INT NOT NULL DEFAULT 0,
+  `LocationId` INT NOT NULL DEFAULT 0,
+  `OsType` INT NOT NULL DEFAULT 0,
+  `UDID` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`MobileId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- mobilerunningconfig: 001_MireVia/src/modMessageParser.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `mobilerunningconfig` (
+  `AutoLostAction` INT NOT NULL DEFAULT 0,
+  `AutoStolenAction` INT NOT NULL DEFAULT 0,
+  `mobileId` INT NOT NULL DEFAULT 0,
+  `NagInterval` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- msg_messages: 001_MireVia/src/frmScripts.3.vb (R, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `msg_messages` (
+  `MessageID` INT NOT NULL AUTO_INCREMENT,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScriptID` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`MessageID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- networkdevices: 001_MireVia/src/frmScripts.4.vb (R/W, 48 SQL refs in 33 files)
+CREATE TABLE IF NOT EXISTS `networkdevices` (
+  `DeviceID` INT NOT NULL AUTO_INCREMENT,
+  `AccessPasswordId` INT NOT NULL DEFAULT 0,
+  `additionalSelectClause` VARCHAR(255) NOT NULL DEFAULT '',
+  `Alert` VARCHAR(255) NOT NULL DEFAULT '',
+  `AlertAction` INT NOT NULL DEFAULT 0,
+  `AlertMessage` TEXT NULL,
+  `Assetdate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `CollectionTemplate` TEXT NULL,
+  `CommunitySet` VARCHAR(255) NOT NULL DEFAULT '',
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `ContactID` INT NOT NULL DEFAULT 0,
+  `CreationDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `datain` INT NOT NULL DEFAULT 0,
+  `dataout` INT NOT NULL DEFAULT 0,
+  `Description` TEXT NULL,
+  `deviceType` INT NOT NULL DEFAULT 0,
+  `Dynamic` VARCHAR(255) NOT NULL DEFAULT '',
+  `Identity` VARCHAR(255) NOT NULL DEFAULT '',
+  `Interfaces` VARCHAR(255) NOT NULL DEFAULT '',
+  `internalFlags` INT NOT NULL DEFAULT 0,
+  `IPAddress` VARCHAR(255) NOT NULL DEFAULT '',
+  `joinClauses` VARCHAR(255) NOT NULL DEFAULT '',
+  `LastContact` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `LastDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `LastInventory` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `LocationID` INT NOT NULL DEFAULT 0,
+  `MAC` VARCHAR(255) NOT NULL DEFAULT '',
+  `ManufacturerName` VARCHAR(255) NOT NULL DEFAULT '',
+  `ModelName` VARCHAR(255) NOT NULL DEFAULT '',
+  `MonitorInterface` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `NETBIOS` VARCHAR(255) NOT NULL DEFAULT '',
+  `OpenPorts` VARCHAR(255) NOT NULL DEFAULT '',
+  `OS` VARCHAR(255) NOT NULL DEFAULT '',
+  `selectComma` VARCHAR(255) NOT NULL DEFAULT '',
+  `SNMP` VARCHAR(255) NOT NULL DEFAULT '',
+  `SNMPComm` VARCHAR(255) NOT NULL DEFAULT '',
+  `SnmpTree` VARCHAR(255) NOT NULL DEFAULT '',
+  `SnmpV3AuthMethod` INT NOT NULL DEFAULT 0,
+  `SnmpV3AuthPassword` VARCHAR(255) NOT NULL DEFAULT '',
+  `SnmpV3EncryptMethod` INT NOT NULL DEFAULT 0,
+  `SnmpV3EncryptPassword` VARCHAR(255) NOT NULL DEFAULT '',
+  `SnmpV3User` VARCHAR(255) NOT NULL DEFAULT '',
+  `SnmpVersions` INT NOT NULL DEFAULT 0,
+  `Status` INT NOT NULL DEFAULT 0,
+  `Sync` INT NOT NULL DEFAULT 0,
+  `SysName` VARCHAR(255) NOT NULL DEFAULT '',
+  `uptime` BIGINT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`DeviceID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- networkdrives: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Maximized/HardwareMaximizedDataTileViewModel.vb (R, 1 SQL refs in 1 files, EF NetworkDrive)
+CREATE TABLE IF NOT EXISTS `networkdrives` (
+  `DriveID` INT NOT NULL AUTO_INCREMENT,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `Letter` VARCHAR(255) NOT NULL DEFAULT '',
+  `Model` VARCHAR(255) NOT NULL DEFAULT '',
+  `User` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`DriveID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- orderparts: 001_MireVia/src/frmQuoteParts.vb (R/W, 6 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `orderparts` (
+  `OrderPartID` INT NOT NULL AUTO_INCREMENT,
+  `Distributor` VARCHAR(255) NOT NULL DEFAULT '',
+  `OrderNo` VARCHAR(255) NOT NULL DEFAULT '',
+  `Status` INT NOT NULL DEFAULT 0,
+  `TrackingNo` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`OrderPartID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- outgoingemails: 001_MireVia/src/modReports.vb (R/W, 3 SQL refs in 2 files, EF OutGoingEmail)
+CREATE TABLE IF NOT EXISTS `outgoingemails` (
+  `EmailID` INT NOT NULL AUTO_INCREMENT,
+  `Attachment` LONGBLOB NULL,
+  `AttachName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Body` VARCHAR(255) NOT NULL DEFAULT '',
+  `CC` VARCHAR(255) NOT NULL DEFAULT '',
+  `DateAdded` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `From` VARCHAR(255) NOT NULL DEFAULT '',
+  `Subject` VARCHAR(255) NOT NULL DEFAULT '',
+  `To` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`EmailID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- passwords: 001_MireVia/src/Commands/Location/LocationDeleteCommand.vb (R/W, 23 SQL refs in 14 files, EF Password)
+CREATE TABLE IF NOT EXISTS `passwords` (
+  `PasswordID` INT NOT NULL AUTO_INCREMENT,
+  `_` VARCHAR(255) NOT NULL DEFAULT '',
+  `admin` INT NOT NULL DEFAULT 0,
+  `alphanumeric` VARCHAR(255) NOT NULL DEFAULT '',
+  `be` VARCHAR(255) NOT NULL DEFAULT '',
+  `characters` VARCHAR(255) NOT NULL DEFAULT '',
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `comma` VARCHAR(255) NOT NULL DEFAULT '',
+  `community` VARCHAR(255) NOT NULL DEFAULT '',
+  `contain` VARCHAR(255) NOT NULL DEFAULT '',
+  `Example` VARCHAR(255) NOT NULL DEFAULT '',
+  `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
+  `LocationID` INT NOT NULL DEFAULT 0,
+  `must` VARCHAR(255) NOT NULL DEFAULT '',
+  `Notes` VARCHAR(255) NOT NULL DEFAULT '',
+  `only` VARCHAR(255) NOT NULL DEFAULT '',
+  `Password` LONGBLOB NULL,
+  `private` VARCHAR(255) NOT NULL DEFAULT '',
+  `public` VARCHAR(255) NOT NULL DEFAULT '',
+  `separated` VARCHAR(255) NOT NULL DEFAULT '',
+  `should` VARCHAR(255) NOT NULL DEFAULT '',
+  `strings` VARCHAR(255) NOT NULL DEFAULT '',
+  `The` VARCHAR(255) NOT NULL DEFAULT '',
+  `Title` VARCHAR(255) NOT NULL DEFAULT '',
+  `underscore` INT NOT NULL DEFAULT 0,
+  `URL` VARCHAR(255) NOT NULL DEFAULT '',
+  `Username` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`PasswordID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- patchapprovalsettings: 001_MireVia/src/ViewModels/PatchManagerApprovalsViewModel.vb (R/W, 10 SQL refs in 5 files)
+CREATE TABLE IF NOT EXISTS `patchapprovalsettings` (
+  `Action` INT NOT NULL DEFAULT 0,
+  `Approval` VARCHAR(255) NOT NULL DEFAULT '',
+  `ApprovalPolicyID` INT NOT NULL DEFAULT 0,
+  `hotfixid` INT NOT NULL DEFAULT 0,
+  `os` VARCHAR(255) NOT NULL DEFAULT '',
+  `setby` VARCHAR(255) NOT NULL DEFAULT '',
+  `SetTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Stage` INT NOT NULL DEFAULT 0,
+  `Version` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- patchgroupapprovalpolicies: 001_MireVia/src/ViewModels/PatchManagerGroupsViewModel.vb (R/W, 4 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `patchgroupapprovalpolicies` (
+  `approvalpolicyID` INT NOT NULL DEFAULT 0,
+  `GroupID` INT NOT NULL DEFAULT 0,
+  `PolicyName` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- patchgrouppolicies: 001_MireVia/src/ViewModels/PatchDashboardDevicesViewModel.6.vb (R/W, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `patchgrouppolicies` (
+  `computerLeveloverride` VARCHAR(255) NOT NULL DEFAULT '',
+  `GroupID` INT NOT NULL DEFAULT 0,
+  `GroupName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Membership` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- patchmanagersettings: 001_MireVia/src/PatchManagerSettingsRepository.vb (R/W, 3 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `patchmanagersettings` (
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `UserId` INT NOT NULL DEFAULT 0,
+  `Value` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- pendingscripts: 001_MireVia/src/modExpansion.vb (R/W, 5 SQL refs in 4 files, EF PendingScript)
+CREATE TABLE IF NOT EXISTS `pendingscripts` (
+  `PendingScriptId` INT NOT NULL AUTO_INCREMENT,
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `NextRun` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Offset` INT NOT NULL DEFAULT 0,
+  `Parameters` VARCHAR(255) NOT NULL DEFAULT '',
+  `Priority` INT NOT NULL DEFAULT 0,
+  `RepeatCount` INT NOT NULL DEFAULT 0,
+  `ScheduledID` INT NOT NULL DEFAULT 0,
+  `ScriptID` INT NOT NULL DEFAULT 0,
+  `TargetComputerID` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`PendingScriptId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- permissions: 001_MireVia/src/frmClients.6.vb (R/W, 36 SQL refs in 13 files, EF Permission)
+CREATE TABLE IF NOT EXISTS `permissions` (
+  `ClassID` INT NOT NULL DEFAULT 0,
+  `PermID` INT NOT NULL DEFAULT 0,
+  `Permission` BIGINT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- pluginalerts: 001_MireVia/src/clsPluginHost.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `pluginalerts` (
+  `clientid` INT NOT NULL DEFAULT 0,
+  `contactid` INT NOT NULL DEFAULT 0,
+  `DeviceId` INT NOT NULL DEFAULT 0,
+  `DeviceType` INT NOT NULL DEFAULT 0,
+  `locationid` INT NOT NULL DEFAULT 0,
+  `message` TEXT NULL,
+  `replacements` VARCHAR(255) NOT NULL DEFAULT '',
+  `TemplateId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- plugins: 001_MireVia/src/frmScripts.3.vb (R, 5 SQL refs in 2 files, EF Plugin)
+CREATE TABLE IF NOT EXISTS `plugins` (
+  `PluginID` INT NOT NULL AUTO_INCREMENT,
+  `AgentLoaded` INT NOT NULL DEFAULT 0,
+  `Author` VARCHAR(255) NOT NULL DEFAULT '',
+  `Description` VARCHAR(255) NOT NULL DEFAULT '',
+  `Enable` INT NOT NULL DEFAULT 0,
+  `Exclusive` INT NOT NULL DEFAULT 0,
+  `Filename` VARCHAR(255) NOT NULL DEFAULT '',
+  `GUID` VARCHAR(255) NOT NULL DEFAULT '',
+  `Icon` VARCHAR(255) NOT NULL DEFAULT '',
+  `IISLoaded` INT NOT NULL DEFAULT 0,
+  `MD5` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `ReleaseDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `RemoteAgent` INT NOT NULL DEFAULT 0,
+  `source` LONGBLOB NULL,
+  `Version` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`PluginID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- printers: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Maximized/HardwareMaximizedDataTileViewModel.vb (R, 1 SQL refs in 1 files, EF Printer)
+CREATE TABLE IF NOT EXISTS `printers` (
+  `PrinterID` INT NOT NULL AUTO_INCREMENT,
+  `Attributes` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `PaperTypes` VARCHAR(255) NOT NULL DEFAULT '',
+  `PortName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Resolution` VARCHAR(255) NOT NULL DEFAULT '',
+  `ShareName` VARCHAR(255) NOT NULL DEFAULT '',
+  `User` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`PrinterID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probe_events: 001_MireVia/src/frmOutput.11.vb (R, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `probe_events` (
+  `EventLevel` INT NOT NULL DEFAULT 0,
+  `EventMessage` TEXT NULL,
+  `EventTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ProbeId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probe_receivedsnmptraps: 001_MireVia/src/frmOutput.23.vb (R/W, 3 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `probe_receivedsnmptraps` (
+  `Oid` INT NOT NULL DEFAULT 0,
+  `ProbeId` INT NOT NULL DEFAULT 0,
+  `RecTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `TrapOid` INT NOT NULL DEFAULT 0,
+  `TrapValue` TEXT NULL
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probealerts: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `probealerts` (
+  `DeviceID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probecollectedsnmp: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `probecollectedsnmp` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probecollectionrules: 001_MireVia/src/frmProbeControlCenter.vb (R/W, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `probecollectionrules` (
+  `GetName` VARCHAR(255) NOT NULL DEFAULT '',
+  `TemplateId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probecollectiontemplates: 001_MireVia/src/frmProbeControlCenter.vb (R/W, 4 SQL refs in 3 files, EF ProbeCollectionTemplate)
+CREATE TABLE IF NOT EXISTS `probecollectiontemplates` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `CustomTable` VARCHAR(255) NOT NULL DEFAULT '',
+  `DeviceGuid` VARCHAR(255) NOT NULL DEFAULT '',
+  `GUID` VARCHAR(255) NOT NULL DEFAULT '',
+  `Indexes` VARCHAR(255) NOT NULL DEFAULT '',
+  `IsSubLevel` INT NOT NULL DEFAULT 0,
+  `LevelStop` INT NOT NULL DEFAULT 0,
+  `RetrievalMethod` INT NOT NULL DEFAULT 0,
+  `targets` INT NOT NULL DEFAULT 0,
+  `TemplateName` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probecommands: 001_MireVia/src/frmOutput.23.vb (R/W, 4 SQL refs in 4 files)
+CREATE TABLE IF NOT EXISTS `probecommands` (
+  `CmdId` INT NOT NULL DEFAULT 0,
+  `Command` INT NOT NULL DEFAULT 0,
+  `DateUpdated` VARCHAR(255) NOT NULL DEFAULT '',
+  `Parameters` INT NOT NULL DEFAULT 0,
+  `ProbeId` INT NOT NULL DEFAULT 0,
+  `Status` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probeconfig: 001_MireVia/src/frmProbeSetupWizard.vb (R/W, 13 SQL refs in 9 files)
+CREATE TABLE IF NOT EXISTS `probeconfig` (
+  `AlertAction` INT NOT NULL DEFAULT 0,
+  `CheckInFrequency` INT NOT NULL DEFAULT 0,
+  `CollectionOn` VARCHAR(255) NOT NULL DEFAULT '',
+  `CollectionPorts` VARCHAR(255) NOT NULL DEFAULT '',
+  `CollectPortData` LONGTEXT NULL,
+  `CommunityStrings` VARCHAR(255) NOT NULL DEFAULT '',
+  `DisabledFeatures` TINYINT NOT NULL DEFAULT 0,
+  `EvvalinPush` VARCHAR(255) NOT NULL DEFAULT '',
+  `IpPorts` VARCHAR(255) NOT NULL DEFAULT '',
+  `IpScanWaitTime` INT NOT NULL DEFAULT 0,
+  `MaxIpScans` INT NOT NULL DEFAULT 0,
+  `PortScanWaitTime` INT NOT NULL DEFAULT 0,
+  `ProbeID` INT NOT NULL DEFAULT 0,
+  `ResourceUsage` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScanFrequency` INT NOT NULL DEFAULT 0,
+  `StatusFlags` INT NOT NULL DEFAULT 0,
+  `Subnets` VARCHAR(255) NOT NULL DEFAULT '',
+  `Usernames` TINYINT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probeconfiguration: 001_MireVia/src/ComputerScreen/Classes/GeneralComputerInfo.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `probeconfiguration` (
+  `ProbeConfigurationID` INT NOT NULL AUTO_INCREMENT,
+  `LocationID` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ProbeConfigurationID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probedetectionrules: 001_MireVia/src/frmProbeControlCenter.vb (R/W, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `probedetectionrules` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `RuleName` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probedetectiontemplates: 001_MireVia/src/frmProbeControlCenter.vb (R/W, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `probedetectiontemplates` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `TemplateName` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probeinternal_datainterfaces: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `probeinternal_datainterfaces` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probeinternal_hcsampledinterface: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `probeinternal_hcsampledinterface` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probeinternal_hostedresources: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `probeinternal_hostedresources` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probeinternal_ifmib: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `probeinternal_ifmib` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probeinternal_interfacedelta: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `probeinternal_interfacedelta` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probeinternal_pingresults: 001_MireVia/src/frmNetDevice.4.vb (R/W, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `probeinternal_pingresults` (
+  `DeviceId` INT NOT NULL DEFAULT 0,
+  `LastUpdate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `LatencyLast` VARCHAR(255) NOT NULL DEFAULT '',
+  `LatencyLastTen` VARCHAR(255) NOT NULL DEFAULT '',
+  `PingAttempts` INT NOT NULL DEFAULT 0,
+  `PingLatency` DOUBLE NOT NULL DEFAULT 0,
+  `PingSuccesses` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probeinternal_printererrors: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `probeinternal_printererrors` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probeinternal_printermarkers: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `probeinternal_printermarkers` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probeinternal_printermarkersupplies: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `probeinternal_printermarkersupplies` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probeinternal_sampledinterface: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `probeinternal_sampledinterface` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probeinternal_storageareas: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `probeinternal_storageareas` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probeinternal_systeminfo: 001_MireVia/src/modMessageParser.vb (R/W, 3 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `probeinternal_systeminfo` (
+  `DeviceID` INT NOT NULL DEFAULT 0,
+  `LastUpdate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `SysContact` VARCHAR(255) NOT NULL DEFAULT '',
+  `SysDescr` VARCHAR(255) NOT NULL DEFAULT '',
+  `SysLocation` VARCHAR(255) NOT NULL DEFAULT '',
+  `SysName` VARCHAR(255) NOT NULL DEFAULT '',
+  `SysObjectId` INT NOT NULL DEFAULT 0,
+  `SysServices` INT NOT NULL DEFAULT 0,
+  `SysUpTime` DOUBLE NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- proberemotecommands: 001_MireVia/src/frmOutput.11.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `proberemotecommands` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probewalkresults: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `probewalkresults` (
+  `DeviceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- processes: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Normal/ProcessesNormalDataTileViewModel.vb (R, 4 SQL refs in 2 files, EF Process)
+CREATE TABLE IF NOT EXISTS `processes` (
+  `ProcessID` BIGINT NOT NULL AUTO_INCREMENT,
+  `Args` VARCHAR(255) NOT NULL DEFAULT '',
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `CPUTime` INT NOT NULL DEFAULT 0,
+  `CreationDate` VARCHAR(255) NOT NULL DEFAULT '',
+  `Last_date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `MemSize` BIGINT NOT NULL DEFAULT 0,
+  `Modules` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Priority` INT NOT NULL DEFAULT 0,
+  `ProcID` INT NOT NULL DEFAULT 0,
+  `procpath` VARCHAR(255) NOT NULL DEFAULT '',
+  `temp_processNames` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ProcessID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- processlist: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Normal/ProcessesNormalDataTileViewModel.vb (R, 2 SQL refs in 1 files, EF ProcessDefinition)
+CREATE TABLE IF NOT EXISTS `processlist` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `Description` VARCHAR(255) NOT NULL DEFAULT '',
+  `ExeName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `ProcName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Status` INT NOT NULL DEFAULT 0,
+  `temp_wildcardProcesses` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- processlists: 003_EvvaLinData/src/Models/Process.vb (R, EF model ProcessList)
+CREATE TABLE IF NOT EXISTS `processlists` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `Description` VARCHAR(255) NOT NULL DEFAULT '',
+  `Exename` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `ProcName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Status` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- productkeys: 001_MireVia/src/frmProductKey.vb (R/W, 12 SQL refs in 8 files, EF ProductKey)
+CREATE TABLE IF NOT EXISTS `productkeys` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `ExpireDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `License` VARCHAR(255) NOT NULL DEFAULT '',
+  `LicenseType` INT NOT NULL DEFAULT 0,
+  `Notes` VARCHAR(255) NOT NULL DEFAULT '',
+  `ProductName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Serial` VARCHAR(255) NOT NULL DEFAULT '',
+  `UseExpire` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- productversioncontrol: 001_MireVia/src/ViewModels/PatchDashboardStatsViewModel.6.vb (R, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `productversioncontrol` (
+  `LatestVersion` VARCHAR(255) NOT NULL DEFAULT '',
+  `ltproductkey` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- projects: 001_MireVia/src/frmUserDash.vb (R/W, 28 SQL refs in 17 files, EF Project)
+CREATE TABLE IF NOT EXISTS `projects` (
+  `ProjectID` INT NOT NULL AUTO_INCREMENT,
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `DateDue` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Description` VARCHAR(255) NOT NULL DEFAULT '',
+  `Finished` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Last_date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
+  `Leader` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Started` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `TicketID` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ProjectID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- properties: 001_MireVia/src/frmLocation.5.vb (R, 4 SQL refs in 3 files, EF LtProperty)
+CREATE TABLE IF NOT EXISTS `properties` (
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `i2` VARCHAR(255) NOT NULL DEFAULT '',
+  `i3` VARCHAR(255) NOT NULL DEFAULT '',
+  `infocategory` INT NOT NULL DEFAULT 0,
+  `Value` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`Name`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- quickconnect: 001_MireVia/src/frmQuickConnect.vb (R/W, 7 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `quickconnect` (
+  `QuickID` INT NOT NULL AUTO_INCREMENT,
+  `Control` INT NOT NULL DEFAULT 0,
+  `FromID` INT NOT NULL DEFAULT 0,
+  `requestdate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Status` INT NOT NULL DEFAULT 0,
+  `userid` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`QuickID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- quotes: 001_MireVia/src/frmQuoteParts.vb (R/W, 6 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `quotes` (
+  `QuoteID` INT NOT NULL AUTO_INCREMENT,
+  `DocumentID` INT NOT NULL DEFAULT 0,
+  `Status` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`QuoteID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- redirectorports: 001_MireVia/src/modTunnels.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `redirectorports` (
+  `PortID` INT NOT NULL AUTO_INCREMENT,
+  `LocalIP` VARCHAR(255) NOT NULL DEFAULT '',
+  `LocalPort` INT NOT NULL DEFAULT 0,
+  `RedirectorID` INT NOT NULL DEFAULT 0,
+  `RemoteIP` VARCHAR(255) NOT NULL DEFAULT '',
+  `RemotePort` INT NOT NULL DEFAULT 0,
+  `SocketType` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`PortID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- redirectors: 001_MireVia/src/frmOptions.vb (R, 8 SQL refs in 8 files)
+CREATE TABLE IF NOT EXISTS `redirectors` (
+  `RedirectorID` INT NOT NULL AUTO_INCREMENT,
+  `Basic` INT NOT NULL DEFAULT 0,
+  `ClientRunAfter` VARCHAR(255) NOT NULL DEFAULT '',
+  `ClientRunBefore` VARCHAR(255) NOT NULL DEFAULT '',
+  `Computer` VARCHAR(255) NOT NULL DEFAULT '',
+  `Console` VARCHAR(255) NOT NULL DEFAULT '',
+  `Device` VARCHAR(255) NOT NULL DEFAULT '',
+  `Group` VARCHAR(255) NOT NULL DEFAULT '',
+  `Mac` VARCHAR(255) NOT NULL DEFAULT '',
+  `Mobile` VARCHAR(255) NOT NULL DEFAULT '',
+  `name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Probe` VARCHAR(255) NOT NULL DEFAULT '',
+  `Program` INT NOT NULL DEFAULT 0,
+  `ProgramArgs` VARCHAR(255) NOT NULL DEFAULT '',
+  `RunAfter` VARCHAR(255) NOT NULL DEFAULT '',
+  `RunBefore` VARCHAR(255) NOT NULL DEFAULT '',
+  `Unix` VARCHAR(255) NOT NULL DEFAULT '',
+  `UseProbe` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`RedirectorID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- regions: 001_MireVia/src/frmUsers.3.vb (R, 3 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `regions` (
+  `id` INT NOT NULL AUTO_INCREMENT,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Port` INT NOT NULL DEFAULT 0,
+  `Redirector` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- remotecommands: 001_MireVia/src/clsCache.vb (R, 3 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `remotecommands` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `Level` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- remotepluginschedule: 001_MireVia/src/frmSchedule.2.vb (R/W, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `remotepluginschedule` (
+  `Schedule` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScheduleGUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `ScheduleId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- reportcategory: 001_MireVia/src/GroupMonitorData.vb (R, 5 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `reportcategory` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `TitleText` TEXT NULL,
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- reportfilters: 001_MireVia/src/frmReport.4.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `reportfilters` (
+  `AdvancedFilter` TEXT NULL,
+  `FormulaFilter` TEXT NULL,
+  `MainFilter` TEXT NULL,
+  `ReportID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- reportfolders: 001_MireVia/src/frmMain.14.vb (R/W, 6 SQL refs in 5 files, EF ReportFolder)
+CREATE TABLE IF NOT EXISTS `reportfolders` (
+  `FolderID` INT NOT NULL AUTO_INCREMENT,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`FolderID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- reports: 001_MireVia/src/frmReports.vb (R/W, 7 SQL refs in 4 files, EF Report)
+CREATE TABLE IF NOT EXISTS `reports` (
+  `ReportID` INT NOT NULL AUTO_INCREMENT,
+  `Column1` VARCHAR(255) NOT NULL DEFAULT '',
+  `Column2` VARCHAR(255) NOT NULL DEFAULT '',
+  `Column3` VARCHAR(255) NOT NULL DEFAULT '',
+  `Column4` VARCHAR(255) NOT NULL DEFAULT '',
+  `Column5` VARCHAR(255) NOT NULL DEFAULT '',
+  `FolderID` INT NOT NULL DEFAULT 0,
+  `Guid` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `SearchID` INT NOT NULL DEFAULT 0,
+  `Title` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ReportID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- reportscheduler: 001_MireVia/src/frmReportSchedule.vb (R/W, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `reportscheduler` (
+  `Body` TEXT NULL,
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `ContactID` INT NOT NULL DEFAULT 0,
+  `Interval` INT NOT NULL DEFAULT 0,
+  `ReportID` INT NOT NULL DEFAULT 0,
+  `ScheduleID` INT NOT NULL DEFAULT 0,
+  `Selection` VARCHAR(255) NOT NULL DEFAULT '',
+  `Subject` VARCHAR(255) NOT NULL DEFAULT '',
+  `TimeToSend` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- retiredassets: 001_MireVia/src/ControlCenterDAL.2.vb (R/W, 8 SQL refs in 4 files)
+CREATE TABLE IF NOT EXISTS `retiredassets` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `AssetDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `AssetTag` VARCHAR(255) NOT NULL DEFAULT '',
+  `BiosFlash` VARCHAR(255) NOT NULL DEFAULT '',
+  `BiosMFG` VARCHAR(255) NOT NULL DEFAULT '',
+  `BiosName` VARCHAR(255) NOT NULL DEFAULT '',
+  `BiosVer` VARCHAR(255) NOT NULL DEFAULT '',
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `Comment` TEXT NULL,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `DNSInfo` TEXT NULL,
+  `LocalAddress` VARCHAR(255) NOT NULL DEFAULT '',
+  `LocationID` INT NOT NULL DEFAULT 0,
+  `Memory` INT NOT NULL DEFAULT 0,
+  `Modems` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Nic` VARCHAR(255) NOT NULL DEFAULT '',
+  `OS` VARCHAR(255) NOT NULL DEFAULT '',
+  `Parallel` VARCHAR(255) NOT NULL DEFAULT '',
+  `Password` VARCHAR(255) NOT NULL DEFAULT '',
+  `Processors` VARCHAR(255) NOT NULL DEFAULT '',
+  `RetiredDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `RouterAddress` VARCHAR(255) NOT NULL DEFAULT '',
+  `SCSI` VARCHAR(255) NOT NULL DEFAULT '',
+  `Serial` VARCHAR(255) NOT NULL DEFAULT '',
+  `Sound` VARCHAR(255) NOT NULL DEFAULT '',
+  `Tape` VARCHAR(255) NOT NULL DEFAULT '',
+  `USB` VARCHAR(255) NOT NULL DEFAULT '',
+  `Version` VARCHAR(255) NOT NULL DEFAULT '',
+  `Video` VARCHAR(255) NOT NULL DEFAULT '',
+  `WinDir` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- roledefinitions: 001_MireVia/src/DatabaseImplementation.vb (R/W, 3 SQL refs in 1 files, EF RoleDefinition)
+CREATE TABLE IF NOT EXISTS `roledefinitions` (
+  `RoleDefinitionId` INT NOT NULL AUTO_INCREMENT,
+  `ComparisonOperator` VARCHAR(255) NOT NULL DEFAULT '',
+  `ComparisonResult` VARCHAR(255) NOT NULL DEFAULT '',
+  `DetectionString` VARCHAR(255) NOT NULL DEFAULT '',
+  `IsRemote` INT NOT NULL DEFAULT 0,
+  `IsSupport` INT NOT NULL DEFAULT 0,
+  `ParentRoleDefinitionGUID` VARCHAR(255) NOT NULL DEFAULT '',
+  `ProductKeyString` VARCHAR(255) NOT NULL DEFAULT '',
+  `RoleDetectionGUID` VARCHAR(255) NOT NULL DEFAULT '',
+  `RoleName` VARCHAR(255) NOT NULL DEFAULT '',
+  `RoleSubType` VARCHAR(255) NOT NULL DEFAULT '',
+  `RoleType` VARCHAR(255) NOT NULL DEFAULT '',
+  `SearchId` INT NOT NULL DEFAULT 0,
+  `SerialKeyString` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`RoleDefinitionId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- routers: 001_MireVia/src/frmRouterDialog.vb (R/W, 9 SQL refs in 6 files)
+CREATE TABLE IF NOT EXISTS `routers` (
+  `ITEM` VARCHAR(255) NOT NULL DEFAULT '',
+  `MFG` VARCHAR(255) NOT NULL DEFAULT '',
+  `Model` VARCHAR(255) NOT NULL DEFAULT '',
+  `Pass` VARCHAR(255) NOT NULL DEFAULT '',
+  `Port` INT NOT NULL DEFAULT 0,
+  `RouterID` INT NOT NULL DEFAULT 0,
+  `UserID` INT NOT NULL DEFAULT 0,
+  `Version` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- runningscripts: 001_MireVia/src/ucScriptManager.2.vb (R, 12 SQL refs in 7 files, EF RunningScript)
+CREATE TABLE IF NOT EXISTS `runningscripts` (
+  `ThreadID` INT NOT NULL AUTO_INCREMENT,
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `ClientScript` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `ComputerScript` INT NOT NULL DEFAULT 0,
+  `Control` INT NOT NULL DEFAULT 0,
+  `Executed` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `LastCheck` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Params` VARCHAR(255) NOT NULL DEFAULT '',
+  `Priority` INT NOT NULL DEFAULT 0,
+  `Running` INT NOT NULL DEFAULT 0,
+  `ScriptID` INT NOT NULL DEFAULT 0,
+  `Start` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `TimeOnly` INT NOT NULL DEFAULT 0,
+  `UserScript` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ThreadID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- scheduledcommands: 001_MireVia/src/frmAgentWizard.7.vb (R/W, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `scheduledcommands` (
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `Command` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `GroupID` INT NOT NULL DEFAULT 0,
+  `Interval` INT NOT NULL DEFAULT 0,
+  `LocationID` INT NOT NULL DEFAULT 0,
+  `NextRun` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Parameters` INT NOT NULL DEFAULT 0,
+  `Repeat` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- scheduledscripts: 001_MireVia/src/clsPluginHost.vb (R/W, 25 SQL refs in 11 files, EF ScheduledScript)
+CREATE TABLE IF NOT EXISTS `scheduledscripts` (
+  `scheduledID` INT NOT NULL AUTO_INCREMENT,
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `Disabled` TINYINT(1) NOT NULL DEFAULT 0,
+  `DisableTimezone` TINYINT(1) NOT NULL DEFAULT 0,
+  `DistributionWindowAmount` INT NOT NULL DEFAULT 0,
+  `DistributionWindowType` INT NOT NULL DEFAULT 0,
+  `EffectiveEndDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `EffectiveOccurrences` INT NOT NULL DEFAULT 0,
+  `EffectiveStartDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ExcludeTimeEnd` VARCHAR(255) NOT NULL DEFAULT '',
+  `ExcludeTimeStart` VARCHAR(255) NOT NULL DEFAULT '',
+  `Exclusions` VARCHAR(255) NOT NULL DEFAULT '',
+  `GroupID` VARCHAR(255) NOT NULL DEFAULT '',
+  `Groupscriptid` INT NOT NULL DEFAULT 0,
+  `IncludeSubGroups` TINYINT(1) NOT NULL DEFAULT 0,
+  `Interval` INT NOT NULL DEFAULT 0,
+  `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
+  `LastSchedule` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `LocationID` INT NOT NULL DEFAULT 0,
+  `NextRun` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `NextSchedule` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Occurrences` INT NOT NULL DEFAULT 0,
+  `OfflineOnly` TINYINT(1) NOT NULL DEFAULT 0,
+  `Parameters` VARCHAR(255) NOT NULL DEFAULT '',
+  `Priority` INT NOT NULL DEFAULT 0,
+  `Repeat` INT NOT NULL DEFAULT 0,
+  `RepeatAmount` INT NOT NULL DEFAULT 0,
+  `RepeatStopAfter` INT NOT NULL DEFAULT 0,
+  `RepeatType` INT NOT NULL DEFAULT 0,
+  `RunScriptonProbe` TINYINT(1) NOT NULL DEFAULT 0,
+  `ScheduleDayofWeek` INT NOT NULL DEFAULT 0,
+  `ScheduleType` INT NOT NULL DEFAULT 0,
+  `ScheduleWeekofMonth` INT NOT NULL DEFAULT 0,
+  `ScriptID` INT NOT NULL DEFAULT 0,
+  `SearchID` INT NOT NULL DEFAULT 0,
+  `SkipOffline` TINYINT(1) NOT NULL DEFAULT 0,
+  `TimeZoneAdd` TINYINT(1) NOT NULL DEFAULT 0,
+  `WakeOffline` TINYINT(1) NOT NULL DEFAULT 0,
+  `WakeScript` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`scheduledID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- scheduledtasks: 001_MireVia/src/frmOutput.13.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `scheduledtasks` (
+  `TaskID` INT NOT NULL AUTO_INCREMENT,
+  `Command` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `DaysOfWeek` INT NOT NULL DEFAULT 0,
+  `Interactive` INT NOT NULL DEFAULT 0,
+  `JobID` INT NOT NULL DEFAULT 0,
+  `RunRepeatedly` INT NOT NULL DEFAULT 0,
+  `StartTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  PRIMARY KEY (`TaskID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- schedules: 001_MireVia/src/ControlCenterDAL.2.vb (R/W, 16 SQL refs in 13 files)
+CREATE TABLE IF NOT EXISTS `schedules` (
+  `ScheduleID` INT NOT NULL AUTO_INCREMENT,
+  `BackupServer` VARCHAR(255) NOT NULL DEFAULT '',
+  `CacheDir` VARCHAR(255) NOT NULL DEFAULT '',
+  `CachePassword` VARCHAR(255) NOT NULL DEFAULT '',
+  `CachePatch` INT NOT NULL DEFAULT 0,
+  `CacheUpdate` INT NOT NULL DEFAULT 0,
+  `CustomURL` VARCHAR(255) NOT NULL DEFAULT '',
+  `DriveScan` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `EventLogMode` INT NOT NULL DEFAULT 0,
+  `EventScan` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `FileExMode` INT NOT NULL DEFAULT 0,
+  `HeartbeatFrequency` INT NOT NULL DEFAULT 0,
+  `HotFixScan` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Menus` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `NetAnalisys` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `NetworkScan` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `NewRSSFeedText` TEXT NULL,
+  `NewTechChatMessage` TEXT NULL,
+  `NoExit` INT NOT NULL DEFAULT 0,
+  `PrinterScan` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ProbeScan` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ProcessScan` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Propagate` VARCHAR(255) NOT NULL DEFAULT '',
+  `ProxyPassword` VARCHAR(255) NOT NULL DEFAULT '',
+  `ProxyServer` VARCHAR(255) NOT NULL DEFAULT '',
+  `RegExpMessage` TEXT NULL,
+  `RSSFeedAddress1` VARCHAR(255) NOT NULL DEFAULT '',
+  `RSSFeedAddress3` VARCHAR(255) NOT NULL DEFAULT '',
+  `ServicesScan` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ServiceTicketTitle` VARCHAR(255) NOT NULL DEFAULT '',
+  `ShowTicketStatus` INT NOT NULL DEFAULT 0,
+  `ShowTray` INT NOT NULL DEFAULT 0,
+  `ShutdownMessage` TEXT NULL,
+  `SoftwareInv` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `SpywareScan` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `SupportURL` VARCHAR(255) NOT NULL DEFAULT '',
+  `SysInfoScan` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `SystemInv` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `TechConnectedTitle` VARCHAR(255) NOT NULL DEFAULT '',
+  `TicketFromName` VARCHAR(255) NOT NULL DEFAULT '',
+  `UpdateConfig` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `VNCConnectMessage` TEXT NULL,
+  `VNCMode` INT NOT NULL DEFAULT 0,
+  `WindowsUpdateMode` INT NOT NULL DEFAULT 0,
+  `NASDrive` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ScheduleID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- scriptfolders: 001_MireVia/src/modExpansion.vb (R/W, 33 SQL refs in 12 files, EF ScriptFolder)
+CREATE TABLE IF NOT EXISTS `scriptfolders` (
+  `FolderID` INT NOT NULL AUTO_INCREMENT,
+  `GUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `ParentID` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`FolderID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- scripts: 001_MireVia/src/modExpansion.vb (R/W, 23 SQL refs in 10 files)
+CREATE TABLE IF NOT EXISTS `scripts` (
+  `ScriptID` INT NOT NULL AUTO_INCREMENT,
+  `ComputerScript` INT NOT NULL DEFAULT 0,
+  `EditPermission` INT NOT NULL DEFAULT 0,
+  `ExtraDataFields` TEXT NULL,
+  `FolderID` INT NOT NULL DEFAULT 0,
+  `Globals` VARCHAR(255) NOT NULL DEFAULT '',
+  `GUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Notes` TEXT NULL,
+  `Parameters` INT NOT NULL DEFAULT 0,
+  `Permission` BIGINT NOT NULL DEFAULT 0,
+  `Version` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ScriptID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- scriptstate: 001_MireVia/src/clsPluginHost.vb (R/W, 5 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `scriptstate` (
+  `ScriptID` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `Variable` VARCHAR(255) NOT NULL DEFAULT '',
+  `Value` TEXT NULL
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+-- clsPluginHost.vb inserts VALUES(ScriptID, ComputerID, variable, value) without a column list: keep this order.
+
+-- scriptstates: 003_EvvaLinData/src/Models/ScriptStat.vb (R, EF model ScriptState)
+CREATE TABLE IF NOT EXISTS `scriptstates` (
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `ScriptID` INT NOT NULL DEFAULT 0,
+  `Value` VARCHAR(255) NOT NULL DEFAULT '',
+  `Variable` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- scriptstats: 001_MireVia/src/clsPluginHost.vb (R/W, 4 SQL refs in 3 files, EF ScriptStat)
+CREATE TABLE IF NOT EXISTS `scriptstats` (
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `Count` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Variable` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- scriptsteps: 001_MireVia/src/modExpansion.vb (R/W, 15 SQL refs in 6 files)
+CREATE TABLE IF NOT EXISTS `scriptsteps` (
+  `Action` INT NOT NULL DEFAULT 0,
+  `Continue` VARCHAR(255) NOT NULL DEFAULT '',
+  `FunctionID` INT NOT NULL DEFAULT 0,
+  `OSLimit` INT NOT NULL DEFAULT 0,
+  `Param1` INT NOT NULL DEFAULT 0,
+  `Param2` INT NOT NULL DEFAULT 0,
+  `Param3` INT NOT NULL DEFAULT 0,
+  `PAram4` INT NOT NULL DEFAULT 0,
+  `Param5` INT NOT NULL DEFAULT 0,
+  `ScriptID` INT NOT NULL DEFAULT 0,
+  `Sort` INT NOT NULL DEFAULT 0,
+  `StepID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- searches: 001_MireVia/src/ucStatusItem.vb (R, 12 SQL refs in 8 files)
+CREATE TABLE IF NOT EXISTS `searches` (
+  `SearchID` INT NOT NULL AUTO_INCREMENT,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`SearchID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- searchfolders: 001_MireVia/src/frmMain.14.vb (R/W, 6 SQL refs in 5 files)
+CREATE TABLE IF NOT EXISTS `searchfolders` (
+  `FolderID` INT NOT NULL AUTO_INCREMENT,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`FolderID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- sensorchecks: 001_MireVia/src/ucTrends.vb (R/W, 32 SQL refs in 19 files)
+CREATE TABLE IF NOT EXISTS `sensorchecks` (
+  `SensID` INT NOT NULL AUTO_INCREMENT,
+  `FolderID` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `QueryType` INT NOT NULL DEFAULT 0,
+  `Searches` VARCHAR(255) NOT NULL DEFAULT '',
+  `SearchXML` TEXT NULL,
+  `SQL` TEXT NULL,
+  `SubGroupwChildren` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`SensID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- serverfiles: 001_MireVia/src/frmDeployWizard.vb (R, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `serverfiles` (
+  `Name` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- services: 001_MireVia/src/frmAgentWizard.4.vb (R, 3 SQL refs in 3 files, EF Service)
+CREATE TABLE IF NOT EXISTS `services` (
+  `ServiceID` BIGINT NOT NULL AUTO_INCREMENT,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `Display` VARCHAR(255) NOT NULL DEFAULT '',
+  `Driver` INT NOT NULL DEFAULT 0,
+  `Last_date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `PathName` VARCHAR(255) NOT NULL DEFAULT '',
+  `RunLevels` VARCHAR(255) NOT NULL DEFAULT '',
+  `ServiceType` VARCHAR(255) NOT NULL DEFAULT '',
+  `Startup` VARCHAR(255) NOT NULL DEFAULT '',
+  `State` VARCHAR(255) NOT NULL DEFAULT '',
+  `UserName` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ServiceID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- smartattributenames: 001_MireVia/src/frmScripts.3.vb (R, 4 SQL refs in 2 files, EF SmartAttributeName)
+CREATE TABLE IF NOT EXISTS `smartattributenames` (
+  `AttributeID` INT NOT NULL AUTO_INCREMENT,
+  `Description` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`AttributeID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- smartattributes: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Maximized/HardwareMaximizedDataTileViewModel.vb (R, 1 SQL refs in 1 files, EF SmartAttribute)
+CREATE TABLE IF NOT EXISTS `smartattributes` (
+  `attributeID` INT NOT NULL DEFAULT 0,
+  `ComputerId` INT NOT NULL DEFAULT 0,
+  `DriveId` INT NOT NULL DEFAULT 0,
+  `RawValue` INT NOT NULL DEFAULT 0,
+  `Threshold` INT NOT NULL DEFAULT 0,
+  `Value` INT NOT NULL DEFAULT 0,
+  `Worst` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- snmpchecks: 001_MireVia/src/NewDeviceMonitorWizard.2.vb (R, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `snmpchecks` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `Check` VARCHAR(255) NOT NULL DEFAULT '',
+  `Comparor` INT NOT NULL DEFAULT 0,
+  `Group` VARCHAR(255) NOT NULL DEFAULT '',
+  `Manufacturer` VARCHAR(255) NOT NULL DEFAULT '',
+  `Model` VARCHAR(255) NOT NULL DEFAULT '',
+  `OID` INT NOT NULL DEFAULT 0,
+  `Result` TEXT NULL,
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- snmptraps: 001_MireVia/src/frmOutput.12.vb (R/W, 8 SQL refs in 4 files)
+CREATE TABLE IF NOT EXISTS `snmptraps` (
+  `TrapID` INT NOT NULL AUTO_INCREMENT,
+  `AlertActionID` INT NOT NULL DEFAULT 0,
+  `AlertMessage` TEXT NULL,
+  `Comparor` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `EvaluationOrder` INT NOT NULL DEFAULT 0,
+  `GenericCompare` VARCHAR(255) NOT NULL DEFAULT '',
+  `GenericResult` TEXT NULL,
+  `IPAddress` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `OID` INT NOT NULL DEFAULT 0,
+  `Result` TEXT NULL,
+  `SpecificCompare` VARCHAR(255) NOT NULL DEFAULT '',
+  `SpecificResult` TEXT NULL,
+  PRIMARY KEY (`TrapID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- software: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Maximized/SoftwareMaximizedDataTileViewModel.vb (R, 6 SQL refs in 5 files, EF Software)
+CREATE TABLE IF NOT EXISTS `software` (
+  `AppId` BIGINT NOT NULL AUTO_INCREMENT,
+  `computerid` INT NOT NULL DEFAULT 0,
+  `DateInstalled` VARCHAR(255) NOT NULL DEFAULT '',
+  `Last_date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Location` VARCHAR(255) NOT NULL DEFAULT '',
+  `name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Size` INT NOT NULL DEFAULT 0,
+  `Uninstall` VARCHAR(255) NOT NULL DEFAULT '',
+  `Version` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`AppId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- sphistory: 001_MireVia/src/frmOutput.10.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `sphistory` (
+  `BackupType` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `Destination` VARCHAR(255) NOT NULL DEFAULT '',
+  `EndTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Events` VARCHAR(255) NOT NULL DEFAULT '',
+  `JobID` INT NOT NULL DEFAULT 0,
+  `Source` VARCHAR(255) NOT NULL DEFAULT '',
+  `StartTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Status` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- spjobs: 001_MireVia/src/frmOutput.10.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `spjobs` (
+  `JobID` INT NOT NULL AUTO_INCREMENT,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `LastStatus` INT NOT NULL DEFAULT 0,
+  `NextRunTime` VARCHAR(255) NOT NULL DEFAULT '',
+  `Status` INT NOT NULL DEFAULT 0,
+  `TaskID` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`JobID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- statusitems: 001_MireVia/src/ucStatus.vb (R, 4 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `statusitems` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `BaseSQL` TEXT NULL,
+  `ComputerColumn` VARCHAR(255) NOT NULL DEFAULT '',
+  `DataViewID` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Title` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- subgroups: 001_MireVia/src/frmMain.24.vb (R/W, 38 SQL refs in 18 files)
+CREATE TABLE IF NOT EXISTS `subgroups` (
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `GroupID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- subgroupscontacts: 001_MireVia/src/frmMain.24.vb (R/W, 5 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `subgroupscontacts` (
+  `contactID` INT NOT NULL DEFAULT 0,
+  `groupID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- subgroupsnetworkdevices: 001_MireVia/src/frmMain.24.vb (R/W, 5 SQL refs in 3 files)
+CREATE TABLE IF NOT EXISTS `subgroupsnetworkdevices` (
+  `deviceID` INT NOT NULL DEFAULT 0,
+  `groupID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- subgroupwchildren: 001_MireVia/src/ucStatusItem.vb (R/W, 23 SQL refs in 14 files)
+CREATE TABLE IF NOT EXISTS `subgroupwchildren` (
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `GroupID` INT NOT NULL DEFAULT 0,
+  `PilotNotAttemptedCountPilotFailedCountPilotSuccessCount` INT NOT NULL DEFAULT 0,
+  `TestNotAttemptedCountTestFailedCountTestSuccessCount` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- syslogtraps: 001_MireVia/src/frmProbeSyslogTrapDialog.vb (R/W, 11 SQL refs in 6 files)
+CREATE TABLE IF NOT EXISTS `syslogtraps` (
+  `TrapID` INT NOT NULL AUTO_INCREMENT,
+  `AlertActionID` INT NOT NULL DEFAULT 0,
+  `AlertMessage` TEXT NULL,
+  `Comparor` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `EvaluationOrder` INT NOT NULL DEFAULT 0,
+  `Facility` INT NOT NULL DEFAULT 0,
+  `IPAddress` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Result` TEXT NULL,
+  `Severity` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`TrapID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- templateavailableproperties: 001_MireVia/src/frmTemplatePropertyManagement.vb (R/W, 6 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `templateavailableproperties` (
+  `PropertyId` INT NOT NULL AUTO_INCREMENT,
+  `PropertyDescription` TEXT NULL,
+  `PropertyGuid` VARCHAR(255) NOT NULL DEFAULT '',
+  `PropertyName` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`PropertyId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- templateproperties: 001_MireVia/src/frmOutput.19.vb (R, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `templateproperties` (
+  `PropertyName` VARCHAR(255) NOT NULL DEFAULT '',
+  `PropertyValue` TEXT NULL,
+  `TemplateId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- templates: 001_MireVia/src/modExpansion.vb (R/W, 25 SQL refs in 17 files)
+CREATE TABLE IF NOT EXISTS `templates` (
+  `TemplateID` INT NOT NULL AUTO_INCREMENT,
+  `AddRemDesc` VARCHAR(255) NOT NULL DEFAULT '',
+  `AllowVNCDisable` INT NOT NULL DEFAULT 0,
+  `AvPolicyTemplateId` INT NOT NULL DEFAULT 0,
+  `AvTemplatePolicyId` INT NOT NULL DEFAULT 0,
+  `BackupTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `BackupUser` VARCHAR(255) NOT NULL DEFAULT '',
+  `BalloonTipTitleText` TEXT NULL,
+  `CacheSoftware` INT NOT NULL DEFAULT 0,
+  `CacheUsername` VARCHAR(255) NOT NULL DEFAULT '',
+  `ChatTitle` VARCHAR(255) NOT NULL DEFAULT '',
+  `Debuging` INT NOT NULL DEFAULT 0,
+  `DefaultCultureCode` VARCHAR(255) NOT NULL DEFAULT '',
+  `DisablePoweredBy` INT NOT NULL DEFAULT 0,
+  `EnableRSS` INT NOT NULL DEFAULT 0,
+  `FileExpMessage` TEXT NULL,
+  `GUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `HeartbeatEnable` TINYINT NOT NULL DEFAULT 0,
+  `HelpURL` VARCHAR(255) NOT NULL DEFAULT '',
+  `InterruptUserWithChat` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `NewMessageText` TEXT NULL,
+  `PatchTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ProxyUsername` VARCHAR(255) NOT NULL DEFAULT '',
+  `RebootMode` INT NOT NULL DEFAULT 0,
+  `RegEditMode` INT NOT NULL DEFAULT 0,
+  `ReportFreq` INT NOT NULL DEFAULT 0,
+  `RestartLogoffMessage` TEXT NULL,
+  `RSSFeedAddress2` VARCHAR(255) NOT NULL DEFAULT '',
+  `RSSFeedAddress4` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScheduleID` INT NOT NULL DEFAULT 0,
+  `ScreenShotMessage` TEXT NULL,
+  `ScreenShotMode` INT NOT NULL DEFAULT 0,
+  `ServerAddress` VARCHAR(255) NOT NULL DEFAULT '',
+  `ShowCustom` INT NOT NULL DEFAULT 0,
+  `ShowHelp` TINYINT NOT NULL DEFAULT 0,
+  `ShowTicket` INT NOT NULL DEFAULT 0,
+  `SoftwareTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `SSLPolicy` INT NOT NULL DEFAULT 0,
+  `SystemMessageTitle` VARCHAR(255) NOT NULL DEFAULT '',
+  `TempDir` VARCHAR(255) NOT NULL DEFAULT '',
+  `TicketSubjectName` VARCHAR(255) NOT NULL DEFAULT '',
+  `TrayIcon` LONGBLOB NULL,
+  `TrayText` TEXT NULL,
+  `UpdateTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `VerifyLookupEmail` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`TemplateID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- ticketdata: 001_MireVia/src/frmQuoteParts.vb (R/W, 72 SQL refs in 25 files, EF TicketData)
+CREATE TABLE IF NOT EXISTS `ticketdata` (
+  `TicketDataID` INT NOT NULL AUTO_INCREMENT,
+  `Address` VARCHAR(255) NOT NULL DEFAULT '',
+  `Attachment` LONGBLOB NULL,
+  `Data` VARCHAR(255) NOT NULL DEFAULT '',
+  `DataType` INT NOT NULL DEFAULT 0,
+  `ticketdatadate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `TicketID` INT NOT NULL DEFAULT 0,
+  `userid` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`TicketDataID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- ticketdatatypes: 001_MireVia/src/frmUserDash.vb (R, 13 SQL refs in 10 files, EF TicketDataType)
+CREATE TABLE IF NOT EXISTS `ticketdatatypes` (
+  `TicketDataID` INT NOT NULL AUTO_INCREMENT,
+  `TicketDataType` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`TicketDataID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- ticketpriority: 001_MireVia/src/frmUserDash.vb (R, 10 SQL refs in 9 files, EF TicketPriority)
+CREATE TABLE IF NOT EXISTS `ticketpriority` (
+  `Priority` INT NOT NULL AUTO_INCREMENT,
+  `name` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`Priority`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- tickets: 001_MireVia/src/frmNTicket.4.vb (R/W, 132 SQL refs in 37 files, EF Ticket)
+CREATE TABLE IF NOT EXISTS `tickets` (
+  `TicketID` INT NOT NULL AUTO_INCREMENT,
+  `Category` INT NOT NULL DEFAULT 0,
+  `CCEmail` VARCHAR(255) NOT NULL DEFAULT '',
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `ContactDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `DeviceID` INT NOT NULL DEFAULT 0,
+  `DueDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ExternalID` INT NOT NULL DEFAULT 0,
+  `GroupId` INT NOT NULL DEFAULT 0,
+  `GUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `Level` INT NOT NULL DEFAULT 0,
+  `LocationID` INT NOT NULL DEFAULT 0,
+  `MobileDeviceId` INT NOT NULL DEFAULT 0,
+  `MonitorId` INT NOT NULL DEFAULT 0,
+  `Priority` INT NOT NULL DEFAULT 0,
+  `ProjectID` INT NOT NULL DEFAULT 0,
+  `RequestorEmail` VARCHAR(255) NOT NULL DEFAULT '',
+  `StartedDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Status` INT NOT NULL DEFAULT 0,
+  `Subject` VARCHAR(255) NOT NULL DEFAULT '',
+  `time` INT NOT NULL DEFAULT 0,
+  `UpdateDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `UserID` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`TicketID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- ticketstatus: 003_EvvaLinData/src/Repositories/OutGoingEmailsRepository.vb (R, 12 SQL refs in 12 files, EF TicketStatus)
+CREATE TABLE IF NOT EXISTS `ticketstatus` (
+  `TicketStatusID` INT NOT NULL AUTO_INCREMENT,
+  `TicketStatus` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`TicketStatusID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- timecategory: 001_MireVia/src/frmTimeSheet.vb (R, 14 SQL refs in 9 files, EF TimeCategory)
+CREATE TABLE IF NOT EXISTS `timecategory` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `Extra1` VARCHAR(255) NOT NULL DEFAULT '',
+  `Extra2` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- timers: 001_MireVia/src/frmMain.7.vb (R/W, 16 SQL refs in 9 files, EF Timer)
+CREATE TABLE IF NOT EXISTS `timers` (
+  `TimerID` INT NOT NULL AUTO_INCREMENT,
+  `Minutes` INT NOT NULL DEFAULT 0,
+  `Notes` VARCHAR(255) NOT NULL DEFAULT '',
+  `Running` INT NOT NULL DEFAULT 0,
+  `StartTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `TicketID` INT NOT NULL DEFAULT 0,
+  `TimerStart` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `UserID` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`TimerID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- timeslips: 001_MireVia/src/ucSummary.vb (R/W, 30 SQL refs in 16 files, EF TimeSlip)
+CREATE TABLE IF NOT EXISTS `timeslips` (
+  `TimeSlipID` INT NOT NULL AUTO_INCREMENT,
+  `billed` INT NOT NULL DEFAULT 0,
+  `Category` INT NOT NULL DEFAULT 0,
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Description` VARCHAR(255) NOT NULL DEFAULT '',
+  `Done` TINYINT(1) NOT NULL DEFAULT 0,
+  `Hours` INT NOT NULL DEFAULT 0,
+  `Mins` INT NOT NULL DEFAULT 0,
+  `ProjectID` INT NOT NULL DEFAULT 0,
+  `TicketID` INT NOT NULL DEFAULT 0,
+  `UserID` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`TimeSlipID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- userclasses: 001_MireVia/src/frmUsers.3.vb (R, 7 SQL refs in 5 files, EF Userclass)
+CREATE TABLE IF NOT EXISTS `userclasses` (
+  `ClassID` INT NOT NULL AUTO_INCREMENT,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Permissions` BIGINT NOT NULL DEFAULT 0,
+  `PermissionsHigh` BIGINT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ClassID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- userd: 001_MireVia/src/UserInfoImplementation.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `userd` (
+  `UserID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- userfolders: 001_MireVia/src/frmUserPerm.vb (R/W, 12 SQL refs in 6 files)
+CREATE TABLE IF NOT EXISTS `userfolders` (
+  `FolderID` INT NOT NULL AUTO_INCREMENT,
+  `are` VARCHAR(255) NOT NULL DEFAULT '',
+  `Client` VARCHAR(255) NOT NULL DEFAULT '',
+  `Disabled` INT NOT NULL DEFAULT 0,
+  `Limits` VARCHAR(255) NOT NULL DEFAULT '',
+  `name` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`FolderID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- userproperties: 001_MireVia/src/clsCache.vb (R, 1 SQL refs in 1 files, EF UserProperty)
+CREATE TABLE IF NOT EXISTS `userproperties` (
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Value` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`Name`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- users: 001_MireVia/src/frmQuoteParts.vb (R/W, 91 SQL refs in 41 files, EF User)
+CREATE TABLE IF NOT EXISTS `users` (
+  `UserID` INT NOT NULL AUTO_INCREMENT,
+  `AuditLevel` INT NOT NULL DEFAULT 0,
+  `ClientID` VARCHAR(255) NOT NULL DEFAULT '',
+  `CommandLevel` INT NOT NULL DEFAULT 0,
+  `Email` VARCHAR(255) NOT NULL DEFAULT '',
+  `Flags` INT NOT NULL DEFAULT 0,
+  `FolderID` INT NOT NULL DEFAULT 0,
+  `GroupSecurity` INT NOT NULL DEFAULT 0,
+  `ImageId` INT NOT NULL DEFAULT 0,
+  `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
+  `LimitAddress` VARCHAR(255) NOT NULL DEFAULT '',
+  `LoginFailCount` INT NOT NULL DEFAULT 0,
+  `LoginLockTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `LoginReport` INT NOT NULL DEFAULT 0,
+  `LogoutReport` INT NOT NULL DEFAULT 0,
+  `Manager` INT NOT NULL DEFAULT 0,
+  `MapiProfile` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `NameAll` VARCHAR(255) NOT NULL DEFAULT '',
+  `NewTickets` INT NOT NULL DEFAULT 0,
+  `OpenTickets` INT NOT NULL DEFAULT 0,
+  `Password` LONGBLOB NULL,
+  `Permissions` VARCHAR(255) NOT NULL DEFAULT '',
+  `RegionID` INT NOT NULL DEFAULT 0,
+  `Secondary` VARCHAR(255) NOT NULL DEFAULT '',
+  `TicketLevel` INT NOT NULL DEFAULT 0,
+  `TicketRouter` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`UserID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- users_extend: 001_MireVia/src/frmMain.7.vb (R/W, 25 SQL refs in 8 files)
+CREATE TABLE IF NOT EXISTS `users_extend` (
+  `UserID` INT NOT NULL AUTO_INCREMENT,
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `controlcenterconfig` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `HostName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Login` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Logout` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Messages` VARCHAR(255) NOT NULL DEFAULT '',
+  `NavigationMenu` VARCHAR(255) NOT NULL DEFAULT '',
+  `Online` TINYINT NOT NULL DEFAULT 0,
+  `Status` INT NOT NULL DEFAULT 0,
+  `StatusMSG` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`UserID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- usersec: 001_MireVia/src/ucStatusItem.vb (R/W, 58 SQL refs in 28 files, EF UserSecEntry)
+CREATE TABLE IF NOT EXISTS `usersec` (
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `Permission` BIGINT NOT NULL DEFAULT 0,
+  `UserID` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- usersettings: 001_MireVia/src/ControlCenterDAL.vb (R/W, 6 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `usersettings` (
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `UserID` INT NOT NULL DEFAULT 0,
+  `Value` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- v_defragmentation: 001_MireVia/src/ucClientSummary.vb (R, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `v_defragmentation` (
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `DriveID` INT NOT NULL DEFAULT 0,
+  `FileFrag` VARCHAR(255) NOT NULL DEFAULT '',
+  `letter` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- v_extradataclients: 001_MireVia/src/modMessageParser.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `v_extradataclients` (
+  `clientid` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- v_extradatacomputers: 001_MireVia/src/modMessageParser.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `v_extradatacomputers` (
+  `computerid` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- v_extradatalocations: 001_MireVia/src/modMessageParser.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `v_extradatalocations` (
+  `locationid` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- v_extradatanetdevice: 001_MireVia/src/modMessageParser.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `v_extradatanetdevice` (
+  `id` INT NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- v_extradataprobe: 001_MireVia/src/modMessageParser.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `v_extradataprobe` (
+  `computerid` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- v_mobiledevices: 001_MireVia/src/frmReport.5.vb (R, 2 SQL refs in 2 files)
+CREATE TABLE IF NOT EXISTS `v_mobiledevices` (
+  `DeviceName` VARCHAR(255) NOT NULL DEFAULT '',
+  `locationID` INT NOT NULL DEFAULT 0,
+  `mobileid` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- v_networkadapters: 001_MireVia/src/frmLocation.7.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `v_networkadapters` (
+  `adaptername` VARCHAR(255) NOT NULL DEFAULT '',
+  `computerid` INT NOT NULL DEFAULT 0,
+  `IPAddress` VARCHAR(255) NOT NULL DEFAULT '',
+  `mac` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- v_processors: 001_MireVia/src/frmLocation.7.vb (R, 1 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `v_processors` (
+  `computerid` INT NOT NULL DEFAULT 0,
+  `CPU` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- v_scheduledscripts: 001_MireVia/src/ucScheduledScripts.vb (R, 2 SQL refs in 1 files)
+CREATE TABLE IF NOT EXISTS `v_scheduledscripts` (
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `Exclusions` VARCHAR(255) NOT NULL DEFAULT '',
+  `GroupID` INT NOT NULL DEFAULT 0,
+  `Interval` INT NOT NULL DEFAULT 0,
+  `LocationID` INT NOT NULL DEFAULT 0,
+  `Parameters` INT NOT NULL DEFAULT 0,
+  `Repeat` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScheduleID` INT NOT NULL DEFAULT 0,
+  `ScriptID` INT NOT NULL DEFAULT 0,
+  `SearchID` INT NOT NULL DEFAULT 0,
+  `Script Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Next Run` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Last User` VARCHAR(255) NOT NULL DEFAULT '',
+  `Client Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Location Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Agent Name` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- virusscanners: 001_MireVia/src/Commands/Computer/SystemTools/UpdateVirusDefinitionsCommand.vb (R, 14 SQL refs in 6 files, EF VirusScanner)
+CREATE TABLE IF NOT EXISTS `virusscanners` (
+  `VScanID` INT NOT NULL AUTO_INCREMENT,
+  `AutoProtect` VARCHAR(255) NOT NULL DEFAULT '',
+  `DefFileName` VARCHAR(255) NOT NULL DEFAULT '',
+  `DefLocation` VARCHAR(255) NOT NULL DEFAULT '',
+  `InfectionCheck` VARCHAR(255) NOT NULL DEFAULT '',
+  `InfectionMatch` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `OSType` INT NOT NULL DEFAULT 0,
+  `ProgLocation` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScanTemplate` VARCHAR(255) NOT NULL DEFAULT '',
+  `UpdateCMD` VARCHAR(255) NOT NULL DEFAULT '',
+  `VersionCheck` VARCHAR(255) NOT NULL DEFAULT '',
+  `VersionMask` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`VScanID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- webcontrolcenteroptions: 003_EvvaLinData/src/Models/WebControlCenterProperty.vb (R, EF model WebControlCenterProperty)
+CREATE TABLE IF NOT EXISTS `webcontrolcenteroptions` (
+  `PropertyName` VARCHAR(255) NOT NULL DEFAULT '',
+  `PropertyValue` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`PropertyName`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- workspacedatatilerelations: 001_MireVia/src/ComputerScreen/ViewModels/ComputerScreenViewModel.4.vb (R/W, 6 SQL refs in 4 files, EF WorkspaceDataTileRelation)
+CREATE TABLE IF NOT EXISTS `workspacedatatilerelations` (
+  `DatatileGUID` VARCHAR(255) NOT NULL DEFAULT '',
+  `Order` INT NOT NULL DEFAULT 0,
+  `WorkspaceGUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `WorkspaceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- workspacepermissions: 001_MireVia/src/ComputerScreen/ViewModels/ComputerScreenViewModel.3.vb (R/W, 7 SQL refs in 4 files, EF WorkspacePermission)
+CREATE TABLE IF NOT EXISTS `workspacepermissions` (
+  `ClassId` INT NOT NULL DEFAULT 0,
+  `IsDefault` TINYINT(1) NOT NULL DEFAULT 0,
+  `IsGlobal` TINYINT NOT NULL DEFAULT 0,
+  `UserId` INT NOT NULL DEFAULT 0,
+  `WorkspaceGUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `WorkspaceId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- workspaces: 001_MireVia/src/ComputerScreen/ViewModels/ComputerScreenViewModel.3.vb (R/W, 5 SQL refs in 4 files)
+CREATE TABLE IF NOT EXISTS `workspaces` (
+  `GUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `IconId` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
