@@ -1,4 +1,5 @@
 Friend Class SqlHelper
+    Inherits EvvaLinCommon.SqlHelper
     Public Enum ColumnTypes As Integer
         SqlInteger = 0
         SqlTinyInt = 1

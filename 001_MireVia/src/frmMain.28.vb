@@ -636,19 +636,19 @@ Partial Public Class frmMain
         refreshNodes(True, True)
     End Sub
 
-    Private Sub menuView_Alerts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewMenu_Alerts.Click
+    Private Sub menuView_Alerts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewMenu_Alerts.Click, btnAlerts.Click
         OpenWindow_Alerts(sender, e)
     End Sub
 
-    Private Sub menuMain_Tickets_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainMenu_Tickets.Click
+    Private Sub menuMain_Tickets_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainMenu_Tickets.Click, btnTickets.Click
         OpenWindow_Tickets(sender, e)
     End Sub
 
-    Private Sub menuMain_TechCenter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainMenu_TechCenter.Click
+    Private Sub menuMain_TechCenter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainMenu_TechCenter.Click, btnTechCenter.Click
         OpenWindow_userdash()
     End Sub
 
-    Private Sub menuView_MonitoringAgents_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewMenu_MonitoringAgents.Click
+    Private Sub menuView_MonitoringAgents_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewMenu_MonitoringAgents.Click, btnMonitors.Click
         OpenWindow_ViewAgentsList(sender, e)
     End Sub
 

@@ -403,7 +403,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub menuMain_Messages_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainMenu_Messages.Click
+    Private Sub menuMain_Messages_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainMenu_Messages.Click, btnMessages.Click, btnMyMessages.ButtonClick
         Try
             ' This window is not registered in g_OpenWindows, so each click opens another one.
             ' Clearing the locals does not close it, and any error while building it is silently

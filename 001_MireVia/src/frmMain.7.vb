@@ -523,7 +523,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub menuMain_Search_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MainMenu_Search.Click
+    Private Sub menuMain_Search_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MainMenu_Search.Click, btnSearch.Click
         Try
             OpenWindow_Search("")
         Catch
@@ -591,7 +591,7 @@ Partial Public Class frmMain
 
 #End Region
 
-    Private Sub menuMain_Dashboard_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MainMenu_Dashboard.Click
+    Private Sub menuMain_Dashboard_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MainMenu_Dashboard.Click, btnDashboard.Click
         OpenWindow_DashBoard(sender, e)
     End Sub
 
@@ -609,7 +609,7 @@ Partial Public Class frmMain
 
 #End Region
 
-    Private Sub menuMain_Timesheet_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MainMenu_Timesheet.Click
+    Private Sub menuMain_Timesheet_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MainMenu_Timesheet.Click, btnTimesheet.Click
         Try
             ' The timesheet always opens for the signed-in user.
             OpenWindow_TimeSheet(Nothing, Nothing, g_Permissions.User.UserID)

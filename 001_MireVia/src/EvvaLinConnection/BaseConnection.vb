@@ -36,6 +36,12 @@ Namespace EvvaLinConnection
 
         Public MustOverride Function ExecuteQuery(sql As String) As DataSet Implements IEvvaLinConnection.ExecuteQuery
 
+        Public MustOverride Function ExecuteNonQueryAsync(query As IParameterizedQuery) As Task Implements IEvvaLinConnection.ExecuteNonQueryAsync
+
+        Public MustOverride Function ExecuteQueryAsync(query As IParameterizedQuery) As Task(Of DataSet) Implements IEvvaLinConnection.ExecuteQueryAsync
+
+        Public MustOverride Function ExecuteScalarQueryAsync(query As IParameterizedQuery) As Task(Of String) Implements IEvvaLinConnection.ExecuteScalarQueryAsync
+
         ''' <summary>
         ''' Protected, so only derived connections can build one. The logger is stored as given,
         ''' with no null check.

@@ -127,6 +127,27 @@ Namespace My
                 Return CType(Me("MireVia_MelriNia_CommunityConnector"),String)
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
+        Public ReadOnly Property FeatureBranch() As Boolean
+            Get
+                Return CType(Me("FeatureBranch"),Boolean)
+            End Get
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
+        Public Property PerformanceCounterPreset() As Integer
+            Get
+                Return CType(Me("PerformanceCounterPreset"),Integer)
+            End Get
+            Set
+                Me("PerformanceCounterPreset") = value
+            End Set
+        End Property
     End Class
 End Namespace
 

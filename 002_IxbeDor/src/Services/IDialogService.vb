@@ -45,7 +45,7 @@ Namespace Services
         ''' <param name="buttons">Buttons which will be shown in dialog window.</param>
         ''' <param name="UseWin8Style">Specifies either to use Windows 8 style or not. Null is default value, means 'custom style is not used'.</param>
         ''' <returns>Clicked command.</returns>
-        Function ShowDialog(message As String, title As String, buttons As DialogButtons, Optional UseWin8Style As Boolean? = Nothing) As DialogResult
+        Function ShowDialog(message As String, title As String, Optional buttons As DialogButtons = DialogButtons.Ok, Optional UseWin8Style As Boolean? = Nothing) As DialogResult
 
         ''' <summary>
         ''' Initializes window object which will be used to show dialog. View will be loaded into window. Set this value if you need to use <see cref="Window.ShowDialogInOwner" /> or <see cref="ShowDialog(System.Collections.Generic.IEnumerable{DevExpress.Mvvm.UICommand},string,object,System.Nullable{bool})" /> extension methods.

@@ -24,8 +24,8 @@ Namespace Repositories
         End Function
 
         Public Overrides Function GetAll() As IQueryable(Of Software)
-            Return _permissions.Filter(Of Software)(_dbSet.AsQueryable()).Include(Of Software, ApplicationBlackList)(
-                Function(s) s.BlackList).Include(Of Software, ApplicationWhiteList)(Function(s) s.WhiteList)
+            Return _permissions.Filter(Of Software)(_dbSet.AsQueryable()).Include(Of ApplicationBlackList)(
+                Function(s) s.BlackList).Include(Of ApplicationWhiteList)(Function(s) s.WhiteList)
         End Function
     End Class
 End Namespace

@@ -1,0 +1,193 @@
+Imports System.Runtime.InteropServices
+
+''' <summary>
+''' The native calls of the console. On Windows they go to user32, gdi32, kernel32 and advapi32;
+''' elsewhere (Mono on Linux) each gives what its callers need from managed code: key state from
+''' WinForms, screen DPI from GDI+, no token elevation, a console beep.
+''' </summary>
+Public NotInheritable Class LibWrap
+    Private Sub New()
+    End Sub
+
+    Private Shared ReadOnly IsWindows As Boolean = Environment.OSVersion.Platform = PlatformID.Win32NT
+
+    ''' <summary>
+    ''' Stands for the desktop window and its device context where there is no Win32 handle.
+    ''' </summary>
+    Private Shared ReadOnly ScreenHandle As New IntPtr(-1)
+
+#Region "Native"
+    Private Class Native
+        <DllImport("user32.dll")>
+        Friend Shared Function GetAsyncKeyState(vKey As Integer) As Short
+        End Function
+        <DllImport("user32.dll")>
+        Friend Shared Function GetDesktopWindow() As IntPtr
+        End Function
+        <DllImport("user32.dll")>
+        Friend Shared Function GetWindowDC(hWnd As IntPtr) As IntPtr
+        End Function
+        <DllImport("user32.dll")>
+        Friend Shared Function ReleaseDC(hWnd As IntPtr, hDC As IntPtr) As Integer
+        End Function
+        <DllImport("gdi32.dll")>
+        Friend Shared Function GetDeviceCaps(hdc As IntPtr, nIndex As Integer) As Integer
+        End Function
+        <DllImport("user32.dll", EntryPoint:="SendMessageTimeoutA", CharSet:=CharSet.Ansi)>
+        Friend Shared Function SendMessageTimeoutS(hWnd As Integer, msg As Integer, wParam As Integer, lParam As String, fuFlags As Integer, uTimeout As Integer, ByRef lpdwResult As Integer) As Integer
+        End Function
+        <DllImport("advapi32.dll", SetLastError:=True)>
+        Friend Shared Function OpenProcessToken(processHandle As IntPtr, desiredAccess As Integer, ByRef tokenHandle As IntPtr) As Boolean
+        End Function
+        <DllImport("advapi32.dll", SetLastError:=True)>
+        Friend Shared Function GetTokenInformation(tokenHandle As IntPtr, tokenInformationClass As Integer, tokenInformation As IntPtr, tokenInformationLength As Integer, ByRef returnLength As Integer) As Boolean
+        End Function
+        <DllImport("kernel32.dll", SetLastError:=True)>
+        Friend Shared Function CloseHandle(handle As IntPtr) As Boolean
+        End Function
+        <DllImport("kernel32.dll")>
+        Friend Shared Function Beep(frequency As Integer, duration As Integer) As Boolean
+        End Function
+        <DllImport("user32.dll")>
+        Friend Shared Function SetParent(hWndChild As IntPtr, hWndNewParent As IntPtr) As IntPtr
+        End Function
+    End Class
+#End Region
+
+    ''' <summary>
+    ''' Negative while the key is down (virtual key codes: 16 Shift, 17 Control, 18 Alt, 1/2 mouse).
+    ''' </summary>
+    Public Shared Function GetAsyncKeyState(vKey As Integer) As Short
+        If IsWindows Then Return Native.GetAsyncKeyState(vKey)
+        Dim down As Boolean
+        Select Case vKey
+            Case &H10, &HA0, &HA1
+                down = (Control.ModifierKeys And Keys.Shift) = Keys.Shift
+            Case &H11, &HA2, &HA3
+                down = (Control.ModifierKeys And Keys.Control) = Keys.Control
+            Case &H12, &HA4, &HA5
+                down = (Control.ModifierKeys And Keys.Alt) = Keys.Alt
+            Case &H1
+                down = (Control.MouseButtons And MouseButtons.Left) = MouseButtons.Left
+            Case &H2
+                down = (Control.MouseButtons And MouseButtons.Right) = MouseButtons.Right
+            Case &H4
+                down = (Control.MouseButtons And MouseButtons.Middle) = MouseButtons.Middle
+        End Select
+        Return If(down, CShort(&H8000S), 0S)
+    End Function
+
+    Public Shared Function GetDesktopWindow() As IntPtr
+        If IsWindows Then Return Native.GetDesktopWindow()
+        Return ScreenHandle
+    End Function
+
+    Public Shared Function GetWindowDC(hWnd As IntPtr) As IntPtr
+        If IsWindows Then Return Native.GetWindowDC(hWnd)
+        Return ScreenHandle
+    End Function
+
+    Public Shared Function ReleaseDC(hWnd As IntPtr, hDC As IntPtr) As Integer
+        If IsWindows Then Return Native.ReleaseDC(hWnd, hDC)
+        Return 1
+    End Function
+
+    ''' <summary>
+    ''' Device capabilities; elsewhere than Windows only the screen DPI (LOGPIXELSX 88,
+    ''' LOGPIXELSY 90) is known, from GDI+.
+    ''' </summary>
+    Public Shared Function GetDeviceCaps(hdc As IntPtr, nIndex As Integer) As Integer
+        If IsWindows Then Return Native.GetDeviceCaps(hdc, nIndex)
+        Using g As Graphics = Graphics.FromHwnd(IntPtr.Zero)
+            Select Case nIndex
+                Case 88
+                    Return CInt(g.DpiX)
+                Case 90
+                    Return CInt(g.DpiY)
+            End Select
+        End Using
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Broadcasts a message (environment change); there is no one to tell elsewhere.
+    ''' </summary>
+    Public Shared Function SendMessageTimeoutS(hWnd As Integer, msg As Integer, wParam As Integer, lParam As String, fuFlags As Integer, uTimeout As Integer, ByRef lpdwResult As Integer) As Integer
+        If IsWindows Then Return Native.SendMessageTimeoutS(hWnd, msg, wParam, lParam, fuFlags, uTimeout, lpdwResult)
+        lpdwResult = 0
+        Return 0
+    End Function
+
+    Public Shared Function OpenProcessToken(processHandle As IntPtr, desiredAccess As Integer, ByRef tokenHandle As IntPtr) As Boolean
+        If IsWindows Then Return Native.OpenProcessToken(processHandle, desiredAccess, tokenHandle)
+        tokenHandle = IntPtr.Zero
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Token information into the buffer; elsewhere nothing is returned (returnLength 0), so the
+    ''' caller sees a process that is not elevated.
+    ''' </summary>
+    Public Shared Function GetTokenInformation(tokenHandle As IntPtr, tokenInformationClass As TOKEN_INFORMATION_CLASS, tokenInformation As Integer, tokenInformationLength As Integer, ByRef returnLength As Integer) As Boolean
+        If IsWindows Then Return Native.GetTokenInformation(tokenHandle, CInt(tokenInformationClass), New IntPtr(tokenInformation), tokenInformationLength, returnLength)
+        returnLength = 0
+        Return False
+    End Function
+
+    Public Shared Function CloseHandle(handle As IntPtr) As Boolean
+        If IsWindows Then Return Native.CloseHandle(handle)
+        Return True
+    End Function
+
+    Public Shared Function Beep(frequency As Integer, duration As Integer) As Boolean
+        If IsWindows Then Return Native.Beep(frequency, duration)
+        Console.Beep()
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Moves a window into another; elsewhere the windows stay where they are (IntPtr.Zero).
+    ''' </summary>
+    Public Shared Function SetParent(hWndChild As IntPtr, hWndNewParent As IntPtr) As IntPtr
+        If IsWindows Then Return Native.SetParent(hWndChild, hWndNewParent)
+        Return IntPtr.Zero
+    End Function
+End Class
+
+Public Structure TOKEN_ELEVATION
+    Public TokenIsElevated As Integer
+End Structure
+
+Public Enum TOKEN_INFORMATION_CLASS
+    TokenUser = 1
+    TokenGroups
+    TokenPrivileges
+    TokenOwner
+    TokenPrimaryGroup
+    TokenDefaultDacl
+    TokenSource
+    TokenType
+    TokenImpersonationLevel
+    TokenStatistics
+    TokenRestrictedSids
+    TokenSessionId
+    TokenGroupsAndPrivileges
+    TokenSessionReference
+    TokenSandBoxInert
+    TokenAuditPolicy
+    TokenOrigin
+    TokenElevationType
+    TokenLinkedToken
+    TokenElevation
+End Enum
+
+Public Enum AccessToken
+    TOKEN_ASSIGN_PRIMARY = &H1
+    TOKEN_DUPLICATE = &H2
+    TOKEN_IMPERSONATE = &H4
+    TOKEN_QUERY = &H8
+    TOKEN_QUERY_SOURCE = &H10
+    TOKEN_ADJUST_PRIVILEGES = &H20
+    TOKEN_ADJUST_GROUPS = &H40
+    TOKEN_ADJUST_DEFAULT = &H80
+End Enum

@@ -1,0 +1,263 @@
+' Handlers of the main window's menu items, tool bar buttons and timers that had none, and the
+' small tree/menu helpers the other frmMain parts call.
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+#Region "Menus"
+
+    Private Sub menuHelp_GettingStartedWizard_Click(ByVal sender As Object, ByVal e As EventArgs) Handles HelpMenu_GettingStartedWizard.Click
+        OpenWindow_GettingStarted()
+    End Sub
+
+    Private Sub menuHelp_PluginManager_Click(ByVal sender As Object, ByVal e As EventArgs) Handles HelpMenu_PluginManager.Click
+        g_WindowOpener.PluginManager()
+    End Sub
+
+    Private Sub menuHelp_ShowTips_Click(ByVal sender As Object, ByVal e As EventArgs) Handles HelpMenu_ShowTips.Click
+        OpenTips()
+    End Sub
+
+    ''' <summary>
+    ''' Zips the Control Center's log files and opens the bug submission page, so the user can
+    ''' attach the archive.
+    ''' </summary>
+    Private Sub menuHelp_SubmitLogs_Click(ByVal sender As Object, ByVal e As EventArgs) Handles HelpMenu_SubmitLogs.Click
+        Try
+            Dim logFolder As String = IO.Path.GetDirectoryName(Application.ExecutablePath)
+            Dim zipName As String = IO.Path.Combine(IO.Path.GetTempPath(), "ControlCenterLogs_" & Now.ToString("yyyyMMddHHmmss") & ".zip")
+            Using zip As New ICSharpCode.SharpZipLib.Zip.ZipOutputStream(IO.File.Create(zipName))
+                For Each logFile As String In IO.Directory.GetFiles(logFolder, "*.log")
+                    zip.PutNextEntry(New ICSharpCode.SharpZipLib.Zip.ZipEntry(IO.Path.GetFileName(logFile)))
+                    Using fs As New IO.FileStream(logFile, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
+                        fs.CopyTo(zip)
+                    End Using
+                    zip.CloseEntry()
+                Next
+            End Using
+            MessageBox.Show("The logs were saved to " & zipName & ". Please attach this file to your report.", "Submit Logs", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            OpenWindow_Link(objConfig.Prop("CCURLBugSubmit", "http://support.vendor.example/bugreport"), Nothing, False)
+        Catch ex As Exception
+            LogEvent("Error at 'frmMain -> SubmitLogs'.  Message: " & ex.Message)
+        End Try
+    End Sub
+
+    Private Sub menuMain_ClientSummary_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MainMenu_ClientSummary.Click
+        Try
+            Dim nKey As String = "ClientSummary\Client Summary"
+            ShowWindow(nKey, Function() New frmClientSummmary(), False, 0)
+        Catch ex As Exception
+            LogEvent("Error at 'frmMain -> ClientSummary'.  Message: " & ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The script manager is a user control: it opens docked in a window of its own.
+    ''' </summary>
+    Private Sub menuMain_ScriptManager_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MainMenu_ScriptManager.Click
+        Try
+            If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Scripts) Then
+                MsgBox("Permission Denied.", MsgBoxStyle.Exclamation)
+                Exit Sub
+            End If
+            ShowWindow("Scripts\Script Manager", Function()
+                                                     Dim frm As New Form With {.Text = "Script Manager", .Size = New Size(900, 600)}
+                                                     frm.Controls.Add(New ucScriptManager With {.Dock = DockStyle.Fill})
+                                                     Return frm
+                                                 End Function, False, 0)
+        Catch ex As Exception
+            LogEvent("Error at 'frmMain -> ScriptManager'.  Message: " & ex.Message)
+        End Try
+    End Sub
+
+    Private Sub menuMain_TicketWizard_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MainMenu_TicketWizard.Click
+        OpenWindow_TicketWizard("", 0)
+    End Sub
+
+    Private Sub menuTools_Import_XMLExpansion_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MenuTools_Import_XMLExpansion.Click
+        g_WindowOpener.Import(modEnums.ImportType.XmlExpansion)
+        refreshNodes(True, True)
+    End Sub
+
+    Private Sub menuTools_ChangeSystemPassword_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolsMenu_ChangeSystemPassword.Click
+        g_WindowOpener.ChangeSystemPassword()
+    End Sub
+
+    Private Sub menuTools_PermissionsManager_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolsMenu_PermissionsManager.Click
+        OpenWindow_PermissionsManager(sender, e)
+    End Sub
+
+    Private Sub menuTools_QuickConnect_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolsMenu_QuickConnect.Click
+        OpenWindow_QuickConnect(sender, e)
+    End Sub
+
+    Private Sub menuTools_RefreshNavigationTree_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolsMenu_RefreshNavigationTree.Click
+        refreshNodes()
+    End Sub
+
+    Private Sub menuTools_ReloadNavigationTree_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolsMenu_ReloadNavigationTree.Click
+        refreshNodes(True, False)
+    End Sub
+
+    Private Sub menuTools_ReloadSystemCache_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolsMenu_ReloadSystemCache.Click
+        Try
+            setStatus("Reloading System Cache")
+            objCache.ReloadCache(objDB)
+            refreshNodes(True, True)
+            setStatus()
+        Catch ex As Exception
+            LogEvent("Error at 'frmMain -> ReloadSystemCache'.  Message: " & ex.Message)
+        End Try
+    End Sub
+
+    Private Sub menuTools_Reporting_ReportManager_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolsMenu_Reporting_ReportManager.Click
+        OpenWindow_ReportManager(sender, e)
+    End Sub
+
+#End Region
+
+#Region "Tool bar"
+
+    ''' <summary>
+    ''' Ctrl+click reloads the tree with the cache, Shift+click reloads it, a plain click refreshes it.
+    ''' </summary>
+    Private Sub btnRefresh_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRefresh.Click
+        ShowTipToUser("TreeRefresh", My.Resources.tipTreeRefresh)
+        If (Control.ModifierKeys And Keys.Control) = Keys.Control Then
+            refreshNodes(True, True)
+        ElseIf (Control.ModifierKeys And Keys.Shift) = Keys.Shift Then
+            refreshNodes(True, False)
+        Else
+            refreshNodes()
+        End If
+    End Sub
+
+    Private Sub btnLTNews_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnLTNews.Click
+        OpenWindow_LTNewsFeed()
+    End Sub
+
+    Private Sub btnMyTickets_ButtonClick(ByVal sender As Object, ByVal e As EventArgs) Handles btnMyTickets.ButtonClick
+        OpenWindow_Tickets(sender, e, g_Permissions.User.UserID)
+    End Sub
+
+    Private Sub btnMyTimers_ButtonClick(ByVal sender As Object, ByVal e As EventArgs) Handles btnMyTimers.ButtonClick
+        OpenWindow_TimeSheet(Nothing, Nothing, g_Permissions.User.UserID)
+    End Sub
+
+    Private Sub labelSearch_Click(ByVal sender As Object, ByVal e As EventArgs) Handles labelSearch.Click
+        OpenWindow_Search(txtSearch.Text.Trim())
+    End Sub
+
+    Private Sub txtSearch_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtSearch.KeyUp
+        If e.KeyCode = Keys.Enter AndAlso txtSearch.Text.Trim().Length > 0 Then
+            OpenWindow_Search(txtSearch.Text.Trim())
+            e.Handled = True
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' F1 opens the help, F5 refreshes the tree (Ctrl+F5 reloads it).
+    ''' </summary>
+    Private Sub frmMain_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyUp
+        Select Case e.KeyCode
+            Case Keys.F1
+                OpenHelp("frmMain")
+            Case Keys.F5
+                If e.Control Then refreshNodes(True, True) Else refreshNodes()
+        End Select
+    End Sub
+
+#End Region
+
+#Region "Timers"
+
+    ''' <summary>
+    ''' Reads the evvalin: requests that another instance posted to this one's mail slot and
+    ''' carries them out (ProcessMessages). Where there are no mail slots the timer stops.
+    ''' </summary>
+    Private Sub tmMail_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles tmMail.Elapsed
+        Try
+            If mSlot = 0 Then mSlot = MailSlot.Create("\\.\mailslot\MireVia")
+            If mSlot <= 0 Then
+                tmMail.Enabled = False
+                Exit Sub
+            End If
+            Dim Mail As String = MailSlot.Read(mSlot)
+            Do While Not String.IsNullOrEmpty(Mail)
+                Mail = Mail.Trim(Chr(0), " "c)
+                If Mail.Length > 0 Then ProcessMessages(Mail)
+                Mail = MailSlot.Read(mSlot)
+            Loop
+        Catch ex As Exception
+            tmMail.Enabled = False
+            LogEvent("Error at 'frmMain -> tmMail_Elapsed'.  Message: " & ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Refreshes the status of the expanded client nodes and the counts on the My Tickets and
+    ''' My Timers buttons.
+    ''' </summary>
+    Friend Sub tmRefresh_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles tmRefresh.Elapsed
+        Try
+            If objdbtmr Is Nothing OrElse g_Permissions Is Nothing Then Exit Sub
+            UpdateClientNodes()
+            Dim tickets As Integer = CInt(Val(objdbtmr.GetValue("SELECT COUNT(*) FROM Tickets WHERE Status=2 AND UserID=" & g_Permissions.User.UserID, "0")))
+            btnMyTickets.Text = If(tickets > 0, "My Tickets (" & tickets & ")", "My Tickets")
+            Dim timers As Integer = CInt(Val(objdbtmr.GetValue("SELECT COUNT(*) FROM Timers WHERE UserID=" & g_Permissions.User.UserID & " AND Running=1", "0")))
+            btnMyTimers.Text = If(timers > 0, "My Timers (" & timers & ")", "My Timers")
+        Catch ex As Exception
+            LogEvent("Error at 'frmMain -> tmRefresh_Elapsed'.  Message: " & ex.Message)
+        End Try
+    End Sub
+
+#End Region
+
+#Region "Helpers"
+
+    ''' <summary>
+    ''' Without a text: the counts of computers, clients and locations the user can see.
+    ''' </summary>
+    Public Sub setStatus()
+        setStatus(m_ComputerCount & " Computers, " & m_ClientCount & " Clients, " & m_LocationCount & " Locations")
+    End Sub
+
+    ''' <summary>
+    ''' Turns the display of object IDs in the tree on or off, stores it and reloads the tree.
+    ''' </summary>
+    Private Sub toggleIDs()
+        bShowIDs = Not bShowIDs
+        modMain.RegTech.SetValue("ShowIDs", bShowIDs)
+        refreshNodes(True, False)
+    End Sub
+
+    ''' <summary>
+    ''' Reloads the Timers menu and the My Timers drop-down from the user's timers.
+    ''' </summary>
+    Friend Sub refreshTimers()
+        Try
+            If g_Timers IsNot Nothing Then g_Timers.RefreshMenus(objDB)
+            btnMyTimers.DropDownItems.Clear()
+            For Each mi As MenuItem In TimersMenu.MenuItems
+                If mi.Text = "-" OrElse mi Is TimersMenu_AddTimer Then Continue For
+                Dim item As MenuItem = mi
+                btnMyTimers.DropDownItems.Add(mi.Text, Nothing, Sub(s, ev) item.PerformClick())
+            Next
+        Catch ex As Exception
+            LogEvent("Error at 'frmMain -> refreshTimers'.  Message: " & ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Disables a tree menu and each of its items; buildMenu enables what the node allows.
+    ''' </summary>
+    Private Sub disableMenu(ByVal menu As MenuItem)
+        If menu Is Nothing Then Exit Sub
+        menu.Enabled = False
+        For Each mi As MenuItem In menu.MenuItems
+            mi.Enabled = False
+        Next
+    End Sub
+
+#End Region
+
+End Class

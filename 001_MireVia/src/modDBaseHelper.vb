@@ -1,0 +1,85 @@
+Imports MySql.Data.MySqlClient
+
+''' <summary>
+''' Database helpers: quoting values into SQL text, name and id look-ups of clients, locations,
+''' computers, groups and users, and files kept in the database.
+''' </summary>
+Module modDBaseHelper
+
+    ''' <summary>
+    ''' A value made safe for SQL text: escaped, in single quotes unless quote is False, followed
+    ''' by separator. CheckString("O'Neil", ",", True) gives 'O\'Neil',
+    ''' </summary>
+    Public Function CheckString(value As Object, Optional separator As String = "", Optional quote As Boolean = True) As String
+        Dim s As String = If(value Is Nothing OrElse IsDBNull(value), "", value.ToString())
+        s = MySqlHelper.EscapeString(s)
+        If quote Then s = "'" & s & "'"
+        Return s & separator
+    End Function
+
+    ''' <summary>
+    ''' True when the data set is missing or its first table has no rows.
+    ''' </summary>
+    Public Function IsDataSetEmpty(ds As DataSet) As Boolean
+        Return ds Is Nothing OrElse ds.Tables.Count = 0 OrElse ds.Tables(0).Rows.Count = 0
+    End Function
+
+    Public Function IsDataSetEmpty(dt As DataTable) As Boolean
+        Return dt Is Nothing OrElse dt.Rows.Count = 0
+    End Function
+
+    Private Function Lookup(sql As String, defaultValue As String, objdb As db) As String
+        Dim target As db = If(objdb, objdbfrm)
+        If target Is Nothing Then Return defaultValue
+        Return target.GetValue(sql, defaultValue, False)
+    End Function
+
+    Public Function getClientName(clientId As Integer, Optional defaultValue As String = "", Optional objdb As db = Nothing) As String
+        Return Lookup("SELECT Name FROM clients WHERE ClientID=" & clientId, defaultValue, objdb)
+    End Function
+
+    Public Function getLocationName(locationId As Integer, Optional defaultValue As String = "", Optional objdb As db = Nothing) As String
+        Return Lookup("SELECT Name FROM locations WHERE LocationID=" & locationId, defaultValue, objdb)
+    End Function
+
+    Public Function getComputerName(computerId As Integer, Optional objdb As db = Nothing) As String
+        Return Lookup("SELECT Name FROM computers WHERE ComputerID=" & computerId, "", objdb)
+    End Function
+
+    Public Function getGroupName(groupId As Integer, Optional objdb As db = Nothing) As String
+        Return Lookup("SELECT Name FROM mastergroups WHERE GroupID=" & groupId, "", objdb)
+    End Function
+
+    Public Function getUserName(userId As Integer, Optional objdb As db = Nothing) As String
+        Return Lookup("SELECT Name FROM users WHERE UserID=" & userId, "", objdb)
+    End Function
+
+    ''' <summary>
+    ''' The client of a computer (0 when unknown).
+    ''' </summary>
+    Public Function getClientID(computerId As Integer, Optional objdb As db = Nothing) As Integer
+        Return CInt(Val(Lookup("SELECT ClientID FROM computers WHERE ComputerID=" & computerId, "0", objdb)))
+    End Function
+
+    ''' <summary>
+    ''' The location of a computer (0 when unknown).
+    ''' </summary>
+    Public Function getLocationID(computerId As Integer, Optional objdb As db = Nothing) As Integer
+        Return CInt(Val(Lookup("SELECT LocationID FROM computers WHERE ComputerID=" & computerId, "0", objdb)))
+    End Function
+
+    ''' <summary>
+    ''' Writes the first column of the query's first row (a file kept in the database) to path.
+    ''' </summary>
+    Public Function SaveFileFromSql(path As String, sql As String, objdb As db) As Boolean
+        Using ds As DataSet = objdb.ExecuteDataTable(sql)
+            If IsDataSetEmpty(ds) OrElse IsDBNull(ds.Tables(0).Rows(0)(0)) Then Return False
+            Dim v As Object = ds.Tables(0).Rows(0)(0)
+            Dim data As Byte() = If(TypeOf v Is Byte(), DirectCast(v, Byte()), System.Text.Encoding.GetEncoding(1252).GetBytes(v.ToString()))
+            Dim folder As String = IO.Path.GetDirectoryName(path)
+            If folder <> "" AndAlso Not IO.Directory.Exists(folder) Then IO.Directory.CreateDirectory(folder)
+            IO.File.WriteAllBytes(path, data)
+        End Using
+        Return True
+    End Function
+End Module

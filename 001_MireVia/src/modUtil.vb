@@ -1,0 +1,316 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.NetworkInformation
+Imports System.Text
+
+''' <summary>
+''' General helpers of the Control Center: logging, combo boxes of "name" &amp; Chr(0) &amp; "id"
+''' items, tool tip text, server time, processes, list sorting and undo backups.
+''' </summary>
+Partial Module modUtil
+
+#Region "Logging"
+    ''' <summary>
+    ''' Logs a message to the Control Center log (g_Logger).
+    ''' </summary>
+    Public Sub LogEvent(message As String, Optional type As EventLogEntryType = EventLogEntryType.Information)
+        If g_Logger IsNot Nothing Then
+            g_Logger.LogEvent(message, type)
+        Else
+            Debug.WriteLine(message)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Logs work done on background threads; kept only while debugging (IntDebug &gt; 0).
+    ''' </summary>
+    Public Sub LogBackgroundEvent(message As String)
+        If g_Logger IsNot Nothing Then g_Logger.LogEvent(message, EventLogEntryType.Information, 1, True)
+    End Sub
+#End Region
+
+#Region "Text"
+    ''' <summary>
+    ''' Wraps text into lines of at most width characters (tool tips), breaking at spaces.
+    ''' </summary>
+    Public Function Justify(text As String, Optional width As Integer = 40) As String
+        If String.IsNullOrEmpty(text) OrElse width < 1 Then Return If(text, "")
+        Dim sb As New StringBuilder
+        For Each paragraph As String In text.Replace(vbCrLf, vbLf).Split(ControlChars.Lf)
+            Dim line As New StringBuilder
+            For Each word As String In paragraph.Split(" "c)
+                If line.Length > 0 AndAlso line.Length + 1 + word.Length > width Then
+                    sb.Append(line.ToString()).Append(vbCrLf)
+                    line.Clear()
+                End If
+                If line.Length > 0 Then line.Append(" ")
+                line.Append(word)
+            Next
+            sb.Append(line.ToString()).Append(vbCrLf)
+        Next
+        Return sb.ToString().TrimEnd(ControlChars.Cr, ControlChars.Lf)
+    End Function
+
+    ''' <summary>
+    ''' Splits text at a separator (one or more characters), keeping empty parts.
+    ''' </summary>
+    Public Function SplitString(text As String, separator As String) As String()
+        If text Is Nothing Then Return New String() {}
+        Return text.Split({separator}, StringSplitOptions.None)
+    End Function
+
+    Public Function FormatString(text As String, formatType As FormatStringType) As String
+        If text Is Nothing Then Return ""
+        Select Case formatType
+            Case FormatStringType.ToLowerUpperFirst
+                If text.Length = 0 Then Return text
+                Return Char.ToUpper(text(0)) & text.Substring(1).ToLower()
+            Case FormatStringType.URLEncode
+                Return Uri.EscapeDataString(text)
+            Case FormatStringType.RemoveBadChar
+                Dim bad As Char() = Path.GetInvalidFileNameChars()
+                Return New String(text.Where(Function(ch) Not bad.Contains(ch)).ToArray())
+            Case FormatStringType.RemoveFormatingChar
+                Return New String(text.Where(Function(ch) Not Char.IsControl(ch) OrElse ch = ControlChars.Cr OrElse ch = ControlChars.Lf OrElse ch = ControlChars.Tab).ToArray())
+        End Select
+        Return text
+    End Function
+#End Region
+
+#Region "Combo boxes"
+    ''' <summary>
+    ''' The id of the selected item of a combo box whose items are "name" &amp; Chr(0) &amp; "id"
+    ''' (0 when nothing is selected or the item has no id).
+    ''' </summary>
+    Public Function GetIDFromCombo(combo As ComboBox) As Integer
+        If combo Is Nothing OrElse combo.SelectedItem Is Nothing Then Return 0
+        Return IDFromItem(combo.SelectedItem)
+    End Function
+
+    Private Function IDFromItem(item As Object) As Integer
+        Dim s As String = item.ToString()
+        Dim pos As Integer = s.IndexOf(ChrW(0))
+        If pos < 0 Then Return 0
+        Dim id As Integer
+        Integer.TryParse(s.Substring(pos + 1), id)
+        Return id
+    End Function
+
+    ''' <summary>
+    ''' The index of the item with this id, or defaultIndex when none has it.
+    ''' </summary>
+    Public Function FindInCombo(combo As ComboBox, id As Integer, Optional defaultIndex As Integer = -1) As Integer
+        If combo Is Nothing Then Return defaultIndex
+        For i As Integer = 0 To combo.Items.Count - 1
+            If combo.Items(i) IsNot Nothing AndAlso combo.Items(i).ToString().Contains(ChrW(0)) AndAlso IDFromItem(combo.Items(i)) = id Then Return i
+        Next
+        Return defaultIndex
+    End Function
+#End Region
+
+#Region "Colours"
+    ''' <summary>
+    ''' The other colour of alternating list rows.
+    ''' </summary>
+    Public Function swapColor(current As Color) As Color
+        If current.ToArgb() = Color.White.ToArgb() Then Return Color.FromArgb(240, 240, 240)
+        Return Color.White
+    End Function
+#End Region
+
+#Region "Time"
+    ''' <summary>
+    ''' Now, in server time when serverTime (the offset is measured at sign-in).
+    ''' </summary>
+    Public Function LTNow(serverTime As Boolean) As Date
+        If serverTime Then Return Date.Now.AddSeconds(gTZOffset)
+        Return Date.Now
+    End Function
+
+    ''' <summary>
+    ''' A local time as the server's clock shows it.
+    ''' </summary>
+    Public Function ToServerTZ(localTime As Date) As Date
+        Return localTime.AddSeconds(gTZOffset)
+    End Function
+
+    Public Function ToServerDate(localTime As Date) As Date
+        Return ToServerTZ(localTime)
+    End Function
+
+    ''' <summary>
+    ''' Measures the difference between the server's clock and this one (gTZOffset, seconds).
+    ''' </summary>
+    Public Sub MeasureServerTimeOffset(objdb As db)
+        Dim serverNow As String = objdb.GetValue("SELECT DATE_FORMAT(NOW(),'%Y-%m-%d %H:%i:%s')", "", False)
+        Dim d As Date
+        If Date.TryParse(serverNow, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then
+            gTZOffset = CInt(Math.Round((d - Date.Now).TotalSeconds))
+        End If
+    End Sub
+#End Region
+
+#Region "Processes"
+    ''' <summary>
+    ''' Starts a program or opens a document/URL; returns the process id (0 when none started).
+    ''' </summary>
+    Public Function RunProcess(fileName As String, arguments As String) As Integer
+        Try
+            Dim p As Process = Process.Start(New ProcessStartInfo(fileName, If(arguments, "")) With {.UseShellExecute = True})
+            If p Is Nothing Then Return 0
+            Return p.Id
+        Catch ex As Exception
+            LogEvent("Unable to run " & fileName & ": " & ex.Message)
+            Return 0
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Runs a program without a window and waits for it to end.
+    ''' </summary>
+    Public Function RunProcessHide(fileName As String, arguments As String) As Integer
+        Try
+            Dim psi As New ProcessStartInfo(fileName, If(arguments, "")) With {.UseShellExecute = False, .CreateNoWindow = True, .WindowStyle = ProcessWindowStyle.Hidden}
+            Using p As Process = Process.Start(psi)
+                p.WaitForExit()
+                Return p.ExitCode
+            End Using
+        Catch ex As Exception
+            LogEvent("Unable to run " & fileName & ": " & ex.Message)
+            Return -1
+        End Try
+    End Function
+#End Region
+
+#Region "List views"
+    ''' <summary>
+    ''' Sorts a list view by the clicked column, reversing the order on a second click.
+    ''' </summary>
+    Public Sub SetListViewSorter(sender As Object, e As ColumnClickEventArgs)
+        Dim lv As ListView = TryCast(sender, ListView)
+        If lv Is Nothing Then Return
+        Dim current As ListViewColumnSorter = TryCast(lv.ListViewItemSorter, ListViewColumnSorter)
+        If current IsNot Nothing AndAlso current.Column = e.Column Then
+            current.Order = If(current.Order = SortOrder.Ascending, SortOrder.Descending, SortOrder.Ascending)
+        Else
+            current = New ListViewColumnSorter With {.Column = e.Column, .Order = SortOrder.Ascending}
+            lv.ListViewItemSorter = current
+        End If
+        lv.Sort()
+    End Sub
+
+    ''' <summary>
+    ''' Compares list view items by one column: as numbers or dates when both are, else as text.
+    ''' </summary>
+    Public Class ListViewColumnSorter
+        Implements IComparer
+
+        Public Property Column As Integer
+        Public Property Order As SortOrder = SortOrder.Ascending
+
+        Public Function Compare(x As Object, y As Object) As Integer Implements IComparer.Compare
+            Dim a As String = ColumnText(TryCast(x, ListViewItem))
+            Dim b As String = ColumnText(TryCast(y, ListViewItem))
+            Dim result As Integer
+            Dim da, db As Double
+            Dim ta, tb As Date
+            If Double.TryParse(a, da) AndAlso Double.TryParse(b, db) Then
+                result = da.CompareTo(db)
+            ElseIf Date.TryParse(a, ta) AndAlso Date.TryParse(b, tb) Then
+                result = ta.CompareTo(tb)
+            Else
+                result = String.Compare(a, b, StringComparison.CurrentCultureIgnoreCase)
+            End If
+            Return If(Order = SortOrder.Descending, -result, result)
+        End Function
+
+        Private Function ColumnText(item As ListViewItem) As String
+            If item Is Nothing OrElse Column >= item.SubItems.Count Then Return ""
+            Return item.SubItems(Column).Text
+        End Function
+    End Class
+#End Region
+
+#Region "Undo"
+    ''' <summary>
+    ''' An UPDATE statement that puts a row back as it is now (the undo text of audit entries).
+    ''' </summary>
+    Public Function GenerateUpdateBackup(table As String, id As Integer, idField As String, objdb As db) As String
+        Using ds As DataSet = objdb.ExecuteDataTable("SELECT * FROM `" & table.Replace("`", "") & "` WHERE `" & idField.Replace("`", "") & "`=" & id & " LIMIT 1", False)
+            If modDBaseHelper.IsDataSetEmpty(ds) Then Return ""
+            Dim dr As DataRow = ds.Tables(0).Rows(0)
+            Dim sets As New List(Of String)
+            For Each col As DataColumn In ds.Tables(0).Columns
+                If col.ColumnName.Equals(idField, StringComparison.OrdinalIgnoreCase) Then Continue For
+                If IsDBNull(dr(col)) Then
+                    sets.Add("`" & col.ColumnName & "`=NULL")
+                ElseIf TypeOf dr(col) Is Byte() Then
+                    Continue For
+                ElseIf TypeOf dr(col) Is Date Then
+                    sets.Add("`" & col.ColumnName & "`='" & CDate(dr(col)).ToString("yyyy-MM-dd HH:mm:ss") & "'")
+                Else
+                    sets.Add("`" & col.ColumnName & "`=" & modDBaseHelper.CheckString(Convert.ToString(dr(col), Globalization.CultureInfo.InvariantCulture)))
+                End If
+            Next
+            Return "UPDATE `" & table & "` SET " & String.Join(",", sets) & " WHERE `" & idField & "`=" & id & ";"
+        End Using
+    End Function
+#End Region
+
+#Region "Start-up checks"
+    ''' <summary>
+    ''' True when the machine set-up has to be redone because an assembly the console needs
+    ''' can't be loaded.
+    ''' </summary>
+    Public Function DependancyCheck(objdb As db) As Boolean
+        Try
+            For Each reference As Reflection.AssemblyName In Reflection.Assembly.GetExecutingAssembly().GetReferencedAssemblies()
+                Try
+                    Reflection.Assembly.Load(reference)
+                Catch
+                    Return True
+                End Try
+            Next
+        Catch ex As Exception
+            Return True
+        End Try
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Creates the folders the console writes to (cache, logs, program data).
+    ''' </summary>
+    Public Sub ProcessDeps()
+        For Each folder As String In {"%ALLUSERSPROFILE%\Evvalin Client", "%ALLUSERSPROFILE%\Evvalin Client\Cache", "%ALLUSERSPROFILE%\Evvalin Client\Logs"}
+            Try
+                Dim full As String = Environment.ExpandEnvironmentVariables(folder)
+                If Not Directory.Exists(full) Then Directory.CreateDirectory(full)
+            Catch ex As Exception
+                LogEvent("Unable to create " & folder & ": " & ex.Message)
+            End Try
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The default gateway of this machine; externalIP gets this machine's IPv4 address.
+    ''' </summary>
+    Public Function GetRouter(ByRef externalIP As String) As String
+        For Each nic As NetworkInterface In NetworkInterface.GetAllNetworkInterfaces()
+            If nic.OperationalStatus <> OperationalStatus.Up OrElse nic.NetworkInterfaceType = NetworkInterfaceType.Loopback Then Continue For
+            Dim props As IPInterfaceProperties = nic.GetIPProperties()
+            Dim gateway As GatewayIPAddressInformation = props.GatewayAddresses.FirstOrDefault(Function(g) g.Address.AddressFamily = Sockets.AddressFamily.InterNetwork)
+            Dim address As UnicastIPAddressInformation = props.UnicastAddresses.FirstOrDefault(Function(a) a.Address.AddressFamily = Sockets.AddressFamily.InterNetwork)
+            If address IsNot Nothing Then externalIP = address.Address.ToString()
+            If gateway IsNot Nothing Then Return gateway.Address.ToString()
+        Next
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Shows the progress of the console update download on the loading screen.
+    ''' </summary>
+    Public Sub UpdateDownloadProgress(sender As Object, e As DownloadProgressChangedEventArgs)
+        If objFrmLoading IsNot Nothing Then objFrmLoading.SetProgressBarStatus(e.ProgressPercentage, 100)
+    End Sub
+#End Region
+End Module

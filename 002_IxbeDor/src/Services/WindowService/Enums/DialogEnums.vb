@@ -1,0 +1,34 @@
+Namespace Services.WindowService.Enums
+    ''' <summary>
+    ''' The preset button rows a dialog can show, listed left to right.
+    ''' </summary>
+    Public Enum DialogButtons
+        OK
+        OKCancel
+        YesNo
+        YesNoCancel
+        NoYes
+        Cancel
+        Accept_Reject_Cancel
+    End Enum
+
+    ''' <summary>
+    ''' The button a dialog was closed with; None when it was closed another way (the window's
+    ''' close box, Escape with no Cancel button). Button1 to Button4 are the buttons of a
+    ''' generated row that were given no result of their own.
+    ''' </summary>
+    Public Enum DialogResult
+        None
+        OK
+        Cancel
+        Yes
+        No
+        Accept
+        Reject
+        Delete
+        Button1
+        Button2
+        Button3
+        Button4
+    End Enum
+End Namespace

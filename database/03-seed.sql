@@ -1,0 +1,30 @@
+-- ---------------------------------------------------------------------------------------------
+-- The rows the program needs to start and sign in on an empty database, nothing more.
+-- Sign in with user admin, password admin (the same pair is the MySQL account setup.sh makes,
+-- which the connection string uses).
+-- ---------------------------------------------------------------------------------------------
+
+-- The one config row StartMe and clsCache read (objConfig.Main: versions, ElnoLin, redirector,
+-- mail). ClientVersion 0 asks for no client update. License stays empty: the licence check
+-- keeps telling so.
+INSERT INTO `config` (`MajorVersion`, `MinorVersion`, `ClientVersion`, `LinuxClientVersion`, `MacClientVersion`,
+                      `License`, `ElnoLin`, `LocalElnoLin`, `SiteName`, `RedirHostName`, `RedirPort`, `RedirPasscode`)
+VALUES (1, 0, 0, '', '', '', '', '', 'EvvaLin', '', 0, 0);
+
+-- The first user, made as frmGetStarted.3.vb makes one: the class list in ClientID, the primary
+-- client list in Permissions, and the password AES_ENCRYPT(password, UserID), which
+-- frmUsers.3.vb decrypts with the UserID. clsCache.vb rebuilds cachecontrol against UserID 1.
+INSERT INTO `users` (`UserID`, `ClientID`, `Name`, `Password`, `Email`, `Flags`, `Permissions`, `TicketLevel`,
+                     `OpenTickets`, `NewTickets`, `Secondary`, `MapiProfile`, `CommandLevel`, `Manager`,
+                     `LoginReport`, `LogoutReport`, `AuditLevel`, `TicketRouter`, `RegionID`, `GroupSecurity`,
+                     `Last_Date`, `Last_User`)
+VALUES (1, '1,2,4,9', 'admin', AES_ENCRYPT('admin', 1), '', 1, '', 1, 0, 0, '1,', 'Default', 4, 0,
+        0, 0, 5, 0, 0, 0, NOW(), 'admin');
+
+-- modMain.StartMe sets Online/Status/Login/HostName here after sign-in.
+INSERT INTO `users_extend` (`UserID`) VALUES (1);
+
+-- StartMe stops a user with no usersec row ("no access to any computers"). On an empty
+-- database there is no client yet: one row for no client and no computer lets the first user
+-- in to add them; sp_UpdateUserSec rebuilds the rows once clients exist.
+INSERT INTO `usersec` (`UserID`, `ClientID`, `ComputerID`, `Permission`) VALUES (1, 0, 0, 0);

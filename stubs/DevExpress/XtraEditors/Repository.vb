@@ -1,0 +1,615 @@
+' Stand-in for DevExpress.XtraEditors.Repository and DevExpress.XtraEditors.Controls (DevExpress
+' WinForms editors): the settings objects behind each editor's Properties (each change is applied
+' to the editor's WinForms control), editor buttons, combo/lookup item and column types, and the
+' enums the designers set. Written from the callers in MireVia; only what they use.
+
+Imports System.Collections.ObjectModel
+Imports System.ComponentModel
+Imports DevExpress.Utils
+Imports DevExpress.XtraEditors.Controls
+
+Namespace DevExpress.XtraEditors.Controls
+
+    Public Enum ButtonPredefines
+        Glyph
+        Close
+        Right
+        Left
+        Up
+        Down
+        Ok
+        Plus
+        Minus
+        Undo
+        Redo
+        Delete
+        Ellipsis
+        DropDown
+        Combo
+        Clear
+        Search
+    End Enum
+
+    Public Enum BorderStyles
+        [Default]
+        NoBorder
+        Simple
+        Flat
+        HotFlat
+        UltraFlat
+        Style3D
+        Office2003
+    End Enum
+
+    Public Enum TextEditStyles
+        Standard
+        DisableTextEditor
+        HideTextEditor
+    End Enum
+
+    Public Enum CheckStyles
+        Standard
+        Radio
+        UserDefined
+    End Enum
+
+    ''' <summary>A list that tells its owner when it changes.</summary>
+    Public Class NotifyingCollection(Of T)
+        Inherits Collection(Of T)
+
+        Public Event CollectionChanged As EventHandler
+        Private _updates As Integer
+
+        Protected Sub OnChanged()
+            If _updates = 0 Then RaiseEvent CollectionChanged(Me, EventArgs.Empty)
+        End Sub
+
+        Public Sub BeginUpdate()
+            _updates += 1
+        End Sub
+
+        Public Sub EndUpdate()
+            _updates = Math.Max(0, _updates - 1)
+            OnChanged()
+        End Sub
+
+        Public Sub AddRange(items As IEnumerable(Of T))
+            If items Is Nothing Then Return
+            BeginUpdate()
+            Try
+                For Each i In items
+                    Add(i)
+                Next
+            Finally
+                EndUpdate()
+            End Try
+        End Sub
+
+        Protected Overrides Sub InsertItem(index As Integer, item As T)
+            MyBase.InsertItem(index, item)
+            OnChanged()
+        End Sub
+
+        Protected Overrides Sub RemoveItem(index As Integer)
+            MyBase.RemoveItem(index)
+            OnChanged()
+        End Sub
+
+        Protected Overrides Sub SetItem(index As Integer, item As T)
+            MyBase.SetItem(index, item)
+            OnChanged()
+        End Sub
+
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
+            OnChanged()
+        End Sub
+    End Class
+
+    Public Class EditorButton
+        Public Sub New()
+            Me.New(ButtonPredefines.Ellipsis)
+        End Sub
+
+        Public Sub New(kind As ButtonPredefines)
+            Me.Kind = kind
+        End Sub
+
+        Public Sub New(kind As ButtonPredefines, caption As String)
+            Me.Kind = kind
+            Me.Caption = caption
+        End Sub
+
+        Public Property Kind As ButtonPredefines
+        Public Property Caption As String = ""
+        Public Property Image As Image
+        Public Property Width As Integer = -1
+        Public Property Enabled As Boolean = True
+        Public Property Visible As Boolean = True
+        Public Property Tag As Object
+
+        ''' <summary>The text shown on a button of this kind that has no caption or image.</summary>
+        Friend ReadOnly Property Symbol As String
+            Get
+                Select Case Kind
+                    Case ButtonPredefines.Ellipsis : Return "..."
+                    Case ButtonPredefines.Combo, ButtonPredefines.DropDown, ButtonPredefines.Down : Return "v"
+                    Case ButtonPredefines.Up : Return "^"
+                    Case ButtonPredefines.Left : Return "<"
+                    Case ButtonPredefines.Right : Return ">"
+                    Case ButtonPredefines.Plus : Return "+"
+                    Case ButtonPredefines.Minus : Return "-"
+                    Case ButtonPredefines.Delete, ButtonPredefines.Close, ButtonPredefines.Clear : Return "x"
+                    Case ButtonPredefines.Ok : Return "OK"
+                    Case ButtonPredefines.Search : Return "?"
+                    Case Else : Return ""
+                End Select
+            End Get
+        End Property
+    End Class
+
+    Public Class EditorButtonCollection
+        Inherits NotifyingCollection(Of EditorButton)
+
+        Public Overloads Sub AddRange(buttons() As EditorButton)
+            MyBase.AddRange(buttons)
+        End Sub
+    End Class
+
+    Public Class ButtonPressedEventArgs
+        Inherits EventArgs
+
+        Public Sub New(button As EditorButton)
+            Me.Button = button
+        End Sub
+
+        Public ReadOnly Property Button As EditorButton
+    End Class
+
+    Public Delegate Sub ButtonPressedEventHandler(sender As Object, e As ButtonPressedEventArgs)
+
+    Public Class ClosedEventArgs
+        Inherits EventArgs
+    End Class
+
+    Public Delegate Sub ClosedEventHandler(sender As Object, e As ClosedEventArgs)
+
+    ''' <summary>The items of a ComboBoxEdit.</summary>
+    Public Class ComboBoxItemCollection
+        Inherits NotifyingCollection(Of Object)
+
+        Public Overloads Sub AddRange(items() As Object)
+            MyBase.AddRange(items)
+        End Sub
+
+        Public Overloads Sub AddRange(items As ICollection)
+            If items Is Nothing Then Return
+            MyBase.AddRange(items.Cast(Of Object)())
+        End Sub
+    End Class
+
+    ''' <summary>An item of an ImageComboBoxEdit: shows Description (and the image), holds Value.</summary>
+    Public Class ImageComboBoxItem
+        Public Sub New()
+        End Sub
+
+        Public Sub New(description As String, value As Object, imageIndex As Integer)
+            Me.Description = description
+            Me.Value = value
+            Me.ImageIndex = imageIndex
+        End Sub
+
+        Public Sub New(description As String, value As Object)
+            Me.New(description, value, -1)
+        End Sub
+
+        Public Sub New(value As Object)
+            Me.New(Convert.ToString(value), value, -1)
+        End Sub
+
+        Public Property Description As String
+        Public Property Value As Object
+        Public Property ImageIndex As Integer = -1
+
+        Public Overrides Function ToString() As String
+            Return If(Description, Convert.ToString(Value))
+        End Function
+    End Class
+
+    Public Class ImageComboBoxItemCollection
+        Inherits ComboBoxItemCollection
+
+        Public Overloads Sub Add(item As ImageComboBoxItem)
+            MyBase.Add(item)
+        End Sub
+
+        Public Overloads Sub AddRange(items() As ImageComboBoxItem)
+            MyBase.AddRange(items.Cast(Of Object)())
+        End Sub
+
+        Default Public Overloads ReadOnly Property Item(index As Integer) As ImageComboBoxItem
+            Get
+                Return TryCast(MyBase.Item(index), ImageComboBoxItem)
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>A column of a LookUpEdit's drop-down.</summary>
+    Public Class LookUpColumnInfo
+        Public Sub New()
+        End Sub
+
+        Public Sub New(fieldName As String)
+            Me.FieldName = fieldName
+        End Sub
+
+        Public Sub New(fieldName As String, caption As String)
+            Me.FieldName = fieldName
+            Me.Caption = caption
+        End Sub
+
+        Public Sub New(fieldName As String, width As Integer, caption As String)
+            Me.FieldName = fieldName
+            Me.Width = width
+            Me.Caption = caption
+        End Sub
+
+        Public Sub New(fieldName As String, caption As String, width As Integer, formatType As FormatType, formatString As String, visible As Boolean, alignment As HorzAlignment)
+            Me.FieldName = fieldName
+            Me.Caption = caption
+            Me.Width = width
+            Me.FormatType = formatType
+            Me.FormatString = formatString
+            Me.Visible = visible
+            Me.Alignment = alignment
+        End Sub
+
+        Public Property FieldName As String
+        Public Property Caption As String
+        Public Property Width As Integer = 20
+        Public Property FormatType As FormatType
+        Public Property FormatString As String = ""
+        Public Property Visible As Boolean = True
+        Public Property Alignment As HorzAlignment
+    End Class
+
+    Public Class LookUpColumnInfoCollection
+        Inherits NotifyingCollection(Of LookUpColumnInfo)
+
+        Public Overloads Sub AddRange(columns() As LookUpColumnInfo)
+            MyBase.AddRange(columns)
+        End Sub
+    End Class
+
+End Namespace
+
+Namespace DevExpress.XtraEditors.Repository
+
+    ''' <summary>The settings of an editor (or of a grid cell editor).</summary>
+    Public Class RepositoryItem
+        Inherits Component
+
+        Private _readOnly As Boolean
+        Private ReadOnly _appearance As New AppearanceObject()
+
+        Public Sub New()
+            AddHandler _appearance.Changed, Sub(s, e) Changed()
+        End Sub
+
+        ''' <summary>The editor these settings belong to (Nothing for a grid's repository item).</summary>
+        Friend Property OwnerEdit As BaseEdit
+
+        ''' <summary>Applies the settings to the owner editor.</summary>
+        Protected Sub Changed()
+            If OwnerEdit IsNot Nothing Then OwnerEdit.OnPropertiesChanged()
+        End Sub
+
+        Public Property Name As String = ""
+        Public Property AutoHeight As Boolean = True
+        Public Property Tag As Object
+
+        Public Property [ReadOnly] As Boolean
+            Get
+                Return _readOnly
+            End Get
+            Set(value As Boolean)
+                _readOnly = value : Changed()
+            End Set
+        End Property
+
+        Public ReadOnly Property Appearance As AppearanceObject
+            Get
+                Return _appearance
+            End Get
+        End Property
+    End Class
+
+    Public Class RepositoryItemCollection
+        Inherits NotifyingCollection(Of RepositoryItem)
+
+        Public Overloads Sub AddRange(items() As RepositoryItem)
+            MyBase.AddRange(items)
+        End Sub
+    End Class
+
+    Public Class RepositoryItemTextEdit
+        Inherits RepositoryItem
+
+        Private _maxLength As Integer
+        Private _passwordChar As Char
+        Private _useSystemPasswordChar As Boolean
+        Private _casing As CharacterCasing = CharacterCasing.Normal
+
+        Public ReadOnly Property Mask As New DevExpress.XtraEditors.Mask.MaskProperties()
+        Public Property NullText As String = ""
+
+        Public Property MaxLength As Integer
+            Get
+                Return _maxLength
+            End Get
+            Set(value As Integer)
+                _maxLength = value : Changed()
+            End Set
+        End Property
+
+        Public Property PasswordChar As Char
+            Get
+                Return _passwordChar
+            End Get
+            Set(value As Char)
+                _passwordChar = value : Changed()
+            End Set
+        End Property
+
+        Public Property UseSystemPasswordChar As Boolean
+            Get
+                Return _useSystemPasswordChar
+            End Get
+            Set(value As Boolean)
+                _useSystemPasswordChar = value : Changed()
+            End Set
+        End Property
+
+        Public Property CharacterCasing As CharacterCasing
+            Get
+                Return _casing
+            End Get
+            Set(value As CharacterCasing)
+                _casing = value : Changed()
+            End Set
+        End Property
+    End Class
+
+    Public Class RepositoryItemButtonEdit
+        Inherits RepositoryItemTextEdit
+
+        Private _textEditStyle As TextEditStyles = TextEditStyles.Standard
+
+        Public ReadOnly Property Buttons As New EditorButtonCollection()
+
+        Public Property TextEditStyle As TextEditStyles
+            Get
+                Return _textEditStyle
+            End Get
+            Set(value As TextEditStyles)
+                _textEditStyle = value : Changed()
+            End Set
+        End Property
+    End Class
+
+    Public Class RepositoryItemMemoEdit
+        Inherits RepositoryItemTextEdit
+
+        Private _scrollBars As ScrollBars = ScrollBars.Vertical
+        Private _wordWrap As Boolean = True
+        Private _acceptsTab As Boolean
+
+        Public Property ScrollBars As ScrollBars
+            Get
+                Return _scrollBars
+            End Get
+            Set(value As ScrollBars)
+                _scrollBars = value : Changed()
+            End Set
+        End Property
+
+        Public Property WordWrap As Boolean
+            Get
+                Return _wordWrap
+            End Get
+            Set(value As Boolean)
+                _wordWrap = value : Changed()
+            End Set
+        End Property
+
+        Public Property AcceptsTab As Boolean
+            Get
+                Return _acceptsTab
+            End Get
+            Set(value As Boolean)
+                _acceptsTab = value : Changed()
+            End Set
+        End Property
+    End Class
+
+    Public Class RepositoryItemComboBox
+        Inherits RepositoryItemButtonEdit
+
+        Private ReadOnly _items As ComboBoxItemCollection
+        Private ReadOnly _appearanceDropDown As New AppearanceObject()
+        Private _dropDownRows As Integer = 7
+        Private _dropDownItemHeight As Integer
+        Private _sorted As Boolean
+
+        Public Sub New()
+            _items = CreateItems()
+            AddHandler _appearanceDropDown.Changed, Sub(s, e) Changed()
+        End Sub
+
+        Protected Overridable Function CreateItems() As ComboBoxItemCollection
+            Return New ComboBoxItemCollection()
+        End Function
+
+        Public ReadOnly Property Items As ComboBoxItemCollection
+            Get
+                Return _items
+            End Get
+        End Property
+
+        Public ReadOnly Property AppearanceDropDown As AppearanceObject
+            Get
+                Return _appearanceDropDown
+            End Get
+        End Property
+
+        Public Property DropDownRows As Integer
+            Get
+                Return _dropDownRows
+            End Get
+            Set(value As Integer)
+                _dropDownRows = value : Changed()
+            End Set
+        End Property
+
+        Public Property DropDownItemHeight As Integer
+            Get
+                Return _dropDownItemHeight
+            End Get
+            Set(value As Integer)
+                _dropDownItemHeight = value : Changed()
+            End Set
+        End Property
+
+        Public Property Sorted As Boolean
+            Get
+                Return _sorted
+            End Get
+            Set(value As Boolean)
+                _sorted = value : Changed()
+            End Set
+        End Property
+    End Class
+
+    Public Class RepositoryItemImageComboBox
+        Inherits RepositoryItemComboBox
+
+        Private _largeImages As ImageList
+        Private _smallImages As ImageList
+
+        Public Sub New()
+            TextEditStyle = TextEditStyles.DisableTextEditor
+        End Sub
+
+        Protected Overrides Function CreateItems() As ComboBoxItemCollection
+            Return New ImageComboBoxItemCollection()
+        End Function
+
+        Public Shadows ReadOnly Property Items As ImageComboBoxItemCollection
+            Get
+                Return DirectCast(MyBase.Items, ImageComboBoxItemCollection)
+            End Get
+        End Property
+
+        Public Property LargeImages As Object
+            Get
+                Return _largeImages
+            End Get
+            Set(value As Object)
+                _largeImages = TryCast(value, ImageList) : Changed()
+            End Set
+        End Property
+
+        Public Property SmallImages As Object
+            Get
+                Return _smallImages
+            End Get
+            Set(value As Object)
+                _smallImages = TryCast(value, ImageList) : Changed()
+            End Set
+        End Property
+    End Class
+
+    Public Class RepositoryItemLookUpEdit
+        Inherits RepositoryItemButtonEdit
+
+        Private _dataSource As Object
+        Private _displayMember As String = ""
+        Private _valueMember As String = ""
+
+        Public Sub New()
+            NullText = "[EditValue is null]"
+        End Sub
+
+        Public ReadOnly Property Columns As New LookUpColumnInfoCollection()
+        Public Property ShowHeader As Boolean = True
+
+        Public Property DataSource As Object
+            Get
+                Return _dataSource
+            End Get
+            Set(value As Object)
+                _dataSource = value : Changed()
+            End Set
+        End Property
+
+        Public Property DisplayMember As String
+            Get
+                Return _displayMember
+            End Get
+            Set(value As String)
+                _displayMember = value : Changed()
+            End Set
+        End Property
+
+        Public Property ValueMember As String
+            Get
+                Return _valueMember
+            End Get
+            Set(value As String)
+                _valueMember = value : Changed()
+            End Set
+        End Property
+    End Class
+
+    Public Class RepositoryItemCheckEdit
+        Inherits RepositoryItem
+
+        Private _caption As String = "Check"
+        Private _checkStyle As CheckStyles = CheckStyles.Standard
+        Private _radioGroupIndex As Integer = -1
+
+        Public Property Caption As String
+            Get
+                Return _caption
+            End Get
+            Set(value As String)
+                _caption = value : Changed()
+            End Set
+        End Property
+
+        Public Property CheckStyle As CheckStyles
+            Get
+                Return _checkStyle
+            End Get
+            Set(value As CheckStyles)
+                _checkStyle = value : Changed()
+            End Set
+        End Property
+
+        Public Property RadioGroupIndex As Integer
+            Get
+                Return _radioGroupIndex
+            End Get
+            Set(value As Integer)
+                _radioGroupIndex = value : Changed()
+            End Set
+        End Property
+    End Class
+
+    Public Class RepositoryItemPopupContainerEdit
+        Inherits RepositoryItemButtonEdit
+
+        Public Property PopupControl As PopupContainerControl
+    End Class
+
+End Namespace

@@ -1,0 +1,342 @@
+' Stand-in for XPTable (XPTable.Models), a WinForms table control: a small working table whose
+' rows and cells live in a TableModel and whose columns live in a ColumnModel. It shows them in a
+' DataGridView, and the user's cell edits are written back to the cells' Text.
+Imports System.Collections.ObjectModel
+Imports System.ComponentModel
+
+Namespace XPTable.Models
+
+    Public Class Cell
+        Private _text As String = String.Empty
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(text As String)
+            _text = If(text, String.Empty)
+        End Sub
+
+        Public Property Text As String
+            Get
+                Return _text
+            End Get
+            Set(value As String)
+                _text = If(value, String.Empty)
+                Row?.TableModel?.OnChanged()
+            End Set
+        End Property
+
+        Public Property Tag As Object
+        Friend Property Row As Row
+    End Class
+
+    Public Class CellCollection
+        Inherits Collection(Of Cell)
+
+        Private ReadOnly _owner As Row
+
+        Friend Sub New(owner As Row)
+            _owner = owner
+        End Sub
+
+        Protected Overrides Sub InsertItem(index As Integer, item As Cell)
+            item.Row = _owner
+            MyBase.InsertItem(index, item)
+            _owner.TableModel?.OnChanged()
+        End Sub
+
+        Protected Overrides Sub RemoveItem(index As Integer)
+            MyBase.RemoveItem(index)
+            _owner.TableModel?.OnChanged()
+        End Sub
+    End Class
+
+    Public Class Row
+        Public Sub New()
+            Cells = New CellCollection(Me)
+        End Sub
+
+        Public Sub New(ParamArray texts As String())
+            Me.New()
+            For Each cellText In texts
+                Cells.Add(New Cell(cellText))
+            Next
+        End Sub
+
+        Public ReadOnly Property Cells As CellCollection
+        Public Property Tag As Object
+        Friend Property TableModel As TableModel
+    End Class
+
+    Public Class RowCollection
+        Inherits Collection(Of Row)
+
+        Private ReadOnly _owner As TableModel
+
+        Friend Sub New(owner As TableModel)
+            _owner = owner
+        End Sub
+
+        Protected Overrides Sub InsertItem(index As Integer, item As Row)
+            item.TableModel = _owner
+            MyBase.InsertItem(index, item)
+            _owner.OnChanged()
+        End Sub
+
+        Protected Overrides Sub RemoveItem(index As Integer)
+            MyBase.RemoveItem(index)
+            _owner.OnChanged()
+        End Sub
+
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
+            _owner.OnChanged()
+        End Sub
+    End Class
+
+    Public Class TableModel
+        Inherits Component
+
+        Public Event Changed As EventHandler
+
+        Public Sub New()
+            Rows = New RowCollection(Me)
+        End Sub
+
+        Public ReadOnly Property Rows As RowCollection
+
+        Friend Sub OnChanged()
+            RaiseEvent Changed(Me, EventArgs.Empty)
+        End Sub
+    End Class
+
+    Public Class Column
+        Public Sub New()
+        End Sub
+
+        Public Sub New(text As String)
+            Me.Text = text
+        End Sub
+
+        Public Property Text As String = String.Empty
+        Public Property Width As Integer = 75
+        Public Property Editable As Boolean = True
+        Public Property Visible As Boolean = True
+        Public Property Editor As XPTable.Editors.ComboBoxCellEditor
+    End Class
+
+    Public Class TextColumn
+        Inherits Column
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(text As String)
+            MyBase.New(text)
+        End Sub
+    End Class
+
+    Public Class ComboBoxColumn
+        Inherits Column
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(text As String)
+            MyBase.New(text)
+        End Sub
+    End Class
+
+    Public Class ColumnCollection
+        Inherits Collection(Of Column)
+
+        Private ReadOnly _owner As ColumnModel
+
+        Friend Sub New(owner As ColumnModel)
+            _owner = owner
+        End Sub
+
+        Protected Overrides Sub InsertItem(index As Integer, item As Column)
+            MyBase.InsertItem(index, item)
+            _owner.OnChanged()
+        End Sub
+
+        Protected Overrides Sub RemoveItem(index As Integer)
+            MyBase.RemoveItem(index)
+            _owner.OnChanged()
+        End Sub
+
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
+            _owner.OnChanged()
+        End Sub
+    End Class
+
+    Public Class ColumnModel
+        Inherits Component
+
+        Public Event Changed As EventHandler
+
+        Public Sub New()
+            Columns = New ColumnCollection(Me)
+        End Sub
+
+        Public ReadOnly Property Columns As ColumnCollection
+
+        Friend Sub OnChanged()
+            RaiseEvent Changed(Me, EventArgs.Empty)
+        End Sub
+    End Class
+
+    ''' <summary>Makes the columns of a table bound to a data source (one text column per field).</summary>
+    Public Class DataSourceColumnBinder
+        Public Overridable Function GetColumn(prop As PropertyDescriptor, index As Integer) As Column
+            Return New TextColumn(prop.Name)
+        End Function
+    End Class
+
+    ''' <summary>The table control: the columns of ColumnModel over the rows of TableModel.</summary>
+    Public Class Table
+        Inherits System.Windows.Forms.UserControl
+
+        Private ReadOnly _grid As New System.Windows.Forms.DataGridView With {
+            .Dock = System.Windows.Forms.DockStyle.Fill,
+            .AllowUserToAddRows = False,
+            .AllowUserToDeleteRows = False,
+            .RowHeadersVisible = False,
+            .BackgroundColor = System.Drawing.SystemColors.Window}
+        Private _columnModel As ColumnModel
+        Private _tableModel As TableModel
+        Private _refreshing As Boolean
+
+        Public Sub New()
+            Controls.Add(_grid)
+            AddHandler _grid.CellValueChanged, AddressOf Grid_CellValueChanged
+        End Sub
+
+        Public Property DataMember As String
+        Public Property DataSourceColumnBinder As DataSourceColumnBinder
+
+        Public Property EnableWordWrap As Boolean
+            Get
+                Return _grid.DefaultCellStyle.WrapMode = System.Windows.Forms.DataGridViewTriState.True
+            End Get
+            Set(value As Boolean)
+                _grid.DefaultCellStyle.WrapMode = If(value, System.Windows.Forms.DataGridViewTriState.True, System.Windows.Forms.DataGridViewTriState.False)
+            End Set
+        End Property
+
+        Public Property FullRowSelect As Boolean
+            Get
+                Return _grid.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+            End Get
+            Set(value As Boolean)
+                _grid.SelectionMode = If(value, System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect, System.Windows.Forms.DataGridViewSelectionMode.CellSelect)
+            End Set
+        End Property
+
+        Public Property MultiSelect As Boolean
+            Get
+                Return _grid.MultiSelect
+            End Get
+            Set(value As Boolean)
+                _grid.MultiSelect = value
+            End Set
+        End Property
+
+        Public Property HeaderFont As System.Drawing.Font
+            Get
+                Return _grid.ColumnHeadersDefaultCellStyle.Font
+            End Get
+            Set(value As System.Drawing.Font)
+                _grid.ColumnHeadersDefaultCellStyle.Font = value
+            End Set
+        End Property
+
+        Public Property ColumnModel As ColumnModel
+            Get
+                Return _columnModel
+            End Get
+            Set(value As ColumnModel)
+                If _columnModel IsNot Nothing Then RemoveHandler _columnModel.Changed, AddressOf Model_Changed
+                _columnModel = value
+                If value IsNot Nothing Then AddHandler value.Changed, AddressOf Model_Changed
+                RefreshGrid()
+            End Set
+        End Property
+
+        Public Property TableModel As TableModel
+            Get
+                Return _tableModel
+            End Get
+            Set(value As TableModel)
+                If _tableModel IsNot Nothing Then RemoveHandler _tableModel.Changed, AddressOf Model_Changed
+                _tableModel = value
+                If value IsNot Nothing Then AddHandler value.Changed, AddressOf Model_Changed
+                RefreshGrid()
+            End Set
+        End Property
+
+        ''' <summary>The rows the user has selected.</summary>
+        Public ReadOnly Property SelectedRows As List(Of Row)
+            Get
+                Dim result As New List(Of Row)
+                If _tableModel Is Nothing Then Return result
+                For Each index In _grid.SelectedCells.Cast(Of System.Windows.Forms.DataGridViewCell).Select(Function(c) c.RowIndex).Distinct().OrderBy(Function(i) i)
+                    If index >= 0 AndAlso index < _tableModel.Rows.Count Then result.Add(_tableModel.Rows(index))
+                Next
+                Return result
+            End Get
+        End Property
+
+        Private Sub Model_Changed(sender As Object, e As EventArgs)
+            If Not _refreshing Then RefreshGrid()
+        End Sub
+
+        Private Sub RefreshGrid()
+            _refreshing = True
+            Try
+                _grid.Rows.Clear()
+                _grid.Columns.Clear()
+                Dim columnCount = 0
+                If _columnModel IsNot Nothing Then
+                    For Each column In _columnModel.Columns
+                        Dim index = _grid.Columns.Add("c" & _grid.Columns.Count, column.Text)
+                        _grid.Columns(index).Width = column.Width
+                        _grid.Columns(index).Visible = column.Visible
+                        _grid.Columns(index).ReadOnly = Not column.Editable
+                    Next
+                    columnCount = _columnModel.Columns.Count
+                End If
+                If _tableModel Is Nothing Then Return
+                For Each row In _tableModel.Rows
+                    While _grid.Columns.Count < row.Cells.Count
+                        _grid.Columns.Add("c" & _grid.Columns.Count, String.Empty)
+                    End While
+                    Dim values(_grid.Columns.Count - 1) As Object
+                    For i = 0 To row.Cells.Count - 1
+                        values(i) = row.Cells(i).Text
+                    Next
+                    If _grid.Columns.Count > 0 Then _grid.Rows.Add(values)
+                Next
+            Finally
+                _refreshing = False
+            End Try
+        End Sub
+
+        Private Sub Grid_CellValueChanged(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
+            If _refreshing OrElse _tableModel Is Nothing OrElse e.RowIndex < 0 OrElse e.RowIndex >= _tableModel.Rows.Count Then Return
+            Dim row = _tableModel.Rows(e.RowIndex)
+            _refreshing = True
+            Try
+                While row.Cells.Count <= e.ColumnIndex
+                    row.Cells.Add(New Cell)
+                End While
+                row.Cells(e.ColumnIndex).Text = Convert.ToString(_grid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+            Finally
+                _refreshing = False
+            End Try
+        End Sub
+    End Class
+
+End Namespace
