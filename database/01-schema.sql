@@ -3472,82 +3472,6 @@ CREATE TABLE IF NOT EXISTS `usersettings` (
   PRIMARY KEY (`UserID`, `Name`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
--- v_defragmentation: 001_MireVia/src/ucClientSummary.vb (R, 2 SQL refs in 2 files)
-CREATE TABLE IF NOT EXISTS `v_defragmentation` (
-  `ComputerID` INT NOT NULL DEFAULT 0,
-  `DriveID` INT NOT NULL DEFAULT 0,
-  `FileFrag` VARCHAR(255) NOT NULL DEFAULT '',
-  `letter` VARCHAR(255) NOT NULL DEFAULT ''
-) ENGINE=InnoDB DEFAULT CHARSET=utf8;
-
--- v_extradataclients: 001_MireVia/src/modMessageParser.vb (R, 1 SQL refs in 1 files)
-CREATE TABLE IF NOT EXISTS `v_extradataclients` (
-  `clientid` INT NOT NULL DEFAULT 0
-) ENGINE=InnoDB DEFAULT CHARSET=utf8;
-
--- v_extradatacomputers: 001_MireVia/src/modMessageParser.vb (R, 1 SQL refs in 1 files)
-CREATE TABLE IF NOT EXISTS `v_extradatacomputers` (
-  `computerid` INT NOT NULL DEFAULT 0
-) ENGINE=InnoDB DEFAULT CHARSET=utf8;
-
--- v_extradatalocations: 001_MireVia/src/modMessageParser.vb (R, 1 SQL refs in 1 files)
-CREATE TABLE IF NOT EXISTS `v_extradatalocations` (
-  `locationid` INT NOT NULL DEFAULT 0
-) ENGINE=InnoDB DEFAULT CHARSET=utf8;
-
--- v_extradatanetdevice: 001_MireVia/src/modMessageParser.vb (R, 1 SQL refs in 1 files)
-CREATE TABLE IF NOT EXISTS `v_extradatanetdevice` (
-  `id` INT NOT NULL AUTO_INCREMENT,
-  PRIMARY KEY (`id`)
-) ENGINE=InnoDB DEFAULT CHARSET=utf8;
-
--- v_extradataprobe: 001_MireVia/src/modMessageParser.vb (R, 1 SQL refs in 1 files)
-CREATE TABLE IF NOT EXISTS `v_extradataprobe` (
-  `computerid` INT NOT NULL DEFAULT 0
-) ENGINE=InnoDB DEFAULT CHARSET=utf8;
-
--- v_mobiledevices: 001_MireVia/src/frmReport.5.vb (R, 2 SQL refs in 2 files)
-CREATE TABLE IF NOT EXISTS `v_mobiledevices` (
-  `DeviceName` VARCHAR(255) NOT NULL DEFAULT '',
-  `locationID` INT NOT NULL DEFAULT 0,
-  `mobileid` INT NOT NULL DEFAULT 0
-) ENGINE=InnoDB DEFAULT CHARSET=utf8;
-
--- v_networkadapters: 001_MireVia/src/frmLocation.7.vb (R, 1 SQL refs in 1 files)
-CREATE TABLE IF NOT EXISTS `v_networkadapters` (
-  `adaptername` VARCHAR(255) NOT NULL DEFAULT '',
-  `computerid` INT NOT NULL DEFAULT 0,
-  `IPAddress` VARCHAR(255) NOT NULL DEFAULT '',
-  `mac` VARCHAR(255) NOT NULL DEFAULT ''
-) ENGINE=InnoDB DEFAULT CHARSET=utf8;
-
--- v_processors: 001_MireVia/src/frmLocation.7.vb (R, 1 SQL refs in 1 files)
-CREATE TABLE IF NOT EXISTS `v_processors` (
-  `computerid` INT NOT NULL DEFAULT 0,
-  `CPU` INT NOT NULL DEFAULT 0
-) ENGINE=InnoDB DEFAULT CHARSET=utf8;
-
--- v_scheduledscripts: 001_MireVia/src/ucScheduledScripts.vb (R, 2 SQL refs in 1 files)
-CREATE TABLE IF NOT EXISTS `v_scheduledscripts` (
-  `AgentID` INT NOT NULL DEFAULT 0,
-  `ClientID` INT NOT NULL DEFAULT 0,
-  `Exclusions` VARCHAR(255) NOT NULL DEFAULT '',
-  `GroupID` INT NOT NULL DEFAULT 0,
-  `Interval` INT NOT NULL DEFAULT 0,
-  `LocationID` INT NOT NULL DEFAULT 0,
-  `Parameters` INT NOT NULL DEFAULT 0,
-  `Repeat` VARCHAR(255) NOT NULL DEFAULT '',
-  `ScheduleID` INT NOT NULL DEFAULT 0,
-  `ScriptID` INT NOT NULL DEFAULT 0,
-  `SearchID` INT NOT NULL DEFAULT 0,
-  `Script Name` VARCHAR(255) NOT NULL DEFAULT '',
-  `Next Run` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Last User` VARCHAR(255) NOT NULL DEFAULT '',
-  `Client Name` VARCHAR(255) NOT NULL DEFAULT '',
-  `Location Name` VARCHAR(255) NOT NULL DEFAULT '',
-  `Agent Name` VARCHAR(255) NOT NULL DEFAULT ''
-) ENGINE=InnoDB DEFAULT CHARSET=utf8;
-
 -- virusscanners: 001_MireVia/src/Commands/Computer/SystemTools/UpdateVirusDefinitionsCommand.vb (R, 14 SQL refs in 6 files, EF VirusScanner)
 CREATE TABLE IF NOT EXISTS `virusscanners` (
   `VScanID` INT NOT NULL AUTO_INCREMENT,
@@ -3625,3 +3549,41 @@ ALTER TABLE `alerttemplates` MODIFY `AlertID` INT NOT NULL AUTO_INCREMENT, ADD P
 ALTER TABLE `maintenancewindow` MODIFY `MaintenanceID` INT NOT NULL AUTO_INCREMENT, ADD PRIMARY KEY (`MaintenanceID`);
 ALTER TABLE `maintenancewindows` MODIFY `WindowID` INT NOT NULL AUTO_INCREMENT, ADD PRIMARY KEY (`WindowID`),
   MODIFY `TimeStart` TIME NOT NULL DEFAULT '00:00:00';
+
+-- ---------------------------------------------------------------------------------------------
+-- Views the code reads (v_*), over the tables that hold their data.
+-- ---------------------------------------------------------------------------------------------
+-- ucScheduledScripts.vb: the scheduled scripts with the names of script, client, location and
+-- computer ("agent"); an unset target id is NULL.
+CREATE OR REPLACE VIEW `v_scheduledscripts` AS
+  SELECT ss.`scheduledID` AS `ScheduleID`, s.`ScriptName` AS `Script Name`, ss.`NextRun` AS `Next Run`,
+         ss.`Interval`, ss.`Repeat`, ss.`Last_User` AS `Last User`, ss.`Exclusions`, ss.`Parameters`, ss.`GroupID`,
+         NULLIF(ss.`ClientID`, 0) AS `ClientID`, NULLIF(ss.`LocationID`, 0) AS `LocationID`,
+         NULLIF(ss.`ComputerID`, 0) AS `AgentID`, cl.`Name` AS `Client Name`, lo.`Name` AS `Location Name`,
+         co.`Name` AS `Agent Name`, ss.`ScriptID`, ss.`SearchID`
+    FROM `scheduledscripts` ss
+    LEFT JOIN `lt_scripts` s ON s.`ScriptID` = ss.`ScriptID`
+    LEFT JOIN `clients` cl ON cl.`ClientID` = ss.`ClientID`
+    LEFT JOIN `locations` lo ON lo.`LocationID` = ss.`LocationID`
+    LEFT JOIN `computers` co ON co.`ComputerID` = ss.`ComputerID`;
+-- frmLocation.7.vb, frmAsset/frmOutput boxes: processors and network adapters of the inventory.
+CREATE OR REPLACE VIEW `v_processors` AS
+  SELECT `ComputerID` AS `computerid`, `Name` AS `CPU` FROM `inv_processor`;
+CREATE OR REPLACE VIEW `v_networkadapters` AS
+  SELECT `ComputerID` AS `computerid`, `Description` AS `adaptername`, `IPAddress`, `MAC` AS `mac` FROM `inv_networkcard`;
+-- ucClientSummary.vb: fragmentation per drive with its letter.
+CREATE OR REPLACE VIEW `v_defragmentation` AS
+  SELECT d.`ComputerID`, d.`driveid` AS `DriveID`, d.`FileFrag`, dr.`Letter` AS `letter`
+    FROM `defragmentation` d LEFT JOIN `drives` dr ON dr.`DriveID` = d.`driveid`;
+-- frmReport.3.vb / frmReport.5.vb: mobile devices with their names and locations.
+CREATE OR REPLACE VIEW `v_mobiledevices` AS
+  SELECT md.`MobileId` AS `mobileid`, mi.`deviceName` AS `DeviceName`, md.`LocationId` AS `locationID`
+    FROM `mobiledevices` md LEFT JOIN `mobiledeviceinfo` mi ON mi.`mobileid` = md.`MobileId`;
+-- modMessageParser.vb: "Select * From v_extradata<kind> Where <id>=..." reads the extra data
+-- fields of one object for script variables. The fields are rows of extrafielddata (ID,
+-- ExtraFieldID, Value); these views give the object's id, and the rows stay in extrafielddata.
+CREATE OR REPLACE VIEW `v_extradatacomputers` AS SELECT `ComputerID` AS `computerid` FROM `computers`;
+CREATE OR REPLACE VIEW `v_extradataclients` AS SELECT `ClientID` AS `clientid` FROM `clients`;
+CREATE OR REPLACE VIEW `v_extradatalocations` AS SELECT `LocationID` AS `locationid` FROM `locations`;
+CREATE OR REPLACE VIEW `v_extradatanetdevice` AS SELECT `DeviceID` AS `id` FROM `networkdevices`;
+CREATE OR REPLACE VIEW `v_extradataprobe` AS SELECT `ComputerID` AS `computerid` FROM `computers`;

@@ -25,6 +25,7 @@ Public Class PermissionsManager
         Public Property LoginReport As Integer
         Public Property LogoutReport As Integer
         Public Property FolderID As Integer
+        Public Property TicketRouter As Integer
         Public Property UserClasses As New List(Of Integer)
         Public Property PreferredClients As New List(Of Integer)
     End Class
@@ -66,7 +67,7 @@ Public Class PermissionsManager
 
     Private Function LoadUser(username As String) As PermissionUser
         Dim q As New ParameterizedQuery With {
-            .Query = "SELECT UserID,Name,Email,MapiProfile,CommandLevel,AuditLevel,Manager,RegionID,Flags,LoginReport,LogoutReport,FolderID,Permissions,ClientID FROM users WHERE Name=@name LIMIT 1;",
+            .Query = "SELECT UserID,Name,Email,MapiProfile,CommandLevel,AuditLevel,Manager,RegionID,Flags,LoginReport,LogoutReport,FolderID,TicketRouter,Permissions,ClientID FROM users WHERE Name=@name LIMIT 1;",
             .Parameters = {New QueryParameter("@name", username)}
         }
         Dim u As New PermissionUser With {.Name = username}
@@ -87,8 +88,10 @@ Public Class PermissionsManager
             u.LoginReport = ToInt(dr("LoginReport"))
             u.LogoutReport = ToInt(dr("LogoutReport"))
             u.FolderID = ToInt(dr("FolderID"))
-            u.UserClasses = ParseIdList(dr("Permissions").ToString())
-            u.PreferredClients = ParseIdList(dr("ClientID").ToString())
+            u.TicketRouter = ToInt(dr("TicketRouter"))
+            ' users.ClientID holds the user's class ids, users.Permissions the primary clients.
+            u.UserClasses = ParseIdList(dr("ClientID").ToString())
+            u.PreferredClients = ParseIdList(dr("Permissions").ToString())
             If u.PreferredClients.Count = 0 Then u.PreferredClients.Add(0)
         End Using
         Return u

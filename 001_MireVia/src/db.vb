@@ -1,6 +1,7 @@
 Imports EvvaLinCommon
 Imports EvvaLin.Interfaces
 Imports MireVia.EvvaLinConnection
+Imports MySql.Data.MySqlClient
 
 ''' <summary>
 ''' The database class every form queries through (objdbLogin, objdbfrm, objdbCMD ...). Each
@@ -32,14 +33,45 @@ Public Class db
         Open()
     End Sub
 
+    Private m_MySqlConnection As MySqlConnection
+    Private Shared ReadOnly s_ByConnection As New Runtime.CompilerServices.ConditionalWeakTable(Of MySqlConnection, db)
+
     ''' <summary>
-    ''' The connection handed to the helper modules (modTicket, LoadVariables ...): the db itself.
+    ''' Builds the connection string exactly as the connection factory does.
     ''' </summary>
-    Public ReadOnly Property Conn As db
+    Private Class ConnectionStringBuilder
+        Inherits EvvaLinConnectionFactory
+        Public Function Build(settings As IEvvaLinConnectionSettings) As String
+            Return CreateConnectionString(settings)
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' The plain MySQL connection of this db, which the helper modules (LoadVariables, modTicket
+    ''' ...) are handed; Nothing when the server is reached through the web service.
+    ''' </summary>
+    Public ReadOnly Property Conn As MySqlConnection
         Get
-            Return Me
+            If m_Settings Is Nothing OrElse m_Settings.ServerName Is Nothing OrElse m_Settings.ServerName.StartsWith("http", StringComparison.OrdinalIgnoreCase) Then Return Nothing
+            SyncLock m_Lock
+                If m_MySqlConnection Is Nothing Then
+                    m_MySqlConnection = New MySqlConnection(New ConnectionStringBuilder().Build(m_Settings))
+                    s_ByConnection.Add(m_MySqlConnection, Me)
+                End If
+                If m_MySqlConnection.State <> ConnectionState.Open Then m_MySqlConnection.Open()
+                Return m_MySqlConnection
+            End SyncLock
         End Get
     End Property
+
+    ''' <summary>
+    ''' The db a connection handed out by Conn belongs to (objdbfrm for any other).
+    ''' </summary>
+    Public Shared Function FromConnection(conn As MySqlConnection) As db
+        Dim owner As db = Nothing
+        If conn IsNot Nothing AndAlso s_ByConnection.TryGetValue(conn, owner) Then Return owner
+        Return objdbfrm
+    End Function
 
     Public ReadOnly Property Busy As Boolean
         Get
@@ -67,6 +99,10 @@ Public Class db
             If m_Connection IsNot Nothing Then
                 m_Connection.Dispose()
                 m_Connection = Nothing
+            End If
+            If m_MySqlConnection IsNot Nothing Then
+                m_MySqlConnection.Dispose()
+                m_MySqlConnection = Nothing
             End If
         End SyncLock
     End Sub

@@ -70,7 +70,7 @@ Partial Public Class frmDataMine
 
     Private mFilterGroupID As Integer
 
-    Private Sub frmDataMine_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmDataMine_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             'Save the preferred page size for the next session.
             objConfig.SaveProp("LTUser_" & g_Permissions.User.UserID & "_SearchSize", txtPageSize.Text, objdbfrm)
@@ -195,7 +195,7 @@ Partial Public Class frmDataMine
         btnHardSearch.PerformClick()
     End Sub
 
-    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TabControl1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
         Try
             Cursor.Current = Cursors.WaitCursor
             ' Results and the context menu from the previous tab are cleared, so a menu action
@@ -268,7 +268,7 @@ Partial Public Class frmDataMine
         End Try
     End Sub
 
-    Private Sub btnTikSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnTikSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTikSearch.Click
         Try
             Dim strSQL, strField As String
             Dim strWhereStart, strWhereExtra As String
@@ -360,7 +360,7 @@ Partial Public Class frmDataMine
 #Region "Refresh Handlers"
 #Region "Advanced Search"
 
-    Private Sub btnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnISearch.Click
         Try
             Cursor = Cursors.WaitCursor
 

@@ -14,7 +14,7 @@ Partial Public Class frmDataMine
 
 #Region "Keyboard Shortcuts"
 
-    Private Sub HardSearch_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub HardSearch_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtAddress.KeyUp, txtCity.KeyUp, txtFax.KeyUp, txtName.KeyUp, txtPhone.KeyUp, txtState.KeyUp, txtSupportmin.KeyUp, txtZip.KeyUp
         Try
             If (e.KeyCode) = Keys.Enter Or (e.KeyCode) = Keys.Return Then
                 Call btnSearch_Click(Nothing, Nothing)
@@ -47,13 +47,13 @@ Partial Public Class frmDataMine
 
 #End Region
 
-    Private Sub lvMain_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub lvMain_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lvMain.ColumnClick
         ' Column clicks never re-sort the list while the first tab is selected.
         If TabControl1.SelectedIndex = 0 Then Exit Sub
         modUtil.SetListViewSorter(sender, e)
     End Sub
 
-    Private Sub Tab_Select(ByVal sender As Object, ByVal e As System.Windows.Forms.TabControlCancelEventArgs)
+    Private Sub Tab_Select(ByVal sender As Object, ByVal e As System.Windows.Forms.TabControlCancelEventArgs) Handles TabControl1.Selecting
 
         If e.TabPage.Text = "Keyword" Then 'User may have clicked on the keyword search tab
             If lvMain.Visible = False Then 'really want to switch but i may want to remember previous control

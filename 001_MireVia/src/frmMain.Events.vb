@@ -201,9 +201,9 @@ Partial Public Class frmMain
         Try
             If objdbtmr Is Nothing OrElse g_Permissions Is Nothing Then Exit Sub
             UpdateClientNodes()
-            Dim tickets As Integer = CInt(Val(objdbtmr.GetValue("SELECT COUNT(*) FROM Tickets WHERE Status=2 AND UserID=" & g_Permissions.User.UserID, "0")))
+            Dim tickets As Integer = CountForUser("SELECT COUNT(*) FROM Tickets WHERE Status=2 AND UserID=@uid")
             btnMyTickets.Text = If(tickets > 0, "My Tickets (" & tickets & ")", "My Tickets")
-            Dim timers As Integer = CInt(Val(objdbtmr.GetValue("SELECT COUNT(*) FROM Timers WHERE UserID=" & g_Permissions.User.UserID & " AND Running=1", "0")))
+            Dim timers As Integer = CountForUser("SELECT COUNT(*) FROM Timers WHERE UserID=@uid AND Running=1")
             btnMyTimers.Text = If(timers > 0, "My Timers (" & timers & ")", "My Timers")
         Catch ex As Exception
             LogEvent("Error at 'frmMain -> tmRefresh_Elapsed'.  Message: " & ex.Message)
@@ -213,6 +213,15 @@ Partial Public Class frmMain
 #End Region
 
 #Region "Helpers"
+
+    ''' <summary>
+    ''' Runs a COUNT query whose @uid is the signed-in user, on the timer's connection.
+    ''' </summary>
+    Private Function CountForUser(ByVal sql As String) As Integer
+        Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = sql}
+        query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@uid", g_Permissions.User.UserID.ToString()))
+        Return CInt(Val(objdbtmr.ParameterizedScalar(query, "0")))
+    End Function
 
     ''' <summary>
     ''' Without a text: the counts of computers, clients and locations the user can see.

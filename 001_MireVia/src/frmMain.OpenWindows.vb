@@ -357,7 +357,9 @@ Partial Public Class frmMain
             If sender IsNot Nothing AndAlso IsNumeric(sender) Then TargetID = CInt(sender)
             Dim DeviceType As frmAgents.RemoteDeviceType = frmAgents.RemoteDeviceType.ComputerMonitor
             If TargetID = 0 AndAlso AgentID > 0 Then
-                Dim ds As DataSet = objDB.ExecuteDataTable("SELECT ComputerID, DeviceID FROM Agents WHERE AgentID=" & AgentID)
+                Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "SELECT ComputerID, DeviceID FROM Agents WHERE AgentID=@id"}
+                query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", AgentID.ToString()))
+                Dim ds As DataSet = objDB.ParameterizedQuery(query)
                 If ds IsNot Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
                     Dim computerID As Integer = CInt(Val(ds.Tables(0).Rows(0)("ComputerID").ToString))
                     Dim deviceID As Integer = CInt(Val(ds.Tables(0).Rows(0)("DeviceID").ToString))
@@ -652,14 +654,14 @@ Partial Public Class frmMain
     ''' The e-mail settings of the server (evvalin:configmail).
     ''' </summary>
     Friend Sub OpenWindow_Mail()
-        g_WindowOpener.Configuration("Mail", Nothing)
+        g_WindowOpener.Configuration("Config", "Mail")
     End Sub
 
     ''' <summary>
     ''' The redirector settings (evvalin:configredir).
     ''' </summary>
     Friend Sub OpenWindow_Redir()
-        g_WindowOpener.Configuration("Redirectors", Nothing)
+        g_WindowOpener.Configuration("Redirectors", "General")
     End Sub
 
 #End Region

@@ -171,8 +171,6 @@ Partial Public Class frmNTicket
 #End Region
 
 
-    Private Delegate Sub SetDeselectComboBoxesCallBack()
-    Private Delegate Sub SetDeselectTextCallBack()
 
 
     'Toolstrip Functions

@@ -101,7 +101,7 @@ Partial Public Class frmReport
     ''' Runs as the window closes. It never sets e.Cancel, so nothing here stops the close. It
     ''' always acts on Me and ignores the sender.
     ''' </summary>
-    Private Sub frmReport_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmReport_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Save the size and position first, while the form still has its final bounds on screen.
         Settings.setObjectBounds(Me)
         ' Only after the bounds are stored is the form taken off the open-windows list, so the

@@ -10,7 +10,7 @@ Partial Public Class frmReport
     Private objDB As db
     Private ReportID As Integer
 
-    Private Sub frmReport_Load(sender As System.Object, e As System.EventArgs)
+    Private Sub frmReport_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         Me.Icon = System.Drawing.Icon.FromHandle(CType(objFrmMain.imgListNav.Images(20), Bitmap).GetHicon)
 
         objDB = objdbfrm

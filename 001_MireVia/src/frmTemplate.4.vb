@@ -587,7 +587,6 @@ Partial Public Class frmTemplate
             New PropertyChangedEventArgs(propertyName))
     End Sub
 
-    Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
     Private Sub HeartbeatTurnOnCheckBox_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles HeartbeatTurnOnCheckBox.CheckedChanged
 

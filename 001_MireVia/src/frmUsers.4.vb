@@ -6,8 +6,6 @@ Imports EvvaLinCommon
 Partial Public Class frmUsers
     Inherits System.Windows.Forms.Form
 
-    Private Property _user As ManagedUserClass
-    Private Property _userClassPermissions As Dictionary(Of Integer, ManagedUserClass)
 
     Private Function GetPrimaryClients() As String
 

@@ -82,4 +82,70 @@ Module modDBaseHelper
         End Using
         Return True
     End Function
+
+    ''' <summary>
+    ''' Runs a query on a db's MySQL connection (db.Conn); through objdbfrm when there is none
+    ''' (web connection).
+    ''' </summary>
+    Public Function MySqlHelperExecuteDataset(conn As MySqlConnection, sql As String) As DataSet
+        If conn Is Nothing Then Return objdbfrm.ExecuteDataTable(sql)
+        SyncLock conn
+            Return MySqlHelper.ExecuteDataset(conn, sql)
+        End SyncLock
+    End Function
+
+    ''' <summary>
+    ''' The limit of a query to the user's preferred clients: prefix &amp; " table.ClientID IN (...)",
+    ''' or "" when the user has no such limit. Ticket routers also see ClientID 0 on tickets.
+    ''' </summary>
+    Public Function ClientWhere(prefix As String, includeZero As Boolean, table As String, negate As Boolean, Optional objdb As db = Nothing) As String
+        Dim clients As String = SqlHelper.IntegerListToCSV(g_Permissions.User.PreferredClients)
+        If clients = "0" Then Return ""
+        If includeZero OrElse (g_Permissions.User.TicketRouter <> 0 AndAlso table.Equals("tickets", StringComparison.OrdinalIgnoreCase)) Then clients = "0," & clients
+        Return prefix & " " & table & ".ClientID " & If(negate, "NOT IN", "IN") & " (" & clients & ") "
+    End Function
+
+    ''' <summary>
+    ''' The master agent of a location (of the computer's location when locationId is 0); 0 when
+    ''' the location has none.
+    ''' </summary>
+    Public Function GetMasterComputer(locationId As Integer, objdb As db, Optional computerId As Integer = 0) As Integer
+        Dim target As db = If(objdb, objdbfrm)
+        If locationId = 0 Then locationId = getLocationID(computerId, target)
+        Return CInt(Val(target.GetValue("SELECT computers.ComputerID FROM computers JOIN agentcomputerdata USING (ComputerID) WHERE computers.LocationID=" & locationId & " AND agentcomputerdata.Master=1 ORDER BY computers.LastContact DESC LIMIT 1", "0", False)))
+    End Function
+
+    ''' <summary>
+    ''' The navigation tree key of a computer: "Clients\client\location\computer".
+    ''' </summary>
+    Public Function getnodekey(computerId As Integer, Optional objdb As db = Nothing) As String
+        Return Lookup("SELECT CONCAT('Clients\\',clients.Name,'\\',locations.Name,'\\',computers.Name) FROM computers JOIN clients ON clients.ClientID=computers.ClientID JOIN locations ON locations.LocationID=computers.LocationID WHERE computers.ComputerID=" & computerId, "", objdb)
+    End Function
+
+    Public Function getNetworkDeviceName(deviceId As Integer, Optional objdb As db = Nothing) As String
+        Return Lookup("SELECT Name FROM networkdevices WHERE DeviceID=" & deviceId, "", objdb)
+    End Function
+
+    ''' <summary>
+    ''' Writes the result of a query to an Excel workbook (asks for the file when fileName is "")
+    ''' and opens it when openAfter.
+    ''' </summary>
+    Public Function SaveAsExcel(sql As String, fileName As String, objdb As db, openAfter As Boolean) As Boolean
+        If fileName = "" Then
+            Using dlg As New SaveFileDialog With {.Filter = "Excel workbook (*.xlsx)|*.xlsx", .DefaultExt = "xlsx"}
+                If dlg.ShowDialog() <> DialogResult.OK Then Return False
+                fileName = dlg.FileName
+            End Using
+        End If
+        Using ds As DataSet = objdb.ExecuteDataTable(sql)
+            If ds Is Nothing OrElse ds.Tables.Count = 0 Then Return False
+            Using package As New OfficeOpenXml.ExcelPackage()
+                Dim sheet As OfficeOpenXml.ExcelWorksheet = package.Workbook.Worksheets.Add("Data")
+                sheet.Cells("A1").LoadFromDataTable(ds.Tables(0), True)
+                package.SaveAs(New IO.FileInfo(fileName))
+            End Using
+        End Using
+        If openAfter Then modUtil.RunProcess(fileName, "")
+        Return True
+    End Function
 End Module

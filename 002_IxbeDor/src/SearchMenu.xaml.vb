@@ -4,6 +4,7 @@ Imports System.Windows.Controls
 Imports IxbeDor.Controls.SearchMenu
 Imports IxbeDor.Controls.SearchMenu.Interfaces
 
+Namespace Controls.SearchMenu
 ''' <summary>
 ''' Keeps Pinnables, Searchables and SearchInput in step between these dependency properties and the
 ''' wrapped view model, in both directions.
@@ -195,3 +196,4 @@ Public Class SearchMenu
 #End Region
 
 End Class
+End Namespace

@@ -1,6 +1,7 @@
 Imports System.Globalization
 Imports EvvaLinCommon
 Imports EvvaLin.Interfaces
+Imports EvvaLin.Interfaces.Localization
 
 Namespace Localization
     ''' <summary>
@@ -10,6 +11,7 @@ Namespace Localization
     ''' shows as its key. Each culture is read once and kept until ClearCache.
     ''' </summary>
     Public Class LocalizationService
+        Implements ILocalizationService
 
         Public Const DefaultCultureCode As String = "en-US"
 
@@ -97,7 +99,7 @@ Namespace Localization
         ''' string missing in that culture is taken from the default language (en-US). A string
         ''' found nowhere is returned as its key.
         ''' </summary>
-        Public Function GetString(category As String, key As String, Optional fallBackToDefaultLanguage As Boolean = False) As String
+        Public Function GetString(category As String, key As String, Optional fallBackToDefaultLanguage As Boolean = False) As String Implements ILocalizationService.GetString
             Dim k As String = MakeKey(category, key)
             Dim value As String = Nothing
             Dim code As String = CurrentCultureCode
@@ -111,7 +113,7 @@ Namespace Localization
         ''' <summary>
         ''' "Category.Key" form.
         ''' </summary>
-        Public Function GetString(fullKey As String) As String
+        Public Function GetString(fullKey As String) As String Implements ILocalizationService.GetString
             Dim dot As Integer = If(fullKey, "").IndexOf("."c)
             If dot < 0 Then Return GetString("Global", fullKey, True)
             Return GetString(fullKey.Substring(0, dot), fullKey.Substring(dot + 1), True)

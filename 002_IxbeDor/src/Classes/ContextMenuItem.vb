@@ -7,7 +7,7 @@ Namespace Classes
     ''' </summary>
     Public Class ContextMenuItem
         Inherits ViewModelBase
-        Implements IContextMenuItem, IDisposable
+        Implements IContextMenuItem, IDisposable, Controls.ComboButton.Classes.ICommandHolder
 
         Private _header As String
         Private _command As ICommand
@@ -41,7 +41,7 @@ Namespace Classes
             End Set
         End Property
 
-        Public Property Command As ICommand Implements IContextMenuItem.Command
+        Public Property Command As ICommand Implements IContextMenuItem.Command, Controls.ComboButton.Classes.ICommandHolder.Command
             Get
                 Return _command
             End Get
@@ -50,7 +50,7 @@ Namespace Classes
             End Set
         End Property
 
-        Public Property CommandParameter As Object Implements IContextMenuItem.CommandParameter
+        Public Property CommandParameter As Object Implements IContextMenuItem.CommandParameter, Controls.ComboButton.Classes.ICommandHolder.CommandParameter
             Get
                 Return _commandParameter
             End Get

@@ -113,6 +113,21 @@ Namespace DirectConnection
             Return Task.Run(Function() ExecuteScalarQuery(query))
         End Function
 
+        ''' <summary>
+        ''' Values arrive as text, each written by its sender's ToString. A date comes in the
+        ''' current culture's general form (e.g. "12/15/2026 22:00:00"), which the server does not
+        ''' read, so text in exactly that form is bound as a date; all other text as it is.
+        ''' </summary>
+        Private Shared Function ParameterValue(data As String) As Object
+            If data Is Nothing Then Return DBNull.Value
+            Dim format As Globalization.DateTimeFormatInfo = Globalization.CultureInfo.CurrentCulture.DateTimeFormat
+            Dim asDate As Date
+            If Date.TryParseExact(data, format.ShortDatePattern & " " & format.LongTimePattern, Globalization.CultureInfo.CurrentCulture, Globalization.DateTimeStyles.None, asDate) Then
+                Return asDate
+            End If
+            Return data
+        End Function
+
         Private _disposed As Boolean
 
         ''' <summary>
@@ -142,7 +157,7 @@ Namespace DirectConnection
                     For Each queryParameter In query.Parameters
                         Dim parameter As DbParameter = command.CreateParameter()
                         parameter.ParameterName = queryParameter.Name
-                        parameter.Value = If(queryParameter.Data, CType(DBNull.Value, Object))
+                        parameter.Value = ParameterValue(queryParameter.Data)
                         command.Parameters.Add(parameter)
                     Next
                 End If

@@ -154,7 +154,7 @@ Public Class DBWrapperReader
     End Function
 
     Public Overrides Function GetFieldType(ordinal As Integer) As Type
-        Throw New NotSupportedException
+        Return Me._table.Columns(ordinal).DataType
     End Function
 
     Public Overrides Function GetName(ordinal As Integer) As String

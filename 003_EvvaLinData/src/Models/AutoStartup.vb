@@ -17,6 +17,7 @@ Namespace Models
   <Table("AutoServicesBlacklist")>
   Public Class AutoServiceBlackList
     <Key()>
+    Public Property ServiceID As Integer
     Public Property ServiceName As String
   End Class
 

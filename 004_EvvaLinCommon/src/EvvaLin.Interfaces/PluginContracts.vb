@@ -263,7 +263,7 @@ Namespace EvvaLin.Interfaces
         Public Property OS As String = ""
         Public Property Community As String = ""
         Public Property DeviceType As Integer
-        Public Property SNMP As Integer
+        Public Property SNMP As Boolean
         Public Property AssetDate As Date
     End Class
 
@@ -286,5 +286,18 @@ Namespace EvvaLin.Interfaces
         ReadOnly Property Plugins As System.Collections.ArrayList
         ReadOnly Property BackupPlugins As System.Collections.ArrayList
         Sub Initialize()
+    End Interface
+End Namespace
+
+Namespace EvvaLin.Interfaces
+    ''' <summary>
+    ''' A plug-in that sets the sign-in rules: it can refuse a session (CheckLogin True ends the
+    ''' program), reject a new password (CheckPassword True = too simple) and hears of sign-outs.
+    ''' </summary>
+    Public Interface IPolicy
+        ReadOnly Property Name As String
+        Function CheckLogin(user As UserInfo, password As String) As Boolean
+        Function CheckPassword(user As UserInfo, password As String) As Boolean
+        Sub ProcessLogout(user As UserInfo)
     End Interface
 End Namespace

@@ -48,7 +48,6 @@ Namespace DevExpress.XtraEditors
                 End If
                 _inner = value
                 If _inner IsNot Nothing Then
-                    _inner.Dock = DockStyle.Fill
                     Controls.Add(_inner)
                     _inner.BringToFront()
                     AddHandler _inner.KeyDown, AddressOf Inner_KeyDown
@@ -206,6 +205,19 @@ Namespace DevExpress.XtraEditors
                 Return MyBase.Focused OrElse (_inner IsNot Nothing AndAlso _inner.ContainsFocus)
             End Get
         End Property
+
+        ''' <summary>The inner control fills what the buttons leave (set here: a docked TextBox keeps one line's height).</summary>
+        Protected Overrides Sub OnLayout(e As LayoutEventArgs)
+            MyBase.OnLayout(e)
+            If _inner Is Nothing Then Return
+            Dim r = DisplayRectangle
+            For Each c As Control In Controls
+                If c IsNot _inner AndAlso c.Visible AndAlso c.Dock = DockStyle.Right Then r.Width -= c.Width
+            Next
+            If TypeOf _inner Is TextBoxBase AndAlso Not DirectCast(_inner, TextBoxBase).Multiline Then r.Height = Math.Min(r.Height, _inner.PreferredSize.Height)
+            If TypeOf _inner Is ComboBox Then r.Height = _inner.Height
+            _inner.Bounds = r
+        End Sub
 
         Protected Overrides Sub OnFontChanged(e As EventArgs)
             MyBase.OnFontChanged(e)
@@ -399,6 +411,7 @@ Namespace DevExpress.XtraEditors
         Protected Overrides Function CreateInnerControl() As Control
             Dim tb = DirectCast(MyBase.CreateInnerControl(), TextBox)
             tb.Multiline = True
+            tb.AutoSize = False
             tb.ScrollBars = ScrollBars.Vertical
             tb.AcceptsReturn = True
             tb.WordWrap = True

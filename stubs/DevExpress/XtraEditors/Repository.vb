@@ -73,7 +73,7 @@ Namespace DevExpress.XtraEditors.Controls
             OnChanged()
         End Sub
 
-        Public Sub AddRange(items As IEnumerable(Of T))
+        Protected Sub AddItems(items As IEnumerable(Of T))
             If items Is Nothing Then Return
             BeginUpdate()
             Try
@@ -151,8 +151,8 @@ Namespace DevExpress.XtraEditors.Controls
     Public Class EditorButtonCollection
         Inherits NotifyingCollection(Of EditorButton)
 
-        Public Overloads Sub AddRange(buttons() As EditorButton)
-            MyBase.AddRange(buttons)
+        Public Sub AddRange(buttons() As EditorButton)
+            AddItems(buttons)
         End Sub
     End Class
 
@@ -179,12 +179,12 @@ Namespace DevExpress.XtraEditors.Controls
         Inherits NotifyingCollection(Of Object)
 
         Public Overloads Sub AddRange(items() As Object)
-            MyBase.AddRange(items)
+            AddItems(items)
         End Sub
 
         Public Overloads Sub AddRange(items As ICollection)
             If items Is Nothing Then Return
-            MyBase.AddRange(items.Cast(Of Object)())
+            AddItems(items.Cast(Of Object)())
         End Sub
     End Class
 
@@ -224,7 +224,7 @@ Namespace DevExpress.XtraEditors.Controls
         End Sub
 
         Public Overloads Sub AddRange(items() As ImageComboBoxItem)
-            MyBase.AddRange(items.Cast(Of Object)())
+            AddItems(items.Cast(Of Object)())
         End Sub
 
         Default Public Overloads ReadOnly Property Item(index As Integer) As ImageComboBoxItem
@@ -276,8 +276,8 @@ Namespace DevExpress.XtraEditors.Controls
     Public Class LookUpColumnInfoCollection
         Inherits NotifyingCollection(Of LookUpColumnInfo)
 
-        Public Overloads Sub AddRange(columns() As LookUpColumnInfo)
-            MyBase.AddRange(columns)
+        Public Sub AddRange(columns() As LookUpColumnInfo)
+            AddItems(columns)
         End Sub
     End Class
 
@@ -327,8 +327,8 @@ Namespace DevExpress.XtraEditors.Repository
     Public Class RepositoryItemCollection
         Inherits NotifyingCollection(Of RepositoryItem)
 
-        Public Overloads Sub AddRange(items() As RepositoryItem)
-            MyBase.AddRange(items)
+        Public Sub AddRange(items() As RepositoryItem)
+            AddItems(items)
         End Sub
     End Class
 

@@ -632,7 +632,7 @@ Namespace DevExpress.XtraGrid.Views.Base
 
         Private Sub BuildDisplay()
             _panel = New Panel() With {.Dock = DockStyle.Fill}
-            Grid = New DataGridView() With {
+            Grid = New GridDisplay() With {
                 .Dock = DockStyle.Fill, .VirtualMode = True, .AutoGenerateColumns = False,
                 .AllowUserToAddRows = False, .AllowUserToDeleteRows = False, .AllowUserToResizeRows = False,
                 .RowHeadersWidth = 24, .SelectionMode = DataGridViewSelectionMode.FullRowSelect,
@@ -642,7 +642,7 @@ Namespace DevExpress.XtraGrid.Views.Base
             AddHandler Grid.CellValuePushed, AddressOf Grid_CellValuePushed
             AddHandler Grid.CurrentCellChanged, AddressOf Grid_CurrentCellChanged
             AddHandler Grid.SelectionChanged, Sub(s, e) RaiseEvent SelectionChanged(Me, e)
-            AddHandler Grid.CellDoubleClick, AddressOf Grid_CellDoubleClick
+            AddHandler DirectCast(Grid, GridDisplay).RowDoubleClick, AddressOf Grid_MouseDoubleClick
             AddHandler Grid.CellClick, AddressOf Grid_CellClick
             AddHandler Grid.ColumnHeaderMouseClick, AddressOf Grid_ColumnHeaderMouseClick
             AddHandler Grid.KeyDown, Sub(s, e) RaiseKeyDown(e)
@@ -737,6 +737,8 @@ Namespace DevExpress.XtraGrid.Views.Base
                 FocusedRowHandle = handle
                 Grid.ClearSelection()
                 If handle < Grid.RowCount Then Grid.Rows(handle).Selected = True
+                ' Setting the same current cell raises no event, so the handle is set here too.
+                SetFocusedRow(handle)
             Else
                 SetFocusedRow(GridControl.InvalidRowHandle)
             End If
@@ -773,12 +775,18 @@ Namespace DevExpress.XtraGrid.Views.Base
 
         Private Sub Grid_CurrentCellChanged(sender As Object, e As EventArgs)
             If _building Then Return
-            Dim h = If(Grid.CurrentCell Is Nothing, GridControl.InvalidRowHandle, Grid.CurrentCell.RowIndex)
-            SetFocusedRow(h)
+            ' The grid clears its current cell while it lays itself out; the focused row stays.
+            If Grid.CurrentCell Is Nothing Then
+                If _rows.Count = 0 Then SetFocusedRow(GridControl.InvalidRowHandle)
+                Return
+            End If
+            SetFocusedRow(Grid.CurrentCell.RowIndex)
         End Sub
 
-        Private Sub Grid_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
-            If e.RowIndex >= 0 AndAlso Not (e.ColumnIndex >= 0 AndAlso e.ColumnIndex < LeadColumnCount) Then RaiseDoubleClick(EventArgs.Empty)
+        ''' <summary>A double click on a row (not on its +/- cell) is the view's DoubleClick.</summary>
+        Private Sub Grid_MouseDoubleClick(sender As Object, e As MouseEventArgs)
+            Dim hit = Grid.HitTest(e.X, e.Y)
+            If hit.RowIndex >= 0 AndAlso Not (hit.ColumnIndex >= 0 AndAlso hit.ColumnIndex < LeadColumnCount) Then RaiseDoubleClick(e)
         End Sub
 
         Private Sub Grid_CellClick(sender As Object, e As DataGridViewCellEventArgs)
@@ -830,6 +838,37 @@ Namespace DevExpress.XtraGrid.Views.Base
         Public Overrides Sub EndInit()
             RebuildColumns()
         End Sub
+
+        ''' <summary>
+        ''' The DataGridView a view draws on. It reports a double click itself from two presses
+        ''' close in time and place (Mono's DataGridView gives every press Clicks = 1).
+        ''' </summary>
+        Friend Class GridDisplay
+            Inherits DataGridView
+
+            Private _lastDown As DateTime = DateTime.MinValue
+            Private _lastPoint As Point
+
+            Public Event RowDoubleClick As MouseEventHandler
+
+            Public Sub New()
+                SetStyle(ControlStyles.StandardClick Or ControlStyles.StandardDoubleClick, True)
+            End Sub
+
+            Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+                MyBase.OnMouseDown(e)
+                If e.Button <> MouseButtons.Left Then Return
+                Dim now = DateTime.Now
+                Dim near = Math.Abs(e.X - _lastPoint.X) <= SystemInformation.DoubleClickSize.Width AndAlso Math.Abs(e.Y - _lastPoint.Y) <= SystemInformation.DoubleClickSize.Height
+                If e.Clicks >= 2 OrElse (near AndAlso (now - _lastDown).TotalMilliseconds <= SystemInformation.DoubleClickTime) Then
+                    _lastDown = DateTime.MinValue
+                    RaiseEvent RowDoubleClick(Me, e)
+                Else
+                    _lastDown = now
+                    _lastPoint = e.Location
+                End If
+            End Sub
+        End Class
     End Class
 
 End Namespace

@@ -14,26 +14,15 @@ Namespace DevExpress.Xpf.Charts
         Public Sub New()
         End Sub
 
-        Public Sub New(argument As String, value As Double)
+        Public Sub New(argument As String)
             Me.Argument = argument
-            Me.Value = value
         End Sub
 
         Public Property Argument As String
-        Public Property Value As Double
     End Class
 
-    <ContentProperty("Points")>
     Public Class Series
         Inherits FrameworkContentElement
-
-        Private ReadOnly _points As New ObservableCollection(Of SeriesPoint)
-
-        Public ReadOnly Property Points As ObservableCollection(Of SeriesPoint)
-            Get
-                Return _points
-            End Get
-        End Property
     End Class
 
     Public Class PieSeries2D

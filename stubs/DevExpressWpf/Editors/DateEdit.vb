@@ -3,14 +3,5 @@
 Namespace DevExpress.Xpf.Editors
     Public Class DateEdit
         Inherits System.Windows.Controls.DatePicker
-
-        Public Property DateTime As Date
-            Get
-                Return If(SelectedDate, Date.MinValue)
-            End Get
-            Set(value As Date)
-                SelectedDate = value
-            End Set
-        End Property
     End Class
 End Namespace

@@ -10,24 +10,12 @@ Namespace DevExpress.Xpf.Grid
         Public Shared ReadOnly FieldNameProperty As DependencyProperty =
             DependencyProperty.Register("FieldName", GetType(String), GetType(ColumnBase), New PropertyMetadata(String.Empty))
 
-        Public Shared ReadOnly HeaderProperty As DependencyProperty =
-            DependencyProperty.Register("Header", GetType(Object), GetType(ColumnBase), New PropertyMetadata(Nothing))
-
         Public Property FieldName As String
             Get
                 Return CStr(GetValue(FieldNameProperty))
             End Get
             Set(value As String)
                 SetValue(FieldNameProperty, value)
-            End Set
-        End Property
-
-        Public Property Header As Object
-            Get
-                Return GetValue(HeaderProperty)
-            End Get
-            Set(value As Object)
-                SetValue(HeaderProperty, value)
             End Set
         End Property
 
@@ -46,8 +34,6 @@ Namespace DevExpress.Xpf.Grid
 
     Public Class GridColumnHeader
         Inherits System.Windows.Controls.ContentControl
-
-        Public Property Column As ColumnBase
     End Class
 
 End Namespace

@@ -32,13 +32,11 @@ Namespace DevExpress.Xpf.Grid
     Public Class RowDoubleClickEventArgs
         Inherits RoutedEventArgs
 
-        Public Sub New(changedButton As MouseButton, rowHandle As Integer)
+        Public Sub New(changedButton As MouseButton)
             Me.ChangedButton = changedButton
-            Me.RowHandle = rowHandle
         End Sub
 
         Public ReadOnly Property ChangedButton As MouseButton
-        Public ReadOnly Property RowHandle As Integer
     End Class
 
     ''' <summary>The menu a grid is about to show and the element it was opened on.</summary>

@@ -61,7 +61,6 @@ Namespace DevExpress.Xpf.Grid
         Inherits DataControlBase
 
         Private ReadOnly _columns As New ObservableCollection(Of GridColumn)
-        Private _view As DataViewBase
 
         Public Event CustomColumnSort As CustomColumnSortEventHandler
 
@@ -72,16 +71,6 @@ Namespace DevExpress.Xpf.Grid
         End Property
 
         Public Property View As DataViewBase
-            Get
-                Return _view
-            End Get
-            Set(value As DataViewBase)
-                _view = value
-                If value IsNot Nothing Then value.Grid = Me
-            End Set
-        End Property
-
-        Public Property CurrentColumn As ColumnBase
 
         ''' <summary>
         ''' Compares two rows for a column: the CustomColumnSort handlers decide when one of them
@@ -108,10 +97,6 @@ Namespace DevExpress.Xpf.Grid
 
     Public Class EditGridCellData
         Inherits DependencyObject
-
-        Public Property Value As Object
-        Public Property Column As ColumnBase
-        Public Property RowData As Object
     End Class
 
 End Namespace

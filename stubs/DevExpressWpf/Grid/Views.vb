@@ -16,16 +16,10 @@ Namespace DevExpress.Xpf.Grid
                 SetValue(SelectedRowsSourceProperty, value)
             End Set
         End Property
-
-        Public Property Grid As GridControl
-    End Class
-
-    Public Class GridViewBase
-        Inherits DataViewBase
     End Class
 
     Public Class TableView
-        Inherits GridViewBase
+        Inherits DataViewBase
     End Class
 
 End Namespace

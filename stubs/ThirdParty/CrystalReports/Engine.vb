@@ -18,35 +18,18 @@ Namespace CrystalDecisions.CrystalReports.Engine
 
         Private _fileName As String = String.Empty
 
-        Public ReadOnly Property FileName As String
-            Get
-                Return _fileName
-            End Get
-        End Property
-
-        Public ReadOnly Property IsLoaded As Boolean
-            Get
-                Return _fileName.Length > 0
-            End Get
-        End Property
-
         Public ReadOnly Property Database As New Database
         Public ReadOnly Property DataDefinition As New DataDefinition
         Public ReadOnly Property ReportDefinition As New ReportDefinition
         Public ReadOnly Property PrintOptions As New PrintOptions
         Public ReadOnly Property ExportOptions As New ExportOptions
         Public Property RecordSelectionFormula As String = String.Empty
-        Public Property DataSource As Object
 
         Public Sub Load(filename As String)
             If String.IsNullOrEmpty(filename) OrElse Not File.Exists(filename) Then
                 Throw New FileNotFoundException("Load report failed: the report file was not found.", filename)
             End If
             _fileName = filename
-        End Sub
-
-        Public Sub SetDataSource(dataSource As Object)
-            Me.DataSource = dataSource
         End Sub
 
         Public Function OpenSubreport(subreportName As String) As ReportDocument
@@ -69,21 +52,12 @@ Namespace CrystalDecisions.CrystalReports.Engine
                 Dim sortField = DataDefinition.SortFields(i)
                 If sortField.Field IsNot Nothing Then lines.Add("Sort: " & sortField.Field.FormulaName & " " & sortField.SortDirection.ToString())
             Next
-            Dim table = TryCast(DataSource, System.Data.DataTable)
-            Dim dataSet = TryCast(DataSource, System.Data.DataSet)
-            If table Is Nothing AndAlso dataSet IsNot Nothing AndAlso dataSet.Tables.Count > 0 Then table = dataSet.Tables(0)
-            If table IsNot Nothing Then
-                lines.Add(String.Join(vbTab, table.Columns.Cast(Of System.Data.DataColumn).Select(Function(c) c.ColumnName)))
-                For Each row As System.Data.DataRow In table.Rows
-                    lines.Add(String.Join(vbTab, row.ItemArray.Select(Function(v) Convert.ToString(v))))
-                Next
-            End If
             Return lines
         End Function
 
         ''' <summary>
         ''' Writes the summary to the disk file of ExportOptions: a one-page PDF for
-        ''' PortableDocFormat, RTF for Word and rich text, tab-separated text otherwise.
+        ''' PortableDocFormat, RTF for Word, plain lines otherwise.
         ''' </summary>
         Public Sub Export()
             Dim target = TryCast(ExportOptions.DestinationOptions, DiskFileDestinationOptions)
@@ -94,7 +68,7 @@ Namespace CrystalDecisions.CrystalReports.Engine
             Select Case ExportOptions.ExportFormatType
                 Case ExportFormatType.PortableDocFormat
                     File.WriteAllBytes(target.DiskFileName, BuildPdf(lines))
-                Case ExportFormatType.WordForWindows, ExportFormatType.RichText
+                Case ExportFormatType.WordForWindows
                     Dim rtf As New StringBuilder("{\rtf1\ansi\deff0{\fonttbl{\f0 Arial;}}\f0\fs20 ")
                     For Each line In lines
                         rtf.Append(line.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")).Append("\par ")
@@ -157,12 +131,8 @@ Namespace CrystalDecisions.CrystalReports.Engine
             End Using
         End Sub
 
-        Public Sub Close()
-            _fileName = String.Empty
-        End Sub
-
         Public Sub Dispose() Implements IDisposable.Dispose
-            Close()
+            _fileName = String.Empty
         End Sub
     End Class
 
@@ -310,7 +280,6 @@ Namespace CrystalDecisions.CrystalReports.Engine
 
     Public Class DataDefinition
         Public ReadOnly Property ParameterFields As New ParameterFieldDefinitions
-        Public ReadOnly Property FormulaFields As New FieldDefinitions
         Public ReadOnly Property SortFields As New SortFields
     End Class
 

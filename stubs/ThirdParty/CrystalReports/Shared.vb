@@ -12,32 +12,23 @@ Namespace CrystalDecisions.Shared
         Int32uField
         NumberField
         CurrencyField
-        BooleanField
         DateField
         TimeField
         StringField
         TransientMemoField
         PersistentMemoField
-        BlobField
         DateTimeField
-        UnknownField
     End Enum
 
     Public Enum FieldKind
         DatabaseField
         FormulaField
         ParameterField
-        SummaryField
-        UnknownField
     End Enum
 
     Public Enum ReportObjectKind
         FieldObject
-        TextObject
-        LineObject
-        BoxObject
         SubreportObject
-        PictureObject
     End Enum
 
     Public Enum SortDirection
@@ -47,12 +38,9 @@ Namespace CrystalDecisions.Shared
 
     Public Enum ExportFormatType
         NoFormat
-        CrystalReport
-        RichText
         WordForWindows
         Excel
         PortableDocFormat
-        Text
     End Enum
 
     Public Enum ExportDestinationType
@@ -66,15 +54,12 @@ Namespace CrystalDecisions.Shared
 
     Public Class PdfRtfWordFormatOptions
         Public Property UsePageRange As Boolean
-        Public Property FirstPageNumber As Integer
-        Public Property LastPageNumber As Integer
     End Class
 
     Public Class ExportOptions
         Public Property ExportFormatType As ExportFormatType
         Public Property ExportDestinationType As ExportDestinationType
         Public Property DestinationOptions As Object
-        Public Property FormatOptions As Object
     End Class
 
     Public Class NameValuePair2
@@ -106,7 +91,6 @@ Namespace CrystalDecisions.Shared
     End Class
 
     Public Class TableLogOnInfo
-        Public Property TableName As String = String.Empty
         Public Property ConnectionInfo As New ConnectionInfo
     End Class
 

@@ -1,6 +1,6 @@
 ' Stand-in for the embedded browser window (EmbeddedBrowser.WinForms.ApiSimpleBrowser): a form
-' that shows the page at Browser.Address in the WinForms WebBrowser. The HTTP client the callers
-' pass is kept for the page's requests; the WebBrowser makes its own requests here.
+' that shows the page at Browser.Address in the WinForms WebBrowser. The WebBrowser makes its own
+' requests, so the HTTP client the callers pass is not used by this stand-in.
 Namespace EmbeddedBrowser.WinForms
 
     ''' <summary>The browser control of the window; setting Address opens that page.</summary>
@@ -21,15 +21,13 @@ Namespace EmbeddedBrowser.WinForms
         Inherits System.Windows.Forms.Form
 
         Public Sub New(httpClient As Object, url As String)
-            Me.HttpClient = httpClient
             Browser = New BrowserControl With {.Dock = System.Windows.Forms.DockStyle.Fill, .ScriptErrorsSuppressed = True}
             Controls.Add(Browser)
             ClientSize = New System.Drawing.Size(1024, 768)
             StartUrl = url
         End Sub
 
-        Public ReadOnly Property HttpClient As Object
-        Public ReadOnly Property StartUrl As String
+        Private ReadOnly Property StartUrl As String
         Public ReadOnly Property Browser As BrowserControl
 
         Protected Overrides Sub OnShown(e As EventArgs)

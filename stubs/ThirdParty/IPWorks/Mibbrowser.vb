@@ -68,13 +68,24 @@ Namespace nsoftware.IPWorksSSNMP
             AddNode("0", "ccitt", 1, "", "")
             AddNode("1", "iso", 1, "", "")
             AddNode("2", "joint-iso-ccitt", 1, "", "")
+            ' The Internet subtree of the SMI standard (RFC 1155, RFC 2578), so that modules that
+            ' import these names from SNMPv2-SMI or RFC1155-SMI resolve without those files.
+            For Each standardNode As String In {"1.3 org", "1.3.6 dod", "1.3.6.1 internet", "1.3.6.1.1 directory", "1.3.6.1.2 mgmt",
+                                  "1.3.6.1.2.1 mib-2", "1.3.6.1.2.1.10 transmission", "1.3.6.1.3 experimental",
+                                  "1.3.6.1.4 private", "1.3.6.1.4.1 enterprises", "1.3.6.1.5 security", "1.3.6.1.6 snmpV2",
+                                  "1.3.6.1.6.1 snmpDomains", "1.3.6.1.6.2 snmpProxys", "1.3.6.1.6.3 snmpModules"}
+                Dim parts = standardNode.Split(" "c)
+                AddNode(parts(0), parts(1), 1, "SNMPv2-SMI", "")
+            Next
         End Sub
 
         Public Shared Function SyntaxCode(syntax As String) As Integer
-            For i = BaseSyntaxes.Length - 1 To 0 Step -1
-                If syntax.StartsWith(BaseSyntaxes(i), StringComparison.Ordinal) Then Return i + 1
+            ' The longest base name that begins the syntax wins ("Counter32" before "Counter").
+            Dim best = 0
+            For i = 0 To BaseSyntaxes.Length - 1
+                If syntax.StartsWith(BaseSyntaxes(i), StringComparison.Ordinal) AndAlso (best = 0 OrElse BaseSyntaxes(i).Length > BaseSyntaxes(best - 1).Length) Then best = i + 1
             Next
-            Return 0
+            Return best
         End Function
 
         ''' <summary>Reads the modules of a MIB file into the tree.</summary>
@@ -96,6 +107,8 @@ Namespace nsoftware.IPWorksSSNMP
             text = Regex.Replace(text, "--.*?(--|$)", " ", RegexOptions.Multiline)
             text = Regex.Replace(text, "\bMACRO\s*::=\s*BEGIN\b.*?\bEND\b", " ", RegexOptions.Singleline)
             text = Regex.Replace(text, "\b(IMPORTS|EXPORTS)\b[^;]*;", " ")
+            ' Row types ("XEntry ::= SEQUENCE { a Integer32, b OBJECT IDENTIFIER }") name columns, not nodes.
+            text = Regex.Replace(text, "\b[A-Z][\w-]*\s*::=\s*SEQUENCE\s*\{[^}]*\}", " ")
 
             Dim modules = Regex.Matches(text, "([A-Za-z][\w-]*)\s+(?:\{[^}]*\}\s*)?DEFINITIONS\s*(?:[\w\s]*?)::=\s*BEGIN\b(.*?)\bEND\b", RegexOptions.Singleline)
             If modules.Count = 0 Then

@@ -85,12 +85,6 @@ Namespace Excel
             End Get
         End Property
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _books.Count
-            End Get
-        End Property
-
         Public Function Open(fileName As String) As Workbook
             Dim book = Workbook.Load(_application, fileName)
             _books.Add(book)
@@ -117,10 +111,6 @@ Namespace Excel
         Public ReadOnly Property Application As Application
         Public ReadOnly Property FullName As String
         Public ReadOnly Property Worksheets As Sheets
-
-        Public Sub Close(Optional saveChanges As Object = Nothing)
-            Application.Workbooks.Close()
-        End Sub
 
         Friend Shared Function Load(application As Application, fileName As String) As Workbook
             If Not File.Exists(fileName) Then Throw New FileNotFoundException("The workbook was not found.", fileName)
@@ -201,11 +191,10 @@ Namespace Excel
             End Get
         End Property
 
-        ''' <summary>A sheet by 1-based number or by name.</summary>
-        Default Public ReadOnly Property Item(index As Object) As Worksheet
+        ''' <summary>A sheet by its 1-based number.</summary>
+        Default Public ReadOnly Property Item(index As Integer) As Worksheet
             Get
-                If TypeOf index Is String Then Return _sheets.First(Function(s) String.Equals(s.Name, CStr(index), StringComparison.OrdinalIgnoreCase))
-                Return _sheets(CInt(index) - 1)
+                Return _sheets(index - 1)
             End Get
         End Property
 

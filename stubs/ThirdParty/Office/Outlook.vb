@@ -102,12 +102,6 @@ Namespace Outlook
             _list.Add(r)
             Return r
         End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _list.Count
-            End Get
-        End Property
     End Class
 
     Public Class Folder
@@ -157,12 +151,6 @@ Namespace Outlook
                 If Not _saved.Contains(item) Then _saved.Add(item)
             End SyncLock
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return All.Count
-            End Get
-        End Property
     End Class
 
     ''' <summary>A task, appointment or meeting request.</summary>

@@ -36,6 +36,12 @@ Namespace AxVisioViewer
             End Set
         End Property
 
+        ''' <summary>Lets go of the drawing shown (the file may then be deleted).</summary>
+        Public Sub Unload()
+            _src = Nothing
+            _label.Text = String.Empty
+        End Sub
+
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
             SuspendLayout()
         End Sub

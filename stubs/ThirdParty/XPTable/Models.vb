@@ -22,11 +22,10 @@ Namespace XPTable.Models
             End Get
             Set(value As String)
                 _text = If(value, String.Empty)
-                Row?.TableModel?.OnChanged()
+                Row?.TableModel?.OnCellChanged(Me)
             End Set
         End Property
 
-        Public Property Tag As Object
         Friend Property Row As Row
     End Class
 
@@ -64,7 +63,6 @@ Namespace XPTable.Models
         End Sub
 
         Public ReadOnly Property Cells As CellCollection
-        Public Property Tag As Object
         Friend Property TableModel As TableModel
     End Class
 
@@ -98,6 +96,7 @@ Namespace XPTable.Models
         Inherits Component
 
         Public Event Changed As EventHandler
+        Public Event CellChanged As EventHandler
 
         Public Sub New()
             Rows = New RowCollection(Me)
@@ -107,6 +106,10 @@ Namespace XPTable.Models
 
         Friend Sub OnChanged()
             RaiseEvent Changed(Me, EventArgs.Empty)
+        End Sub
+
+        Friend Sub OnCellChanged(cell As Cell)
+            RaiseEvent CellChanged(cell, EventArgs.Empty)
         End Sub
     End Class
 
@@ -119,24 +122,9 @@ Namespace XPTable.Models
         End Sub
 
         Public Property Text As String = String.Empty
-        Public Property Width As Integer = 75
-        Public Property Editable As Boolean = True
-        Public Property Visible As Boolean = True
-        Public Property Editor As XPTable.Editors.ComboBoxCellEditor
     End Class
 
     Public Class TextColumn
-        Inherits Column
-
-        Public Sub New()
-        End Sub
-
-        Public Sub New(text As String)
-            MyBase.New(text)
-        End Sub
-    End Class
-
-    Public Class ComboBoxColumn
         Inherits Column
 
         Public Sub New()
@@ -188,11 +176,8 @@ Namespace XPTable.Models
         End Sub
     End Class
 
-    ''' <summary>Makes the columns of a table bound to a data source (one text column per field).</summary>
+    ''' <summary>The binder a table would make its columns with when bound to a data source.</summary>
     Public Class DataSourceColumnBinder
-        Public Overridable Function GetColumn(prop As PropertyDescriptor, index As Integer) As Column
-            Return New TextColumn(prop.Name)
-        End Function
     End Class
 
     ''' <summary>The table control: the columns of ColumnModel over the rows of TableModel.</summary>
@@ -270,22 +255,28 @@ Namespace XPTable.Models
                 Return _tableModel
             End Get
             Set(value As TableModel)
-                If _tableModel IsNot Nothing Then RemoveHandler _tableModel.Changed, AddressOf Model_Changed
+                If _tableModel IsNot Nothing Then
+                    RemoveHandler _tableModel.Changed, AddressOf Model_Changed
+                    RemoveHandler _tableModel.CellChanged, AddressOf Model_CellChanged
+                End If
                 _tableModel = value
-                If value IsNot Nothing Then AddHandler value.Changed, AddressOf Model_Changed
+                If value IsNot Nothing Then
+                    AddHandler value.Changed, AddressOf Model_Changed
+                    AddHandler value.CellChanged, AddressOf Model_CellChanged
+                End If
                 RefreshGrid()
             End Set
         End Property
 
-        ''' <summary>The rows the user has selected.</summary>
-        Public ReadOnly Property SelectedRows As List(Of Row)
+        ''' <summary>The rows the user has selected, in table order.</summary>
+        Public ReadOnly Property SelectedItems As Row()
             Get
                 Dim result As New List(Of Row)
-                If _tableModel Is Nothing Then Return result
+                If _tableModel Is Nothing Then Return result.ToArray()
                 For Each index In _grid.SelectedCells.Cast(Of System.Windows.Forms.DataGridViewCell).Select(Function(c) c.RowIndex).Distinct().OrderBy(Function(i) i)
                     If index >= 0 AndAlso index < _tableModel.Rows.Count Then result.Add(_tableModel.Rows(index))
                 Next
-                Return result
+                Return result.ToArray()
             End Get
         End Property
 
@@ -293,20 +284,34 @@ Namespace XPTable.Models
             If Not _refreshing Then RefreshGrid()
         End Sub
 
+        ''' <summary>Shows a changed cell's text in place, so the selection stays.</summary>
+        Private Sub Model_CellChanged(sender As Object, e As EventArgs)
+            If _refreshing Then Return
+            Dim cell = DirectCast(sender, Cell)
+            Dim rowIndex = _tableModel.Rows.IndexOf(cell.Row)
+            Dim cellIndex = cell.Row.Cells.IndexOf(cell)
+            If rowIndex < 0 OrElse rowIndex >= _grid.Rows.Count OrElse cellIndex < 0 OrElse cellIndex >= _grid.Columns.Count Then
+                RefreshGrid()
+                Return
+            End If
+            _refreshing = True
+            Try
+                _grid.Rows(rowIndex).Cells(cellIndex).Value = cell.Text
+            Finally
+                _refreshing = False
+            End Try
+        End Sub
+
         Private Sub RefreshGrid()
             _refreshing = True
+            Dim selected = _grid.SelectedCells.Cast(Of System.Windows.Forms.DataGridViewCell).Select(Function(c) c.RowIndex).Distinct().ToList()
             Try
                 _grid.Rows.Clear()
                 _grid.Columns.Clear()
-                Dim columnCount = 0
                 If _columnModel IsNot Nothing Then
                     For Each column In _columnModel.Columns
-                        Dim index = _grid.Columns.Add("c" & _grid.Columns.Count, column.Text)
-                        _grid.Columns(index).Width = column.Width
-                        _grid.Columns(index).Visible = column.Visible
-                        _grid.Columns(index).ReadOnly = Not column.Editable
+                        _grid.Columns.Add("c" & _grid.Columns.Count, column.Text)
                     Next
-                    columnCount = _columnModel.Columns.Count
                 End If
                 If _tableModel Is Nothing Then Return
                 For Each row In _tableModel.Rows
@@ -318,6 +323,10 @@ Namespace XPTable.Models
                         values(i) = row.Cells(i).Text
                     Next
                     If _grid.Columns.Count > 0 Then _grid.Rows.Add(values)
+                Next
+                _grid.ClearSelection()
+                For Each index In selected.Where(Function(i) i < _grid.Rows.Count)
+                    _grid.Rows(index).Selected = True
                 Next
             Finally
                 _refreshing = False

@@ -92,6 +92,8 @@ Public Class DBCommandWrapper
 
     Protected Overrides Property DbTransaction As DbTransaction
         Set(value As DbTransaction)
+            ' A DBTransactionWrapper belongs to the wrapper connection, not to the inner provider.
+            If TypeOf value Is DBTransactionWrapper Then Return
             Me._wrappedCommand.Transaction = value
         End Set
         Get
@@ -125,8 +127,9 @@ Public Class DBCommandWrapper
     Public Overrides Function ExecuteNonQuery() As Integer
         Me.EvvaLinConnection.ExecuteNonQuery(Me.GetParameterizedQuery())
 
-        ' Callers get 0 whatever the service changed.
-        Return 0
+        ' The connection service reports no count: -1 is ADO.NET's "not known" (0 would tell
+        ' Entity Framework that no row was changed).
+        Return -1
     End Function
 
     Public Overrides Function ExecuteScalar() As Object

@@ -22,6 +22,7 @@ Public Class DBConnectionWrapper
     End Sub
 
     Public Overrides Sub Close()
+        If Me._state <> ConnectionState.Closed Then Me.OnStateChange(New StateChangeEventArgs(Me._state, ConnectionState.Closed))
         Me._state = ConnectionState.Closed
     End Sub
 
@@ -46,11 +47,12 @@ Public Class DBConnectionWrapper
 
     Public Overrides ReadOnly Property DataSource As String
         Get
-            Throw New System.NotImplementedException
+            Return Me.WrappedConnection.DataSource
         End Get
     End Property
 
     Public Overrides Sub Open
+        If Me._state <> ConnectionState.Open Then Me.OnStateChange(New StateChangeEventArgs(Me._state, ConnectionState.Open))
         Me._state = ConnectionState.Open
     End Sub
 
@@ -91,7 +93,8 @@ Public Class DBConnectionWrapper
     End Property
 
     Protected Overrides Function BeginDbTransaction(isolationLevel As System.Data.IsolationLevel) As DbTransaction
-        Throw New NotSupportedException("Transactions are not supported.")
+        ' Entity Framework 6 saves inside a transaction; the commands still run one by one.
+        Return New DBTransactionWrapper(Me, isolationLevel)
     End Function
 
     Protected Overrides Sub Dispose(disposing As Boolean)

@@ -14,20 +14,37 @@ Public Class DbWrapperProviderFactory
     Public Shared ReadOnly Instance As New DbWrapperProviderFactory
 
     ''' <summary>
-    ''' Adds a row to the DbProviderFactories table of this process (the system.data section),
-    ''' unless one with this invariant name is there already.
+    ''' Adds a row to the DbProviderFactories table of this process, unless one with this
+    ''' invariant name is there already. The table is the one DbProviderFactories reads its
+    ''' factories from (built once from the system.data configuration section).
     ''' </summary>
     Public Shared Sub RegisterProvider(name As String, invariantName As String, factoryType As Type)
-        Dim configTable As DataTable = CType(ConfigurationManager.GetSection("system.data"), DataSet).Tables("DbProviderFactories")
+        Dim providerTable As DataTable = Nothing
+        Dim getProviderTable As Reflection.MethodInfo = GetType(DbProviderFactories).GetMethod("GetProviderTable", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
+        If getProviderTable IsNot Nothing Then
+            providerTable = TryCast(getProviderTable.Invoke(Nothing, Nothing), DataTable)
+        End If
+        If providerTable Is Nothing Then
+            providerTable = CType(ConfigurationManager.GetSection("system.data"), DataSet).Tables("DbProviderFactories")
+        End If
 
-        For Each row As DataRow In configTable.Rows
+        For Each row As DataRow In providerTable.Rows
             If String.Equals(CStr(row("InvariantName")), invariantName, StringComparison.OrdinalIgnoreCase) Then
                 Return
             End If
         Next
 
-        configTable.Rows.Add(name, name, invariantName, factoryType.AssemblyQualifiedName)
+        providerTable.Rows.Add(name, name, invariantName, factoryType.AssemblyQualifiedName)
     End Sub
+
+    ''' <summary>
+    ''' A wrapper connection without an EvvaLin connection factory: it takes a connection string
+    ''' (Entity Framework clones its connection this way for the database initialization pass,
+    ''' which runs no command here) but runs commands only when made with a factory and settings.
+    ''' </summary>
+    Public Overrides Function CreateConnection() As DbConnection
+        Return New DBConnectionWrapper(Nothing, Nothing)
+    End Function
 
     ''' <summary>
     ''' Rows come back through IEvvaLinConnection as one DataSet; the base adapter fills from the

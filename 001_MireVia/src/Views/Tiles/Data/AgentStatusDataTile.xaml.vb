@@ -8,7 +8,7 @@ Imports EvvaLin.Interpreter
 
 Namespace Views.Tiles.Data
 Partial Public Class AgentStatusDataTile
-    Inherits CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 
 End Class
 End Namespace

@@ -14,7 +14,7 @@ Imports DevExpress.Xpf.LayoutControl
 
 Namespace Views.Tiles.Data
 Partial Public Class AlertsDataTile
-    Inherits CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 
     Private Sub TableView_ShownColumnChooser(ByVal sender As System.Object,
                                              ByVal e As RoutedEventArgs)

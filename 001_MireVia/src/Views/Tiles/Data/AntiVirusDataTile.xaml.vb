@@ -10,7 +10,7 @@ Imports System.Windows.Controls
 
 Namespace Views.Tiles.Data
 Partial Public Class AntiVirusDataTile
-    Inherits CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 
 End Class
 End Namespace

@@ -8,7 +8,7 @@ Imports DevExpress.XtraPivotGrid
 
 Namespace Views.Tiles.Data
 Partial Public Class CommandsDataTile
-    Inherits CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 
 End Class
 End Namespace

@@ -5,7 +5,7 @@ Imports MireVia.Classes.Utilities
 
 Namespace Views.Tiles.Data
 Partial Public Class EffectivePolicyDataTile
-    Inherits CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 
 End Class
 End Namespace

@@ -8,7 +8,7 @@ Imports DevExpress.Xpf.Charts
 
 Namespace Views.Tiles.Data
 Partial Public Class HardwareDataTile
-    Inherits CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 
 End Class
 End Namespace

@@ -6,6 +6,6 @@ Namespace Views.Tiles.Data
 ''' Empty logs tile. Its XAML root is CustomTile, and the base class here must match it.
 ''' </summary>
 Public Class LogsDataTile
-    Inherits MireVia.Classes.CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 End Class
 End Namespace

@@ -6,6 +6,6 @@ Namespace Views.Tiles.Data
 ''' Monitors placeholder. All behaviour comes from CustomTile, and the XAML adds no content.
 ''' </summary>
 Public Class MonitorsDataTile
-    Inherits MireVia.Classes.CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 End Class
 End Namespace

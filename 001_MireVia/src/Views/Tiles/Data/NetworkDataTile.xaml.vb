@@ -6,6 +6,6 @@ Namespace Views.Tiles.Data
 ''' Network placeholder. The XAML x:Class names this class, so renaming needs both files.
 ''' </summary>
 Public Class NetworkDataTile
-    Inherits MireVia.Classes.CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 End Class
 End Namespace

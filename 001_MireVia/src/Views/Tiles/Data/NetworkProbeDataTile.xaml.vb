@@ -7,6 +7,6 @@ Namespace Views.Tiles.Data
 ''' Probe placeholder. Changing Inherits without changing the XAML root element breaks the build.
 ''' </summary>
 Public Class NetworkProbeDataTile
-    Inherits MireVia.Classes.CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 End Class
 End Namespace

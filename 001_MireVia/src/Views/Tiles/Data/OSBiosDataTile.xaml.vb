@@ -6,6 +6,6 @@ Namespace Views.Tiles.Data
 ''' OS and BIOS placeholder, kept empty until tile content is added.
 ''' </summary>
 Public Class OSBiosDataTile
-    Inherits MireVia.Classes.CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 End Class
 End Namespace

@@ -6,6 +6,6 @@ Namespace Views.Tiles.Data
 ''' Patching placeholder. The generated partial half supplies InitializeComponent from the XAML.
 ''' </summary>
 Public Class PatchingDataTile
-    Inherits MireVia.Classes.CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 End Class
 End Namespace

@@ -6,6 +6,6 @@ Namespace Views.Tiles.Data
 ''' Printers placeholder. The namespace must stay in step with the XAML x:Class value.
 ''' </summary>
 Public Class PrintersDataTile
-    Inherits MireVia.Classes.CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 End Class
 End Namespace

@@ -6,6 +6,6 @@ Namespace Views.Tiles.Data
 ''' Processes placeholder, inheriting all layout and behaviour from CustomTile.
 ''' </summary>
 Public Class ProcessesDataTile
-    Inherits MireVia.Classes.CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 End Class
 End Namespace

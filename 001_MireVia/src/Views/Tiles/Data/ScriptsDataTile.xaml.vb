@@ -6,6 +6,6 @@ Namespace Views.Tiles.Data
 ''' Scripts placeholder. The XAML sets Background to null and adds no children.
 ''' </summary>
 Public Class ScriptsDataTile
-    Inherits MireVia.Classes.CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 End Class
 End Namespace

@@ -6,6 +6,6 @@ Namespace Views.Tiles.Data
 ''' Self-collection placeholder. Its base type has to match the classes:CustomTile root.
 ''' </summary>
 Public Class SelfCollectionDataTile
-    Inherits MireVia.Classes.CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 End Class
 End Namespace

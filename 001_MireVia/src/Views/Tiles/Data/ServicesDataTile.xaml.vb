@@ -6,7 +6,7 @@ Namespace Views.Tiles.Data
 ''' Services placeholder. Its XAML root sets no x:Name.
 ''' </summary>
 Public Class ServicesDataTile
-    Inherits MireVia.Classes.CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 
 End Class
 End Namespace

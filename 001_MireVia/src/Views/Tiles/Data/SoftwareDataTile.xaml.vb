@@ -12,6 +12,6 @@ Namespace Views.Tiles.Data
 ''' Software placeholder. None of its extra imports are used yet.
 ''' </summary>
 Public Class SoftwareDataTile
-    Inherits MireVia.Classes.CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 End Class
 End Namespace

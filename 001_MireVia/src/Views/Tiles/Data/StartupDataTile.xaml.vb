@@ -6,7 +6,7 @@ Namespace Views.Tiles.Data
 ''' Startup placeholder. Code-behind and XAML have to keep declaring the same base type.
 ''' </summary>
 Public Class StartupDataTile
-    Inherits MireVia.Classes.CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 
 End Class
 End Namespace

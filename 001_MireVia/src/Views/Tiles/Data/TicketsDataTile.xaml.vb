@@ -6,7 +6,7 @@ Namespace Views.Tiles.Data
 ''' Tickets placeholder. The class name is tied to x:Class in TicketsDataTile.xaml.
 ''' </summary>
 Public Class TicketsDataTile
-    Inherits MireVia.Classes.CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 
 End Class
 End Namespace

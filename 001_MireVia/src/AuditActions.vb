@@ -1,0 +1,22 @@
+''' <summary>
+''' Audit action ids of h_users.AuditAction (levels in auditactions).
+''' </summary>
+Public Enum AuditActions
+    Delete = 16
+    OpenWindow = 17
+    EnableSso = 197
+    DisableSso = 198
+    EnableFolders = 199
+    DisableFolders = 200
+    EnableUsers = 201
+    DisableUsers = 202
+    SetMaintenance = 203
+    ClearMaintenance = 204
+    SetPatchName = 205
+    AddAppWhiteListing = 206
+    AddAppBlackListing = 207
+    EventBlacklist = 208
+    AddLicense = 209
+    UpdatedLicense = 210
+    AddAgent = 211
+End Enum

@@ -1,0 +1,70 @@
+Imports EvvaLin.Interfaces
+Imports MireVia.MessagingService.Interfaces
+
+Namespace MessagingService.RemoteCommands
+    ''' <summary>
+    ''' Sends the remote command messages published on the bus to the agents: a computer's command
+    ''' becomes a row of the commands table (the agent collects it); a client's, location's, group's
+    ''' or search's command is handed to the server's sp_RunCommand* procedure, which queues it for
+    ''' each computer the user may reach there.
+    ''' </summary>
+    Public Class RemoteCommandDispatcher
+        Private ReadOnly m_Settings As Func(Of EvvaLinCommon.IEvvaLinConnectionSettings)
+        Private ReadOnly m_ConnectionFactory As EvvaLinCommon.IEvvaLinConnectionFactory
+
+        Public Sub New(settings As Func(Of EvvaLinCommon.IEvvaLinConnectionSettings), connectionFactory As EvvaLinCommon.IEvvaLinConnectionFactory)
+            m_Settings = settings
+            m_ConnectionFactory = connectionFactory
+        End Sub
+
+        ''' <summary>
+        ''' Subscribes a dispatcher of the session (objConfig) to the remote command messages of a bus.
+        ''' </summary>
+        Public Shared Sub Attach(bus As IMessagingService)
+            Dim dispatcher As New RemoteCommandDispatcher(Function() objConfig, New EvvaLinConnection.EvvaLinConnectionFactory())
+            Dim handler As Action(Of IRemoteCommandMessage) = AddressOf dispatcher.Send
+            bus.Register(Of IRemoteCommandMessage)(dispatcher, Nothing, handler)
+        End Sub
+
+        Public Sub Send(message As IRemoteCommandMessage)
+            Dim settings As EvvaLinCommon.IEvvaLinConnectionSettings = m_Settings()
+            If settings Is Nothing Then Return
+            Dim userId As String = If(g_Permissions IsNot Nothing AndAlso g_Permissions.User IsNot Nothing, g_Permissions.User.UserID.ToString(), "0")
+            Dim command As String = CInt(message.RemoteCommandID).ToString()
+            Dim q As New ParameterizedQuery3
+            Select Case message.TargetType
+                Case Constants.TargetTypes.Computer
+                    q.Query = "INSERT INTO commands (ComputerID, Command, Parameters, FastTalk, Status) VALUES (@target, @command, @args, @fasttalk, 0);"
+                    q.Parameters.Add(New QueryParameter("@fasttalk", message.FastTalk.ToString()))
+                Case Constants.TargetTypes.Client
+                    q.Query = "call sp_RunCommandClient(@target, @command, @args, @userId);"
+                Case Constants.TargetTypes.Location
+                    q.Query = "call sp_RunCommandLocation(@target, @command, @args, @userId);"
+                Case Constants.TargetTypes.Group
+                    q.Query = "call sp_RunCommandGroup(@target, @command, @args, @userId);"
+                Case Constants.TargetTypes.Search
+                    q.Query = "call sp_RunCommandSearch(@target, @command, @args, @userId);"
+                Case Else
+                    LogEvent(String.Format("Remote command {0} has no target this console can send it to ({1} {2}).", message.RemoteCommandID, message.TargetType, message.TargetId))
+                    Return
+            End Select
+            q.Parameters.Add(New QueryParameter("@target", message.TargetId.ToString()))
+            q.Parameters.Add(New QueryParameter("@command", command))
+            q.Parameters.Add(New QueryParameter("@args", If(message.Parameters, "")))
+            q.Parameters.Add(New QueryParameter("@userId", userId))
+            Try
+                Using cn As EvvaLinCommon.IEvvaLinConnection = m_ConnectionFactory.CreateConnection(settings)
+                    If message.TargetType = Constants.TargetTypes.Computer Then
+                        q.Query &= " SELECT LAST_INSERT_ID();"
+                        Dim id As Long
+                        If Long.TryParse(cn.ExecuteScalarQuery(q), id) Then message.CommandId = id
+                    Else
+                        cn.ExecuteNonQuery(q)
+                    End If
+                End Using
+            Catch ex As Exception
+                LogEvent(String.Format("Unable to send remote command {0} to {1} {2}: {3}", message.RemoteCommandID, message.TargetType, message.TargetId, ex.Message))
+            End Try
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,110 @@
+''' <summary>
+''' Helpers of the main window and its tree: input prompts, the database agent queue, list
+''' icons and columns, tree depth, and deleting clients and contacts.
+''' </summary>
+Module modMainHelper
+
+    ''' <summary>
+    ''' Tag of search folder nodes in the navigation tree.
+    ''' </summary>
+    Public Class SearchFolderTag
+    End Class
+
+    ''' <summary>
+    ''' Asks for one line of text; passwordChar hides it when not a space. Returns "" on Cancel.
+    ''' </summary>
+    Public Function InputBox(prompt As String, title As String, defaultResponse As String, passwordChar As Char, owner As IWin32Window) As String
+        Using dlg As New frmInputBox()
+            dlg.Text = title
+            dlg.lblTextLabel.Text = prompt
+            dlg.txtInput.Text = defaultResponse
+            If passwordChar <> " "c AndAlso passwordChar <> ControlChars.NullChar Then dlg.txtInput.PasswordChar = passwordChar
+            If dlg.ShowDialog(owner) = DialogResult.OK Then Return dlg.txtInput.Text
+        End Using
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Queues a command for the server's database agent (dbaseagentcontrol), e.g. 16 to rebuild
+    ''' the group memberships.
+    ''' </summary>
+    Public Sub SendDBAgentCommand(command As Integer, Optional parameters As String = "")
+        Dim target As db = If(objdbCMD, objdbfrm)
+        target.Execute("INSERT IGNORE INTO `dbaseagentcontrol` (`Command`, `Parameters`) VALUES (" & command & "," & CheckString(parameters, ");", True))
+    End Sub
+
+    ''' <summary>
+    ''' An image of an image list as an icon (status bar panels).
+    ''' </summary>
+    Public Function GetListIcon(images As ImageList, index As Integer) As Icon
+        If images Is Nothing OrElse index < 0 OrElse index >= images.Images.Count Then Return Nothing
+        Using bmp As New Bitmap(images.Images(index))
+            Return Icon.FromHandle(bmp.GetHicon())
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Gives the last column of a list view the width the others leave (at least minWidth).
+    ''' </summary>
+    Public Sub setColumnWidth(lv As ListView, minWidth As Integer)
+        If lv Is Nothing OrElse lv.Columns.Count = 0 Then Return
+        Dim used As Integer = 0
+        For i As Integer = 0 To lv.Columns.Count - 2
+            used += lv.Columns(i).Width
+        Next
+        lv.Columns(lv.Columns.Count - 1).Width = Math.Max(minWidth, lv.ClientSize.Width - used - 4)
+    End Sub
+
+    ''' <summary>
+    ''' The depth of a tree node from its full path ("Clients\Acme\Main office" is 3).
+    ''' </summary>
+    Public Function NodeDepth(fullPath As String) As Integer
+        If String.IsNullOrEmpty(fullPath) Then Return 0
+        Return fullPath.Split("\"c).Length
+    End Function
+
+    ''' <summary>
+    ''' The text of the top menu a (sub)menu item belongs to.
+    ''' </summary>
+    Public Function TopMenu(item As MenuItem) As String
+        Dim current As MenuItem = item
+        Do While current IsNot Nothing AndAlso TypeOf current.Parent Is MenuItem
+            current = DirectCast(current.Parent, MenuItem)
+        Loop
+        Return If(current Is Nothing, "", current.Text)
+    End Function
+
+    ''' <summary>
+    ''' Deletes the contact of a tree node (Tag = ContactID) after asking, and removes the node.
+    ''' </summary>
+    Public Sub DeleteContact(node As TreeNode)
+        Dim contactId As Integer = CInt(node.Tag)
+        If MsgBox("Delete the contact " & node.Text & "?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Delete Contact") <> MsgBoxResult.Yes Then Return
+        Dim backup As String = modUtil.GenerateUpdateBackup("contacts", contactId, "ContactID", objdbfrm)
+        objdbfrm.Execute("DELETE FROM contactcomputers WHERE ContactID=" & contactId)
+        If objdbfrm.Execute("DELETE FROM contacts WHERE ContactID=" & contactId) > 0 Then
+            If g_Audit IsNot Nothing Then g_Audit.AuditAction("Deleted contact " & node.Text, 16, contactId, objdbfrm, backup)
+            If node.TreeView IsNot Nothing Then node.Remove()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Deletes the client of a tree node (Tag = ClientID) with its locations, after asking. A
+    ''' client that still has computers is kept.
+    ''' </summary>
+    Public Sub DeleteClient(node As TreeNode)
+        Dim clientId As Integer = CInt(node.Tag)
+        If CInt(objdbfrm.GetValue("SELECT COUNT(*) FROM computers WHERE ClientID=" & clientId, "0")) > 0 Then
+            MsgBox("The client " & node.Text & " still has computers; move or retire them first.", MsgBoxStyle.Exclamation, "Delete Client")
+            Return
+        End If
+        If MsgBox("Delete the client " & node.Text & " and its locations?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Delete Client") <> MsgBoxResult.Yes Then Return
+        Dim backup As String = modUtil.GenerateUpdateBackup("clients", clientId, "ClientID", objdbfrm)
+        objdbfrm.Execute("DELETE FROM locations WHERE ClientID=" & clientId)
+        objdbfrm.Execute("DELETE FROM usersec WHERE ClientID=" & clientId & " AND ComputerID=0")
+        If objdbfrm.Execute("DELETE FROM clients WHERE ClientID=" & clientId) > 0 Then
+            If g_Audit IsNot Nothing Then g_Audit.AuditAction("Deleted client " & node.Text, 16, clientId, objdbfrm, backup)
+            If node.TreeView IsNot Nothing Then node.Remove()
+        End If
+    End Sub
+End Module

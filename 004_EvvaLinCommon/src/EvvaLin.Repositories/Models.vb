@@ -1,0 +1,307 @@
+Namespace EvvaLin.Models
+    ''' <summary>
+    ''' The entities of the product server's REST API (JSON objects of its resources). Each
+    ''' entity has its id as text (Id); references to other entities come as nested objects.
+    ''' </summary>
+    Public MustInherit Class ApiModel
+    End Class
+
+    Public Class Client
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+        Public Property ClientID As Integer
+    End Class
+
+    Public Class Location
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+        Public Property ClientID As Integer
+        Public Property LocationID As Integer
+        Public Property Client As Client
+    End Class
+
+    Public Class Computer
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property ComputerName As String
+        Public Property FriendlyName As String
+        Public Property Client As Client
+        Public Property Location As Location
+        Public Property Status As String
+        Public Property OS As String
+        Public Property Version As String
+        Public Property OperatingSystemName As String
+        Public Property MAC As String
+        Public Property LocalAddress As String
+        Public Property LocalIPAddress As String
+        Public Property RouterAddress As String
+        Public Property ManagementIP As String
+        Public Property ManagementPort As Nullable(Of Integer)
+        Public Property DNSInfo As String
+        Public Property BrowseList As String
+        Public Property NetworkNeighborhoodName As String
+        Public Property PowerProfiles As String
+        Public Property CurrentPwrProfile As String
+        Public Property TimeZone As Nullable(Of Integer)
+        Public Property ServiceVersion As String
+        Public Property BiosVer As String
+        Public Property BiosName As String
+        Public Property BiosFlash As String
+        Public Property BiosMFG As String
+        Public Property PCDate As String
+        Public Property WinDir As String
+        Public Property Shares As String
+        Public Property Ports As String
+        Public Property UserAccounts As String
+        Public Property Parallel As String
+        Public Property IRQ As String
+        Public Property DMA As String
+        Public Property Address As String
+        Public Property VirusScanner As String
+        Public Property VirusDefs As String
+        Public Property VirusAP As String
+        Public Property Flags As Integer
+        Public Property LastContact As Nullable(Of Date)
+        Public Property IsNetworkProbe As Nullable(Of Boolean)
+        Public Property IsMaintenanceModeEnabled As Nullable(Of Boolean)
+        Public Property IsLockedDown As Nullable(Of Boolean)
+        Public Property IsHeartbeatEnabled As Nullable(Of Boolean)
+        Public Property IsMaster As Nullable(Of Boolean)
+        Public Property IsSystemAccount As Nullable(Of Boolean)
+        Public Property IsFasTalk As Nullable(Of Boolean)
+        Public Property IsRebootNeeded As Nullable(Of Boolean)
+        Public Property IsTunnelSupported As Nullable(Of Boolean)
+        Public Property IsVirtualMachine As Nullable(Of Boolean)
+        Public Property IsVirtualHost As Nullable(Of Boolean)
+        Public Property HasIntelVPRO As Nullable(Of Boolean)
+        Public Property HasIntelAMT As Nullable(Of Boolean)
+        Public Property HasHPiLO As Nullable(Of Boolean)
+        Public Property RunningCommandsCount As Nullable(Of Integer)
+        Public Property PendingCommandsCount As Nullable(Of Integer)
+        Public Property RemoteMonitorsRunningCount As Nullable(Of Integer)
+        Public Property ProbeScannerPosition As Nullable(Of Integer)
+        Public Property ActiveThreadsCount As Nullable(Of Integer)
+        Public Property ServiceRunningTime As Nullable(Of Long)
+    End Class
+
+    Public Class NetworkDevice
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+        Public Property MACAddress As String
+        Public Property LocalIPAddress As String
+        Public Property Client As Client
+        Public Property Location As Location
+    End Class
+
+    Public Class Contact
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property FirstName As String
+        Public Property LastName As String
+        Public Property Client As Client
+        Public Property Location As Location
+        Public Property Computers As List(Of Computer)
+    End Class
+
+    Public Class RetiredAsset
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property ComputerId As String
+        Public Property ComputerName As String
+        Public Property AssetDate As Nullable(Of Date)
+        Public Property AssetTag As String
+        Public Property Comment As String
+        Public Property GatewayIPAddress As String
+        Public Property LocalIPAddress As String
+        Public Property OperatingSystemName As String
+        Public Property OperatingSystemVersion As String
+        Public Property RetireComment As String
+        Public Property RetiredDate As Nullable(Of Date)
+        Public Property Client As Client
+        Public Property Location As Location
+    End Class
+
+    Public Class Group
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+        Public Property GroupType As Integer
+        Public Property ParentId As String
+    End Class
+
+    Public Class GroupComputer
+        Inherits ApiModel
+        Public Property ComputerId As String
+        Public Property GroupId As String
+    End Class
+
+    Public Class GroupContact
+        Inherits ApiModel
+        Public Property ContactId As String
+        Public Property GroupId As String
+    End Class
+
+    Public Class GroupNetworkDevice
+        Inherits ApiModel
+        Public Property DeviceId As String
+        Public Property GroupId As String
+    End Class
+
+    Public Class User
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+        Public Property Folder As UserFolder
+    End Class
+
+    Public Class UserFolder
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+    End Class
+
+    Public Class UserSetting
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property UserId As Integer
+        Public Property SettingName As String
+        Public Property SettingValue As String
+    End Class
+
+    Public Class Script
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+        Public Property EditPermission As String
+        Public Property Folder As ScriptFolder
+    End Class
+
+    Public Class ScriptFolder
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+        Public Property ParentId As String
+    End Class
+
+    Public Class DataView
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+    End Class
+
+    Public Class DataViewFolder
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+    End Class
+
+    Public Class Search
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+        Public Property SearchType As Integer
+        Public Property IsReadOnly As Boolean
+        Public Property SearchFolder As SearchFolder
+    End Class
+
+    Public Class SearchFolder
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+    End Class
+
+    Public Class RemoteAgentSchedule
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+    End Class
+
+    Public Class RemoteAgentTemplate
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+    End Class
+
+    Public Class FeatureFlag
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+        Public Property IsEnabled As Boolean
+    End Class
+
+    Public Class UserClass
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+    End Class
+
+    Public Class UserFavorite
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+    End Class
+
+    Public Class TicketComment
+        Inherits ApiModel
+        Public Property Id As String
+    End Class
+
+    Public Class MaintenanceWindow
+        Inherits ApiModel
+        Public Property Id As String
+    End Class
+
+    Public Class Link
+        Inherits ApiModel
+        Public Property Id As String
+        Public Property Name As String
+        Public Property Url As String
+    End Class
+    Public Class RepositoryPatchOperation
+        Public Property PatchType As EvvaLin.Repositories.RepositoryPatchOperationType
+        Public Property Path As String
+        Public Property Value As Object
+    End Class
+
+    ''' <summary>
+    ''' A JSON patch: the operations applied in order to one entity.
+    ''' </summary>
+    Public Class RepositoryPatchOptions
+        Public Property Operations As New List(Of RepositoryPatchOperation)
+    End Class
+End Namespace
+
+Namespace EvvaLin.Models.TemporaryApiContracts.WebExtensions
+    Public Class ExtensionClaim
+        Public Property Id As String
+        Public Property Name As String
+    End Class
+
+    Public Class UserClassWebExtension
+        Public Property WebExtensionId As String
+        Public Property ExtensionClaimList As New List(Of ExtensionClaim)
+    End Class
+
+    Public Class UserClassClaimsListing
+        Public Property UserClassId As Integer
+        Public Property UserClassWebExtensionList As New List(Of UserClassWebExtension)
+    End Class
+
+    Public Class AssignedWebExtension
+        Public Property WebExtensionId As String
+        Public Property AssignedClaimIdList As New List(Of String)
+    End Class
+
+    Public Class UserClassWebExtensionRequest
+        Public Property AssignedExtensionList As New List(Of AssignedWebExtension)
+    End Class
+
+    Public Class UserAvatar
+        Public Property Id As String
+        Public Property UserId As Integer
+        Public Property Image As String
+    End Class
+End Namespace

@@ -1,0 +1,90 @@
+Imports System.Collections.Concurrent
+Imports System.Reflection
+Imports Automate.HttpClients
+Imports EvvaLin.Models
+Imports EvvaLin.Repositories
+Imports EvvaLin.Repositories.REST
+
+Namespace EvvaLin.RepositoryAccess
+    ''' <summary>
+    ''' Entities read once from the REST API and kept, per type and id, for the lists that are
+    ''' asked for often (clients, locations, groups, folders).
+    ''' </summary>
+    Public Interface IRepositoryAccessCached
+        Function GetByIdCached(Of T As {ApiModel, New})(id As String) As T
+        Sub CacheEntity(Of T As {ApiModel, New})(entity As T)
+    End Interface
+
+    Public Class RepositoryAccessCached
+        Implements IRepositoryAccessCached
+
+        Private ReadOnly _factory As RepositoryFactory
+        Private ReadOnly _cache As New ConcurrentDictionary(Of Type, ConcurrentDictionary(Of String, Object))
+
+        Public Sub New(httpClient As IHttpClient)
+            _factory = New RepositoryFactory(httpClient)
+        End Sub
+
+        Private Function Entries(Of T)() As ConcurrentDictionary(Of String, Object)
+            Return _cache.GetOrAdd(GetType(T), Function(key) New ConcurrentDictionary(Of String, Object))
+        End Function
+
+        Private Shared Function IdOf(entity As Object) As String
+            Return If(entity?.GetType().GetProperty("Id")?.GetValue(entity)?.ToString(), "")
+        End Function
+
+        ''' <summary>
+        ''' Reads the entities from the server and keeps them.
+        ''' </summary>
+        Public Async Function GetAllAsync(Of T As {ApiModel, New})(options As RepositoryQueryOptions) As Task(Of IEnumerable(Of T))
+            Dim result As IEnumerable(Of T) = Await _factory.Create(Of T)().GetAllAsync(options).ConfigureAwait(False)
+            For Each entity As T In result
+                CacheEntity(entity)
+            Next
+            Return result
+        End Function
+
+        ''' <summary>
+        ''' The entities kept so far; read from the server (all of them) when none are kept.
+        ''' </summary>
+        Public Function GetAllCached(Of T As {ApiModel, New})() As IEnumerable(Of T)
+            Dim kept As ConcurrentDictionary(Of String, Object) = Entries(Of T)()
+            If kept.IsEmpty Then Return GetAllAsync(Of T)(New RepositoryQueryOptions With {.PageSize = -1}).ConfigureAwait(False).GetAwaiter().GetResult()
+            Return kept.Values.Cast(Of T)().ToList()
+        End Function
+
+        Public Function GetByIdCached(Of T As {ApiModel, New})(id As String) As T Implements IRepositoryAccessCached.GetByIdCached
+            Dim value As Object = Nothing
+            If Entries(Of T)().TryGetValue(id, value) Then Return DirectCast(value, T)
+            Dim entity As T = _factory.Create(Of T)().GetById(id)
+            If entity IsNot Nothing Then CacheEntity(entity)
+            Return entity
+        End Function
+
+        Public Async Function GetByIdsAsync(Of T As {ApiModel, New})(ids As IEnumerable(Of String), options As RepositoryQueryOptions) As Task(Of IEnumerable(Of T))
+            Dim result As IEnumerable(Of T) = Await _factory.Create(Of T)().GetByIdsAsync(ids, options).ConfigureAwait(False)
+            For Each entity As T In result
+                CacheEntity(entity)
+            Next
+            Return result
+        End Function
+
+        Public Sub CacheEntity(Of T As {ApiModel, New})(entity As T) Implements IRepositoryAccessCached.CacheEntity
+            If entity Is Nothing Then Return
+            Entries(Of T)()(IdOf(entity)) = entity
+        End Sub
+
+        Public Sub ClearCacheEntity(Of T As {ApiModel, New})()
+            Entries(Of T)().Clear()
+        End Sub
+
+        ''' <summary>
+        ''' Deletes on the server and forgets the entity.
+        ''' </summary>
+        Public Async Function DeleteAsync(Of T As {ApiModel, New})(id As String) As Task
+            Await _factory.Create(Of T)().DeleteAsync(id).ConfigureAwait(False)
+            Dim removed As Object = Nothing
+            Entries(Of T)().TryRemove(id, removed)
+        End Function
+    End Class
+End Namespace
