@@ -146,7 +146,6 @@ Partial Public Class frmMain
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
         Me.lblStatus = New System.Windows.Forms.ToolStripStatusLabel()
         Me.pbMain = New System.Windows.Forms.ToolStripProgressBar()
-        Me.FormLocalizer = New EvvaLin.Interfaces.Localization.FormLocalizer()
         Me.mnuTask = New System.Windows.Forms.ContextMenu()
         Me.mnuTreeMain = New System.Windows.Forms.ContextMenu()
         Me.mnuAgents = New System.Windows.Forms.MenuItem()

@@ -55,7 +55,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub menuMain_ScriptManager_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MainMenu_ScriptManager.Click
         Try
-            If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Scripts) Then
+            If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.OpenScripts) Then
                 MsgBox("Permission Denied.", MsgBoxStyle.Exclamation)
                 Exit Sub
             End If

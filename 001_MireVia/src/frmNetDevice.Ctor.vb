@@ -29,6 +29,12 @@ Partial Public Class frmNetDevice
     Private Sub frmNetDevice_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         objDB = objdbfrm
         LoadData()
+        graphInterfaceHCSampledHistoricalData.GraphType = ucInterfaceSampledDataHistoricalGraph.InterfaceHistoricalSampledDataGraphTypes.HighCapacityTable
+        For Each graph As ucInterfaceSampledDataHistoricalGraph In {graphInterfaceSampledHistoricalData, graphInterfaceHCSampledHistoricalData}
+            graph.DeviceName = m_DeviceName
+            graph.LocationID = m_LocationID
+            graph.DeviceID = m_DeviceID
+        Next
         Me.Text = If(String.IsNullOrEmpty(m_DeviceName), "Network Device " & m_DeviceID, m_DeviceName)
         GoToTab(m_StartTab)
     End Sub

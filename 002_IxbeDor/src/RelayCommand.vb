@@ -11,6 +11,7 @@ Imports IxbeDor.Interfaces
 Public Class RelayCommand
     Implements ICommand
     Implements IPermissionCommand
+    Implements IDisposable
 
 #Region "Constructors"
 
@@ -64,6 +65,7 @@ Public Class RelayCommand
     <DebuggerStepThrough>
     Public Function CanExecute(ByVal parameter As Object) As Boolean Implements ICommand.CanExecute
         ' With no predicate the command is always enabled, whatever the parameter.
+        If _disposed Then Return False
         Return If(_canExecute Is Nothing, True, _canExecute(If(parameter, _defaultParameter)))
     End Function
 
@@ -91,7 +93,20 @@ Public Class RelayCommand
     Public Sub Execute(ByVal parameter As Object) Implements ICommand.Execute
         ' Runs with whatever parameter the binding passes, including Nothing. CanExecute is not
         ' checked again here.
+        If _disposed Then Return
         _execute(If(parameter, _defaultParameter))
+    End Sub
+
+#End Region
+
+#Region "IDisposable Members"
+
+    ''' <summary>
+    ''' A disposed command (its menu or tile is gone) no longer runs: CanExecute is False and
+    ''' Execute does nothing.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _disposed = True
     End Sub
 
 #End Region
@@ -138,6 +153,7 @@ Public Class RelayCommand
     Private ReadOnly _mayExecute As Predicate(Of Object)
     Private ReadOnly _mayExecuteChanges As Boolean
     Private ReadOnly _defaultParameter As Object
+    Private _disposed As Boolean
 
 #End Region
 End Class

@@ -40,7 +40,7 @@ Public Class MySqlProviderServices
 End Class
 
 ''' <summary>
-''' The ADO.NET factory of MySQL with Entity Framework support: MySqlClientFactory's objects, and
+''' The ADO.NET factory of MySQL with Entity Framework support: MySqlClientFactory's connections, and
 ''' MySqlProviderServices when asked (as IServiceProvider) for DbProviderServices. Registered under
 ''' the invariant name MySql.Data.MySqlClient in the system.data DbProviderFactories section.
 ''' </summary>
@@ -50,28 +50,8 @@ Public Class MySqlProviderFactory
 
     Public Shared ReadOnly Instance As New MySqlProviderFactory
 
-    Public Overrides Function CreateCommand() As DbCommand
-        Return MySqlClientFactory.Instance.CreateCommand()
-    End Function
-
     Public Overrides Function CreateConnection() As DbConnection
         Return MySqlClientFactory.Instance.CreateConnection()
-    End Function
-
-    Public Overrides Function CreateParameter() As DbParameter
-        Return MySqlClientFactory.Instance.CreateParameter()
-    End Function
-
-    Public Overrides Function CreateConnectionStringBuilder() As DbConnectionStringBuilder
-        Return MySqlClientFactory.Instance.CreateConnectionStringBuilder()
-    End Function
-
-    Public Overrides Function CreateCommandBuilder() As DbCommandBuilder
-        Return MySqlClientFactory.Instance.CreateCommandBuilder()
-    End Function
-
-    Public Overrides Function CreateDataAdapter() As DbDataAdapter
-        Return MySqlClientFactory.Instance.CreateDataAdapter()
     End Function
 
     Public Function GetService(serviceType As Type) As Object Implements IServiceProvider.GetService

@@ -68,7 +68,7 @@ Namespace Classes
             End Set
         End Property
 
-        Public Property IsChecked As Boolean Implements IContextMenuItem.IsChecked
+        Public Property IsChecked As Boolean
             Get
                 Return _isChecked
             End Get
@@ -77,9 +77,15 @@ Namespace Classes
             End Set
         End Property
 
-        Public ReadOnly Property SelectionMode As IContextMenuItem.SubItemSelectionMode Implements IContextMenuItem.SelectionMode
+        Public ReadOnly Property SelectionMode As IContextMenuItem.SubItemSelectionMode
             Get
                 Return _selectionMode
+            End Get
+        End Property
+
+        Public ReadOnly Property Type As System.Type Implements IContextMenuItem.Type
+            Get
+                Return Me.GetType()
             End Get
         End Property
 

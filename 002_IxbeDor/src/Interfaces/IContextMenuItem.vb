@@ -22,7 +22,9 @@ Namespace Interfaces
         ReadOnly Property Command As ICommand
         Property CommandParameter As Object
         Property Parent As IContextMenuItem
-        Property IsChecked As Boolean
-        ReadOnly Property SelectionMode As SubItemSelectionMode
+        ''' <summary>
+        ''' The entry's own type; menus pick the template an entry is drawn with by it.
+        ''' </summary>
+        ReadOnly Property Type As System.Type
     End Interface
 End Namespace

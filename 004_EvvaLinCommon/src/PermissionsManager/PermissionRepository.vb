@@ -17,7 +17,7 @@ Namespace EvvaLinCommon
             Me.Context = context
         End Sub
 
-        Private Function Query(sql As String, ParamArray parameters As IQueryParameter()) As DataSet
+        Friend Function Query(sql As String, ParamArray parameters As IQueryParameter()) As DataSet
             Using connection As IEvvaLinConnection = _factory.CreateConnection(_settings)
                 Return connection.ExecuteQuery(New ParameterizedQuery With {.Query = sql, .Parameters = New List(Of IQueryParameter)(parameters)})
             End Using

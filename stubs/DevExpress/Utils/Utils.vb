@@ -272,6 +272,7 @@ Namespace DevExpress.LookAndFeel
         Public Property SkinName As String = "DevExpress Style"
         Public Property UseDefaultLookAndFeel As Boolean = True
         Public Property Style As LookAndFeelStyle = LookAndFeelStyle.Skin
+        Public Property UseWindowsXPTheme As Boolean
     End Class
 
 End Namespace

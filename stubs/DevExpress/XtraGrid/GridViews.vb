@@ -840,14 +840,11 @@ Namespace DevExpress.XtraGrid.Views.Base
         End Sub
 
         ''' <summary>
-        ''' The DataGridView a view draws on. It reports a double click itself from two presses
-        ''' close in time and place (Mono's DataGridView gives every press Clicks = 1).
+        ''' The DataGridView a view draws on. It takes double clicks as such (on Mono the plain
+        ''' DataGridView reports the second press as a single click) and reports them.
         ''' </summary>
         Friend Class GridDisplay
             Inherits DataGridView
-
-            Private _lastDown As DateTime = DateTime.MinValue
-            Private _lastPoint As Point
 
             Public Event RowDoubleClick As MouseEventHandler
 
@@ -857,16 +854,7 @@ Namespace DevExpress.XtraGrid.Views.Base
 
             Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
                 MyBase.OnMouseDown(e)
-                If e.Button <> MouseButtons.Left Then Return
-                Dim now = DateTime.Now
-                Dim near = Math.Abs(e.X - _lastPoint.X) <= SystemInformation.DoubleClickSize.Width AndAlso Math.Abs(e.Y - _lastPoint.Y) <= SystemInformation.DoubleClickSize.Height
-                If e.Clicks >= 2 OrElse (near AndAlso (now - _lastDown).TotalMilliseconds <= SystemInformation.DoubleClickTime) Then
-                    _lastDown = DateTime.MinValue
-                    RaiseEvent RowDoubleClick(Me, e)
-                Else
-                    _lastDown = now
-                    _lastPoint = e.Location
-                End If
+                If e.Button = MouseButtons.Left AndAlso e.Clicks >= 2 Then RaiseEvent RowDoubleClick(Me, e)
             End Sub
         End Class
     End Class

@@ -292,8 +292,12 @@ Namespace DevExpress.XtraLayout
                 caption.Visible = False
             End If
             If c.Dock <> DockStyle.None Then c.Dock = DockStyle.None
-            If ci.FixedHeight() AndAlso c.Height < r.Height AndAlso Not TypeOf c Is ButtonBase Then
-                r = New Rectangle(r.X, r.Y, r.Width, c.Height)
+            ' The item's largest size bounds the control; one-line controls keep their height.
+            If ci.MaxSize.Width > 0 AndAlso r.Width > ci.MaxSize.Width - 4 Then r.Width = Math.Max(0, ci.MaxSize.Width - 4)
+            If ci.MaxSize.Height > 0 AndAlso r.Height > ci.MaxSize.Height - 4 Then
+                r.Height = Math.Max(0, ci.MaxSize.Height - 4)
+            ElseIf ci.FixedHeight() AndAlso c.Height < r.Height AndAlso Not TypeOf c Is ButtonBase Then
+                r.Height = c.Height
             End If
             c.Bounds = r
         End Sub

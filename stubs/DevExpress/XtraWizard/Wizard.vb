@@ -218,6 +218,11 @@ Namespace DevExpress.XtraWizard
             BindFormButtons()
         End Sub
 
+        Protected Overrides Sub OnVisibleChanged(e As EventArgs)
+            MyBase.OnVisibleChanged(e)
+            If Visible Then BindFormButtons()
+        End Sub
+
         ''' <summary>Pages added to Controls (as the designer does) go into the page area.</summary>
         Protected Overrides Sub OnControlAdded(e As ControlEventArgs)
             MyBase.OnControlAdded(e)

@@ -70,6 +70,55 @@ Namespace EvvaLinCommon
             End Try
         End Sub
 
+
+        <Fact>
+        Public Sub AUsersRightsComeFromAllItsClassesAndAComputerAddsItsOwnToItsClients()
+            Dim classA As Integer = AddClass("A-test user class A", 1L << CInt(PermissionsManager.UserPermissions.Reports), 0)
+            Dim classB As Integer = AddClass("A-test user class B", 0, 1L << (CInt(PermissionsManager.UserPermissions.UserClassManagerAccess) - 64))
+            Dim classC As Integer = AddClass("A-test other class", 1L << CInt(PermissionsManager.UserPermissions.ViewClients), 0)
+            Dim permId As Integer = 900000 + New Random().Next(99999)
+            Dim name As String = "a-test-" & Guid.NewGuid().ToString("N").Substring(0, 12)
+            Dim userId As Integer = Convert.ToInt32(Execute("INSERT INTO users (Name, Permissions) VALUES (@n, @p); SELECT LAST_INSERT_ID();",
+                New MySqlParameter("@n", name), New MySqlParameter("@p", classA & "," & classB & ",")))
+            Dim clientId As Integer = Convert.ToInt32(Execute("INSERT INTO clients (Name, Permissions) VALUES ('A-test client', @perm); SELECT LAST_INSERT_ID();", New MySqlParameter("@perm", permId)))
+            Dim computerId As Integer = 900000 + New Random().Next(99999)
+            Dim hidden As Integer = computerId + 1
+            Try
+                ' Class A may send commands on the client, class B may schedule scripts, the user's
+                ' own usersec row of the computer adds the registry editor.
+                Execute("INSERT INTO permissions (PermID, ClassID, Permission) VALUES (@perm, @a, @send), (@perm, @b, @sched), (@perm, @c, @files);" &
+                        "INSERT INTO computers (ComputerID, ClientID, Name) VALUES (@comp, @client, 'A-test pc'), (@hidden, @client, 'A-test hidden');" &
+                        "INSERT INTO usersec (UserID, ClientID, ComputerID, Permission) VALUES (@user, @client, 0, 0), (@user, 0, @comp, @reg);",
+                    New MySqlParameter("@perm", permId), New MySqlParameter("@a", classA), New MySqlParameter("@b", classB), New MySqlParameter("@c", classC),
+                    New MySqlParameter("@send", 1L << CInt(PermissionsManager.ComputerPermissions.SendCommand)),
+                    New MySqlParameter("@sched", 1L << CInt(PermissionsManager.ComputerPermissions.ScheduleScripts)),
+                    New MySqlParameter("@files", 1L << CInt(PermissionsManager.ComputerPermissions.FileExplorer)),
+                    New MySqlParameter("@reg", 1L << CInt(PermissionsManager.ComputerPermissions.RegEditor)),
+                    New MySqlParameter("@comp", computerId), New MySqlParameter("@hidden", hidden), New MySqlParameter("@client", clientId), New MySqlParameter("@user", userId))
+
+                Dim p As New PermissionsManager(name, New PermissionRepository(Nothing, New DirectFactory, New ManagedSqlContext(New MySqlRepository)))
+
+                Assert.True(p.SystemAccess(PermissionsManager.UserPermissions.Reports))
+                Assert.True(p.SystemAccess(PermissionsManager.UserPermissions.UserClassManagerAccess))
+                Assert.False(p.SystemAccess(PermissionsManager.UserPermissions.ViewClients))
+                Assert.False(p.SuperAdmin)
+
+                Assert.True(p.ClientAccess(PermissionsManager.ClientPermissions.SendCommand, clientId))
+                Assert.False(p.ClientAccess(PermissionsManager.ClientPermissions.AllowTunnels, clientId))
+                Assert.True(p.ComputerAccess(PermissionsManager.ComputerPermissions.SendCommand, computerId))
+                Assert.True(p.ComputerAccess(PermissionsManager.ComputerPermissions.ScheduleScripts, computerId))
+                Assert.True(p.ComputerAccess(PermissionsManager.ComputerPermissions.RegEditor, computerId))
+                Assert.False(p.ComputerAccess(PermissionsManager.ComputerPermissions.FileExplorer, computerId))
+                Assert.False(p.ComputerAccess(PermissionsManager.ComputerPermissions.SendCommand, hidden))
+                Assert.Equal(computerId.ToString(), p.ComputerList)
+            Finally
+                Execute("DELETE FROM usersec WHERE UserID=@user; DELETE FROM computers WHERE ComputerID IN (@comp, @hidden); DELETE FROM permissions WHERE PermID=@perm;" &
+                        "DELETE FROM clients WHERE ClientID=@client; DELETE FROM users WHERE UserID=@user; DELETE FROM userclasses WHERE ClassID IN (@a, @b, @c);",
+                    New MySqlParameter("@user", userId), New MySqlParameter("@comp", computerId), New MySqlParameter("@hidden", hidden), New MySqlParameter("@perm", permId),
+                    New MySqlParameter("@client", clientId), New MySqlParameter("@a", classA), New MySqlParameter("@b", classB), New MySqlParameter("@c", classC))
+            End Try
+        End Sub
+
         ''' <summary>
         ''' Plain SQL on the test database, as the program's ManagedSQLConnection runs it.
         ''' </summary>

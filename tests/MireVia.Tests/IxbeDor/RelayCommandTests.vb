@@ -52,8 +52,8 @@ Namespace IxbeDor
             Dim provider = ButtonProviderGenerator.Generate({"UNINSTALL", "CANCEL"}, Nothing)
             Assert.Equal({DialogResult.Yes, DialogResult.No}, provider.Buttons.Select(Function(b) b.Result).ToArray())
 
-            Dim single = ButtonProviderGenerator.Generate({"CLOSE"}, Nothing)
-            Assert.Equal(DialogResult.OK, single.Buttons(0).Result)
+            Dim lone = ButtonProviderGenerator.Generate({"CLOSE"}, Nothing)
+            Assert.Equal(DialogResult.OK, lone.Buttons(0).Result)
         End Sub
     End Class
 End Namespace

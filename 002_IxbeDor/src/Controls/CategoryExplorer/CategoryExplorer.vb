@@ -24,6 +24,11 @@ Namespace Controls.CategoryExplorer.Interfaces
         ReadOnly Property Children As IBindableCollection(Of ICategoryItem)
         ReadOnly Property MenuItems As IBindableCollection(Of IContextMenuItem)
         Property IsFavorite As Boolean
+        ''' <summary>
+        ''' A copy with the same header, key, command, data, menu entries and children (copied
+        ''' too), for showing the entry a second time (under Favorites).
+        ''' </summary>
+        Function Clone() As ICategoryItem
     End Interface
 
     ''' <summary>
@@ -90,6 +95,13 @@ Namespace Controls.CategoryExplorer.Classes
                 SetProperty(_isFavorite, value, "IsFavorite")
             End Set
         End Property
+
+        Public Function Clone() As Interfaces.ICategoryItem Implements Interfaces.ICategoryItem.Clone
+            Dim copy As New CategoryItem(Header, Guid, Command, ToolTip) With {.AdditionalData = AdditionalData, .IsFavorite = IsFavorite}
+            copy.MenuItems.AddRange(_menuItems, True)
+            copy.Children.AddRange(_children.Select(Function(c) c.Clone()), True)
+            Return copy
+        End Function
 
         Public Overrides Function ToString() As String
             Return Header

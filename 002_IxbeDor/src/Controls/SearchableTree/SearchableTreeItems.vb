@@ -66,6 +66,10 @@ Namespace Controls.SearchableTree.Interfaces
         ReadOnly Property Items As IBindableCollection(Of ISearchableTreeItem)
         Property SelectedItem As ISearchableTreeItem
         ReadOnly Property SelectedItems As IEnumerable(Of ISearchableTreeItem)
+        ''' <summary>
+        ''' The items ticked in a multiple-selection tree.
+        ''' </summary>
+        ReadOnly Property CheckedItems As IEnumerable(Of ISearchableTreeItem)
         Property IsLoading As Boolean
     End Interface
 

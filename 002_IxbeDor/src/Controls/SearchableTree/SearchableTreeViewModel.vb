@@ -39,6 +39,10 @@ Namespace Controls.SearchableTree.Classes
             AddHandler _items.CollectionChanged, AddressOf Items_CollectionChanged
         End Sub
 
+        Public Sub New()
+            Me.New(Nothing, False)
+        End Sub
+
         Public Sub New(items As IEnumerable(Of ISearchableTreeItem), isEditable As Boolean, treeSelectionMode As TreeSelectionMode,
                        treeDisplayMode As TreeDisplayMode, isSearchable As Boolean)
             Me.New(items, isEditable, Integer.MaxValue, treeSelectionMode, isSearchable)
@@ -85,6 +89,15 @@ Namespace Controls.SearchableTree.Classes
         Public ReadOnly Property SelectedItems As IEnumerable(Of ISearchableTreeItem) Implements ISearchableTreeViewModel.SelectedItems
             Get
                 Return AllItems().Where(Function(i) i.IsSelected).ToList()
+            End Get
+        End Property
+
+        Public ReadOnly Property CheckedItems As IEnumerable(Of ISearchableTreeItem) Implements ISearchableTreeViewModel.CheckedItems
+            Get
+                If TreeSelectionMode <> TreeSelectionMode.Multiple AndAlso TreeSelectionMode <> TreeSelectionMode.MultiSelectDefault Then
+                    Return If(_selectedItem Is Nothing, Enumerable.Empty(Of ISearchableTreeItem)(), {_selectedItem})
+                End If
+                Return SelectedItems
             End Get
         End Property
 

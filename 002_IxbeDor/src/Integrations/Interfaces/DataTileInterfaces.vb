@@ -15,6 +15,10 @@ Namespace Integrations.Interfaces
         ''' </summary>
         ReadOnly Property DataAge As String
         ReadOnly Property RefreshCommand As ICommand
+        ''' <summary>
+        ''' Called on the computer screen's timer while the state is shown (ages, polling).
+        ''' </summary>
+        Sub Tick()
     End Interface
 
     ''' <summary>
@@ -36,6 +40,10 @@ Namespace Integrations.Interfaces
         ReadOnly Property MinimizedViewModel As IDataTileStateViewModel
         ReadOnly Property NormalViewModel As IDataTileStateViewModel
         ReadOnly Property MaximizedViewModel As IDataTileStateViewModel
+        ''' <summary>
+        ''' Sets IsAccessible from the user's permissions for the current computer.
+        ''' </summary>
+        Sub CheckAccessibility()
     End Interface
 
     ''' <summary>

@@ -53,6 +53,20 @@ Namespace Services.WindowService
             Return AsResult(ModalWindowHost.Show(_owner, title, view, viewModel, buttons, buttonProvider Is Nothing OrElse buttonProvider.ShowClose, resizable))
         End Function
 
+        Public Function CreateWindow(viewModel As Object, title As String, Optional show As Boolean = True, Optional width As Double = Double.NaN, Optional height As Double = Double.NaN) As Window Implements IWindowService.CreateWindow
+            Dim window As New Window() With {.Title = title, .Content = CreateView(viewModel), .DataContext = viewModel,
+                                             .WindowStartupLocation = WindowStartupLocation.CenterOwner}
+            If Double.IsNaN(width) OrElse Double.IsNaN(height) Then
+                window.SizeToContent = SizeToContent.WidthAndHeight
+            Else
+                window.Width = width
+                window.Height = height
+            End If
+            ModalWindowHost.SetOwner(window, _owner)
+            If show Then window.Show()
+            Return window
+        End Function
+
         Public Function InputBox(prompt As String, title As String, defaultValue As String, Optional actionText As String = Nothing, Optional validate As Func(Of String, Boolean) = Nothing) As String Implements IWindowService.InputBox
             Return AskText(New InputBoxViewModel(InputBoxType.Text, prompt, defaultValue, validate, actionText), title)
         End Function

@@ -54,10 +54,6 @@ Public Class DbWrapperProviderFactory
         Return New DbWrapperDataAdapter
     End Function
 
-    Public Overrides Function CreateParameter() As DbParameter
-        Return MySql.Data.MySqlClient.MySqlClientFactory.Instance.CreateParameter()
-    End Function
-
     Public Function GetService(serviceType As Type) As Object Implements IServiceProvider.GetService
         If serviceType Is GetType(DbProviderServices) Then
             Return DBWrapperProviderServices.Instance

@@ -26,6 +26,9 @@ Namespace Services.WindowService.Enums
         Accept
         Reject
         Delete
+        Save
+        SaveApplyOK
+        Send
         Button1
         Button2
         Button3

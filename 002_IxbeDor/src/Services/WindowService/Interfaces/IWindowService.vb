@@ -33,6 +33,11 @@ Namespace Services.WindowService.Interfaces
         ''' confirming button (OK when Nothing); validate, when given, must accept the text first.
         ''' </summary>
         Function InputBox(prompt As String, title As String, defaultValue As String, Optional actionText As String = Nothing, Optional validate As Func(Of String, Boolean) = Nothing) As String
+        ''' <summary>
+        ''' Opens the view model in its registered view in a window of its own (shown at once when
+        ''' show is True) and returns the window.
+        ''' </summary>
+        Function CreateWindow(viewModel As Object, title As String, Optional show As Boolean = True, Optional width As Double = Double.NaN, Optional height As Double = Double.NaN) As Window
         Function MultiLineInputBox(prompt As String, title As String, defaultValue As String, Optional actionText As String = Nothing) As String
     End Interface
 End Namespace

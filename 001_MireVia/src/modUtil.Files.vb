@@ -1,0 +1,138 @@
+''' <summary>
+''' File dialogs, insert backups, server time back to local time, list box ids, the combo boxes of
+''' "name" &amp; Chr(0) &amp; "id" items and the status bar of a window.
+''' </summary>
+Partial Module modUtil
+
+    ''' <summary>
+    ''' Asks for a file to open; "" when cancelled.
+    ''' </summary>
+    Public Function getFile(filter As String) As String
+        Using dlg As New OpenFileDialog With {.Filter = If(String.IsNullOrEmpty(filter), "All files (*.*)|*.*", filter), .CheckFileExists = True}
+            If dlg.ShowDialog() = DialogResult.OK Then Return dlg.FileName
+        End Using
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Asks where to save a file; "" when cancelled.
+    ''' </summary>
+    Public Function saveFile(filter As String, defaultName As String) As String
+        Using dlg As New SaveFileDialog With {.Filter = If(String.IsNullOrEmpty(filter), "All files (*.*)|*.*", filter), .FileName = If(defaultName, "")}
+            If dlg.ShowDialog() = DialogResult.OK Then Return dlg.FileName
+        End Using
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' An INSERT statement that puts a row back as it is now (the undo text of deletions).
+    ''' </summary>
+    Public Function GenerateBackup(table As String, id As Integer, idField As String, objdb As db) As String
+        Using ds As DataSet = objdb.ExecuteDataTable("SELECT * FROM `" & table.Replace("`", "") & "` WHERE `" & idField.Replace("`", "") & "`=" & id, False)
+            If modDBaseHelper.IsDataSetEmpty(ds) Then Return ""
+            Dim columns As String = String.Join(",", ds.Tables(0).Columns.Cast(Of DataColumn).Select(Function(c) "`" & c.ColumnName & "`"))
+            Dim rows As New List(Of String)
+            For Each dr As DataRow In ds.Tables(0).Rows
+                Dim values As New List(Of String)
+                For Each col As DataColumn In ds.Tables(0).Columns
+                    Dim v As Object = dr(col)
+                    If IsDBNull(v) Then
+                        values.Add("NULL")
+                    ElseIf TypeOf v Is Byte() Then
+                        values.Add("0x" & BitConverter.ToString(DirectCast(v, Byte())).Replace("-", ""))
+                    ElseIf TypeOf v Is Date Then
+                        values.Add("'" & CDate(v).ToString("yyyy-MM-dd HH:mm:ss") & "'")
+                    Else
+                        values.Add(modDBaseHelper.CheckString(Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)))
+                    End If
+                Next
+                rows.Add("(" & String.Join(",", values) & ")")
+            Next
+            Return "INSERT INTO `" & table & "` (" & columns & ") VALUES " & String.Join(",", rows) & ";"
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' A time of the server's clock as this machine's clock shows it.
+    ''' </summary>
+    Public Function FromServerDate(serverTime As Date) As Date
+        Return serverTime.AddSeconds(-gTZOffset)
+    End Function
+
+    ''' <summary>
+    ''' The id of the selected "name" &amp; Chr(0) &amp; "id" item of a list box, or defaultId.
+    ''' </summary>
+    Public Function GetIDFromLBox(list As ListBox, defaultId As Integer) As Integer
+        If list Is Nothing OrElse list.SelectedItem Is Nothing OrElse Not list.SelectedItem.ToString().Contains(ChrW(0)) Then Return defaultId
+        Return IDFromItem(list.SelectedItem)
+    End Function
+
+    ''' <summary>
+    ''' Lets the combo and list boxes of a window show "name" &amp; Chr(0) &amp; "id" items by their
+    ''' name only.
+    ''' </summary>
+    Public Sub ModCombos(parent As Control)
+        For Each c As Control In parent.Controls
+            If TypeOf c Is ComboBox Then
+                Dim cbx As ComboBox = DirectCast(c, ComboBox)
+                If cbx.DrawMode = DrawMode.Normal Then
+                    cbx.DrawMode = DrawMode.OwnerDrawFixed
+                    AddHandler cbx.DrawItem, AddressOf DrawNameOnly
+                End If
+            ElseIf TypeOf c Is ListBox Then
+                Dim lst As ListBox = DirectCast(c, ListBox)
+                If lst.DrawMode = DrawMode.Normal Then
+                    lst.DrawMode = DrawMode.OwnerDrawFixed
+                    AddHandler lst.DrawItem, AddressOf DrawNameOnly
+                End If
+            End If
+            If c.HasChildren Then ModCombos(c)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The shown part of a "name" &amp; Chr(0) &amp; "id" item.
+    ''' </summary>
+    Public Function ItemName(item As Object) As String
+        If item Is Nothing Then Return ""
+        Dim s As String = item.ToString()
+        Dim pos As Integer = s.IndexOf(ChrW(0))
+        Return If(pos < 0, s, s.Substring(0, pos))
+    End Function
+
+    Private Sub DrawNameOnly(sender As Object, e As DrawItemEventArgs)
+        e.DrawBackground()
+        If e.Index >= 0 Then
+            Dim items As IList = If(TypeOf sender Is ComboBox, CType(DirectCast(sender, ComboBox).Items, IList), CType(DirectCast(sender, ListBox).Items, IList))
+            Dim ctrl As Control = DirectCast(sender, Control)
+            TextRenderer.DrawText(e.Graphics, ItemName(items(e.Index)), ctrl.Font, e.Bounds, e.ForeColor, TextFormatFlags.Left Or TextFormatFlags.VerticalCenter)
+        End If
+        e.DrawFocusRectangle()
+    End Sub
+
+    ''' <summary>
+    ''' Shows a message in the first panel of a window's status bar.
+    ''' </summary>
+    Public Sub ComputerStatusBar(text As String, frm As Form)
+        If frm Is Nothing Then Return
+        For Each c As Control In frm.Controls
+            If TypeOf c Is StatusBar AndAlso DirectCast(c, StatusBar).Panels.Count > 0 Then
+                DirectCast(c, StatusBar).Panels(0).Text = text
+                Return
+            ElseIf TypeOf c Is StatusBar Then
+                c.Text = text
+                Return
+            ElseIf TypeOf c Is StatusStrip AndAlso DirectCast(c, StatusStrip).Items.Count > 0 Then
+                DirectCast(c, StatusStrip).Items(0).Text = text
+                Return
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Lists the user's ticket timers again in the main window.
+    ''' </summary>
+    Public Sub RefreshTimers()
+        If g_Timers IsNot Nothing AndAlso objdbfrm IsNot Nothing Then g_Timers.RefreshMenus(objdbfrm)
+    End Sub
+End Module
