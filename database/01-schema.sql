@@ -154,20 +154,130 @@ CREATE TABLE IF NOT EXISTS `antivirustemplatepolicydata` (
 
 -- applicationblacklist: 001_MireVia/src/modCommands.6.vb (R/W, 5 SQL refs in 3 files, EF ApplicationBlackList)
 CREATE TABLE IF NOT EXISTS `applicationblacklist` (
-  `Name` VARCHAR(255) NOT NULL DEFAULT ''
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `ID` INT NULL
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- applicationwhitelist: 001_MireVia/src/modCommands.6.vb (R/W, 4 SQL refs in 2 files, EF ApplicationWhiteList)
 CREATE TABLE IF NOT EXISTS `applicationwhitelist` (
-  `Name` VARCHAR(255) NOT NULL DEFAULT ''
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `ID` INT NULL
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- Patch manager tables of 003_EvvaLinData's Access models (AccessDBContext, Models/PatchPolicies.vb):
+-- install/software and reboot policies, approval category options, the user's patch filters.
+CREATE TABLE IF NOT EXISTS `installsoftwarepolicies` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Options` INT NOT NULL DEFAULT 0,
+  `UpdateMode` INT NOT NULL DEFAULT 0,
+  `CustomAction` INT NOT NULL DEFAULT 0,
+  `Dates` INT NOT NULL DEFAULT 0,
+  `LastDay` TINYINT(1) NOT NULL DEFAULT 0,
+  `Occurrence` INT NOT NULL DEFAULT 0,
+  `CustomDays` INT NOT NULL DEFAULT 0,
+  `Day` INT NOT NULL DEFAULT 0,
+  `StartTime` INT NOT NULL DEFAULT 0,
+  `Duration` INT NOT NULL DEFAULT 0,
+  `DaysAfter` INT NOT NULL DEFAULT 0,
+  `MonthlyOccurrence` INT NOT NULL DEFAULT 0,
+  `Uptime` INT NOT NULL DEFAULT 0,
+  `ServiceBranch` INT NOT NULL DEFAULT 0,
+  `FeatureUpdatesDelay` INT NOT NULL DEFAULT -1,
+  `QualityUpdatesDelay` INT NOT NULL DEFAULT -1,
+  `BeforeScript` VARCHAR(255) NOT NULL DEFAULT '',
+  `AfterScript` VARCHAR(255) NOT NULL DEFAULT '',
+  `CVSS` INT NOT NULL DEFAULT 0,
+  `PromptInterval` INT NOT NULL DEFAULT 0,
+  `RebootDeadline` INT NOT NULL DEFAULT 0,
+  `SoftwareUpdateMessage` TEXT NULL,
+  `IsThirdParty` TINYINT(1) NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+CREATE TABLE IF NOT EXISTS `rebootpolicies` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Options` INT NOT NULL DEFAULT 0,
+  `WorkstationSuppressedOptions` INT NOT NULL DEFAULT 0,
+  `RebootMode` INT NOT NULL DEFAULT 0,
+  `RebootAction` INT NOT NULL DEFAULT 0,
+  `RebootAlert` INT NOT NULL DEFAULT 0,
+  `DeadlinePromptDuration` INT NOT NULL DEFAULT 0,
+  `ExtendReboot` INT NOT NULL DEFAULT 0,
+  `CustomAction` INT NOT NULL DEFAULT 0,
+  `Dates` INT NOT NULL DEFAULT 0,
+  `LastDay` TINYINT(1) NOT NULL DEFAULT 0,
+  `Occurrence` INT NOT NULL DEFAULT 0,
+  `CustomDays` INT NOT NULL DEFAULT 0,
+  `Day` INT NOT NULL DEFAULT 0,
+  `StartTime` INT NOT NULL DEFAULT 0,
+  `Duration` INT NOT NULL DEFAULT 0,
+  `MonthlyOccurrence` INT NOT NULL DEFAULT 0,
+  `IgnoreTime` INT NOT NULL DEFAULT 0,
+  `RebootTicketCategory` INT NOT NULL DEFAULT 0,
+  `RebootReportCategory` INT NOT NULL DEFAULT 0,
+  `ServerAlertMessage` TEXT NULL,
+  `PromptInterval` INT NOT NULL DEFAULT 0,
+  `RebootDeadline` INT NOT NULL DEFAULT 0,
+  `RebootMessage` TEXT NULL,
+  `DeadlineMessage` TEXT NULL,
+  `BeforeScript` VARCHAR(255) NOT NULL DEFAULT '',
+  `AfterScript` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+CREATE TABLE IF NOT EXISTS `approvalpoliciescategoryoptions` (
+  `ApprovalPolicyID` INT NOT NULL,
+  `CategoryID` INT NOT NULL,
+  `Type` INT NOT NULL,
+  PRIMARY KEY (`ApprovalPolicyID`, `CategoryID`, `Type`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+CREATE TABLE IF NOT EXISTS `patchfilters` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `FilterName` VARCHAR(255) NOT NULL DEFAULT '',
+  `UserID` INT NOT NULL DEFAULT 0,
+  `IsSelected` TINYINT(1) NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- AccessDBContext maps the many-to-many PatchFilter.PatchFilterItems through this table.
+CREATE TABLE IF NOT EXISTS `patchfilteritemrelations` (
+  `PatchFilterID` INT NOT NULL,
+  `PatchFilterItemID` INT NOT NULL,
+  PRIMARY KEY (`PatchFilterID`, `PatchFilterItemID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+CREATE TABLE IF NOT EXISTS `patchfilteritems` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Category` INT NOT NULL DEFAULT 0,
+  `Value` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- approvalpolicies: 001_MireVia/src/ViewModels/PatchManagerViewModel.vb (R, 4 SQL refs in 3 files)
 CREATE TABLE IF NOT EXISTS `approvalpolicies` (
   `ID` INT NOT NULL AUTO_INCREMENT,
   `Name` VARCHAR(255) NOT NULL DEFAULT '',
-  `RequiresApproval` INT NOT NULL DEFAULT 0,
-  `StageDelay` VARCHAR(255) NOT NULL DEFAULT '',
+  `RequiresApproval` TINYINT(1) NOT NULL DEFAULT 0,
+  `StageDelay` TINYINT(1) NOT NULL DEFAULT 0,
+  `PilotDelayTime` INT NOT NULL DEFAULT 0,
+  `ProductionDelayTime` INT NOT NULL DEFAULT 0,
+  `ApprovalCriteria` INT NOT NULL DEFAULT 0,
+  `ApprovalCategory` INT NOT NULL DEFAULT 0,
+  `ApprovalSeverity` INT NOT NULL DEFAULT 0,
+  `ApprovalTitle` TEXT NULL,
+  `ApprovalCVSS` INT NOT NULL DEFAULT 0,
+  `IgnoreCriteria` INT NOT NULL DEFAULT 0,
+  `IgnoreCategory` INT NOT NULL DEFAULT 0,
+  `IgnoreSeverity` INT NOT NULL DEFAULT 0,
+  `IgnoreTitle` TEXT NULL,
+  `DenyCriteria` INT NOT NULL DEFAULT 0,
+  `DenyCategory` INT NOT NULL DEFAULT 0,
+  `DenySeverity` INT NOT NULL DEFAULT 0,
+  `DenyTitle` TEXT NULL,
   PRIMARY KEY (`ID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
@@ -469,7 +579,11 @@ CREATE TABLE IF NOT EXISTS `computerpatchcompliancestats` (
 
 -- computerpatchingstats: 001_MireVia/src/PatchManagerDevicesListSource.vb (R/W, 3 SQL refs in 3 files)
 CREATE TABLE IF NOT EXISTS `computerpatchingstats` (
-  `computerid` INT NOT NULL AUTO_INCREMENT,
+  `computerid` INT NOT NULL,
+  `OS` VARCHAR(255) NOT NULL DEFAULT '',
+  `WUAVersion` VARCHAR(255) NOT NULL DEFAULT '',
+  `ManagedMicrosoft` INT NOT NULL DEFAULT 0,
+  `ManagedThirdParty` INT NOT NULL DEFAULT 0,
   `DaytimePatching` INT NOT NULL DEFAULT 0,
   `JobsRunning` INT NOT NULL DEFAULT 0,
   `LastPatchJobFailed` INT NOT NULL DEFAULT 0,
@@ -637,7 +751,8 @@ CREATE TABLE IF NOT EXISTS `configoutlook` (
 -- contactcomputers: 001_MireVia/src/clients.vb (R/W, 4 SQL refs in 2 files)
 CREATE TABLE IF NOT EXISTS `contactcomputers` (
   `ComputerId` INT NOT NULL DEFAULT 0,
-  `ContactId` INT NOT NULL DEFAULT 0
+  `ContactId` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ContactId`, `ComputerId`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- contactpasswordtokens: 003_EvvaLinData/src/Models/ContactPasswordToken.vb (R, EF model ContactPasswordToken)
@@ -1181,7 +1296,10 @@ CREATE TABLE IF NOT EXISTS `h_agents` (
 CREATE TABLE IF NOT EXISTS `h_commands` (
   `cmdID` INT NOT NULL DEFAULT 0,
   `Command` INT NOT NULL DEFAULT 0,
-  `ComputerID` INT NOT NULL DEFAULT 0
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  -- EF: MySQLDBContext maps Command.History (optional, Command the principal) as an independent
+  -- association, whose key column EF names Command_CmdID on the history table.
+  `Command_CmdID` INT NULL
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- h_computerstatsdaily: 001_MireVia/src/ucGraph.vb (R, 2 SQL refs in 1 files)
@@ -2183,31 +2301,14 @@ CREATE TABLE IF NOT EXISTS `outgoingemails` (
 -- passwords: 001_MireVia/src/Commands/Location/LocationDeleteCommand.vb (R/W, 23 SQL refs in 14 files, EF Password)
 CREATE TABLE IF NOT EXISTS `passwords` (
   `PasswordID` INT NOT NULL AUTO_INCREMENT,
-  `_` VARCHAR(255) NOT NULL DEFAULT '',
-  `admin` INT NOT NULL DEFAULT 0,
-  `alphanumeric` VARCHAR(255) NOT NULL DEFAULT '',
-  `be` VARCHAR(255) NOT NULL DEFAULT '',
-  `characters` VARCHAR(255) NOT NULL DEFAULT '',
   `ClientID` INT NOT NULL DEFAULT 0,
-  `comma` VARCHAR(255) NOT NULL DEFAULT '',
-  `community` VARCHAR(255) NOT NULL DEFAULT '',
-  `contain` VARCHAR(255) NOT NULL DEFAULT '',
-  `Example` VARCHAR(255) NOT NULL DEFAULT '',
   `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
   `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
   `LocationID` INT NOT NULL DEFAULT 0,
-  `must` VARCHAR(255) NOT NULL DEFAULT '',
-  `Notes` VARCHAR(255) NOT NULL DEFAULT '',
-  `only` VARCHAR(255) NOT NULL DEFAULT '',
+  `Notes` TEXT NULL,
+  `ExpireDate` DATETIME NULL,
   `Password` LONGBLOB NULL,
-  `private` VARCHAR(255) NOT NULL DEFAULT '',
-  `public` VARCHAR(255) NOT NULL DEFAULT '',
-  `separated` VARCHAR(255) NOT NULL DEFAULT '',
-  `should` VARCHAR(255) NOT NULL DEFAULT '',
-  `strings` VARCHAR(255) NOT NULL DEFAULT '',
-  `The` VARCHAR(255) NOT NULL DEFAULT '',
   `Title` VARCHAR(255) NOT NULL DEFAULT '',
-  `underscore` INT NOT NULL DEFAULT 0,
   `URL` VARCHAR(255) NOT NULL DEFAULT '',
   `Username` VARCHAR(255) NOT NULL DEFAULT '',
   PRIMARY KEY (`PasswordID`)
@@ -2215,30 +2316,41 @@ CREATE TABLE IF NOT EXISTS `passwords` (
 
 -- patchapprovalsettings: 001_MireVia/src/ViewModels/PatchManagerApprovalsViewModel.vb (R/W, 10 SQL refs in 5 files)
 CREATE TABLE IF NOT EXISTS `patchapprovalsettings` (
-  `Action` INT NOT NULL DEFAULT 0,
-  `Approval` VARCHAR(255) NOT NULL DEFAULT '',
-  `ApprovalPolicyID` INT NOT NULL DEFAULT 0,
-  `hotfixid` INT NOT NULL DEFAULT 0,
+  `hotfixid` VARCHAR(255) NOT NULL DEFAULT '',
   `os` VARCHAR(255) NOT NULL DEFAULT '',
+  `ApprovalPolicyID` INT NOT NULL DEFAULT 0,
+  `Approval` INT NOT NULL DEFAULT 0,
+  `Stage` INT NOT NULL DEFAULT 0,
+  `Action` INT NOT NULL DEFAULT 0,
+  `Version` VARCHAR(255) NOT NULL DEFAULT '',
   `setby` VARCHAR(255) NOT NULL DEFAULT '',
   `SetTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Stage` INT NOT NULL DEFAULT 0,
-  `Version` VARCHAR(255) NOT NULL DEFAULT ''
+  PRIMARY KEY (`hotfixid`, `os`, `ApprovalPolicyID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- patchgroupapprovalpolicies: 001_MireVia/src/ViewModels/PatchManagerGroupsViewModel.vb (R/W, 4 SQL refs in 3 files)
 CREATE TABLE IF NOT EXISTS `patchgroupapprovalpolicies` (
-  `approvalpolicyID` INT NOT NULL DEFAULT 0,
   `GroupID` INT NOT NULL DEFAULT 0,
-  `PolicyName` VARCHAR(255) NOT NULL DEFAULT ''
+  `approvalpolicyID` INT NOT NULL DEFAULT 0,
+  `ComputerLevelOverride` INT NOT NULL DEFAULT 0,
+  `GroupName` VARCHAR(255) NOT NULL DEFAULT '',
+  `PolicyName` VARCHAR(255) NOT NULL DEFAULT '',
+  `SetBy` VARCHAR(255) NOT NULL DEFAULT '',
+  `SetTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  PRIMARY KEY (`GroupID`, `approvalpolicyID`, `ComputerLevelOverride`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- patchgrouppolicies: 001_MireVia/src/ViewModels/PatchDashboardDevicesViewModel.6.vb (R/W, 2 SQL refs in 2 files)
 CREATE TABLE IF NOT EXISTS `patchgrouppolicies` (
-  `computerLeveloverride` VARCHAR(255) NOT NULL DEFAULT '',
   `GroupID` INT NOT NULL DEFAULT 0,
+  `computerLeveloverride` INT NOT NULL DEFAULT 0,
   `GroupName` VARCHAR(255) NOT NULL DEFAULT '',
-  `Membership` VARCHAR(255) NOT NULL DEFAULT ''
+  `Membership` INT NOT NULL DEFAULT 0,
+  `Priority` INT NOT NULL DEFAULT 0,
+  `InstallPolicy` INT NOT NULL DEFAULT -1,
+  `SoftwarePolicy` INT NOT NULL DEFAULT -1,
+  `RebootPolicy` INT NOT NULL DEFAULT -1,
+  PRIMARY KEY (`GroupID`, `computerLeveloverride`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- patchmanagersettings: 001_MireVia/src/PatchManagerSettingsRepository.vb (R/W, 3 SQL refs in 3 files)
@@ -2795,6 +2907,7 @@ CREATE TABLE IF NOT EXISTS `routers` (
 -- runningscripts: 001_MireVia/src/ucScriptManager.2.vb (R, 12 SQL refs in 7 files, EF RunningScript)
 CREATE TABLE IF NOT EXISTS `runningscripts` (
   `ThreadID` INT NOT NULL AUTO_INCREMENT,
+  `Step` INT NOT NULL DEFAULT 0,
   `ClientID` INT NOT NULL DEFAULT 0,
   `ClientScript` INT NOT NULL DEFAULT 0,
   `ComputerID` INT NOT NULL DEFAULT 0,
@@ -3468,7 +3581,8 @@ CREATE TABLE IF NOT EXISTS `usersec` (
 CREATE TABLE IF NOT EXISTS `usersettings` (
   `Name` VARCHAR(255) NOT NULL DEFAULT '',
   `UserID` INT NOT NULL DEFAULT 0,
-  `Value` INT NOT NULL DEFAULT 0,
+  -- numbers (GlobalTheme, ControlCenterDAL.vb) and "True"/"False" (ControlCenterREST.3.vb)
+  `Value` VARCHAR(255) NOT NULL DEFAULT '',
   PRIMARY KEY (`UserID`, `Name`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
@@ -3536,7 +3650,6 @@ ALTER TABLE `extrafielddata` ADD PRIMARY KEY (`ID`, `ExtraFieldID`);
 ALTER TABLE `remotepluginschedule` ADD PRIMARY KEY (`ScheduleGUID`);
 ALTER TABLE `probeconfig` ADD PRIMARY KEY (`ProbeID`);
 ALTER TABLE `patchmanagersettings` MODIFY `Value` VARCHAR(255) NOT NULL DEFAULT '', ADD PRIMARY KEY (`UserId`, `Name`);
-ALTER TABLE `patchgrouppolicies` ADD PRIMARY KEY (`GroupID`);
 ALTER TABLE `lt_newsusers` ADD PRIMARY KEY (`NewsID`, `UserID`);
 ALTER TABLE `lt_loadedoids` MODIFY `OID` VARCHAR(255) NOT NULL DEFAULT '', ADD PRIMARY KEY (`OID`);
 ALTER TABLE `hotfixgroups` ADD PRIMARY KEY (`HotFixID`, `GroupID`);
@@ -3587,3 +3700,32 @@ CREATE OR REPLACE VIEW `v_extradataclients` AS SELECT `ClientID` AS `clientid` F
 CREATE OR REPLACE VIEW `v_extradatalocations` AS SELECT `LocationID` AS `locationid` FROM `locations`;
 CREATE OR REPLACE VIEW `v_extradatanetdevice` AS SELECT `DeviceID` AS `id` FROM `networkdevices`;
 CREATE OR REPLACE VIEW `v_extradataprobe` AS SELECT `ComputerID` AS `computerid` FROM `computers`;
+-- 003 Access models V_PMComputerPatchingGroup / V_PMComputerLevelOverride (patch manager device
+-- view): the patching groups of each computer and the computer-level overrides, with the names of
+-- their install, software (third-party install) and reboot policies (-1 = none) and the number of
+-- approval policies set on them.
+CREATE OR REPLACE VIEW `v_pmcomputerpatchinggroups` AS
+  SELECT sgwc.`ComputerID`, pgp.`GroupID`, pgp.`GroupName`, pgp.`Priority`,
+         pgp.`InstallPolicy` AS `InstallPolicyID`, IFNULL(ip.`Name`, '') AS `InstallPolicy`,
+         pgp.`SoftwarePolicy` AS `SoftwarePolicyID`, IFNULL(sp.`Name`, '') AS `SoftwarePolicy`,
+         pgp.`RebootPolicy` AS `RebootPolicyID`, IFNULL(rp.`Name`, '') AS `RebootPolicy`,
+         (SELECT COUNT(*) FROM `patchgroupapprovalpolicies` pga
+           WHERE pga.`GroupID` = pgp.`GroupID` AND pga.`ComputerLevelOverride` = 0) AS `ApprovalPolicies`
+    FROM `patchgrouppolicies` pgp
+    JOIN `subgroupwchildren` sgwc ON sgwc.`GroupID` = pgp.`GroupID`
+    LEFT JOIN `installsoftwarepolicies` ip ON ip.`ID` = pgp.`InstallPolicy`
+    LEFT JOIN `installsoftwarepolicies` sp ON sp.`ID` = pgp.`SoftwarePolicy`
+    LEFT JOIN `rebootpolicies` rp ON rp.`ID` = pgp.`RebootPolicy`
+   WHERE pgp.`computerLeveloverride` = 0;
+CREATE OR REPLACE VIEW `v_pmcomputerleveloverrides` AS
+  SELECT pgp.`computerLeveloverride` AS `ComputerLevelOverride`, pgp.`GroupName`, pgp.`Priority`,
+         pgp.`InstallPolicy` AS `InstallPolicyID`, IFNULL(ip.`Name`, '') AS `InstallPolicy`,
+         pgp.`SoftwarePolicy` AS `SoftwarePolicyID`, IFNULL(sp.`Name`, '') AS `SoftwarePolicy`,
+         pgp.`RebootPolicy` AS `RebootPolicyID`, IFNULL(rp.`Name`, '') AS `RebootPolicy`,
+         (SELECT COUNT(*) FROM `patchgroupapprovalpolicies` pga
+           WHERE pga.`ComputerLevelOverride` = pgp.`computerLeveloverride`) AS `ApprovalPolicies`
+    FROM `patchgrouppolicies` pgp
+    LEFT JOIN `installsoftwarepolicies` ip ON ip.`ID` = pgp.`InstallPolicy`
+    LEFT JOIN `installsoftwarepolicies` sp ON sp.`ID` = pgp.`SoftwarePolicy`
+    LEFT JOIN `rebootpolicies` rp ON rp.`ID` = pgp.`RebootPolicy`
+   WHERE pgp.`computerLeveloverride` <> 0;

@@ -617,7 +617,7 @@ Partial Public Class LabListView
     End Sub
 
     '<S-547: Context menu - autofit column (#9>)
-    Private Sub mnuBestFit_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub mnuBestFit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuBestFit.Click
         ' The width grows to the widest cell but is capped at 300. Example: current 80 and
         ' widest cell 150 give 150, and a widest cell of 400 gives 300. A current width over
         ' 300 is also cut to 300. Rows without this subitem are skipped.
@@ -637,7 +637,7 @@ Partial Public Class LabListView
         lstMain.Columns(CInt(cmsColumnMenu.Tag)).Tag = (CInt(lstMain.Columns(CInt(cmsColumnMenu.Tag)).Tag)) And 126
     End Sub
 
-    Private Sub mnuAlignLeft_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub mnuAlignLeft_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuAlignLeft.Click
         If cmsColumnMenu.Tag Is Nothing Then Return
 
         lstMain.Columns(CInt(cmsColumnMenu.Tag)).TextAlign = HorizontalAlignment.Left

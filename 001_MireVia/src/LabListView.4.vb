@@ -27,13 +27,13 @@ Partial Public Class LabListView
     Private oy As Boolean
 #End Region
 
-    Private Sub mnuAlignCenter_Click(sender As Object, e As EventArgs)
+    Private Sub mnuAlignCenter_Click(sender As Object, e As EventArgs) Handles mnuAlignCenter.Click
         If cmsColumnMenu.Tag Is Nothing Then Return
         lstMain.Columns(CType(cmsColumnMenu.Tag, Integer)).TextAlign = HorizontalAlignment.Center
         lstMain.Columns(CType(cmsColumnMenu.Tag, Integer)).Tag = CInt(lstMain.Columns(CType(cmsColumnMenu.Tag, Integer)).Tag) And 125
     End Sub
 
-    Private Sub mnuAlignRight_Click(sender As Object, e As EventArgs)
+    Private Sub mnuAlignRight_Click(sender As Object, e As EventArgs) Handles mnuAlignRight.Click
         If cmsColumnMenu.Tag Is Nothing Then Return
         lstMain.Columns(CType(cmsColumnMenu.Tag, Integer)).TextAlign = HorizontalAlignment.Right
         lstMain.Columns(CType(cmsColumnMenu.Tag, Integer)).Tag = CInt(lstMain.Columns(CType(cmsColumnMenu.Tag, Integer)).Tag) And 125
@@ -56,7 +56,7 @@ Partial Public Class LabListView
         End With
     End Sub
 
-    Private Sub mnuRemoveColumn_Click(sender As Object, e As EventArgs)
+    Private Sub mnuRemoveColumn_Click(sender As Object, e As EventArgs) Handles mnuRemoveColumn.Click
         If cmsColumnMenu.Tag Is Nothing Then Return
         Dim col As ToolStripMenuItem
         For Each col In mnuFieldChooser.DropDownItems
@@ -136,7 +136,7 @@ Partial Public Class LabListView
         ch = Nothing
     End Sub
 
-    Private Sub mnuSortAssending_Click(sender As Object, e As EventArgs)
+    Private Sub mnuSortAssending_Click(sender As Object, e As EventArgs) Handles mnuSortAssending.Click
         modTips.ShowTipToUser("DataViewSort", "When sorting a dataview the group by is used first and may appear that the sort is not working correctly. " &
                               "Remove the grouping to make the sort work as expected.")
         If cmsColumnMenu.Tag Is Nothing Then Return
@@ -157,7 +157,7 @@ Partial Public Class LabListView
         RefreshList()
     End Sub
 
-    Private Sub mnuSortDescending_Click(sender As Object, e As EventArgs)
+    Private Sub mnuSortDescending_Click(sender As Object, e As EventArgs) Handles mnuSortDescending.Click
         modTips.ShowTipToUser("DataViewSort", "When sorting a dataview the group by is used first and may appear that the sort is not working correctly. " &
                               "Remove the grouping to make the sort work as expected.")
         If cmsColumnMenu.Tag Is Nothing Then Return
@@ -178,7 +178,7 @@ Partial Public Class LabListView
         RefreshList()
     End Sub
 
-    Private Sub mnuDisableSorting_Click(sender As Object, e As EventArgs)
+    Private Sub mnuDisableSorting_Click(sender As Object, e As EventArgs) Handles mnuDisableSorting.Click
         Me.RemoveSortIndicator(sender, e)
         m_SortOrder = 1
         m_OrderColumnID = - 1
@@ -187,11 +187,11 @@ Partial Public Class LabListView
         RefreshList()
     End Sub
 
-    Private Sub mnuRefreshColumn_Click(sender As Object, e As EventArgs)
+    Private Sub mnuRefreshColumn_Click(sender As Object, e As EventArgs) Handles mnuRefreshColumn.Click
         Me.RefreshList()
     End Sub
 
-    Private Sub mnuRemoveGrouping_Click(sender As Object, e As EventArgs)
+    Private Sub mnuRemoveGrouping_Click(sender As Object, e As EventArgs) Handles mnuRemoveGrouping.Click
         Dim ts As ToolStripMenuItem
         For Each ts In mnuGroupBy.DropDownItems
             ts.Checked = False
@@ -263,7 +263,7 @@ Partial Public Class LabListView
         End If
     End Sub
 
-    Private Sub btnFilter_ButtonClick(sender As Object, e As EventArgs)
+    Private Sub btnFilter_ButtonClick(sender As Object, e As EventArgs) Handles btnFilter.ButtonClick
         '' Toggle The Filter State.  Different Than The Filter ON/OFF Which Runs The Sub Just Prior To This
         If btnFilter.Text = "No Filter" Then
             btnFilter.Text = "Filtered"
@@ -287,7 +287,7 @@ Partial Public Class LabListView
         If TypeOf CType(sender, ToolStripItem).OwnerItem Is ToolStripMenuItem Then CType(CType(sender, ToolStripItem).OwnerItem, ToolStripMenuItem).Checked = False
     End Sub
 
-    Public Sub ucLabListView_RefreshListComplete(sender As Object, e As EventArgs)
+    Public Sub ucLabListView_RefreshListComplete(sender As Object, e As EventArgs) Handles Me.RefreshListComplete
         '' Run if not left panel calls populate
         If lstMain.Items.Count = 0 Then
             m_ListHeight = 25
@@ -451,7 +451,7 @@ Partial Public Class LabListView
         modUtil.OpenHelp(Me.Name)
     End Sub
 
-    Private Sub btnSearch_Click(sender As Object, e As EventArgs)
+    Private Sub btnSearch_Click(sender As Object, e As EventArgs) Handles btnSearch.Click
         If txtSearch.Text.Length > 0 Then
             '' Refresh The List As We Need To Run The SQL With The WHERE Bit.
             m_PageNo = 1
@@ -534,7 +534,7 @@ Partial Public Class LabListView
         Return SearchText
     End Function
 
-    Private Sub btnResetFilter_Click(sender As Object, e As EventArgs)
+    Private Sub btnResetFilter_Click(sender As Object, e As EventArgs) Handles btnResetFilter.Click
         For Each tsc As ToolStripItem In tsFilter.Items
             If TypeOf tsc Is ToolStripComboBox Then
                 '' Ignore Phantom Controls

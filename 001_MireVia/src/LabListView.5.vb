@@ -22,7 +22,7 @@ Partial Public Class LabListView
         setFilter(CType(sender, ToolStripComboBox), Nothing)
         Filter_Leave(DirectCast(sender, ToolStripComboBox), Nothing)
     End Sub
-    Private Sub txtPageSize_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub txtPageSize_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtPageSize.KeyDown
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Return Then
             txtPageSize_LostFocus(sender, Nothing)
             txtSearch.Focus()
@@ -32,7 +32,7 @@ Partial Public Class LabListView
         End If
 
     End Sub
-    Private Sub txtPageSize_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub txtPageSize_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtPageSize.KeyPress
         ' Only digits and control keys such as Backspace get through. Pasted text is checked again
         ' on leaving the box.
         If Not (Char.IsDigit(e.KeyChar) Or Char.IsControl(e.KeyChar)) Then
@@ -40,7 +40,7 @@ Partial Public Class LabListView
         End If
 
     End Sub
-    Private Sub txtPageSize_LostFocus(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub txtPageSize_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles txtPageSize.LostFocus
         ' A new size applies only when it is above 1 and then returns to page 1, so the worker
         ' recounts pages.
         If IsNumeric(txtPageSize.Text) AndAlso m_PageSize > 0 AndAlso m_PageSize <> CType(txtPageSize.Text, Integer) Then
@@ -57,7 +57,7 @@ Partial Public Class LabListView
         End If
 
     End Sub
-    Private Sub txtPageNumber_LostFocus(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub txtPageNumber_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles txtPageNumber.LostFocus
         ' Numbers below 1 show 1, and numbers past the page count show the last page number.
         If IsNumeric(txtPageNumber.Text) AndAlso m_PageNo > 0 AndAlso m_PageNo <> CType(txtPageNumber.Text, Integer) Then
             If CType(txtPageNumber.Text, Integer) < 1 Then
@@ -74,7 +74,7 @@ Partial Public Class LabListView
         End If
 
     End Sub
-    Private Sub txtPageNumber_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub txtPageNumber_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtPageNumber.KeyDown
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Return Then
             txtPageNumber_LostFocus(sender, Nothing)
             Me.txtSearch.Focus()
@@ -83,20 +83,20 @@ Partial Public Class LabListView
         End If
 
     End Sub
-    Private Sub txtPageNumber_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub txtPageNumber_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtPageNumber.KeyPress
         If Not (Char.IsDigit(e.KeyChar) Or Char.IsControl(e.KeyChar)) Then
             e.Handled = True
 
         End If
 
     End Sub
-    Private Sub btnPagePrevious_Click(sender As Object, e As EventArgs)
+    Private Sub btnPagePrevious_Click(sender As Object, e As EventArgs) Handles btnPagePrevious.Click
         If m_PageNo > 1 Then
             m_PageNo = m_PageNo - 1
             RefreshList()
         End If
     End Sub
-    Private Sub btnPageNext_Click(sender As Object, e As EventArgs)
+    Private Sub btnPageNext_Click(sender As Object, e As EventArgs) Handles btnPageNext.Click
         If m_PageNo < m_PageCount Then
             m_PageNo = m_PageNo + 1
             RefreshList()
@@ -322,17 +322,17 @@ Partial Public Class LabListView
 
 #Region " Event Handlers "
 
-    Private Sub tsbRefresh_Click(sender As Object, e As EventArgs)
+    Private Sub tsbRefresh_Click(sender As Object, e As EventArgs) Handles tsbRefresh.Click
         RefreshList()
     End Sub
-    Private Sub mnuEnableAutoRefresh_CheckStateChanged(sender As Object, e As EventArgs)
+    Private Sub mnuEnableAutoRefresh_CheckStateChanged(sender As Object, e As EventArgs) Handles mnuEnableAutoRefresh.CheckStateChanged
         If mnuEnableAutoRefresh.Checked = True Then
             tmrRefresh.Enabled = True
         Else
             tmrRefresh.Enabled = False
         End If
     End Sub
-    Private Sub mnuEnableAutoRefresh_Click(sender As Object, e As EventArgs)
+    Private Sub mnuEnableAutoRefresh_Click(sender As Object, e As EventArgs) Handles mnuEnableAutoRefresh.Click
         mnuEnableAutoRefresh.Checked = Not mnuEnableAutoRefresh.Checked
         m_AutoRefresh = mnuEnableAutoRefresh.Checked
     End Sub
@@ -341,7 +341,7 @@ Partial Public Class LabListView
     ''' oz counts ticks. For indexes 0 to 3 a refresh comes every index + 1 ticks, for index 4 every
     ''' 11 ticks and for index 5 every 21. Any other index never refreshes.
     ''' </summary>
-    Private Sub tmrRefresh_Tick(sender As Object, e As EventArgs)
+    Private Sub tmrRefresh_Tick(sender As Object, e As EventArgs) Handles tmrRefresh.Tick
         Select Case cbxRefreshTime.SelectedIndex
             Case 0, 1, 2, 3
                 If oz > cbxRefreshTime.SelectedIndex Then
@@ -367,7 +367,7 @@ Partial Public Class LabListView
     End Sub
 
 #Region " BGW "
-    Private Sub bgwRefreshList_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub bgwRefreshList_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwRefreshList.DoWork
         Try
             ' Result is cleared first, so a failed query returns Nothing instead of a partial
             ' array.
@@ -421,7 +421,7 @@ Partial Public Class LabListView
     End Sub
 #End Region
 
-    Private Sub txtSearch_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub txtSearch_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtSearch.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter, Keys.Return
                 e.SuppressKeyPress = True
@@ -433,29 +433,29 @@ Partial Public Class LabListView
                 End If
         End Select
     End Sub
-    Private Sub WildCardSearchToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub WildCardSearchToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles WildCardSearchToolStripMenuItem.Click
         WildCardSearchToolStripMenuItem.Checked = Not WildCardSearchToolStripMenuItem.Checked
         m_WildSearch = WildCardSearchToolStripMenuItem.Checked
     End Sub
-    Private Sub SearchVisibleColumnsToolStripMenuItem_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub SearchVisibleColumnsToolStripMenuItem_CheckedChanged(sender As Object, e As EventArgs) Handles SearchVisibleColumnsToolStripMenuItem.Click
         SearchVisibleColumnsToolStripMenuItem.Checked = Not SearchVisibleColumnsToolStripMenuItem.Checked
         m_SearchAll = SearchVisibleColumnsToolStripMenuItem.Checked
     End Sub
-    Private Sub ClearSearchToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ClearSearchToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ClearSearchToolStripMenuItem.Click
         ClearSearchToolStripMenuItem.Checked = Not ClearSearchToolStripMenuItem.Checked
         m_ClearSearch = ClearSearchToolStripMenuItem.Checked
     End Sub
-    Private Sub SaveSettingsOnExitToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub SaveSettingsOnExitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SaveSettingsOnExitToolStripMenuItem.Click
         SaveSettingsOnExitToolStripMenuItem.Checked = Not SaveSettingsOnExitToolStripMenuItem.Checked
         m_SaveSearch = SaveSettingsOnExitToolStripMenuItem.Checked
     End Sub
-    Private Sub RestoreDefaultSettingsToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub RestoreDefaultSettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RestoreDefaultSettingsToolStripMenuItem.Click
         RestoreDefaultSettingsToolStripMenuItem.Checked = Not RestoreDefaultSettingsToolStripMenuItem.Checked
         m_RestoreDefault = RestoreDefaultSettingsToolStripMenuItem.Checked
     End Sub
 
 
-    Private Sub mnuPerformSearch_Click(sender As Object, e As EventArgs)
+    Private Sub mnuPerformSearch_Click(sender As Object, e As EventArgs) Handles mnuPerformSearch.Click
         If objFrmMain Is Nothing Then
             Exit Sub
         End If
@@ -463,13 +463,13 @@ Partial Public Class LabListView
             objFrmMain.OpenWindow_Search(lstMain.SelectedItems(0).SubItems(m_ActiveColumnIndex).Text)
         End If
     End Sub
-    Private Sub mnuExportAllExcel_Click(sender As Object, e As EventArgs)
+    Private Sub mnuExportAllExcel_Click(sender As Object, e As EventArgs) Handles mnuExportAllExcel.Click
         Try
             modDBaseHelper.SaveAsExcel(BuildSQL, "", m_objdb, False)
         Catch
         End Try
     End Sub
-    Private Sub ExportToExcelToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ExportToExcelToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExportToExcelToolStripMenuItem.Click
         Try
             Dim printClass As New clsPrintListView()
             printClass.Printer = objConfig.Printer
@@ -483,7 +483,7 @@ Partial Public Class LabListView
     ''' Copies the clicked column's cell from each selected row, separated by single spaces. Nothing
     ''' is copied when no cell was hit.
     ''' </summary>
-    Private Sub CopyTextToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub CopyTextToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopyTextToolStripMenuItem.Click
         If m_ActiveColumnIndex > -1 Then
             Dim str As String = ""
             For Each item As ListViewItem In lstMain.SelectedItems
@@ -495,7 +495,7 @@ Partial Public Class LabListView
             Clipboard.SetDataObject(str, True)
         End If
     End Sub
-    Private Sub CopyRowToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub CopyRowToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopyRowToolStripMenuItem.Click
         If lstMain.SelectedItems.Count > 0 Then
             Dim str As String = ""
             Dim item2 As Integer = 0
@@ -522,7 +522,7 @@ Partial Public Class LabListView
         End If
 
     End Sub
-    Private Sub PrintSelectedListToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub PrintSelectedListToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PrintSelectedListToolStripMenuItem.Click
         Try
             Dim aListClass As ListView
             Dim printClass As clsPrintListView
@@ -544,7 +544,7 @@ Partial Public Class LabListView
         End Try
 
     End Sub
-    Private Sub lstMain_ColumnClick(ByVal sender As Object, ByVal e As ColumnClickEventArgs)
+    Private Sub lstMain_ColumnClick(ByVal sender As Object, ByVal e As ColumnClickEventArgs) Handles lstMain.ColumnClick
         ' The clicked column index is stored in the menu's Tag before the sort handlers run.
         cmsColumnMenu.Tag = e.Column
 
@@ -559,7 +559,7 @@ Partial Public Class LabListView
     ''' The rebuild is deferred with BeginInvoke so it runs after the list applies the new column
     ''' order or width. It is skipped while loading.
     ''' </summary>
-    Private Sub lstMain_ColumnReordered(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnReorderedEventArgs)
+    Private Sub lstMain_ColumnReordered(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnReorderedEventArgs) Handles lstMain.ColumnReordered
         If m_Loading = False Then
             Me.BeginInvoke(New MethodInvoker(AddressOf BuildFilterBar))
         End If
@@ -571,7 +571,7 @@ Partial Public Class LabListView
         End If
         System.Console.WriteLine("columnchanged")
     End Sub
-    Private Sub lstMain_DoubleClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lstMain_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles lstMain.DoubleClick
         If lstMain.SelectedItems.Count < 1 Then
             Exit Sub
         End If
@@ -631,10 +631,10 @@ Partial Public Class LabListView
         End If
         Return m_Where
     End Function
-    Private Sub lstMain_GotFocus(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lstMain_GotFocus(ByVal sender As Object, ByVal e As EventArgs) Handles lstMain.GotFocus
         pnlMain.ScrollControlIntoView(tsFilter)
     End Sub
-    Private Sub lstMain_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub lstMain_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles lstMain.MouseDown
         Dim hti As ListViewHitTestInfo = lstMain.HitTest(e.Location)
         If hti.Item IsNot Nothing Then
             ' IndexOf gives -1 when the click is not on a sub-item, which turns off cell copy.
@@ -642,7 +642,7 @@ Partial Public Class LabListView
         End If
         hti = Nothing
     End Sub
-    Private Sub lstMain_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub lstMain_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles lstMain.MouseUp
         Select Case e.Button
             ' The mouse back and forward buttons page through the results.
             Case Windows.Forms.MouseButtons.XButton1
@@ -651,7 +651,7 @@ Partial Public Class LabListView
                 btnPageNext.PerformClick()
         End Select
     End Sub
-    Private Sub lstMain_MouseWheel(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub lstMain_MouseWheel(ByVal sender As Object, ByVal e As MouseEventArgs) Handles lstMain.MouseWheel
         If e.Delta > 0 Then
             ' The outer panel scrolls 18 pixels per wheel step, clamped between 0 and Maximum.
             If pnlMain.VerticalScroll.Value < 18 Then
@@ -669,7 +669,7 @@ Partial Public Class LabListView
         End If
 
     End Sub
-    Private Sub lstMain_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lstMain_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lstMain.SelectedIndexChanged
         ' Actions are enabled only while a row is selected.
         btnActions.Enabled = If(lstMain.SelectedItems.Count > 0, True, False)
         tsListActions.Enabled = If(lstMain.SelectedItems.Count > 0, True, False)

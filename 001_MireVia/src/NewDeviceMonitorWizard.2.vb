@@ -83,7 +83,7 @@ Partial Public Class NewDeviceMonitorWizard
     ''' Has no Handles clause, so it runs only if attached with AddHandler. Valid is set first so
     ''' backward moves always pass.
     ''' </summary>
-    Private Sub NameAndSummaryPage_PageValidating(ByVal sender As Object, ByVal e As DevExpress.XtraWizard.WizardPageValidatingEventArgs)
+    Private Sub NameAndSummaryPage_PageValidating(ByVal sender As Object, ByVal e As DevExpress.XtraWizard.WizardPageValidatingEventArgs) Handles NameAndSummaryPage.PageValidating
         e.Valid = True
         If e.Direction = DevExpress.XtraWizard.Direction.Forward Then
             If MonitorNameTextbox.Text = "" Then
@@ -135,7 +135,7 @@ Partial Public Class NewDeviceMonitorWizard
     ''' Has no Handles clause, so it runs only if attached. The empty Catch swallows every error,
     ''' including a missing ActiveControl.
     ''' </summary>
-    Private Sub NewDeviceMonitorWizard_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub NewDeviceMonitorWizard_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         Try
             Select Case e.KeyCode
                 Case Keys.F1
@@ -166,7 +166,7 @@ Partial Public Class NewDeviceMonitorWizard
     End Sub
 #End Region
 
-    Private Sub NewDeviceMonitorWizard_Load(sender As Object, e As EventArgs)
+    Private Sub NewDeviceMonitorWizard_Load(sender As Object, e As EventArgs) Handles Me.Load
         WizardControl1.UseAcceptButton = False
         WizardControl1.UseCancelButton = False
 

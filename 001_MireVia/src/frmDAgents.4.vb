@@ -324,7 +324,7 @@ Partial Public Class frmDAgents
         Return returnVal
     End Function
 
-    Private Sub Form_TextChanged(sender As Object, e As EventArgs) Handles txtDataOUT.TextChanged, txtDataIN.TextChanged, cbxAlertStyle.TextChanged, cbxComparor.SelectedIndexChanged, cbxComparor.TextChanged, cbxComputers.TextChanged, chkNot.CheckedChanged, cbxLocations.TextChanged, cbxClients.TextChanged, lstGroups.SelectedIndexChanged, txtWhere.TextChanged, txtWhat.TextChanged, txtIDField.TextChanged,
+    Private Sub Form_TextChanged(sender As Object, e As EventArgs) Handles txtName.TextChanged, chkReverseQuery.CheckedChanged, dtpNextRunTime.ValueChanged, txtDataOUT.TextChanged, txtDataIN.TextChanged, cbxAlertStyle.TextChanged, cbxComparor.SelectedIndexChanged, cbxComparor.TextChanged, cbxComputers.TextChanged, chkNot.CheckedChanged, cbxLocations.TextChanged, cbxClients.TextChanged, lstGroups.SelectedIndexChanged, txtWhere.TextChanged, txtWhat.TextChanged, txtIDField.TextChanged,
         AlertTemplateSelector.AlertTemplateChanged, txtAlertMessageFailure.TextChanged, txtAlertMessage.TextChanged, txtSubjectSuccess.TextChanged, txtSubjectFailure.TextChanged
         If mLoading Then Exit Sub
         Try

@@ -26,7 +26,7 @@ Partial Public Class frmDAgents
     Friend WithEvents Panel10 As System.Windows.Forms.Panel
     Friend WithEvents btnRefresh As System.Windows.Forms.Button
     Friend WithEvents Panel12 As System.Windows.Forms.Panel
-    Friend WithEvents lstStatus As EvvaLin.Interfaces.ILabListView
+    Friend WithEvents lstStatus As MireVia.LabListView
     Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
     Friend WithEvents Splitter2 As System.Windows.Forms.Splitter
     Friend WithEvents lblSendFailAfterSuccess As System.Windows.Forms.Label

@@ -522,7 +522,7 @@ Partial Public Class frmGroup
 
     End Sub
 
-    Private Sub CompRemoteMonitorDuplicateMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CompRemoteMonitorDuplicateMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompRemoteMonitorDuplicateMenuItem.Click
         ' An error stops the remaining copies without a message. Copies already inserted stay.
         Try
             ' Permission is checked before anything is copied.

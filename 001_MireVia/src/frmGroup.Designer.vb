@@ -4,7 +4,7 @@ Partial Class frmGroup
     Friend WithEvents MaintenanceWindowSelector As ucMaintenanceWindowSelector
     Friend WithEvents RemoteAlertTemplate As ucAlertTemplateSelector
     Friend WithEvents InternalAlertTemplate As ucAlertTemplateSelector
-    Friend WithEvents lstHotFixes As EvvaLin.Interfaces.ILabListView
+    Friend WithEvents lstHotFixes As MireVia.LabListView
     Friend WithEvents UcStatus1 As ucStatus
     Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
     Friend WithEvents txtNotes As System.Windows.Forms.TextBox

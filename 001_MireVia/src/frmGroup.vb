@@ -71,11 +71,11 @@ Partial Public Class frmGroup
     Friend WithEvents GroupContactScheduledScripts As MireVia.GroupScheduledScripts
     Friend WithEvents PermsEdit As MireVia.PermissionsDetailEdit
     Friend WithEvents tpgComputersMembers As System.Windows.Forms.TabPage
-    Friend WithEvents ComputersListView As IxbeDor.LabListView
+    Friend WithEvents ComputersListView As MireVia.LabListView
     Friend WithEvents tpgNetworkDevicesMembers As System.Windows.Forms.TabPage
-    Friend WithEvents NetworkDevicesListView As IxbeDor.LabListView
+    Friend WithEvents NetworkDevicesListView As MireVia.LabListView
     Friend WithEvents tpgContactsMembers As System.Windows.Forms.TabPage
-    Friend WithEvents ContactsListView As IxbeDor.LabListView
+    Friend WithEvents ContactsListView As MireVia.LabListView
     Friend WithEvents tpgManagedServices As System.Windows.Forms.TabPage
     Friend WithEvents GroupManagedServicesControl As MireVia.GroupManagedServicesControl
     Friend WithEvents RemoteMonitorDetailsTableLayoutPanel As System.Windows.Forms.TableLayoutPanel

@@ -454,7 +454,7 @@ Partial Public Class frmMain
         Me.mnuReports.MenuItems.Add("Report Manager", AddressOf MenuHandler)
         Me.mnuReports.MenuItems.Add("Delete Report", AddressOf MenuHandler)
         ' The Clients menu is routed by its localized text and its items by their lower-case text.
-        Me.mnuClients.Text = Me.FormLocalizer.GetString("Global.Clients")
+        Me.mnuClients.Text = EvvaLin.Interfaces.Localization.FormLocalizer.GetString("Global.Clients")
         Me.mnuClients.MenuItems.Add("Add New Client", AddressOf MenuHandler)
         Me.mnuClients.MenuItems.Add("Modify Client", AddressOf MenuHandler)
         Me.mnuClients.MenuItems.Add("Delete Client", AddressOf MenuHandler)

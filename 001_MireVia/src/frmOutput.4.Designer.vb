@@ -47,15 +47,15 @@ Partial Class frmOutput
     Friend WithEvents Label27 As System.Windows.Forms.Label
     Friend WithEvents TAppagesLogs As System.Windows.Forms.TabControl
     Friend WithEvents tabLogApplication As System.Windows.Forms.TabPage
-    Friend WithEvents llvApplicationLog As EvvaLin.Interfaces.LabListView
+    Friend WithEvents llvApplicationLog As MireVia.LabListView
     Friend WithEvents tabLogSecurity As System.Windows.Forms.TabPage
-    Friend WithEvents llvSecurityLog As EvvaLin.Interfaces.LabListView
+    Friend WithEvents llvSecurityLog As MireVia.LabListView
     Friend WithEvents tabLogSystem As System.Windows.Forms.TabPage
-    Friend WithEvents llvSystemLog As EvvaLin.Interfaces.LabListView
+    Friend WithEvents llvSystemLog As MireVia.LabListView
     Friend WithEvents tablogother As System.Windows.Forms.TabPage
-    Friend WithEvents llvOtherLogs As EvvaLin.Interfaces.LabListView
+    Friend WithEvents llvOtherLogs As MireVia.LabListView
     Friend WithEvents tabLogUpdate As System.Windows.Forms.TabPage
-    Friend WithEvents llvWUpdateLog As EvvaLin.Interfaces.LabListView
+    Friend WithEvents llvWUpdateLog As MireVia.LabListView
     Friend WithEvents Splitter20 As System.Windows.Forms.Splitter
     Friend WithEvents ProbeAlertTemplateSelector As MireVia.ucAlertTemplateSelector
     Friend WithEvents Panel40 As System.Windows.Forms.Panel
@@ -65,7 +65,7 @@ Partial Class frmOutput
     Friend WithEvents Label32 As System.Windows.Forms.Label
     Friend WithEvents Label39 As System.Windows.Forms.Label
     Friend WithEvents Label40 As System.Windows.Forms.Label
-    Friend WithEvents llvSyslogLog As EvvaLin.Interfaces.LabListView
+    Friend WithEvents llvSyslogLog As MireVia.LabListView
     Friend WithEvents Splitter36 As System.Windows.Forms.Splitter
     Friend WithEvents txtSyslogLogEvtDescription As System.Windows.Forms.TextBox
     Friend WithEvents txtEvtDescription As System.Windows.Forms.TextBox
@@ -74,8 +74,8 @@ Partial Class frmOutput
     Friend WithEvents ucTelnet As MireVia.ucTelnetConsole
     Friend WithEvents txtProbeCommunityStringsGet As System.Windows.Forms.TextBox
     Friend WithEvents Label114 As System.Windows.Forms.Label
-    Friend WithEvents lstHotFixes As EvvaLin.Interfaces.LabListView
-    Friend WithEvents lstSoftware As EvvaLin.Interfaces.LabListView
+    Friend WithEvents lstHotFixes As MireVia.LabListView
+    Friend WithEvents lstSoftware As MireVia.LabListView
     Friend WithEvents objTickets As MireVia.ucTicketsList
     Friend WithEvents gbxAlerts As System.Windows.Forms.GroupBox
     Friend WithEvents pnlAlerts As System.Windows.Forms.Panel

@@ -23,7 +23,7 @@ Partial Class frmScriptLog
     Friend WithEvents ToolBarButton1 As System.Windows.Forms.ToolBarButton
     Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
     Friend WithEvents txtDescription As System.Windows.Forms.TextBox
-    Friend WithEvents llvLogs As EvvaLin.Controls.ListView.LabListView
+    Friend WithEvents llvLogs As MireVia.LabListView
     Friend WithEvents txtEditField As System.Windows.Forms.TextBox
 
     'NOTE: The following procedure is required by the Windows Form Designer
@@ -37,7 +37,7 @@ Partial Class frmScriptLog
     Me.ToolBar1 = New System.Windows.Forms.ToolBar()
     Me.ToolBarButton1 = New System.Windows.Forms.ToolBarButton()
     Me.Panel2 = New System.Windows.Forms.Panel()
-    Me.llvLogs = New EvvaLin.Controls.ListView.LabListView()
+    Me.llvLogs = New MireVia.LabListView()
     Me.Splitter1 = New System.Windows.Forms.Splitter()
     Me.txtDescription = New System.Windows.Forms.TextBox()
     Me.txtEditField = New System.Windows.Forms.TextBox()

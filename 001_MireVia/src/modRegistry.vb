@@ -51,4 +51,13 @@ Module modRegistry
             End If
         End Using
     End Sub
+    ''' <summary>
+    ''' Replaces each registry reference "@HIVE\path:name@" in a command line with the value
+    ''' (RegRead).
+    ''' </summary>
+    Public Function RegReplace(text As String) As String
+        If String.IsNullOrEmpty(text) Then Return If(text, "")
+        Return System.Text.RegularExpressions.Regex.Replace(text, "@((HKLM|HKCU|HKCR|HKU|HKEY_[A-Z_]+)\\[^@:]*:[^@]*)@",
+                                                            Function(m) RegRead(m.Groups(1).Value), System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+    End Function
 End Module

@@ -120,6 +120,11 @@ Partial Module modUtil
 
 #Region "Time"
     ''' <summary>
+    ''' computer id -> user logged on there (with ":" when its tray runs), from the heartbeats.
+    ''' </summary>
+    Public LoggedOnUsers As Hashtable = Hashtable.Synchronized(New Hashtable)
+
+    ''' <summary>
     ''' Now, in server time when serverTime (the offset is measured at sign-in).
     ''' </summary>
     Public Function LTNow(serverTime As Boolean) As Date
@@ -141,7 +146,7 @@ Partial Module modUtil
     ''' <summary>
     ''' Measures the difference between the server's clock and this one (gTZOffset, seconds).
     ''' </summary>
-    Public Sub MeasureServerTimeOffset(objdb As db)
+    Public Sub CalcTimeOffset(objdb As db)
         Dim serverNow As String = objdb.GetValue("SELECT DATE_FORMAT(NOW(),'%Y-%m-%d %H:%i:%s')", "", False)
         Dim d As Date
         If Date.TryParse(serverNow, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then

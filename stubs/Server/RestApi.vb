@@ -8,6 +8,8 @@
 '   DELETE {resource}/{id}          deletes the row
 '   DELETE groups/{g}/{computers|contacts|networkdevices}/{id}   ends a group membership
 '   GET/DELETE locations/{id}/probeconfiguration
+'   GET    users/{id}/avatar
+'   GET    computers/{id}/roledefinitions
 ' The rows are those of the database, read and written with the same tables the direct (SQL)
 ' path of the Control Center uses (ControlCenterDAL*.vb).
 Imports System.Collections.Concurrent
@@ -109,6 +111,22 @@ Public Class RestApi
             End If
             Dim rows As JArray = ReadRows(connection, "SELECT `ProbeConfigurationID`, `LocationID` FROM `probeconfiguration` WHERE `LocationID` = @id", {New MySqlParameter("@id", segments(1))})
             Return Tuple.Create(200, If(rows.Count = 0, JValue.CreateNull(), rows(0)))
+        End If
+
+        ' computers/{id}/roledefinitions: the roles detected on a computer (GET, with a condition).
+        If segments.Length = 3 AndAlso segments(0).Equals("computers", StringComparison.OrdinalIgnoreCase) AndAlso segments(2).Equals("roledefinitions", StringComparison.OrdinalIgnoreCase) AndAlso method = "GET" Then
+            Dim roles As RestResource = _resources("computerroledefinitions")
+            LoadColumns(connection, roles)
+            Dim total As Integer
+            Dim items As JArray = List(connection, roles, query, "t.ComputerID = @id", New MySqlParameter("@id", segments(1)), total)
+            response.AddHeader("total-count", total.ToString())
+            Return Tuple.Create(200, CType(items, JToken))
+        End If
+
+        ' users/{id}/avatar: the picture of a user from the file library, as ControlCenterDAL.GetUserAvatar reads it.
+        If segments.Length = 3 AndAlso segments(0).Equals("users", StringComparison.OrdinalIgnoreCase) AndAlso segments(2).Equals("avatar", StringComparison.OrdinalIgnoreCase) AndAlso method = "GET" Then
+            Dim rows As JArray = ReadRows(connection, "SELECT DISTINCT `FileId` AS `Id`, @id AS `UserId`, `FileData` FROM `filelibrary` WHERE `FileType` = 'UserProfileImage' AND `FileId` = (SELECT `ImageId` FROM `users` WHERE `UserId` = @id)", {New MySqlParameter("@id", segments(1))})
+            Return If(rows.Count = 0, Nothing, Tuple.Create(200, rows(0)))
         End If
 
         Dim resource As RestResource = Nothing

@@ -99,7 +99,9 @@ Public Class RestResource
                    "Id=t.SensID;SearchFolder.Id=t.FolderID:FolderID;SearchFolder.Name=f.Name"),
             Define("searchfolders", "searchfolders", "", "FolderID", "Id=t.FolderID"),
             Define("remoteagentschedules", "schedules", "", "ScheduleID", "Id=t.ScheduleID"),
-            Define("remoteagenttemplates", "templates", "", "TemplateID", "Id=t.TemplateID")
+            Define("remoteagenttemplates", "templates", "", "TemplateID", "Id=t.TemplateID"),
+            Define("computerroledefinitions", "computerroledefinitions", "LEFT JOIN `roledefinitions` rd ON rd.RoleDefinitionId = t.RoleDefinitionId ", Nothing,
+                   "Id=t.RoleDefinitionId;ComputerId=t.ComputerID;RoleDefinition.Id=rd.RoleDefinitionId;RoleDefinition.RoleName=rd.RoleName;RoleDefinition.RoleType=rd.RoleType")
         }
         ' RestRepository(Of Search) names its resource "searchs".
         Dim searchs As RestResource = Define("searchs", "sensorchecks", "LEFT JOIN `searchfolders` f ON f.FolderID = t.FolderID ", "SensID",

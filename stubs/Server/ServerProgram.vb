@@ -133,15 +133,7 @@ Imports System.Threading
         ''' case (the program writes Evvalin, EvvaLin, Updates, updates ...).
         ''' </summary>
         Private Sub ServeFile(context As HttpListenerContext, relative As String)
-            Dim current As String = _settings.FilesFolder
-            For Each part As String In Uri.UnescapeDataString(relative).Split({"/"c}, StringSplitOptions.RemoveEmptyEntries)
-                If part = ".." OrElse part = "." OrElse Not Directory.Exists(current) Then
-                    current = Nothing
-                    Exit For
-                End If
-                current = Directory.EnumerateFileSystemEntries(current).FirstOrDefault(Function(e) String.Equals(Path.GetFileName(e), part, StringComparison.OrdinalIgnoreCase))
-                If current Is Nothing Then Exit For
-            Next
+            Dim current As String = FindPath(_settings.FilesFolder, Uri.UnescapeDataString(relative).Split({"/"c}, StringSplitOptions.RemoveEmptyEntries))
             If current Is Nothing OrElse Not File.Exists(current) Then
                 WriteText(context.Response, 404, "text/plain", "Not found")
                 Return
@@ -152,6 +144,20 @@ Imports System.Threading
             context.Response.ContentLength64 = data.Length
             If context.Request.HttpMethod <> "HEAD" Then context.Response.OutputStream.Write(data, 0, data.Length)
         End Sub
+
+        ''' <summary>
+        ''' The file or folder under root by its parts, each matched without regard to case;
+        ''' Nothing when there is none or a part leads out of root.
+        ''' </summary>
+        Public Shared Function FindPath(root As String, parts As IEnumerable(Of String)) As String
+            Dim current As String = root
+            For Each part As String In parts
+                If part = ".." OrElse part = "." OrElse part.IndexOfAny({"/"c, "\"c}) >= 0 OrElse Not Directory.Exists(current) Then Return Nothing
+                current = Directory.EnumerateFileSystemEntries(current).FirstOrDefault(Function(e) String.Equals(Path.GetFileName(e), part, StringComparison.OrdinalIgnoreCase))
+                If current Is Nothing Then Return Nothing
+            Next
+            Return current
+        End Function
 
         Private Shared Function ContentTypeOf(file As String) As String
             Select Case Path.GetExtension(file).ToLowerInvariant()

@@ -139,9 +139,52 @@ Public Class SoapService
                 Directory.CreateDirectory(folder)
                 File.WriteAllBytes(Path.Combine(folder, Path.GetFileName(c.Text(2))), Convert.FromBase64String(If(c.Text(3), "")))
                 Return True
+            Case "getfilelist"
+                ' webUser, webPass, what: "<computerId>" the files the agent uploaded,
+                ' "<computerId>.1" the TFTP files, "1.2" the monitor programs; names joined by ";".
+                CheckSignIn(c)
+                Dim what As String = If(c.Text(2), "")
+                Dim folder As String
+                If what.EndsWith(".1") Then
+                    folder = ServerHost.FindPath(_settings.FilesFolder, {"Transfer", "TFTP"})
+                ElseIf what = "1.2" Then
+                    folder = ServerHost.FindPath(_settings.FilesFolder, {"Transfer", "Monitors"})
+                Else
+                    folder = UploadFolder(c, what)
+                End If
+                If folder Is Nothing OrElse Not Directory.Exists(folder) Then Return ""
+                Return String.Join(";", Directory.GetFiles(folder).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+            Case "getfile"
+                ' webUser, webPass, computer id, file name: a file the agent uploaded.
+                CheckSignIn(c)
+                Dim folder As String = UploadFolder(c, c.Text(2))
+                Dim found As String = If(folder Is Nothing, Nothing, ServerHost.FindPath(folder, {Path.GetFileName(If(c.Text(3), ""))}))
+                Return If(found Is Nothing OrElse Not File.Exists(found), New Byte() {}, File.ReadAllBytes(found))
+            Case "getscreenshot"
+                ' webUser, webPass, computer id, user id: the last screen shot the agent sent.
+                CheckSignIn(c)
+                Dim name As String = String.Format("ltss-{0}-{1}", CInt(c.Text(2)), CInt(c.Text(3)))
+                Dim found As String = If(ServerHost.FindPath(_settings.FilesFolder, {"ScreenShots", name & ".jpg"}), ServerHost.FindPath(_settings.FilesFolder, {"ScreenShots", name & ".bmp"}))
+                Return If(found Is Nothing, Nothing, File.ReadAllBytes(found))
             Case Else
                 Throw New InvalidOperationException("The server stand-in does not answer " & c.Method & ".")
         End Select
+    End Function
+
+    ''' <summary>
+    ''' Where the uploads of a computer are kept: Uploads/<client name>/<computer name>-<id>, as
+    ''' the direct path of frmOutput reads them from the server share.
+    ''' </summary>
+    Private Function UploadFolder(c As SoapCall, computerId As String) As String
+        Using connection As MySqlConnection = _accounts.Open(c.Text(0), c.Text(1))
+            Using cmd As New MySqlCommand("SELECT IFNULL(cl.Name, 'Not Selected'), c.Name, c.ComputerID FROM computers c LEFT JOIN clients cl ON cl.ClientID = c.ClientID WHERE c.ComputerID = @id", connection)
+                cmd.Parameters.AddWithValue("@id", computerId)
+                Using reader As MySqlDataReader = cmd.ExecuteReader()
+                    If Not reader.Read() Then Return Nothing
+                    Return ServerHost.FindPath(_settings.FilesFolder, {"Uploads", reader.GetString(0), reader.GetString(1) & "-" & reader.GetInt32(2)})
+                End Using
+            End Using
+        End Using
     End Function
 
     Private Sub CheckSignIn(c As SoapCall)

@@ -81,7 +81,7 @@ Namespace EvvaLinConnection
         ''' user and password come from the settings; every other option is fixed text.
         ''' </summary>
         Protected Overridable Function CreateConnectionString(connectionInformation As IEvvaLinConnectionSettings) As String
-            Dim constr As String = "Data Source={0};max pool size=5;old guids = true;Convert Zero Datetime=True;Port={1};Database={2};User Id={3};Password={4};Encrypt=False;Allow User Variables=True;character set=utf8;Pooling=True;"
+            Dim constr As String = "Data Source={0};max pool size=5;old guids = true;Convert Zero Datetime=True;Port={1};Database={2};User Id={3};Password={4};SslMode=None;Allow User Variables=True;character set=utf8;Pooling=True;"
             Return String.Format(constr, connectionInformation.ServerName, connectionInformation.Port, connectionInformation.Database, connectionInformation.Username, connectionInformation.Password)
         End Function
 

@@ -522,7 +522,7 @@ Public Class WebConnection
             ' Version 3 also takes this branch and reads Freshness through query2, so a version 3
             ' query must also implement IParameterizedQuery2. The cast relies on
             ' ParameterizedQuery3 being a ParameterizedQuery2.
-            DirectCast(webQuery, WebControlCenter.ParameterizedQuery2).Freshness = query2.Freshness
+            DirectCast(webQuery, WebControlCenter.ParameterizedQuery2).Freshness = CType(query2.Freshness, WebControlCenter.FreshScale)
         End If
         If resultQueryVersion = 3 Then
             DirectCast(webQuery, WebControlCenter.ParameterizedQuery3).Timeout = query3.Timeout
@@ -564,7 +564,7 @@ Public Class WebConnection
     ''' </summary>
     Private ReadOnly Property UriEscapedCultureName As String
         Get
-            Return Uri.EscapeDataString(Globalization.CultureInfo.CurrentCulture.Name)
+            Return Uri.EscapeDataString(System.Globalization.CultureInfo.CurrentCulture.Name)
         End Get
     End Property
 #End Region

@@ -19,6 +19,25 @@ Namespace Classes
             MyBase.New(items)
         End Sub
 
+        ''' <summary>
+        ''' itemAdded runs for every item that enters the collection, silent or not (the parent
+        ''' of menu entries and tree nodes is set through it).
+        ''' </summary>
+        Friend Sub New(itemAdded As Action(Of T))
+            _itemAdded = itemAdded
+        End Sub
+        Private ReadOnly _itemAdded As Action(Of T)
+
+        Protected Overrides Sub InsertItem(index As Integer, item As T)
+            MyBase.InsertItem(index, item)
+            If _itemAdded IsNot Nothing Then _itemAdded(item)
+        End Sub
+
+        Protected Overrides Sub SetItem(index As Integer, item As T)
+            MyBase.SetItem(index, item)
+            If _itemAdded IsNot Nothing Then _itemAdded(item)
+        End Sub
+
         Public Property SuppressCollectionChanged As Boolean Implements IBindableCollection.SuppressCollectionChanged
 
         Public Overloads Sub Add(item As T, Optional silent As Boolean = False) Implements IBindableCollection(Of T).Add

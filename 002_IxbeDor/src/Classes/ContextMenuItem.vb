@@ -15,7 +15,7 @@ Namespace Classes
         Private _parent As IContextMenuItem
         Private _isChecked As Boolean
         Private ReadOnly _selectionMode As IContextMenuItem.SubItemSelectionMode
-        Private ReadOnly _children As New BindableCollection(Of IContextMenuItem)
+        Private ReadOnly _children As BindableCollection(Of IContextMenuItem)
 
         Public Sub New()
             Me.New(Nothing, Nothing, Nothing)
@@ -29,7 +29,7 @@ Namespace Classes
             _commandParameter = commandParameter
             _isChecked = isChecked
             _selectionMode = selectionMode
-            AddHandler _children.CollectionChanged, AddressOf Children_CollectionChanged
+            _children = New BindableCollection(Of IContextMenuItem)(AddressOf AdoptChild)
         End Sub
 
         Public Property Header As String Implements INamedItem.Header
@@ -96,14 +96,10 @@ Namespace Classes
         End Property
 
         ''' <summary>
-        ''' Entries added in a batch arrive as a Reset, so every child is (re)parented then.
+        ''' Every entry added to Children, also silently or in a batch, gets this entry as Parent.
         ''' </summary>
-        Private Sub Children_CollectionChanged(sender As Object, e As Specialized.NotifyCollectionChangedEventArgs)
-            Dim added As IEnumerable = If(e.Action = Specialized.NotifyCollectionChangedAction.Reset, _children, e.NewItems)
-            If added Is Nothing Then Return
-            For Each child As IContextMenuItem In added
-                If child IsNot Nothing Then child.Parent = Me
-            Next
+        Private Sub AdoptChild(child As IContextMenuItem)
+            If child IsNot Nothing Then child.Parent = Me
         End Sub
 
         Public Overrides Function ToString() As String
@@ -117,7 +113,6 @@ Namespace Classes
         Protected Overridable Sub Dispose(disposing As Boolean)
             If _disposed Then Return
             If disposing Then
-                RemoveHandler _children.CollectionChanged, AddressOf Children_CollectionChanged
                 For Each child In _children.OfType(Of IDisposable)().ToList()
                     child.Dispose()
                 Next

@@ -14,6 +14,13 @@ Namespace Interfaces
     End Interface
 
     ''' <summary>
+    ''' An item of a list or tree that can be selected.
+    ''' </summary>
+    Public Interface IListItem
+        Property IsSelected As Boolean
+    End Interface
+
+    ''' <summary>
     ''' An item holding child items that bound views watch.
     ''' </summary>
     Public Interface IParent(Of T)

@@ -47,6 +47,10 @@ Namespace Services
             Return TryCast(ModalWindowHost.Show(_window, title, content, viewModel, buttons, True, False), UICommand)
         End Function
 
+        Public Function ShowDialog(title As String, viewModel As Object, Optional UseWin8Style As Boolean? = Nothing) As UICommand Implements IDialogService.ShowDialog
+            Return ShowDialog(CType(Nothing, IEnumerable(Of UICommand)), title, viewModel, UseWin8Style)
+        End Function
+
         Public Function ShowDialog(title As String, buttons As IDialogService.DialogButtons, viewModel As Object, Optional UseWin8Style As Boolean? = Nothing) As IDialogService.DialogResult Implements IDialogService.ShowDialog
             Return Show(title, ViewRegistry.CreateView(viewModel), viewModel, buttons)
         End Function
@@ -55,10 +59,16 @@ Namespace Services
             Return Show(title, ModalWindowHost.MessageView(message), Nothing, buttons)
         End Function
 
+        Public Function ShowDialog(message As String, title As String, buttons As IDialogService.DialogButtons, defaultResult As IDialogService.DialogResult, UseWin8Style As Boolean?) As IDialogService.DialogResult Implements IDialogService.ShowDialog
+            Return Show(title, ModalWindowHost.MessageView(message), Nothing, buttons, defaultResult)
+        End Function
+
         ''' <summary>
-        ''' The window's close box counts as Cancel (No for Yes/No), like the cancel button.
+        ''' The window's close box counts as Cancel (No for Yes/No), like the cancel button, unless
+        ''' a default result is given: that button is the default one and closing gives it.
         ''' </summary>
-        Private Function Show(title As String, content As FrameworkElement, viewModel As Object, buttons As IDialogService.DialogButtons) As IDialogService.DialogResult
+        Private Function Show(title As String, content As FrameworkElement, viewModel As Object, buttons As IDialogService.DialogButtons,
+                              Optional defaultResult As IDialogService.DialogResult? = Nothing) As IDialogService.DialogResult
             Dim results As IDialogService.DialogResult()
             Select Case buttons
                 Case IDialogService.DialogButtons.OkCancel : results = {IDialogService.DialogResult.Ok, IDialogService.DialogResult.Cancel}
@@ -67,10 +77,11 @@ Namespace Services
                 Case Else : results = {IDialogService.DialogResult.Ok}
             End Select
             Dim specs = results.Select(Function(r, i) New ModalWindowHost.ButtonSpec With {
-                                           .Caption = r.ToString().ToUpperInvariant(), .Result = r, .IsDefault = i = 0,
+                                           .Caption = r.ToString().ToUpperInvariant(), .Result = r,
+                                           .IsDefault = If(defaultResult.HasValue, r = defaultResult.Value, i = 0),
                                            .IsCancel = i = results.Length - 1 AndAlso results.Length > 1}).ToList()
             Dim result = ModalWindowHost.Show(_window, title, content, viewModel, specs, True, False)
-            If result Is Nothing Then Return results(results.Length - 1)
+            If result Is Nothing Then Return If(defaultResult, results(results.Length - 1))
             Return DirectCast(result, IDialogService.DialogResult)
         End Function
     End Class

@@ -31,6 +31,12 @@ Namespace Services
         Function ShowDialog(dialogCommands As IEnumerable(Of UICommand), title As String, viewModel As Object, Optional UseWin8Style As Boolean? = Nothing) As UICommand
 
         ''' <summary>
+        ''' Shows the view model with the buttons it brings itself (IDialogViewModel.UICommands)
+        ''' and returns the one clicked.
+        ''' </summary>
+        Function ShowDialog(title As String, viewModel As Object, Optional UseWin8Style As Boolean? = Nothing) As UICommand
+
+        ''' <summary>
         ''' Returns a DialogResult from preset buttons instead of the clicked UICommand. Here the
         ''' title comes first and buttons second, unlike the message overload below, where the title
         ''' is second and buttons third.
@@ -46,6 +52,12 @@ Namespace Services
         ''' <param name="UseWin8Style">Specifies either to use Windows 8 style or not. Null is default value, means 'custom style is not used'.</param>
         ''' <returns>Clicked command.</returns>
         Function ShowDialog(message As String, title As String, Optional buttons As DialogButtons = DialogButtons.Ok, Optional UseWin8Style As Boolean? = Nothing) As DialogResult
+
+        ''' <summary>
+        ''' As above; defaultResult is the default button's result and what closing the window
+        ''' without a button gives.
+        ''' </summary>
+        Function ShowDialog(message As String, title As String, buttons As DialogButtons, defaultResult As DialogResult, UseWin8Style As Boolean?) As DialogResult
 
         ''' <summary>
         ''' Initializes window object which will be used to show dialog. View will be loaded into window. Set this value if you need to use <see cref="Window.ShowDialogInOwner" /> or <see cref="ShowDialog(System.Collections.Generic.IEnumerable{DevExpress.Mvvm.UICommand},string,object,System.Nullable{bool})" /> extension methods.

@@ -3,7 +3,7 @@ Imports System.Net.Http.Headers
 Imports System.Text
 Imports Newtonsoft.Json
 
-Namespace Automate.HttpClients
+Namespace Global.HttpClients
     ''' <summary>
     ''' The client of the product server's REST API: requests go to addresses under BaseAddress,
     ''' signed with the token of the signed-in user.

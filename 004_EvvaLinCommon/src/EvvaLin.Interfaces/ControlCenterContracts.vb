@@ -17,6 +17,16 @@ Namespace EvvaLin.Interfaces
 
         Sub AddOptionsMenuItem(menu As ToolStripMenuItem)
         Sub ClearList()
+        Sub RefreshList()
+        ''' <summary>The rows selected in the list.</summary>
+        ReadOnly Property SelectedItems As ListView.SelectedListViewItemCollection
+        ''' <summary>The id column of the first selected row ("" when none).</summary>
+        ReadOnly Property SelectedID As String
+        ReadOnly Property SelectedIDs As List(Of String)
+        ''' <summary>The context menu of the rows.</summary>
+        ReadOnly Property ListMenu As ContextMenu
+        ''' <summary>The options drop-down of the list's tool strip.</summary>
+        ReadOnly Property OptionsButton As ToolStripDropDownButton
         Function GetFilterList() As String
         Function LabListFindForm() As Form
         Sub SaveListInfo()

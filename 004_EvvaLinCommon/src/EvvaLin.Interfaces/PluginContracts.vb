@@ -295,7 +295,7 @@ Namespace EvvaLin.Interfaces
     ''' program), reject a new password (CheckPassword True = too simple) and hears of sign-outs.
     ''' </summary>
     Public Interface IPolicy
-        ReadOnly Property Name As String
+        Inherits IPlugin
         Function CheckLogin(user As UserInfo, password As String) As Boolean
         Function CheckPassword(user As UserInfo, password As String) As Boolean
         Sub ProcessLogout(user As UserInfo)

@@ -1,20 +1,24 @@
-Namespace EvvaLin.Models
+Imports EvvaLin.Repositories.Common
+
+Namespace EvvaLin.Repositories.Common
     ''' <summary>
     ''' The entities of the product server's REST API (JSON objects of its resources). Each
     ''' entity has its id as text (Id); references to other entities come as nested objects.
     ''' </summary>
-    Public MustInherit Class ApiModel
+    Public MustInherit Class BaseModel
     End Class
+End Namespace
 
+Namespace EvvaLin.Models
     Public Class Client
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property Name As String
         Public Property ClientID As Integer
     End Class
 
     Public Class Location
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property Name As String
         Public Property ClientID As Integer
@@ -23,7 +27,7 @@ Namespace EvvaLin.Models
     End Class
 
     Public Class Computer
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property ComputerName As String
         Public Property FriendlyName As String
@@ -87,7 +91,7 @@ Namespace EvvaLin.Models
     End Class
 
     Public Class NetworkDevice
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property Name As String
         Public Property MACAddress As String
@@ -97,17 +101,18 @@ Namespace EvvaLin.Models
     End Class
 
     Public Class Contact
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property FirstName As String
         Public Property LastName As String
         Public Property Client As Client
         Public Property Location As Location
         Public Property Computers As List(Of Computer)
+        Public Property AssociatedComputers As List(Of Computer)
     End Class
 
     Public Class RetiredAsset
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property ComputerId As String
         Public Property ComputerName As String
@@ -124,47 +129,62 @@ Namespace EvvaLin.Models
         Public Property Location As Location
     End Class
 
-    Public Class Group
-        Inherits ApiModel
+    ''' <summary>
+    ''' A group as it appears inside another entity (its id and name only).
+    ''' </summary>
+    Public Class GroupPartial
+        Inherits BaseModel
         Public Property Id As String
         Public Property Name As String
+    End Class
+
+    Public Class Group
+        Inherits GroupPartial
+        Public Property TypeId As Integer
+        ''' <summary>The groups above this one, the top first.</summary>
+        Public Property Parents As List(Of GroupPartial)
+        Public Property ComputersAutoJoinSearch As Search
+        Public Property Computers As List(Of Computer)
+        Public Property NetworkDevices As List(Of NetworkDevice)
+        Public Property Contacts As List(Of Contact)
         Public Property GroupType As Integer
         Public Property ParentId As String
     End Class
 
     Public Class GroupComputer
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property ComputerId As String
         Public Property GroupId As String
     End Class
 
     Public Class GroupContact
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property ContactId As String
         Public Property GroupId As String
     End Class
 
     Public Class GroupNetworkDevice
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property DeviceId As String
         Public Property GroupId As String
     End Class
 
     Public Class User
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
+        Public Property Email As String
         Public Property Name As String
         Public Property Folder As UserFolder
     End Class
 
     Public Class UserFolder
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property Name As String
     End Class
 
     Public Class UserSetting
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property UserId As Integer
         Public Property SettingName As String
@@ -172,34 +192,48 @@ Namespace EvvaLin.Models
     End Class
 
     Public Class Script
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
+        Public Property IsComputerScript As Boolean
+        Public Property IsNetworkDeviceScript As Boolean
+        Public Property IsMobileDeviceScript As Boolean
+        Public Property IsLocationScript As Boolean
+        Public Property IsContactScript As Boolean
+        Public Property IsFunctionScript As Boolean
+        Public Property IsSystemScript As Boolean
+        Public Property IsMaintenanceScript As Boolean
+        Public Property IsPublicSharable As Boolean
+        Public Property IsOffline As Boolean
+        ''' <summary>The user classes that may edit the script (empty: everyone).</summary>
+        Public Property Permission As New List(Of Integer)
         Public Property Name As String
         Public Property EditPermission As String
         Public Property Folder As ScriptFolder
     End Class
 
     Public Class ScriptFolder
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property Name As String
         Public Property ParentId As String
     End Class
 
     Public Class DataView
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
+        Public Property FolderId As String
+        Public Property ParentID As String
         Public Property Name As String
     End Class
 
     Public Class DataViewFolder
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property Name As String
     End Class
 
     Public Class Search
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property Name As String
         Public Property SearchType As Integer
@@ -208,54 +242,54 @@ Namespace EvvaLin.Models
     End Class
 
     Public Class SearchFolder
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property Name As String
     End Class
 
     Public Class RemoteAgentSchedule
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property Name As String
     End Class
 
     Public Class RemoteAgentTemplate
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property Name As String
     End Class
 
     Public Class FeatureFlag
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property Name As String
         Public Property IsEnabled As Boolean
     End Class
 
     Public Class UserClass
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property Name As String
     End Class
 
     Public Class UserFavorite
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property Name As String
     End Class
 
     Public Class TicketComment
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
     End Class
 
     Public Class MaintenanceWindow
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
     End Class
 
     Public Class Link
-        Inherits ApiModel
+        Inherits BaseModel
         Public Property Id As String
         Public Property Name As String
         Public Property Url As String
@@ -278,6 +312,10 @@ Namespace EvvaLin.Models.TemporaryApiContracts.WebExtensions
     Public Class ExtensionClaim
         Public Property Id As String
         Public Property Name As String
+        Public Property Description As String
+        Public Property ExtensionClaimTypeId As Integer
+        Public Property IsAssigned As Boolean
+        Public Property IsDefaultClaim As Boolean
     End Class
 
     Public Class UserClassWebExtension
@@ -302,6 +340,17 @@ Namespace EvvaLin.Models.TemporaryApiContracts.WebExtensions
     Public Class UserAvatar
         Public Property Id As String
         Public Property UserId As Integer
-        Public Property Image As String
+        Public Property FileData As Byte()
+    End Class
+End Namespace
+
+Namespace EvvaLin.Models
+    ''' <summary>
+    ''' An audit entry of the REST API (a command's target when it audits).
+    ''' </summary>
+    Public Class AuditAction
+        Inherits EvvaLin.Repositories.Common.BaseModel
+        Public Property Id As Integer?
+        Public Property Name As String
     End Class
 End Namespace

@@ -1,7 +1,8 @@
 Imports System.Net.Http
 Imports System.Threading
-Imports Automate.HttpClients
+Imports HttpClients
 Imports EvvaLin.Models
+Imports EvvaLin.Repositories.Common
 Imports Newtonsoft.Json
 Imports Newtonsoft.Json.Linq
 
@@ -199,6 +200,20 @@ Namespace EvvaLin.Repositories
         End Function
     End Class
 
+    ''' <summary>
+    ''' The REST API refused or failed a request (status code and reason in the message).
+    ''' </summary>
+    Public Class RepositoryException
+        Inherits Exception
+
+        Public Sub New(message As String, Optional statusCode As Integer = 0)
+            MyBase.New(message)
+            Me.StatusCode = statusCode
+        End Sub
+
+        Public ReadOnly Property StatusCode As Integer
+    End Class
+
     Public Class RepositoryAddOptions
     End Class
 
@@ -212,6 +227,7 @@ Namespace EvvaLin.Repositories
         Add
         Remove
         Replace
+        Update
     End Enum
 
     ''' <summary>
@@ -233,7 +249,7 @@ End Namespace
 
 Namespace EvvaLin.Repositories.Interfaces
     Public Interface IRepositoryFactory
-        Function Create(Of T As {ApiModel, New})() As IRepository(Of T)
+        Function Create(Of T As {BaseModel, New})() As IRepository(Of T)
     End Interface
 
     Public Interface IFeatureFlagsRepository

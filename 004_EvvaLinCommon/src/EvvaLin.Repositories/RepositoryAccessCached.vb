@@ -1,7 +1,8 @@
 Imports System.Collections.Concurrent
 Imports System.Reflection
-Imports Automate.HttpClients
+Imports HttpClients
 Imports EvvaLin.Models
+Imports EvvaLin.Repositories.Common
 Imports EvvaLin.Repositories
 Imports EvvaLin.Repositories.REST
 
@@ -11,8 +12,11 @@ Namespace EvvaLin.RepositoryAccess
     ''' asked for often (clients, locations, groups, folders).
     ''' </summary>
     Public Interface IRepositoryAccessCached
-        Function GetByIdCached(Of T As {ApiModel, New})(id As String) As T
-        Sub CacheEntity(Of T As {ApiModel, New})(entity As T)
+        Function GetByIdCached(Of T As {BaseModel, New})(id As String) As T
+        Sub CacheEntity(Of T As {BaseModel, New})(entity As T)
+        Sub CacheEntities(Of T As {BaseModel, New})(entities As IEnumerable(Of T))
+        Function GetAllCached(Of T As {BaseModel, New})() As IEnumerable(Of T)
+        Sub ClearCacheEntity(Of T As {BaseModel, New})()
     End Interface
 
     Public Class RepositoryAccessCached
@@ -36,7 +40,7 @@ Namespace EvvaLin.RepositoryAccess
         ''' <summary>
         ''' Reads the entities from the server and keeps them.
         ''' </summary>
-        Public Async Function GetAllAsync(Of T As {ApiModel, New})(options As RepositoryQueryOptions) As Task(Of IEnumerable(Of T))
+        Public Async Function GetAllAsync(Of T As {BaseModel, New})(options As RepositoryQueryOptions) As Task(Of IEnumerable(Of T))
             Dim result As IEnumerable(Of T) = Await _factory.Create(Of T)().GetAllAsync(options).ConfigureAwait(False)
             For Each entity As T In result
                 CacheEntity(entity)
@@ -47,13 +51,13 @@ Namespace EvvaLin.RepositoryAccess
         ''' <summary>
         ''' The entities kept so far; read from the server (all of them) when none are kept.
         ''' </summary>
-        Public Function GetAllCached(Of T As {ApiModel, New})() As IEnumerable(Of T)
+        Public Function GetAllCached(Of T As {BaseModel, New})() As IEnumerable(Of T) Implements IRepositoryAccessCached.GetAllCached
             Dim kept As ConcurrentDictionary(Of String, Object) = Entries(Of T)()
             If kept.IsEmpty Then Return GetAllAsync(Of T)(New RepositoryQueryOptions With {.PageSize = -1}).ConfigureAwait(False).GetAwaiter().GetResult()
             Return kept.Values.Cast(Of T)().ToList()
         End Function
 
-        Public Function GetByIdCached(Of T As {ApiModel, New})(id As String) As T Implements IRepositoryAccessCached.GetByIdCached
+        Public Function GetByIdCached(Of T As {BaseModel, New})(id As String) As T Implements IRepositoryAccessCached.GetByIdCached
             Dim value As Object = Nothing
             If Entries(Of T)().TryGetValue(id, value) Then Return DirectCast(value, T)
             Dim entity As T = _factory.Create(Of T)().GetById(id)
@@ -61,7 +65,7 @@ Namespace EvvaLin.RepositoryAccess
             Return entity
         End Function
 
-        Public Async Function GetByIdsAsync(Of T As {ApiModel, New})(ids As IEnumerable(Of String), options As RepositoryQueryOptions) As Task(Of IEnumerable(Of T))
+        Public Async Function GetByIdsAsync(Of T As {BaseModel, New})(ids As IEnumerable(Of String), options As RepositoryQueryOptions) As Task(Of IEnumerable(Of T))
             Dim result As IEnumerable(Of T) = Await _factory.Create(Of T)().GetByIdsAsync(ids, options).ConfigureAwait(False)
             For Each entity As T In result
                 CacheEntity(entity)
@@ -69,19 +73,25 @@ Namespace EvvaLin.RepositoryAccess
             Return result
         End Function
 
-        Public Sub CacheEntity(Of T As {ApiModel, New})(entity As T) Implements IRepositoryAccessCached.CacheEntity
+        Public Sub CacheEntity(Of T As {BaseModel, New})(entity As T) Implements IRepositoryAccessCached.CacheEntity
             If entity Is Nothing Then Return
             Entries(Of T)()(IdOf(entity)) = entity
         End Sub
 
-        Public Sub ClearCacheEntity(Of T As {ApiModel, New})()
+        Public Sub CacheEntities(Of T As {BaseModel, New})(entities As IEnumerable(Of T)) Implements IRepositoryAccessCached.CacheEntities
+            For Each entity As T In entities
+                CacheEntity(entity)
+            Next
+        End Sub
+
+        Public Sub ClearCacheEntity(Of T As {BaseModel, New})() Implements IRepositoryAccessCached.ClearCacheEntity
             Entries(Of T)().Clear()
         End Sub
 
         ''' <summary>
         ''' Deletes on the server and forgets the entity.
         ''' </summary>
-        Public Async Function DeleteAsync(Of T As {ApiModel, New})(id As String) As Task
+        Public Async Function DeleteAsync(Of T As {BaseModel, New})(id As String) As Task
             Await _factory.Create(Of T)().DeleteAsync(id).ConfigureAwait(False)
             Dim removed As Object = Nothing
             Entries(Of T)().TryRemove(id, removed)

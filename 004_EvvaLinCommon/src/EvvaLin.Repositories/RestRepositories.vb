@@ -1,8 +1,9 @@
 Imports System.Net.Http
 Imports System.Reflection
 Imports System.Threading
-Imports Automate.HttpClients
+Imports HttpClients
 Imports EvvaLin.Models
+Imports EvvaLin.Repositories.Common
 Imports EvvaLin.Models.TemporaryApiContracts.WebExtensions
 Imports EvvaLin.Repositories.Interfaces
 Imports Newtonsoft.Json
@@ -13,7 +14,7 @@ Namespace EvvaLin.Repositories.REST
     ''' An entity of the REST API under {BaseAddress}/{resource}: GET lists (JSON array) with the
     ''' query options, GET/PUT/PATCH/DELETE {resource}/{id}, POST {resource}.
     ''' </summary>
-    Public Class RestRepository(Of T As {ApiModel, New})
+    Public Class RestRepository(Of T As {BaseModel, New})
         Implements IRepository(Of T)
 
         Protected ReadOnly HttpClient As IHttpClient
@@ -33,7 +34,7 @@ Namespace EvvaLin.Repositories.REST
 
         Protected Shared Async Function ReadAsync(Of TResult)(response As HttpResponseMessage) As Task(Of TResult)
             If Not response.IsSuccessStatusCode Then
-                Throw New HttpRequestException(String.Format("{0} {1}: {2}", CInt(response.StatusCode), response.ReasonPhrase, response.RequestMessage?.RequestUri))
+                Throw New RepositoryException(String.Format("{0} {1}: {2}", CInt(response.StatusCode), response.ReasonPhrase, response.RequestMessage?.RequestUri), CInt(response.StatusCode))
             End If
             Dim text As String = Await response.Content.ReadAsStringAsync().ConfigureAwait(False)
             If String.IsNullOrWhiteSpace(text) Then Return Nothing
@@ -106,7 +107,7 @@ Namespace EvvaLin.Repositories.REST
         ''' </summary>
         Public Async Function PatchAsync(id As String, options As RepositoryPatchOptions, Optional cancellationToken As CancellationToken = Nothing) As Task Implements IRepository(Of T).PatchAsync
             Dim document As New JArray(options.Operations.Select(Function(o) New JObject From {
-                {"op", o.PatchType.ToString().ToLowerInvariant()}, {"path", o.Path}, {"value", If(o.Value Is Nothing, JValue.CreateNull(), JToken.FromObject(o.Value))}}))
+                {"op", If(o.PatchType = RepositoryPatchOperationType.Update, "replace", o.PatchType.ToString().ToLowerInvariant())}, {"path", o.Path}, {"value", If(o.Value Is Nothing, JValue.CreateNull(), JToken.FromObject(o.Value))}}))
             Using response As HttpResponseMessage = Await HttpClient.PatchAsync(Url(Uri.EscapeDataString(id)), document.ToString(Formatting.None), Nothing, "application/json-patch+json").ConfigureAwait(False)
                 Await ReadAsync(Of JToken)(response).ConfigureAwait(False)
             End Using
@@ -122,7 +123,7 @@ Namespace EvvaLin.Repositories.REST
     ''' <summary>
     ''' Membership of a group: the members are listed and removed under groups/{groupId}.
     ''' </summary>
-    Public Class GroupMemberRepository(Of T As {ApiModel, New})
+    Public Class GroupMemberRepository(Of T As {BaseModel, New})
         Inherits RestRepository(Of T)
 
         Public Sub New(httpClient As IHttpClient, resource As String)
@@ -241,7 +242,7 @@ Namespace EvvaLin.Repositories.REST
             _httpClient = httpClient
         End Sub
 
-        Public Function Create(Of T As {ApiModel, New})() As IRepository(Of T) Implements IRepositoryFactory.Create
+        Public Function Create(Of T As {BaseModel, New})() As IRepository(Of T) Implements IRepositoryFactory.Create
             Dim typed As Object
             Select Case GetType(T).Name
                 Case NameOf(Computer) : typed = New ComputerRepository(_httpClient)

@@ -1,7 +1,7 @@
 Namespace EvvaLinCommon
     ''' <summary>
-    ''' Marks a property of a data tile view model as bound to the view; ModelType names the model
-    ''' whose data it shows (Nothing when it is the tile's own state).
+    ''' Marks a property of a data tile view model as bound to the view; DependentType names the
+    ''' model whose data it shows (Nothing when it is the tile's own state).
     ''' </summary>
     <AttributeUsage(AttributeTargets.Property, AllowMultiple:=False, Inherited:=False)>
     Public Class DataboundViewPropertyAttribute
@@ -10,11 +10,11 @@ Namespace EvvaLinCommon
         Public Sub New()
         End Sub
 
-        Public Sub New(modelType As Type)
-            Me.ModelType = modelType
+        Public Sub New(dependentType As Type)
+            Me.DependentType = dependentType
         End Sub
 
-        Public ReadOnly Property ModelType As Type
+        Public ReadOnly Property DependentType As Type
     End Class
 End Namespace
 

@@ -47,10 +47,11 @@ Namespace EvvaLinCommon.ManagedEnums
     End Enum
 
     Public Enum AlertSeverity
-        Critical = 0
         Informational = 1
-        Virus = 2
-        Warning = 3
+        Warning = 2
+        [Error] = 3
+        Critical = 4
+        Virus = 5
     End Enum
 
     Public Enum AlertStyle

@@ -90,3 +90,35 @@ Namespace EvvaLinCommon
         End Function
     End Class
 End Namespace
+
+Namespace EvvaLinCommon.ManagedEnums
+    ''' <summary>
+    ''' The severity an alert is shown with.
+    ''' </summary>
+    Public Enum AlertSeverityProper
+        Informational = 0
+        Warning = 1
+        [Error] = 2
+        Critical = 3
+    End Enum
+End Namespace
+
+Namespace EvvaLinCommon.Utilities
+    Public NotInheritable Class HelperMethods
+        Private Sub New()
+        End Sub
+
+        ''' <summary>
+        ''' The shown severity of an alert's stored severity (alerts.Severity); a virus alert shows
+        ''' as an error.
+        ''' </summary>
+        Public Shared Function GetAlertSeverityProper(severity As ManagedEnums.AlertSeverity) As ManagedEnums.AlertSeverityProper
+            Select Case severity
+                Case ManagedEnums.AlertSeverity.Critical : Return ManagedEnums.AlertSeverityProper.Critical
+                Case ManagedEnums.AlertSeverity.Error, ManagedEnums.AlertSeverity.Virus : Return ManagedEnums.AlertSeverityProper.Error
+                Case ManagedEnums.AlertSeverity.Warning : Return ManagedEnums.AlertSeverityProper.Warning
+                Case Else : Return ManagedEnums.AlertSeverityProper.Informational
+            End Select
+        End Function
+    End Class
+End Namespace

@@ -893,3 +893,15 @@ Namespace EvvaLinCommon
         End Enum
     End Class
 End Namespace
+
+Namespace EvvaLinCommon
+    Partial Public Class PermissionsManager
+        ''' <summary>
+        ''' Audit action ids of adding and editing (see AuditManager).
+        ''' </summary>
+        Public Enum AuditEnums
+            Add = 14
+            Edit = 15
+        End Enum
+    End Class
+End Namespace

@@ -26,9 +26,9 @@ Namespace EvvaLinCommon
             Public Property LogoutReport As Integer
             Public Property FolderID As Integer
             Public Property TicketRouter As Integer
-            ''' <summary>The class ids of users.Permissions ("1,2,").</summary>
+            ''' <summary>The class ids, users.ClientID ("1,2,"), as the user screen saves them.</summary>
             Public Property UserClasses As New List(Of Integer)
-            ''' <summary>users.ClientID; {0} when the user prefers none.</summary>
+            ''' <summary>The primary clients, users.Permissions; {0} when the user has none.</summary>
             Public Property PreferredClients As New List(Of Integer)
         End Class
 
@@ -101,8 +101,8 @@ Namespace EvvaLinCommon
                     .LogoutReport = ToInt(dr("LogoutReport")),
                     .FolderID = ToInt(dr("FolderID")),
                     .TicketRouter = ToInt(dr("TicketRouter")),
-                    .UserClasses = ParseIdList(dr("Permissions").ToString()),
-                    .PreferredClients = ParseIdList(dr("ClientID").ToString())}
+                    .UserClasses = ParseIdList(dr("ClientID").ToString()),
+                    .PreferredClients = ParseIdList(dr("Permissions").ToString())}
                 If u.PreferredClients.Count = 0 Then u.PreferredClients.Add(0)
                 Return u
             End Using
@@ -301,6 +301,15 @@ Namespace EvvaLinCommon
         Public ReadOnly Property AccessGroups As String
             Get
                 Return SqlHelper.IntegerListToCSV(AccessGroupIDList)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Tickets are shown by ticket rights only (users.Flags bit 4, "ticket security").
+        ''' </summary>
+        Public ReadOnly Property TicketBasedSecurity As Boolean
+            Get
+                Return (User.Flags And 4) = 4
             End Get
         End Property
 

@@ -1,7 +1,8 @@
 ' Stand-in for DevExpress.Data.Filtering (DevExpress Data library): the filter criteria tree that
 ' MireVia builds for its grids (BinaryOperator, GroupOperator, UnaryOperator, FunctionOperator,
-' BetweenOperator, InOperator, OperandProperty, OperandValue, the And/Or/Not operators) and a small
-' evaluator (Helpers.ExpressionEvaluator) that tells whether a row fits a criteria tree.
+' BetweenOperator, OperandProperty, OperandValue, the And/Or operators), a small evaluator
+' (Helpers.ExpressionEvaluator) that tells whether a row fits a criteria tree, and Parse for the
+' criteria text the code passes.
 ' Written from the callers in MireVia; only what they use.
 
 Imports System.ComponentModel
@@ -27,15 +28,10 @@ Namespace DevExpress.Data.Filtering
 
     Public Enum UnaryOperatorType
         [Not]
-        IsNull
-        Minus
     End Enum
 
     Public Enum FunctionOperatorType
         Contains
-        StartsWith
-        EndsWith
-        IsNullOrEmpty
     End Enum
 
     ''' <summary>A node of a filter criteria tree.</summary>
@@ -49,22 +45,7 @@ Namespace DevExpress.Data.Filtering
             Return GroupOperator.Combine(GroupOperatorType.Or, left, right)
         End Operator
 
-        Public Shared Operator Not(operand As CriteriaOperator) As CriteriaOperator
-            If operand Is Nothing Then Return Nothing
-            Return New UnaryOperator(UnaryOperatorType.Not, operand)
-        End Operator
-
-        ''' <summary>Text form of the criteria, e.g. [Name] = 'x' And [Count] > 2.</summary>
-        Public Overrides Function ToString() As String
-            Return Helpers.CriteriaText.Write(Me)
-        End Function
-
-        Public Overloads Shared Function ToString(criteria As CriteriaOperator) As String
-            If criteria Is Nothing Then Return String.Empty
-            Return criteria.ToString()
-        End Function
-
-        ''' <summary>Reads the text form that ToString writes.</summary>
+        ''' <summary>Reads criteria text such as "Contains([Name], ?) or [Count] > 2".</summary>
         Public Shared Function Parse(text As String, ParamArray parameters() As Object) As CriteriaOperator
             Return New Helpers.CriteriaParser(text, parameters).ParseAll()
         End Function
@@ -84,9 +65,6 @@ Namespace DevExpress.Data.Filtering
     Public Class OperandProperty
         Inherits CriteriaOperator
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(propertyName As String)
             Me.PropertyName = propertyName
         End Sub
@@ -97,9 +75,6 @@ Namespace DevExpress.Data.Filtering
     Public Class OperandValue
         Inherits CriteriaOperator
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(value As Object)
             Me.Value = value
         End Sub
@@ -109,9 +84,6 @@ Namespace DevExpress.Data.Filtering
 
     Public Class BinaryOperator
         Inherits CriteriaOperator
-
-        Public Sub New()
-        End Sub
 
         Public Sub New(leftOperand As CriteriaOperator, rightOperand As CriteriaOperator, type As BinaryOperatorType)
             Me.LeftOperand = leftOperand
@@ -150,10 +122,6 @@ Namespace DevExpress.Data.Filtering
             End If
         End Sub
 
-        Public Sub New(type As GroupOperatorType, operands As IEnumerable(Of CriteriaOperator))
-            Me.New(type, If(operands Is Nothing, Nothing, operands.ToArray()))
-        End Sub
-
         Public Property OperatorType As GroupOperatorType
 
         Public ReadOnly Property Operands As CriteriaOperatorCollection
@@ -182,16 +150,9 @@ Namespace DevExpress.Data.Filtering
     Public Class UnaryOperator
         Inherits CriteriaOperator
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(type As UnaryOperatorType, operand As CriteriaOperator)
             Me.OperatorType = type
             Me.Operand = operand
-        End Sub
-
-        Public Sub New(type As UnaryOperatorType, propertyName As String)
-            Me.New(type, New OperandProperty(propertyName))
         End Sub
 
         Public Property OperatorType As UnaryOperatorType
@@ -226,41 +187,9 @@ Namespace DevExpress.Data.Filtering
             Me.EndExpression = endExpression
         End Sub
 
-        Public Sub New(propertyName As String, beginValue As Object, endValue As Object)
-            Me.New(New OperandProperty(propertyName), New OperandValue(beginValue), New OperandValue(endValue))
-        End Sub
-
         Public Property TestExpression As CriteriaOperator
         Public Property BeginExpression As CriteriaOperator
         Public Property EndExpression As CriteriaOperator
-    End Class
-
-    Public Class InOperator
-        Inherits CriteriaOperator
-
-        Private ReadOnly _operands As New CriteriaOperatorCollection()
-
-        Public Sub New(leftOperand As CriteriaOperator, operands As IEnumerable(Of CriteriaOperator))
-            Me.LeftOperand = leftOperand
-            If operands IsNot Nothing Then _operands.AddRange(operands)
-        End Sub
-
-        Public Sub New(propertyName As String, values As IEnumerable)
-            Me.LeftOperand = New OperandProperty(propertyName)
-            If values IsNot Nothing Then
-                For Each v In values
-                    _operands.Add(If(TypeOf v Is CriteriaOperator, DirectCast(v, CriteriaOperator), New OperandValue(v)))
-                Next
-            End If
-        End Sub
-
-        Public Property LeftOperand As CriteriaOperator
-
-        Public ReadOnly Property Operands As CriteriaOperatorCollection
-            Get
-                Return _operands
-            End Get
-        End Property
     End Class
 
 End Namespace
@@ -330,25 +259,19 @@ Namespace DevExpress.Data.Filtering.Helpers
             If TypeOf node Is UnaryOperator Then
                 Dim u = DirectCast(node, UnaryOperator)
                 Dim v = Evaluate(u.Operand, row)
-                Select Case u.OperatorType
-                    Case UnaryOperatorType.Not : Return Not ToBool(v)
-                    Case UnaryOperatorType.IsNull : Return IsNullValue(v)
-                    Case UnaryOperatorType.Minus : Return -Convert.ToDecimal(v, CultureInfo.InvariantCulture)
-                End Select
+                If u.OperatorType = UnaryOperatorType.Not Then Return Not ToBool(v)
             End If
 
             If TypeOf node Is FunctionOperator Then
                 Dim f = DirectCast(node, FunctionOperator)
                 Dim a = If(f.Operands.Count > 0, Evaluate(f.Operands(0), row), Nothing)
                 Dim b = If(f.Operands.Count > 1, Evaluate(f.Operands(1), row), Nothing)
-                Dim sa = If(IsNullValue(a), Nothing, Convert.ToString(a, CultureInfo.InvariantCulture))
-                Dim sb = If(IsNullValue(b), "", Convert.ToString(b, CultureInfo.InvariantCulture))
-                Select Case f.OperatorType
-                    Case FunctionOperatorType.IsNullOrEmpty : Return String.IsNullOrEmpty(sa)
-                    Case FunctionOperatorType.Contains : Return sa IsNot Nothing AndAlso sa.IndexOf(sb, StringComparison.OrdinalIgnoreCase) >= 0
-                    Case FunctionOperatorType.StartsWith : Return sa IsNot Nothing AndAlso sa.StartsWith(sb, StringComparison.OrdinalIgnoreCase)
-                    Case FunctionOperatorType.EndsWith : Return sa IsNot Nothing AndAlso sa.EndsWith(sb, StringComparison.OrdinalIgnoreCase)
-                End Select
+                If f.OperatorType = FunctionOperatorType.Contains Then
+                    ' Contains(text, part): the part anywhere in the text, case ignored.
+                    If IsNullValue(a) Then Return False
+                    Dim part = If(IsNullValue(b), "", Convert.ToString(b, CultureInfo.InvariantCulture))
+                    Return Convert.ToString(a, CultureInfo.InvariantCulture).IndexOf(part, StringComparison.OrdinalIgnoreCase) >= 0
+                End If
             End If
 
             If TypeOf node Is BetweenOperator Then
@@ -356,15 +279,6 @@ Namespace DevExpress.Data.Filtering.Helpers
                 Dim v = Evaluate(bt.TestExpression, row)
                 If IsNullValue(v) Then Return False
                 Return CompareValues(v, Evaluate(bt.BeginExpression, row)) >= 0 AndAlso CompareValues(v, Evaluate(bt.EndExpression, row)) <= 0
-            End If
-
-            If TypeOf node Is InOperator Then
-                Dim i = DirectCast(node, InOperator)
-                Dim v = Evaluate(i.LeftOperand, row)
-                For Each op In i.Operands
-                    If AreEqual(v, Evaluate(op, row)) Then Return True
-                Next
-                Return False
             End If
 
             Throw New NotSupportedException("Criteria node " & node.GetType().Name & " cannot be evaluated.")
@@ -459,70 +373,9 @@ Namespace DevExpress.Data.Filtering.Helpers
         End Function
     End Class
 
-    ''' <summary>Writes a criteria tree as text.</summary>
-    Friend NotInheritable Class CriteriaText
-
-        Public Shared Function Write(node As CriteriaOperator) As String
-            If node Is Nothing Then Return ""
-            If TypeOf node Is OperandProperty Then Return "[" & DirectCast(node, OperandProperty).PropertyName & "]"
-            If TypeOf node Is OperandValue Then Return Literal(DirectCast(node, OperandValue).Value)
-            If TypeOf node Is BinaryOperator Then
-                Dim b = DirectCast(node, BinaryOperator)
-                Return Write(b.LeftOperand) & " " & Symbol(b.OperatorType) & " " & Write(b.RightOperand)
-            End If
-            If TypeOf node Is GroupOperator Then
-                Dim g = DirectCast(node, GroupOperator)
-                Dim joiner = If(g.OperatorType = GroupOperatorType.And, " And ", " Or ")
-                Return String.Join(joiner, g.Operands.Select(Function(o) If(TypeOf o Is GroupOperator, "(" & Write(o) & ")", Write(o))))
-            End If
-            If TypeOf node Is UnaryOperator Then
-                Dim u = DirectCast(node, UnaryOperator)
-                Select Case u.OperatorType
-                    Case UnaryOperatorType.Not : Return "Not (" & Write(u.Operand) & ")"
-                    Case UnaryOperatorType.IsNull : Return Write(u.Operand) & " Is Null"
-                    Case Else : Return "-" & Write(u.Operand)
-                End Select
-            End If
-            If TypeOf node Is FunctionOperator Then
-                Dim f = DirectCast(node, FunctionOperator)
-                Return f.OperatorType.ToString() & "(" & String.Join(", ", f.Operands.Select(Function(o) Write(o))) & ")"
-            End If
-            If TypeOf node Is BetweenOperator Then
-                Dim bt = DirectCast(node, BetweenOperator)
-                Return Write(bt.TestExpression) & " Between(" & Write(bt.BeginExpression) & ", " & Write(bt.EndExpression) & ")"
-            End If
-            If TypeOf node Is InOperator Then
-                Dim i = DirectCast(node, InOperator)
-                Return Write(i.LeftOperand) & " In (" & String.Join(", ", i.Operands.Select(Function(o) Write(o))) & ")"
-            End If
-            Return node.GetType().Name
-        End Function
-
-        Friend Shared Function Symbol(t As BinaryOperatorType) As String
-            Select Case t
-                Case BinaryOperatorType.Equal : Return "="
-                Case BinaryOperatorType.NotEqual : Return "<>"
-                Case BinaryOperatorType.Greater : Return ">"
-                Case BinaryOperatorType.Less : Return "<"
-                Case BinaryOperatorType.GreaterOrEqual : Return ">="
-                Case BinaryOperatorType.LessOrEqual : Return "<="
-                Case Else : Return "Like"
-            End Select
-        End Function
-
-        Private Shared Function Literal(v As Object) As String
-            If ExpressionEvaluator.IsNullValue(v) Then Return "Null"
-            If TypeOf v Is String Then Return "'" & DirectCast(v, String).Replace("'", "''") & "'"
-            If TypeOf v Is Boolean Then Return If(DirectCast(v, Boolean), "True", "False")
-            If TypeOf v Is DateTime Then Return "#" & DirectCast(v, DateTime).ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture) & "#"
-            If TypeOf v Is [Enum] Then Return Convert.ToInt64(v).ToString(CultureInfo.InvariantCulture)
-            Return Convert.ToString(v, CultureInfo.InvariantCulture)
-        End Function
-    End Class
-
     ''' <summary>
-    ''' Reads criteria text: [Prop] op value, Not, And/Or, parentheses, Is Null, In (...),
-    ''' Between(a, b), Contains/StartsWith/EndsWith/IsNullOrEmpty(...), ? for parameters.
+    ''' Reads criteria text: [Prop] op value, Not, And/Or, parentheses, function calls such as
+    ''' Contains([Prop], ?), ? for the parameters in order.
     ''' </summary>
     Friend Class CriteriaParser
         Private ReadOnly _tokens As New List(Of String)
@@ -636,31 +489,6 @@ Namespace DevExpress.Data.Filtering.Helpers
                 Case ">=" : _pos += 1 : Return New BinaryOperator(left, ParseOperand(), BinaryOperatorType.GreaterOrEqual)
                 Case "<=" : _pos += 1 : Return New BinaryOperator(left, ParseOperand(), BinaryOperatorType.LessOrEqual)
                 Case "like" : _pos += 1 : Return New BinaryOperator(left, ParseOperand(), BinaryOperatorType.Like)
-                Case "is"
-                    _pos += 1
-                    Dim negate = IsWord("Not")
-                    If negate Then _pos += 1
-                    Expect("Null")
-                    Dim isNull As CriteriaOperator = New UnaryOperator(UnaryOperatorType.IsNull, left)
-                    Return If(negate, New UnaryOperator(UnaryOperatorType.Not, isNull), isNull)
-                Case "in"
-                    _pos += 1
-                    Expect("(")
-                    Dim items As New List(Of CriteriaOperator)
-                    While Not IsWord(")")
-                        items.Add(ParseOperand())
-                        If IsWord(",") Then _pos += 1
-                    End While
-                    Expect(")")
-                    Return New InOperator(left, items)
-                Case "between"
-                    _pos += 1
-                    Expect("(")
-                    Dim a = ParseOperand()
-                    Expect(",")
-                    Dim b = ParseOperand()
-                    Expect(")")
-                    Return New BetweenOperator(left, a, b)
             End Select
             Return left
         End Function

@@ -33,38 +33,17 @@ Namespace DevExpress.Data
     End Class
 
     Public Class ServerModeSummaryDescriptor
-        Public Sub New(summaryExpression As CriteriaOperator)
-            Me.SummaryExpression = summaryExpression
-        End Sub
-
-        Public ReadOnly Property SummaryExpression As CriteriaOperator
     End Class
 
     Public Class ListSourceGroupInfo
-        Public Property Level As Integer
-        Public Property GroupValue As Object
-        Public Property ChildDataRowCount As Integer
     End Class
 
     Public Class ServerModeExceptionThrownEventArgs
         Inherits EventArgs
-
-        Public Sub New(exception As Exception)
-            Me.Exception = exception
-        End Sub
-
-        Public ReadOnly Property Exception As Exception
     End Class
 
     Public Class ServerModeInconsistencyDetectedEventArgs
         Inherits EventArgs
-
-        Public Sub New(message As String)
-            Me.Message = message
-        End Sub
-
-        Public ReadOnly Property Message As String
-        Public Property Handled As Boolean
     End Class
 
     ''' <summary>A list that filters, sorts and loads its rows itself (server mode).</summary>
@@ -146,13 +125,13 @@ Namespace DevExpress.Data.Async.Helpers
 
     ''' <summary>A read-only copy of a row's values, taken where the row was loaded.</summary>
     Public Class ReadonlyThreadSafeProxyForObjectFromAnotherThread
-        Public Sub New(originalRow As Object, content() As Object)
+        Friend Sub New(originalRow As Object, content() As Object)
             Me.OriginalRow = originalRow
             Me.Content = content
         End Sub
 
         Public ReadOnly Property OriginalRow As Object
-        Public ReadOnly Property Content As Object()
+        Friend ReadOnly Property Content As Object()
     End Class
 
     ''' <summary>Turns rows into copies of their values and back into rows the grid can read.</summary>
@@ -262,7 +241,7 @@ Namespace DevExpress.Data.Async.Helpers
             Me.Context = context
         End Sub
 
-        Public ReadOnly Property Context As SynchronizationContext
+        Private ReadOnly Property Context As SynchronizationContext
         Public Property ListServerGet As EventHandler(Of ListServerGetOrFreeEventArgs)
         Public Property ListServerFree As EventHandler(Of ListServerGetOrFreeEventArgs)
         Public Property GetTypeInfo As EventHandler(Of GetTypeInfoEventArgs)
@@ -283,15 +262,11 @@ Namespace DevExpress.Data.Async.Helpers
         Private _typeInfo As Object
         Private _descriptors As PropertyDescriptorCollection
         Private _applied As Boolean
-        Private _filter As CriteriaOperator
-        Private _sort As ICollection(Of ServerModeOrderDescriptor)
         Private ReadOnly _rows As New Dictionary(Of Integer, Object)
 
         Public Sub New(core As AsyncListServerCore)
             _core = core
         End Sub
-
-        Public Event ListChanged As EventHandler
 
         Private Function Server() As DevExpress.Data.IListServer
             If _server Is Nothing AndAlso _core.ListServerGet IsNot Nothing Then
@@ -311,34 +286,14 @@ Namespace DevExpress.Data.Async.Helpers
             End If
             If _server IsNot Nothing AndAlso Not _applied Then
                 _applied = True
-                _server.Apply(_filter, _sort, 0, Nothing, Nothing)
+                _server.Apply(Nothing, Nothing, 0, Nothing, Nothing)
             End If
             Return _server
         End Function
 
-        ''' <summary>Sets the filter and sort the list server is to apply.</summary>
-        Public Sub Apply(filterCriteria As CriteriaOperator, sortInfo As ICollection(Of ServerModeOrderDescriptor))
-            _filter = filterCriteria
-            _sort = sortInfo
-            _applied = False
-            _rows.Clear()
-            RaiseEvent ListChanged(Me, EventArgs.Empty)
-        End Sub
-
         ''' <summary>Drops the loaded rows; they are read again from the list server.</summary>
         Public Sub Refresh()
             If _server IsNot Nothing Then _server.Refresh()
-            _rows.Clear()
-            RaiseEvent ListChanged(Me, EventArgs.Empty)
-        End Sub
-
-        ''' <summary>Gives the list server back through the core's free handler.</summary>
-        Public Sub Dispose()
-            If _server IsNot Nothing AndAlso _core.ListServerFree IsNot Nothing Then
-                Dim e As New ListServerGetOrFreeEventArgs() With {.ListServerSource = _server}
-                _core.ListServerFree.Invoke(Me, e)
-            End If
-            _server = Nothing
             _rows.Clear()
         End Sub
 

@@ -43,12 +43,6 @@ Namespace DevExpress.Utils
         Custom
     End Enum
 
-    Public Enum WordWrap
-        [Default]
-        Wrap
-        NoWrap
-    End Enum
-
     Public Class AppearanceOptions
         Private ReadOnly _owner As AppearanceObject
 
@@ -56,7 +50,7 @@ Namespace DevExpress.Utils
             _owner = owner
         End Sub
 
-        Private _useFont, _useForeColor, _useBackColor, _useTextOptions, _useBorderColor, _useImage As Boolean
+        Private _useFont, _useForeColor, _useBackColor, _useTextOptions As Boolean
 
         Public Property UseFont As Boolean
             Get
@@ -94,30 +88,12 @@ Namespace DevExpress.Utils
             End Set
         End Property
 
-        Public Property UseBorderColor As Boolean
-            Get
-                Return _useBorderColor
-            End Get
-            Set(value As Boolean)
-                _useBorderColor = value : _owner.OnChanged()
-            End Set
-        End Property
-
-        Public Property UseImage As Boolean
-            Get
-                Return _useImage
-            End Get
-            Set(value As Boolean)
-                _useImage = value : _owner.OnChanged()
-            End Set
-        End Property
     End Class
 
     Public Class TextOptions
         Private ReadOnly _owner As AppearanceObject
         Private _h As HorzAlignment
         Private _v As VertAlignment
-        Private _wrap As WordWrap
 
         Friend Sub New(owner As AppearanceObject)
             _owner = owner
@@ -141,15 +117,6 @@ Namespace DevExpress.Utils
             End Set
         End Property
 
-        Public Property WordWrap As WordWrap
-            Get
-                Return _wrap
-            End Get
-            Set(value As WordWrap)
-                _wrap = value : _owner.Options.UseTextOptions = True
-            End Set
-        End Property
-
         ''' <summary>The WinForms content alignment these options give.</summary>
         Public Function ToContentAlignment() As ContentAlignment
             Dim row = If(_v = VertAlignment.Top, 0, If(_v = VertAlignment.Bottom, 2, 1))
@@ -167,7 +134,6 @@ Namespace DevExpress.Utils
         Private _foreColor As Color = Color.Empty
         Private _backColor As Color = Color.Empty
         Private _backColor2 As Color = Color.Empty
-        Private _borderColor As Color = Color.Empty
         Private _gradientMode As LinearGradientMode
 
         Public Sub New()
@@ -218,15 +184,6 @@ Namespace DevExpress.Utils
             End Get
             Set(value As Color)
                 _backColor2 = value : OnChanged()
-            End Set
-        End Property
-
-        Public Property BorderColor As Color
-            Get
-                Return _borderColor
-            End Get
-            Set(value As Color)
-                _borderColor = value : Options.UseBorderColor = Not value.IsEmpty
             End Set
         End Property
 

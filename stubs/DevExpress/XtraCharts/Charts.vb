@@ -60,7 +60,6 @@ Namespace DevExpress.XtraCharts
     Public Class AxisRange
         Public Property Auto As Boolean = True
         Public Property MaxValue As Object
-        Public Property MinValue As Object
     End Class
 
     Public Class Axis2D
@@ -207,7 +206,6 @@ Namespace DevExpress.XtraCharts
         Public ReadOnly Property ValueDataMembers As New ValueDataMemberCollection()
         Public Property ArgumentScaleType As ScaleType = ScaleType.Auto
         Public Property ValueScaleType As ScaleType = ScaleType.Numerical
-        Public Property Visible As Boolean = True
 
         Friend Property Chart As ChartControl
 
@@ -333,15 +331,11 @@ Namespace DevExpress.XtraCharts
             End Set
         End Property
 
-        Public Sub RefreshData()
-            Invalidate()
-        End Sub
-
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             MyBase.OnPaint(e)
             Dim g = e.Graphics
             g.SmoothingMode = SmoothingMode.AntiAlias
-            Dim data = Series.Where(Function(s) s.Visible).Select(Function(s) Tuple.Create(s, s.GetPoints())).ToList()
+            Dim data = Series.Select(Function(s) Tuple.Create(s, s.GetPoints())).ToList()
             Dim all = data.SelectMany(Function(d) d.Item2).ToList()
             Dim legendWidth = If(Legend.Visible AndAlso data.Count > 0, Math.Min(ClientSize.Width \ 3, data.Max(Function(d) TextRenderer.MeasureText(d.Item1.Name, Font).Width) + 30), 0)
             Dim plot As New Rectangle(55, 10, ClientSize.Width - 70 - legendWidth, ClientSize.Height - 50)

@@ -20,7 +20,6 @@ Namespace DevExpress.XtraEditors
         Implements ISupportInitialize
 
         Private _inner As Control
-        Private ReadOnly _lookAndFeel As New UserLookAndFeel()
         Private _properties As RepositoryItem
         Private _updatingValue As Boolean
 
@@ -115,25 +114,8 @@ Namespace DevExpress.XtraEditors
             If TypeOf _inner Is TextBoxBase Then DirectCast(_inner, TextBoxBase).ReadOnly = _properties.ReadOnly
         End Sub
 
-        Public ReadOnly Property LookAndFeel As UserLookAndFeel
-            Get
-                Return _lookAndFeel
-            End Get
-        End Property
-
-        ''' <summary>The layout control or style controller whose look the editor takes.</summary>
+        ''' <summary>The layout control whose look the editor takes (kept; the look is the WinForms one).</summary>
         Public Property StyleController As Object
-
-        Public Property BorderStyle As BorderStyles = BorderStyles.Default
-
-        Public Property [ReadOnly] As Boolean
-            Get
-                Return _properties IsNot Nothing AndAlso _properties.ReadOnly
-            End Get
-            Set(value As Boolean)
-                If _properties IsNot Nothing Then _properties.ReadOnly = value
-            End Set
-        End Property
 
         ''' <summary>The value the editor holds.</summary>
         <Bindable(True)>
@@ -157,7 +139,6 @@ Namespace DevExpress.XtraEditors
         Protected MustOverride Sub SetEditValue(value As Object)
 
         Public Event EditValueChanged As EventHandler
-        Public Event EditValueChanging As ChangingEventHandler
 
         ''' <summary>Raises EditValueChanged (the inner control's own change events call this).</summary>
         Protected Sub RaiseEditValueChanged()
@@ -167,13 +148,6 @@ Namespace DevExpress.XtraEditors
         Protected Overridable Sub OnEditValueChanged()
             RaiseEvent EditValueChanged(Me, EventArgs.Empty)
         End Sub
-
-        ''' <summary>Asks the EditValueChanging handlers; False when one cancels the change.</summary>
-        Protected Function RaiseEditValueChanging(oldValue As Object, newValue As Object) As Boolean
-            Dim e As New ChangingEventArgs(oldValue, newValue)
-            RaiseEvent EditValueChanging(Me, e)
-            Return Not e.Cancel
-        End Function
 
         <Bindable(True)>
         Public Overrides Property Text As String
@@ -286,9 +260,6 @@ Namespace DevExpress.XtraEditors
             Dim tb = TextBox
             If tb Is Nothing OrElse Properties Is Nothing Then Return
             tb.MaxLength = If(Properties.MaxLength > 0, Properties.MaxLength, 32767)
-            If Properties.PasswordChar <> Nothing Then tb.PasswordChar = Properties.PasswordChar
-            tb.UseSystemPasswordChar = Properties.UseSystemPasswordChar
-            tb.CharacterCasing = Properties.CharacterCasing
         End Sub
 
         Protected Overrides Function GetEditValue() As Object
@@ -303,33 +274,6 @@ Namespace DevExpress.XtraEditors
             If TextBox IsNot Nothing Then TextBox.SelectAll()
         End Sub
 
-        Public Property SelectionStart As Integer
-            Get
-                Return If(TextBox Is Nothing, 0, TextBox.SelectionStart)
-            End Get
-            Set(value As Integer)
-                If TextBox IsNot Nothing Then TextBox.SelectionStart = value
-            End Set
-        End Property
-
-        Public Property SelectionLength As Integer
-            Get
-                Return If(TextBox Is Nothing, 0, TextBox.SelectionLength)
-            End Get
-            Set(value As Integer)
-                If TextBox IsNot Nothing Then TextBox.SelectionLength = value
-            End Set
-        End Property
-
-        Public Property SelectedText As String
-            Get
-                Return If(TextBox Is Nothing, "", TextBox.SelectedText)
-            End Get
-            Set(value As String)
-                If TextBox IsNot Nothing Then TextBox.SelectedText = value
-            End Set
-        End Property
-
         ''' <summary>Keeps only what the numeric mask lets through.</summary>
         Protected Overrides Sub OnKeyPress(e As KeyPressEventArgs)
             MyBase.OnKeyPress(e)
@@ -342,21 +286,12 @@ Namespace DevExpress.XtraEditors
         End Sub
     End Class
 
-    ''' <summary>A text editor with buttons at its right side.</summary>
+    ''' <summary>A text editor with a drop-down button (its kinds show the button themselves).</summary>
     Public Class ButtonEdit
         Inherits TextEdit
 
-        Private ReadOnly _buttonPanel As New FlowLayoutPanel() With {.Dock = DockStyle.Right, .AutoSize = True, .WrapContents = False, .Margin = Padding.Empty, .Padding = Padding.Empty}
-
-        Public Sub New()
-            Me.New(New RepositoryItemButtonEdit())
-        End Sub
-
         Protected Sub New(p As RepositoryItemButtonEdit)
             MyBase.New(p)
-            Controls.Add(_buttonPanel)
-            AddHandler p.Buttons.CollectionChanged, AddressOf Buttons_Changed
-            BuildButtons()
         End Sub
 
         Public Shadows ReadOnly Property Properties As RepositoryItemButtonEdit
@@ -364,39 +299,6 @@ Namespace DevExpress.XtraEditors
                 Return DirectCast(MyBase.Properties, RepositoryItemButtonEdit)
             End Get
         End Property
-
-        Public Event ButtonClick As ButtonPressedEventHandler
-
-        ''' <summary>True for a button the inner control already shows (a combo box's arrow).</summary>
-        Protected Overridable Function IsBuiltInButton(b As EditorButton) As Boolean
-            Return False
-        End Function
-
-        Private Sub Buttons_Changed(sender As Object, e As EventArgs)
-            BuildButtons()
-        End Sub
-
-        Private Sub BuildButtons()
-            _buttonPanel.Controls.Clear()
-            For Each b As EditorButton In Properties.Buttons
-                If Not b.Visible OrElse IsBuiltInButton(b) Then Continue For
-                Dim btn As New Button() With {.Width = If(b.Width > 0, b.Width, 20), .Height = Height, .Margin = Padding.Empty, .Tag = b, .Enabled = b.Enabled, .FlatStyle = FlatStyle.System}
-                btn.Text = If(Not String.IsNullOrEmpty(b.Caption), b.Caption, b.Symbol)
-                If b.Image IsNot Nothing Then btn.Image = b.Image
-                AddHandler btn.Click, Sub(s, e) OnButtonClick(DirectCast(DirectCast(s, Button).Tag, EditorButton))
-                _buttonPanel.Controls.Add(btn)
-            Next
-            _buttonPanel.Visible = _buttonPanel.Controls.Count > 0
-            _buttonPanel.SendToBack()
-        End Sub
-
-        Protected Overridable Sub OnButtonClick(b As EditorButton)
-            RaiseEvent ButtonClick(Me, New ButtonPressedEventArgs(b))
-        End Sub
-
-        Protected Sub RaiseButtonClick(b As EditorButton)
-            RaiseEvent ButtonClick(Me, New ButtonPressedEventArgs(b))
-        End Sub
     End Class
 
     ''' <summary>A multi-line text editor on a TextBox.</summary>
@@ -424,20 +326,6 @@ Namespace DevExpress.XtraEditors
             End Get
         End Property
 
-        Protected Friend Overrides Sub OnPropertiesChanged()
-            MyBase.OnPropertiesChanged()
-            Dim tb = TextBox
-            If tb Is Nothing OrElse Properties Is Nothing Then Return
-            tb.ScrollBars = Properties.ScrollBars
-            tb.WordWrap = Properties.WordWrap
-            tb.AcceptsTab = Properties.AcceptsTab
-        End Sub
-
-        Public ReadOnly Property Lines As String()
-            Get
-                Return TextBox.Lines
-            End Get
-        End Property
     End Class
 
     ''' <summary>A drop-down list editor on a ComboBox; Properties.Items holds the choices.</summary>
@@ -473,12 +361,7 @@ Namespace DevExpress.XtraEditors
             End Get
         End Property
 
-        Protected Overrides Function IsBuiltInButton(b As EditorButton) As Boolean
-            Return b.Kind = ButtonPredefines.Combo OrElse b.Kind = ButtonPredefines.DropDown
-        End Function
-
         Public Event SelectedIndexChanged As EventHandler
-        Public Event SelectedValueChanged As EventHandler
 
         Private _lastIndex As Integer = -1
 
@@ -486,7 +369,6 @@ Namespace DevExpress.XtraEditors
             If ComboBox.SelectedIndex = _lastIndex Then Return
             _lastIndex = ComboBox.SelectedIndex
             OnSelectedIndexChanged(e)
-            RaiseEvent SelectedValueChanged(Me, e)
             If Not IsUpdatingValue Then RaiseEditValueChanged()
         End Sub
 
@@ -528,9 +410,7 @@ Namespace DevExpress.XtraEditors
             If cb Is Nothing OrElse Properties Is Nothing Then Return
             Dim style = If(Properties.TextEditStyle = TextEditStyles.Standard, ComboBoxStyle.DropDown, ComboBoxStyle.DropDownList)
             If cb.DropDownStyle <> style Then cb.DropDownStyle = style
-            cb.MaxDropDownItems = Math.Max(1, Properties.DropDownRows)
             If Properties.DropDownItemHeight > 0 Then cb.ItemHeight = Properties.DropDownItemHeight
-            cb.Sorted = Properties.Sorted
             Properties.AppearanceDropDown.ApplyTo(cb)
         End Sub
 
@@ -588,13 +468,6 @@ Namespace DevExpress.XtraEditors
             Return -1
         End Function
 
-        Public Sub ShowPopup()
-            ComboBox.DroppedDown = True
-        End Sub
-
-        Public Sub ClosePopup()
-            ComboBox.DroppedDown = False
-        End Sub
     End Class
 
     ''' <summary>A combo box whose items have a description, a value and an image index.</summary>
@@ -618,7 +491,7 @@ Namespace DevExpress.XtraEditors
             If e.Index < 0 Then Return
             Dim item = TryCast(ComboBox.Items(e.Index), ImageComboBoxItem)
             Dim x = e.Bounds.Left + 2
-            Dim images = TryCast(If(Properties.LargeImages, Properties.SmallImages), ImageList)
+            Dim images = TryCast(Properties.LargeImages, ImageList)
             If item IsNot Nothing AndAlso images IsNot Nothing AndAlso item.ImageIndex >= 0 AndAlso item.ImageIndex < images.Images.Count Then
                 Dim img = images.Images(item.ImageIndex)
                 Dim h = Math.Min(e.Bounds.Height - 2, img.Height)
@@ -663,10 +536,6 @@ Namespace DevExpress.XtraEditors
             Dim cb As New ComboBox() With {.DropDownStyle = ComboBoxStyle.DropDownList, .IntegralHeight = False}
             AddHandler cb.SelectedIndexChanged, AddressOf Combo_SelectedIndexChanged
             Return cb
-        End Function
-
-        Protected Overrides Function IsBuiltInButton(b As EditorButton) As Boolean
-            Return b.Kind = ButtonPredefines.Combo OrElse b.Kind = ButtonPredefines.DropDown
         End Function
 
         Protected ReadOnly Property ComboBox As ComboBox
@@ -769,26 +638,6 @@ Namespace DevExpress.XtraEditors
             Return ComboBox.SelectedItem
         End Function
 
-        Public Function GetColumnValue(fieldName As String) As Object
-            Return DevExpress.Data.Filtering.Helpers.ExpressionEvaluator.GetPropertyValue(ComboBox.SelectedItem, fieldName)
-        End Function
-
-        Public Property ItemIndex As Integer
-            Get
-                Return ComboBox.SelectedIndex
-            End Get
-            Set(value As Integer)
-                ComboBox.SelectedIndex = value
-            End Set
-        End Property
-
-        Public Sub ShowPopup()
-            ComboBox.DroppedDown = True
-        End Sub
-
-        Public Sub ClosePopup()
-            ComboBox.DroppedDown = False
-        End Sub
     End Class
 
     ''' <summary>A check box (or a radio button when Properties.CheckStyle is Radio).</summary>
@@ -847,15 +696,6 @@ Namespace DevExpress.XtraEditors
             End Set
         End Property
 
-        Public Property CheckState As CheckState
-            Get
-                Return CheckBox.CheckState
-            End Get
-            Set(value As CheckState)
-                CheckBox.CheckState = value
-            End Set
-        End Property
-
         Protected Overrides Function GetEditValue() As Object
             Return CheckBox.Checked
         End Function
@@ -881,16 +721,19 @@ Namespace DevExpress.XtraEditors
         End Sub
     End Class
 
-    ''' <summary>A text box with a drop-down that shows a PopupContainerControl.</summary>
+    ''' <summary>A text box with a drop-down button that shows Properties.PopupControl.</summary>
     Public Class PopupContainerEdit
         Inherits ButtonEdit
 
         Private _dropDown As ToolStripDropDown
         Private _host As ToolStripControlHost
+        Private ReadOnly _dropButton As New Button() With {.Text = "v", .Dock = DockStyle.Right, .Width = 20, .FlatStyle = FlatStyle.System}
 
         Public Sub New()
             MyBase.New(New RepositoryItemPopupContainerEdit())
             TextBox.ReadOnly = True
+            Controls.Add(_dropButton)
+            AddHandler _dropButton.Click, Sub(s, e) If _dropDown IsNot Nothing AndAlso _dropDown.Visible Then ClosePopup() Else ShowPopup()
             AddHandler TextBox.Click, Sub(s, e) ShowPopup()
         End Sub
 
@@ -900,27 +743,10 @@ Namespace DevExpress.XtraEditors
             End Get
         End Property
 
-        Public Event QueryPopUp As CancelEventHandler
-        Public Event Closed As ClosedEventHandler
-
-        Protected Overrides Sub OnButtonClick(b As EditorButton)
-            If b.Kind = ButtonPredefines.Combo OrElse b.Kind = ButtonPredefines.DropDown Then
-                If _dropDown IsNot Nothing AndAlso _dropDown.Visible Then ClosePopup() Else ShowPopup()
-            Else
-                MyBase.OnButtonClick(b)
-            End If
-        End Sub
-
-        Public Sub ShowPopup()
+        Private Sub ShowPopup()
             Dim pc = Properties.PopupControl
             If pc Is Nothing OrElse Not Enabled Then Return
-            Dim e As New CancelEventArgs()
-            RaiseEvent QueryPopUp(Me, e)
-            If e.Cancel Then Return
-            If _dropDown Is Nothing Then
-                _dropDown = New ToolStripDropDown() With {.AutoSize = True, .Padding = Padding.Empty}
-                AddHandler _dropDown.Closed, Sub(s, ev) RaiseEvent Closed(Me, New ClosedEventArgs())
-            End If
+            If _dropDown Is Nothing Then _dropDown = New ToolStripDropDown() With {.AutoSize = True, .Padding = Padding.Empty}
             If _host Is Nothing OrElse _host.Control IsNot pc Then
                 _dropDown.Items.Clear()
                 If pc.Parent IsNot Nothing Then pc.Parent.Controls.Remove(pc)
@@ -934,37 +760,15 @@ Namespace DevExpress.XtraEditors
         Public Sub ClosePopup()
             If _dropDown IsNot Nothing Then _dropDown.Close()
         End Sub
-
-        Public ReadOnly Property IsPopupOpen As Boolean
-            Get
-                Return _dropDown IsNot Nothing AndAlso _dropDown.Visible
-            End Get
-        End Property
     End Class
 
     ''' <summary>A button.</summary>
     Public Class SimpleButton
         Inherits Button
 
-        Private ReadOnly _appearance As New AppearanceObject()
-        Private ReadOnly _lookAndFeel As New UserLookAndFeel()
-
         Public Sub New()
             UseVisualStyleBackColor = True
-            AddHandler _appearance.Changed, Sub(s, e) _appearance.ApplyTo(Me)
         End Sub
-
-        Public Shadows ReadOnly Property Appearance As AppearanceObject
-            Get
-                Return _appearance
-            End Get
-        End Property
-
-        Public ReadOnly Property LookAndFeel As UserLookAndFeel
-            Get
-                Return _lookAndFeel
-            End Get
-        End Property
 
         Public Property StyleController As Object
 
@@ -1079,26 +883,11 @@ Namespace DevExpress.XtraEditors
         Inherits Panel
         Implements ISupportInitialize
 
-        Private ReadOnly _appearance As New AppearanceObject()
-        Private ReadOnly _lookAndFeel As New UserLookAndFeel()
         Private _border As BorderStyles = BorderStyles.Default
 
         Public Sub New()
             MyBase.BorderStyle = Windows.Forms.BorderStyle.FixedSingle
-            AddHandler _appearance.Changed, Sub(s, e) _appearance.ApplyTo(Me)
         End Sub
-
-        Public ReadOnly Property Appearance As AppearanceObject
-            Get
-                Return _appearance
-            End Get
-        End Property
-
-        Public ReadOnly Property LookAndFeel As UserLookAndFeel
-            Get
-                Return _lookAndFeel
-            End Get
-        End Property
 
         Public Shadows Property BorderStyle As BorderStyles
             Get
@@ -1139,7 +928,7 @@ Namespace DevExpress.XtraEditors
             End Get
         End Property
 
-        Public Property ShowCaption As Boolean = True
+        Private Const ShowCaption As Boolean = True
 
         Private ReadOnly Property CaptionFont As Font
             Get
@@ -1192,22 +981,7 @@ Namespace DevExpress.XtraEditors
             MyBase.SetVisibleCore(value AndAlso (Parent Is Nothing OrElse TypeOf Parent Is ToolStrip))
         End Sub
 
-        Public Property OwnerEdit As PopupContainerEdit
     End Class
-
-    Public Class ChangingEventArgs
-        Inherits CancelEventArgs
-
-        Public Sub New(oldValue As Object, newValue As Object)
-            Me.OldValue = oldValue
-            Me.NewValue = newValue
-        End Sub
-
-        Public ReadOnly Property OldValue As Object
-        Public Property NewValue As Object
-    End Class
-
-    Public Delegate Sub ChangingEventHandler(sender As Object, e As ChangingEventArgs)
 
 End Namespace
 
@@ -1224,7 +998,6 @@ Namespace DevExpress.XtraEditors.Mask
     Public Class MaskProperties
         Public Property MaskType As MaskType = MaskType.None
         Public Property EditMask As String = ""
-        Public Property UseMaskAsDisplayFormat As Boolean
     End Class
 
 End Namespace

@@ -64,11 +64,11 @@ Namespace DevExpress.XtraEditors.Controls
             If _updates = 0 Then RaiseEvent CollectionChanged(Me, EventArgs.Empty)
         End Sub
 
-        Public Sub BeginUpdate()
+        Private Sub BeginUpdate()
             _updates += 1
         End Sub
 
-        Public Sub EndUpdate()
+        Private Sub EndUpdate()
             _updates = Math.Max(0, _updates - 1)
             OnChanged()
         End Sub
@@ -115,37 +115,7 @@ Namespace DevExpress.XtraEditors.Controls
             Me.Kind = kind
         End Sub
 
-        Public Sub New(kind As ButtonPredefines, caption As String)
-            Me.Kind = kind
-            Me.Caption = caption
-        End Sub
-
         Public Property Kind As ButtonPredefines
-        Public Property Caption As String = ""
-        Public Property Image As Image
-        Public Property Width As Integer = -1
-        Public Property Enabled As Boolean = True
-        Public Property Visible As Boolean = True
-        Public Property Tag As Object
-
-        ''' <summary>The text shown on a button of this kind that has no caption or image.</summary>
-        Friend ReadOnly Property Symbol As String
-            Get
-                Select Case Kind
-                    Case ButtonPredefines.Ellipsis : Return "..."
-                    Case ButtonPredefines.Combo, ButtonPredefines.DropDown, ButtonPredefines.Down : Return "v"
-                    Case ButtonPredefines.Up : Return "^"
-                    Case ButtonPredefines.Left : Return "<"
-                    Case ButtonPredefines.Right : Return ">"
-                    Case ButtonPredefines.Plus : Return "+"
-                    Case ButtonPredefines.Minus : Return "-"
-                    Case ButtonPredefines.Delete, ButtonPredefines.Close, ButtonPredefines.Clear : Return "x"
-                    Case ButtonPredefines.Ok : Return "OK"
-                    Case ButtonPredefines.Search : Return "?"
-                    Case Else : Return ""
-                End Select
-            End Get
-        End Property
     End Class
 
     Public Class EditorButtonCollection
@@ -155,24 +125,6 @@ Namespace DevExpress.XtraEditors.Controls
             AddItems(buttons)
         End Sub
     End Class
-
-    Public Class ButtonPressedEventArgs
-        Inherits EventArgs
-
-        Public Sub New(button As EditorButton)
-            Me.Button = button
-        End Sub
-
-        Public ReadOnly Property Button As EditorButton
-    End Class
-
-    Public Delegate Sub ButtonPressedEventHandler(sender As Object, e As ButtonPressedEventArgs)
-
-    Public Class ClosedEventArgs
-        Inherits EventArgs
-    End Class
-
-    Public Delegate Sub ClosedEventHandler(sender As Object, e As ClosedEventArgs)
 
     ''' <summary>The items of a ComboBoxEdit.</summary>
     Public Class ComboBoxItemCollection
@@ -199,14 +151,6 @@ Namespace DevExpress.XtraEditors.Controls
             Me.ImageIndex = imageIndex
         End Sub
 
-        Public Sub New(description As String, value As Object)
-            Me.New(description, value, -1)
-        End Sub
-
-        Public Sub New(value As Object)
-            Me.New(Convert.ToString(value), value, -1)
-        End Sub
-
         Public Property Description As String
         Public Property Value As Object
         Public Property ImageIndex As Integer = -1
@@ -219,33 +163,15 @@ Namespace DevExpress.XtraEditors.Controls
     Public Class ImageComboBoxItemCollection
         Inherits ComboBoxItemCollection
 
-        Public Overloads Sub Add(item As ImageComboBoxItem)
-            MyBase.Add(item)
-        End Sub
-
         Public Overloads Sub AddRange(items() As ImageComboBoxItem)
             AddItems(items.Cast(Of Object)())
         End Sub
 
-        Default Public Overloads ReadOnly Property Item(index As Integer) As ImageComboBoxItem
-            Get
-                Return TryCast(MyBase.Item(index), ImageComboBoxItem)
-            End Get
-        End Property
     End Class
 
     ''' <summary>A column of a LookUpEdit's drop-down.</summary>
     Public Class LookUpColumnInfo
         Public Sub New()
-        End Sub
-
-        Public Sub New(fieldName As String)
-            Me.FieldName = fieldName
-        End Sub
-
-        Public Sub New(fieldName As String, caption As String)
-            Me.FieldName = fieldName
-            Me.Caption = caption
         End Sub
 
         Public Sub New(fieldName As String, width As Integer, caption As String)
@@ -288,6 +214,7 @@ Namespace DevExpress.XtraEditors.Repository
     ''' <summary>The settings of an editor (or of a grid cell editor).</summary>
     Public Class RepositoryItem
         Inherits Component
+        Implements ISupportInitialize
 
         Private _readOnly As Boolean
         Private ReadOnly _appearance As New AppearanceObject()
@@ -306,7 +233,6 @@ Namespace DevExpress.XtraEditors.Repository
 
         Public Property Name As String = ""
         Public Property AutoHeight As Boolean = True
-        Public Property Tag As Object
 
         Public Property [ReadOnly] As Boolean
             Get
@@ -322,6 +248,13 @@ Namespace DevExpress.XtraEditors.Repository
                 Return _appearance
             End Get
         End Property
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            Changed()
+        End Sub
     End Class
 
     Public Class RepositoryItemCollection
@@ -336,9 +269,6 @@ Namespace DevExpress.XtraEditors.Repository
         Inherits RepositoryItem
 
         Private _maxLength As Integer
-        Private _passwordChar As Char
-        Private _useSystemPasswordChar As Boolean
-        Private _casing As CharacterCasing = CharacterCasing.Normal
 
         Public ReadOnly Property Mask As New DevExpress.XtraEditors.Mask.MaskProperties()
         Public Property NullText As String = ""
@@ -349,33 +279,6 @@ Namespace DevExpress.XtraEditors.Repository
             End Get
             Set(value As Integer)
                 _maxLength = value : Changed()
-            End Set
-        End Property
-
-        Public Property PasswordChar As Char
-            Get
-                Return _passwordChar
-            End Get
-            Set(value As Char)
-                _passwordChar = value : Changed()
-            End Set
-        End Property
-
-        Public Property UseSystemPasswordChar As Boolean
-            Get
-                Return _useSystemPasswordChar
-            End Get
-            Set(value As Boolean)
-                _useSystemPasswordChar = value : Changed()
-            End Set
-        End Property
-
-        Public Property CharacterCasing As CharacterCasing
-            Get
-                Return _casing
-            End Get
-            Set(value As CharacterCasing)
-                _casing = value : Changed()
             End Set
         End Property
     End Class
@@ -399,37 +302,6 @@ Namespace DevExpress.XtraEditors.Repository
 
     Public Class RepositoryItemMemoEdit
         Inherits RepositoryItemTextEdit
-
-        Private _scrollBars As ScrollBars = ScrollBars.Vertical
-        Private _wordWrap As Boolean = True
-        Private _acceptsTab As Boolean
-
-        Public Property ScrollBars As ScrollBars
-            Get
-                Return _scrollBars
-            End Get
-            Set(value As ScrollBars)
-                _scrollBars = value : Changed()
-            End Set
-        End Property
-
-        Public Property WordWrap As Boolean
-            Get
-                Return _wordWrap
-            End Get
-            Set(value As Boolean)
-                _wordWrap = value : Changed()
-            End Set
-        End Property
-
-        Public Property AcceptsTab As Boolean
-            Get
-                Return _acceptsTab
-            End Get
-            Set(value As Boolean)
-                _acceptsTab = value : Changed()
-            End Set
-        End Property
     End Class
 
     Public Class RepositoryItemComboBox
@@ -437,9 +309,7 @@ Namespace DevExpress.XtraEditors.Repository
 
         Private ReadOnly _items As ComboBoxItemCollection
         Private ReadOnly _appearanceDropDown As New AppearanceObject()
-        Private _dropDownRows As Integer = 7
         Private _dropDownItemHeight As Integer
-        Private _sorted As Boolean
 
         Public Sub New()
             _items = CreateItems()
@@ -462,15 +332,6 @@ Namespace DevExpress.XtraEditors.Repository
             End Get
         End Property
 
-        Public Property DropDownRows As Integer
-            Get
-                Return _dropDownRows
-            End Get
-            Set(value As Integer)
-                _dropDownRows = value : Changed()
-            End Set
-        End Property
-
         Public Property DropDownItemHeight As Integer
             Get
                 Return _dropDownItemHeight
@@ -480,21 +341,12 @@ Namespace DevExpress.XtraEditors.Repository
             End Set
         End Property
 
-        Public Property Sorted As Boolean
-            Get
-                Return _sorted
-            End Get
-            Set(value As Boolean)
-                _sorted = value : Changed()
-            End Set
-        End Property
     End Class
 
     Public Class RepositoryItemImageComboBox
         Inherits RepositoryItemComboBox
 
         Private _largeImages As ImageList
-        Private _smallImages As ImageList
 
         Public Sub New()
             TextEditStyle = TextEditStyles.DisableTextEditor
@@ -519,14 +371,6 @@ Namespace DevExpress.XtraEditors.Repository
             End Set
         End Property
 
-        Public Property SmallImages As Object
-            Get
-                Return _smallImages
-            End Get
-            Set(value As Object)
-                _smallImages = TryCast(value, ImageList) : Changed()
-            End Set
-        End Property
     End Class
 
     Public Class RepositoryItemLookUpEdit
@@ -541,7 +385,6 @@ Namespace DevExpress.XtraEditors.Repository
         End Sub
 
         Public ReadOnly Property Columns As New LookUpColumnInfoCollection()
-        Public Property ShowHeader As Boolean = True
 
         Public Property DataSource As Object
             Get

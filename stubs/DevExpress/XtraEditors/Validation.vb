@@ -76,6 +76,7 @@ Namespace DevExpress.XtraEditors.DXErrorProvider
 
     Public Class DXValidationProvider
         Inherits Component
+        Implements ISupportInitialize
 
         Private ReadOnly _rules As New Dictionary(Of Control, ValidationRule)
         Private ReadOnly _errors As New ErrorProvider() With {.BlinkStyle = ErrorBlinkStyle.NeverBlink}
@@ -111,7 +112,7 @@ Namespace DevExpress.XtraEditors.DXErrorProvider
             Return ok
         End Function
 
-        Public Function Validate(control As Control) As Boolean
+        Private Function Validate(control As Control) As Boolean
             Dim rule = GetValidationRule(control)
             If rule Is Nothing Then Return True
             Dim value As Object = If(TypeOf control Is BaseEdit, DirectCast(control, BaseEdit).EditValue, CObj(control.Text))
@@ -120,12 +121,10 @@ Namespace DevExpress.XtraEditors.DXErrorProvider
             Return ok
         End Function
 
-        Public Function GetInvalidControls() As IList(Of Control)
-            Return _rules.Keys.Where(Function(c) _errors.GetError(c) <> "").ToList()
-        End Function
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
 
-        Public Sub RemoveControlError(control As Control)
-            _errors.SetError(control, "")
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
         End Sub
 
         Protected Overrides Sub Dispose(disposing As Boolean)

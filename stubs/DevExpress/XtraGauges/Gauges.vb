@@ -68,12 +68,6 @@ Namespace DevExpress.XtraGauges.Win
             Return g
         End Function
 
-        Public Function AddCircularGauge() As Gauges.Circular.CircularGauge
-            Dim g As New Gauges.Circular.CircularGauge()
-            Gauges.Add(g)
-            Return g
-        End Function
-
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             MyBase.OnPaint(e)
             e.Graphics.SmoothingMode = SmoothingMode.AntiAlias

@@ -47,7 +47,7 @@ Namespace DevExpress.XtraGrid
         Implements ISupportInitialize
 
         ''' <summary>The handle of "no row".</summary>
-        Public Const InvalidRowHandle As Integer = Integer.MinValue + 1
+        Friend Const InvalidRowHandle As Integer = Integer.MinValue + 1
 
         Private _dataSource As Object
         Private _mainView As BaseView
@@ -105,12 +105,6 @@ Namespace DevExpress.XtraGrid
                     If Not _initializing Then value.SetDataSource(_dataSource)
                 End If
             End Set
-        End Property
-
-        Public ReadOnly Property FocusedView As BaseView
-            Get
-                Return _mainView
-            End Get
         End Property
 
         ''' <summary>Reads the data source again.</summary>

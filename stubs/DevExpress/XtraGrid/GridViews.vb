@@ -1,7 +1,7 @@
 ' Stand-in for DevExpress.XtraGrid views and columns (DevExpress WinForms grid): BaseView,
 ' ColumnView and GridView show their data source's rows in the columns they define, on a WinForms
-' DataGridView in virtual mode. A view keeps its rows filtered (find panel text, ActiveFilterCriteria
-' evaluated per row) and sorted (column SortOrder, header clicks); row handles are positions in that
+' DataGridView in virtual mode. A view keeps its rows filtered (the find text, turned into a criteria
+' tree that is evaluated per row) and sorted (column SortOrder, header clicks); row handles are positions in that
 ' shown order. It raises the events the forms handle (FocusedRowChanged, DoubleClick,
 ' MasterRowExpanding). Written from the callers in MireVia; only what they use.
 
@@ -36,7 +36,6 @@ Namespace DevExpress.XtraGrid.Views.Base
         Implements ISupportInitialize
 
         Public Property Name As String = ""
-        Public Property Tag As Object
 
         Private _gridControl As GridControl
 
@@ -50,20 +49,10 @@ Namespace DevExpress.XtraGrid.Views.Base
             End Set
         End Property
 
-        Public Event Click As EventHandler
         Public Event DoubleClick As EventHandler
-        Public Event KeyDown As KeyEventHandler
-
-        Protected Sub RaiseClick(e As EventArgs)
-            RaiseEvent Click(Me, e)
-        End Sub
 
         Protected Sub RaiseDoubleClick(e As EventArgs)
             RaiseEvent DoubleClick(Me, e)
-        End Sub
-
-        Protected Sub RaiseKeyDown(e As KeyEventArgs)
-            RaiseEvent KeyDown(Me, e)
         End Sub
 
         ''' <summary>The control that shows the view (built when first asked for).</summary>
@@ -71,9 +60,6 @@ Namespace DevExpress.XtraGrid.Views.Base
 
         ''' <summary>Shows the rows of a data source.</summary>
         Friend MustOverride Sub SetDataSource(dataSource As Object)
-
-        Public Overridable Sub RefreshData()
-        End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
@@ -100,7 +86,6 @@ Namespace DevExpress.XtraGrid.Views.Base
             End Set
         End Property
 
-        Public Property [ReadOnly] As Boolean
     End Class
 
     Public Class ColumnViewOptionsSelection
@@ -145,7 +130,6 @@ Namespace DevExpress.XtraGrid.Views.Base
         Private _list As IList
         Private _props As PropertyDescriptorCollection
         Private _rows As New List(Of Integer)
-        Private _filter As CriteriaOperator
         Private _findText As String = ""
         Private _focusedRowHandle As Integer = GridControl.InvalidRowHandle
         Private _building As Boolean
@@ -173,50 +157,6 @@ Namespace DevExpress.XtraGrid.Views.Base
         Public ReadOnly Property OptionsFind As New ColumnViewOptionsFind()
 
         Public Event FocusedRowChanged As FocusedRowChangedEventHandler
-        Public Event SelectionChanged As EventHandler
-
-        ''' <summary>Rows shown: the data source's rows that pass the filters.</summary>
-        Public ReadOnly Property RowCount As Integer
-            Get
-                Return _rows.Count
-            End Get
-        End Property
-
-        Public ReadOnly Property DataRowCount As Integer
-            Get
-                Return _rows.Count
-            End Get
-        End Property
-
-        Public ReadOnly Property DataSource As Object
-            Get
-                Return _dataSource
-            End Get
-        End Property
-
-        ''' <summary>The filter every shown row meets (evaluated per row).</summary>
-        Public Property ActiveFilterCriteria As CriteriaOperator
-            Get
-                Return _filter
-            End Get
-            Set(value As CriteriaOperator)
-                _filter = value
-                Rebuild()
-            End Set
-        End Property
-
-        Public Property ActiveFilterString As String
-            Get
-                Return CriteriaOperator.ToString(_filter)
-            End Get
-            Set(value As String)
-                ActiveFilterCriteria = If(String.IsNullOrWhiteSpace(value), Nothing, CriteriaOperator.Parse(value))
-            End Set
-        End Property
-
-        Public Sub ClearColumnsFilter()
-            ActiveFilterCriteria = Nothing
-        End Sub
 
         ''' <summary>Shows only the rows in which some shown column contains the text.</summary>
         Public Sub ApplyFindFilter(text As String)
@@ -224,12 +164,6 @@ Namespace DevExpress.XtraGrid.Views.Base
             If _findBox IsNot Nothing AndAlso _findBox.Text <> _findText Then _findBox.Text = _findText
             Rebuild()
         End Sub
-
-        Public ReadOnly Property FindFilterText As String
-            Get
-                Return _findText
-            End Get
-        End Property
 
         ''' <summary>The criteria the find text stands for: Contains over every shown column.</summary>
         Private Function FindCriteria() As CriteriaOperator
@@ -245,7 +179,7 @@ Namespace DevExpress.XtraGrid.Views.Base
             Return result
         End Function
 
-        Public Property FocusedRowHandle As Integer
+        Friend Property FocusedRowHandle As Integer
             Get
                 Return _focusedRowHandle
             End Get
@@ -279,36 +213,11 @@ Namespace DevExpress.XtraGrid.Views.Base
             Return GetRow(_focusedRowHandle)
         End Function
 
-        Public Function GetDataRow(rowHandle As Integer) As DataRow
-            Dim r = GetRow(rowHandle)
-            If TypeOf r Is DataRowView Then Return DirectCast(r, DataRowView).Row
-            Return TryCast(r, DataRow)
-        End Function
-
-        Public Function GetFocusedDataRow() As DataRow
-            Return GetDataRow(_focusedRowHandle)
-        End Function
-
-        Public Function GetRowCellValue(rowHandle As Integer, fieldName As String) As Object
+        Friend Function GetRowCellValue(rowHandle As Integer, fieldName As String) As Object
             Dim r = GetRow(rowHandle)
             If r Is Nothing Then Return Nothing
             Return ReadValue(r, fieldName)
         End Function
-
-        Public Function GetRowCellValue(rowHandle As Integer, column As GridColumn) As Object
-            Return GetRowCellValue(rowHandle, column.FieldName)
-        End Function
-
-        Public Function GetFocusedRowCellValue(fieldName As String) As Object
-            Return GetRowCellValue(_focusedRowHandle, fieldName)
-        End Function
-
-        Public Sub SetRowCellValue(rowHandle As Integer, fieldName As String, value As Object)
-            Dim r = GetRow(rowHandle)
-            If r Is Nothing Then Return
-            WriteValue(r, fieldName, value)
-            If Grid IsNot Nothing AndAlso rowHandle < Grid.RowCount Then Grid.InvalidateRow(rowHandle)
-        End Sub
 
         ''' <summary>The handles of the selected rows (the focused row when none is selected).</summary>
         Public Function GetSelectedRows() As Integer()
@@ -328,28 +237,13 @@ Namespace DevExpress.XtraGrid.Views.Base
             Return result.ToArray()
         End Function
 
-        Public Sub SelectRow(rowHandle As Integer)
-            If Grid IsNot Nothing AndAlso rowHandle >= 0 AndAlso rowHandle < Grid.RowCount Then Grid.Rows(rowHandle).Selected = True
-        End Sub
-
-        Public Sub ClearSelection()
-            If Grid IsNot Nothing Then Grid.ClearSelection()
-        End Sub
-
-        Public Sub SelectAll()
-            If Grid IsNot Nothing Then Grid.SelectAll()
-        End Sub
-
-        Public Function IsValidRowHandle(rowHandle As Integer) As Boolean
-            Return rowHandle >= 0 AndAlso rowHandle < _rows.Count
-        End Function
-
         Public Sub BestFitColumns()
             If Grid Is Nothing Then Return
             Grid.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
         End Sub
 
-        Public Sub PopulateColumns()
+        ''' <summary>A view without columns shows every simple property of the rows.</summary>
+        Private Sub PopulateColumns()
             _columns.Clear()
             If _props Is Nothing Then Return
             Dim i = 0
@@ -428,7 +322,7 @@ Namespace DevExpress.XtraGrid.Views.Base
         End Sub
 
         ''' <summary>Reads the data source again and shows its rows.</summary>
-        Public Overrides Sub RefreshData()
+        Friend Sub RefreshData()
             If _dataSource IsNot Nothing AndAlso Not TypeOf ListBindingHelper.GetList(_dataSource) Is IList Then
                 SetDataSource(_dataSource)
             Else
@@ -471,13 +365,13 @@ Namespace DevExpress.XtraGrid.Views.Base
             Dim focusedRow = GetRow(_focusedRowHandle)
             Dim rows As New List(Of Integer)
             If _list IsNot Nothing Then
-                Dim filter = GroupOperator.Combine(GroupOperatorType.And, _filter, FindCriteria())
+                Dim filter = FindCriteria()
                 Dim evaluator As New ExpressionEvaluator(filter)
                 For i = 0 To _list.Count - 1
                     Dim row = _list(i)
                     If filter Is Nothing OrElse evaluator.Fit(New RowAccessor(Me, row)) Then rows.Add(i)
                 Next
-                Dim sorts = _columns.Where(Function(c) c.SortOrder <> ColumnSortOrder.None).OrderBy(Function(c) c.SortIndex).ToList()
+                Dim sorts = _columns.Where(Function(c) c.SortOrder <> ColumnSortOrder.None).OrderBy(Function(c) c.VisibleIndex).ToList()
                 If sorts.Count > 0 Then
                     Dim keyed = rows.Select(Function(i) New KeyValuePair(Of Integer, Object())(i, sorts.Select(Function(c) ReadValue(_list(i), c.FieldName)).ToArray())).ToList()
                     keyed.Sort(Function(a, b)
@@ -641,11 +535,9 @@ Namespace DevExpress.XtraGrid.Views.Base
             AddHandler Grid.CellValueNeeded, AddressOf Grid_CellValueNeeded
             AddHandler Grid.CellValuePushed, AddressOf Grid_CellValuePushed
             AddHandler Grid.CurrentCellChanged, AddressOf Grid_CurrentCellChanged
-            AddHandler Grid.SelectionChanged, Sub(s, e) RaiseEvent SelectionChanged(Me, e)
             AddHandler DirectCast(Grid, GridDisplay).RowDoubleClick, AddressOf Grid_MouseDoubleClick
             AddHandler Grid.CellClick, AddressOf Grid_CellClick
             AddHandler Grid.ColumnHeaderMouseClick, AddressOf Grid_ColumnHeaderMouseClick
-            AddHandler Grid.KeyDown, Sub(s, e) RaiseKeyDown(e)
             AddHandler Grid.DataError, Sub(s, e) e.ThrowException = False
             _findBox = New TextBox() With {.Dock = DockStyle.Fill}
             AddHandler _findBox.TextChanged, Sub(s, e) ApplyFindFilter(_findBox.Text)
@@ -699,14 +591,13 @@ Namespace DevExpress.XtraGrid.Views.Base
                     dc.Name = If(String.IsNullOrEmpty(c.Name), c.FieldName, c.Name)
                     dc.HeaderText = c.GetCaption()
                     dc.Tag = c
-                    dc.SortMode = If(c.OptionsColumn.AllowSort, DataGridViewColumnSortMode.Programmatic, DataGridViewColumnSortMode.NotSortable)
+                    dc.SortMode = DataGridViewColumnSortMode.Programmatic
                     dc.ReadOnly = Not c.OptionsColumn.AllowEdit OrElse c.OptionsColumn.ReadOnly OrElse pd Is Nothing OrElse pd.IsReadOnly
                     If c.Width > 0 Then dc.Width = c.Width
                     If c.AppearanceCell.Options.UseTextOptions Then dc.DefaultCellStyle.Alignment = CType(c.AppearanceCell.TextOptions.ToContentAlignment(), DataGridViewContentAlignment)
                     If c.AppearanceCell.Options.UseFont Then dc.DefaultCellStyle.Font = c.AppearanceCell.Font
                     If c.AppearanceCell.Options.UseForeColor Then dc.DefaultCellStyle.ForeColor = c.AppearanceCell.ForeColor
                     If c.AppearanceCell.Options.UseBackColor Then dc.DefaultCellStyle.BackColor = c.AppearanceCell.BackColor
-                    If Not String.IsNullOrEmpty(c.DisplayFormat.FormatString) Then dc.DefaultCellStyle.Format = c.DisplayFormat.FormatString
                     If c.SortOrder <> ColumnSortOrder.None Then dc.HeaderCell.SortGlyphDirection = If(c.SortOrder = ColumnSortOrder.Ascending, SortOrder.Ascending, SortOrder.Descending)
                     Grid.Columns.Add(dc)
                 Next
@@ -790,11 +681,7 @@ Namespace DevExpress.XtraGrid.Views.Base
         End Sub
 
         Private Sub Grid_CellClick(sender As Object, e As DataGridViewCellEventArgs)
-            If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso e.ColumnIndex < LeadColumnCount Then
-                LeadCellClick(e.RowIndex, e.ColumnIndex)
-            ElseIf e.RowIndex >= 0 Then
-                RaiseClick(EventArgs.Empty)
-            End If
+            If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso e.ColumnIndex < LeadColumnCount Then LeadCellClick(e.RowIndex, e.ColumnIndex)
         End Sub
 
         Friend Overridable Sub LeadCellClick(rowHandle As Integer, columnIndex As Integer)
@@ -804,7 +691,7 @@ Namespace DevExpress.XtraGrid.Views.Base
         Private Sub Grid_ColumnHeaderMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs)
             If e.Button <> MouseButtons.Left Then Return
             Dim c = TryCast(Grid.Columns(e.ColumnIndex).Tag, GridColumn)
-            If c Is Nothing OrElse Not c.OptionsColumn.AllowSort OrElse Not AllowSort Then Return
+            If c Is Nothing Then Return
             Dim newOrder = If(c.SortOrder = ColumnSortOrder.Ascending, ColumnSortOrder.Descending, ColumnSortOrder.Ascending)
             For Each other In _columns
                 If other IsNot c Then other.SetSortOrderSilently(ColumnSortOrder.None)
@@ -815,12 +702,6 @@ Namespace DevExpress.XtraGrid.Views.Base
             Next
             Rebuild()
         End Sub
-
-        Friend Overridable ReadOnly Property AllowSort As Boolean
-            Get
-                Return True
-            End Get
-        End Property
 
         ''' <summary>Called by the columns when their shown set, order or look changes.</summary>
         Friend Sub OnColumnsChanged()
@@ -865,16 +746,12 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
     Public Class GridOptionsView
         Public Property ShowGroupPanel As Boolean = True
-        Public Property ShowIndicator As Boolean = True
-        Public Property ColumnAutoWidth As Boolean = True
-        Public Property ShowFooter As Boolean
     End Class
 
     Public Class GridOptionsCustomization
         Public Property AllowFilter As Boolean = True
         Public Property AllowGroup As Boolean = True
         Public Property AllowColumnMoving As Boolean = True
-        Public Property AllowSort As Boolean = True
     End Class
 
     Public Class GridOptionsMenu
@@ -885,7 +762,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
     Public Class GridOptionsDetail
         Public Property ShowDetailTabs As Boolean = True
-        Public Property EnableMasterViewMode As Boolean = True
     End Class
 
     Public Class GridOptionsNavigation
@@ -937,12 +813,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         Private _expandedRow As Integer = -1
 
-        Friend Overrides ReadOnly Property AllowSort As Boolean
-            Get
-                Return OptionsCustomization.AllowSort
-            End Get
-        End Property
-
         Private Function HasDetails() As Boolean
             Return GridControl IsNot Nothing AndAlso GridControl.MainView Is Me AndAlso GridControl.LevelTree.Nodes.Count > 0
         End Function
@@ -971,7 +841,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
         End Sub
 
         ''' <summary>Shows a master row's details (relations that MasterRowExpanding allows).</summary>
-        Public Sub ExpandMasterRow(rowHandle As Integer)
+        Friend Sub ExpandMasterRow(rowHandle As Integer)
             Dim row = GetRow(rowHandle)
             If row Is Nothing OrElse Not HasDetails() Then Return
             Dim details As New List(Of KeyValuePair(Of GridLevelNode, Object))
@@ -989,15 +859,11 @@ Namespace DevExpress.XtraGrid.Views.Grid
             GridControl.ShowDetails(details)
         End Sub
 
-        Public Sub CollapseMasterRow()
+        Friend Sub CollapseMasterRow()
             _expandedRow = -1
             If Grid IsNot Nothing AndAlso Grid.Columns.Count > 0 Then Grid.InvalidateColumn(0)
             If GridControl IsNot Nothing Then GridControl.ShowDetails(Nothing)
         End Sub
-
-        Public Function GetMasterRowExpanded(rowHandle As Integer) As Boolean
-            Return rowHandle = _expandedRow
-        End Function
 
         Friend Overrides Sub SetDataSource(dataSource As Object)
             If _expandedRow >= 0 Then CollapseMasterRow()
@@ -1013,7 +879,6 @@ Namespace DevExpress.XtraGrid.Columns
         Friend Owner As GridColumn
         Private _allowEdit As Boolean = True
         Private _readOnly As Boolean
-        Private _allowSort As Boolean = True
 
         Public Property AllowEdit As Boolean
             Get
@@ -1033,23 +898,6 @@ Namespace DevExpress.XtraGrid.Columns
             End Set
         End Property
 
-        Public Property AllowSort As Boolean
-            Get
-                Return _allowSort
-            End Get
-            Set(value As Boolean)
-                _allowSort = value : Owner.Changed()
-            End Set
-        End Property
-
-        Public Property AllowFocus As Boolean = True
-        Public Property AllowMove As Boolean = True
-        Public Property AllowSize As Boolean = True
-    End Class
-
-    Public Class FormatInfo
-        Public Property FormatType As FormatType
-        Public Property FormatString As String = ""
     End Class
 
     ''' <summary>A column of a grid view: shows the rows' FieldName values under Caption.</summary>
@@ -1063,7 +911,6 @@ Namespace DevExpress.XtraGrid.Columns
         Private _width As Integer = 75
         Private _sortOrder As ColumnSortOrder = ColumnSortOrder.None
         Private ReadOnly _appearanceCell As New AppearanceObject()
-        Private ReadOnly _appearanceHeader As New AppearanceObject()
 
         Public Sub New()
             OptionsColumn = New OptionsColumn() With {.Owner = Me}
@@ -1077,7 +924,6 @@ Namespace DevExpress.XtraGrid.Columns
         End Sub
 
         Public Property Name As String = ""
-        Public Property Tag As Object
 
         Public Property Caption As String
             Get
@@ -1088,7 +934,7 @@ Namespace DevExpress.XtraGrid.Columns
             End Set
         End Property
 
-        Public Function GetCaption() As String
+        Friend Function GetCaption() As String
             Return If(String.IsNullOrEmpty(_caption), SplitName(_fieldName), _caption)
         End Function
 
@@ -1145,7 +991,7 @@ Namespace DevExpress.XtraGrid.Columns
             End Set
         End Property
 
-        Public Property SortOrder As ColumnSortOrder
+        Friend Property SortOrder As ColumnSortOrder
             Get
                 Return _sortOrder
             End Get
@@ -1159,24 +1005,13 @@ Namespace DevExpress.XtraGrid.Columns
             _sortOrder = value
         End Sub
 
-        Public Property SortIndex As Integer
-
         Public ReadOnly Property OptionsColumn As OptionsColumn
-        Public ReadOnly Property DisplayFormat As New FormatInfo()
 
         Public ReadOnly Property AppearanceCell As AppearanceObject
             Get
                 Return _appearanceCell
             End Get
         End Property
-
-        Public ReadOnly Property AppearanceHeader As AppearanceObject
-            Get
-                Return _appearanceHeader
-            End Get
-        End Property
-
-        Public Property ColumnEdit As DevExpress.XtraEditors.Repository.RepositoryItem
 
         Public Overrides Function ToString() As String
             Return GetCaption()
@@ -1199,27 +1034,6 @@ Namespace DevExpress.XtraGrid.Columns
             Next
             _view.OnColumnsChanged()
         End Sub
-
-        Public Function AddField(fieldName As String) As GridColumn
-            Dim c As New GridColumn() With {.FieldName = fieldName}
-            Add(c)
-            Return c
-        End Function
-
-        ''' <summary>The column bound to a field (Nothing when there is none).</summary>
-        Default Public Overloads ReadOnly Property Item(fieldName As String) As GridColumn
-            Get
-                Return Items.FirstOrDefault(Function(c) String.Equals(c.FieldName, fieldName, StringComparison.OrdinalIgnoreCase))
-            End Get
-        End Property
-
-        Public Function ColumnByFieldName(fieldName As String) As GridColumn
-            Return Item(fieldName)
-        End Function
-
-        Public Function ColumnByName(name As String) As GridColumn
-            Return Items.FirstOrDefault(Function(c) c.Name = name)
-        End Function
 
         Protected Overrides Sub InsertItem(index As Integer, item As GridColumn)
             MyBase.InsertItem(index, item)

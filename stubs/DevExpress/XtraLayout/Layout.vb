@@ -38,15 +38,8 @@ Namespace DevExpress.XtraLayout
         Public Property TextToControlDistance As Integer = 5
         Public Property TextLocation As Locations = Locations.Default
         Public Property AllowHotTrack As Boolean
-        Public Property Visibility As Boolean = True
 
         Friend Property Owner As LayoutControl
-
-        Public ReadOnly Property Bounds As Rectangle
-            Get
-                Return New Rectangle(Location, Size)
-            End Get
-        End Property
 
         ''' <summary>True when the item keeps its designed width (it cannot grow or shrink).</summary>
         Friend Overridable Function FixedWidth() As Boolean
@@ -68,14 +61,6 @@ Namespace DevExpress.XtraLayout
         Inherits BaseLayoutItem
 
         Private _control As Control
-
-        Public Sub New()
-        End Sub
-
-        Public Sub New(owner As LayoutControl, control As Control)
-            Me.Control = control
-            If owner IsNot Nothing Then owner.Root.Items.Add(Me)
-        End Sub
 
         ''' <summary>The control the item places.</summary>
         Public Property Control As Control
@@ -245,7 +230,7 @@ Namespace DevExpress.XtraLayout
         Protected Overrides Sub OnLayout(e As LayoutEventArgs)
             MyBase.OnLayout(e)
             If _root Is Nothing OrElse _initializing Then Return
-            Dim items = _root.AllItems().Where(Function(i) Not TypeOf i Is LayoutControlGroup AndAlso i.Visibility).ToList()
+            Dim items = _root.AllItems().Where(Function(i) Not TypeOf i Is LayoutControlGroup).ToList()
             If items.Count = 0 Then Return
             Dim designedW = Math.Max(items.Max(Function(i) i.Location.X + i.Size.Width), 1)
             Dim designedH = Math.Max(items.Max(Function(i) i.Location.Y + i.Size.Height), 1)
@@ -372,13 +357,6 @@ Namespace DevExpress.XtraLayout
             PerformLayout()
         End Sub
 
-        Public Sub BeginUpdate()
-            _initializing = True
-        End Sub
-
-        Public Sub EndUpdate()
-            EndInit()
-        End Sub
     End Class
 
 End Namespace

@@ -1,7 +1,7 @@
 ' Stand-in for DevExpress.XtraNavBar (DevExpress WinForms navigation bar): a control that draws its
 ' groups as headers, one below the other, with the item links of each expanded group under its
-' header (explorer-bar style). A click on a header opens or closes the group (GroupExpanded /
-' GroupCollapsed), a click on a link raises LinkClicked; the header or link under the mouse is the
+' header (explorer-bar style). A click on a header opens or closes the group (GroupExpanded on
+' opening), a click on a link raises LinkClicked; the header or link under the mouse is the
 ' hot-tracked one; links can be dragged to another place (NavDragOver / NavDragDrop).
 ' Paint styles and skins are kept as settings only. Written from the callers in MireVia.
 
@@ -61,7 +61,6 @@ Namespace DevExpress.XtraNavBar
 
         Public Property Name As String = ""
         Public Property Tag As Object
-        Public Property Hint As String = ""
 
         Public Property SmallImage As Image
             Get
@@ -71,8 +70,6 @@ Namespace DevExpress.XtraNavBar
                 _smallImage = value : Changed()
             End Set
         End Property
-
-        Public Property LargeImage As Image
 
         Public Property Visible As Boolean
             Get
@@ -97,8 +94,6 @@ Namespace DevExpress.XtraNavBar
         Public Sub New(caption As String)
             Me.Caption = caption
         End Sub
-
-        Public Property Enabled As Boolean = True
     End Class
 
     ''' <summary>An item's place in a group.</summary>
@@ -116,17 +111,6 @@ Namespace DevExpress.XtraNavBar
             End Get
         End Property
 
-        Public ReadOnly Property Caption As String
-            Get
-                Return Item.Caption
-            End Get
-        End Property
-
-        Public ReadOnly Property NavBar As NavBarControl
-            Get
-                Return If(Group Is Nothing, Nothing, Group.NavBar)
-            End Get
-        End Property
     End Class
 
     Public Class NavLinkCollection
@@ -218,18 +202,6 @@ Namespace DevExpress.XtraNavBar
                 Return Items.FirstOrDefault(Function(g) g.Name = name)
             End Get
         End Property
-
-        Public Overloads Function Add(caption As String) As NavBarGroup
-            Dim g As New NavBarGroup(caption)
-            Add(g)
-            Return g
-        End Function
-
-        Public Sub AddRange(groups() As NavBarGroup)
-            For Each g In groups
-                Add(g)
-            Next
-        End Sub
 
         ''' <summary>Moves the group at one place to another.</summary>
         Public Sub Move(fromIndex As Integer, toIndex As Integer)
@@ -334,7 +306,6 @@ Namespace DevExpress.XtraNavBar
         Public ReadOnly Property Background As New AppearanceObject()
         Public ReadOnly Property ItemActive As New AppearanceObject()
         Public ReadOnly Property ItemHotTracked As New AppearanceObject()
-        Public ReadOnly Property GroupHeader As New AppearanceObject()
     End Class
 
     Public Class OptionsNavPane
@@ -430,28 +401,16 @@ Namespace DevExpress.XtraNavBar
             End Get
         End Property
 
-        Public Property SelectedLink As NavBarItemLink
-            Get
-                Return _selectedLink
-            End Get
-            Set(value As NavBarItemLink)
-                _selectedLink = value : Invalidate()
-            End Set
-        End Property
-
         Public Event LinkClicked As NavBarLinkEventHandler
-        Public Event LinkPressed As NavBarLinkEventHandler
         Public Event GroupExpanded As NavBarGroupEventHandler
-        Public Event GroupCollapsed As NavBarGroupEventHandler
-        Public Event ActiveGroupChanged As NavBarGroupEventHandler
         Public Event NavDragOver As NavBarDragDropEventHandler
         Public Event NavDragDrop As NavBarDragDropEventHandler
 
-        Public Sub BeginUpdate()
+        Private Sub BeginUpdate()
             _updating += 1
         End Sub
 
-        Public Sub EndUpdate()
+        Private Sub EndUpdate()
             _updating = Math.Max(0, _updating - 1)
             UpdateLayout()
         End Sub
@@ -527,9 +486,9 @@ Namespace DevExpress.XtraNavBar
                             gr.DrawImage(link.Item.SmallImage, New Rectangle(8, y + (ih - 16) \ 2, 16, 16))
                             ix = 28
                         End If
-                        Dim color = If(link.Item.Enabled, SystemColors.HotTrack, SystemColors.GrayText)
+                        Dim color = SystemColors.HotTrack
                         Dim f = If(link Is _hotLink, New Font(Font, FontStyle.Underline), Font)
-                        TextRenderer.DrawText(gr, link.Caption, f, New Rectangle(ix, y, w - ix - 4, ih), color, TextFormatFlags.VerticalCenter Or TextFormatFlags.Left Or TextFormatFlags.EndEllipsis)
+                        TextRenderer.DrawText(gr, link.Item.Caption, f, New Rectangle(ix, y, w - ix - 4, ih), color, TextFormatFlags.VerticalCenter Or TextFormatFlags.Left Or TextFormatFlags.EndEllipsis)
                         If f IsNot Font Then f.Dispose()
                         _hits.Add(Tuple.Create(New Rectangle(r.X, r.Y - AutoScrollPosition.Y, r.Width, r.Height), CObj(link)))
                         y += ih
@@ -541,7 +500,7 @@ Namespace DevExpress.XtraNavBar
         End Sub
 
         ''' <summary>The group header or item link at a point of the control (Nothing for none).</summary>
-        Public Function CalcHitInfo(pt As Point) As Object
+        Private Function CalcHitInfo(pt As Point) As Object
             Dim p As New Point(pt.X, pt.Y - AutoScrollPosition.Y)
             For Each h In _hits
                 If h.Item1.Contains(p) Then Return h.Item2
@@ -596,19 +555,17 @@ Namespace DevExpress.XtraNavBar
             Dim hit = CalcHitInfo(e.Location)
             If TypeOf hit Is NavBarItemLink Then
                 Dim link = DirectCast(hit, NavBarItemLink)
-                If Not link.Item.Enabled Then Return
-                If AllowSelectedLink Then SelectedLink = link
-                RaiseEvent LinkPressed(Me, New NavBarLinkEventArgs(link))
+                If AllowSelectedLink Then
+                    _selectedLink = link
+                    Invalidate()
+                End If
                 RaiseEvent LinkClicked(Me, New NavBarLinkEventArgs(link))
             ElseIf TypeOf hit Is NavBarGroup Then
                 Dim g = DirectCast(hit, NavBarGroup)
                 g.Expanded = Not g.Expanded
                 If g.Expanded Then
                     _activeGroup = g
-                    RaiseEvent ActiveGroupChanged(Me, New NavBarGroupEventArgs(g))
                     RaiseEvent GroupExpanded(Me, New NavBarGroupEventArgs(g))
-                Else
-                    RaiseEvent GroupCollapsed(Me, New NavBarGroupEventArgs(g))
                 End If
             End If
         End Sub
@@ -616,8 +573,7 @@ Namespace DevExpress.XtraNavBar
         Protected Overrides Sub OnDragOver(e As DragEventArgs)
             MyBase.OnDragOver(e)
             If Not e.Data.GetDataPresent(GetType(NavBarItemLink)) Then Return
-            Dim pt = PointToClient(New Point(e.X, e.Y))
-            Dim args As New NavBarDragDropEventArgs(e, CalcHitInfo(pt))
+            Dim args As New NavBarDragDropEventArgs(e)
             args.Effect = DragDropEffects.Move
             RaiseEvent NavDragOver(Me, args)
             e.Effect = args.Effect
@@ -630,7 +586,7 @@ Namespace DevExpress.XtraNavBar
             If link Is Nothing Then Return
             Dim pt = PointToClient(New Point(e.X, e.Y))
             Dim target = CalcHitInfo(pt)
-            Dim args As New NavBarDragDropEventArgs(e, target)
+            Dim args As New NavBarDragDropEventArgs(e)
             args.Effect = e.Effect
             Dim targetGroup As NavBarGroup = Nothing
             Dim index = -1
@@ -674,17 +630,13 @@ End Namespace
 
 Namespace DevExpress.XtraNavBar.ViewInfo
 
-    ''' <summary>A drag over or drop on the bar, with the group or link under the mouse.</summary>
+    ''' <summary>A drag over or drop on the bar.</summary>
     Public Class NavBarDragDropEventArgs
         Inherits DragEventArgs
 
-        Public Sub New(e As DragEventArgs, target As Object)
+        Public Sub New(e As DragEventArgs)
             MyBase.New(e.Data, e.KeyState, e.X, e.Y, e.AllowedEffect, e.Effect)
-            Me.Target = target
         End Sub
-
-        ''' <summary>The NavBarGroup or NavBarItemLink under the mouse (Nothing for none).</summary>
-        Public ReadOnly Property Target As Object
     End Class
 
     Public Delegate Sub NavBarDragDropEventHandler(sender As Object, e As NavBarDragDropEventArgs)

@@ -15,19 +15,10 @@ Namespace DevExpress.XtraTab
         Private _pageVisible As Boolean = True
         Private _hiddenIndex As Integer = -1
         Private _hiddenFrom As XtraTabControl
-        Private ReadOnly _appearance As New AppearanceObject()
 
         Public Sub New()
             UseVisualStyleBackColor = True
         End Sub
-
-        Public ReadOnly Property Appearance As AppearanceObject
-            Get
-                Return _appearance
-            End Get
-        End Property
-
-        Public Property Image As Image
 
         ''' <summary>False takes the page out of its tab control; True puts it back at its place.</summary>
         Public Property PageVisible As Boolean
@@ -51,30 +42,7 @@ Namespace DevExpress.XtraTab
                 End If
             End Set
         End Property
-
-        Public Property PageEnabled As Boolean
-            Get
-                Return Enabled
-            End Get
-            Set(value As Boolean)
-                Enabled = value
-            End Set
-        End Property
     End Class
-
-    Public Class TabPageChangedEventArgs
-        Inherits EventArgs
-
-        Public Sub New(prevPage As XtraTabPage, page As XtraTabPage)
-            Me.PrevPage = prevPage
-            Me.Page = page
-        End Sub
-
-        Public ReadOnly Property PrevPage As XtraTabPage
-        Public ReadOnly Property Page As XtraTabPage
-    End Class
-
-    Public Delegate Sub TabPageChangedEventHandler(sender As Object, e As TabPageChangedEventArgs)
 
     Public Class XtraTabControl
         Inherits TabControl
@@ -83,7 +51,6 @@ Namespace DevExpress.XtraTab
         Private ReadOnly _appearance As New AppearanceObject()
         Private ReadOnly _lookAndFeel As New UserLookAndFeel()
         Private _showTabHeader As DefaultBoolean = DefaultBoolean.Default
-        Private _lastPage As XtraTabPage
 
         Public Shadows ReadOnly Property Appearance As AppearanceObject
             Get
@@ -97,23 +64,12 @@ Namespace DevExpress.XtraTab
             End Get
         End Property
 
-        Public Event SelectedPageChanged As TabPageChangedEventHandler
-
         Public Property SelectedTabPage As XtraTabPage
             Get
                 Return TryCast(SelectedTab, XtraTabPage)
             End Get
             Set(value As XtraTabPage)
                 If value IsNot Nothing AndAlso TabPages.Contains(value) Then SelectedTab = value
-            End Set
-        End Property
-
-        Public Property SelectedTabPageIndex As Integer
-            Get
-                Return SelectedIndex
-            End Get
-            Set(value As Integer)
-                SelectedIndex = value
             End Set
         End Property
 
@@ -136,18 +92,10 @@ Namespace DevExpress.XtraTab
             End Set
         End Property
 
-        Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
-            MyBase.OnSelectedIndexChanged(e)
-            Dim page = SelectedTabPage
-            RaiseEvent SelectedPageChanged(Me, New TabPageChangedEventArgs(_lastPage, page))
-            _lastPage = page
-        End Sub
-
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
-            _lastPage = SelectedTabPage
         End Sub
     End Class
 

@@ -1,8 +1,8 @@
 ' Stand-in for DevExpress.XtraWizard (DevExpress WinForms wizard control): shows one page at a time
 ' under a header with the page's Text and DescriptionText, with Back / Next / Finish / Cancel
 ' buttons below. Next asks the page's PageValidating handlers first (Direction.Forward) and stays
-' on the page, showing ErrorText, when one sets Valid to False. Finish and Cancel raise
-' FinishClick / CancelClick and then close the form the wizard is on (unless cancelled).
+' on the page, showing ErrorText, when one sets Valid to False. Finish and Cancel close the form
+' the wizard is on (DialogResult OK / Cancel).
 ' Written from the callers in MireVia; only what they use.
 
 Imports System.Collections.ObjectModel
@@ -29,31 +29,12 @@ Namespace DevExpress.XtraWizard
 
     Public Delegate Sub WizardPageValidatingEventHandler(sender As Object, e As WizardPageValidatingEventArgs)
 
-    Public Class WizardPageChangedEventArgs
-        Inherits EventArgs
-
-        Public Sub New(prevPage As BaseWizardPage, page As BaseWizardPage, direction As Direction)
-            Me.PrevPage = prevPage
-            Me.Page = page
-            Me.Direction = direction
-        End Sub
-
-        Public ReadOnly Property PrevPage As BaseWizardPage
-        Public ReadOnly Property Page As BaseWizardPage
-        Public ReadOnly Property Direction As Direction
-    End Class
-
-    Public Delegate Sub WizardPageChangedEventHandler(sender As Object, e As WizardPageChangedEventArgs)
-
     Public MustInherit Class BaseWizardPage
         Inherits Panel
 
         Public Event PageValidating As WizardPageValidatingEventHandler
-        Public Event PageInit As EventHandler
 
         Public Property DescriptionText As String = ""
-        Public Property AllowNext As Boolean = True
-        Public Property AllowBack As Boolean = True
 
         <Browsable(True), EditorBrowsable(EditorBrowsableState.Always), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)>
         Public Overrides Property Text As String
@@ -73,9 +54,6 @@ Namespace DevExpress.XtraWizard
             Return e.Valid
         End Function
 
-        Friend Sub RaisePageInit()
-            RaiseEvent PageInit(Me, EventArgs.Empty)
-        End Sub
     End Class
 
     Public Class WizardPage
@@ -129,6 +107,7 @@ Namespace DevExpress.XtraWizard
         Private ReadOnly _back As New Button() With {.Text = "< Back", .Width = 80}
         Private ReadOnly _next As New Button() With {.Text = "Next >", .Width = 80}
         Private ReadOnly _cancel As New Button() With {.Text = "Cancel", .Width = 80}
+        Private Const FinishText As String = "Finish"
         Private _selected As BaseWizardPage
         Private _useAcceptButton As Boolean = True
         Private _useCancelButton As Boolean = True
@@ -149,32 +128,6 @@ Namespace DevExpress.XtraWizard
         End Sub
 
         Public ReadOnly Property Pages As WizardPageCollection
-
-        Public Event SelectedPageChanged As WizardPageChangedEventHandler
-        Public Event FinishClick As CancelEventHandler
-        Public Event CancelClick As CancelEventHandler
-        Public Event NextClick As EventHandler
-        Public Event PrevClick As EventHandler
-
-        Public Property NextText As String
-            Get
-                Return _next.Text
-            End Get
-            Set(value As String)
-                _next.Text = value
-            End Set
-        End Property
-
-        Public Property CancelText As String
-            Get
-                Return _cancel.Text
-            End Get
-            Set(value As String)
-                _cancel.Text = value
-            End Set
-        End Property
-
-        Public Property FinishText As String = "Finish"
 
         ''' <summary>True makes Next/Finish the form's accept button (Enter presses it).</summary>
         Public Property UseAcceptButton As Boolean
@@ -235,30 +188,11 @@ Namespace DevExpress.XtraWizard
         End Sub
 
         Friend Sub OnPagesChanged()
-            If _selected Is Nothing AndAlso Pages.Count > 0 Then SelectedPage = Pages(0) Else UpdateButtons()
+            If _selected Is Nothing AndAlso Pages.Count > 0 Then ShowPage(Pages(0)) Else UpdateButtons()
         End Sub
 
-        Public Property SelectedPage As BaseWizardPage
-            Get
-                Return _selected
-            End Get
-            Set(value As BaseWizardPage)
-                ShowPage(value, Direction.Forward)
-            End Set
-        End Property
-
-        Public Property SelectedPageIndex As Integer
-            Get
-                Return Pages.IndexOf(_selected)
-            End Get
-            Set(value As Integer)
-                If value >= 0 AndAlso value < Pages.Count Then SelectedPage = Pages(value)
-            End Set
-        End Property
-
-        Private Sub ShowPage(page As BaseWizardPage, direction As Direction)
+        Private Sub ShowPage(page As BaseWizardPage)
             If page Is Nothing OrElse page Is _selected Then Return
-            Dim prev = _selected
             If page.Parent IsNot _body Then
                 page.Dock = DockStyle.Fill
                 _body.Controls.Add(page)
@@ -269,17 +203,14 @@ Namespace DevExpress.XtraWizard
             _selected = page
             _title.Text = page.Text
             _description.Text = page.DescriptionText
-            page.RaisePageInit()
             UpdateButtons()
-            RaiseEvent SelectedPageChanged(Me, New WizardPageChangedEventArgs(prev, page, direction))
         End Sub
 
         Private Sub UpdateButtons()
             Dim i = Pages.IndexOf(_selected)
-            _back.Enabled = i > 0 AndAlso (_selected Is Nothing OrElse _selected.AllowBack)
+            _back.Enabled = i > 0
             Dim last = i = Pages.Count - 1 OrElse TypeOf _selected Is CompletionWizardPage
             _next.Text = If(last, FinishText, "Next >")
-            _next.Enabled = _selected Is Nothing OrElse _selected.AllowNext
         End Sub
 
         Private Sub GoNext()
@@ -291,13 +222,10 @@ Namespace DevExpress.XtraWizard
             End If
             Dim i = Pages.IndexOf(_selected)
             If i = Pages.Count - 1 OrElse TypeOf _selected Is CompletionWizardPage Then
-                Dim e As New CancelEventArgs()
-                RaiseEvent FinishClick(Me, e)
-                If Not e.Cancel Then CloseForm(DialogResult.OK)
+                CloseForm(DialogResult.OK)
                 Return
             End If
-            RaiseEvent NextClick(Me, EventArgs.Empty)
-            ShowPage(Pages(i + 1), Direction.Forward)
+            ShowPage(Pages(i + 1))
         End Sub
 
         Private Sub GoBack()
@@ -305,14 +233,11 @@ Namespace DevExpress.XtraWizard
             If i <= 0 Then Return
             Dim errorText As String = Nothing
             If Not _selected.ValidatePage(Direction.Backward, errorText) Then Return
-            RaiseEvent PrevClick(Me, EventArgs.Empty)
-            ShowPage(Pages(i - 1), Direction.Backward)
+            ShowPage(Pages(i - 1))
         End Sub
 
         Private Sub DoCancel()
-            Dim e As New CancelEventArgs()
-            RaiseEvent CancelClick(Me, e)
-            If Not e.Cancel Then CloseForm(DialogResult.Cancel)
+            CloseForm(DialogResult.Cancel)
         End Sub
 
         Private Sub CloseForm(result As DialogResult)

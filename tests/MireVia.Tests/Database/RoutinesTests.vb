@@ -111,6 +111,33 @@ Public Class RoutinesTests
     End Sub
 
     <Fact>
+    Public Sub ComputerSimpleSearch_PagesTheUsersMatchingComputersOnly()
+        Const b As Integer = 910300
+        Using cn = Open()
+            Clean(cn, b)
+            Try
+                ' Three computers named like the term; the user reaches b+1 and b+2 only.
+                Run(cn, "INSERT INTO computers (ComputerID, ClientID, Name) VALUES (@p0, @p3, 'srchpc-a'), (@p1, @p3, 'srchpc-b'), (@p2, @p3, 'srchpc-c')", b + 1, b + 2, b + 3, b)
+                Run(cn, "INSERT INTO usersec (UserID, ClientID, ComputerID) VALUES (@p0, @p0, @p1), (@p0, @p0, @p2)", b, b + 1, b + 2)
+                Dim ids As New List(Of Integer)
+                For page As Integer = 1 To 3
+                    Using cmd As New MySqlCommand("call sp_ComputerSimpleSearch('srchpc', " & page & ", 1, " & b & ")", cn)
+                        Using rd = cmd.ExecuteReader()
+                            While rd.Read()
+                                ids.Add(rd.GetInt32(0))
+                            End While
+                        End Using
+                    End Using
+                Next
+
+                Assert.Equal(New Integer() {b + 1, b + 2}, ids.ToArray())
+            Finally
+                Clean(cn, b)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Seed_FirstUserSignsInWithItsPasswordAndHasAUserSecRow()
         ' The sign-in reads users by name, decrypts Password with the UserID (frmUsers.3.vb) and
         ' StartMe refuses a user without usersec rows.

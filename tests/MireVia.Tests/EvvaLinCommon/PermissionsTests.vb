@@ -78,7 +78,7 @@ Namespace EvvaLinCommon
             Dim classC As Integer = AddClass("A-test other class", 1L << CInt(PermissionsManager.UserPermissions.ViewClients), 0)
             Dim permId As Integer = 900000 + New Random().Next(99999)
             Dim name As String = "a-test-" & Guid.NewGuid().ToString("N").Substring(0, 12)
-            Dim userId As Integer = Convert.ToInt32(Execute("INSERT INTO users (Name, Permissions) VALUES (@n, @p); SELECT LAST_INSERT_ID();",
+            Dim userId As Integer = Convert.ToInt32(Execute("INSERT INTO users (Name, ClientID) VALUES (@n, @p); SELECT LAST_INSERT_ID();",
                 New MySqlParameter("@n", name), New MySqlParameter("@p", classA & "," & classB & ",")))
             Dim clientId As Integer = Convert.ToInt32(Execute("INSERT INTO clients (Name, Permissions) VALUES ('A-test client', @perm); SELECT LAST_INSERT_ID();", New MySqlParameter("@perm", permId)))
             Dim computerId As Integer = 900000 + New Random().Next(99999)

@@ -6,7 +6,8 @@ Imports Xunit
 Namespace IxbeDor
     ''' <summary>
     ''' The batch rules of BindableCollection that the context menus rest on: a batch is announced
-    ''' once, a silent change not at all, and menu entries added in a batch still learn their parent.
+    ''' once, a silent change not at all, and menu entries added in a batch or silently still learn
+    ''' their parent.
     ''' </summary>
     Public Class BindableCollectionTests
 
@@ -47,14 +48,14 @@ Namespace IxbeDor
         End Sub
 
         <Fact>
-        Public Sub MenuEntriesAddedInABatch_GetTheirParent()
+        Public Sub MenuEntriesAddedInABatchOrSilently_GetTheirParent()
             Dim folder As New ContextMenuItem("Scripts", Nothing)
             Dim first As New ContextMenuItem("First", Nothing)
             Dim second As New ContextMenuItem("Second", Nothing)
 
             folder.Children.AddRange({first, second}, False)
             Dim third As New ContextMenuItem("Third", Nothing)
-            folder.Children.Add(third, False)
+            folder.Children.Add(third, True)
 
             Assert.Same(folder, first.Parent)
             Assert.Same(folder, second.Parent)

@@ -7,26 +7,26 @@ Imports IxbeDor.Interfaces
 
 Namespace ComputerScreen.Controls
     Partial Public Class NotificationDropdown
-        Inherits UserControl
+        Inherits System.Windows.Controls.UserControl
 
         ''' <summary>
         ''' Bound by the inner ComboBox. Must be non-null before the button is clicked, since
         ''' ClickAction reads its Count.
         ''' </summary>
-        Public Shared ItemsSourceProperty As DependencyProperty = _
-            DependencyProperty.Register( _
+        Public Shared ItemsSourceProperty As System.Windows.DependencyProperty = _
+            System.Windows.DependencyProperty.Register( _
                 "ItemsSource", _
                 GetType(ObservableCollection(Of INotificationMessage)), _
                 GetType(NotificationDropdown))
 
-        Public Shared ClearNotificationsCommandProperty As DependencyProperty = _
-            DependencyProperty.Register( _
+        Public Shared ClearNotificationsCommandProperty As System.Windows.DependencyProperty = _
+            System.Windows.DependencyProperty.Register( _
                 "ClearNotificationsCommand", _
                 GetType(RelayCommand), _
                 GetType(NotificationDropdown))
 
-        Public Shared MarkAsReadCommandProperty As DependencyProperty = _
-               DependencyProperty.Register( _
+        Public Shared MarkAsReadCommandProperty As System.Windows.DependencyProperty = _
+               System.Windows.DependencyProperty.Register( _
                    "MarkAsReadCommand", _
                    GetType(RelayCommand), _
                    GetType(NotificationDropdown))
@@ -34,8 +34,8 @@ Namespace ComputerScreen.Controls
         ''' <summary>
         ''' Shown as the toggle button's content; defaults to 0 when unset.
         ''' </summary>
-        Public Shared UnreadCountProperty As DependencyProperty = _
-            DependencyProperty.Register( _
+        Public Shared UnreadCountProperty As System.Windows.DependencyProperty = _
+            System.Windows.DependencyProperty.Register( _
                 "UnreadCount", _
                 GetType(Integer), _
                 GetType(NotificationDropdown))
@@ -44,7 +44,7 @@ Namespace ComputerScreen.Controls
         ''' One instance per control, exposed read-only through ClickCommand for the template's
         ''' toggle button.
         ''' </summary>
-        Private _clickCommand As ICommand = _
+        Private _clickCommand As System.Windows.Input.ICommand = _
             New RelayCommand(AddressOf ClickAction)
 
         Public Sub New()
@@ -92,7 +92,7 @@ Namespace ComputerScreen.Controls
             End Set
         End Property
 
-        Public ReadOnly Property ClickCommand() As ICommand
+        Public ReadOnly Property ClickCommand() As System.Windows.Input.ICommand
             Get
                 Return _clickCommand
             End Get
@@ -116,10 +116,10 @@ Namespace ComputerScreen.Controls
             Dim mousePos = e.GetPosition(Me)
 
             ' Built fresh on each right-click, so the menu always uses the current command values.
-            Dim CM As ContextMenu = New ContextMenu
+            Dim CM As System.Windows.Controls.ContextMenu = New System.Windows.Controls.ContextMenu
 
             CM.PlacementTarget = Me
-            CM.Placement = Primitives.PlacementMode.Relative
+            CM.Placement = System.Windows.Controls.Primitives.PlacementMode.Relative
             CM.HorizontalOffset = mousePos.X
             CM.VerticalOffset = mousePos.Y
 

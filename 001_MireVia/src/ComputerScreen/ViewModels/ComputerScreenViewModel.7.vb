@@ -20,7 +20,7 @@ Namespace ComputerScreen.ViewModels
             ' MaximizedTile; only their State changes.
             If TypeOf tile Is Interfaces.IPitaTileViewModel Then
                 'We have to do this immediately or the grid will animate because the grid has changed but the animation takes effect on the next render pass
-                tile.State = Constants.DataTileState.Maximized
+                tile.State = IxbeDor.Classes.Constants.DataTileState.Maximized
                 Return True
             End If
             ' TypeOf on Nothing is False, so a null tile passes both checks above and is caught
@@ -48,8 +48,8 @@ Namespace ComputerScreen.ViewModels
 
                     ' VB evaluates this as (tile.State = Maximized) = False, so the State is set
                     ' only when it differs.
-                    If tile.State = Constants.DataTileState.Maximized = False Then
-                        tile.State = Constants.DataTileState.Maximized
+                    If tile.State = IxbeDor.Classes.Constants.DataTileState.Maximized = False Then
+                        tile.State = IxbeDor.Classes.Constants.DataTileState.Maximized
                     End If
 
                     'set the maximized tile
@@ -74,7 +74,7 @@ Namespace ComputerScreen.ViewModels
                     For Each minimizedViewModel In Me.MinimizedTiles
                         ' Every tile in the minimized panel is forced to Minimized, whatever state
                         ' it was left in.
-                        minimizedViewModel.State = Constants.DataTileState.Minimized
+                        minimizedViewModel.State = IxbeDor.Classes.Constants.DataTileState.Minimized
                         If TypeOf minimizedViewModel.MinimizedViewModel Is Interfaces.IComputerScreenDataTileStateViewModel Then
                             Await DirectCast(minimizedViewModel.MinimizedViewModel, Interfaces.IComputerScreenDataTileStateViewModel).ChangeContext(Me.GeneralComputerInfo).Safe
                         ElseIf TypeOf minimizedViewModel.MinimizedViewModel Is IComputerScreenPluginDataTileStateViewModel Then
@@ -161,7 +161,7 @@ Namespace ComputerScreen.ViewModels
                         ' Workspace Guids with no entry in _dataTileLookup are skipped.
                         If Me._dataTileLookup.TryGetValue(t, tileToRestore) Then
                             Me.CurrentDataTileViewModels.Add(tileToRestore, False)
-                            tileToRestore.State = Constants.DataTileState.Normal
+                            tileToRestore.State = IxbeDor.Classes.Constants.DataTileState.Normal
                         End If
                     Next t
                 End If

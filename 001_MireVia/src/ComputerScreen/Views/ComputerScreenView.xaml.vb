@@ -887,15 +887,15 @@ Namespace ComputerScreen.Views
         ''' Nothing restores the normal tile view. An enum value with no GUID mapping is ignored. As
         ''' an Async Sub, this cannot be awaited by callers.
         ''' </summary>
-        Public Async Sub MaximizeTile(value As Constants.ComputerScreenDataTile?)
+        Public Async Sub MaximizeTile(value As Classes.Enums.DataTiles.ComputerScreenDataTile?)
             Try
                 Await _loadLock.WaitAsync
 
                 If Not value.HasValue Then
                     ViewModel.MaximizedTile = Nothing
                 Else
-                    If Constants.DataTileEnumToGuidDict.ContainsKey(value.Value) Then
-                        Await ViewModel.MaximizeTileByGuidAsync(Constants.DataTileEnumToGuidDict(value.Value))
+                    If Classes.Enums.DataTiles.DataTileEnumToGuidDict.ContainsKey(value.Value) Then
+                        Await ViewModel.MaximizeTileByGuidAsync(Classes.Enums.DataTiles.DataTileEnumToGuidDict(value.Value))
                     End If
                 End If
 

@@ -25,6 +25,7 @@ Namespace Classes.Constants
         Public ReadOnly ServicesTileGUID As Guid = New Guid("A6398F45-D957-5720-8E71-DEE2456821C2")
         Public ReadOnly SoftwareTileGUID As Guid = New Guid("A486B8A2-7E53-52B3-9EDA-C405A2891BC6")
         Public ReadOnly StartupTileGUID As Guid = New Guid("77FD8497-4720-5160-B41C-2AD171311888")
+        Public ReadOnly StorageTileGUID As Guid = New Guid("7A066C72-0FA6-5458-B2E4-783DCF56B23C")
         Public ReadOnly SystemTileGUID As Guid = New Guid("D351DE72-FEBD-5960-9DDF-401F5ACA30C6")
         Public ReadOnly TicketsTileGUID As Guid = New Guid("3E13768F-6D6D-52E1-8A42-32C6689FC68E")
 #End Region

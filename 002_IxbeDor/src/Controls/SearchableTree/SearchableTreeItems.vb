@@ -29,12 +29,11 @@ Namespace Controls.SearchableTree.Interfaces
     ''' Key is its ParentKey. IsVisible is cleared by the tree's search filter.
     ''' </summary>
     Public Interface ISearchableTreeItem
-        Inherits IKeyedItem, INamedItem, IParent(Of ISearchableTreeItem), INotifyPropertyChanged
+        Inherits IKeyedItem, INamedItem, IListItem, IParent(Of ISearchableTreeItem), INotifyPropertyChanged
 
         Property ParentKey As Integer
         Property Parent As ISearchableTreeItem
         Property Tag As Object
-        Property IsSelected As Boolean
         Property IsExpanded As Boolean
         Property IsVisible As Boolean
         Property ShowKey As Boolean
@@ -106,7 +105,7 @@ Namespace Controls.SearchableTree.Classes
         Private ReadOnly _isSelectable As Boolean
         Private ReadOnly _command As IPermissionCommand
         Private ReadOnly _doubleClickCommand As IPermissionCommand
-        Private ReadOnly _children As New BindableCollection(Of Interfaces.ISearchableTreeItem)
+        Private ReadOnly _children As BindableCollection(Of Interfaces.ISearchableTreeItem)
 
         Public Sub New(header As String, key As Integer, Optional isEnabled As Boolean = True, Optional isEditable As Boolean = False,
                        Optional command As IPermissionCommand = Nothing, Optional doubleClickCommand As IPermissionCommand = Nothing,
@@ -119,17 +118,17 @@ Namespace Controls.SearchableTree.Classes
             _doubleClickCommand = doubleClickCommand
             _showKey = showKey
             _isSelectable = isSelectable
-            AddHandler _children.CollectionChanged, AddressOf Children_CollectionChanged
+            _children = New BindableCollection(Of Interfaces.ISearchableTreeItem)(AddressOf AdoptChild)
         End Sub
 
-        Private Sub Children_CollectionChanged(sender As Object, e As Specialized.NotifyCollectionChangedEventArgs)
-            Dim added As IEnumerable = If(e.Action = Specialized.NotifyCollectionChangedAction.Reset, _children, e.NewItems)
-            If added Is Nothing Then Return
-            For Each child As Interfaces.ISearchableTreeItem In added
-                If child Is Nothing Then Continue For
-                child.Parent = Me
-                child.ParentKey = _key
-            Next
+        ''' <summary>
+        ''' Every node added under this one, also silently or in a batch, gets it as Parent and its
+        ''' Key as ParentKey.
+        ''' </summary>
+        Private Sub AdoptChild(child As Interfaces.ISearchableTreeItem)
+            If child Is Nothing Then Return
+            child.Parent = Me
+            child.ParentKey = _key
         End Sub
 
         Public Overridable ReadOnly Property Header As String Implements INamedItem.Header
@@ -182,7 +181,7 @@ Namespace Controls.SearchableTree.Classes
             End Set
         End Property
 
-        Public Property IsSelected As Boolean Implements Interfaces.ISearchableTreeItem.IsSelected
+        Public Property IsSelected As Boolean Implements IListItem.IsSelected
             Get
                 Return _isSelected
             End Get

@@ -13,8 +13,8 @@ Namespace EvvaLin.Interfaces.Localization
     ''' Shared access to the strings for forms; the program sets LocalizationService at start.
     ''' Without a service, a key is shown as it is.
     ''' </summary>
-    Public NotInheritable Class FormLocalizer
-        Private Sub New()
+    Public Class FormLocalizer
+        Public Sub New()
         End Sub
 
         Public Shared Property LocalizationService As ILocalizationService

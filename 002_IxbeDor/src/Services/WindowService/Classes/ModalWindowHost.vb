@@ -98,7 +98,8 @@ Namespace Services.WindowService.Classes
             window.Content = layout
 
             Dim result As Object = Nothing
-            Dim closing As Boolean = False
+            ' Handlers hooked on the view model's own buttons, unhooked once the window is closed.
+            Dim hooked As New List(Of Tuple(Of IDialogButton, EventHandler))
             For Each spec In buttons
                 Dim s = spec
                 Dim button As New Button() With {.Content = s.Caption, .MinWidth = 80, .Margin = New Thickness(4, 0, 0, 0),
@@ -111,11 +112,12 @@ Namespace Services.WindowService.Classes
                 End If
                 Dim close = Sub()
                                 result = s.Result
-                                closing = True
                                 window.DialogResult = Not s.IsCancel
                             End Sub
                 If s.Source IsNot Nothing Then
-                    AddHandler s.Source.Clicked, Sub(sender, e) close()
+                    Dim handler As EventHandler = Sub(sender, e) close()
+                    AddHandler s.Source.Clicked, handler
+                    hooked.Add(Tuple.Create(s.Source, handler))
                 Else
                     AddHandler button.Click, Sub(sender, e) close()
                 End If
@@ -129,7 +131,13 @@ Namespace Services.WindowService.Classes
                                                result = Nothing
                                            End If
                                        End Sub
-            window.ShowDialog()
+            Try
+                window.ShowDialog()
+            Finally
+                For Each entry In hooked
+                    RemoveHandler entry.Item1.Clicked, entry.Item2
+                Next
+            End Try
             Return result
         End Function
 

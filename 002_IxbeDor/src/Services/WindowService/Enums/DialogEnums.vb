@@ -1,5 +1,12 @@
 Namespace Services.WindowService.Enums
     ''' <summary>
+    ''' What an audit entry written for a window records (the audit action id).
+    ''' </summary>
+    Public Enum AuditObject
+        Window = 17
+    End Enum
+
+    ''' <summary>
     ''' The preset button rows a dialog can show, listed left to right.
     ''' </summary>
     Public Enum DialogButtons

@@ -26,7 +26,7 @@ Public Class CommandsDataTileViewModel
 
 	#Region "Constructor"
     Public Sub New(generalComputerInfo As GeneralComputerInfo, unitOfWorkFactory As IUnitOfWorkFactory, dialogService As IDialogService)
-        MyBase.New(MireVia.Localization.LocalizationService.Instance.GetString("CommandsTile", "CommandsTileTitle", True), Constants.DataTileType.View, Constants.DataTileCategory.Common, Constants.Icons.File_Executable_8x8, generalComputerInfo, unitOfWorkFactory, dialogService)
+        MyBase.New(MireVia.Localization.LocalizationService.Instance.GetString("CommandsTile", "CommandsTileTitle", True), IxbeDor.Classes.Constants.DataTileType.View, IxbeDor.Classes.Constants.DataTileCategory.Common, IxbeDor.Classes.Constants.Icons.File_Executable_8x8, generalComputerInfo, unitOfWorkFactory, dialogService)
 
         ' Each command is built once here, so its property always returns the same instance to
         ' bindings.
@@ -103,7 +103,7 @@ Public Class CommandsDataTileViewModel
         If MaximizedViewModel IsNot Nothing Then
             ' Here the state is switched before the selection is passed on. OpenToFailedAction
             ' filters first and maximizes after.
-            State = Constants.DataTileState.Maximized
+            State = IxbeDor.Classes.Constants.DataTileState.Maximized
             ' The cast relies on the getter building a CommandsMaximizedDataTileViewModel. An
             ' override returning another type makes it throw InvalidCastException.
             DirectCast(MaximizedViewModel, CommandsMaximizedDataTileViewModel).SelectRemoteCommand(Param)
@@ -127,7 +127,7 @@ Public Class CommandsDataTileViewModel
             Dim maximizedTileViewModel = DirectCast(Me.MaximizedViewModel, MireVia.ComputerScreen.ViewModels.Tiles.Data.Maximized.CommandsMaximizedDataTileViewModel)
             ' The filter command takes no parameter, so Nothing is passed.
             maximizedTileViewModel.FilterFailedCommand.Execute(Nothing)
-            State = Constants.DataTileState.Maximized
+            State = IxbeDor.Classes.Constants.DataTileState.Maximized
         End If
     End Sub
 #End Region
@@ -148,7 +148,7 @@ Public Class CommandsDataTileViewModel
     Private Sub FilterRunningAction(sender As Object)
         If Me.MaximizedViewModel Is Nothing = False Then
             ' As in SelectRecentRemoteCommandAction, the tile is maximized before the filter runs.
-            State = Constants.DataTileState.Maximized
+            State = IxbeDor.Classes.Constants.DataTileState.Maximized
             Dim maximizedTileViewModel = DirectCast(Me.MaximizedViewModel, MireVia.ComputerScreen.ViewModels.Tiles.Data.Maximized.CommandsMaximizedDataTileViewModel)
             maximizedTileViewModel.FilterRunningCommand.Execute(Nothing)
         End If

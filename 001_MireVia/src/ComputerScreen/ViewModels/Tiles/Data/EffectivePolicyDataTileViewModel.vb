@@ -27,7 +27,7 @@ Public Class EffectivePolicyDataTileViewModel
 
 #Region "Constructor"
     Public Sub New(generalComputerInfo As GeneralComputerInfo, unitOfWorkFactory As IUnitOfWorkFactory, dialogService As IDialogService)
-        MyBase.New(LocalizationService.Instance.GetString("EffectivePolicyTile", "EffectivePolicyTileTitle", True), Constants.DataTileType.View, Constants.DataTileCategory.Common, Constants.Icons.StandardTreeProject_8x8, generalComputerInfo, unitOfWorkFactory, dialogService)
+        MyBase.New(LocalizationService.Instance.GetString("EffectivePolicyTile", "EffectivePolicyTileTitle", True), IxbeDor.Classes.Constants.DataTileType.View, IxbeDor.Classes.Constants.DataTileCategory.Common, IxbeDor.Classes.Constants.Icons.StandardTreeProject_8x8, generalComputerInfo, unitOfWorkFactory, dialogService)
 
         ' Built once in the constructor, so each command property returns the same instance to
         ' bindings.
@@ -103,7 +103,7 @@ Public Class EffectivePolicyDataTileViewModel
             ' EffectivePolicyMaximizedDataTileViewModel.
             Dim maximizedTileViewModel = DirectCast(MaximizedViewModel, EffectivePolicyMaximizedDataTileViewModel)
             maximizedTileViewModel.ChangeToGroupsCommand.Execute(Nothing)
-            State = Constants.DataTileState.Maximized
+            State = IxbeDor.Classes.Constants.DataTileState.Maximized
         End If
     End Sub
 
@@ -124,7 +124,7 @@ Public Class EffectivePolicyDataTileViewModel
 
             Dim maximizedTileViewModel = DirectCast(MaximizedViewModel, EffectivePolicyMaximizedDataTileViewModel)
             maximizedTileViewModel.ChangeToTemplatesCommand.Execute(Nothing)
-            State = Constants.DataTileState.Maximized
+            State = IxbeDor.Classes.Constants.DataTileState.Maximized
         End If
     End Sub
 
@@ -145,7 +145,7 @@ Public Class EffectivePolicyDataTileViewModel
 
             Dim maximizedTileViewModel = DirectCast(MaximizedViewModel, EffectivePolicyMaximizedDataTileViewModel)
             maximizedTileViewModel.ChangeToSchedulesCommand.Execute(Nothing)
-            State = Constants.DataTileState.Maximized
+            State = IxbeDor.Classes.Constants.DataTileState.Maximized
         End If
     End Sub
 

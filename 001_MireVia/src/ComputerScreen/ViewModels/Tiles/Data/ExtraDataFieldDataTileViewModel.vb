@@ -21,7 +21,7 @@ Public Class ExtraDataFieldDataTileViewModel
     Public Sub New(generalComputerInfo As GeneralComputerInfo, unitOfWorkFactory As IUnitOfWorkFactory, dialogService As IDialogService)
         ' The resource key is looked up by this exact text, so it must match the resource entry
         ' character for character.
-        MyBase.New(LocalizationService.Instance.GetString("ExtraDataFieldTile", "ExtraDataFiledsTileTitle", True), Constants.DataTileType.View, Constants.DataTileCategory.Common, Constants.Icons.Folder_Multiple_Blue_8x8, generalComputerInfo, unitOfWorkFactory, dialogService)
+        MyBase.New(LocalizationService.Instance.GetString("ExtraDataFieldTile", "ExtraDataFiledsTileTitle", True), IxbeDor.Classes.Constants.DataTileType.View, IxbeDor.Classes.Constants.DataTileCategory.Common, IxbeDor.Classes.Constants.Icons.Folder_Multiple_Blue_8x8, generalComputerInfo, unitOfWorkFactory, dialogService)
     End Sub
 
 	#End Region

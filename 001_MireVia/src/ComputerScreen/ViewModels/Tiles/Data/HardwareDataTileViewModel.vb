@@ -20,7 +20,7 @@ Public Class HardwareDataTileViewModel
 #Region "Constructor"
     Public Sub New(generalComputerInfo As GeneralComputerInfo, unitOfWorkFactory As IUnitOfWorkFactory, dialogService As IDialogService)
         ' Filed under the Windows category, like Logs, while the other view tiles here use Common.
-        MyBase.New(LocalizationService.Instance.GetString("HardwareTile", "HardwareTileTitle", True), Constants.DataTileType.View, Constants.DataTileCategory.Windows, Constants.Icons.Gear_8x8, generalComputerInfo, unitOfWorkFactory, dialogService)
+        MyBase.New(LocalizationService.Instance.GetString("HardwareTile", "HardwareTileTitle", True), IxbeDor.Classes.Constants.DataTileType.View, IxbeDor.Classes.Constants.DataTileCategory.Windows, IxbeDor.Classes.Constants.Icons.Gear_8x8, generalComputerInfo, unitOfWorkFactory, dialogService)
     End Sub
 
 #End Region

@@ -19,7 +19,7 @@ Public Class LegacyPluginDataTileViewModel
     Public Sub New(generalComputerInfo As GeneralComputerInfo, tab As TabPage, onClose As Action(Of Integer))
         ' The tab's Name becomes the title. No unit-of-work factory or dialog service is passed,
         ' so nothing here reads data.
-        MyBase.New(tab.Name, Constants.DataTileType.LegacyPlugin, Constants.DataTileCategory.Common, Constants.Icons.Empty, generalComputerInfo, Nothing, Nothing)
+        MyBase.New(tab.Name, IxbeDor.Classes.Constants.DataTileType.LegacyPlugin, IxbeDor.Classes.Constants.DataTileCategory.Common, IxbeDor.Classes.Constants.Icons.Empty, generalComputerInfo, Nothing, Nothing)
 
         _tabPage = tab
         _onClose = onClose

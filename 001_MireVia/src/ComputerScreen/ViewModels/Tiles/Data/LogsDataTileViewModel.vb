@@ -27,7 +27,7 @@ Public Class LogsDataTileViewModel
 
 #Region "Constructor"
     Public Sub New(generalComputerInfo As GeneralComputerInfo, unitOfWorkFactory As IUnitOfWorkFactory, dialogService As IDialogService)
-        MyBase.New(LocalizationService.Instance.GetString("LogsTile", "LogsTileTitle", True), Constants.DataTileType.View, Constants.DataTileCategory.Windows, Constants.Icons.Info_8x8, generalComputerInfo, unitOfWorkFactory, dialogService)
+        MyBase.New(LocalizationService.Instance.GetString("LogsTile", "LogsTileTitle", True), IxbeDor.Classes.Constants.DataTileType.View, IxbeDor.Classes.Constants.DataTileCategory.Windows, IxbeDor.Classes.Constants.Icons.Info_8x8, generalComputerInfo, unitOfWorkFactory, dialogService)
 
         ' Built once in the constructor, so each command property returns the same instance to
         ' bindings.
@@ -106,7 +106,7 @@ Public Class LogsDataTileViewModel
             ' The string parameter selects the log. It must match a value the maximized view's
             ' filter command accepts, as must "Security" and "System" below.
             maximizedTileViewModel.FilterEventLogsByStatusCommand.Execute("Application")
-            State = Constants.DataTileState.Maximized
+            State = IxbeDor.Classes.Constants.DataTileState.Maximized
         End If
     End Sub
 
@@ -123,7 +123,7 @@ Public Class LogsDataTileViewModel
         If MaximizedViewModel IsNot Nothing Then
             Dim maximizedTileViewModel = DirectCast(MaximizedViewModel, MireVia.ComputerScreen.ViewModels.Tiles.Data.Maximized.LogsMaximizedDataTileViewModel)
             maximizedTileViewModel.FilterEventLogsByStatusCommand.Execute("Security")
-            State = Constants.DataTileState.Maximized
+            State = IxbeDor.Classes.Constants.DataTileState.Maximized
         End If
     End Sub
 
@@ -140,7 +140,7 @@ Public Class LogsDataTileViewModel
         If MaximizedViewModel IsNot Nothing Then
             Dim maximizedTileViewModel = DirectCast(MaximizedViewModel, MireVia.ComputerScreen.ViewModels.Tiles.Data.Maximized.LogsMaximizedDataTileViewModel)
             maximizedTileViewModel.FilterEventLogsByStatusCommand.Execute("System")
-            State = Constants.DataTileState.Maximized
+            State = IxbeDor.Classes.Constants.DataTileState.Maximized
         End If
     End Sub
 

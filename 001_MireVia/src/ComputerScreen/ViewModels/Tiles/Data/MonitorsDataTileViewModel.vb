@@ -45,7 +45,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
 
         Public Overrides ReadOnly Property Guid As Guid
             Get
-                Return Constants.MonitorsTileGUID
+                Return IxbeDor.Classes.Constants.MonitorsTileGUID
             End Get
         End Property
 

@@ -25,7 +25,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
 
         Public Overrides ReadOnly Property Guid As Guid
             Get
-                Return Constants.NetworkTileGUID
+                Return IxbeDor.Classes.Constants.NetworkTileGUID
             End Get
         End Property
 

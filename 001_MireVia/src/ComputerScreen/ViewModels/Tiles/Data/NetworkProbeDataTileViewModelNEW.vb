@@ -29,7 +29,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
 
         Public Overrides ReadOnly Property Guid As Guid
             Get
-                Return Constants.NetworkProbeTileGUID
+                Return IxbeDor.Classes.Constants.NetworkProbeTileGUID
             End Get
         End Property
 

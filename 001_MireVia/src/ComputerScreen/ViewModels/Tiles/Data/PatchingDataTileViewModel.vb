@@ -21,7 +21,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
 
         Public Overrides ReadOnly Property Guid As Guid
             Get
-                Return Constants.PatchingTileGUID
+                Return IxbeDor.Classes.Constants.PatchingTileGUID
             End Get
         End Property
 
@@ -29,7 +29,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
         ''' Handles the tile's three main options for minimized, normal, and maximized
         ''' </summary>
         Sub New(generalComputerInfo As GeneralComputerInfo, unitOfWorkFactory As IUnitOfWorkFactory, dialogService As IDialogService)
-            MyBase.New(LocalizationService.Instance.GetString("PatchingTile", "PatchingTileTitle", True), Constants.DataTileType.Status, Constants.DataTileCategory.Operations, Constants.Icons.DT_Patching, generalComputerInfo, unitOfWorkFactory, dialogService)
+            MyBase.New(LocalizationService.Instance.GetString("PatchingTile", "PatchingTileTitle", True), IxbeDor.Classes.Constants.DataTileType.Status, IxbeDor.Classes.Constants.DataTileCategory.Operations, IxbeDor.Classes.Constants.Icons.DT_Patching, generalComputerInfo, unitOfWorkFactory, dialogService)
         End Sub
 
         ''' <summary>
@@ -101,7 +101,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
                 ' so the full view opens already sorted.
                 patchingMaximizedVm.NormalTileSortAction(prop)
                 patchingMaximizedVm.PatchLoadCommand.Execute(4)
-                State = Constants.DataTileState.Maximized
+                State = IxbeDor.Classes.Constants.DataTileState.Maximized
             End If
         End Sub
         ''' <summary>

@@ -26,7 +26,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
         ''' Handles the tile's three main options for minimized, normal, and maximized
         ''' </summary>
         Sub New(generalComputerInfo As GeneralComputerInfo, unitOfWorkFactory As IUnitOfWorkFactory, dialogService As IDialogService)
-            MyBase.New(LocalizationService.Instance.GetString("ProcessesTile", "ProcessesTileTitle", True), Constants.DataTileType.Status, Constants.DataTileCategory.Assets, Constants.Icons.DT_Process, generalComputerInfo, unitOfWorkFactory, dialogService)
+            MyBase.New(LocalizationService.Instance.GetString("ProcessesTile", "ProcessesTileTitle", True), IxbeDor.Classes.Constants.DataTileType.Status, IxbeDor.Classes.Constants.DataTileCategory.Assets, IxbeDor.Classes.Constants.Icons.DT_Process, generalComputerInfo, unitOfWorkFactory, dialogService)
             ' Set after the base constructor has run, so this value replaces whatever the base
             ' assigned to _refreshOnMaximized.
             _refreshOnMaximized = True
@@ -34,7 +34,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
 
         Public Overrides ReadOnly Property Guid As Guid
             Get
-                Return Constants.ProcessesTileGUID
+                Return IxbeDor.Classes.Constants.ProcessesTileGUID
             End Get
         End Property
 
@@ -101,7 +101,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
                 ' param is passed to the maximized view's command unchanged.
                 DirectCast(MaximizedViewModel, ProcessesMaximizedDataTileViewModel).SelectTopThreeCpuCommand.Execute(param)
             End If
-            State = Constants.DataTileState.Maximized
+            State = IxbeDor.Classes.Constants.DataTileState.Maximized
         End Sub
 
         ''' <summary>
@@ -121,7 +121,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
             If MaximizedViewModel IsNot Nothing Then
                 DirectCast(MaximizedViewModel, ProcessesMaximizedDataTileViewModel).SelectTopThreeMemoryCommand.Execute(param)
             End If
-            State = Constants.DataTileState.Maximized
+            State = IxbeDor.Classes.Constants.DataTileState.Maximized
         End Sub
 
         ''' <summary>

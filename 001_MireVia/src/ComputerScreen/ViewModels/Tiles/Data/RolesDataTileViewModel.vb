@@ -29,12 +29,12 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
         ''' Handles the tile's three main options for minimized, normal, and maximized
         ''' </summary>
         Sub New(generalComputerInfo As GeneralComputerInfo, unitOfWorkFactory As IUnitOfWorkFactory, dialogService As IDialogService)
-            MyBase.New(LocalizationService.Instance.GetString("RolesTile", "RolesTileTitle", True), Constants.DataTileType.Status, Constants.DataTileCategory.Operations, Constants.Icons.DT_Roles, generalComputerInfo, unitOfWorkFactory, dialogService)
+            MyBase.New(LocalizationService.Instance.GetString("RolesTile", "RolesTileTitle", True), IxbeDor.Classes.Constants.DataTileType.Status, IxbeDor.Classes.Constants.DataTileCategory.Operations, IxbeDor.Classes.Constants.Icons.DT_Roles, generalComputerInfo, unitOfWorkFactory, dialogService)
         End Sub
 
         Public Overrides ReadOnly Property Guid As Guid
             Get
-                Return Constants.RolesTileGUID
+                Return IxbeDor.Classes.Constants.RolesTileGUID
             End Get
         End Property
 
@@ -102,7 +102,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
                 DirectCast(MaximizedViewModel, Maximized.RolesMaximizedDataTileViewModel).FilterActiveRolesCommand.Execute(Nothing)
                 ' The state switches only after the filter is applied, so the full view opens
                 ' filtered. Both steps happen only when a maximized view model exists.
-                State = Constants.DataTileState.Maximized
+                State = IxbeDor.Classes.Constants.DataTileState.Maximized
             End If
         End Sub
 
@@ -121,7 +121,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
         Private Sub FilterUndetectedRolesAction(sender As Object)
             If MaximizedViewModel IsNot Nothing Then
                 DirectCast(MaximizedViewModel, Maximized.RolesMaximizedDataTileViewModel).FilterUndetectedRolesCommand.Execute(Nothing)
-                State = Constants.DataTileState.Maximized
+                State = IxbeDor.Classes.Constants.DataTileState.Maximized
             End If
         End Sub
 
@@ -140,7 +140,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
         Private Sub FilterIgnoredRolesAction(sender As Object)
             If MaximizedViewModel IsNot Nothing Then
                 DirectCast(MaximizedViewModel, Maximized.RolesMaximizedDataTileViewModel).FilterIgnoredRolesCommand.Execute(Nothing)
-                State = Constants.DataTileState.Maximized
+                State = IxbeDor.Classes.Constants.DataTileState.Maximized
             End If
         End Sub
         ''' <summary>

@@ -23,7 +23,7 @@ Public Class ScriptsDataTileViewModel : Inherits ComputerScreenDTVMBase
   Public Sub New(generalComputerInfo As GeneralComputerInfo,
                  unitOfWorkFactory As IUnitOfWorkFactory,
                  dialogService As IDialogService)
-    MyBase.New(LocalizationService.Instance.GetString("ScriptsTile", "ScriptsTileTitle", True), DataTileType.Informational, DataTileCategory.Monitoring, Constants.Icons.ScriptsIcon, generalComputerInfo, unitOfWorkFactory, dialogService)
+    MyBase.New(LocalizationService.Instance.GetString("ScriptsTile", "ScriptsTileTitle", True), DataTileType.Informational, DataTileCategory.Monitoring, IxbeDor.Classes.Constants.Icons.ScriptsIcon, generalComputerInfo, unitOfWorkFactory, dialogService)
 
     Me._refreshOnMaximized = True
   End Sub

@@ -21,7 +21,7 @@ Public Class SelfCollectionDataTileViewModel : Inherits ComputerScreenDTVMBase
                  unitOfWorkFactory As IUnitOfWorkFactory,
                  dialogService As IDialogService)
     ' Unlike the scripts, services and software tiles, this one leaves _refreshOnMaximized unset.
-    MyBase.New(LocalizationService.Instance.GetString("SelfCollectionTile", "SelfCollectionTileTitle", True), DataTileType.Informational, DataTileCategory.Monitoring, Constants.Icons.SelfCollectionIcon, generalComputerInfo, unitOfWorkFactory, dialogService)
+    MyBase.New(LocalizationService.Instance.GetString("SelfCollectionTile", "SelfCollectionTileTitle", True), DataTileType.Informational, DataTileCategory.Monitoring, IxbeDor.Classes.Constants.Icons.SelfCollectionIcon, generalComputerInfo, unitOfWorkFactory, dialogService)
   End Sub
   Public Overrides ReadOnly Property Guid As Guid
     Get

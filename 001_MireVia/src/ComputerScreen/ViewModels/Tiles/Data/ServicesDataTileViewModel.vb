@@ -21,7 +21,7 @@ Public Class ServicesDataTileViewModel : Inherits ComputerScreenDTVMBase
   Public Sub New(generalComputerInfo As GeneralComputerInfo,
                  unitOfWorkFactory As IUnitOfWorkFactory,
                  dialogService As IDialogService)
-    MyBase.New(LocalizationService.Instance.GetString("ServicesTile", "ServicesTileTitle", True), DataTileType.Informational, DataTileCategory.Additional, Constants.Icons.ServicesIcon, generalComputerInfo, unitOfWorkFactory, dialogService)
+    MyBase.New(LocalizationService.Instance.GetString("ServicesTile", "ServicesTileTitle", True), DataTileType.Informational, DataTileCategory.Additional, IxbeDor.Classes.Constants.Icons.ServicesIcon, generalComputerInfo, unitOfWorkFactory, dialogService)
 
     Me._refreshOnMaximized = True
   End Sub

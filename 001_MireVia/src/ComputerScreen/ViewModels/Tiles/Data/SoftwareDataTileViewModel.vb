@@ -21,7 +21,7 @@ Public Class SoftwareDataTileViewModel : Inherits ComputerScreenDTVMBase
   Public Sub New(generalComputerInfo As GeneralComputerInfo,
                  unitOfWorkFactory As IUnitOfWorkFactory,
                  dialogService As IDialogService)
-    MyBase.New(LocalizationService.Instance.GetString("SoftwareTile", "SoftwareTileTitle", True), DataTileType.Informational, DataTileCategory.Additional, Constants.Icons.SoftwareIcon, generalComputerInfo, unitOfWorkFactory, dialogService)
+    MyBase.New(LocalizationService.Instance.GetString("SoftwareTile", "SoftwareTileTitle", True), DataTileType.Informational, DataTileCategory.Additional, IxbeDor.Classes.Constants.Icons.SoftwareIcon, generalComputerInfo, unitOfWorkFactory, dialogService)
 
     Me._refreshOnMaximized = True
   End Sub

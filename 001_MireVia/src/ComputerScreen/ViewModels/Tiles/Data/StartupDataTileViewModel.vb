@@ -19,7 +19,7 @@ Public Class StartupDataTileViewModel : Inherits ComputerScreenDTVMBase
   Public Sub New(generalComputerInfo As GeneralComputerInfo,
                  unitOfWorkFactory As IUnitOfWorkFactory,
                  dialogService As IDialogService)
-    MyBase.New(LocalizationService.Instance.GetString("StartupTile", "StartupTileTitle", True), DataTileType.Informational, DataTileCategory.Additional, Constants.Icons.StartupIcon, generalComputerInfo, unitOfWorkFactory, dialogService)
+    MyBase.New(LocalizationService.Instance.GetString("StartupTile", "StartupTileTitle", True), DataTileType.Informational, DataTileCategory.Additional, IxbeDor.Classes.Constants.Icons.StartupIcon, generalComputerInfo, unitOfWorkFactory, dialogService)
   End Sub
   Public Overrides ReadOnly Property Guid As Guid
     Get

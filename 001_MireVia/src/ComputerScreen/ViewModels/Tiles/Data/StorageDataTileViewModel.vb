@@ -26,7 +26,7 @@ Public Class StorageDataTileViewModel : Inherits ComputerScreenDTVMBase : Implem
                  unitOfWorkFactory As IUnitOfWorkFactory,
                  hardwareViewModel As HardwareDataTileViewModel,
                  dialogService As IDialogService)
-    MyBase.New(LocalizationService.Instance.GetString("HardDrivesTile", "HardDrivesTileTitle", True), DataTileType.Informational, DataTileCategory.Additional, Constants.Icons.StorageIcon, generalComputerInfo, unitOfWorkFactory, dialogService)
+    MyBase.New(LocalizationService.Instance.GetString("HardDrivesTile", "HardDrivesTileTitle", True), DataTileType.Informational, DataTileCategory.Additional, IxbeDor.Classes.Constants.Icons.StorageIcon, generalComputerInfo, unitOfWorkFactory, dialogService)
     Me.HardwareDataTileViewModel = hardwareViewModel
   End Sub
   Public Overrides ReadOnly Property Guid As Guid

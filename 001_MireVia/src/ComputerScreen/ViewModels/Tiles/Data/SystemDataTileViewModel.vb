@@ -22,7 +22,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
       Get
         ' A fixed value from Constants rather than Guid.NewGuid, so every instance of this tile
         ' has the same identity.
-        Return Constants.SystemTileGUID
+        Return IxbeDor.Classes.Constants.SystemTileGUID
       End Get
     End Property
 

@@ -23,7 +23,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
 
     Public Overrides ReadOnly Property Guid As Guid
       Get
-        Return Constants.TicketsTileGUID
+        Return IxbeDor.Classes.Constants.TicketsTileGUID
       End Get
     End Property
 

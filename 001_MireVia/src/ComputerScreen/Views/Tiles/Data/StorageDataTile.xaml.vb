@@ -21,7 +21,7 @@ Public Class StorageDataTile
         ' Grab reference to ListViewItem to get a hold of the DataContext which is the HardDriveInfoViewModel associated with that row
         Dim lvi As ListViewItem = CType(sender, ListViewItem)
         ' Grab the TilecontentControl parent which contains a handle to the StorageTileViewMdoel associated with this tile.
-        Dim tileContentControl As TileContentControl = Classes.HelperFunctions.TryFindParent(Of TileContentControl)(lvi, True)
+        Dim tileContentControl As TileContentControl = IxbeDor.Classes.HelperFunctions.TryFindParent(Of TileContentControl)(lvi, True)
         ' Grab the ID of the selected HardDrive
         Dim HardDriveId As Integer = CType(lvi.DataContext, HardDriveInfoViewModel).DriveId
         ' Execute the command which will show the general tile with Disk Drive list open & selected item favorited

@@ -4,6 +4,6 @@ Namespace ComputerScreen.Views.Tiles.Data
 ''' Adds nothing to CustomTile; the paired XAML declares no content either.
 ''' </summary>
 Public Class SystemDataTile
-    Inherits Classes.CustomTile
+    Inherits IxbeDor.Classes.CustomTile
 End Class
 End Namespace

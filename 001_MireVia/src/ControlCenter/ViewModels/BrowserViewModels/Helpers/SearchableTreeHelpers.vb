@@ -62,7 +62,7 @@ Friend Module SearchableTreeHelpers
         Return Nothing
     End Function
 
-    Friend Function UpdateAndReturnSelectedItem(ByVal newTree As IEnumerable(Of ISearchableTreeItem), ByVal originalItem As ISearchableTreeItem) As ISearchableTreeItem
+    <System.Runtime.CompilerServices.Extension> Friend Function UpdateAndReturnSelectedItem(ByVal newTree As IEnumerable(Of ISearchableTreeItem), ByVal originalItem As ISearchableTreeItem) As ISearchableTreeItem
         Try
             Dim tree As ISearchableTreeItem
             If newTree.Count = 1 Then
@@ -230,7 +230,7 @@ Friend Module SearchableTreeHelpers
     ''' Copies expanded state from the old tree onto matching items of the new one. It only ever
     ''' sets IsExpanded to True and never collapses anything.
     ''' </summary>
-    Friend Sub SetExpandedProperties(ByVal originalList As IEnumerable(Of ISearchableTreeItem), ByVal newerList As IEnumerable(Of ISearchableTreeItem))
+    <System.Runtime.CompilerServices.Extension> Friend Sub SetExpandedProperties(ByVal originalList As IEnumerable(Of ISearchableTreeItem), ByVal newerList As IEnumerable(Of ISearchableTreeItem))
         Try
             If originalList Is Nothing OrElse newerList Is Nothing Then Return
 

@@ -63,7 +63,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.BaseClasses
         Public MustOverride ReadOnly Property MinimizedViewModel As IDataTileStateViewModel Implements IComputerScreenDataTileViewModel.MinimizedViewModel
         Public MustOverride ReadOnly Property NormalViewModel As IDataTileStateViewModel Implements IComputerScreenDataTileViewModel.NormalViewModel
 
-        Public MustOverride Sub CheckAccessibility()
+        Public MustOverride Sub CheckAccessibility() Implements IComputerScreenDataTileViewModel.CheckAccessibility
 
         Public ReadOnly Property UnitOfWorkFactory As IUnitOfWorkFactory Implements IComputerScreenDataTileViewModel.UnitOfWorkFactory
             Get

@@ -181,7 +181,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.BaseClasses
         ''' <summary>
         ''' Does nothing by default. Derived tiles override it for periodic work.
         ''' </summary>
-        Public Overridable Sub Tick()
+        Public Overridable Sub Tick() Implements IComputerScreenDataTileStateViewModel.Tick
 
         End Sub
 

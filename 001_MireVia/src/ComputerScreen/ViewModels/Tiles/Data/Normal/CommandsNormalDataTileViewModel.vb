@@ -36,7 +36,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                 '' RUNNING AND FAILED COMMAND COUNTS
                 queryAppensionList.Add(String.Format("SELECT COUNT(*) AS `{1}` FROM `{2}` WHERE `{3}` IN ({4}, {5}, {6}) AND `{7}` = {0};",
                                                      ObjectId,
-                                                     FullColumnName("RunningRemoteCommandsCount", Constants.CommandsTileGUID, "Count"),
+                                                     FullColumnName("RunningRemoteCommandsCount", IxbeDor.Classes.Constants.CommandsTileGUID, "Count"),
                                                      "Commands",
                                                      "Status",
                                                      0,
@@ -47,7 +47,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                 ' Failed means status 4 or -1, the same set as in GetFailedCommandsCount.
                 queryAppensionList.Add(String.Format("SELECT COUNT(*) AS `{1}` FROM `{2}` WHERE `{3}` IN ({4}, {5}) AND `{6}` = {0};",
                                                      ObjectId,
-                                                     FullColumnName("FailedCommandsCount", Constants.CommandsTileGUID, "Count"),
+                                                     FullColumnName("FailedCommandsCount", IxbeDor.Classes.Constants.CommandsTileGUID, "Count"),
                                                      "Commands",
                                                      "Status",
                                                      4,
@@ -58,9 +58,9 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                 ' GetRecentRemoteCommands.
                 queryAppensionList.Add(String.Format("SELECT {1}, {2}, {3} FROM `{4}` WHERE `{5}` = {0} ORDER BY `{6}` DESC LIMIT 5;",
                                                      ObjectId,
-                                                     QueryAppensionFieldAsSpecifier("RecentRemoteCommands", Constants.CommandsTileGUID, "CmdID"),
-                                                     QueryAppensionFieldAsSpecifier("RecentRemoteCommands", Constants.CommandsTileGUID, "Command"),
-                                                     QueryAppensionFieldAsSpecifier("RecentRemoteCommands", Constants.CommandsTileGUID, "Status"),
+                                                     QueryAppensionFieldAsSpecifier("RecentRemoteCommands", IxbeDor.Classes.Constants.CommandsTileGUID, "CmdID"),
+                                                     QueryAppensionFieldAsSpecifier("RecentRemoteCommands", IxbeDor.Classes.Constants.CommandsTileGUID, "Command"),
+                                                     QueryAppensionFieldAsSpecifier("RecentRemoteCommands", IxbeDor.Classes.Constants.CommandsTileGUID, "Status"),
                                                      "Commands",
                                                      "ComputerID",
                                                      "DateUpdated"))
@@ -120,9 +120,9 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                         Dim [rem] As RemoteCommandViewModel
 
                         For Each row As DataRow In DataTable.Rows
-                            [rem] = New RemoteCommandViewModel() With {.CommandId = GetColumnValue(row, PropertyName, "CmdID", Constants.CommandsTileGUID),
-                                                                       .RemoteCommandId = GetColumnValue(row, PropertyName, "Command", Constants.CommandsTileGUID),
-                                                                       .Status = GetColumnValue(row, PropertyName, "Status", Constants.CommandsTileGUID)}
+                            [rem] = New RemoteCommandViewModel() With {.CommandId = GetColumnValue(row, PropertyName, "CmdID", IxbeDor.Classes.Constants.CommandsTileGUID),
+                                                                       .RemoteCommandId = GetColumnValue(row, PropertyName, "Command", IxbeDor.Classes.Constants.CommandsTileGUID),
+                                                                       .Status = GetColumnValue(row, PropertyName, "Status", IxbeDor.Classes.Constants.CommandsTileGUID)}
                             [rem].RemoteCommandName = GetRemoteCommandNameFromId([rem].RemoteCommandId)
 
                             _recentRemoteCommandsLists(ObjectId).Add([rem])
@@ -136,7 +136,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                         Dim tempInt As Integer
                         ' COUNT(*) always yields exactly one row, so Rows(0) exists; if the value
                         ' does not parse, TryParse leaves tempInt at 0, and that 0 is cached.
-                        Integer.TryParse(GetColumnValue(DataTable.Rows(0), PropertyName, "count", Constants.CommandsTileGUID).ToString, tempInt)
+                        Integer.TryParse(GetColumnValue(DataTable.Rows(0), PropertyName, "count", IxbeDor.Classes.Constants.CommandsTileGUID).ToString, tempInt)
                         _failedCommandsCounts.Add(ObjectId, tempInt)
                         NotifyPropertyChanged("failedcommandscount")
 
@@ -144,7 +144,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                         If _runningRemoteCommandsCounts.ContainsKey(ObjectId) Then Exit Sub
 
                         Dim tempInt As Integer
-                        Integer.TryParse(GetColumnValue(DataTable.Rows(0), PropertyName, "count", Constants.CommandsTileGUID).ToString, tempInt)
+                        Integer.TryParse(GetColumnValue(DataTable.Rows(0), PropertyName, "count", IxbeDor.Classes.Constants.CommandsTileGUID).ToString, tempInt)
                         _runningRemoteCommandsCounts.Add(ObjectId, tempInt)
                         NotifyPropertyChanged("runningremotecommandscount")
                 End Select

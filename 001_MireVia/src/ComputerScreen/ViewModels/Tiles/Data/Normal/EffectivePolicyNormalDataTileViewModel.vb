@@ -49,20 +49,20 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
 
         Private ReadOnly Property ScheduleNameQuery As String
             Get
-                Return $"SELECT `schedules`.`Name` as `ScheduleName.{Constants.EffectivePolicyTileGUID}` FROM `schedules` LEFT JOIN `computerconfig` ON `schedules`.`ScheduleID` = `computerconfig`.`ScheduleID` WHERE `ComputerID` = {ObjectId};"
+                Return $"SELECT `schedules`.`Name` as `ScheduleName.{IxbeDor.Classes.Constants.EffectivePolicyTileGUID}` FROM `schedules` LEFT JOIN `computerconfig` ON `schedules`.`ScheduleID` = `computerconfig`.`ScheduleID` WHERE `ComputerID` = {ObjectId};"
             End Get
         End Property
 
         Private ReadOnly Property GroupsCountQuery As String
             Get
-                Return $"SELECT COUNT(`GroupID`) AS `GroupsCount.{Constants.EffectivePolicyTileGUID}` FROM `subgroups` WHERE `ComputerID` = {ObjectId};"
+                Return $"SELECT COUNT(`GroupID`) AS `GroupsCount.{IxbeDor.Classes.Constants.EffectivePolicyTileGUID}` FROM `subgroups` WHERE `ComputerID` = {ObjectId};"
             End Get
         End Property
 
         Private ReadOnly Property AutoAppliedTemplateCountQuery As String
             Get
                 ' Counts only this computer's groups whose Template is nonzero.
-                Return $"SELECT COUNT(`subgroups`.`GroupID`) AS `AutoAppliedTemplatesCount.{Constants.EffectivePolicyTileGUID}` FROM subgroups LEFT JOIN mastergroups ON subgroups.GroupID = mastergroups.GroupID WHERE `ComputerID` = {ObjectId} AND `Template` != 0;"
+                Return $"SELECT COUNT(`subgroups`.`GroupID`) AS `AutoAppliedTemplatesCount.{IxbeDor.Classes.Constants.EffectivePolicyTileGUID}` FROM subgroups LEFT JOIN mastergroups ON subgroups.GroupID = mastergroups.GroupID WHERE `ComputerID` = {ObjectId} AND `Template` != 0;"
             End Get
         End Property
 
@@ -71,7 +71,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                 ' DISTINCT counts a group once even if it is listed more than once for the
                 ' computer; only groups whose AutoJoinScript refers to an existing search are
                 ' counted.
-                Return $"SELECT COUNT(DISTINCT `mastergroups`.`GroupID`) AS `AutoJoinedGroupsCount.{Constants.EffectivePolicyTileGUID}` FROM `subgroups` LEFT JOIN `mastergroups` ON `subgroups`.`GroupID` = `mastergroups`.`GroupID` LEFT JOIN `searches` ON `mastergroups`.`AutoJoinScript` = `searches`.`SearchID` WHERE `subgroups`.`ComputerID` = {ObjectId} AND `mastergroups`.`AutoJoinScript` != 0 AND `searches`.`SearchID` IS NOT NULL;"
+                Return $"SELECT COUNT(DISTINCT `mastergroups`.`GroupID`) AS `AutoJoinedGroupsCount.{IxbeDor.Classes.Constants.EffectivePolicyTileGUID}` FROM `subgroups` LEFT JOIN `mastergroups` ON `subgroups`.`GroupID` = `mastergroups`.`GroupID` LEFT JOIN `searches` ON `mastergroups`.`AutoJoinScript` = `searches`.`SearchID` WHERE `subgroups`.`ComputerID` = {ObjectId} AND `mastergroups`.`AutoJoinScript` != 0 AND `searches`.`SearchID` IS NOT NULL;"
             End Get
         End Property
 

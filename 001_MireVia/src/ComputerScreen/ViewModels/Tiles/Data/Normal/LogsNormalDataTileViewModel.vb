@@ -65,7 +65,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
 
         Private ReadOnly Property Guid As Guid
             Get
-                Return Constants.LogsTileGUID
+                Return IxbeDor.Classes.Constants.LogsTileGUID
             End Get
         End Property
 

@@ -46,7 +46,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
 
         Private Overloads ReadOnly Property Guid As Guid
             Get
-                Return Constants.MonitorsTileGUID
+                Return IxbeDor.Classes.Constants.MonitorsTileGUID
             End Get
         End Property
 

@@ -39,7 +39,7 @@ Public Class NetworkNormalDataTileViewModel
 
     Private ReadOnly Property Guid As Guid
         Get
-            Return Constants.NetworkTileGUID
+            Return IxbeDor.Classes.Constants.NetworkTileGUID
         End Get
     End Property
 

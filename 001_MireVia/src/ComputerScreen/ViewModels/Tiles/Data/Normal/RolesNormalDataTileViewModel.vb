@@ -42,11 +42,11 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                 ' Each alias's first FullColumnName argument, lowercased, must equal a Case label
                 ' in SetPropertyValueByName, or that count is never stored. Active means Type 1,
                 ' or Type 0 while currently detected.
-                Returnables.Add($"SELECT COUNT(`ComputerID`) AS `{FullColumnName("ActiveDetectedRolesCount", Constants.RolesTileGUID, "Count")}` FROM `computerroledefinitions` WHERE `ComputerID` = {Me.ObjectId} AND (`Type` = 1 OR (`CurrentlyDetected` = 1 AND `Type` = 0));")
-                Returnables.Add($"SELECT COUNT(`ComputerID`) AS `{FullColumnName("IgnoredRolesCount", Constants.RolesTileGUID, "Count")}` FROM `computerroledefinitions` WHERE `ComputerID` = {Me.ObjectId} AND `Type` = 2;")
+                Returnables.Add($"SELECT COUNT(`ComputerID`) AS `{FullColumnName("ActiveDetectedRolesCount", IxbeDor.Classes.Constants.RolesTileGUID, "Count")}` FROM `computerroledefinitions` WHERE `ComputerID` = {Me.ObjectId} AND (`Type` = 1 OR (`CurrentlyDetected` = 1 AND `Type` = 0));")
+                Returnables.Add($"SELECT COUNT(`ComputerID`) AS `{FullColumnName("IgnoredRolesCount", IxbeDor.Classes.Constants.RolesTileGUID, "Count")}` FROM `computerroledefinitions` WHERE `ComputerID` = {Me.ObjectId} AND `Type` = 2;")
                 ' This filter ignores Type, so a role with CurrentlyDetected = 0 and Type 2 is
                 ' counted here and in the ignored count.
-                Returnables.Add($"SELECT COUNT(`ComputerID`) AS `{FullColumnName("UndetectedRolesCount", Constants.RolesTileGUID, "Count")}` FROM `computerroledefinitions` WHERE `ComputerID` = {Me.ObjectId} AND `CurrentlyDetected` = 0;")
+                Returnables.Add($"SELECT COUNT(`ComputerID`) AS `{FullColumnName("UndetectedRolesCount", IxbeDor.Classes.Constants.RolesTileGUID, "Count")}` FROM `computerroledefinitions` WHERE `ComputerID` = {Me.ObjectId} AND `CurrentlyDetected` = 0;")
 
                 Return Returnables
             End Get
@@ -121,7 +121,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                         ' If the value does not parse, result stays 0 and 0 is cached. An empty
                         ' DataTable throws on Rows(0), and the catch below logs it without storing
                         ' anything.
-                        Integer.TryParse(GetColumnValue(DataTable.Rows(0), PropertyName, "count", Constants.RolesTileGUID).ToString, result)
+                        Integer.TryParse(GetColumnValue(DataTable.Rows(0), PropertyName, "count", IxbeDor.Classes.Constants.RolesTileGUID).ToString, result)
 
                         _activeRolesCounts.Add(Me.ObjectId, result)
                         Exit Sub
@@ -129,7 +129,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                         If _undetectedRolesCounts.ContainsKey(Me.ObjectId) Then Exit Sub
 
                         Dim result As Integer
-                        Integer.TryParse(GetColumnValue(DataTable.Rows(0), PropertyName, "count", Constants.RolesTileGUID).ToString, result)
+                        Integer.TryParse(GetColumnValue(DataTable.Rows(0), PropertyName, "count", IxbeDor.Classes.Constants.RolesTileGUID).ToString, result)
 
                         _undetectedRolesCounts.Add(Me.ObjectId, result)
                         Exit Sub
@@ -137,7 +137,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                         If _ignoredRolesCounts.ContainsKey(Me.ObjectId) Then Exit Sub
 
                         Dim result As Integer
-                        Integer.TryParse(GetColumnValue(DataTable.Rows(0), PropertyName, "count", Constants.RolesTileGUID).ToString, result)
+                        Integer.TryParse(GetColumnValue(DataTable.Rows(0), PropertyName, "count", IxbeDor.Classes.Constants.RolesTileGUID).ToString, result)
 
                         _ignoredRolesCounts.Add(Me.ObjectId, result)
                         Exit Sub

@@ -58,7 +58,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
 
         Private ReadOnly Property Guid As Guid
             Get
-                Return Constants.ScriptsTileGUID
+                Return IxbeDor.Classes.Constants.ScriptsTileGUID
             End Get
         End Property
 
@@ -226,7 +226,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
 
         Private ReadOnly Property Guid As Guid
             Get
-                Return Constants.SelfCollectionTileGUID
+                Return IxbeDor.Classes.Constants.SelfCollectionTileGUID
             End Get
         End Property
 

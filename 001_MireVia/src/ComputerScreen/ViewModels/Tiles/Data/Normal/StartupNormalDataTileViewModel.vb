@@ -18,7 +18,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
 
         Private ReadOnly Property Guid As Guid
             Get
-                Return Constants.StartupTileGUID
+                Return IxbeDor.Classes.Constants.StartupTileGUID
             End Get
         End Property
 

@@ -20,7 +20,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
 
         Private ReadOnly Property Guid As Guid
             Get
-                Return Constants.StorageTileGUID
+                Return IxbeDor.Classes.Constants.StorageTileGUID
             End Get
         End Property
 
@@ -37,7 +37,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                 ' GB'. PercentUsed: Free 250 of Size 1000 gives 75. Size > 0 keeps the division
                 ' defined. At most three internal, present drives are returned, ordered by letter.
                 Return {
-                    String.Format("SELECT `DriveID` AS `TopHardDrives.DriveID.{0}`, `Letter` AS `TopHardDrives.Letter.{0}`, IF(`Size` > 1023, CONCAT(ROUND(`Size` / 1024, 1), ' GB'), CONCAT(`Size`, ' MB')) AS `TopHardDrives.Capacity.{0}`, FLOOR(ROUND((1 - (`Free` / `Size`)) * 100)) AS `TopHardDrives.PercentUsed.{0}` FROM `drives` WHERE `ComputerID` = {1} AND `Size` > 0 AND `Missing` = 0 AND `Internal` = 1 ORDER BY `TopHardDrives.Letter.{0}` ASC LIMIT 3;", Constants.StorageTileGUID, ObjectId)
+                    String.Format("SELECT `DriveID` AS `TopHardDrives.DriveID.{0}`, `Letter` AS `TopHardDrives.Letter.{0}`, IF(`Size` > 1023, CONCAT(ROUND(`Size` / 1024, 1), ' GB'), CONCAT(`Size`, ' MB')) AS `TopHardDrives.Capacity.{0}`, FLOOR(ROUND((1 - (`Free` / `Size`)) * 100)) AS `TopHardDrives.PercentUsed.{0}` FROM `drives` WHERE `ComputerID` = {1} AND `Size` > 0 AND `Missing` = 0 AND `Internal` = 1 ORDER BY `TopHardDrives.Letter.{0}` ASC LIMIT 3;", IxbeDor.Classes.Constants.StorageTileGUID, ObjectId)
                 }
             End Get
         End Property

@@ -37,10 +37,10 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                 ' count comes from ticketdata rows with DataType 6 updated in the last seven days,
                 ' not from the ticket's status.
                 Return New List(Of String) From {
-                    $"SELECT COUNT(`TicketID`) AS `{FullColumnName("NewTicketsCount", Constants.TicketsTileGUID, "count")}` FROM `tickets` WHERE `Status` = 1 AND `ComputerID` = {ObjectId};",
-                    $"SELECT COUNT(`TicketID`) AS `{FullColumnName("OpenTicketsCount", Constants.TicketsTileGUID, "count")}` FROM `tickets` WHERE `Status` = 2 AND `ComputerID` = {ObjectId};",
-                    $"SELECT COUNT(`TicketID`) AS `{FullColumnName("CreatedTicketsPastSevenDaysCount", Constants.TicketsTileGUID, "count")}` FROM `tickets` WHERE `StartedDate` >= DATE_SUB(NOW(), INTERVAL 7 DAY) AND `Status` = 1 AND `ComputerID` = {ObjectId};",
-                    $"SELECT COUNT(`TicketID`) AS `{FullColumnName("ClosedTicketsPastSevenDaysCount", Constants.TicketsTileGUID, "count")}` FROM `tickets` LEFT JOIN `ticketdata` USING(`TicketID`) WHERE `DataType` = 6 AND `UpdateDate` >= DATE_SUB(NOW(), INTERVAL 7 DAY) AND `ComputerID` = {ObjectId};"
+                    $"SELECT COUNT(`TicketID`) AS `{FullColumnName("NewTicketsCount", IxbeDor.Classes.Constants.TicketsTileGUID, "count")}` FROM `tickets` WHERE `Status` = 1 AND `ComputerID` = {ObjectId};",
+                    $"SELECT COUNT(`TicketID`) AS `{FullColumnName("OpenTicketsCount", IxbeDor.Classes.Constants.TicketsTileGUID, "count")}` FROM `tickets` WHERE `Status` = 2 AND `ComputerID` = {ObjectId};",
+                    $"SELECT COUNT(`TicketID`) AS `{FullColumnName("CreatedTicketsPastSevenDaysCount", IxbeDor.Classes.Constants.TicketsTileGUID, "count")}` FROM `tickets` WHERE `StartedDate` >= DATE_SUB(NOW(), INTERVAL 7 DAY) AND `Status` = 1 AND `ComputerID` = {ObjectId};",
+                    $"SELECT COUNT(`TicketID`) AS `{FullColumnName("ClosedTicketsPastSevenDaysCount", IxbeDor.Classes.Constants.TicketsTileGUID, "count")}` FROM `tickets` LEFT JOIN `ticketdata` USING(`TicketID`) WHERE `DataType` = 6 AND `UpdateDate` >= DATE_SUB(NOW(), INTERVAL 7 DAY) AND `ComputerID` = {ObjectId};"
                 }
             End Get
         End Property
@@ -90,25 +90,25 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                             ' If the value can't be parsed, TryParse leaves tempValue at 0 and 0
                             ' is stored. An empty table makes Rows(0) throw, and the Catch below
                             ' logs it without storing anything.
-                            Integer.TryParse(GetColumnValue(dataTable.Rows(0), propertyName, "count", Constants.TicketsTileGUID).ToString(), tempValue)
+                            Integer.TryParse(GetColumnValue(dataTable.Rows(0), propertyName, "count", IxbeDor.Classes.Constants.TicketsTileGUID).ToString(), tempValue)
                             _newTicketsCounts.Add(ObjectId, tempValue)
                         End If
                     Case "openticketscount"
                         If Not _openTicketsCounts.ContainsKey(ObjectId) Then
                             Dim tempValue As Integer
-                            Integer.TryParse(GetColumnValue(dataTable.Rows(0), propertyName, "count", Constants.TicketsTileGUID).ToString(), tempValue)
+                            Integer.TryParse(GetColumnValue(dataTable.Rows(0), propertyName, "count", IxbeDor.Classes.Constants.TicketsTileGUID).ToString(), tempValue)
                             _openTicketsCounts.Add(ObjectId, tempValue)
                         End If
                     Case "createdticketspastsevendayscount"
                         If Not _createdTicketsPastSevenDaysCounts.ContainsKey(ObjectId) Then
                             Dim tempValue As Integer
-                            Integer.TryParse(GetColumnValue(dataTable.Rows(0), propertyName, "count", Constants.TicketsTileGUID).ToString(), tempValue)
+                            Integer.TryParse(GetColumnValue(dataTable.Rows(0), propertyName, "count", IxbeDor.Classes.Constants.TicketsTileGUID).ToString(), tempValue)
                             _createdTicketsPastSevenDaysCounts.Add(ObjectId, tempValue)
                         End If
                     Case "closedticketspastsevendayscount"
                         If Not _closedTicketsPastSevenDaysCounts.ContainsKey(ObjectId) Then
                             Dim tempValue As Integer
-                            Integer.TryParse(GetColumnValue(dataTable.Rows(0), propertyName, "count", Constants.TicketsTileGUID).ToString(), tempValue)
+                            Integer.TryParse(GetColumnValue(dataTable.Rows(0), propertyName, "count", IxbeDor.Classes.Constants.TicketsTileGUID).ToString(), tempValue)
                             _closedTicketsPastSevenDaysCounts.Add(ObjectId, tempValue)
                         End If
                 End Select

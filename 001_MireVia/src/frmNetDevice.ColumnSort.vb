@@ -1,0 +1,11 @@
+''' <summary>
+''' A click on a column header sorts the list by that column (SetListViewSorter), as in the
+''' other lists of the program; these lists had no handler for it.
+''' </summary>
+Partial Public Class frmNetDevice
+
+    Private Sub List_ColumnClick(ByVal sender As Object, ByVal e As ColumnClickEventArgs) Handles ListViewMonitors.ColumnClick, lstPorts.ColumnClick, lstSNMPCollectedData.ColumnClick
+        SetListViewSorter(sender, e)
+    End Sub
+
+End Class

@@ -1,0 +1,68 @@
+Imports EvvaLin.Interfaces
+
+Partial Module modCommands
+
+    ''' <summary>
+    ''' Queues an agent command. For one computer it becomes a row of the commands table (or is
+    ''' sent through the open tunnel of the console's session); with allClients / allLocations /
+    ''' allComputers, groupId or searchId, the id names a client, location, group or search and the
+    ''' server's sp_RunCommand* procedure queues it for each computer there. cmdId gets the id of
+    ''' the queued row. False when the user's command level is too low or nothing was queued.
+    ''' </summary>
+    Friend Function sendCommand(computerId As Integer, command As Integer, parameters As String, Optional console As Integer = -1,
+                                Optional fastTalk As Boolean = False, Optional status As Integer = 0, Optional nodeKey As String = "",
+                                Optional allClients As Boolean = False, Optional allLocations As Boolean = False, Optional allComputers As Boolean = False,
+                                Optional groupId As Integer = 0, Optional searchId As Integer = 0, Optional redirectorInfo As String = "",
+                                Optional reason As String = "", Optional ByRef cmdId As Integer = 0) As Boolean
+        cmdId = -9999
+        If g_CommandSec IsNot Nothing AndAlso Not g_CommandSec.CheckCommand(command) Then
+            MessageBox.Show(String.Format("Command Level too low to execute this command. Needed level is {0}.", g_CommandSec.GetCommandLevel(command)), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Return False
+        End If
+
+        Dim procedure As String = Nothing
+        Dim targetId As Integer = computerId
+        If groupId > 0 Then
+            procedure = "sp_RunCommandGroup"
+            targetId = groupId
+        ElseIf searchId > 0 Then
+            procedure = "sp_RunCommandSearch"
+            targetId = searchId
+        ElseIf allClients Then
+            procedure = "sp_RunCommandClient"
+        ElseIf allLocations Then
+            procedure = "sp_RunCommandLocation"
+        End If
+
+        Dim objdb As db = If(objdbCMD, objdbfrm)
+        Dim q As New ParameterizedQuery3
+        q.Parameters.Add(New QueryParameter("@target", targetId.ToString()))
+        q.Parameters.Add(New QueryParameter("@command", command.ToString()))
+        q.Parameters.Add(New QueryParameter("@args", If(parameters, "")))
+        If procedure IsNot Nothing Then
+            q.Query = "call " & procedure & "(@target, @command, @args, @userId);"
+            q.Parameters.Add(New QueryParameter("@userId", g_Permissions.User.UserID.ToString()))
+            If Not objdb.ParameterizedNonQuery(q) Then Return False
+            cmdId = 0
+        Else
+            If console > 0 AndAlso modTunnels.Tunnels IsNot Nothing Then
+                Dim tunnelCommandId As Integer
+                If modTunnels.SendCommandTunnel(computerId, command, parameters, console, tunnelCommandId) Then
+                    cmdId = tunnelCommandId
+                    Return True
+                End If
+            End If
+            q.Query = "INSERT INTO commands (ComputerID, Command, Parameters, FastTalk, Status) VALUES (@target, @command, @args, @fasttalk, @status); SELECT LAST_INSERT_ID();"
+            q.Parameters.Add(New QueryParameter("@fasttalk", If(fastTalk, "1", "0")))
+            q.Parameters.Add(New QueryParameter("@status", status.ToString()))
+            Dim id As Integer
+            If Not Integer.TryParse(objdb.ParameterizedScalar(q, ""), id) OrElse id <= 0 Then Return False
+            cmdId = id
+        End If
+
+        If Not String.IsNullOrEmpty(redirectorInfo) OrElse Not String.IsNullOrEmpty(reason) Then
+            LogEvent(String.Format("Command {0} ({1}) queued for {2}: {3} {4}", command, cmdId, targetId, redirectorInfo, reason))
+        End If
+        Return True
+    End Function
+End Module

@@ -1,0 +1,66 @@
+''' <summary>
+''' The redirectors (redirectors table: remote tools run through a tunnel) offered on computers
+''' and network devices, and their menu entries.
+''' </summary>
+Module modRedirectorMenus
+    ''' <summary>Redirectors for computers: RedirectorID, name.</summary>
+    Public RedirectorAgent As DataTable
+    ''' <summary>Redirectors for network devices: RedirectorID, name.</summary>
+    Public RedirectorDevice As DataTable
+
+    ''' <summary>
+    ''' Reads the redirector definitions again.
+    ''' </summary>
+    Public Sub InitRedirectors()
+        Using ds As DataSet = objdbfrm.ExecuteDataTable("SELECT RedirectorID, name, Computer, Device FROM redirectors ORDER BY name")
+            Dim agent As New DataTable("RedirectorAgent")
+            agent.Columns.Add("RedirectorID", GetType(Integer))
+            agent.Columns.Add("Name", GetType(String))
+            Dim device As DataTable = agent.Clone()
+            device.TableName = "RedirectorDevice"
+            If ds IsNot Nothing AndAlso ds.Tables.Count > 0 Then
+                For Each dr As DataRow In ds.Tables(0).Rows
+                    If dr("Computer").ToString() = "1" Then agent.Rows.Add(CInt(dr("RedirectorID")), dr("name").ToString())
+                    If dr("Device").ToString() = "1" Then device.Rows.Add(CInt(dr("RedirectorID")), dr("name").ToString())
+                Next
+            End If
+            RedirectorAgent = agent
+            RedirectorDevice = device
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' "Redirectors" menu of a computer: one entry per computer redirector.
+    ''' </summary>
+    Public Function GetAgentRedirectorMenus(computerId As Integer) As MenuItem
+        If RedirectorAgent Is Nothing Then InitRedirectors()
+        Dim menu As New MenuItem("Redirectors")
+        For Each dr As DataRow In RedirectorAgent.Rows
+            Dim item As New MenuItem(dr("Name").ToString(), AddressOf startRedirector)
+            item.Tag = CInt(dr("RedirectorID")) & "|" & computerId
+            menu.MenuItems.Add(item)
+        Next
+        menu.Enabled = menu.MenuItems.Count > 0
+        Return menu
+    End Function
+
+    ''' <summary>
+    ''' Runs the redirector of a menu entry (Tag "redirectorId|computerId", or the redirector id
+    ''' alone for the computer selected in the main tree).
+    ''' </summary>
+    Public Sub startRedirector(sender As Object, e As EventArgs)
+        Dim item As MenuItem = TryCast(sender, MenuItem)
+        If item Is Nothing OrElse item.Tag Is Nothing Then Return
+        Dim parts As String() = item.Tag.ToString().Split("|"c)
+        Dim redirectorId As Integer = CInt(Val(parts(0)))
+        Dim computerId As Integer = 0
+        If parts.Length > 1 Then
+            computerId = CInt(Val(parts(1)))
+        ElseIf objFrmMain IsNot Nothing AndAlso objFrmMain.treeMain.SelectedNode IsNot Nothing Then
+            computerId = CInt(Val(objFrmMain.treeMain.SelectedNode.Tag))
+        End If
+        If computerId = 0 Then Return
+        Dim result As String = modTunnels.RunRedirector(redirectorId, computerId, "", 0, computerId)
+        If Not String.IsNullOrEmpty(result) Then LogEvent("Redirector " & redirectorId & " on computer " & computerId & ": " & result)
+    End Sub
+End Module

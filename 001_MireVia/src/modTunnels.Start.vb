@@ -1,0 +1,19 @@
+Partial Module modTunnels
+
+    ''' <summary>
+    ''' Opens (or finds) the tunnel of this console to a computer and returns its name: the agent
+    ''' is asked to join the tunnel (command 127) through the session's mediator and the local end
+    ''' is started (FireTunnel).
+    ''' </summary>
+    Public Function StartTunnel(computerId As Integer, redir As Boolean) As String
+        Dim name As String = "Tunnel_" & TunnelID & "_" & objConfig.Username & "_" & getComputerName(computerId) & "_" & computerId
+        If Tunnels IsNot Nothing AndAlso Tunnels.ContainsKey(name) Then Return name
+        Dim mediator As String = CStr(objConfig.Prop("TunnelMediator", objConfig.Main("RedirHost")))
+        Dim port As Integer = CInt(Val(objConfig.Prop("TunnelMediatorPort", objConfig.Main("RedirPort"))))
+        Dim password As String = Guid.NewGuid().ToString("N").Substring(0, 16)
+        Dim relay As String = CStr(objConfig.Prop("TunnelRelay", ""))
+        modCommands.sendCommand(computerId, 127, TunnelID & "|" & mediator & "|" & port & "|" & password & "|" & relay)
+        FireTunnel(TunnelID.ToString(), computerId.ToString(), mediator, port, password, name, computerId, redir, "", relay)
+        Return name
+    End Function
+End Module

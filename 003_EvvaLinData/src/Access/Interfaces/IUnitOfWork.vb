@@ -1,0 +1,47 @@
+Imports EvvaLin.Data.Access.Models
+
+Namespace Access.Interfaces
+    ''' <summary>
+    ''' The tables of the console's data access over one context: edits made through any repository
+    ''' are saved together by CommitChanges. Dispose it when done.
+    ''' </summary>
+    Public Interface IUnitOfWork
+        Inherits IDisposable
+
+        ''' <summary>
+        ''' Saves every pending change in one transaction. With validateEntities False, Entity
+        ''' Framework's validation of the changed entities is skipped.
+        ''' </summary>
+        Sub CommitChanges(Optional validateEntities As Boolean = True)
+
+        ReadOnly Property InstallSoftwarePolicies As Global.EvvaLin.Data.Interfaces.IRepository(Of InstallSoftwarePolicy)
+        ReadOnly Property RebootPolicies As Global.EvvaLin.Data.Interfaces.IRepository(Of RebootPolicy)
+        ReadOnly Property ApprovalPolicies As Global.EvvaLin.Data.Interfaces.IRepository(Of ApprovalPolicy)
+        ReadOnly Property ApprovalPoliciesCategoryOptions As Global.EvvaLin.Data.Interfaces.IRepository(Of ApprovalPoliciesCategoryOption)
+        ReadOnly Property PatchGroupPolicies As Global.EvvaLin.Data.Interfaces.IRepository(Of PatchGroupPolicy)
+        ReadOnly Property PatchGroupApprovalPolicies As Global.EvvaLin.Data.Interfaces.IRepository(Of PatchGroupApprovalPolicy)
+        ReadOnly Property PatchApprovalSettings As Global.EvvaLin.Data.Interfaces.IRepository(Of PatchApprovalSetting)
+        ReadOnly Property PatchManagerSettings As Global.EvvaLin.Data.Interfaces.IRepository(Of PatchManagerSetting)
+        ReadOnly Property PatchFilters As IPatchFiltersRepository
+        ReadOnly Property PatchFilterItems As Global.EvvaLin.Data.Interfaces.IRepository(Of PatchFilterItem)
+        ReadOnly Property ComputerPatchingStats As Global.EvvaLin.Data.Interfaces.IRepository(Of ComputerPatchingStats)
+        ReadOnly Property V_PMComputerPatchingGroups As Global.EvvaLin.Data.Interfaces.IRepository(Of V_PMComputerPatchingGroup)
+        ReadOnly Property V_PMComputerLevelOverrides As Global.EvvaLin.Data.Interfaces.IRepository(Of V_PMComputerLevelOverride)
+        ReadOnly Property ProbeConfigs As Global.EvvaLin.Data.Interfaces.IRepository(Of ProbeConfig)
+        ReadOnly Property Computers As Global.EvvaLin.Data.Interfaces.IRepository(Of Computer)
+        ReadOnly Property Clients As Global.EvvaLin.Data.Interfaces.IRepository(Of Client)
+        ReadOnly Property Locations As Global.EvvaLin.Data.Interfaces.IRepository(Of Location)
+        ReadOnly Property MasterGroups As Global.EvvaLin.Data.Interfaces.IRepository(Of MasterGroup)
+        ReadOnly Property Hotfixes As Global.EvvaLin.Data.Interfaces.IRepository(Of Hotfix)
+        ReadOnly Property HotfixData As Global.EvvaLin.Data.Interfaces.IRepository(Of HotfixData)
+        ReadOnly Property PatchingHistory As Global.EvvaLin.Data.Interfaces.IRepository(Of HotfixHistory)
+        ReadOnly Property InventoryNetworkCards As Global.EvvaLin.Data.Interfaces.IRepository(Of InventoryNetworkCard)
+    End Interface
+
+    Public Interface IPatchFiltersRepository
+        Inherits Global.EvvaLin.Data.Interfaces.IRepository(Of PatchFilter)
+
+        Sub AddPatchFilterItemById(filter As PatchFilter, patchFilterItemId As Integer)
+        Sub RemovePatchFilterItemById(filter As PatchFilter, patchFilterItemId As Integer)
+    End Interface
+End Namespace

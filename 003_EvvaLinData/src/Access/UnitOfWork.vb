@@ -1,0 +1,178 @@
+Imports EvvaLin.Data.Access.Interfaces
+Imports EvvaLin.Data.Access.Models
+Imports EvvaLin.Data.Access.Repositories
+
+Namespace Access
+    ''' <summary>
+    ''' The repositories of the console's data access, all on one AccessDBContext that this object
+    ''' owns and disposes. Each repository is made on first use and kept.
+    ''' </summary>
+    Public Class UnitOfWork
+        Implements IUnitOfWork
+
+        Private ReadOnly _context As AccessDBContext
+        Private ReadOnly _repositories As New Dictionary(Of Type, Object)
+        Private _patchFilters As IPatchFiltersRepository
+
+        Public Sub New(context As AccessDBContext)
+            If context Is Nothing Then Throw New ArgumentNullException(NameOf(context))
+            _context = context
+        End Sub
+
+        Private Function Repository(Of T As Class)() As Global.EvvaLin.Data.Interfaces.IRepository(Of T)
+            Dim found As Object = Nothing
+            If Not _repositories.TryGetValue(GetType(T), found) Then
+                found = New AccessRepository(Of T)(_context)
+                _repositories(GetType(T)) = found
+            End If
+            Return DirectCast(found, Global.EvvaLin.Data.Interfaces.IRepository(Of T))
+        End Function
+
+        Public Sub CommitChanges(Optional validateEntities As Boolean = True) Implements IUnitOfWork.CommitChanges
+            Dim validate As Boolean = _context.Configuration.ValidateOnSaveEnabled
+            _context.Configuration.ValidateOnSaveEnabled = validateEntities
+            Try
+                _context.SaveChanges()
+            Finally
+                _context.Configuration.ValidateOnSaveEnabled = validate
+            End Try
+        End Sub
+
+        Public ReadOnly Property InstallSoftwarePolicies As Global.EvvaLin.Data.Interfaces.IRepository(Of InstallSoftwarePolicy) Implements IUnitOfWork.InstallSoftwarePolicies
+            Get
+                Return Repository(Of InstallSoftwarePolicy)()
+            End Get
+        End Property
+
+        Public ReadOnly Property RebootPolicies As Global.EvvaLin.Data.Interfaces.IRepository(Of RebootPolicy) Implements IUnitOfWork.RebootPolicies
+            Get
+                Return Repository(Of RebootPolicy)()
+            End Get
+        End Property
+
+        Public ReadOnly Property ApprovalPolicies As Global.EvvaLin.Data.Interfaces.IRepository(Of ApprovalPolicy) Implements IUnitOfWork.ApprovalPolicies
+            Get
+                Return Repository(Of ApprovalPolicy)()
+            End Get
+        End Property
+
+        Public ReadOnly Property ApprovalPoliciesCategoryOptions As Global.EvvaLin.Data.Interfaces.IRepository(Of ApprovalPoliciesCategoryOption) Implements IUnitOfWork.ApprovalPoliciesCategoryOptions
+            Get
+                Return Repository(Of ApprovalPoliciesCategoryOption)()
+            End Get
+        End Property
+
+        Public ReadOnly Property PatchGroupPolicies As Global.EvvaLin.Data.Interfaces.IRepository(Of PatchGroupPolicy) Implements IUnitOfWork.PatchGroupPolicies
+            Get
+                Return Repository(Of PatchGroupPolicy)()
+            End Get
+        End Property
+
+        Public ReadOnly Property PatchGroupApprovalPolicies As Global.EvvaLin.Data.Interfaces.IRepository(Of PatchGroupApprovalPolicy) Implements IUnitOfWork.PatchGroupApprovalPolicies
+            Get
+                Return Repository(Of PatchGroupApprovalPolicy)()
+            End Get
+        End Property
+
+        Public ReadOnly Property PatchApprovalSettings As Global.EvvaLin.Data.Interfaces.IRepository(Of PatchApprovalSetting) Implements IUnitOfWork.PatchApprovalSettings
+            Get
+                Return Repository(Of PatchApprovalSetting)()
+            End Get
+        End Property
+
+        Public ReadOnly Property PatchManagerSettings As Global.EvvaLin.Data.Interfaces.IRepository(Of PatchManagerSetting) Implements IUnitOfWork.PatchManagerSettings
+            Get
+                Return Repository(Of PatchManagerSetting)()
+            End Get
+        End Property
+
+        Public ReadOnly Property PatchFilters As IPatchFiltersRepository Implements IUnitOfWork.PatchFilters
+            Get
+                If _patchFilters Is Nothing Then _patchFilters = New PatchFiltersRepository(_context)
+                Return _patchFilters
+            End Get
+        End Property
+
+        Public ReadOnly Property PatchFilterItems As Global.EvvaLin.Data.Interfaces.IRepository(Of PatchFilterItem) Implements IUnitOfWork.PatchFilterItems
+            Get
+                Return Repository(Of PatchFilterItem)()
+            End Get
+        End Property
+
+        Public ReadOnly Property ComputerPatchingStats As Global.EvvaLin.Data.Interfaces.IRepository(Of ComputerPatchingStats) Implements IUnitOfWork.ComputerPatchingStats
+            Get
+                Return Repository(Of ComputerPatchingStats)()
+            End Get
+        End Property
+
+        Public ReadOnly Property V_PMComputerPatchingGroups As Global.EvvaLin.Data.Interfaces.IRepository(Of V_PMComputerPatchingGroup) Implements IUnitOfWork.V_PMComputerPatchingGroups
+            Get
+                Return Repository(Of V_PMComputerPatchingGroup)()
+            End Get
+        End Property
+
+        Public ReadOnly Property V_PMComputerLevelOverrides As Global.EvvaLin.Data.Interfaces.IRepository(Of V_PMComputerLevelOverride) Implements IUnitOfWork.V_PMComputerLevelOverrides
+            Get
+                Return Repository(Of V_PMComputerLevelOverride)()
+            End Get
+        End Property
+
+        Public ReadOnly Property Computers As Global.EvvaLin.Data.Interfaces.IRepository(Of Computer) Implements IUnitOfWork.Computers
+            Get
+                Return Repository(Of Computer)()
+            End Get
+        End Property
+
+        Public ReadOnly Property Clients As Global.EvvaLin.Data.Interfaces.IRepository(Of Client) Implements IUnitOfWork.Clients
+            Get
+                Return Repository(Of Client)()
+            End Get
+        End Property
+
+        Public ReadOnly Property Locations As Global.EvvaLin.Data.Interfaces.IRepository(Of Location) Implements IUnitOfWork.Locations
+            Get
+                Return Repository(Of Location)()
+            End Get
+        End Property
+
+        Public ReadOnly Property MasterGroups As Global.EvvaLin.Data.Interfaces.IRepository(Of MasterGroup) Implements IUnitOfWork.MasterGroups
+            Get
+                Return Repository(Of MasterGroup)()
+            End Get
+        End Property
+
+        Public ReadOnly Property Hotfixes As Global.EvvaLin.Data.Interfaces.IRepository(Of Hotfix) Implements IUnitOfWork.Hotfixes
+            Get
+                Return Repository(Of Hotfix)()
+            End Get
+        End Property
+
+        Public ReadOnly Property HotfixData As Global.EvvaLin.Data.Interfaces.IRepository(Of HotfixData) Implements IUnitOfWork.HotfixData
+            Get
+                Return Repository(Of HotfixData)()
+            End Get
+        End Property
+
+        Public ReadOnly Property PatchingHistory As Global.EvvaLin.Data.Interfaces.IRepository(Of HotfixHistory) Implements IUnitOfWork.PatchingHistory
+            Get
+                Return Repository(Of HotfixHistory)()
+            End Get
+        End Property
+
+        Public ReadOnly Property InventoryNetworkCards As Global.EvvaLin.Data.Interfaces.IRepository(Of InventoryNetworkCard) Implements IUnitOfWork.InventoryNetworkCards
+            Get
+                Return Repository(Of InventoryNetworkCard)()
+            End Get
+        End Property
+
+        Public ReadOnly Property ProbeConfigs As Global.EvvaLin.Data.Interfaces.IRepository(Of ProbeConfig) Implements IUnitOfWork.ProbeConfigs
+            Get
+                Return Repository(Of ProbeConfig)()
+            End Get
+        End Property
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _context.Dispose()
+        End Sub
+    End Class
+End Namespace
