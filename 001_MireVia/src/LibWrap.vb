@@ -51,6 +51,12 @@ Public NotInheritable Class LibWrap
         <DllImport("user32.dll")>
         Friend Shared Function SetParent(hWndChild As IntPtr, hWndNewParent As IntPtr) As IntPtr
         End Function
+        <DllImport("user32.dll")>
+        Friend Shared Function GetScrollInfo(hWnd As IntPtr, fnBar As Integer, ByRef lpsi As ScrollInfoStruct) As Boolean
+        End Function
+        <DllImport("user32.dll")>
+        Friend Shared Function SetScrollInfo(hWnd As IntPtr, fnBar As Integer, ByRef lpsi As ScrollInfoStruct, fRedraw As Boolean) As Integer
+        End Function
     End Class
 #End Region
 
@@ -152,7 +158,66 @@ Public NotInheritable Class LibWrap
         If IsWindows Then Return Native.SetParent(hWndChild, hWndNewParent)
         Return IntPtr.Zero
     End Function
+    ''' <summary>
+    ''' Scroll bar position of a window; elsewhere than Windows the vertical position of a list view
+    ''' is its first visible row.
+    ''' </summary>
+    Public Shared Function GetScrollInfo(hWnd As IntPtr, bar As Integer, ByRef info As ScrollInfoStruct) As Boolean
+        If IsWindows Then Return Native.GetScrollInfo(hWnd, bar, info)
+        Dim lv As ListView = TryCast(Control.FromHandle(hWnd), ListView)
+        info.nMin = 0
+        info.nPos = 0
+        If lv Is Nothing OrElse bar <> ScrollBarDirection.SB_VERT Then Return False
+        info.nMax = Math.Max(0, lv.Items.Count - 1)
+        If lv.TopItem IsNot Nothing Then info.nPos = lv.TopItem.Index
+        Return True
+    End Function
+
+    Public Shared Function SetScrollInfo(hWnd As IntPtr, bar As Integer, ByRef info As ScrollInfoStruct, redraw As Boolean) As Integer
+        If IsWindows Then Return Native.SetScrollInfo(hWnd, bar, info, redraw)
+        Dim lv As ListView = TryCast(Control.FromHandle(hWnd), ListView)
+        If lv Is Nothing OrElse bar <> ScrollBarDirection.SB_VERT OrElse info.nPos < 0 OrElse info.nPos >= lv.Items.Count Then Return 0
+        lv.TopItem = lv.Items(info.nPos)
+        Return info.nPos
+    End Function
 End Class
+
+<StructLayout(LayoutKind.Sequential)>
+Public Structure ScrollInfoStruct
+    Public cbSize As Integer
+    Public fMask As Integer
+    Public nMin As Integer
+    Public nMax As Integer
+    Public nPage As Integer
+    Public nPos As Integer
+    Public nTrackPos As Integer
+End Structure
+
+Public Enum ScrollInfoMask
+    SIF_RANGE = &H1
+    SIF_PAGE = &H2
+    SIF_POS = &H4
+    SIF_DISABLENOSCROLL = &H8
+    SIF_TRACKPOS = &H10
+    SIF_ALL = SIF_RANGE Or SIF_PAGE Or SIF_POS Or SIF_TRACKPOS
+End Enum
+
+Public Enum ScrollBarDirection
+    SB_HORZ = 0
+    SB_VERT = 1
+    SB_CTL = 2
+    SB_BOTH = 3
+End Enum
+
+''' <summary>
+''' The scroll bar constants under their Win32 names.
+''' </summary>
+Public Module ScrollBarConstants
+    Public Const SB_HORZ As Integer = ScrollBarDirection.SB_HORZ
+    Public Const SB_VERT As Integer = ScrollBarDirection.SB_VERT
+    Public Const SIF_POS As Integer = ScrollInfoMask.SIF_POS
+    Public Const SIF_ALL As Integer = ScrollInfoMask.SIF_ALL
+End Module
 
 Public Structure TOKEN_ELEVATION
     Public TokenIsElevated As Integer

@@ -65,4 +65,25 @@ Partial Module modCommands
         End If
         Return True
     End Function
+    ''' <summary>
+    ''' Runs one command of a menu: ProcessCommandArgs asks for its arguments (or does the work
+    ''' itself); when it lets the command go on, a shift-click puts it into the script being
+    ''' collected (SavedScript), otherwise it is sent to the target (sendCommand).
+    ''' </summary>
+    Friend Function ProcessCommand(ByRef LTA As EvvaLinCommandArgs, Optional commandNameOverride As String = Nothing) As Boolean
+        If Not ProcessCommandArgs(LTA, commandNameOverride) Then Return False
+        Dim args As String = If(LTA.CommandArguments Is Nothing, "", String.Join("|", LTA.CommandArguments))
+        If LTA.ShiftClicked Then
+            If SavedScript Is Nothing Then SavedScript = New Queue
+            SavedScript.Enqueue(New LTScriptStep(LTA.CommandID, args))
+            Return True
+        End If
+        Dim targetId As Integer = LTA.computerID
+        If LTA.bAllClients Then
+            targetId = LTA.ClientID
+        ElseIf LTA.bAllLocations Then
+            targetId = LTA.LocationID
+        End If
+        Return sendCommand(targetId, LTA.CommandID, args, -1, False, 0, LTA.Nodekey, LTA.bAllClients, LTA.bAllLocations, LTA.bAllComputers, LTA.GroupID, LTA.SearchID, "", "", 0)
+    End Function
 End Module

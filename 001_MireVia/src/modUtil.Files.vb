@@ -130,6 +130,19 @@ Partial Module modUtil
     End Sub
 
     ''' <summary>
+    ''' The MD5 checksum of a file as lower-case hex ("" when the file can't be read).
+    ''' </summary>
+    Public Function MD5hash(fileName As String) As String
+        Try
+            Using md5 As Security.Cryptography.MD5 = Security.Cryptography.MD5.Create(), stream As IO.FileStream = IO.File.OpenRead(fileName)
+                Return BitConverter.ToString(md5.ComputeHash(stream)).Replace("-", "").ToLowerInvariant()
+            End Using
+        Catch ex As Exception
+            Return ""
+        End Try
+    End Function
+
+    ''' <summary>
     ''' Lists the user's ticket timers again in the main window.
     ''' </summary>
     Public Sub RefreshTimers()

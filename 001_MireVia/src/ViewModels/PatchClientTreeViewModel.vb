@@ -208,12 +208,12 @@ Public Class PatchClientTreeViewModel
     Public Sub New(ByRef UnitOfWorkFactory As IUnitOfWorkFactory)
         Me._unitOfWorkFactory = UnitOfWorkFactory
 
-        GlobalTreeItem.Type = TreeViewItemType.Global
+        GlobalTreeItem.Type = LTTreeViewItem.TreeViewItemType.Global
         GlobalTreeItem.Id = -1
         GlobalTreeItem.Name = "Global"
         GlobalTreeItem.FullName = "Global"
         GlobalTreeItem.IsSelected = True
-        GlobalTreeItem.GroupType = TreeViewItemGroupType.Patching
+        GlobalTreeItem.GroupType = LTTreeViewItem.TreeViewItemGroupType.Patching
 
         ' Any TreeSelectedItemChanged raised during this load reaches no handler, because none can
         ' be attached before the constructor returns.
@@ -414,10 +414,10 @@ Public Class PatchClientTreeViewModel
         ' by Id and matched again below. Global is the exception and is reused as the same
         ' instance.
         If Not (Me.ClientTreeSelectedItem Is Nothing) Then
-            If Me.ClientTreeSelectedItem.Type = TreeViewItemType.Client Then
+            If Me.ClientTreeSelectedItem.Type = LTTreeViewItem.TreeViewItemType.Client Then
                 selectedClientId = Me.ClientTreeSelectedItem.Id
 
-            ElseIf Me.ClientTreeSelectedItem.Type = TreeViewItemType.Location Then
+            ElseIf Me.ClientTreeSelectedItem.Type = LTTreeViewItem.TreeViewItemType.Location Then
                 selectedLocationId = Me.ClientTreeSelectedItem.Id
 
             ElseIf (Me.ClientTreeSelectedItem.Type = Me.GlobalTreeItem.Type AndAlso Me.ClientTreeSelectedItem.Id = Me.GlobalTreeItem.Id) Then
@@ -476,7 +476,7 @@ Public Class PatchClientTreeViewModel
 
         For Each c In clients
             Dim clientTreeItem As New LTTreeViewItem
-            clientTreeItem.Type = TreeViewItemType.Client
+            clientTreeItem.Type = LTTreeViewItem.TreeViewItemType.Client
             clientTreeItem.Id = c.ClientID
             clientTreeItem.Name = c.Name
             clientTreeItem.FullName = c.Name
@@ -487,7 +487,7 @@ Public Class PatchClientTreeViewModel
             ' Only locations whose ClientID matches a loaded client are ever placed in the tree.
             For Each loc In locations.Where(Function(l) l.ClientID = c.ClientID)
                 Dim locationTreeItem As New LTTreeViewItem
-                locationTreeItem.Type = TreeViewItemType.Location
+                locationTreeItem.Type = LTTreeViewItem.TreeViewItemType.Location
                 locationTreeItem.Id = loc.LocationID
                 locationTreeItem.Name = loc.Name
                 ' Example: client "Acme" with location "North" gives "Acme \ North".
@@ -552,7 +552,7 @@ Public Class PatchClientTreeViewModel
         For Each g In GetUnitOfWork.MasterGroups.GetAll().OrderBy(Function(x) x.Depth).ThenBy(Function(x) x.Name).ToList()
             Dim Item As New LTTreeViewItem
             Item.Id = g.GroupID
-            Item.Type = TreeViewItemType.Group
+            Item.Type = LTTreeViewItem.TreeViewItemType.Group
             Item.GroupType = g.GroupType
             Item.ParentId = g.ParentID
             Item.Name = g.Name
@@ -593,7 +593,7 @@ Public Class PatchClientTreeViewModel
         End If
 
         'Second group treeview: patching groups
-        groupTreeTrees.RemoveAll(Function(s) Not s.GroupType = TreeViewItemGroupType.Patching)
+        groupTreeTrees.RemoveAll(Function(s) Not s.GroupType = LTTreeViewItem.TreeViewItemGroupType.Patching)
 
         PatchingGroupTreeItems = groupTreeTrees
         If selectedTreeViewItem IsNot Nothing AndAlso groupTreeTrees.Contains(selectedTreeViewItem) Then

@@ -55,7 +55,7 @@ Namespace Services
             Return Show(title, ViewRegistry.CreateView(viewModel), viewModel, buttons)
         End Function
 
-        Public Function ShowDialog(message As String, title As String, Optional buttons As IDialogService.DialogButtons = IDialogService.DialogButtons.Ok, Optional UseWin8Style As Boolean? = Nothing) As IDialogService.DialogResult Implements IDialogService.ShowDialog
+        Public Function ShowDialog(message As String, Optional title As String = Nothing, Optional buttons As IDialogService.DialogButtons = IDialogService.DialogButtons.Ok, Optional UseWin8Style As Boolean? = Nothing) As IDialogService.DialogResult Implements IDialogService.ShowDialog
             Return Show(title, ModalWindowHost.MessageView(message), Nothing, buttons)
         End Function
 

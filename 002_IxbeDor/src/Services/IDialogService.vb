@@ -51,7 +51,7 @@ Namespace Services
         ''' <param name="buttons">Buttons which will be shown in dialog window.</param>
         ''' <param name="UseWin8Style">Specifies either to use Windows 8 style or not. Null is default value, means 'custom style is not used'.</param>
         ''' <returns>Clicked command.</returns>
-        Function ShowDialog(message As String, title As String, Optional buttons As DialogButtons = DialogButtons.Ok, Optional UseWin8Style As Boolean? = Nothing) As DialogResult
+        Function ShowDialog(message As String, Optional title As String = Nothing, Optional buttons As DialogButtons = DialogButtons.Ok, Optional UseWin8Style As Boolean? = Nothing) As DialogResult
 
         ''' <summary>
         ''' As above; defaultResult is the default button's result and what closing the window

@@ -23,6 +23,11 @@ Namespace Access
             MyBase.OnModelCreating(modelBuilder)
             ' A filter holds many items and an item may sit in many filters: the pairs are rows of
             ' patchfilteritemrelations.
+            ' Rows of EvvaLin.Data.Models read here without their navigation properties, whose
+            ' types have Access.Models namesakes that Entity Framework can't hold in one model.
+            modelBuilder.Entity(Of Global.EvvaLin.Data.Models.Password)().Ignore(Function(p) p.Location)
+            modelBuilder.Entity(Of Global.EvvaLin.Data.Models.Password)().Ignore(Function(p) p.Client)
+            modelBuilder.Entity(Of Global.EvvaLin.Data.Models.User)().Ignore(Function(u) u.UserSecs)
             ' A device's patching state shares the device's ID.
             modelBuilder.Entity(Of Computer).HasOptional(Function(c) c.PatchingStats).WithRequired()
             ' The policies rows of a group (its own row, and none for a group without policies).
@@ -49,6 +54,19 @@ Namespace Access
         Public Property V_PMComputerPatchingGroups As DbSet(Of V_PMComputerPatchingGroup)
         Public Property V_PMComputerLevelOverrides As DbSet(Of V_PMComputerLevelOverride)
         Public Property ProbeConfigs As DbSet(Of ProbeConfig)
+        Public Property CurrentScripts As DbSet(Of Global.EvvaLin.Data.Models.LT_Script)
+        Public Property SensorChecks As DbSet(Of SensorCheck)
+        Public Property InfoCategories As DbSet(Of Global.EvvaLin.Data.Models.InfoCategory)
+        Public Property ReportCategories As DbSet(Of ReportCategory)
+        Public Property TicketStatuses As DbSet(Of Global.EvvaLin.Data.Models.TicketStatus)
+        Public Property TicketPriorities As DbSet(Of Global.EvvaLin.Data.Models.TicketPriority)
+        Public Property VirusScanners As DbSet(Of Global.EvvaLin.Data.Models.VirusScanner)
+        Public Property Passwords As DbSet(Of Global.EvvaLin.Data.Models.Password)
+        Public Property RoleDefinitions As DbSet(Of Global.EvvaLin.Data.Models.RoleDefinition)
+        Public Property IgniteGuids As DbSet(Of Global.EvvaLin.Data.Models.IgniteGuid)
+        Public Property ProbeCollectionTemplates As DbSet(Of Global.EvvaLin.Data.Models.ProbeCollectionTemplate)
+        Public Property Users As DbSet(Of Global.EvvaLin.Data.Models.User)
+        Public Property Alerts As DbSet(Of Global.EvvaLin.Data.Models.Alert)
         Public Property Computers As DbSet(Of Computer)
         Public Property Clients As DbSet(Of Client)
         Public Property Locations As DbSet(Of Location)

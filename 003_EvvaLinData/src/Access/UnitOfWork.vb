@@ -171,6 +171,84 @@ Namespace Access
             End Get
         End Property
 
+        Public ReadOnly Property InfoCategories As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.InfoCategory) Implements IUnitOfWork.InfoCategories
+            Get
+                Return Repository(Of Global.EvvaLin.Data.Models.InfoCategory)()
+            End Get
+        End Property
+
+        Public ReadOnly Property ReportCategories As Global.EvvaLin.Data.Interfaces.IRepository(Of ReportCategory) Implements IUnitOfWork.ReportCategories
+            Get
+                Return Repository(Of ReportCategory)()
+            End Get
+        End Property
+
+        Public ReadOnly Property TicketStatuses As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.TicketStatus) Implements IUnitOfWork.TicketStatuses
+            Get
+                Return Repository(Of Global.EvvaLin.Data.Models.TicketStatus)()
+            End Get
+        End Property
+
+        Public ReadOnly Property TicketPriorities As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.TicketPriority) Implements IUnitOfWork.TicketPriorities
+            Get
+                Return Repository(Of Global.EvvaLin.Data.Models.TicketPriority)()
+            End Get
+        End Property
+
+        Public ReadOnly Property VirusScanners As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.VirusScanner) Implements IUnitOfWork.VirusScanners
+            Get
+                Return Repository(Of Global.EvvaLin.Data.Models.VirusScanner)()
+            End Get
+        End Property
+
+        Public ReadOnly Property Passwords As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.Password) Implements IUnitOfWork.Passwords
+            Get
+                Return Repository(Of Global.EvvaLin.Data.Models.Password)()
+            End Get
+        End Property
+
+        Public ReadOnly Property RoleDefinitions As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.RoleDefinition) Implements IUnitOfWork.RoleDefinitions
+            Get
+                Return Repository(Of Global.EvvaLin.Data.Models.RoleDefinition)()
+            End Get
+        End Property
+
+        Public ReadOnly Property IgniteGuids As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.IgniteGuid) Implements IUnitOfWork.IgniteGuids
+            Get
+                Return Repository(Of Global.EvvaLin.Data.Models.IgniteGuid)()
+            End Get
+        End Property
+
+        Public ReadOnly Property ProbeCollectionTemplates As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.ProbeCollectionTemplate) Implements IUnitOfWork.ProbeCollectionTemplates
+            Get
+                Return Repository(Of Global.EvvaLin.Data.Models.ProbeCollectionTemplate)()
+            End Get
+        End Property
+
+        Public ReadOnly Property Users As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.User) Implements IUnitOfWork.Users
+            Get
+                Return Repository(Of Global.EvvaLin.Data.Models.User)()
+            End Get
+        End Property
+
+        Public ReadOnly Property Alerts As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.Alert) Implements IUnitOfWork.Alerts
+            Get
+                Return Repository(Of Global.EvvaLin.Data.Models.Alert)()
+            End Get
+        End Property
+
+        Public ReadOnly Property CurrentScripts As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.LT_Script) Implements IUnitOfWork.CurrentScripts
+            Get
+                Return Repository(Of Global.EvvaLin.Data.Models.LT_Script)()
+            End Get
+        End Property
+
+        Public ReadOnly Property SensorChecks As Global.EvvaLin.Data.Interfaces.IRepository(Of SensorCheck) Implements IUnitOfWork.SensorChecks
+            Get
+                Return Repository(Of SensorCheck)()
+            End Get
+        End Property
+
         Public Sub Dispose() Implements IDisposable.Dispose
             _context.Dispose()
         End Sub

@@ -134,5 +134,20 @@ Namespace EvvaLinData
                 TestDatabase.Scalar("DELETE FROM probeconfig WHERE ProbeID = @id", New MySqlParameter("@id", probeId))
             End Try
         End Sub
+
+        <Fact>
+        Public Sub RebootPolicyCategories_AreReadFromTicketAndReportCategories()
+            Dim infoId As Integer = CInt(TestDatabase.Scalar("INSERT INTO infocategories (CategoryName) VALUES (@name); SELECT LAST_INSERT_ID();", New MySqlParameter("@name", _name)))
+            Dim reportId As Integer = CInt(TestDatabase.Scalar("INSERT INTO reportcategory (Name) VALUES (@name); SELECT LAST_INSERT_ID();", New MySqlParameter("@name", _name)))
+            Try
+                Using uow = CreateFactory().CreateUnitOfWork()
+                    Assert.Equal(_name, uow.InfoCategories.GetAll().Where(Function(i) i.Id = infoId).Select(Function(x) x.CategoryName).FirstOrDefault())
+                    Assert.Equal(_name, uow.ReportCategories.GetAll().Where(Function(i) i.ID = reportId).Select(Function(x) x.Name).FirstOrDefault())
+                End Using
+            Finally
+                TestDatabase.Scalar("DELETE FROM infocategories WHERE Id = @id", New MySqlParameter("@id", infoId))
+                TestDatabase.Scalar("DELETE FROM reportcategory WHERE ID = @id", New MySqlParameter("@id", reportId))
+            End Try
+        End Sub
     End Class
 End Namespace

@@ -421,12 +421,12 @@ Namespace ComputerScreen.ViewModels
             End Get
         End Property
 
-        Public ReadOnly Property RedirectorsContextMenu As IList(Of ContextMenuItem)
+        Public ReadOnly Property RedirectorsContextMenu As IList(Of IxbeDor.Classes.ContextMenuItem)
             Get
                 ' Every read of this property disposes the previous items and rebuilds the same
                 ' list instance. A caller still holding items from an earlier read is holding
                 ' disposed objects. Permission and config are also re-checked on every read.
-                For Each item As ContextMenuItem In _redirectorsContextMenu
+                For Each item As IxbeDor.Classes.ContextMenuItem In _redirectorsContextMenu
                     item.Dispose()
                 Next
                 _redirectorsContextMenu.Clear()
@@ -452,7 +452,7 @@ Namespace ComputerScreen.ViewModels
                 Boolean.TryParse(objConfig.Prop("DISABLETUNNELS", ""), disableTunnels)
                 If Not disableTunnels AndAlso GeneralComputerInfo.SupportsTunnels Then
                     ' The close tunnel entry always comes after the agent redirector entries.
-                    _redirectorsContextMenu.Add(New ContextMenuItem(Localize("ComputerScreen", "CloseTunnel"), LegacyCloseTunnelCommand, Nothing, False, IxbeDor.Interfaces.IContextMenuItem.SubItemSelectionMode.None))
+                    _redirectorsContextMenu.Add(New IxbeDor.Classes.ContextMenuItem(Localize("ComputerScreen", "CloseTunnel"), LegacyCloseTunnelCommand, Nothing, False, IxbeDor.Interfaces.IContextMenuItem.SubItemSelectionMode.None))
                 End If
 
                 Return _redirectorsContextMenu

@@ -48,7 +48,7 @@ Namespace ComputerScreen.Views
         Shared Sub New()
             Try
                 DialogService.RegisterType(Of EditValueModalViewModel, EditValueModal)()
-                DialogService.RegisterType(Of WorkspaceEditorViewModel, WorkspaceEditor)()
+                DialogService.RegisterType(Of WorkspaceEditorViewModel, WorkspaceEditorModal)()
                 DialogService.RegisterType(Of CommandPromptModalViewModel, CommandPromptModal)()
                 DialogService.RegisterType(Of ScreenshotViewerModalViewModel, ScreenshotViewerModal)()
                 DialogService.RegisterType(Of TelnetSSHModalViewModel, TelnetSSHModal)()
@@ -211,12 +211,12 @@ Namespace ComputerScreen.Views
                 AddHandler m.Closed, AddressOf ActionItemContextMenu_Closed
                 If sender Is ScreenshotButton Then
                     m.ItemsSource = ContextMenuHelper.Sanitize(
-                        New IContextMenuItem() {
+                        New IxbeDor.Interfaces.IContextMenuItem() {
                             New ContextMenuItem("Browse Screenshots", ViewModel.OpenScreenshotsCommand, Nothing, False),
                             New ContextMenuItem("Request a Screenshot", ViewModel.ContextMenuHelper.RequestScreenshotCommand, Nothing, False)
                         })
                 ElseIf sender Is ToolsButton Then
-                    m.ItemsSource = ContextMenuHelper.Sanitize(New IContextMenuItem() {
+                    m.ItemsSource = ContextMenuHelper.Sanitize(New IxbeDor.Interfaces.IContextMenuItem() {
                             New ContextMenuItem("File Explorer", ViewModel.ContextMenuHelper.OpenFileExporerCommand, Nothing, False),
                             New ContextMenuItem("Registry Editor", ViewModel.ContextMenuHelper.OpenRegistryEditorCommand, Nothing, False),
                             New ContextMenuItem("Command Prompt", ViewModel.OpenCommandPromptCommand, Nothing, False),

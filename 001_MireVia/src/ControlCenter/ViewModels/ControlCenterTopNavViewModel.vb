@@ -235,8 +235,8 @@ Namespace ControlCenter.ViewModels
             'ITEM #2 is the Profile Image referenced in the XAML as ProfileImage
             'ITEM #3 is the Profile Items (Menu list in #3 referenced in the XAML as ProfileItems)
             'Creating a BuildMasterTopNav to add new properties in the specific order required.
-            Dim plusNewitems As IBindableCollection(Of IContextMenuItem) = Nothing
-            Dim userProfileItems As IBindableCollection(Of IContextMenuItem) = Nothing
+            Dim plusNewitems As IBindableCollection(Of IxbeDor.Interfaces.IContextMenuItem) = Nothing
+            Dim userProfileItems As IBindableCollection(Of IxbeDor.Interfaces.IContextMenuItem) = Nothing
             ' BuildTopNav must run before ApplyTheme below, because BuildUserProfileItems loads
             ' userThemeId from the REST DAL. Moving the theme call earlier would apply whatever
             ' value the field held before.
@@ -251,7 +251,7 @@ Namespace ControlCenter.ViewModels
         ''' Both menus are returned through the ByRef parameters. UserProfileImage is set as a side
         ''' effect.
         ''' </summary>
-        Private Sub BuildTopNav(ByRef newButtonItems As IBindableCollection(Of IContextMenuItem), ByRef userProfileItems As IBindableCollection(Of IContextMenuItem))
+        Private Sub BuildTopNav(ByRef newButtonItems As IBindableCollection(Of IxbeDor.Interfaces.IContextMenuItem), ByRef userProfileItems As IBindableCollection(Of IxbeDor.Interfaces.IContextMenuItem))
             'List 1 built here
             newButtonItems = BuildNewItems()
 
@@ -271,9 +271,9 @@ Namespace ControlCenter.ViewModels
             userProfileItems = BuildUserProfileItems()
         End Sub
 
-        Private Function BuildNewItems() As IBindableCollection(Of IContextMenuItem)
+        Private Function BuildNewItems() As IBindableCollection(Of IxbeDor.Interfaces.IContextMenuItem)
             Try
-                Dim newItems As New List(Of IContextMenuItem)
+                Dim newItems As New List(Of IxbeDor.Interfaces.IContextMenuItem)
                 If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CLIENT) Then newItems.Add(New ContextMenuItem(LocalizationService.GetString("Global", "Client"), LaunchNewClientWindowCommand))
                 ' The Contact entry uses the command's own check, MayLaunchNewContactWindow,
                 ' instead of a separate permission call here.
@@ -306,7 +306,7 @@ Namespace ControlCenter.ViewModels
                         End Try
                     Next
                 End If
-                Dim newbc As New BindableCollection(Of IContextMenuItem)
+                Dim newbc As New BindableCollection(Of IxbeDor.Interfaces.IContextMenuItem)
                 ' The menu is sorted by header, so the order of the Add calls above does not set
                 ' the display order. Plugin items are mixed in alphabetically with the built-in
                 ' ones.
@@ -316,13 +316,13 @@ Namespace ControlCenter.ViewModels
                 Return newbc
             Catch ex As Exception
                 LogEvent($"Error in BuildNewItems: {ex.Message}")
-                Return New BindableCollection(Of IContextMenuItem)
+                Return New BindableCollection(Of IxbeDor.Interfaces.IContextMenuItem)
             End Try
         End Function
 
-        Private Function BuildUserProfileItems() As IBindableCollection(Of IContextMenuItem)
+        Private Function BuildUserProfileItems() As IBindableCollection(Of IxbeDor.Interfaces.IContextMenuItem)
             Try
-                Dim ProfileItems As New BindableCollection(Of IContextMenuItem)
+                Dim ProfileItems As New BindableCollection(Of IxbeDor.Interfaces.IContextMenuItem)
                 ProfileItems.Add(New ContextMenuHeader(g_Permissions.User.Name))
                 If objConfig.HasFeatureFlag("ShowBuyNow") Then ProfileItems.Add(New ContextMenuItem(LocalizationService.GetString("Global", "AddLicenses"), BuyNowCommand))
                 ProfileItems.Add(New ContextMenuItem(Localization.LocalizationService.Instance.GetString("frmMain", "ToolsMenu_ReloadSystemCache.Text"), ReloadSystemCacheCommand))
@@ -337,7 +337,7 @@ Namespace ControlCenter.ViewModels
             Catch ex As Exception
                 ' Any failure yields an empty menu rather than stopping Initialize.
                 LogEvent($"Error in BuildUserProfileItems: {ex.Message}")
-                Return New BindableCollection(Of IContextMenuItem)
+                Return New BindableCollection(Of IxbeDor.Interfaces.IContextMenuItem)
             End Try
         End Function
 

@@ -310,3 +310,29 @@ Namespace Access.Models
         Public Property SyslogIpFilter As String
     End Class
 End Namespace
+
+Namespace Access.Models
+    ''' <summary>
+    ''' A category that reports (and a reboot policy's report) are filed under.
+    ''' </summary>
+    <Table("reportcategory")>
+    Public Class ReportCategory
+        <Key()>
+        Public Property ID As Integer
+        Public Property Name As String
+    End Class
+End Namespace
+
+Namespace Access.Models
+    ''' <summary>
+    ''' A saved search (sensor check): groups auto-join the computers its SQL finds.
+    ''' </summary>
+    <Table("sensorchecks")>
+    Public Class SensorCheck
+        <Key()>
+        Public Property SensID As Integer
+        Public Property Name As String
+        Public Property QueryType As Integer
+        Public Property SQL As String
+    End Class
+End Namespace

@@ -14,7 +14,7 @@ Namespace ControlCenter.ViewModels.Dataviews
 
         Public Sub New(ByVal guid As Guid,
                                Optional ByVal columns As IEnumerable(Of GridColumn) = Nothing,
-                               Optional ByVal columnMenuItems As Controls.GridControl.Enums.ColumnMenuItem = (Controls.GridControl.Enums.ColumnMenuItem.SortAscending Or Controls.GridControl.Enums.ColumnMenuItem.SortDescending),
+                               Optional ByVal columnMenuItems As IxbeDor.Controls.GridControl.Enums.ColumnMenuItem = (IxbeDor.Controls.GridControl.Enums.ColumnMenuItem.SortAscending Or IxbeDor.Controls.GridControl.Enums.ColumnMenuItem.SortDescending),
                                Optional ByVal allowMultiSelect As Boolean = True,
                                Optional ByVal cellViewFinderFactory As Services.ViewFinder.Interfaces.IViewFinderFactory(Of String) = Nothing,
                                Optional ByVal isSearchCollapsable As Boolean = True,

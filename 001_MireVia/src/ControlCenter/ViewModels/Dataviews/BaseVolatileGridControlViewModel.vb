@@ -55,7 +55,7 @@ Namespace ControlCenter.ViewModels.Dataviews
             ' children. Any other provider becomes a plain button that runs the provider's
             ' command.
             If (provider.Children IsNot Nothing) AndAlso (provider.Command Is Nothing) Then
-                Dim cbvm = New GridControlComboButtonViewModel(Enumerable.Empty(Of IContextMenuItem), provider.Header, provider.IconProviderGuid, provider.IconValue, True)
+                Dim cbvm = New GridControlComboButtonViewModel(Enumerable.Empty(Of IxbeDor.Interfaces.IContextMenuItem), provider.Header, provider.IconProviderGuid, provider.IconValue, True)
                 cbvm.Children.AddRange(provider.Children, False)
                 Return cbvm
             End If

@@ -79,7 +79,7 @@ Public Class RetiredAssetsGridControlViewModel
     ''' <summary>
     ''' The _row menu items
     ''' </summary>
-    Private Property _rowMenuItems As List(Of IContextMenuItem)
+    Private Property _rowMenuItems As List(Of IxbeDor.Interfaces.IContextMenuItem)
 
     ''' <summary>
     ''' The _row double click command
@@ -223,7 +223,7 @@ Public Class RetiredAssetsGridControlViewModel
     ''' Gets the row menu items.
     ''' </summary>
     ''' <value>The row menu items.</value>
-    Public Overrides ReadOnly Property RowMenuItems As IEnumerable(Of IContextMenuItem)
+    Public Overrides ReadOnly Property RowMenuItems As IEnumerable(Of IxbeDor.Interfaces.IContextMenuItem)
         Get
             If _rowMenuItems Is Nothing Then
                 _rowMenuItems = GetContextMenuItems()
@@ -341,8 +341,8 @@ Public Class RetiredAssetsGridControlViewModel
     ''' Gets the context menu items.
     ''' </summary>
     ''' <returns>List(Of IContextMenuItem).</returns>
-    Private Function GetContextMenuItems() As List(Of IContextMenuItem)
-        Return New List(Of IContextMenuItem) From {
+    Private Function GetContextMenuItems() As List(Of IxbeDor.Interfaces.IContextMenuItem)
+        Return New List(Of IxbeDor.Interfaces.IContextMenuItem) From {
             New ContextMenuItem(LocalizationService.GetString("Global", "Delete", True), DeleteRetiredAssetCommand, Nothing, False, Nothing),
             New ContextMenuItem(LocalizationService.GetString("Global", "Restore", True), RestoreRetiredAssetCommand, Nothing, False, Nothing)
         }

@@ -3,7 +3,7 @@ Namespace ComputerScreen.Views.Tiles.Data
 ''' <summary>
 ''' Adds nothing to CustomTile; exists as the partial class named by the XAML x:Class.
 ''' </summary>
-Public Class EffectivePolicyDataTile : Inherits IxbeDor.Classes.CustomTile
+Public Class EffectivePolicyDataTileNEW : Inherits IxbeDor.Classes.CustomTile
     
 End Class
 End Namespace

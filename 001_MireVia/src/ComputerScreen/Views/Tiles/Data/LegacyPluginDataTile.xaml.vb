@@ -5,7 +5,7 @@ Imports MireVia.ComputerScreen.ViewModels.Tiles.Data
 
 Namespace ComputerScreen.Views.Tiles.Data
 
-Public Class LegacyPluginDataTile : Inherits IxbeDor.Classes.CustomTile
+Public Class LegacyPluginDataTileNEW : Inherits IxbeDor.Classes.CustomTile
 
     Private _legacyPluginDataTileViewModel As LegacyPluginDataTileViewModel
 

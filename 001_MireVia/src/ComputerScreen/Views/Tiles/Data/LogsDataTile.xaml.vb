@@ -3,6 +3,6 @@ Namespace ComputerScreen.Views.Tiles.Data
 ''' <summary>
 ''' Adds nothing to CustomTile; exists as the partial class named by the XAML x:Class.
 ''' </summary>
-Public Class LogsDataTile : Inherits IxbeDor.Classes.CustomTile
+Public Class LogsDataTileNEW : Inherits IxbeDor.Classes.CustomTile
 End Class
 End Namespace

@@ -10,7 +10,7 @@ Namespace ComputerScreen.Views.Tiles.Data
 ''' The keyless ListViewItem style in the XAML hooks every list row inside this tile to the handler
 ''' below.
 ''' </summary>
-Public Class StorageDataTile
+Public Class StorageDataTileNEW
     Inherits CustomTile
 
     ''' <summary>

@@ -18,7 +18,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
     ''' when inventory commands for this computer complete.
     ''' </summary>
     Public Class HardwareMaximizedDataTileViewModel
-        Inherits ComputerScreenMaximizedDataTileViewModelBase
+        Inherits BaseClasses.ComputerScreenMaximizedDataTileViewModelBase
 
 #Region " Tile Specific Properties "
 

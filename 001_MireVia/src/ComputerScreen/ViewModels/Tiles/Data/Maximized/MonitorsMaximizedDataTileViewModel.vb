@@ -24,7 +24,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
 	''' filters the grid by state and source, and keeps per-state counts.
 	''' </summary>
 	Public Class MonitorsMaximizedDataTileViewModel
-		Inherits ComputerScreenMaximizedDataTileViewModelBase
+		Inherits BaseClasses.ComputerScreenMaximizedDataTileViewModelBase
 
 		Public Shared Shadows ReadOnly Property HelpURL As String
 			Get

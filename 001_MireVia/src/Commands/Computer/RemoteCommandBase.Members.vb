@@ -1,0 +1,46 @@
+Imports EvvaLin.Data.Access.Interfaces
+Imports IxbeDor.Services.WindowService.Interfaces
+Imports MireVia.MessagingService.RemoteCommands
+
+Namespace Commands.Computer
+    Partial Public MustInherit Class RemoteCommandBase
+
+        ''' <summary>
+        ''' The data access the permission checks and the dispatch helpers work through.
+        ''' </summary>
+        Protected dal As IControlCenterDAL
+
+        ''' <summary>
+        ''' Set by the commands that confirm with the user or open a window.
+        ''' </summary>
+        Protected _windowOpener As ControlCenter.IOpenWindow
+        Protected _windowService As IWindowService
+        Protected _unitOfWorkFactory As IUnitOfWorkFactory
+
+        ''' <summary>
+        ''' The agent command this command sends; its command level is checked in MayExecute. 0
+        ''' for a command that sends no agent command of its own.
+        ''' </summary>
+        Public Overridable ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
+            Get
+                Return 0
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Sends CommandId, without parameters, to one computer: a remote command message on the
+        ''' bus, which the dispatcher queues for the computer's agent. Commands with their own
+        ''' action or parameters override it.
+        ''' </summary>
+        Protected Overridable Sub ComputerPerformCommand(ByVal targetId As Integer)
+            Dim message As IRemoteCommandMessage = New RemoteCommandMessage With {
+                .TargetId = targetId,
+                .TargetType = MessagingService.Constants.TargetTypes.Computer,
+                .RemoteCommandID = CommandId,
+                .Parameters = ""
+            }
+            message.Tags.Add(MessagingService.Constants.TargetTypes.Computer.ToString() & ":" & targetId)
+            MessagingService.MessagingService.Instance.Publish(Of IRemoteCommandMessage)(message)
+        End Sub
+    End Class
+End Namespace
