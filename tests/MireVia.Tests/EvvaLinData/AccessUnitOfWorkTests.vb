@@ -149,5 +149,22 @@ Namespace EvvaLinData
                 TestDatabase.Scalar("DELETE FROM reportcategory WHERE ID = @id", New MySqlParameter("@id", reportId))
             End Try
         End Sub
+
+        <Fact>
+        Public Sub AutoJoinSearchesAndPolicyScripts_AreListed()
+            Dim sensId As Integer = CInt(TestDatabase.Scalar("INSERT INTO sensorchecks (Name, QueryType, `SQL`) VALUES (@name, 4, 'SELECT 1'); SELECT LAST_INSERT_ID();", New MySqlParameter("@name", _name)))
+            Dim scriptGuid As String = Guid.NewGuid().ToString()
+            Dim scriptId As Integer = CInt(TestDatabase.Scalar("INSERT INTO lt_scripts (ScriptName, ScriptGuid) VALUES (@name, @guid); SELECT LAST_INSERT_ID();", New MySqlParameter("@name", _name), New MySqlParameter("@guid", scriptGuid)))
+            Try
+                Using uow = CreateFactory().CreateUnitOfWork()
+                    Dim search = uow.SensorChecks.GetAll().Where(Function(x) x.QueryType = 4).OrderBy(Function(x) x.Name).ToList().Single(Function(x) x.SensID = sensId)
+                    Assert.Equal("SELECT 1", search.SQL)
+                    Assert.Equal(scriptGuid, uow.CurrentScripts.GetAll().Where(Function(c) c.ScriptName = _name).Select(Function(c) c.ScriptGuid).Single())
+                End Using
+            Finally
+                TestDatabase.Scalar("DELETE FROM sensorchecks WHERE SensID = @id", New MySqlParameter("@id", sensId))
+                TestDatabase.Scalar("DELETE FROM lt_scripts WHERE ScriptID = @id", New MySqlParameter("@id", scriptId))
+            End Try
+        End Sub
     End Class
 End Namespace

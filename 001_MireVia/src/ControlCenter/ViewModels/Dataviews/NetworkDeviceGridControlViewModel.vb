@@ -25,8 +25,8 @@ Namespace ControlCenter.ViewModels.Dataviews
         Private _dal As MireVia.ControlCenter.DAL.IControlCenterDAL
         Private _windowOpener As MireVia.WindowOpeners.Interfaces.IOpenWindow
         Private _itemsUpdating As Boolean = False
-        Private _timedContextAndButtonReload As MireVia.Tools.TimedAction
-        Private _timedRefresh As MireVia.Tools.TimedAction
+        Private _timedContextAndButtonReload As TimedAction
+        Private _timedRefresh As TimedAction
         Private _localizationService As ILocalizationService = MireVia.Localization.LocalizationService.Instance
         Private _messagingService As IMessagingService = MireVia.MessagingService.MessagingService.Instance
         Private _groupNetworkDevicesRepo As GroupNetworkDeviceRepository
@@ -71,7 +71,7 @@ Namespace ControlCenter.ViewModels.Dataviews
             _windowOpener = windowOpener
 
             ' Dialogs from the window service open over the control center window.
-            _windowService.SetParent(MireVia.Modules.modMain.objControlCenter)
+            _windowService.SetParent(MireVia.modMain.objControlCenter)
 
             'Register for events
             MessageService.Register(Of DataEvents.ImportEventMessage)(Me, Nothing, AddressOf HandleImportEventMessage)
@@ -90,8 +90,8 @@ Namespace ControlCenter.ViewModels.Dataviews
 
             ' Event handlers call Start on these actions instead of reloading directly. Menus and
             ' buttons go through the 1000 ms action, data refresh through the 500 ms one.
-            _timedContextAndButtonReload = New MireVia.Tools.TimedAction(1000, AddressOf ReloadButtonsAndContextMenus)
-            _timedRefresh = New MireVia.Tools.TimedAction(500, AddressOf Refresh)
+            _timedContextAndButtonReload = New TimedAction(1000, AddressOf ReloadButtonsAndContextMenus)
+            _timedRefresh = New TimedAction(500, AddressOf Refresh)
             ' Runs the reload once now. It only rebuilds if IsLoaded is True when the dispatched
             ' call runs.
             ReloadButtonsAndContextMenus()
@@ -273,8 +273,8 @@ Namespace ControlCenter.ViewModels.Dataviews
         Private Function MayRemoveNetworkDeviceFromGroup(param As Object) As Boolean
             Return Target IsNot Nothing AndAlso
                 Target.Type = EvvaLin.Interfaces.ManagedType.NetworkDeviceGroup AndAlso
-                MireVia.Modules.modMain.g_Permissions.SystemAccess(UserPermissions._EditGroupItems) AndAlso
-                MireVia.Modules.modMain.g_Permissions.SystemAccess(UserPermissions.DeleteItems)
+                MireVia.modMain.g_Permissions.SystemAccess(UserPermissions._EditGroupItems) AndAlso
+                MireVia.modMain.g_Permissions.SystemAccess(UserPermissions.DeleteItems)
         End Function
 
         ''' <summary>
@@ -294,7 +294,7 @@ Namespace ControlCenter.ViewModels.Dataviews
             ' before returning. This way the collection is published once, complete.
             Dim items = New BindableCollection(Of IComboButtonViewModel) With {.SuppressCollectionChanged = True}
 
-            If MireVia.Modules.modMain.g_Permissions.SystemAccess(UserPermissions.ScriptRun) Then
+            If MireVia.modMain.g_Permissions.SystemAccess(UserPermissions.ScriptRun) Then
                 Try
                     Dim scriptsButton = New GridControlComboButtonViewModel(New List(Of ContextMenuItem), LocalizationService.GetString("Global", "Scripts", True), Guid.Empty, 149, True) With {.CommandParameter = Selection}
                     ' A failure while building script menus is logged and only the Scripts button
@@ -304,7 +304,7 @@ Namespace ControlCenter.ViewModels.Dataviews
                     Next
                     items.Add(scriptsButton, False)
                 Catch ex As Exception
-                    MireVia.Modules.modMain.g_Logger.LogEvent("Unable to add scripts button in Network Device Grid. Message: " & ex.Message, Diagnostics.EventLogEntryType.Error, 1, False)
+                    MireVia.modMain.g_Logger.LogEvent("Unable to add scripts button in Network Device Grid. Message: " & ex.Message, Diagnostics.EventLogEntryType.Error, 1, False)
                 End Try
             End If
 
@@ -318,7 +318,7 @@ Namespace ControlCenter.ViewModels.Dataviews
             items.Add(monitorsButton, False)
 
             Dim extraPluginItems As New Dictionary(Of Guid, ComboButtonViewModel)
-            For Each item As IxbeDor.Integrations.Interfaces.IGridControlHeaderItem In MireVia.Modules.modMain.objPlugin.GridControlHeaderItems
+            For Each item As IxbeDor.Integrations.Interfaces.IGridControlHeaderItem In MireVia.modMain.objPlugin.GridControlHeaderItems
                 If item.GridControlGuid = Guid Then
                     extraPluginItems.Add(item.Guid, ClonePluginComboButton(item))
                 End If
@@ -621,9 +621,9 @@ Namespace ControlCenter.ViewModels.Dataviews
             ElseIf Target.Type = EvvaLin.Interfaces.ManagedType.NetworkDeviceGroup Then
                 ' Group counts need SuperAdmin or a listed access group. Otherwise the count is 0
                 ' and the server is not asked.
-                If Not (MireVia.Modules.modMain.g_Permissions.SystemAccess(UserPermissions.SuperAdmin) OrElse
-                    (Not String.IsNullOrWhiteSpace(MireVia.Modules.modMain.g_Permissions.AccessGroups) AndAlso
-                     MireVia.Modules.modMain.g_Permissions.AccessGroupIDList.Contains(Target.Key))) Then
+                If Not (MireVia.modMain.g_Permissions.SystemAccess(UserPermissions.SuperAdmin) OrElse
+                    (Not String.IsNullOrWhiteSpace(MireVia.modMain.g_Permissions.AccessGroups) AndAlso
+                     MireVia.modMain.g_Permissions.AccessGroupIDList.Contains(Target.Key))) Then
                     Return Await Task.FromResult(0)
                 End If
                 Return Await _dal.GetAllNetworkDevicesForGroupCountAsync(Target.Key)
@@ -666,7 +666,7 @@ Namespace ControlCenter.ViewModels.Dataviews
                 TotalItemCount = Await _devicesListSource.GetTotalCountAsync()
                 NotifyPropertyChanged("Items")
             Catch ex As Exception
-                MireVia.Modules.modMain.g_Logger.LogEvent("An error occured trying to get the network devices count from REST. Message: " & ex.Message, Diagnostics.EventLogEntryType.Error, 1, False)
+                MireVia.modMain.g_Logger.LogEvent("An error occured trying to get the network devices count from REST. Message: " & ex.Message, Diagnostics.EventLogEntryType.Error, 1, False)
             Finally
                 IsLoading = False
             End Try
