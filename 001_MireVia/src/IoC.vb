@@ -1,5 +1,5 @@
 Imports StructureMap
-Imports Automate.HttpClients
+
 Imports MireVia.DependencyInjection
 
 ''' <summary>
@@ -41,7 +41,7 @@ Public NotInheritable Class IoC
             .Username = objConfig.Username,
             .Password = objConfig.Password
         }
-        settings.HttpClient = New AutomateHttpClient(settings.ServerBaseAddress, settings.TokenUrl, settings.Username, settings.Password)
+        settings.HttpClient = New Global.HttpClients.AutomateHttpClient(settings.ServerBaseAddress, settings.TokenUrl, settings.Username, settings.Password)
         Return settings
     End Function
 End Class

@@ -222,7 +222,7 @@ Partial Public Class frmOutput
             End If
 
             'Handle when the selected item has changed in the syslog log listview
-            AddHandler Me.llvSyslogLog.SelectItemChanged, AddressOf SyslogLogSelectedItemChanged
+            AddHandler Me.llvSyslogLog.SelectItemChanged, AddressOf llvSyslogLog_SelectItemChanged
         Catch ex As Exception
             LogEvent("Error at 'frmOutput.vb -> FillProbeDisplay'.  Message: " & ex.Message)
         End Try

@@ -592,18 +592,18 @@ Partial Public Class frmOutput
             mnuPendingProbeCommands = New System.Windows.Forms.ContextMenu
             ' The same variable is reused for four items. Each New creates a separate MenuItem, so
             ' the items already added stay in their menus.
-            Dim pc_submenu_refresh As MenuItem = New MenuItem("Refresh List", AddressOf vb)
+            Dim pc_submenu_refresh As MenuItem = New MenuItem("Refresh List", AddressOf mnuPendingProbeCommands_Click)
             mnuPendingProbeCommands.MenuItems.Add(pc_submenu_refresh)
-            pc_submenu_refresh = New MenuItem("Remove Command", AddressOf vc)
+            pc_submenu_refresh = New MenuItem("Remove Command", AddressOf mnuProbeTempCMD_Click)
             mnuPendingProbeCommands.MenuItems.Add(pc_submenu_refresh)
 
             lstProbeCommands.ContextMenu = mnuPendingProbeCommands
 
 
             mnuProbeSNMPTrapsReceived = New System.Windows.Forms.ContextMenu
-            pc_submenu_refresh = New MenuItem("Refresh List", AddressOf vd)
+            pc_submenu_refresh = New MenuItem("Refresh List", AddressOf mnuProbeSNMPTrapsReceived_Click)
             mnuProbeSNMPTrapsReceived.MenuItems.Add(pc_submenu_refresh)
-            pc_submenu_refresh = New MenuItem("Remove Trap Entry", AddressOf ve)
+            pc_submenu_refresh = New MenuItem("Remove Trap Entry", AddressOf mnuProbeTempSNMPTrapsReceived_Click)
             mnuProbeSNMPTrapsReceived.MenuItems.Add(pc_submenu_refresh)
 
 

@@ -54,6 +54,7 @@ Namespace Access
         Public Property V_PMComputerPatchingGroups As DbSet(Of V_PMComputerPatchingGroup)
         Public Property V_PMComputerLevelOverrides As DbSet(Of V_PMComputerLevelOverride)
         Public Property ProbeConfigs As DbSet(Of ProbeConfig)
+        Public Property Commands As DbSet(Of Command)
         Public Property CurrentScripts As DbSet(Of Global.EvvaLin.Data.Models.LT_Script)
         Public Property SensorChecks As DbSet(Of SensorCheck)
         Public Property InfoCategories As DbSet(Of Global.EvvaLin.Data.Models.InfoCategory)

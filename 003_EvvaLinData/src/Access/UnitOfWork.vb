@@ -13,6 +13,7 @@ Namespace Access
         Private ReadOnly _context As AccessDBContext
         Private ReadOnly _repositories As New Dictionary(Of Type, Object)
         Private _patchFilters As IPatchFiltersRepository
+        Private _hotfixComplianceData As IHotfixComplianceDataRepository
 
         Public Sub New(context As AccessDBContext)
             If context Is Nothing Then Throw New ArgumentNullException(NameOf(context))
@@ -90,6 +91,13 @@ Namespace Access
             Get
                 If _patchFilters Is Nothing Then _patchFilters = New PatchFiltersRepository(_context)
                 Return _patchFilters
+            End Get
+        End Property
+
+        Public ReadOnly Property HotfixComplianceData As IHotfixComplianceDataRepository Implements IUnitOfWork.HotfixComplianceData
+            Get
+                If _hotfixComplianceData Is Nothing Then _hotfixComplianceData = New HotfixComplianceDataRepository(_context)
+                Return _hotfixComplianceData
             End Get
         End Property
 
@@ -246,6 +254,12 @@ Namespace Access
         Public ReadOnly Property SensorChecks As Global.EvvaLin.Data.Interfaces.IRepository(Of SensorCheck) Implements IUnitOfWork.SensorChecks
             Get
                 Return Repository(Of SensorCheck)()
+            End Get
+        End Property
+
+        Public ReadOnly Property Commands As Global.EvvaLin.Data.Interfaces.IRepository(Of Command) Implements IUnitOfWork.Commands
+            Get
+                Return Repository(Of Command)()
             End Get
         End Property
 

@@ -166,5 +166,24 @@ Namespace EvvaLinData
                 TestDatabase.Scalar("DELETE FROM lt_scripts WHERE ScriptID = @id", New MySqlParameter("@id", scriptId))
             End Try
         End Sub
+
+        <Fact>
+        Public Sub DeviceCommands_AreCountedByStateAndTheLatestComeFirst()
+            Dim computerId As Integer = 600000 + New Random().Next(99999)
+            For Each c In {New With {.Status = 2, .Updated = "2026-01-01 10:00:00"}, New With {.Status = 4, .Updated = "2026-01-02 10:00:00"}, New With {.Status = 0, .Updated = "2026-01-03 10:00:00"}}
+                TestDatabase.Scalar("INSERT INTO commands (ComputerID, Command, Status, DateUpdated, Parameters, output) VALUES (@c, 100, @s, @d, '', '')",
+                                    New MySqlParameter("@c", computerId), New MySqlParameter("@s", c.Status), New MySqlParameter("@d", c.Updated))
+            Next
+            Try
+                Using uow = CreateFactory().CreateUnitOfWork()
+                    Dim active = EvvaLin.Data.Access.Interfaces.CountAsync(uow.Commands.GetAll().Where(Function(rc) rc.ComputerID.Value = computerId AndAlso (rc.Status = 2 OrElse rc.Status = 1 OrElse rc.Status = 0))).Result
+                    Assert.Equal(2, active)
+                    Dim latest = EvvaLin.Data.Access.Interfaces.TakeAsync(uow.Commands.GetAll().Where(Function(c) c.ComputerID.Value = computerId).OrderByDescending(Function(c) c.DateUpdated), 2).Result
+                    Assert.Equal({0, 4}, latest.Select(Function(c) c.Status).ToArray())
+                End Using
+            Finally
+                TestDatabase.Scalar("DELETE FROM commands WHERE ComputerID = @c", New MySqlParameter("@c", computerId))
+            End Try
+        End Sub
     End Class
 End Namespace

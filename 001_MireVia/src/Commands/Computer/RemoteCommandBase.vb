@@ -81,10 +81,10 @@ Namespace Commands.Computer
                     End If
                 End If
 
-            ElseIf TypeOf parameter Is Client Then
-                Return CheckClientSendCommmandPermissions(DirectCast(parameter, Client))
-            ElseIf TypeOf parameter Is IEnumerable(Of Client) Then
-                Dim clients = DirectCast(parameter, IEnumerable(Of Client))
+            ElseIf TypeOf parameter Is EvvaLin.Models.Client Then
+                Return CheckClientSendCommmandPermissions(DirectCast(parameter, EvvaLin.Models.Client))
+            ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Client) Then
+                Dim clients = DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Client))
                 Return clients.Any AndAlso
                        Not clients.Where(Function(item) Not CheckClientSendCommmandPermissions(item)).Any
             ElseIf TypeOf parameter Is EvvaLin.Models.Computer Then
@@ -94,10 +94,10 @@ Namespace Commands.Computer
                 Dim computers = DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Computer))
                 Return computers.Any AndAlso
                        Not computers.Where(Function(item) Not CheckComputerSendCommandPermissions(item)).Any
-            ElseIf TypeOf parameter Is Location Then
-                Return CheckLocationSendCommandPermissions(DirectCast(parameter, Location))
-            ElseIf TypeOf parameter Is IEnumerable(Of Location) Then
-                Dim locations = DirectCast(parameter, IEnumerable(Of Location))
+            ElseIf TypeOf parameter Is EvvaLin.Models.Location Then
+                Return CheckLocationSendCommandPermissions(DirectCast(parameter, EvvaLin.Models.Location))
+            ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Location) Then
+                Dim locations = DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Location))
 
                 Return locations.Any AndAlso
                        Not locations.Where(Function(item) Not CheckLocationSendCommandPermissions(item)).Any
@@ -118,7 +118,7 @@ Namespace Commands.Computer
         ''' Model ids are strings. A non-numeric id or one below 1 returns False without consulting
         ''' permissions.
         ''' </summary>
-        Public Function CheckClientSendCommmandPermissions(ByVal model As Client) As Boolean
+        Public Function CheckClientSendCommmandPermissions(ByVal model As EvvaLin.Models.Client) As Boolean
             Dim clientID As Integer = -1
             If Not Integer.TryParse(model.Id, clientID) OrElse clientID < 1 Then Return False
             Return g_Permissions.ClientAccess(ClientPermissions.SendCommand, clientID)
@@ -134,7 +134,7 @@ Namespace Commands.Computer
         ''' Location.Id is already an Integer. Client permission uses the attached Client's id when
         ''' it parses as positive, and otherwise falls back to the cache lookup by location id.
         ''' </summary>
-        Public Function CheckLocationSendCommandPermissions(ByVal model As Location) As Boolean
+        Public Function CheckLocationSendCommandPermissions(ByVal model As EvvaLin.Models.Location) As Boolean
             If model.Id < 1 Then Return False
             Dim clientId = -1
             If model.Client IsNot Nothing AndAlso Integer.TryParse(model.Client.Id, clientId) AndAlso clientId > 0 Then
@@ -175,28 +175,28 @@ Namespace Commands.Computer
                 ElseIf TypeOf parameter Is Search Then
                     SearchPerformCommand(New List(Of Search) From {DirectCast(parameter, Search)})
                     performedCommand = True
-                ElseIf TypeOf parameter Is IEnumerable(Of Client) Then
-                    ClientPerformCommand(DirectCast(parameter, IEnumerable(Of Client)))
-                ElseIf TypeOf parameter Is Client Then
-                    ClientPerformCommand(New List(Of Client) From {DirectCast(parameter, Client)})
+                ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Client) Then
+                    ClientPerformCommand(DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Client)))
+                ElseIf TypeOf parameter Is EvvaLin.Models.Client Then
+                    ClientPerformCommand(New List(Of EvvaLin.Models.Client) From {DirectCast(parameter, EvvaLin.Models.Client)})
                 ElseIf TypeOf parameter Is TargetedObject AndAlso
                        DirectCast(parameter, TargetedObject).TargetType = ManagedType.Client Then
                     Dim T = DirectCast(parameter, TargetedObject)
                     ' TargetId is converted without checking. CanExecute has already required it
                     ' to be a positive Integer.
-                    Dim targetClient = New Client() With {.Id = T.TargetId.ToString(),
+                    Dim targetClient = New EvvaLin.Models.Client() With {.Id = T.TargetId.ToString(),
                                                          .Name = getClientName(Convert.ToInt32(T.TargetId.ToString()), "Not Selected")}
-                    ClientPerformCommand(New List(Of Client) From {targetClient})
-                ElseIf TypeOf parameter Is IEnumerable(Of Location) Then
-                    LocationPerformCommand(DirectCast(parameter, IEnumerable(Of Location)))
-                ElseIf TypeOf parameter Is Location Then
-                    LocationPerformCommand(New List(Of Location) From {DirectCast(parameter, Location)})
+                    ClientPerformCommand(New List(Of EvvaLin.Models.Client) From {targetClient})
+                ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Location) Then
+                    LocationPerformCommand(DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Location)))
+                ElseIf TypeOf parameter Is EvvaLin.Models.Location Then
+                    LocationPerformCommand(New List(Of EvvaLin.Models.Location) From {DirectCast(parameter, EvvaLin.Models.Location)})
                 ElseIf TypeOf parameter Is TargetedObject AndAlso
                        DirectCast(parameter, TargetedObject).TargetType = ManagedType.Location Then
                     Dim T = DirectCast(parameter, TargetedObject)
-                    Dim targetLocation = New Location() With {.Id = Convert.ToInt32(T.TargetId),
+                    Dim targetLocation = New EvvaLin.Models.Location() With {.Id = Convert.ToInt32(T.TargetId),
                                                              .Name = getLocationName(Convert.ToInt32(T.TargetId), "Not Selected")}
-                    LocationPerformCommand(New List(Of Location) From {targetLocation})
+                    LocationPerformCommand(New List(Of EvvaLin.Models.Location) From {targetLocation})
                 ElseIf TypeOf parameter Is IEnumerable(Of Group) Then
                     GroupPerformCommand(DirectCast(parameter, IEnumerable(Of Group)))
                 ElseIf TypeOf parameter Is Group Then
@@ -236,11 +236,11 @@ Namespace Commands.Computer
             HelperMethods.PerformCommandOnGroups(groups, CommandId, dal, "")
         End Sub
 
-        Protected Overridable Sub ClientPerformCommand(ByVal clients As IEnumerable(Of Client))
+        Protected Overridable Sub ClientPerformCommand(ByVal clients As IEnumerable(Of EvvaLin.Models.Client))
             HelperMethods.PerformCommandOnClients(clients, CommandId, dal, "")
         End Sub
 
-        Protected Overridable Sub LocationPerformCommand(ByVal locations As IEnumerable(Of Location))
+        Protected Overridable Sub LocationPerformCommand(ByVal locations As IEnumerable(Of EvvaLin.Models.Location))
             HelperMethods.PerformCommandOnLocations(locations, CommandId, dal, "")
         End Sub
 
@@ -276,31 +276,31 @@ Namespace Commands.Computer
                 ElseIf TypeOf parameter Is Search Then
                     HelperMethods.PerformCommandOnSearches(New List(Of Search) From {DirectCast(parameter, Search)},
                                                            CommandId, dal, commandParameters)
-                ElseIf TypeOf parameter Is IEnumerable(Of Client) Then
-                    HelperMethods.PerformCommandOnClients(DirectCast(parameter, IEnumerable(Of Client)), CommandId, dal,
+                ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Client) Then
+                    HelperMethods.PerformCommandOnClients(DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Client)), CommandId, dal,
                                                           commandParameters)
-                ElseIf TypeOf parameter Is Client Then
-                    HelperMethods.PerformCommandOnClients(New List(Of Client) From {DirectCast(parameter, Client)},
+                ElseIf TypeOf parameter Is EvvaLin.Models.Client Then
+                    HelperMethods.PerformCommandOnClients(New List(Of EvvaLin.Models.Client) From {DirectCast(parameter, EvvaLin.Models.Client)},
                                                           CommandId, dal, commandParameters)
                 ElseIf TypeOf parameter Is TargetedObject AndAlso
                        DirectCast(parameter, TargetedObject).TargetType = ManagedType.Client Then
                     Dim T = DirectCast(parameter, TargetedObject)
-                    Dim targetClient = New Client() With {.Id = T.TargetId.ToString(),
+                    Dim targetClient = New EvvaLin.Models.Client() With {.Id = T.TargetId.ToString(),
                                                          .Name = getClientName(Convert.ToInt32(T.TargetId.ToString()), "Not Selected")}
-                    HelperMethods.PerformCommandOnClients(New List(Of Client) From {targetClient}, CommandId, dal,
+                    HelperMethods.PerformCommandOnClients(New List(Of EvvaLin.Models.Client) From {targetClient}, CommandId, dal,
                                                           commandParameters)
-                ElseIf TypeOf parameter Is IEnumerable(Of Location) Then
-                    HelperMethods.PerformCommandOnLocations(DirectCast(parameter, IEnumerable(Of Location)), CommandId, dal,
+                ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Location) Then
+                    HelperMethods.PerformCommandOnLocations(DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Location)), CommandId, dal,
                                                             commandParameters)
-                ElseIf TypeOf parameter Is Location Then
-                    HelperMethods.PerformCommandOnLocations(New List(Of Location) From {DirectCast(parameter, Location)},
+                ElseIf TypeOf parameter Is EvvaLin.Models.Location Then
+                    HelperMethods.PerformCommandOnLocations(New List(Of EvvaLin.Models.Location) From {DirectCast(parameter, EvvaLin.Models.Location)},
                                                             CommandId, dal, commandParameters)
                 ElseIf TypeOf parameter Is TargetedObject AndAlso
                        DirectCast(parameter, TargetedObject).TargetType = ManagedType.Location Then
                     Dim T = DirectCast(parameter, TargetedObject)
-                    Dim targetLocation = New Location() With {.Id = Convert.ToInt32(T.TargetId),
+                    Dim targetLocation = New EvvaLin.Models.Location() With {.Id = Convert.ToInt32(T.TargetId),
                                                              .Name = getLocationName(Convert.ToInt32(T.TargetId), "Not Selected")}
-                    HelperMethods.PerformCommandOnLocations(New List(Of Location) From {targetLocation}, CommandId, dal,
+                    HelperMethods.PerformCommandOnLocations(New List(Of EvvaLin.Models.Location) From {targetLocation}, CommandId, dal,
                                                             commandParameters)
                 ElseIf TypeOf parameter Is IEnumerable(Of Group) Then
                     HelperMethods.PerformCommandOnGroups(DirectCast(parameter, IEnumerable(Of Group)), CommandId, dal,

@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Windows.Input
 Imports IxbeDor.Interfaces
 
@@ -12,6 +13,11 @@ Namespace Services.CommandService.Interfaces
         ''' </summary>
         Sub Register(command As IPermissionCommand)
         Sub Register(key As Guid, command As ICommand)
+        ''' <summary>
+        ''' Builds with create and registers every command class of assembly; a class that can't be
+        ''' built or has no key goes to failed.
+        ''' </summary>
+        Sub RegisterAll(assembly As Assembly, create As Func(Of Type, IPermissionCommand), Optional failed As Action(Of Type, Exception) = Nothing)
         Function Exists(key As Guid) As Boolean
         ''' <summary>
         ''' The command registered under key; KeyNotFoundException when there is none.
@@ -39,6 +45,35 @@ Namespace Services.CommandService
             SyncLock _lock
                 _commands(key) = command
             End SyncLock
+        End Sub
+
+        ''' <summary>
+        ''' The concrete public IPermissionCommand classes of assembly, less relay commands (they
+        ''' carry no key) and wrappers (every constructor takes the command they wrap, one wrapper
+        ''' per menu entry). A ValidationCommand is registered after the command it validates, so it
+        ''' takes the shared key.
+        ''' </summary>
+        Public Sub RegisterAll(assembly As Assembly, create As Func(Of Type, IPermissionCommand), Optional failed As Action(Of Type, Exception) = Nothing) Implements Interfaces.ICommandService.RegisterAll
+            Dim types As Type()
+            Try
+                types = assembly.GetTypes()
+            Catch ex As ReflectionTypeLoadException
+                ' Classes whose base or interface can't be loaded are left out; the rest still register.
+                types = ex.Types.Where(Function(t) t IsNot Nothing).ToArray()
+            End Try
+            Dim commandTypes = types.Where(
+                Function(t) t.IsClass AndAlso t.IsVisible AndAlso Not t.IsAbstract AndAlso Not t.ContainsGenericParameters AndAlso
+                            GetType(IPermissionCommand).IsAssignableFrom(t) AndAlso
+                            Not GetType(RelayCommand).IsAssignableFrom(t) AndAlso
+                            Not t.GetConstructors().All(Function(c) c.GetParameters().Any(Function(p) GetType(ICommand).IsAssignableFrom(p.ParameterType)))).
+                OrderBy(Function(t) GetType(Classes.ValidationCommand).IsAssignableFrom(t))
+            For Each commandType In commandTypes
+                Try
+                    Register(create(commandType))
+                Catch ex As Exception
+                    If failed IsNot Nothing Then failed(commandType, ex)
+                End Try
+            Next
         End Sub
 
         Public Function Exists(key As Guid) As Boolean Implements Interfaces.ICommandService.Exists

@@ -23,6 +23,7 @@ Namespace Access.Interfaces
         ReadOnly Property PatchApprovalSettings As Global.EvvaLin.Data.Interfaces.IRepository(Of PatchApprovalSetting)
         ReadOnly Property PatchManagerSettings As Global.EvvaLin.Data.Interfaces.IRepository(Of PatchManagerSetting)
         ReadOnly Property PatchFilters As IPatchFiltersRepository
+        ReadOnly Property HotfixComplianceData As IHotfixComplianceDataRepository
         ReadOnly Property PatchFilterItems As Global.EvvaLin.Data.Interfaces.IRepository(Of PatchFilterItem)
         ReadOnly Property ComputerPatchingStats As Global.EvvaLin.Data.Interfaces.IRepository(Of ComputerPatchingStats)
         ReadOnly Property V_PMComputerPatchingGroups As Global.EvvaLin.Data.Interfaces.IRepository(Of V_PMComputerPatchingGroup)
@@ -41,6 +42,7 @@ Namespace Access.Interfaces
         ReadOnly Property Alerts As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.Alert)
         ReadOnly Property CurrentScripts As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.LT_Script)
         ReadOnly Property SensorChecks As Global.EvvaLin.Data.Interfaces.IRepository(Of SensorCheck)
+        ReadOnly Property Commands As Global.EvvaLin.Data.Interfaces.IRepository(Of Command)
         ReadOnly Property Computers As Global.EvvaLin.Data.Interfaces.IRepository(Of Computer)
         ReadOnly Property Clients As Global.EvvaLin.Data.Interfaces.IRepository(Of Client)
         ReadOnly Property Locations As Global.EvvaLin.Data.Interfaces.IRepository(Of Location)

@@ -284,6 +284,7 @@ Namespace Access.Models
         <Key()>
         <DatabaseGenerated(DatabaseGeneratedOption.None)>
         Public Property ProbeID As Integer
+        Public Property Subnets As String
         Public Property ScanFrequency As Integer?
         Public Property PingTimeout As Integer?
         Public Property PortScanTimeout As Integer?
@@ -334,5 +335,39 @@ Namespace Access.Models
         Public Property Name As String
         Public Property QueryType As Integer
         Public Property SQL As String
+    End Class
+End Namespace
+
+Namespace Access.Models
+    ''' <summary>
+    ''' A command sent to a device's agent (commands): its code, state and when it last changed.
+    ''' </summary>
+    <Table("commands")>
+    Public Class Command
+        <Key()>
+        Public Property CmdID As Integer
+        Public Property ComputerID As Integer?
+        <Column("Command")>
+        Public Property RemoteCommandCode As Integer
+        Public Property Parameters As String
+        Public Property Output As String
+        Public Property Status As Integer
+        Public Property FastTalk As Integer
+        Public Property DateUpdated As DateTime
+        <ForeignKey("ComputerID")>
+        Public Overridable Property Computer As Computer
+    End Class
+
+    ''' <summary>
+    ''' The states a device's patch management can be in, as the patch filter offers them: Microsoft
+    ''' updates or third-party software managed (OK) or not.
+    ''' </summary>
+    Public Class Computer_Patching_Stats
+        Public Enum HotfixStates
+            Not_OK = 0
+            Not_OK_TP = 1
+            OK = 2
+            OK_TP = 3
+        End Enum
     End Class
 End Namespace

@@ -36,7 +36,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
         Private _openAndFilterByStatusCommand As ICommand = New RelayCommand(AddressOf OpenAndFilterByStatusAction)
 
         Public Sub New(generalComputerInfo As GeneralComputerInfo, unitOfWorkFactory As IUnitOfWorkFactory, dialogService As IDialogService)
-            MyBase.New(LocalizationService.Instance.GetString("MonitorsTile", "MonitorsTileTitle", True), DataTileType.Chart, DataTileCategory.System, Icons.MonitorsTile, generalComputerInfo, unitOfWorkFactory, dialogService)
+            MyBase.New(LocalizationService.Instance.GetString("MonitorsTile", "MonitorsTileTitle", True), IxbeDor.Classes.Constants.DataTileType.Chart, IxbeDor.Classes.Constants.DataTileCategory.System, IxbeDor.Classes.Constants.Icons.MonitorsTile, generalComputerInfo, unitOfWorkFactory, dialogService)
 
             ' This is set after MyBase.New returns, so the base constructor still runs with the
             ' field's earlier value.
@@ -91,7 +91,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
         Private Sub OpenAndFilterByStatusAction(sender As Object)
             If MaximizedViewModel IsNot Nothing Then
                 Dim maxVm = DirectCast(MaximizedViewModel, MonitorsMaximizedDataTileViewModel)
-                State = DataTileState.Maximized
+                State = IxbeDor.Classes.Constants.DataTileState.Maximized
             End If
         End Sub
 
@@ -106,7 +106,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
         ''' non-blank name other than the four below passes Nothing as the filter.
         ''' </summary>
         Private Sub HandleNormalViewModel_DataPointClicked(sender As Object, e As StateDataPointClickedEventArgs)
-            State = DataTileState.Maximized
+            State = IxbeDor.Classes.Constants.DataTileState.Maximized
             If Not String.IsNullOrWhiteSpace(e.StateName) Then
                 Dim selectedState As MonitorState? = Nothing
                 Select Case e.StateName

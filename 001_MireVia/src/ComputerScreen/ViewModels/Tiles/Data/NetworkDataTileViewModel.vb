@@ -20,7 +20,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
 
         Public Sub New(generalComputerInfo As GeneralComputerInfo, unitOfWorkFactory As IUnitOfWorkFactory, dialogService As IDialogService)
             ' The tile is placed in the Network category. The probe tile uses System instead.
-            MyBase.New(LocalizationService.Instance.GetString("NetworkTile", "NetworkTileTitle", True), DataTileType.Chart, DataTileCategory.Network, Icons.NetworkTile, generalComputerInfo, unitOfWorkFactory, dialogService)
+            MyBase.New(LocalizationService.Instance.GetString("NetworkTile", "NetworkTileTitle", True), IxbeDor.Classes.Constants.DataTileType.Chart, IxbeDor.Classes.Constants.DataTileCategory.Network, IxbeDor.Classes.Constants.Icons.NetworkTile, generalComputerInfo, unitOfWorkFactory, dialogService)
         End Sub
 
         Public Overrides ReadOnly Property Guid As Guid

@@ -24,7 +24,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
         Private _openToSnmpCommand As ICommand = New RelayCommand(AddressOf OpenToSnmpAction)
 
         Public Sub New(generalComputerInfo As GeneralComputerInfo, unitOfWorkFactory As IUnitOfWorkFactory, dialogService As IDialogService)
-            MyBase.New(LocalizationService.Instance.GetString("NetworkTile", "NetworkProbeTileTitle", True), DataTileType.Chart, DataTileCategory.System, Icons.NetworkProbe, generalComputerInfo, unitOfWorkFactory, dialogService)
+            MyBase.New(LocalizationService.Instance.GetString("NetworkTile", "NetworkProbeTileTitle", True), IxbeDor.Classes.Constants.DataTileType.Chart, IxbeDor.Classes.Constants.DataTileCategory.System, IxbeDor.Classes.Constants.Icons.NetworkProbe, generalComputerInfo, unitOfWorkFactory, dialogService)
         End Sub
 
         Public Overrides ReadOnly Property Guid As Guid
@@ -89,7 +89,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
             If MaximizedViewModel IsNot Nothing Then
                 DirectCast(MaximizedViewModel, NetworkProbeMaximizedDataTileViewModel).ChangePage(NetworkProbeMaximizedDataTileViewModel.NetworkProbePage.NetworkDevices, True)
             End If
-            State = DataTileState.Maximized
+            State = IxbeDor.Classes.Constants.DataTileState.Maximized
         End Sub
 
         Public ReadOnly Property OpenToSyslogsCommand As ICommand
@@ -102,7 +102,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
             If MaximizedViewModel IsNot Nothing Then
                 DirectCast(MaximizedViewModel, NetworkProbeMaximizedDataTileViewModel).ChangePage(NetworkProbeMaximizedDataTileViewModel.NetworkProbePage.Syslogs, True)
             End If
-            State = DataTileState.Maximized
+            State = IxbeDor.Classes.Constants.DataTileState.Maximized
         End Sub
 
         Public ReadOnly Property OpenToSnmpCommand As ICommand
@@ -115,7 +115,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
             If MaximizedViewModel IsNot Nothing Then
                 DirectCast(MaximizedViewModel, NetworkProbeMaximizedDataTileViewModel).ChangePage(NetworkProbeMaximizedDataTileViewModel.NetworkProbePage.Snmp, True)
             End If
-            State = DataTileState.Maximized
+            State = IxbeDor.Classes.Constants.DataTileState.Maximized
         End Sub
 
         ''' <summary>

@@ -363,7 +363,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             ' ReceivedModifiedCommand sees the command complete.
             msgResend =
                 RemoteCommandMessageEncoder.CreateResendInventoryRemoteCommandMessage(ObjectId,
-                                                                                      MessagingService.Constants.TargetTypes.Computer,
+                                                                                      MireVia.MessagingService.Constants.TargetTypes.Computer,
                                                                                       InventoryTypes.EventLogs)
             MessagingService.Publish(msgResend)
         End Sub

@@ -89,7 +89,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 End If
 
                 If hasDuplicate Then
-                    DialogService.ShowDialog(LocalizationService.Instance.GetString("NetworkTile", "ExistingPortMessage", True), LocalizationService.Instance.GetString("Global", "Error", True), DialogButtons.OK)
+                    DialogService.ShowDialog(LocalizationService.Instance.GetString("NetworkTile", "ExistingPortMessage", True), LocalizationService.Instance.GetString("Global", "Error", True), IxbeDor.Services.IDialogService.DialogButtons.OK)
                 End If
 
                 If newPorts.Count > 0 Then
@@ -141,7 +141,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 ' A password is rejected when another entry has the same PasswordId, even if it is
                 ' a different object.
                 If PasswordsToAttempt.Select(Function(p) p.PasswordId).Contains(pw.PasswordId) Then
-                    DialogService.ShowDialog(LocalizationService.Instance.GetString("NetworkTile", "ExistingPasswordMessage", True), LocalizationService.Instance.GetString("Global", "Error", True), DialogButtons.OK)
+                    DialogService.ShowDialog(LocalizationService.Instance.GetString("NetworkTile", "ExistingPasswordMessage", True), LocalizationService.Instance.GetString("Global", "Error", True), IxbeDor.Services.IDialogService.DialogButtons.OK)
                     Exit Sub
                 End If
 
@@ -531,9 +531,9 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             Dim [select] = New ElnoLinFileSelectionModalViewModel(ElnoLinFiles, DevExpress.Xpf.Grid.MultiSelectMode.Row)
             ' With no files on the share, only a notice is shown and nothing is sent.
             If [select].Items.OfType(Of ElnoLinFileTargetObject)().Count = 0 Then
-                DialogService.ShowDialog(LocalizationService.Instance.GetString("NetworkProbeTile", "NoTftpFilesMessage", True), String.Empty, DialogButtons.OK)
+                DialogService.ShowDialog(LocalizationService.Instance.GetString("NetworkProbeTile", "NoTftpFilesMessage", True), String.Empty, IxbeDor.Services.IDialogService.DialogButtons.OK)
             Else
-                Dim dlg = DialogService.ShowDialog(LocalizationService.Instance.GetString("NetworkProbeTile", "DownloadFromElnoLinModalHeader", True), DialogButtons.Continue, [select])
+                Dim dlg = DialogService.ShowDialog(LocalizationService.Instance.GetString("NetworkProbeTile", "DownloadFromElnoLinModalHeader", True), IxbeDor.Services.IDialogService.DialogButtons.Continue, [select])
 
                 ' Any result other than Cancel continues. Only the first selected file is
                 ' transferred, even though rows can be multi-selected.
@@ -640,7 +640,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                     Dim lngCnt As Integer = Integer.Parse(objdbfrm.GetValue($"SELECT COUNT(*) FROM `usersec` JOIN `networkdevices` USING (`ComputerID`) WHERE `Userid` = {g_Permissions.User.UserID} AND `DeviceID` = {vm.TargetId};", "-9999", False))
                     If lngCnt < 1 Then
                         ' permission denied
-                        DialogService.ShowDialog("Permission denied.", String.Empty, DialogButtons.OK)
+                        DialogService.ShowDialog("Permission denied.", String.Empty, IxbeDor.Services.IDialogService.DialogButtons.OK)
                         Exit Sub
                     End If
 
@@ -686,7 +686,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             ' Ignoring acts only on the network devices view, and only when at least one row is
             ' selected.
             If IsNetworkDevicesVisible AndAlso IsNetworkDevices_NetworkDevicesSelected AndAlso SelectedObjects.Count <> 0 Then
-                Dim devResult = DialogService.ShowDialog(LocalizationService.Instance.GetString("NetworkDevice", "IgnoreDeviceConfirmation", True), String.Empty, DialogButtons.YesNo)
+                Dim devResult = DialogService.ShowDialog(LocalizationService.Instance.GetString("NetworkDevice", "IgnoreDeviceConfirmation", True), String.Empty, IxbeDor.Services.IDialogService.DialogButtons.YesNo)
 
                 ' Any answer other than No, including a dialog closed without a choice, goes ahead
                 ' with the ignore.

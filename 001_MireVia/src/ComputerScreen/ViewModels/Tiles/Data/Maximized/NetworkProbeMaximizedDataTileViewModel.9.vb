@@ -134,7 +134,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                         If {RemoteCommandIDs.cInventoryProcess_Attr_Name}.Contains(message.RemoteCommandId) Then
                             MessagingService.Publish(Of IRemoteCommandMessage)(
                                 RemoteCommandMessageEncoder.CreateResendInventoryRemoteCommandMessage(ObjectId,
-                                                                                                      MessagingService.Constants.TargetTypes.Computer,
+                                                                                                      MireVia.MessagingService.Constants.TargetTypes.Computer,
                                                                                                       InventoryTypes.ComputerInformation))
 
                         ElseIf message.RemoteCommandId = RemoteCommandIDs.cProbeCommand_AbortScan Then

@@ -428,7 +428,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 Exit Sub
             End If
 
-            For Each process In selected_items
+            For Each process As ProcessViewModel In selected_items
                 Me.MessagingService.Publish(
                     RemoteCommandMessageEncoder.CreateEndProcessRemoteCommandMessage(Me.ObjectId,
                                                                                      TargetTypes.Computer,

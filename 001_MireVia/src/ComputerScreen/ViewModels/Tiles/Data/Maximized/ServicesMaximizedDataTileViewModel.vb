@@ -380,7 +380,7 @@ Partial Public Class ServicesMaximizedDataTileViewModel
         ' One confirmation covers the whole selection, and then one command is published per
         ' selected service.
         If DialogService.ShowDialog(LocalizationService.Instance.GetString("ServicesTile", "StartServicesMessage"), LocalizationService.Instance.GetString("ServicesTile", "StartServicesTitle"), IDialogService.DialogButtons.YesNo) = IDialogService.DialogResult.Yes Then
-            For Each service In Selection
+            For Each service As ServiceViewModel In Selection
                 Dim command As IRemoteCommandMessage = RemoteCommandMessageEncoder.CreateStartServiceRemoteCommandMessage(ObjectId, TargetTypes.Computer, service.Name)
                 MessagingService.Publish(command)
 
@@ -412,7 +412,7 @@ Partial Public Class ServicesMaximizedDataTileViewModel
 
     Private Sub StopServiceAction(Param As Object)
         If DialogService.ShowDialog(LocalizationService.Instance.GetString("ServicesTile", "StopServicesMessage"), LocalizationService.Instance.GetString("ServicesTile", "StartServicesTitle"), IDialogService.DialogButtons.YesNo) = IDialogService.DialogResult.Yes Then
-            For Each service In Selection
+            For Each service As ServiceViewModel In Selection
                 Dim command As IRemoteCommandMessage = RemoteCommandMessageEncoder.CreateStopServiceRemoteCommandMessage(ObjectId, TargetTypes.Computer, service.Name)
                 MessagingService.Publish(command)
 
@@ -445,7 +445,7 @@ Partial Public Class ServicesMaximizedDataTileViewModel
 
     Private Sub RestartServiceAction(Param As Object)
         If DialogService.ShowDialog(LocalizationService.Instance.GetString("ServicesTile", "RestartServicesMessage"), LocalizationService.Instance.GetString("ServicesTile", "RestartServicesMessage"), IDialogService.DialogButtons.YesNo) = IDialogService.DialogResult.Yes Then
-            For Each service In Selection
+            For Each service As ServiceViewModel In Selection
                 Dim command As IRemoteCommandMessage = RemoteCommandMessageEncoder.CreateRestartServiceRemoteCommandMessage(ObjectId, TargetTypes.Computer, service.Name)
                 MessagingService.Publish(command)
 
@@ -469,7 +469,7 @@ Partial Public Class ServicesMaximizedDataTileViewModel
     ''' and restart.
     ''' </summary>
     Private Sub DisableServiceAction(Param As Object)
-        For Each service In Selection
+        For Each service As ServiceViewModel In Selection
             Dim command As IRemoteCommandMessage = RemoteCommandMessageEncoder.CreateDisableServiceRemoteCommandMessage(ObjectId, TargetTypes.Computer, service.Name)
             MessagingService.Publish(command)
 
@@ -493,7 +493,7 @@ Partial Public Class ServicesMaximizedDataTileViewModel
     End Property
 
     Private Sub SetAsAutoStartServiceAction(Param As Object)
-        For Each service In Selection
+        For Each service As ServiceViewModel In Selection
             Dim command As IRemoteCommandMessage = RemoteCommandMessageEncoder.CreateAutoStartServiceRemoteCommandMessage(ObjectId, TargetTypes.Computer, service.Name)
             MessagingService.Publish(command)
 
@@ -517,7 +517,7 @@ Partial Public Class ServicesMaximizedDataTileViewModel
     End Property
 
     Private Sub SetAsManualServiceAction(Param As Object)
-        For Each service In Selection
+        For Each service As ServiceViewModel In Selection
             Dim command As IRemoteCommandMessage = RemoteCommandMessageEncoder.CreateManualServiceRemoteCommandMessage(ObjectId, TargetTypes.Computer, service.Name)
             MessagingService.Publish(command)
 
@@ -541,7 +541,7 @@ Partial Public Class ServicesMaximizedDataTileViewModel
     End Property
 
     Private Sub BlacklistServiceAction(Param As Object)
-        For Each service In Selection
+        For Each service As ServiceViewModel In Selection
             ' Services that are not yet blacklisted are sent. Blacklisted ones are sent again only
             ' if they are neither enforced nor kernel drivers.
             If Not service.Blacklisted Or (service.Blacklisted AndAlso Not service.Enforced AndAlso Not service.KernelDriver) Then
@@ -564,7 +564,7 @@ Partial Public Class ServicesMaximizedDataTileViewModel
     End Property
 
     Private Sub UnenforceBlacklistedServiceAction(Parama As Object)
-        For Each service In Selection
+        For Each service As ServiceViewModel In Selection
             If service.Blacklisted Then
                 Dim obj As IInternalCommandMessage = New UnenforceBlacklistedMessage(service.Name)
                 MessagingService.Publish(obj)
@@ -679,7 +679,7 @@ Partial Public Class ServicesMaximizedDataTileViewModel
             ' Ids are collected so that windows open only after every monitor message has been
             ' published.
             Dim monitorIds As New List(Of Integer)
-            For Each service In Selection
+            For Each service As ServiceViewModel In Selection
                 Dim command As CreateServiceMonitorMessage = New CreateServiceMonitorMessage(service.Name, ObjectId)
                 MessagingService.Publish(command)
 

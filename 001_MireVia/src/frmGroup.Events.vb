@@ -1,0 +1,163 @@
+''' <summary>
+''' Handlers of the group window that were missing: the group settings that enable Save, the
+''' client / location link, the fields of the remote monitor editor in multi-select mode, and the
+''' internal monitor settings panel.
+''' </summary>
+Partial Public Class frmGroup
+    Inherits System.Windows.Forms.Form
+
+#Region "Group settings"
+
+    ''' <summary>
+    ''' A change of the group's own settings (not one made while loading) allows saving.
+    ''' </summary>
+    Private Sub GroupSetting_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles txtName.TextChanged, txtNotes.TextChanged, chkMaster.CheckStateChanged, chkSync.CheckedChanged, cbxControl.SelectedIndexChanged, cbxAutoJoinSearch.SelectedIndexChanged, chkLimitComputersToSearches.CheckedChanged, PriorityComboBox.SelectedIndexChanged, MaintenanceWindowSelector.MaintenanceWindowChanged
+        If m_Loading Then Exit Sub
+        btnSave.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' A master group's children take its settings; the check box is three-state, so Checked
+    ''' alone (CheckStateChanged allows saving) says whether it is a master.
+    ''' </summary>
+    Private Sub chkMaster_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkMaster.CheckedChanged
+        TemplatesGroupBox.Enabled = chkMaster.CheckState <> CheckState.Indeterminate
+    End Sub
+
+    ''' <summary>
+    ''' The group type shows in both type boxes (the info tab's copy is the same list), and
+    ''' allows saving. Only patching groups hold patch settings.
+    ''' </summary>
+    Private Sub cbxGroupType_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbxGroupType.SelectedIndexChanged
+        If ComboBox1.SelectedIndex <> cbxGroupType.SelectedIndex Then ComboBox1.SelectedIndex = cbxGroupType.SelectedIndex
+        tpgComputersPatches.Enabled = (cbxGroupType.SelectedIndex = GroupTypes.Patching OrElse cbxGroupType.SelectedIndex = GroupTypes.Original)
+        If m_Loading Then Exit Sub
+        btnSave.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' Fills the link list with the clients or the locations ("Name" NUL id, as FindInCombo and
+    ''' GetIDFromCombo read them), or empties it when the group links to nothing.
+    ''' </summary>
+    Private Sub rbLink_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbNone.CheckedChanged, rbClients.CheckedChanged, rbLocations.CheckedChanged
+        If Not CType(sender, RadioButton).Checked Then Exit Sub
+        Dim oldID As Integer = GetIDFromCombo(cbxControl)
+        cbxControl.Items.Clear()
+        Dim sql As String = ""
+        If rbClients.Checked Then
+            sql = "SELECT ClientID AS ID, Name FROM clients ORDER BY Name"
+        ElseIf rbLocations.Checked Then
+            sql = "SELECT locations.LocationID AS ID, CONCAT(clients.Name, ' - ', locations.Name) AS Name FROM locations JOIN clients ON clients.ClientID = locations.ClientID ORDER BY clients.Name, locations.Name"
+        End If
+        If sql.Length > 0 AndAlso objDB IsNot Nothing Then
+            Dim ds As DataSet = objDB.ExecuteDataTable(sql)
+            If ds IsNot Nothing Then
+                For Each row As DataRow In ds.Tables(0).Rows
+                    cbxControl.Items.Add(row("Name").ToString & ChrW(0) & row("ID").ToString)
+                Next
+                ds.Dispose()
+            End If
+        End If
+        cbxControl.Enabled = Not rbNone.Checked
+        chkSync.Enabled = Not rbNone.Checked
+        If rbNone.Checked Then chkSync.Checked = False
+        cbxControl.SelectedIndex = FindInCombo(cbxControl, oldID, If(cbxControl.Items.Count > 0, 0, -1))
+        If m_Loading Then Exit Sub
+        btnSave.Enabled = True
+    End Sub
+
+#End Region
+
+#Region "Remote monitor editor"
+
+    ''' <summary>
+    ''' The field(s) that a check box of the multi-select editor stands for.
+    ''' </summary>
+    Private Function MultiSelectFields(ByVal check As Object) As Control()
+        If check Is chktxtAgentName Then Return {txtAgentName}
+        If check Is chktxtWhere Then Return {txtWhere}
+        If check Is chktxtDataIN Then Return {txtDataIN}
+        If check Is chktxtDataOUT Then Return {txtDataOUT}
+        If check Is chktxtWhat Then Return {txtWhat}
+        If check Is chktxtInterval Then Return {txtInterval}
+        If check Is chktxtAlertMessage Then Return {txtAlertMessage, txtSubjectSuccess, txtAlertMessageFailure, txtSubjectFailure}
+        If check Is chkcbxComparor Then Return {cbxComparor}
+        If check Is chkcbxCheckAction Then Return {cbxCheckAction}
+        If check Is chkcbxAlertStyle Then Return {cbxAlertStyle}
+        If check Is chktxtDCValue Then Return {txtDCValue, txtDCUnit, txtDCMax}
+        If check Is chkcbxMonAlertScript Then Return {cbxMonAlertScript}
+        If check Is chkRemoteAlertTemplate Then Return {RemoteAlertTemplate}
+        If check Is chkcbxReportCategory Then Return {cbxReportCategory}
+        If check Is chkComboBoxRemoteMonitorTicketCategory Then Return {ComboBoxRemoteMonitorTicketCategory}
+        If check Is chkcbxMonSearch Then Return {cbxMonSearch}
+        Return New Control() {}
+    End Function
+
+    ''' <summary>
+    ''' With several monitors selected, only the ticked fields are written to all of them; an
+    ''' unticked field cannot be edited.
+    ''' </summary>
+    Private Sub MultiSelectCheck_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chktxtAgentName.CheckedChanged, chktxtWhere.CheckedChanged, chktxtDataIN.CheckedChanged, chktxtDataOUT.CheckedChanged, chktxtWhat.CheckedChanged, chktxtInterval.CheckedChanged, chktxtAlertMessage.CheckedChanged, chkcbxComparor.CheckedChanged, chkcbxCheckAction.CheckedChanged, chkcbxAlertStyle.CheckedChanged, chktxtDCValue.CheckedChanged, chkcbxMonAlertScript.CheckedChanged, chkRemoteAlertTemplate.CheckedChanged, chkcbxReportCategory.CheckedChanged, chkComboBoxRemoteMonitorTicketCategory.CheckedChanged, chkcbxMonSearch.CheckedChanged
+        Dim check As CheckBox = CType(sender, CheckBox)
+        For Each field As Control In MultiSelectFields(check)
+            field.Enabled = check.Checked OrElse Not check.Visible
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The check boxes show only in multi-select mode (all together); when they hide, every field
+    ''' of the single monitor can be edited again.
+    ''' </summary>
+    Private Sub chkcbxCheckAction_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkcbxCheckAction.VisibleChanged
+        For Each check As CheckBox In {chktxtAgentName, chktxtWhere, chktxtDataIN, chktxtDataOUT, chktxtWhat, chktxtInterval, chktxtAlertMessage, chkcbxComparor, chkcbxCheckAction, chkcbxAlertStyle, chktxtDCValue, chkcbxMonAlertScript, chkRemoteAlertTemplate, chkcbxReportCategory, chkComboBoxRemoteMonitorTicketCategory, chkcbxMonSearch}
+            For Each field As Control In MultiSelectFields(check)
+                field.Enabled = check.Checked OrElse Not chkcbxCheckAction.Visible
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The check type names the fields it uses in their labels; a field whose label is blank is
+    ''' not used and hides with its label.
+    ''' </summary>
+    Private Sub FieldLabel_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lblComparor.TextChanged, lblDataIN.TextChanged, lblDataOUT.TextChanged, lblInterval.TextChanged, lblWhat.TextChanged, lblWhere.TextChanged
+        Dim label As Label = CType(sender, Label)
+        Dim field As Control = Nothing
+        If label Is lblComparor Then
+            field = cbxComparor
+        ElseIf label Is lblDataIN Then
+            field = txtDataIN
+        ElseIf label Is lblDataOUT Then
+            field = txtDataOUT
+        ElseIf label Is lblInterval Then
+            field = txtInterval
+        ElseIf label Is lblWhat Then
+            field = txtWhat
+        ElseIf label Is lblWhere Then
+            field = txtWhere
+        End If
+        Dim used As Boolean = label.Text.Trim().Length > 0
+        label.Visible = used
+        If field IsNot Nothing Then field.Visible = used
+    End Sub
+
+#End Region
+
+#Region "Internal monitors"
+
+    Private Sub CompInternalMonitorEditSettingsMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CompInternalMonitorEditSettingsMenuItem.Click
+        If lstInternalMon.SelectedItems.Count = 0 Then Exit Sub
+        InternalMonitorsSettingsPanel.Visible = True
+    End Sub
+
+    Private Sub lstInternalMon_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles lstInternalMon.DoubleClick
+        CompInternalMonitorEditSettingsMenuItem.PerformClick()
+    End Sub
+
+    Private Sub InternalMonitorsCancelButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles InternalMonitorsCancelButton.Click
+        InternalMonitorsSettingsPanel.Visible = False
+    End Sub
+
+#End Region
+
+End Class
