@@ -20,3 +20,19 @@ Public Enum AuditActions
     UpdatedLicense = 210
     AddAgent = 211
 End Enum
+
+''' <summary>
+''' Audit action ids that the windows hand to g_Audit.AuditAction for record changes.
+''' </summary>
+Public Enum AuditActionTypes
+    RecordDeleted = AuditActions.Delete
+End Enum
+
+''' <summary>
+''' SNMP protocol versions of a probe's SNMP access (SnmpAccess.SnmpVersion).
+''' </summary>
+Public Enum SnmpVersion
+    V1 = 1
+    V2 = 2
+    V3 = 3
+End Enum

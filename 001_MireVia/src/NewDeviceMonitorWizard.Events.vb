@@ -16,15 +16,15 @@ Partial Public Class NewDeviceMonitorWizard
         Dim radio As RadioButton = CType(sender, RadioButton)
         If Not radio.Checked Then Exit Sub
         If radio Is PingRadio Then
-            __CheckType = Action.NetworkPing
+            __CheckType = modEnums.Actions.NetworkPing
         ElseIf radio Is TCPRadio Then
-            __CheckType = Action.NetworkTcp
+            __CheckType = modEnums.Actions.NetworkTcp
         ElseIf radio Is UDPRadio Then
-            __CheckType = Action.NetworkUdp
+            __CheckType = modEnums.Actions.NetworkUdp
         ElseIf radio Is SNMPRadio Then
-            __CheckType = Action.NetworkSnmp
+            __CheckType = modEnums.Actions.NetworkSnmp
         Else
-            __CheckType = Action.NetworkWbem
+            __CheckType = modEnums.Actions.NetworkWbem
         End If
         Dim typeName As String = radio.Text.Split("-"c)(0).Trim()
         CheckTypeValueLabel.Text = typeName
@@ -109,9 +109,9 @@ Partial Public Class NewDeviceMonitorWizard
     Private Function GetSNMPValues(ByVal column As String, ByVal filters As Dictionary(Of String, String)) As String()
         Try
             Dim q As New EvvaLin.Interfaces.ParameterizedQuery() With {.Query = "SELECT DISTINCT `" & column & "` AS Value FROM snmpChecks WHERE 1=1"}
-            For Each filter In filters
-                q.Query &= " AND `" & filter.Key & "` = @" & filter.Key
-                q.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@" & filter.Key, filter.Value))
+            For Each field As KeyValuePair(Of String, String) In filters
+                q.Query &= " AND `" & field.Key & "` = @" & field.Key
+                q.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@" & field.Key, field.Value))
             Next
             q.Query &= " ORDER BY Value"
             Using [set] = _db.ExecuteQuery(q)

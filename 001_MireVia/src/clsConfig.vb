@@ -15,6 +15,12 @@ Public Class clsConfig
     Friend Const ClientKeyPath As String = "SOFTWARE\EvvaLin\Client"
     Private Const PasswordKey As String = "ENCRYPTION_KEY_PLACEHOLDER"
 
+    ''' <summary>
+    ''' The session's tunnel manager (redirectors, tunnel-enabled computers), set in StartMe once
+    ''' the back channels are up.
+    ''' </summary>
+    Public Property TunnelManager As RemoteConnections.Tunnels.Interfaces.ITunnelManager
+
 #Region "Connection settings"
     Public Property ServerName As String = "localhost" Implements IEvvaLinConnectionSettings.ServerName
     Public Property Username As String = "" Implements IEvvaLinConnectionSettings.Username

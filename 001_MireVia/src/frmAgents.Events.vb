@@ -8,7 +8,8 @@ Partial Public Class frmAgents
 
     ''' <summary>
     ''' A field changed by the user (not while LoadData fills the form) makes the monitor one to
-    ''' save: the Close button becomes Save, or Add for a new monitor.
+    ''' save: the Close button becomes Save, or Add for a new monitor (LoadData disables it again
+    ''' at its end).
     ''' </summary>
     Private Sub MonitorField_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles txtAlertMessage.TextChanged, txtAlertMessageFailure.TextChanged, txtSubjectFailure.TextChanged, txtSubjectSuccess.TextChanged, txtName.TextChanged, txtInterval.TextChanged, txtDataOUT.TextChanged,
             txtEXEArgs.TextChanged, txtEXERegExpression.TextChanged, txtEventID.TextChanged, txtEventMsg.TextChanged, txtEvtSource.TextChanged, txtFileDir.TextChanged, txtNETSNMPServer.TextChanged, txtNetCommunity.TextChanged, txtNetOID.TextChanged, txtPingAddress.TextChanged, txtRegValue.TextChanged, txtRegistryKey.TextChanged,
@@ -18,6 +19,8 @@ Partial Public Class frmAgents
             cbxAlertStyle.SelectedIndexChanged, cbxEvtType.SelectedIndexChanged, cbxdcYAxis.SelectedIndexChanged, cbxComputers.SelectedIndexChanged, cbxBandwidthDataWatch.SelectedIndexChanged, cbxBandwidthSnmpAuthMethod.SelectedIndexChanged, cbxBandwidthSnmpEncMethod.SelectedIndexChanged,
             chkNetSNMPV2.CheckedChanged, AlertTemplateSelector.AlertTemplateChanged
         If Loading Then Exit Sub
+        ' Only a user who may add and edit monitors gets the button (as in frmDAgents).
+        If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Add_Edit_Delete_Monitors) Then Exit Sub
         btnAddSaveClose.Enabled = True
         btnAddSaveClose.Text = If(m_AgentID > 0, "Save", "Add")
     End Sub
@@ -25,6 +28,92 @@ Partial Public Class frmAgents
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
         Me.Close()
     End Sub
+
+#Region "Check type"
+
+    ''' <summary>
+    ''' The check type shows its page of settings (tabDescription has no visible tabs): ping and
+    ''' web, TCP and UDP, SNMP, performance counter, file, service / process / disk, registry,
+    ''' event log, program, WMI, bandwidth, sensor, in the order of cbxCheckAction; the plugin
+    ''' checks listed after them share the plugin page.
+    ''' </summary>
+    Private Sub cbxCheckAction_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbxCheckAction.SelectedIndexChanged
+        Dim index As Integer = cbxCheckAction.SelectedIndex
+        If index < 0 Then Exit Sub
+        Dim pages As TabPage() = {tabPingWeb, tabPingWeb, tabNetwork, tabNetwork, tabSNMP, tabPerf, tabFile, tabSVCPRODisk, tabSVCPRODisk, tabRegistry, tabSVCPRODisk, tabEvent, tabEXE, tabWMI, tabBandwidth, tabSensor}
+        tabDescription.SelectedTab = If(index < pages.Length, pages(index), tabPLUGIN)
+        MonitorField_Changed(sender, e)
+    End Sub
+
+#End Region
+
+#Region "SNMP checks"
+
+    ''' <summary>
+    ''' The rows of a query on snmpchecks with the given values (@group, @man, @model, @id).
+    ''' </summary>
+    Private Function SNMPCheckRows(ByVal sql As String, ByVal ParamArray values() As String) As DataRowCollection
+        Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = sql}
+        Dim names() As String = {"@group", "@man", "@model", "@id"}
+        For i As Integer = 0 To values.Length - 1
+            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter(names(i), values(i)))
+        Next
+        Dim ds As DataSet = objDB.ParameterizedQuery(query)
+        If ds Is Nothing Then Return New DataTable().Rows
+        Return ds.Tables(0).Rows
+    End Function
+
+    ''' <summary>
+    ''' Whether a list shows a real entry (not empty, not its "Select ..." placeholder).
+    ''' </summary>
+    Private Function SNMPChosen(ByVal combo As ComboBox) As Boolean
+        Return combo.SelectedIndex >= 0 AndAlso combo.Text.Length > 0 AndAlso Not combo.Text.StartsWith("Select ")
+    End Function
+
+    Private Sub cbxSNMPGroup_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbxSNMPGroup.SelectedIndexChanged
+        cbxSNMPMan.Items.Clear()
+        cbxSNMPModel.Items.Clear()
+        cbxSNMPCheck.Items.Clear()
+        If Not SNMPChosen(cbxSNMPGroup) Then Exit Sub
+        For Each row As DataRow In SNMPCheckRows("SELECT DISTINCT Manufacturer FROM snmpchecks WHERE `Group` = @group ORDER BY Manufacturer", cbxSNMPGroup.Text)
+            cbxSNMPMan.Items.Add(row("Manufacturer").ToString())
+        Next
+    End Sub
+
+    Private Sub cbxSNMPMan_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbxSNMPMan.SelectedIndexChanged
+        cbxSNMPModel.Items.Clear()
+        cbxSNMPCheck.Items.Clear()
+        If Not SNMPChosen(cbxSNMPMan) Then Exit Sub
+        For Each row As DataRow In SNMPCheckRows("SELECT DISTINCT Model FROM snmpchecks WHERE `Group` = @group AND Manufacturer = @man ORDER BY Model", cbxSNMPGroup.Text, cbxSNMPMan.Text)
+            cbxSNMPModel.Items.Add(row("Model").ToString())
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The checks of the model, as "Check" NUL id.
+    ''' </summary>
+    Private Sub cbxSNMPModel_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbxSNMPModel.SelectedIndexChanged
+        cbxSNMPCheck.Items.Clear()
+        If Not SNMPChosen(cbxSNMPModel) Then Exit Sub
+        For Each row As DataRow In SNMPCheckRows("SELECT ID, `Check` FROM snmpchecks WHERE `Group` = @group AND Manufacturer = @man AND Model = @model ORDER BY `Check`", cbxSNMPGroup.Text, cbxSNMPMan.Text, cbxSNMPModel.Text)
+            cbxSNMPCheck.Items.Add(row("Check").ToString() & Chr(0) & row("ID").ToString())
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The chosen check fills in its OID and selects its comparison.
+    ''' </summary>
+    Private Sub cbxSNMPCheck_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbxSNMPCheck.SelectedIndexChanged
+        Dim checkID As Integer = GetIDFromCombo(cbxSNMPCheck)
+        If checkID <= 0 Then Exit Sub
+        For Each row As DataRow In SNMPCheckRows("SELECT OID, Comparor FROM snmpchecks WHERE ID = @id", "", "", "", checkID.ToString())
+            txtNetOID.Text = row("OID").ToString()
+            Dim comparor As Integer
+            If Integer.TryParse(row("Comparor").ToString(), comparor) Then modUtil.SimpleComboBoxEnsureIdSelected(cbxComparor, comparor)
+        Next
+    End Sub
+
+#End Region
 
 #Region "Client, location, computer"
 

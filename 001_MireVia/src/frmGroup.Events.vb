@@ -141,6 +141,30 @@ Partial Public Class frmGroup
         If field IsNot Nothing Then field.Visible = used
     End Sub
 
+    ''' <summary>
+    ''' Empties the editor for a new monitor (also when the selection is empty or inherited): no
+    ''' monitor id in txtAgentName.Tag, single-monitor mode, Add instead of Update.
+    ''' </summary>
+    Private Sub btnMonClear_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnMonClear.Click
+        For Each box As Control In New Control() {txtAgentName, txtWhere, txtWhat, txtDataIN, txtDataOUT, txtInterval, txtAlertMessage, txtSubjectSuccess, txtAlertMessageFailure, txtSubjectFailure, txtDCValue, txtDCUnit, txtDCMax}
+            box.Text = ""
+        Next
+        txtAgentName.Tag = 0
+        For Each combo As ComboBox In New ComboBox() {cbxCheckAction, cbxComparor, cbxAlertStyle, cbxMonAlertScript, cbxMonSearch, cbxReportCategory, ComboBoxRemoteMonitorTicketCategory}
+            combo.SelectedIndex = If(combo.Items.Count > 0, 0, -1)
+        Next
+        If LanguageOverrideValues IsNot Nothing Then LanguageOverrideValues.Clear()
+        advancedOptionsBtn.Enabled = False
+        lblMultiSelect.Visible = False
+        GroupBox9.Text = "Remote Monitor Settings"
+        For Each check As CheckBox In {chktxtAgentName, chktxtWhere, chktxtDataIN, chktxtDataOUT, chktxtWhat, chktxtInterval, chktxtAlertMessage, chkcbxComparor, chkcbxCheckAction, chkcbxAlertStyle, chktxtDCValue, chkcbxMonAlertScript, chkRemoteAlertTemplate, chkcbxReportCategory, chkComboBoxRemoteMonitorTicketCategory, chkcbxMonSearch}
+            check.Checked = True
+            check.Visible = False
+        Next
+        btnMonAdd.Text = "Add"
+        btnMonAdd.Enabled = True
+    End Sub
+
 #End Region
 
 #Region "Internal monitors"

@@ -33,6 +33,24 @@ Partial Public Class frmNetDevice
 
 #End Region
 
+#Region "Refresh"
+
+    ''' <summary>
+    ''' Both Refresh buttons read the device again from the database.
+    ''' </summary>
+    Private Sub btnRefresh_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRefresh.Click, btnCommonBarRefresh.Click
+        LoadData()
+    End Sub
+
+    ''' <summary>
+    ''' Stops loading the interface summary (the worker supports cancellation).
+    ''' </summary>
+    Private Sub btnInterfaceSummaryLoadCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnInterfaceSummaryLoadCancel.Click
+        If bgwInterfaceSummaryLoad.IsBusy Then bgwInterfaceSummaryLoad.CancelAsync()
+    End Sub
+
+#End Region
+
 #Region "SNMP walk tree, printer list, split bars"
 
     Private Sub btnSnmpWalkExpandAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSnmpWalkExpandAll.Click

@@ -447,7 +447,7 @@ Partial Public Class frmOutput
                                 ' ALTSCREENSHOTURL, when set, sends the upload to that host's
                                 ' ControlCenter.asmx instead of WebDB.
                                 If objConfig.Prop("ALTSCREENSHOTURL", "") = "" Then
-                                    WebDB.UploadFile(objConfig.WebUsername, objConfig.WebPassword, Path.GetFileName(FiletoTransfer), GetFileasByte(FiletoTransfer))
+                                    db.WebDB.UploadFile(objConfig.WebUsername, objConfig.WebPassword, Path.GetFileName(FiletoTransfer), GetFileasByte(FiletoTransfer))
                                 Else
                                     Dim cc As WebControlCenter.WebControlCenter = Nothing
                                     cc = New WebControlCenter.WebControlCenter

@@ -75,7 +75,7 @@ Partial Public Class frmReport
         Using frm As New frmReportSchedule(ClientID, 0, Selection, CInt(tvReports.SelectedNode.Tag))
             frm.ShowDialog(Me)
         End Using
-        If lablistviewReportSchedule IsNot Nothing Then lablistviewReportSchedule.RefreshList()
+        fillLabListViewReportSchedule()
     End Sub
 
     ''' <summary>
@@ -107,6 +107,18 @@ Partial Public Class frmReport
             If dlg.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
             txtLogo.Text = dlg.FileName
             pbLogo.Image = Image.FromFile(dlg.FileName)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Picks the logo of the report branding: its path shows in the (read-only) path box and the
+    ''' picture in the preview.
+    ''' </summary>
+    Private Sub ButtonFileSelect_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonFileSelect.Click
+        Using dlg As New OpenFileDialog With {.Filter = "Images (*.bmp;*.jpg;*.png;*.gif)|*.bmp;*.jpg;*.png;*.gif"}
+            If dlg.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            txtPropertiesReportLogoPath.Text = dlg.FileName
+            pictureReportLogo.Image = Image.FromFile(dlg.FileName)
         End Using
     End Sub
 

@@ -86,4 +86,20 @@ Partial Module modCommands
         End If
         Return sendCommand(targetId, LTA.CommandID, args, -1, False, 0, LTA.Nodekey, LTA.bAllClients, LTA.bAllLocations, LTA.bAllComputers, LTA.GroupID, LTA.SearchID, "", "", 0)
     End Function
+    ''' <summary>
+    ''' Queues a command for a network probe (a row of probecommands that the probe reads) and
+    ''' returns its CmdId (0 when nothing was queued); notify writes it to the event log too.
+    ''' </summary>
+    Friend Function SendProbeCommand(probeId As Integer, command As Integer, parameters As String, notify As Boolean) As Integer
+        Dim objdb As db = If(objdbCMD, objdbfrm)
+        Dim q As New ParameterizedQuery3
+        q.Query = "INSERT INTO probecommands (ProbeId, Command, Parameters, Status, DateUpdated) VALUES (@probe, @command, @args, 0, NOW()); SELECT LAST_INSERT_ID();"
+        q.Parameters.Add(New QueryParameter("@probe", probeId.ToString()))
+        q.Parameters.Add(New QueryParameter("@command", command.ToString()))
+        q.Parameters.Add(New QueryParameter("@args", If(parameters, "")))
+        Dim id As Integer
+        Integer.TryParse(objdb.ParameterizedScalar(q, "0"), id)
+        If notify Then LogEvent(String.Format("Probe command {0} ({1}) queued for probe {2}: {3}", command, id, probeId, parameters))
+        Return id
+    End Function
 End Module

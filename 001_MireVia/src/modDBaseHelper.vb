@@ -50,6 +50,10 @@ Module modDBaseHelper
         Return Lookup("SELECT Name FROM mastergroups WHERE GroupID=" & groupId, "", objdb)
     End Function
 
+    Public Function getContactName(contactId As Integer, Optional objdb As db = Nothing) As String
+        Return Lookup("SELECT TRIM(CONCAT(FirstName, ' ', LastName)) FROM contacts WHERE ContactID=" & contactId, "", objdb)
+    End Function
+
     Public Function getUserName(userId As Integer, Optional objdb As db = Nothing) As String
         Return Lookup("SELECT Name FROM users WHERE UserID=" & userId, "", objdb)
     End Function

@@ -50,6 +50,10 @@ Module modMain
     Friend g_Audit As clsAuditing
     Friend g_Timers As clsTimers
     Friend g_CommandSec As clsCommandSecurity
+    Friend g_WindowOpener As ControlCenter.IOpenWindow
+    Friend g_WindowService As IxbeDor.Services.WindowService.Interfaces.IWindowService
+    Friend g_ScriptResultManager As MessagingService.ScriptResults.ScriptResultManager
+    Friend g_NetworkProbeCommandMessageManager As MessagingService.NetworkProbeCommands.NetworkProbeCommandMessageManager
     Friend SQLDBWin As frmSqlDebug
 #Region "Login Vars"
     Friend g_bLoggedIn As Boolean
@@ -1033,6 +1037,18 @@ Module modMain
                             Threading.Thread.Sleep(50)
                         Loop
 
+                        Try
+                            objFrmLoading.SetStatus("Loading Commands")
+                            g_WindowService = IoC.Instance.GetInstance(Of IxbeDor.Services.WindowService.Interfaces.IWindowService)()
+                            g_WindowOpener = IoC.Instance.GetInstance(Of ControlCenter.IOpenWindow)()
+                            objConfig.TunnelManager = IoC.Instance.GetInstance(Of RemoteConnections.Tunnels.Interfaces.ITunnelManager)()
+                            Commands.CommandRegistry.RegisterCommands()
+                            g_ScriptResultManager = New MessagingService.ScriptResults.ScriptResultManager()
+                            g_NetworkProbeCommandMessageManager = IoC.Instance.GetInstance(Of MessagingService.NetworkProbeCommands.NetworkProbeCommandMessageManager)()
+                        Catch ex As Exception
+                            g_Logger.LogEventHandler("Command Registration ", ex)
+                        End Try
+
                         objFrmLoading.SetStatus("Loading Control Center")
                         objFrmMain = New frmMain
                         Try
@@ -1091,6 +1107,7 @@ Module modMain
 
                         Try
                             objPlugin.DecommissionPlugins()
+                            If g_ScriptResultManager IsNot Nothing Then g_ScriptResultManager.Dispose() : g_ScriptResultManager = Nothing
                         Catch ex As Exception
                             LogEvent("Decommision Plugin Error:" & ex.Message)
                         End Try

@@ -5,15 +5,19 @@ Public MustInherit Class ViewModelBase
 
     Public Event PropertyChanged As PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
 
-    Protected Sub NotifyPropertyChanged(ByVal propertyName As String)
+    Protected Sub NotifyPropertyChanged(<System.Runtime.CompilerServices.CallerMemberName> Optional ByVal propertyName As String = Nothing)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
+    End Sub
+
+    Protected Sub NotifyPropertyChanged(Of T)(ByVal value As T, <System.Runtime.CompilerServices.CallerMemberName> Optional ByVal propertyName As String = Nothing)
+        NotifyPropertyChanged(propertyName)
     End Sub
 
     ''' <summary>
     ''' Returns False and raises nothing when the values are equal by the default comparer. For
     ''' lists, that comparison is reference identity.
     ''' </summary>
-    Protected Function SetProperty(Of T)(ByRef field As T, ByVal value As T, ByVal name As String) As Boolean
+    Protected Function SetProperty(Of T)(ByRef field As T, ByVal value As T, <System.Runtime.CompilerServices.CallerMemberName> Optional ByVal name As String = Nothing) As Boolean
         If EqualityComparer(Of T).Default.Equals(field, value) Then
             Return False
         End If

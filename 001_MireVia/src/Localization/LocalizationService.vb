@@ -120,6 +120,18 @@ Namespace Localization
         End Function
 
         ''' <summary>
+        ''' String.Format of format with each argument a "Category.Key" full key, looked up first
+        ''' (e.g. "{0}\{1}" with "Global.Admin", "Global.Users" gives the tree path "Admin\Users").
+        ''' </summary>
+        Public Function FormatLocalString(format As String, ParamArray fullKeys() As String) As String
+            Dim values(fullKeys.Length - 1) As Object
+            For i As Integer = 0 To fullKeys.Length - 1
+                values(i) = GetString(fullKeys(i))
+            Next
+            Return String.Format(format, values)
+        End Function
+
+        ''' <summary>
         ''' The language packs installed on the server (languagepacks), the default language
         ''' always among them.
         ''' </summary>

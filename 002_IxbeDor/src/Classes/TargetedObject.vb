@@ -7,13 +7,13 @@ Namespace Classes
     ''' </summary>
     Public Class TargetedObject
 
-        Public Sub New(targetId As Integer, targetType As ManagedType, Optional additionalInfo As Object = Nothing)
+        Public Sub New(targetId As Object, targetType As ManagedType, Optional additionalInfo As Object = Nothing)
             Me.TargetId = targetId
             Me.TargetType = targetType
             Me.AdditionalInfo = additionalInfo
         End Sub
 
-        Public Property TargetId As Integer
+        Public Property TargetId As Object
         Public Property TargetType As ManagedType
         Public Property AdditionalInfo As Object
 

@@ -263,6 +263,66 @@ Namespace Access
             End Get
         End Property
 
+        Public ReadOnly Property AlertTemplates As Global.EvvaLin.Data.Interfaces.IRepository(Of AlertTemplate) Implements IUnitOfWork.AlertTemplates
+            Get
+                Return Repository(Of AlertTemplate)()
+            End Get
+        End Property
+
+        Public ReadOnly Property ApprovalPolicyCategories As Global.EvvaLin.Data.Interfaces.IRepository(Of ApprovalPolicyCategory) Implements IUnitOfWork.ApprovalPolicyCategories
+            Get
+                Return Repository(Of ApprovalPolicyCategory)()
+            End Get
+        End Property
+
+        Public ReadOnly Property ComputerMaintenanceSettings As Global.EvvaLin.Data.Interfaces.IRepository(Of ComputerMaintenanceSetting) Implements IUnitOfWork.ComputerMaintenanceSettings
+            Get
+                Return Repository(Of ComputerMaintenanceSetting)()
+            End Get
+        End Property
+
+        Public ReadOnly Property ComputerMaintenanceQueue As Global.EvvaLin.Data.Interfaces.IRepository(Of ComputerMaintenanceQueue) Implements IUnitOfWork.ComputerMaintenanceQueue
+            Get
+                Return Repository(Of ComputerMaintenanceQueue)()
+            End Get
+        End Property
+
+        Public ReadOnly Property ProbeCommands As Global.EvvaLin.Data.Interfaces.IRepository(Of ProbeCommand) Implements IUnitOfWork.ProbeCommands
+            Get
+                Return Repository(Of ProbeCommand)()
+            End Get
+        End Property
+
+        Public ReadOnly Property SubGroups As Global.EvvaLin.Data.Interfaces.IRepository(Of SubGroup) Implements IUnitOfWork.SubGroups
+            Get
+                Return Repository(Of SubGroup)()
+            End Get
+        End Property
+
+        Public ReadOnly Property SubGroupsWithChildren As Global.EvvaLin.Data.Interfaces.IRepository(Of SubGroupsWithChildren) Implements IUnitOfWork.SubGroupsWithChildren
+            Get
+                Return Repository(Of SubGroupsWithChildren)()
+            End Get
+        End Property
+
+        Public ReadOnly Property ExtraFieldData As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.ExtraFieldData) Implements IUnitOfWork.ExtraFieldData
+            Get
+                Return Repository(Of Global.EvvaLin.Data.Models.ExtraFieldData)()
+            End Get
+        End Property
+
+        Public ReadOnly Property PatchCVSSInfos As Global.EvvaLin.Data.Interfaces.IRepository(Of PatchCVSSInfo) Implements IUnitOfWork.PatchCVSSInfos
+            Get
+                Return Repository(Of PatchCVSSInfo)()
+            End Get
+        End Property
+
+        Public ReadOnly Property ThirdPartyCvssInfos As Global.EvvaLin.Data.Interfaces.IRepository(Of ThirdPartyCvssInfo) Implements IUnitOfWork.ThirdPartyCvssInfos
+            Get
+                Return Repository(Of ThirdPartyCvssInfo)()
+            End Get
+        End Property
+
         Public Sub Dispose() Implements IDisposable.Dispose
             _context.Dispose()
         End Sub

@@ -185,5 +185,112 @@ Namespace EvvaLinData
                 TestDatabase.Scalar("DELETE FROM commands WHERE ComputerID = @c", New MySqlParameter("@c", computerId))
             End Try
         End Sub
+
+        <Fact>
+        Public Sub DeviceMaintenance_ReadsTheCurrentModeAndTheQueuedWindows()
+            Dim computerId As Integer = 500000 + New Random().Next(99999)
+            TestDatabase.Scalar("INSERT INTO maintenancemode (ComputerID, TimeStart, Durration, Mode, UserID) VALUES (@c, '2026-02-03 04:05:06', 90, 3, 1)", New MySqlParameter("@c", computerId))
+            For i = 1 To 2
+                TestDatabase.Scalar("INSERT INTO maintenancemodequeue (ComputerID, TimeStart, Duration, Mode, Comments, UserID) VALUES (@c, '2026-03-01', @d, 1, 'q', 1)", New MySqlParameter("@c", computerId), New MySqlParameter("@d", i * 10))
+            Next
+            Try
+                Using uow = CreateFactory().CreateUnitOfWork()
+                    Dim current = (From c In uow.ComputerMaintenanceSettings.GetAll Where c.ComputerID = computerId).FirstOrDefault
+                    Assert.Equal(90, current.Duration)
+                    Assert.Equal(New DateTime(2026, 2, 3, 4, 5, 6), current.TimeStart)
+                    Dim windows = (From c In uow.ComputerMaintenanceQueue.GetAll Where c.ComputerID = computerId).ToList
+                    Assert.Equal({10, 20}, windows.OrderBy(Function(w) w.QueueID).Select(Function(w) w.Duration).ToArray())
+                End Using
+            Finally
+                TestDatabase.Scalar("DELETE FROM maintenancemode WHERE ComputerID = @c", New MySqlParameter("@c", computerId))
+                TestDatabase.Scalar("DELETE FROM maintenancemodequeue WHERE ComputerID = @c", New MySqlParameter("@c", computerId))
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub AlertTemplatesAndApprovalCategories_AreListed()
+            Dim templateId As Integer = 400000 + New Random().Next(99999)
+            TestDatabase.Scalar("INSERT INTO alerttemplate (AlertActionID, Name) VALUES (@id, @name)", New MySqlParameter("@id", templateId), New MySqlParameter("@name", _name))
+            Dim categoryId As Integer = CInt(TestDatabase.Scalar("INSERT INTO approvalpolicycategories (CategoryName) VALUES (@name); SELECT LAST_INSERT_ID();", New MySqlParameter("@name", _name)))
+            Try
+                Using uow = CreateFactory().CreateUnitOfWork()
+                    Assert.Equal(_name, uow.AlertTemplates.GetAll().ToDictionary(Function(a) a.AlertActionId, Function(a) a)(templateId).Name)
+                    Assert.Contains(uow.ApprovalPolicyCategories.GetAll().ToList(), Function(c) c.Id = categoryId AndAlso c.CategoryName = _name)
+                End Using
+            Finally
+                TestDatabase.Scalar("DELETE FROM alerttemplate WHERE AlertActionID = @id", New MySqlParameter("@id", templateId))
+                TestDatabase.Scalar("DELETE FROM approvalpolicycategories WHERE Id = @id", New MySqlParameter("@id", categoryId))
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub ProbeCommand_QueuedGetsItsIdAndIsPolledFromIt()
+            Dim probeId As Integer = 300000 + New Random().Next(99999)
+            Try
+                Dim command As New ProbeCommand With {.ProbeId = probeId, .Command = 7, .Parameters = String.Empty, .Status = 0, .FastTalk = 1, .Output = String.Empty, .DateUpdated = DateTime.Now()}
+                Using uow = CreateFactory().CreateUnitOfWork()
+                    uow.ProbeCommands.Add(command)
+                    uow.CommitChanges(False)
+                End Using
+                Assert.True(command.CmdId > 0)
+
+                TestDatabase.Scalar("UPDATE probecommands SET Status = 3, Output = 'done' WHERE CmdId = @id", New MySqlParameter("@id", command.CmdId))
+                Using uow = CreateFactory().CreateUnitOfWork()
+                    Dim polled = (From nc In uow.ProbeCommands.GetAll() Where nc.CmdId >= command.CmdId AndAlso nc.ProbeId = probeId).ToDictionary(Function(c) c.CmdId, Function(c) c)
+                    Assert.Equal(3, polled(command.CmdId).Status)
+                    Assert.Equal("done", polled(command.CmdId).Output)
+                End Using
+            Finally
+                TestDatabase.Scalar("DELETE FROM probecommands WHERE ProbeId = @p", New MySqlParameter("@p", probeId))
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub GroupMembership_ListsDirectAndInheritedMembers()
+            Dim groupId As Integer = 200000 + New Random().Next(99999)
+            TestDatabase.Scalar("INSERT INTO subgroups (GroupID, ComputerID) VALUES (@g, 11)", New MySqlParameter("@g", groupId))
+            TestDatabase.Scalar("INSERT INTO subgroupwchildren (GroupID, ComputerID) VALUES (@g, 11), (@g, 12)", New MySqlParameter("@g", groupId))
+            Try
+                Using uow = CreateFactory().CreateUnitOfWork()
+                    Assert.Equal({11}, (From x In uow.SubGroups.GetAll Where x.GroupID = groupId Select x.ComputerID).ToArray())
+                    Assert.Equal({11, 12}, (From x In uow.SubGroupsWithChildren.GetAll Where x.GroupID = groupId Order By x.ComputerID Select x.ComputerID).ToArray())
+                End Using
+            Finally
+                TestDatabase.Scalar("DELETE FROM subgroups WHERE GroupID = @g", New MySqlParameter("@g", groupId))
+                TestDatabase.Scalar("DELETE FROM subgroupwchildren WHERE GroupID = @g", New MySqlParameter("@g", groupId))
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub ExtraFieldValues_OfADevice_ComeAfterTheirDefaultsPerField()
+            Dim fieldId As Integer = 900000 + New Random().Next(99999)
+            Dim deviceId As Integer = 123456
+            TestDatabase.Scalar("INSERT INTO extrafielddata (ID, ExtraFieldID, Value) VALUES (0, @f, 'default'), (@d, @f, 'own')", New MySqlParameter("@f", fieldId), New MySqlParameter("@d", deviceId))
+            Try
+                Using uow = CreateFactory().CreateUnitOfWork()
+                    Dim values = EvvaLin.Data.Access.Interfaces.ToListAsync(From efd In uow.ExtraFieldData.GetAll.OrderBy(Function(e) e.ExtraFieldID).ThenByDescending(Function(e) e.ID) Where efd.ExtraFieldID = fieldId AndAlso (efd.ID = 0 OrElse efd.ID = deviceId)).Result
+                    Assert.Equal({"own", "default"}, values.Select(Function(v) v.Value).ToArray())
+                End Using
+            Finally
+                TestDatabase.Scalar("DELETE FROM extrafielddata WHERE ExtraFieldID = @f", New MySqlParameter("@f", fieldId))
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub CvssDetails_AreFoundByKbAndOsOrByProductKey()
+            Dim kb As String = "KB" & _name.GetHashCode().ToString("X")
+            TestDatabase.Scalar("INSERT INTO patchcvssinfo (KbID, OS, CVEID, CVSSScore, SeverityText, PublishDate) VALUES (@kb, 'Win10', 'CVE-1', 7.5, 'Important', '2026-01-02'), (@kb, 'Win11', 'CVE-2', 5, 'Moderate', '2026-01-02')", New MySqlParameter("@kb", kb))
+            TestDatabase.Scalar("INSERT INTO thirdpartycvssinfo (LTProductKey, CVEID, StartVersion, EndVersion, CVSSScore) VALUES (@kb, 'CVE-3', '1.0', '1.9', 9.1)", New MySqlParameter("@kb", kb))
+            Try
+                Using uow = CreateFactory().CreateUnitOfWork()
+                    Dim microsoft = uow.PatchCVSSInfos.GetAll().Where(Function(x) x.KbID = kb And x.OS = "Win10").ToList()
+                    Assert.Equal(7.5, microsoft.Single().CVSSScore)
+                    Assert.Equal("1.9", uow.ThirdPartyCvssInfos.GetAll().Where(Function(x) x.LTProductKey = kb).Single().EndVersion)
+                End Using
+            Finally
+                TestDatabase.Scalar("DELETE FROM patchcvssinfo WHERE KbID = @kb", New MySqlParameter("@kb", kb))
+                TestDatabase.Scalar("DELETE FROM thirdpartycvssinfo WHERE LTProductKey = @kb", New MySqlParameter("@kb", kb))
+            End Try
+        End Sub
     End Class
 End Namespace

@@ -371,3 +371,140 @@ Namespace Access.Models
         End Enum
     End Class
 End Namespace
+
+Namespace Access.Models
+    ''' <summary>
+    ''' An alert template (what is done when a monitor fails), as the lists of templates show it.
+    ''' </summary>
+    <Table("alerttemplate")>
+    Public Class AlertTemplate
+        <Key()>
+        Public Property AlertActionId As Integer
+        Public Property Name As String
+    End Class
+
+    ''' <summary>
+    ''' An update category an approval policy can approve, ignore or deny
+    ''' (ApprovalPoliciesCategoryOption.CategoryID).
+    ''' </summary>
+    <Table("approvalpolicycategories")>
+    Public Class ApprovalPolicyCategory
+        <Key()>
+        Public Property Id As Integer
+        Public Property CategoryName As String
+    End Class
+
+    ''' <summary>
+    ''' A device's current maintenance mode (maintenancemode): since when, for how many minutes,
+    ''' and which alerts it suppresses.
+    ''' </summary>
+    <Table("maintenancemode")>
+    Public Class ComputerMaintenanceSetting
+        <Key()>
+        <DatabaseGenerated(DatabaseGeneratedOption.None)>
+        Public Property ComputerID As Integer
+        Public Property TimeStart As DateTime
+        <Column("Durration")>
+        Public Property Duration As Integer
+        Public Property Mode As Integer
+        Public Property UserID As Integer
+    End Class
+
+    ''' <summary>
+    ''' A maintenance window queued for a device, started when its time comes.
+    ''' </summary>
+    <Table("maintenancemodequeue")>
+    Public Class ComputerMaintenanceQueue
+        <Key()>
+        Public Property QueueID As Integer
+        Public Property ComputerID As Integer
+        Public Property TimeStart As DateTime
+        Public Property Duration As Integer
+        Public Property Mode As Integer
+        Public Property Comments As String
+        Public Property UserID As Integer
+    End Class
+End Namespace
+
+Namespace Access.Models
+    ''' <summary>
+    ''' A command for a network probe (probecommands): queued by the console, picked up and
+    ''' answered by the probe, which writes its status and output back.
+    ''' </summary>
+    <Table("probecommands")>
+    Public Class ProbeCommand
+        <Key()>
+        Public Property CmdId As Integer
+        Public Property ProbeId As Integer
+        Public Property Command As Integer
+        Public Property Parameters As String
+        Public Property Status As Integer
+        Public Property FastTalk As Integer
+        Public Property Output As String
+        Public Property DateUpdated As DateTime
+    End Class
+End Namespace
+
+Namespace Access.Models
+    ''' <summary>
+    ''' A device that is a member of a group (subgroups).
+    ''' </summary>
+    <Table("subgroups")>
+    Public Class SubGroup
+        <Key, Column(Order:=0)>
+        Public Property GroupID As Integer
+        <Key, Column(Order:=1)>
+        Public Property ComputerID As Integer
+    End Class
+
+    ''' <summary>
+    ''' A device of a group or of one of its child groups (subgroupwchildren).
+    ''' </summary>
+    <Table("subgroupwchildren")>
+    Public Class SubGroupsWithChildren
+        <Key, Column(Order:=0)>
+        Public Property GroupID As Integer
+        <Key, Column(Order:=1)>
+        Public Property ComputerID As Integer
+    End Class
+End Namespace
+
+Namespace Access.Models
+    ''' <summary>
+    ''' A vulnerability (CVE) a Microsoft patch fixes, per KB and OS, with its CVSS score.
+    ''' PublishDate and LastUpdate are kept as text, as the feed gives them.
+    ''' </summary>
+    <Table("patchcvssinfo")>
+    Public Class PatchCVSSInfo
+        <Key, Column(Order:=0)>
+        Public Property KbID As String
+        <Key, Column(Order:=1)>
+        Public Property OS As String
+        <Key, Column(Order:=2)>
+        Public Property CVEID As String
+        Public Property BulletinID As String
+        Public Property CVSSScore As Double
+        Public Property SeverityText As String
+        Public Property Description As String
+        Public Property PublishDate As String
+        Public Property LastUpdate As String
+    End Class
+
+    ''' <summary>
+    ''' A vulnerability a third-party software patch fixes (by the patch's product key), for the
+    ''' versions from StartVersion to EndVersion.
+    ''' </summary>
+    <Table("thirdpartycvssinfo")>
+    Public Class ThirdPartyCvssInfo
+        <Key, Column(Order:=0)>
+        Public Property LTProductKey As String
+        <Key, Column(Order:=1)>
+        Public Property CVEID As String
+        Public Property StartVersion As String
+        Public Property EndVersion As String
+        Public Property CVSSScore As Double
+        Public Property Description As String
+        Public Property PublishDate As String
+        Public Property LastUpdate As String
+    End Class
+End Namespace

@@ -31,6 +31,7 @@ Namespace ComputerScreen.Classes.Enums
             <DisplayText("Startup")> Startup = 22
             <DisplayText("System")> System = 23
             <DisplayText("Tickets")> Tickets = 24
+            <DisplayText("Storage")> Storage = 25
         End Enum
 
         ''' <summary>
@@ -59,7 +60,8 @@ Namespace ComputerScreen.Classes.Enums
             {ComputerScreenDataTile.Software, SoftwareTileGUID},
             {ComputerScreenDataTile.Startup, StartupTileGUID},
             {ComputerScreenDataTile.System, SystemTileGUID},
-            {ComputerScreenDataTile.Tickets, TicketsTileGUID}}
+            {ComputerScreenDataTile.Tickets, TicketsTileGUID},
+            {ComputerScreenDataTile.Storage, StorageTileGUID}}
 
         ''' <summary>
         ''' The reverse of DataTileEnumToGuidDict: a core tile's Guid to its enum value.

@@ -460,7 +460,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 Exit Sub
             End If
 
-            For Each process In selected_items
+            For Each process As ProcessViewModel In selected_items
                 Me.MessagingService.Publish(
                     RemoteCommandMessageEncoder.CreateEndProcessByNameRemoteCommandMessage(Me.ObjectId,
                                                                                            TargetTypes.Computer,
@@ -581,7 +581,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 Exit Sub
             End If
 
-            For Each process In items
+            For Each process As ProcessViewModel In items
 
                 Dim msg As New CreateProcessMonitorMessage(Me.ObjectId, process.ProcessName)
                 Me.MessagingService.Publish(msg)
@@ -725,7 +725,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
         End Property
 
         Private Sub CheckAllAction(sender As Object)
-            For Each process In Me.ProcessViewModels
+            For Each process As ProcessViewModel In Me.ProcessViewModels
                 process.IsSelected = True
             Next
         End Sub
