@@ -113,6 +113,68 @@ Partial Public Class frmAgents
         Next
     End Sub
 
+    ''' <summary>
+    ''' OID Lookup picks the OID of the SNMP check from the MIB tree (as in the monitor wizard).
+    ''' </summary>
+    Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
+        Try
+            ' The selector needs the global MIB table, so it is not opened while that table is
+            ' still loading.
+            If g_IsMIBTableLoading Then
+                MessageBox.Show("The global MIB table has not finished loading. " &
+                                "This operation requires the process to complete first. Please try again soon.",
+                                "MIB Loading Incomplete", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Return
+            End If
+
+            Cursor = Cursors.WaitCursor
+
+            Using frmSnmpSelector = New frmOidSelector()
+                If txtNetOID.Text.Length > 0 Then
+                    frmSnmpSelector.SelectedOid = txtNetOID.Text
+                End If
+                If frmSnmpSelector.ShowDialog() = DialogResult.OK Then
+                    Me.txtNetOID.Text = frmSnmpSelector.ReportingOid
+                End If
+            End Using
+
+        Catch ex As Exception
+            LogEvent("Error at 'frmAgents.vb -> LinkLabel1_LinkClicked'.  Message: " & ex.Message)
+        Finally
+            Cursor = Cursors.Default
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Lists the counters and instances of the chosen performance object (as in the monitor
+    ''' wizard): an object with instances lists the counters that have data for its first one.
+    ''' </summary>
+    Private Sub cbxPerfObject_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbxPerfObject.SelectedIndexChanged
+        cbxPerfCounter.Items.Clear()
+        cbxPerfInstance.Items.Clear()
+        Try
+            If Not PerformanceCounterCategory.Exists(cbxPerfObject.Text) Then Exit Sub
+            Dim category As New PerformanceCounterCategory(cbxPerfObject.Text)
+            Dim counters As New ArrayList
+            Dim instances() As String = category.GetInstanceNames()
+            If instances.Length > 0 Then
+                Dim data As InstanceDataCollectionCollection = category.ReadCategory()
+                For Each counter As PerformanceCounter In category.GetCounters(instances(0))
+                    If data.Contains(counter.CounterName) Then counters.Add(counter.CounterName)
+                Next
+                cbxPerfInstance.Items.AddRange(instances)
+            Else
+                For Each counter As PerformanceCounter In category.GetCounters()
+                    counters.Add(counter.CounterName)
+                Next
+            End If
+            counters.Sort()
+            cbxPerfCounter.Items.AddRange(counters.ToArray())
+        Catch ex As Exception
+            LogEvent("Error at 'frmAgents.vb -> cbxPerfObject'.  Message: " & ex.Message)
+        End Try
+    End Sub
+
 #End Region
 
 #Region "Client, location, computer"

@@ -24,6 +24,61 @@ Partial Public Class frmDataMine
     End Sub
 
     ''' <summary>
+    ''' The type of the advanced search decides what a double-clicked result opens
+    ''' (resultsLabListView_DoubleClick); results of the former type are cleared.
+    ''' </summary>
+    Private Sub TypeOfSearchComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TypeOfSearchComboBox.SelectedIndexChanged
+        Select Case TypeOfSearchComboBox.Text
+            Case "Network Devices"
+                advancedSearchType = SearchTypes.AdvancedNetDevices
+            Case "Contacts"
+                advancedSearchType = SearchTypes.AdvancedContacts
+            Case "Mobile Devices"
+                advancedSearchType = SearchTypes.AdvancedMobileDevices
+            Case Else
+                advancedSearchType = SearchTypes.AdvancedComputers
+        End Select
+        ResetLabListView()
+    End Sub
+
+    ''' <summary>
+    ''' The reading pane (the text of the selected ticket) shows while Reading View is ticked.
+    ''' </summary>
+    Private Sub chkReading_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkReading.CheckedChanged
+        pnlReading.Visible = chkReading.Checked
+    End Sub
+
+    ''' <summary>
+    ''' Empties the text boxes and lists of a search tab (recursively) and the results.
+    ''' </summary>
+    Private Sub ClearSearchInputs(ByVal parent As Control)
+        For Each ctl As Control In parent.Controls
+            If TypeOf ctl Is TextBox Then
+                ctl.Text = ""
+            ElseIf TypeOf ctl Is ComboBox Then
+                Dim combo As ComboBox = CType(ctl, ComboBox)
+                combo.SelectedIndex = -1
+                If combo.DropDownStyle <> ComboBoxStyle.DropDownList Then combo.Text = ""
+            Else
+                ClearSearchInputs(ctl)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The Clear buttons of the drive and ticket searches empty their tab's criteria and the results.
+    ''' </summary>
+    Private Sub ClearTab_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click, Button2.Click
+        Dim page As Control = CType(sender, Control).Parent
+        While page IsNot Nothing AndAlso Not TypeOf page Is TabPage
+            page = page.Parent
+        End While
+        If page Is Nothing Then Exit Sub
+        ClearSearchInputs(page)
+        lvMain.Items.Clear()
+    End Sub
+
+    ''' <summary>
     ''' Offers the groups (objCache.GroupList: "Name" NUL id) under the button; GroupMenuClicked
     ''' sets or clears the filter and searches again.
     ''' </summary>

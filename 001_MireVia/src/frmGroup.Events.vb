@@ -9,28 +9,10 @@ Partial Public Class frmGroup
 #Region "Group settings"
 
     ''' <summary>
-    ''' A change of the group's own settings (not one made while loading) allows saving.
+    ''' A change of the group's own settings (name, notes, type, master, link, auto-join search,
+    ''' priority, maintenance window; not one made while loading) allows saving.
     ''' </summary>
-    Private Sub GroupSetting_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles txtName.TextChanged, txtNotes.TextChanged, chkMaster.CheckStateChanged, chkSync.CheckedChanged, cbxControl.SelectedIndexChanged, cbxAutoJoinSearch.SelectedIndexChanged, chkLimitComputersToSearches.CheckedChanged, PriorityComboBox.SelectedIndexChanged, MaintenanceWindowSelector.MaintenanceWindowChanged
-        If m_Loading Then Exit Sub
-        btnSave.Enabled = True
-    End Sub
-
-    ''' <summary>
-    ''' A master group's children take its settings; the check box is three-state, so Checked
-    ''' alone (CheckStateChanged allows saving) says whether it is a master.
-    ''' </summary>
-    Private Sub chkMaster_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkMaster.CheckedChanged
-        TemplatesGroupBox.Enabled = chkMaster.CheckState <> CheckState.Indeterminate
-    End Sub
-
-    ''' <summary>
-    ''' The group type shows in both type boxes (the info tab's copy is the same list), and
-    ''' allows saving. Only patching groups hold patch settings.
-    ''' </summary>
-    Private Sub cbxGroupType_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbxGroupType.SelectedIndexChanged
-        If ComboBox1.SelectedIndex <> cbxGroupType.SelectedIndex Then ComboBox1.SelectedIndex = cbxGroupType.SelectedIndex
-        tpgComputersPatches.Enabled = (cbxGroupType.SelectedIndex = GroupTypes.Patching OrElse cbxGroupType.SelectedIndex = GroupTypes.Original)
+    Private Sub GroupSetting_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles txtName.TextChanged, txtNotes.TextChanged, cbxGroupType.SelectedIndexChanged, chkMaster.CheckedChanged, chkMaster.CheckStateChanged, chkSync.CheckedChanged, cbxControl.SelectedIndexChanged, cbxAutoJoinSearch.SelectedIndexChanged, chkLimitComputersToSearches.CheckedChanged, PriorityComboBox.SelectedIndexChanged, MaintenanceWindowSelector.MaintenanceWindowChanged
         If m_Loading Then Exit Sub
         btnSave.Enabled = True
     End Sub
@@ -64,6 +46,19 @@ Partial Public Class frmGroup
         cbxControl.SelectedIndex = FindInCombo(cbxControl, oldID, If(cbxControl.Items.Count > 0, 0, -1))
         If m_Loading Then Exit Sub
         btnSave.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' Asks the server's database agent to run the group auto-joins now (for this group), instead
+    ''' of at its next pass.
+    ''' </summary>
+    Private Sub RunComputerJoinButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles RunComputerJoinButton.Click
+        If btnSave.Enabled Then
+            MsgBox("Save the group first, so the join uses its current search.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        SendDBAgentCommand(DBAgentCommands.RunGroupAutoJoins, m_GroupID.ToString())
+        MsgBox("The server will run the auto-join of this group shortly.", MsgBoxStyle.Information)
     End Sub
 
 #End Region

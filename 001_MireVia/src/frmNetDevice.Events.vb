@@ -53,6 +53,13 @@ Partial Public Class frmNetDevice
 
 #Region "SNMP walk tree, printer list, split bars"
 
+    ''' <summary>
+    ''' The date picker counts only while "results since" is ticked.
+    ''' </summary>
+    Private Sub chkSnmpWalkResultsSince_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkSnmpWalkResultsSince.CheckedChanged
+        dtpSnmpWalkFromDate.Enabled = chkSnmpWalkResultsSince.Checked
+    End Sub
+
     Private Sub btnSnmpWalkExpandAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSnmpWalkExpandAll.Click
         tvMIBWalkTree.ExpandAll()
     End Sub
@@ -73,10 +80,11 @@ Partial Public Class frmNetDevice
     End Sub
 
     ''' <summary>
-    ''' The bar of a split container shows while the mouse is over it.
+    ''' Highlight the bar of a split container while hovered so the resize handle is visible (as
+    ''' the splitters of the other windows do).
     ''' </summary>
     Private Sub SplitContainer_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles scMainTab.MouseEnter, scPrinterDetails.MouseEnter, scSMNPExplorerContainer.MouseEnter, scStorageDetailGraphs.MouseEnter, scStorageDetails.MouseEnter, scStorageDetailsBottom.MouseEnter
-        CType(sender, SplitContainer).BackColor = SystemColors.ControlDark
+        CType(sender, SplitContainer).BackColor = SystemColors.Highlight
     End Sub
 
     Private Sub SplitContainer_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles scMainTab.MouseLeave, scPrinterDetails.MouseLeave, scSMNPExplorerContainer.MouseLeave, scStorageDetailGraphs.MouseLeave, scStorageDetails.MouseLeave, scStorageDetailsBottom.MouseLeave

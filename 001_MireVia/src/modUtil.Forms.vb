@@ -183,4 +183,21 @@ Partial Module modUtil
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Downloads an image (message and question pictures); Nothing when it cannot be read.
+    ''' </summary>
+    Public Function LoadImageFromUrl(url As String) As Image
+        If String.IsNullOrWhiteSpace(url) Then Return Nothing
+        Try
+            Using client As New Net.WebClient()
+                Using ms As New IO.MemoryStream(client.DownloadData(url))
+                    Return New Bitmap(Image.FromStream(ms))
+                End Using
+            End Using
+        Catch ex As Exception
+            LogEvent("LoadImageFromUrl " & url & ": " & ex.Message)
+            Return Nothing
+        End Try
+    End Function
+
 End Module

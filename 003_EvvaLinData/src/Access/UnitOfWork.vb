@@ -323,6 +323,12 @@ Namespace Access
             End Get
         End Property
 
+        Public ReadOnly Property HotfixHistory As Global.EvvaLin.Data.Interfaces.IRepository(Of HotfixHistory) Implements IUnitOfWork.HotfixHistory
+            Get
+                Return Repository(Of HotfixHistory)()
+            End Get
+        End Property
+
         Public Sub Dispose() Implements IDisposable.Dispose
             _context.Dispose()
         End Sub

@@ -86,7 +86,7 @@ Namespace EvvaLin.Interfaces
     ''' </summary>
     Public Interface IClient
         Inherits IPlugin
-        Function GetClients() As System.Collections.ArrayList
+        Function GetClients() As ClientInfo()
         Sub UpdateClient(client As ClientInfo)
         Sub UpdateLocation(location As LocationInfo)
         Sub DeleteLocation(location As LocationInfo)
@@ -94,7 +94,7 @@ Namespace EvvaLin.Interfaces
 
     Public Interface IContact
         Inherits IPlugin
-        Function GetContacts() As System.Collections.ArrayList
+        Function GetContacts() As ContactInfo()
         Sub UpdateContact(contact As ContactInfo)
     End Interface
 
@@ -140,6 +140,7 @@ Namespace EvvaLin.Interfaces
     ''' </summary>
     Public Interface IControlCommand
         Inherits IPlugin
+        ReadOnly Property CommandNumber As Integer
         Function ProcessCommand(command As String, computerId As Integer, commandId As Integer, parameter1 As String, parameter2 As String, parameter3 As String, parameter4 As String, window As Form) As String
     End Interface
 
@@ -208,6 +209,8 @@ Namespace EvvaLin.Interfaces
         Inherits IPlugin
         ReadOnly Property Keyword As String
         Sub UrlLaunched(parameters As String())
+        ' URL handlers end with Decommission (IPlugin's own end is spelt Decommision)
+        Sub Decommission()
     End Interface
 
     ''' <summary>

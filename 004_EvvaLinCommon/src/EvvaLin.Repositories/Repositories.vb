@@ -245,6 +245,13 @@ Namespace EvvaLin.Repositories
         Function PatchAsync(id As String, options As RepositoryPatchOptions, Optional cancellationToken As CancellationToken = Nothing) As Task
         Function DeleteAsync(id As String, Optional options As RepositoryDeleteOptions = Nothing, Optional cancellationToken As CancellationToken = Nothing) As Task
     End Interface
+
+    ''' <summary>
+    ''' The repository of groups (the IoC container hands it to the group commands).
+    ''' </summary>
+    Public Interface IGroupRepository
+        Inherits IRepository(Of Global.EvvaLin.Models.Group)
+    End Interface
 End Namespace
 
 Namespace EvvaLin.Repositories.Interfaces

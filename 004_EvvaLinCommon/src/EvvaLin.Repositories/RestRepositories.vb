@@ -154,6 +154,7 @@ Namespace EvvaLin.Repositories.REST
 
     Public Class GroupRepository
         Inherits RestRepository(Of Group)
+        Implements IGroupRepository
         Public Sub New(httpClient As IHttpClient)
             MyBase.New(httpClient)
         End Sub

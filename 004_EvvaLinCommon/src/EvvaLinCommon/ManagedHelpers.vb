@@ -89,6 +89,16 @@ Namespace EvvaLinCommon
             Return GetDisplayTextAttribute(DirectCast(CObj(value), [Enum]))
         End Function
     End Class
+
+    ''' <summary>
+    ''' The same as AttributeHelpers.GetDisplayTextAttribute, called on the enum value itself.
+    ''' </summary>
+    Public Module AttributeExtensions
+        <Runtime.CompilerServices.Extension>
+        Public Function GetDisplayTextAttribute(value As [Enum]) As String
+            Return AttributeHelpers.GetDisplayTextAttribute(value)
+        End Function
+    End Module
 End Namespace
 
 Namespace EvvaLinCommon.ManagedEnums

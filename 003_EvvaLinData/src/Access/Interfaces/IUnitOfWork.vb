@@ -60,6 +60,10 @@ Namespace Access.Interfaces
         ReadOnly Property Hotfixes As Global.EvvaLin.Data.Interfaces.IRepository(Of Hotfix)
         ReadOnly Property HotfixData As Global.EvvaLin.Data.Interfaces.IRepository(Of HotfixData)
         ReadOnly Property PatchingHistory As Global.EvvaLin.Data.Interfaces.IRepository(Of HotfixHistory)
+        ''' <summary>
+        ''' The same patch job history as PatchingHistory (callers use both names).
+        ''' </summary>
+        ReadOnly Property HotfixHistory As Global.EvvaLin.Data.Interfaces.IRepository(Of HotfixHistory)
         ReadOnly Property InventoryNetworkCards As Global.EvvaLin.Data.Interfaces.IRepository(Of InventoryNetworkCard)
     End Interface
 
