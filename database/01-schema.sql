@@ -257,6 +257,39 @@ CREATE TABLE IF NOT EXISTS `patchfilteritems` (
   PRIMARY KEY (`ID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
+-- The update categories approval policies approve, ignore or deny (ApprovalPolicyCategory).
+CREATE TABLE IF NOT EXISTS `approvalpolicycategories` (
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `CategoryName` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`Id`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- The CVSS details the patch manager's CVSS modal lists (PatchCVSSInfo, ThirdPartyCvssInfo).
+CREATE TABLE IF NOT EXISTS `patchcvssinfo` (
+  `KbID` VARCHAR(64) NOT NULL,
+  `OS` VARCHAR(128) NOT NULL,
+  `CVEID` VARCHAR(64) NOT NULL,
+  `BulletinID` VARCHAR(64) NOT NULL DEFAULT '',
+  `CVSSScore` DOUBLE NOT NULL DEFAULT 0,
+  `SeverityText` VARCHAR(64) NOT NULL DEFAULT '',
+  `Description` TEXT NULL,
+  `PublishDate` VARCHAR(64) NOT NULL DEFAULT '',
+  `LastUpdate` VARCHAR(64) NOT NULL DEFAULT '',
+  PRIMARY KEY (`KbID`, `OS`, `CVEID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+CREATE TABLE IF NOT EXISTS `thirdpartycvssinfo` (
+  `LTProductKey` VARCHAR(128) NOT NULL,
+  `CVEID` VARCHAR(64) NOT NULL,
+  `StartVersion` VARCHAR(64) NOT NULL DEFAULT '',
+  `EndVersion` VARCHAR(64) NOT NULL DEFAULT '',
+  `CVSSScore` DOUBLE NOT NULL DEFAULT 0,
+  `Description` TEXT NULL,
+  `PublishDate` VARCHAR(64) NOT NULL DEFAULT '',
+  `LastUpdate` VARCHAR(64) NOT NULL DEFAULT '',
+  PRIMARY KEY (`LTProductKey`, `CVEID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
 -- approvalpolicies: 001_MireVia/src/ViewModels/PatchManagerViewModel.vb (R, 4 SQL refs in 3 files)
 CREATE TABLE IF NOT EXISTS `approvalpolicies` (
   `ID` INT NOT NULL AUTO_INCREMENT,
@@ -302,10 +335,12 @@ CREATE TABLE IF NOT EXISTS `authlinkedaccounts` (
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- authpendingusers: 001_MireVia/src/SSO/Helpers/DatabaseAccess.vb (R/W, 7 SQL refs in 1 files)
+-- Column order as the INSERTs without a column list give it: (UserId, ServiceId, NULL); a NULL
+-- invitation time counts as pending.
 CREATE TABLE IF NOT EXISTS `authpendingusers` (
-  `LastInvitationSubmission` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `UserId` INT NOT NULL DEFAULT 0,
   `ServiceId` INT NOT NULL DEFAULT 0,
-  `UserId` INT NOT NULL DEFAULT 0
+  `LastInvitationSubmission` DATETIME NULL
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- authservices: 001_MireVia/src/SSO/Helpers/DatabaseAccess.vb (R/W, 4 SQL refs in 1 files)
@@ -485,6 +520,8 @@ CREATE TABLE IF NOT EXISTS `clients` (
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- commands: 001_MireVia/src/frmRegEdit.vb (R/W, 29 SQL refs in 15 files)
+-- DateUpdated: when the command last changed (set on insert and on each status/output update);
+-- the computer screen's Commands tile orders by it.
 CREATE TABLE IF NOT EXISTS `commands` (
   `cmdid` INT NOT NULL AUTO_INCREMENT,
   `Command` INT NOT NULL DEFAULT 0,
@@ -494,6 +531,7 @@ CREATE TABLE IF NOT EXISTS `commands` (
   `output` TEXT NULL,
   `Parameters` TEXT NULL,
   `Status` INT NOT NULL DEFAULT 0,
+  `DateUpdated` DATETIME NOT NULL DEFAULT CURRENT_TIMESTAMP ON UPDATE CURRENT_TIMESTAMP,
   PRIMARY KEY (`cmdid`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
@@ -610,6 +648,8 @@ CREATE TABLE IF NOT EXISTS `computerroledefinitions` (
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- computers: 001_MireVia/src/ucClientSummary.vb (R/W, 250 SQL refs in 113 files, EF Computer)
+-- Keyed on ComputerID, not AUTO_INCREMENT: every INSERT gives the id (the agent's, or the retired
+-- row's in ControlCenterDAL.RestoreRetiredAsset).
 CREATE TABLE IF NOT EXISTS `computers` (
   `Address` VARCHAR(255) NOT NULL DEFAULT '',
   `Assetdate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
@@ -692,7 +732,8 @@ CREATE TABLE IF NOT EXISTS `computers` (
   `VirusDefs` VARCHAR(255) NOT NULL DEFAULT '',
   `VirusScanner` VARCHAR(255) NOT NULL DEFAULT '',
   `WinDir` VARCHAR(255) NOT NULL DEFAULT '',
-  `WindowsUpdate` VARCHAR(255) NOT NULL DEFAULT ''
+  `WindowsUpdate` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ComputerID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- config: 001_MireVia/src/Commands/Computer/RemoteAgent/ForceRemoteAgentUpdateCommand.vb (R/W, 35 SQL refs in 13 files, EF Config)
@@ -1542,7 +1583,7 @@ CREATE TABLE IF NOT EXISTS `hotfix` (
   `stage` INT NOT NULL DEFAULT 0,
   `Success` INT NOT NULL DEFAULT 0,
   `version` VARCHAR(255) NOT NULL DEFAULT '',
-  PRIMARY KEY (`HotFixID`)
+  PRIMARY KEY (`ComputerID`, `HotFixID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- hotfixcompliancedata: 001_MireVia/src/PatchManagerDevicesListSource.vb (R, 2 SQL refs in 1 files)
@@ -1710,6 +1751,20 @@ CREATE TABLE IF NOT EXISTS `informationbase` (
   `SubCategory` INT NOT NULL DEFAULT 0,
   `Title` VARCHAR(255) NOT NULL DEFAULT '',
   `Views` VARCHAR(255) NOT NULL DEFAULT ''
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- internalcommands: 001_MireVia/src/MessagingService/InternalCommands/InternalCommandDispatcher.vb (W): the
+-- internal command messages of the bus, read by the server (Status 0 new; the server sets it when done)
+CREATE TABLE IF NOT EXISTS `internalcommands` (
+  `ID` INT NOT NULL AUTO_INCREMENT,
+  `InternalCommandID` INT NOT NULL DEFAULT 0,
+  `CommandName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Data` LONGTEXT NULL,
+  `Tags` TEXT NULL,
+  `UserID` INT NOT NULL DEFAULT 0,
+  `DateAdded` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Status` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- inv_bios: 001_MireVia/src/frmOutput.23.vb (R, 2 SQL refs in 2 files, EF InventoryBios)
@@ -2116,6 +2171,19 @@ CREATE TABLE IF NOT EXISTS `maintenancemode` (
   `UserID` INT NOT NULL DEFAULT 0
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
+-- maintenancemodequeue: 003_EvvaLinData/src/Access/Models/PatchPolicies.vb (EF ComputerMaintenanceQueue): maintenance windows queued for a device
+CREATE TABLE IF NOT EXISTS `maintenancemodequeue` (
+  `QueueID` INT NOT NULL AUTO_INCREMENT,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `TimeStart` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Duration` INT NOT NULL DEFAULT 0,
+  `Mode` INT NOT NULL DEFAULT 0,
+  `Comments` TEXT NULL,
+  `UserID` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`QueueID`),
+  KEY `ComputerID` (`ComputerID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
 -- maintenancewindow: 001_MireVia/src/modMaintenanceWindows.vb (R/W, 9 SQL refs in 3 files)
 CREATE TABLE IF NOT EXISTS `maintenancewindow` (
   `Comment` TEXT NULL,
@@ -2203,12 +2271,50 @@ CREATE TABLE IF NOT EXISTS `mobilerunningconfig` (
   `NagInterval` INT NOT NULL DEFAULT 0
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
--- msg_messages: 001_MireVia/src/frmScripts.3.vb (R, 2 SQL refs in 2 files)
+-- msg_messages: 001_MireVia/src/modMessage.vb (R/W, also frmScripts.3.vb, ucScriptManager.3.vb): messages sent to computers
 CREATE TABLE IF NOT EXISTS `msg_messages` (
   `MessageID` INT NOT NULL AUTO_INCREMENT,
   `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Subject` VARCHAR(255) NOT NULL DEFAULT '',
+  `From` VARCHAR(255) NOT NULL DEFAULT '',
+  `Body` LONGTEXT NULL,
+  `ImageUrl` VARCHAR(255) NOT NULL DEFAULT '',
   `ScriptID` INT NOT NULL DEFAULT 0,
+  `Parameters` TEXT NULL,
+  `Urgent` INT NOT NULL DEFAULT 0,
+  `RootOnly` INT NOT NULL DEFAULT 0,
+  `StartTime` DATETIME NULL,
+  `EndTime` DATETIME NULL,
   PRIMARY KEY (`MessageID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- msg_questions: 001_MireVia/src/modMessage.vb (R/W): the questions of a message (Type: modEnums.QuestionType)
+CREATE TABLE IF NOT EXISTS `msg_questions` (
+  `QuestionID` INT NOT NULL AUTO_INCREMENT,
+  `MessageID` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Body` TEXT NULL,
+  `ImageUrl` VARCHAR(255) NOT NULL DEFAULT '',
+  `Type` INT NOT NULL DEFAULT 0,
+  `TypeData` TEXT NULL,
+  PRIMARY KEY (`QuestionID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- msg_responses: 001_MireVia/src/modMessage.vb (R/W): one row per computer a message went to,
+-- filled in by the agent (Status 0 waiting, 1 answered, 2 viewed)
+CREATE TABLE IF NOT EXISTS `msg_responses` (
+  `ResponseID` INT NOT NULL AUTO_INCREMENT,
+  `MessageID` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `UserName` VARCHAR(255) NOT NULL DEFAULT '',
+  `TimeReceived` DATETIME NULL,
+  `Status` INT NOT NULL DEFAULT 0,
+  `Answer1` TEXT NULL,
+  `Answer2` TEXT NULL,
+  `Answer3` TEXT NULL,
+  `Answer4` TEXT NULL,
+  `Answer5` TEXT NULL,
+  PRIMARY KEY (`ResponseID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- networkdevices: 001_MireVia/src/frmScripts.4.vb (R/W, 48 SQL refs in 33 files)
@@ -2480,14 +2586,18 @@ CREATE TABLE IF NOT EXISTS `probecollectiontemplates` (
   PRIMARY KEY (`Id`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
--- probecommands: 001_MireVia/src/frmOutput.23.vb (R/W, 4 SQL refs in 4 files)
+-- probecommands: 001_MireVia/src/frmOutput.23.vb (R/W, 4 SQL refs in 4 files, EF ProbeCommand): modCommands.SendProbeCommand
+-- inserts a row and polls it by its LAST_INSERT_ID(); the probe writes Status and Output back.
 CREATE TABLE IF NOT EXISTS `probecommands` (
-  `CmdId` INT NOT NULL DEFAULT 0,
+  `CmdId` INT NOT NULL AUTO_INCREMENT,
   `Command` INT NOT NULL DEFAULT 0,
-  `DateUpdated` VARCHAR(255) NOT NULL DEFAULT '',
-  `Parameters` INT NOT NULL DEFAULT 0,
+  `DateUpdated` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Parameters` TEXT NULL,
   `ProbeId` INT NOT NULL DEFAULT 0,
-  `Status` INT NOT NULL DEFAULT 0
+  `Status` INT NOT NULL DEFAULT 0,
+  `FastTalk` INT NOT NULL DEFAULT 0,
+  `Output` TEXT NULL,
+  PRIMARY KEY (`CmdId`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- probeconfig: 001_MireVia/src/frmProbeSetupWizard.vb (R/W, 13 SQL refs in 9 files)
@@ -3477,6 +3587,26 @@ CREATE TABLE IF NOT EXISTS `timeslips` (
   `TicketID` INT NOT NULL DEFAULT 0,
   `UserID` INT NOT NULL DEFAULT 0,
   PRIMARY KEY (`TimeSlipID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- traymenus: 001_MireVia/src/modMenus.vb (R/W): the agent tray menus templates put on the tray icon
+-- (Action: EXE, SVCEXE, URL, SCRIPT, MESSAGE or MENU)
+CREATE TABLE IF NOT EXISTS `traymenus` (
+  `MenuID` INT NOT NULL AUTO_INCREMENT,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Description` VARCHAR(255) NOT NULL DEFAULT '',
+  `Text` VARCHAR(255) NOT NULL DEFAULT '',
+  `ImageURL` VARCHAR(255) NOT NULL DEFAULT '',
+  `Action` VARCHAR(255) NOT NULL DEFAULT '',
+  `URLorEXE` VARCHAR(255) NOT NULL DEFAULT '',
+  `Parameters` TEXT NULL,
+  `RootOnly` INT NOT NULL DEFAULT 0,
+  `ScriptID` INT NOT NULL DEFAULT 0,
+  `MsgTitle` VARCHAR(255) NOT NULL DEFAULT '',
+  `MsgBody` LONGTEXT NULL,
+  `MsgWidth` INT NOT NULL DEFAULT 50,
+  `MsgHeight` INT NOT NULL DEFAULT 50,
+  PRIMARY KEY (`MenuID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- userclasspluginpermissions: 004 EvvaLinCommon.PermissionRepository (requested by A): a user

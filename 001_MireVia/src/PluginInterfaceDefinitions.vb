@@ -98,7 +98,7 @@ Public Class PluginInterfaceFunctionKeyProvider
 End Class
 Public Class PluginInterfaceMonitorKeyProvider
     Implements IPluginInterfaceKeyProvider(Of Integer)
-    Public Monitor As IMonitor 'EvvaLin.Interfaces.IMonitor
+    Public Monitor As IControlMonitor 'EvvaLin.Interfaces.IMonitor
     Public ReadOnly Property Key As Integer Implements IPluginInterfaceKeyProvider(Of Integer).Key
         Get
             Return Me.Monitor.MonitorNumber
@@ -106,7 +106,7 @@ Public Class PluginInterfaceMonitorKeyProvider
     End Property
     Public WriteOnly Property Instance As Object Implements IPluginInterfaceKeyProvider(Of Integer).Instance
         Set(value As Object)
-            Me.Monitor = CType(value, IMonitor)
+            Me.Monitor = CType(value, IControlMonitor)
         End Set
     End Property
 End Class

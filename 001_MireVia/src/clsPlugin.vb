@@ -623,6 +623,7 @@ Public Class clsPlugin
             IPlugins = New ArrayList
             BackupPlugins = New ArrayList
             CustomPermissionPlugins = New Hashtable
+            InitControlCenterItems()
             Plugins = ""
 
             Reports = Nothing
@@ -738,6 +739,7 @@ Public Class clsPlugin
                             End If
                         End If
                     Next PluginType
+                    LoadControlCenterItems(testPlugin, strFileName, PluginGUIDs, CInt(PluginsToLoad(strFileName)))
                 Catch ex As Reflection.ReflectionTypeLoadException
                     LogEvent("Plugin Type Load Error: " & strFileName & " " & ex.Message)
                     If (ex.InnerException IsNot Nothing) Then

@@ -905,7 +905,7 @@ Friend Class clsPluginHost
 
         If callerAssembly.GetName().Name = Reflection.Assembly.GetExecutingAssembly.GetName.Name Then Return Guid.Empty.ToString()
 
-        For Each plugin In objPlugin.IPlugins()
+        For Each plugin In objPlugin.IPlugins
             If Not plugin.GetType().Assembly.GetName().Name = callerAssembly.GetName().Name Then Continue For
             sourceIdentifier = plugin.GetType().Assembly.GetName.Name
             Exit For

@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Handlers of the monitor window that were missing: a changed field turns Close into Save (or
-''' Add), the client / location / computer lists follow each other, and the SNMP bandwidth and
-''' data collection options enable what they use.
+''' Add), the check type shows its settings page, the history entry its details, the SNMP and
+''' performance lists and the client / location / computer lists follow each other, and the SNMP
+''' bandwidth and data collection options enable what they use.
 ''' </summary>
 Partial Public Class frmAgents
     Inherits System.Windows.Forms.Form
@@ -23,6 +24,23 @@ Partial Public Class frmAgents
         If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Add_Edit_Delete_Monitors) Then Exit Sub
         btnAddSaveClose.Enabled = True
         btnAddSaveClose.Text = If(m_AgentID > 0, "Save", "Add")
+    End Sub
+
+    ''' <summary>
+    ''' The selected history entry shows in full (each column's name and value) in the text box
+    ''' below the list.
+    ''' </summary>
+    Private Sub objListView_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles objListView.SelectedIndexChanged
+        If objListView.SelectedItems.Count = 0 Then
+            txtDescription.Text = ""
+            Exit Sub
+        End If
+        Dim item As ListViewItem = objListView.SelectedItems(0)
+        Dim lines As New List(Of String)
+        For i As Integer = 0 To Math.Min(item.SubItems.Count, objListView.Columns.Count) - 1
+            lines.Add(objListView.Columns(i).Text & ": " & item.SubItems(i).Text)
+        Next
+        txtDescription.Text = String.Join(vbCrLf, lines)
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click

@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Handlers of the internal monitor window that were missing: hiding the monitor from the
-''' overview, resetting and refreshing it, and taking entries off its disable lists.
+''' overview, resetting and refreshing it, the details of a history entry, and taking entries
+''' off its disable lists.
 ''' </summary>
 Partial Public Class frmDAgents
     Inherits System.Windows.Forms.Form
@@ -37,6 +38,23 @@ Partial Public Class frmDAgents
 
     Private Sub btnRefresh_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRefresh.Click
         If m_AgentID > 0 Then LoadData(m_AgentID)
+    End Sub
+
+    ''' <summary>
+    ''' The selected history entry shows in full (each column's name and value) in the text box
+    ''' below the list.
+    ''' </summary>
+    Private Sub lstHistory_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lstHistory.SelectedIndexChanged
+        If lstHistory.SelectedItems.Count = 0 Then
+            txtDescription.Text = ""
+            Exit Sub
+        End If
+        Dim item As ListViewItem = lstHistory.SelectedItems(0)
+        Dim lines As New List(Of String)
+        For i As Integer = 0 To Math.Min(item.SubItems.Count, lstHistory.Columns.Count) - 1
+            lines.Add(lstHistory.Columns(i).Text & ": " & item.SubItems(i).Text)
+        Next
+        txtDescription.Text = String.Join(vbCrLf, lines)
     End Sub
 
     ''' <summary>

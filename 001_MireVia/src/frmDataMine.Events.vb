@@ -13,6 +13,54 @@ Partial Public Class frmDataMine
     End Sub
 
     ''' <summary>
+    ''' The heading row (Tag "HEADER|" and the category) of the selected row of the keyword
+    ''' results, or Nothing.
+    ''' </summary>
+    Private Function SelectedResultHeading() As ListViewItem
+        If lvMain.SelectedItems.Count = 0 Then Return Nothing
+        For i As Integer = lvMain.SelectedItems(0).Index To 0 Step -1
+            Dim item As ListViewItem = lvMain.Items(i)
+            If item.Tag IsNot Nothing AndAlso item.Tag.ToString.StartsWith(psHeaderTag) Then Return item
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Shows the previous or next page of the selected row's category (its page counter, as
+    ''' psFillArea reads it), below its heading.
+    ''' </summary>
+    Private Sub ChangeResultPage(ByVal steps As Integer)
+        Try
+            Dim heading As ListViewItem = SelectedResultHeading()
+            If heading Is Nothing Then Exit Sub
+            Dim category As String = heading.Tag.ToString.Substring(psHeaderTag.Length)
+            Select Case category
+                Case "CONTACTS" : If g_ContactsPage + steps < 1 Then Exit Sub Else g_ContactsPage += steps
+                Case "CLIENTS" : If g_ClientsPage + steps < 1 Then Exit Sub Else g_ClientsPage += steps
+                Case "TICKETS" : If g_TicketsPage + steps < 1 Then Exit Sub Else g_TicketsPage += steps
+                Case "COMPUTERS", "COMPUTERS FAST" : If g_ComputersPage + steps < 1 Then Exit Sub Else g_ComputersPage += steps
+                Case "LOCATIONS" : If g_LocationsPage + steps < 1 Then Exit Sub Else g_LocationsPage += steps
+                Case "PRODUCT KEYS" : If g_ProductKeysPage + steps < 1 Then Exit Sub Else g_ProductKeysPage += steps
+                Case "PASSWORDS" : If g_PasswordsPage + steps < 1 Then Exit Sub Else g_PasswordsPage += steps
+                Case "NETWORK DEVICES" : If g_NetworkDevicesPage + steps < 1 Then Exit Sub Else g_NetworkDevicesPage += steps
+                Case Else : Exit Sub
+            End Select
+            ' The keyword is prepared as psSearch prepares it.
+            psFillArea(heading.Index, category, Trim(txtKeyword.Text).Replace("'", "''"))
+        Catch ex As Exception
+            LogEvent("Error at 'frmDataMine -> ChangeResultPage'.  Message: " & ex.Message)
+        End Try
+    End Sub
+
+    Private Sub MenuItem4_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItem4.Click
+        ChangeResultPage(-1)
+    End Sub
+
+    Private Sub MenuItem13_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItem13.Click
+        ChangeResultPage(1)
+    End Sub
+
+    ''' <summary>
     ''' Shows the SQL that the advanced search runs for the rows of the search table.
     ''' </summary>
     Private Sub cmdSQL_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdSQL.Click

@@ -1,4 +1,5 @@
-' The SNMP MIB table the probe screens share (g_GlobalMIBDataTable).
+' The SNMP MIB table the probe screens share (g_GlobalMIBDataTable), and the key handler of the
+' messaging window.
 Partial Public Class frmMain
 
     ''' <summary>
@@ -15,6 +16,11 @@ Partial Public Class frmMain
         Catch ex As Exception
             LogEvent("Error at 'frmMain.vb -> LoadMIBFilesIntoGlobalTable'.  Message: " & ex.Message)
         End Try
+    End Sub
+
+    ' Key handler of the messaging window (menuMain_Messages_Click): Escape closes it.
+    Private Sub rz(ByVal sender As Object, ByVal e As KeyEventArgs)
+        If e.KeyCode = Keys.Escape AndAlso TypeOf sender Is Form Then DirectCast(sender, Form).Close()
     End Sub
 
 End Class

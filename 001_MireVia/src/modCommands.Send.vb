@@ -20,6 +20,12 @@ Partial Module modCommands
             Return False
         End If
 
+        Select Case console
+            Case modConsole.ConsoleCmdTypes.AllComputers : allComputers = True
+            Case modConsole.ConsoleCmdTypes.ClientComputers : allClients = True
+            Case modConsole.ConsoleCmdTypes.LocationComputers : allLocations = True
+        End Select
+
         Dim procedure As String = Nothing
         Dim targetId As Integer = computerId
         If groupId > 0 Then
@@ -42,6 +48,11 @@ Partial Module modCommands
         If procedure IsNot Nothing Then
             q.Query = "call " & procedure & "(@target, @command, @args, @userId);"
             q.Parameters.Add(New QueryParameter("@userId", g_Permissions.User.UserID.ToString()))
+            If Not objdb.ParameterizedNonQuery(q) Then Return False
+            cmdId = 0
+        ElseIf allComputers Then
+            q.Query = "INSERT INTO commands (ComputerID, Command, Parameters, FastTalk, Status) SELECT ComputerID, @command, @args, 0, @status FROM computers;"
+            q.Parameters.Add(New QueryParameter("@status", status.ToString()))
             If Not objdb.ParameterizedNonQuery(q) Then Return False
             cmdId = 0
         Else

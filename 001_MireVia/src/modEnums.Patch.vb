@@ -31,6 +31,21 @@ Partial Public Module modEnums
         Return result
     End Function
 
+    ''' <summary>
+    ''' Bit numbers (CheckBit/ToggleOption) of a reboot policy's masks: Options holds the RAF_ bits,
+    ''' WorkstationSuppressedOptions the RAF_WS_ bits.
+    ''' </summary>
+    Public Enum PatchingOptions
+        RAF_RebootPrior = 0
+        RAF_IgnoreAlerts = 1
+        RAF_IgnoreOtherScripts = 2
+        RAF_ScriptFailsToRunAllowReboot = 3
+        RAF_SetMaintenance = 4
+        RAF_WS_WakeIfSleeping = 0
+        RAF_WS_NoUser = 1
+        RAF_WS_IfNoPresentation = 2
+    End Enum
+
     ''' <summary>What a contact window was opened for.</summary>
     Public Enum ContactLoadModeType
         None = 0

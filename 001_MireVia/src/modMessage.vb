@@ -180,6 +180,13 @@ Module modMessage
     End Function
 
     ''' <summary>
+    ''' A plain text message to the user of a target (the SendMessageCommand of the Control Center).
+    ''' </summary>
+    Friend Sub sendMessage(targetId As Integer, targetType As MessagingService.Constants.TargetTypes, priority As Integer, message As String)
+        Commands.MessagingServiceEnpoints.MessagingServiceEndpoints.SendMessage(targetId, targetType, priority, message)
+    End Sub
+
+    ''' <summary>
     ''' The responses that have come back (answered or viewed); computerId 0 for every computer.
     ''' </summary>
     Friend Function getResponses(messageId As Integer, computerId As Integer) As ArrayList

@@ -200,4 +200,119 @@ Partial Module modUtil
         End Try
     End Function
 
+    ''' <summary>
+    ''' Gives new web portal passwords to one contact (contactId), the contacts of a location
+    ''' (locationId) or of a client (clientId) that have an email address, and queues an email with
+    ''' each password (outgoingemails, which the server sends). The number of contacts done.
+    ''' </summary>
+    Public Function SetWebPasswords(objdb As db, contactId As Integer, locationId As Integer, clientId As Integer) As Integer
+        If objdb Is Nothing Then objdb = objdbfrm
+        Dim q As New EvvaLin.Interfaces.ParameterizedQuery3
+        If contactId > 0 Then
+            q.Query = "SELECT ContactID, FirstName, LastName, Email FROM contacts WHERE ContactID=@id AND Email<>''"
+            q.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", contactId.ToString()))
+        ElseIf locationId > 0 Then
+            q.Query = "SELECT ContactID, FirstName, LastName, Email FROM contacts WHERE LocationID=@id AND Email<>''"
+            q.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", locationId.ToString()))
+        ElseIf clientId > 0 Then
+            q.Query = "SELECT ContactID, FirstName, LastName, Email FROM contacts WHERE ClientID=@id AND Email<>''"
+            q.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", clientId.ToString()))
+        Else
+            Return 0
+        End If
+        Dim ds As DataSet = objdb.ParameterizedQuery(q)
+        If ds Is Nothing OrElse ds.Tables.Count = 0 Then Return 0
+        Dim fromEmail As String = ""
+        If g_Permissions IsNot Nothing AndAlso g_Permissions.User IsNot Nothing Then fromEmail = If(g_Permissions.User.Email, "")
+        Dim done As Integer = 0
+        Const chars As String = "abcdefghjkmnpqrstuvwxyzABCDEFGHJKLMNPQRSTUVWXYZ23456789"
+        Using rng As New Security.Cryptography.RNGCryptoServiceProvider()
+            For Each r As DataRow In ds.Tables(0).Rows
+                Dim bytes(9) As Byte
+                rng.GetBytes(bytes)
+                Dim password As New System.Text.StringBuilder
+                For Each b As Byte In bytes
+                    password.Append(chars(b Mod chars.Length))
+                Next
+                Dim u As New EvvaLin.Interfaces.ParameterizedQuery3 With {
+                    .Query = "UPDATE contacts SET Password=@pw WHERE ContactID=@id; INSERT INTO outgoingemails (`From`, `To`, CC, Subject, Body, DateAdded) VALUES (@from, @to, '', @subject, @body, NOW());"}
+                u.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@pw", password.ToString()))
+                u.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", r("ContactID").ToString()))
+                u.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@from", fromEmail))
+                u.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@to", r("Email").ToString()))
+                u.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@subject", "Your web portal password"))
+                u.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@body", String.Format("Hello {0} {1},{2}{2}your web portal login is {3} with the password {4}", r("FirstName"), r("LastName"), vbCrLf, r("Email"), password)))
+                If objdb.ParameterizedNonQuery(u) Then done += 1
+            Next
+        End Using
+        LogEvent(String.Format("Web passwords set for {0} contact(s).", done))
+        Return done
+    End Function
+
+    ''' <summary>
+    ''' Asks for a .sql file and runs its statements against the database, one after the other
+    ''' (DELIMITER lines change the statement end as in the mysql client). Shows how many ran and
+    ''' failed; the number that ran.
+    ''' </summary>
+    Public Function ImportSQL() As Integer
+        Dim fileName As String = getFile("SQL Files (*.sql)|*.sql|All files (*.*)|*.*")
+        If fileName.Length = 0 OrElse objdbfrm Is Nothing Then Return 0
+        Dim ran As Integer = 0, failed As Integer = 0
+        For Each statement As String In SplitSqlScript(IO.File.ReadAllText(fileName))
+            Try
+                objdbfrm.Connection.ExecuteNonQuery(New EvvaLin.Interfaces.ParameterizedQuery3 With {.Query = statement})
+                ran += 1
+            Catch ex As Exception
+                failed += 1
+                LogEvent("SQL import error: " & ex.Message & " in " & statement, EventLogEntryType.Error)
+            End Try
+        Next
+        LogEvent(String.Format("SQL import {0}: {1} statement(s) run, {2} failed.", fileName, ran, failed))
+        MessageBox.Show(String.Format("{0} statement(s) run, {1} failed.", ran, failed), "Import SQL File", MessageBoxButtons.OK, If(failed > 0, MessageBoxIcon.Warning, MessageBoxIcon.Information))
+        Return ran
+    End Function
+
+    ''' <summary>
+    ''' The statements of a SQL script: split at the delimiter (";" or the one a DELIMITER line
+    ''' sets) outside quotes and comments.
+    ''' </summary>
+    Friend Function SplitSqlScript(script As String) As List(Of String)
+        Dim result As New List(Of String)
+        Dim delimiter As String = ";"
+        Dim current As New System.Text.StringBuilder
+        Dim quote As Char = Nothing
+        For Each rawLine As String In script.Replace(vbCrLf, vbLf).Split(CChar(vbLf))
+            If quote = Nothing AndAlso current.ToString().Trim().Length = 0 AndAlso rawLine.Trim().StartsWith("DELIMITER ", StringComparison.OrdinalIgnoreCase) Then
+                delimiter = rawLine.Trim().Substring(10).Trim()
+                Continue For
+            End If
+            Dim i As Integer = 0
+            While i < rawLine.Length
+                Dim c As Char = rawLine(i)
+                If quote <> Nothing Then
+                    current.Append(c)
+                    If c = "\"c AndAlso i + 1 < rawLine.Length Then
+                        current.Append(rawLine(i + 1)) : i += 1
+                    ElseIf c = quote Then
+                        quote = Nothing
+                    End If
+                ElseIf c = "'"c OrElse c = """"c OrElse c = "`"c Then
+                    quote = c : current.Append(c)
+                ElseIf c = "#"c OrElse (c = "-"c AndAlso i + 2 < rawLine.Length AndAlso rawLine(i + 1) = "-"c AndAlso Char.IsWhiteSpace(rawLine(i + 2))) Then
+                    Exit While
+                ElseIf String.CompareOrdinal(rawLine, i, delimiter, 0, delimiter.Length) = 0 Then
+                    If current.ToString().Trim().Length > 0 Then result.Add(current.ToString().Trim())
+                    current.Clear()
+                    i += delimiter.Length - 1
+                Else
+                    current.Append(c)
+                End If
+                i += 1
+            End While
+            current.Append(vbLf)
+        Next
+        If current.ToString().Trim().Length > 0 Then result.Add(current.ToString().Trim())
+        Return result
+    End Function
+
 End Module

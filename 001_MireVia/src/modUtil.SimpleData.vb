@@ -2,7 +2,7 @@
 ''' Combo box items that carry an id with their text (SimpleDataHolder) and the helpers that
 ''' select and read them.
 ''' </summary>
-Partial Module modUtil
+Public Partial Module modUtil
 
     ''' <summary>
     ''' An id and the text shown for it.

@@ -40,6 +40,7 @@ Namespace DependencyInjection
             Me.For(Of IWindowService)().Use(Of IxbeDor.Services.WindowService.WindowService)().Singleton()
             Me.For(Of IOpenWindow)().Use(Of OpenWindow)().Singleton()
             Me.For(Of ITunnelManager)().Use(Of TunnelManager)().Singleton()
+            Me.For(Of EvvaLin.Repositories.IGroupRepository)().Use(Of EvvaLin.Repositories.REST.GroupRepository)()
 
             ' Data access: ControlCenterDAL (SQL over the back channel) serves a dal, ControlCenterREST
             ' (the server's REST API) a restDal; RestDalPolicy picks by the parameter's name.

@@ -1,10 +1,12 @@
 Namespace MessagingService
     Partial Public Class MessagingService
         ''' <summary>
-        ''' Every bus sends its remote command messages on to the agents.
+        ''' Every bus sends its remote command messages on to the agents and its internal command
+        ''' messages on to the server.
         ''' </summary>
         Public Sub New()
             RemoteCommands.RemoteCommandDispatcher.Attach(Me)
+            InternalCommands.InternalCommandDispatcher.Attach(Me)
         End Sub
     End Class
 End Namespace

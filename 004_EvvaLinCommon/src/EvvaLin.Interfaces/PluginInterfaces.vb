@@ -79,6 +79,7 @@ Namespace EvvaLin.Interfaces
 
     Public Interface iTabs3
         Inherits ITabs2
+        Sub UserClose(userId As Integer)
     End Interface
 
     ''' <summary>

@@ -136,6 +136,8 @@ Namespace EvvaLin.Models
         Inherits BaseModel
         Public Property Id As String
         Public Property Name As String
+        ''' <summary>The group above this one (none for a top group).</summary>
+        Public Property ParentId As Integer?
     End Class
 
     Public Class Group

@@ -146,3 +146,28 @@ Namespace EvvaLin.Controls
         TYPE_OVERRIDE_FAILURE = 2
     End Enum
 End Namespace
+
+Namespace LTServiceCommon
+    ''' <summary>
+    ''' Audit action ids of the script debugger and the report runs (kept below 197, see above).
+    ''' </summary>
+    Public Enum AuditTypes
+        ScriptDebugger = 111
+    End Enum
+
+    Public NotInheritable Class ConnectWiseConstants
+        Private Sub New()
+        End Sub
+
+        Public Enum AuditAction
+            ReportRun = 112
+        End Enum
+    End Class
+End Namespace
+
+''' <summary>
+''' Audit action id of changes to maintenance windows and their frames.
+''' </summary>
+Public Enum LTAuditAreas
+    MaintenanceWindow = 110
+End Enum

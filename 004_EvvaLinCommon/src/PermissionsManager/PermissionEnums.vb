@@ -899,6 +899,13 @@ Namespace EvvaLinCommon
         ''' <summary>
         ''' Audit action ids of adding and editing (see AuditManager).
         ''' </summary>
+        ''' <summary>
+        ''' Audit action ids of deletions (16, as AuditActions.Delete).
+        ''' </summary>
+        Public Enum AuditActionTypes
+            Deleted_Agent = 16
+        End Enum
+
         Public Enum AuditEnums
             Add = 14
             Edit = 15

@@ -23,13 +23,18 @@ Public Class RoutinesTests
         Return cn
     End Function
 
+    ''' <summary>
+    ''' Removes a test's rows. An id given to users, clients or mastergroups moves their
+    ''' AUTO_INCREMENT on, so the ids right after it go to other tests' rows: of those tables only
+    ''' the rows named rt-* go, of usersec only the test user's (baseId).
+    ''' </summary>
     Private Shared Sub Clean(cn As MySqlConnection, baseId As Integer)
         Dim ids As String = String.Join(",", Enumerable.Range(baseId, 10))
-        For Each sql As String In {"DELETE FROM commands WHERE ComputerID IN ({0})", "DELETE FROM usersec WHERE UserID IN ({0})",
-                                   "DELETE FROM users WHERE UserID IN ({0})", "DELETE FROM clients WHERE ClientID IN ({0})",
+        For Each sql As String In {"DELETE FROM commands WHERE ComputerID IN ({0})", "DELETE FROM usersec WHERE UserID = " & baseId,
+                                   "DELETE FROM users WHERE UserID IN ({0}) AND Name LIKE 'rt-%'", "DELETE FROM clients WHERE ClientID IN ({0}) AND Name LIKE 'rt-%'",
                                    "DELETE FROM permissions WHERE PermID IN ({0})", "DELETE FROM computers WHERE ComputerID IN ({0})",
-                                   "DELETE FROM mastergroups WHERE GroupID IN ({0})", "DELETE FROM subgroups WHERE GroupID IN ({0})",
-                                   "DELETE FROM subgroupwchildren WHERE GroupID IN ({0})"}
+                                   "DELETE FROM mastergroups WHERE GroupID IN ({0}) AND Name LIKE 'rt-%'", "DELETE FROM subgroups WHERE ComputerID IN ({0})",
+                                   "DELETE FROM subgroupwchildren WHERE ComputerID IN ({0})"}
             Run(cn, String.Format(sql, ids))
         Next
     End Sub
@@ -42,7 +47,7 @@ Public Class RoutinesTests
             Try
                 ' Group b holds child group b+1; computer b+1 sits in the child, b+2 in the parent,
                 ' b+3 in the parent too but outside the user's usersec rows.
-                Run(cn, "INSERT INTO mastergroups (GroupID, Name, ParentID, Parents, Children) VALUES (@p0, 'P', 0, ',', CONCAT(',', @p1, ',')), (@p1, 'C', @p0, CONCAT(',', @p0, ','), ',')", b, b + 1)
+                Run(cn, "INSERT INTO mastergroups (GroupID, Name, ParentID, Parents, Children) VALUES (@p0, 'rt-P', 0, ',', CONCAT(',', @p1, ',')), (@p1, 'rt-C', @p0, CONCAT(',', @p0, ','), ',')", b, b + 1)
                 Run(cn, "INSERT INTO computers (ComputerID, ClientID, Name) VALUES (@p0, @p3, 'a'), (@p1, @p3, 'b'), (@p2, @p3, 'c')", b + 1, b + 2, b + 3, b)
                 Run(cn, "INSERT INTO usersec (UserID, ClientID, ComputerID) VALUES (@p0, @p0, @p1), (@p0, @p0, @p2)", b, b + 1, b + 2)
                 Run(cn, "CALL sp_FixMasterGroups(@p0, @p1, 0, 0)", b + 1, b + 1)
@@ -67,8 +72,8 @@ Public Class RoutinesTests
             Try
                 ' The user is in classes b and b+1 (users.ClientID). Client b (PermID b) grants 1 to
                 ' class b and 4 to class b+1; client b+1 (PermID b+1) only grants class b+2.
-                Run(cn, "INSERT INTO users (UserID, Name, ClientID) VALUES (@p0, 'usersec-test', CONCAT(@p0, ',', @p1, ','))", b, b + 1)
-                Run(cn, "INSERT INTO clients (ClientID, Name, Permissions) VALUES (@p0, 'x', @p0), (@p1, 'y', @p1)", b, b + 1)
+                Run(cn, "INSERT INTO users (UserID, Name, ClientID) VALUES (@p0, 'rt-usersec', CONCAT(@p0, ',', @p1, ','))", b, b + 1)
+                Run(cn, "INSERT INTO clients (ClientID, Name, Permissions) VALUES (@p0, 'rt-x', @p0), (@p1, 'rt-y', @p1)", b, b + 1)
                 Run(cn, "INSERT INTO permissions (PermID, ClassID, Permission) VALUES (@p0, @p0, 1), (@p0, @p1, 4), (@p1, @p2, 8)", b, b + 1, b + 2)
                 Run(cn, "INSERT INTO computers (ComputerID, ClientID, Name) VALUES (@p0, @p0, 'a'), (@p1, @p0, 'b'), (@p2, @p3, 'c')", b, b + 1, b + 2, b + 1)
                 Run(cn, "INSERT INTO usersec (UserID, ClientID, ComputerID) VALUES (@p0, @p1, @p1)", b, b + 1)
@@ -90,7 +95,7 @@ Public Class RoutinesTests
             Clean(cn, b)
             Try
                 ' b > b+1 > b+2. Computer b+5 is in b+2 only; computer b+6 in b+2 and in b itself.
-                Run(cn, "INSERT INTO mastergroups (GroupID, Name, ParentID, Parents, Children) VALUES (@p0, 'R', 0, ',', CONCAT(',', @p1, ',', @p2, ',')), (@p1, 'M', @p0, CONCAT(',', @p0, ','), CONCAT(',', @p2, ',')), (@p2, 'L', @p1, CONCAT(',', @p0, ',', @p1, ','), ',')", b, b + 1, b + 2)
+                Run(cn, "INSERT INTO mastergroups (GroupID, Name, ParentID, Parents, Children) VALUES (@p0, 'rt-R', 0, ',', CONCAT(',', @p1, ',', @p2, ',')), (@p1, 'rt-M', @p0, CONCAT(',', @p0, ','), CONCAT(',', @p2, ',')), (@p2, 'rt-L', @p1, CONCAT(',', @p0, ',', @p1, ','), ',')", b, b + 1, b + 2)
                 Run(cn, "CALL sp_FixMasterGroups(@p0, @p1, 0, 0)", b + 2, b + 5)
                 Run(cn, "CALL sp_FixMasterGroups(@p0, @p1, 0, 0)", b + 2, b + 6)
                 Run(cn, "CALL sp_FixMasterGroups(@p0, @p1, 0, 0)", b, b + 6)

@@ -58,6 +58,15 @@ Namespace Commands.MessagingServiceEnpoints
         End Sub
 #End Region
 
+#Region "User desktop"
+        ''' <summary>
+        ''' Shows a text message to the user at the target's computers ("message|priority").
+        ''' </summary>
+        Public Shared Sub SendMessage(targetId As Integer, targetType As TargetTypes, priority As Integer, message As String)
+            Send(targetId, targetType, AgentCommand.SendText, message & "|" & priority)
+        End Sub
+#End Region
+
 #Region "Agent"
         Public Shared Sub ForceRemoteUpdate(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.DownloadandInstallLTechAgentUpdate)

@@ -257,6 +257,7 @@ Namespace ComputerScreen.ViewModels
                 If ContextMenuHelper IsNot Nothing Then
                     ContextMenuHelper.UpdateConsoleId(GetConsoleId())
                 End If
+                UpdateComputerUser()
             End Set
         End Property
 

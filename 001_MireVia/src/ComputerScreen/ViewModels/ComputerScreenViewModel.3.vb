@@ -8,13 +8,12 @@ Namespace ComputerScreen.ViewModels
 
         Private Async Function InitializeCustomWorkspacesAsync() As Task
             'Load the custom workspaces
-            CustomWorkspaces.Clear()
-
-            'Other custom workspaces than the default will not be loaded again if they were already loaded since they way initialization works. Make sure to remove them before loading again
-            For Each w As IWorkspace In (From workspace In Workspaces Where workspace.GUID <> CustomWorkspaces.First().GUID).ToList()
+            'Custom workspaces will not be loaded again if they were already loaded since they way initialization works. Make sure to remove them before loading again
+            For Each w As IWorkspace In CustomWorkspaces.ToList()
                 Workspaces.Remove(w)
                 UtilityMethods.TryRemove(_workspaceLookup, w.GUID)
             Next
+            CustomWorkspaces.Clear()
 
             ' The reset runs after the Try block because Visual Basic does not allow Await inside
             ' a Catch; this variable carries the failure out of it.
@@ -117,7 +116,7 @@ Namespace ComputerScreen.ViewModels
             End Using
 
             'Make sure there is not more than one default workspace per user per company
-            Dim defaultCount As Integer = workspaces.Values.Count(Function(w As IWorkspace) w.IsDefault)
+            Dim defaultCount As Integer = workspaces.Values.Where(Function(w As IWorkspace) w.IsDefault).Count()
             ' Workspaces without tiles were never loaded, so a default that has no tiles counts as
             ' none.
             If defaultCount = 0 Then

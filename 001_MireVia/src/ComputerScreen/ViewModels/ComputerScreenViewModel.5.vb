@@ -24,7 +24,7 @@ Namespace ComputerScreen.ViewModels
             ' ever releases a lock this call actually holds.
             Try
                 ' Immediately set the False to fire the overlay visibility
-                Await ChangeWorkspaceAsync(CustomWorkspaces.First(Function(ws) ws.WorkspaceType = WorkspaceTypes.Default), False, True).ConfigureAwait(True)
+                Await ChangeWorkspaceAsync(CustomWorkspaces.First(Function(ws) ws.IsDefault), False, True).ConfigureAwait(True)
 
                 Dim indicatorActivityId = IndicatorService.LogActivityStart(IndicatorService.Activities.ComputerScreenContextSwitch, id.ToString)
                 ' Switching and deleting share this lock, so the shortcut list and
@@ -168,7 +168,7 @@ Namespace ComputerScreen.ViewModels
                             ' A failing legacy plugin is logged so the remaining plugins still get
                             ' OnClose.
                             Try
-                                legacyPluginTile.OnClose(id)
+                                legacyPluginTile.OnClose.Invoke(id)
                             Catch ex As Exception
                                 Dim logMessage = "DeleteContextAsync: " &
                                     "An error occured while closing the legacy plugin named ""{0}"". " &

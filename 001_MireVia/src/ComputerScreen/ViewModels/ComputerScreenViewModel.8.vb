@@ -78,7 +78,7 @@ Partial Public NotInheritable Class ComputerScreenViewModel
                 SetupCustomWorkspaceMenu()
 
                 'Set the CurrentWorkspace property.
-                If CustomWorkspaces.Count(Function(w) w.IsDefault) <> 1 Then Throw New InvalidOperationException("There is not exactly one default workspace for the current user")
+                If CustomWorkspaces.Where(Function(w) w.IsDefault).Count() <> 1 Then Throw New InvalidOperationException("There is not exactly one default workspace for the current user")
                 If CustomWorkspaces.Count = 0 Then Throw New InvalidOperationException("There are no custom workspaces for the current user")
                 ' The Guid is captured before CurrentCustomWorkspace can be replaced below.
                 Dim selectedGuid = CurrentCustomWorkspace.Guid
