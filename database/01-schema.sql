@@ -1085,13 +1085,15 @@ CREATE TABLE IF NOT EXISTS `drives` (
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- eventblacklist: 001_MireVia/src/modCommands.6.vb (R/W, 1 SQL refs in 1 files)
+-- The INSERT IGNORE of modCommands.6.vb leaves an existing equal entry (message cut to 99 chars + "%").
 CREATE TABLE IF NOT EXISTS `eventblacklist` (
   `Category` INT NOT NULL DEFAULT 0,
   `EventID` INT NOT NULL DEFAULT 0,
   `EventType` INT NOT NULL DEFAULT 0,
   `LogName` VARCHAR(255) NOT NULL DEFAULT '',
-  `Message` TEXT NULL,
-  `Source` VARCHAR(255) NOT NULL DEFAULT ''
+  `Message` VARCHAR(255) NOT NULL DEFAULT '',
+  `Source` VARCHAR(255) NOT NULL DEFAULT '',
+  UNIQUE KEY `EventEntry` (`EventID`, `Source`, `LogName`, `EventType`, `Category`, `Message`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- eventlogs: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Normal/LogsNormalDataTileViewModel.vb (R, 7 SQL refs in 4 files, EF EventLog)
@@ -1178,8 +1180,9 @@ CREATE TABLE IF NOT EXISTS `functions` (
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- groupagents: 001_MireVia/src/modExpansion.vb (R/W, 30 SQL refs in 14 files)
+-- AgentID is the group monitor's id: GroupMonitorData.vb inserts without it and reads LAST_INSERT_ID().
 CREATE TABLE IF NOT EXISTS `groupagents` (
-  `AgentID` INT NOT NULL DEFAULT 0,
+  `AgentID` INT NOT NULL AUTO_INCREMENT,
   `AlertAction` INT NOT NULL DEFAULT 0,
   `AlertMessage` TEXT NULL,
   `AlertStyle` INT NOT NULL DEFAULT 0,
@@ -1200,7 +1203,8 @@ CREATE TABLE IF NOT EXISTS `groupagents` (
   `SearchID` INT NOT NULL DEFAULT 0,
   `TicketCategory` INT NOT NULL DEFAULT 0,
   `What` INT NOT NULL DEFAULT 0,
-  `Where` VARCHAR(255) NOT NULL DEFAULT ''
+  `Where` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`AgentID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- groupagentscontrol: 001_MireVia/src/frmAgentsList.vb (R, 8 SQL refs in 6 files)
@@ -1554,7 +1558,9 @@ CREATE TABLE IF NOT EXISTS `h_users` (
   `ID` INT NOT NULL DEFAULT 0,
   `Message` TEXT NULL,
   `Undo` VARCHAR(255) NOT NULL DEFAULT '',
-  `UserID` INT NOT NULL DEFAULT 0
+  `UserID` INT NOT NULL DEFAULT 0,
+  `ObjectGuid` VARCHAR(64) NOT NULL DEFAULT '',
+  `ObjectName` VARCHAR(255) NOT NULL DEFAULT ''
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- heartbeatcomputers: 001_MireVia/src/ComputerScreen/Classes/GeneralComputerInfo.vb (R, 3 SQL refs in 2 files)
@@ -2157,6 +2163,7 @@ CREATE TABLE IF NOT EXISTS `mactable` (
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- maintenancemode: 001_MireVia/src/modMessageParser.vb (R/W, 9 SQL refs in 6 files)
+-- One row per computer: modCommands.6.vb merges a new mode ON DUPLICATE KEY (EF key ComputerID).
 CREATE TABLE IF NOT EXISTS `maintenancemode` (
   `CacheDir` VARCHAR(255) NOT NULL DEFAULT '',
   `ComputerID` INT NOT NULL DEFAULT 0,
@@ -2168,7 +2175,8 @@ CREATE TABLE IF NOT EXISTS `maintenancemode` (
   `ProxyUsername` VARCHAR(255) NOT NULL DEFAULT '',
   `TempDir` VARCHAR(255) NOT NULL DEFAULT '',
   `TimeStart` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `UserID` INT NOT NULL DEFAULT 0
+  `UserID` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ComputerID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- maintenancemodequeue: 003_EvvaLinData/src/Access/Models/PatchPolicies.vb (EF ComputerMaintenanceQueue): maintenance windows queued for a device

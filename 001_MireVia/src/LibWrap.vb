@@ -54,6 +54,9 @@ Public NotInheritable Class LibWrap
         <DllImport("user32.dll")>
         Friend Shared Function GetScrollInfo(hWnd As IntPtr, fnBar As Integer, ByRef lpsi As ScrollInfoStruct) As Boolean
         End Function
+        <DllImport("shell32.dll", CharSet:=CharSet.Auto, SetLastError:=True)>
+        Friend Shared Function ShellExecuteEx(ByRef lpExecInfo As SHELLEXECUTEINFO) As Boolean
+        End Function
         <DllImport("user32.dll")>
         Friend Shared Function SetScrollInfo(hWnd As IntPtr, fnBar As Integer, ByRef lpsi As ScrollInfoStruct, fRedraw As Boolean) As Integer
         End Function
@@ -180,6 +183,34 @@ Public NotInheritable Class LibWrap
         lv.TopItem = lv.Items(info.nPos)
         Return info.nPos
     End Function
+
+    ''' <summary>
+    ''' The position of a window's scroll bar (bar: ScrollBarDirection), through GetScrollInfo.
+    ''' </summary>
+    Public Shared Function GetScrollPos(hWnd As IntPtr, bar As Integer) As Integer
+        Dim info As New ScrollInfoStruct With {.fMask = ScrollInfoMask.SIF_POS}
+        info.cbSize = Marshal.SizeOf(info)
+        If GetScrollInfo(hWnd, bar, info) Then Return info.nPos
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Opens a file with its verb (open, edit, print, properties, openas); elsewhere than Windows
+    ''' the desktop opens it (the verb's own dialogs are Windows'). Not 0 when it was started.
+    ''' </summary>
+    Public Shared Function ShellExecuteEX(ByRef info As SHELLEXECUTEINFO) As Integer
+        If IsWindows Then Return If(Native.ShellExecuteEx(info), 1, 0)
+        Try
+            Dim psi As New ProcessStartInfo(info.lpFile) With {.UseShellExecute = True}
+            If Not String.IsNullOrEmpty(info.lpParameters) Then psi.Arguments = info.lpParameters
+            If Not String.IsNullOrEmpty(info.lpDirectory) Then psi.WorkingDirectory = info.lpDirectory
+            Process.Start(psi)
+            Return 1
+        Catch ex As Exception
+            LogEvent("ShellExecuteEX " & info.lpFile & ": " & ex.Message)
+            Return 0
+        End Try
+    End Function
 End Class
 
 <StructLayout(LayoutKind.Sequential)>
@@ -256,3 +287,26 @@ Public Enum AccessToken
     TOKEN_ADJUST_GROUPS = &H40
     TOKEN_ADJUST_DEFAULT = &H80
 End Enum
+
+
+''' <summary>
+''' The Win32 SHELLEXECUTEINFO that LibWrap.ShellExecuteEX takes.
+''' </summary>
+<StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)>
+Public Structure SHELLEXECUTEINFO
+    Public cbSize As Integer
+    Public fMask As Integer
+    Public hwnd As IntPtr
+    <MarshalAs(UnmanagedType.LPTStr)> Public lpVerb As String
+    <MarshalAs(UnmanagedType.LPTStr)> Public lpFile As String
+    <MarshalAs(UnmanagedType.LPTStr)> Public lpParameters As String
+    <MarshalAs(UnmanagedType.LPTStr)> Public lpDirectory As String
+    Public nShow As Integer
+    Public hInstApp As IntPtr
+    Public lpIDList As IntPtr
+    <MarshalAs(UnmanagedType.LPTStr)> Public lpClass As String
+    Public hkeyClass As IntPtr
+    Public dwHotKey As Integer
+    Public hIcon As IntPtr
+    Public hProcess As IntPtr
+End Structure

@@ -43,6 +43,28 @@ Friend Class clsAuditing
             g_Logger.LogEventHandler("Auditing ", Ex)
         End Try
     End Sub
+    ''' <summary>
+    ''' Audit action on a named object: like AuditAction, plus the object's GUID and name (h_users
+    ''' ObjectGuid, ObjectName). Written on a thread-pool thread.
+    ''' </summary>
+    Friend Sub AuditAction(Msg As String, Action As Integer, ID As Integer, objdb As IDb, Undo As String, objectGuid As String, objectName As String)
+        Try
+            If g_Permissions.User.AuditLevel >= CInt(Actions(Action.ToString)) Then
+                Dim q As New EvvaLin.Interfaces.ParameterizedQuery3 With {
+                    .Query = "INSERT INTO h_users (UserID, Message, ID, AuditAction, `Undo`, ObjectGuid, ObjectName) VALUES (@user, @msg, @id, @action, @undo, @guid, @name);"}
+                q.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@user", g_Permissions.User.UserID.ToString()))
+                q.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@msg", If(Msg, "")))
+                q.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", ID.ToString()))
+                q.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@action", Action.ToString()))
+                q.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@undo", If(Undo, "")))
+                q.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@guid", If(objectGuid, "")))
+                q.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@name", If(objectName, "")))
+                System.Threading.ThreadPool.QueueUserWorkItem(Sub() ObjdbAudit.ParameterizedNonQuery(q))
+            End If
+        Catch Ex As Exception
+            g_Logger.LogEventHandler("Auditing ", Ex)
+        End Try
+    End Sub
     Public Sub WorkerAudit(State As Object)
         Try
             Dim strQuery As String = CStr(State)

@@ -197,4 +197,77 @@ Partial Public Module modEnums
         <Description("10:00 PM")> Ten_PM = 22
         <Description("11:00 PM")> Eleven_PM = 23
     End Enum
+    ''' <summary>What a reboot policy does after patching (policy RebootAction).</summary>
+    Public Enum RebootActions
+        SuppressReboot = 0
+        AfterPatch = 1
+        Scheduled = 2
+        DoNotReboot = 3
+    End Enum
+
+    ''' <summary>The sections of the patch filter panel, in the order they are shown.</summary>
+    Public Enum FilterOptionCategories
+        <Description("Operating Systems")> OperatingSystems = 0
+        <Description("Operating Systems by Product")> OperatingSystemsByProduct = 1
+        <Description("Category")> Category = 2
+        <Description("Manufacturer")> Manufacturer = 3
+        <Description("Severity")> Severity = 4
+        <Description("CVSS")> CVSS = 5
+        <Description("Approval Status")> ApprovalStatuses = 6
+        <Description("Management")> ManagementValues = 7
+        <Description("Patch Stage")> PatchStage = 8
+        <Description("Servers")> Servers = 9
+        <Description("Workstations")> Workstations = 10
+    End Enum
+
+    ''' <summary>
+    ''' The lengths a patch window can have, by the index a policy stores (Duration): the window's
+    ''' hours are DurationOptions(index); the names give the indexes.
+    ''' </summary>
+    Public NotInheritable Class PatchDurations
+        Public Const Zero_Minutes As Integer = 0
+        Public Const Thirty_Minutes As Integer = 1
+        Public Const One_Hour As Integer = 2
+        Public Const Two_Hours As Integer = 3
+        Public Const Three_Hours As Integer = 4
+        Public Const Four_Hours As Integer = 5
+        Public Const Six_Hours As Integer = 6
+        Public Const Eight_Hours As Integer = 7
+        Public Const Twelve_Hours As Integer = 8
+
+        Private Shared ReadOnly Hours() As Double = {0, 0.5, 1, 2, 3, 4, 6, 8, 12}
+
+        ''' <summary>The hours of a duration index; an unknown index counts as no time.</summary>
+        Default Public ReadOnly Property Item(index As Integer) As Double
+            Get
+                If index < 0 OrElse index >= Hours.Length Then Return 0
+                Return Hours(index)
+            End Get
+        End Property
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Hours.Length
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>The duration of a patch window by index (DurationOptions(i) hours, DurationOptions.Zero_Minutes ...).</summary>
+    Public ReadOnly DurationOptions As New PatchDurations
+
+    ''' <summary>The clock time of a StartTime index (today at that hour).</summary>
+    Public Function GetTime(startTime As Integer) As Date
+        Return Date.Today.AddHours(Math.Max(0, Math.Min(23, startTime)))
+    End Function
+
+    ''' <summary>
+    ''' The window titles for a start time, one per duration index: "8:00 PM - 11:00 PM".
+    ''' </summary>
+    Public Function GenerateDurationList(start As Date) As List(Of String)
+        Dim titles As New List(Of String)
+        For i As Integer = 0 To DurationOptions.Count - 1
+            titles.Add(start.ToString("t") & " - " & start.AddHours(DurationOptions(i)).ToString("t"))
+        Next
+        Return titles
+    End Function
 End Module

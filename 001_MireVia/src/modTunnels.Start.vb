@@ -1,4 +1,4 @@
-Partial Module modTunnels
+Public Partial Module modTunnels
 
     ''' <summary>
     ''' Opens (or finds) the tunnel of this console to a computer and returns its name: the agent

@@ -315,4 +315,16 @@ Partial Module modUtil
         Return result
     End Function
 
+    ''' <summary>
+    ''' A message box shown by the main window on its own thread (frmMain.PopUpMessage), for the
+    ''' windows and workers that run elsewhere; without the main window a plain message box.
+    ''' </summary>
+    Public Function PopUpMessage(message As String, title As String, buttons As MessageBoxButtons) As DialogResult
+        If objFrmMain Is Nothing OrElse objFrmMain.IsDisposed Then Return MessageBox.Show(message, title, buttons)
+        If objFrmMain.InvokeRequired Then
+            Return CType(objFrmMain.Invoke(New frmMain.PopUpMessageDelegate(AddressOf objFrmMain.PopUpMessage), message, title, buttons), DialogResult)
+        End If
+        Return objFrmMain.PopUpMessage(message, title, buttons)
+    End Function
+
 End Module

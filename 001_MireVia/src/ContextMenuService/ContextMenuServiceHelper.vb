@@ -26,9 +26,9 @@ Module ContextMenuServiceHelper
         ' All three categories are always present, so callers get empty lists rather than missing
         ' keys even when no plugin matches.
         Dim contextMenuDict As New Dictionary(Of Guid, ICollection(Of IContextMenuItem))
-        contextMenuDict.Add(Constants.ClientContextMenuSecondaryCategory, New List(Of IContextMenuItem))
-        contextMenuDict.Add(Constants.ClientContextMenuTransferCommandCategory, New List(Of IContextMenuItem))
-        contextMenuDict.Add(Constants.ClientContextMenuObjectSettingsCategory, New List(Of IContextMenuItem))
+        contextMenuDict.Add(IxbeDor.Classes.Constants.ClientContextMenuSecondaryCategory, New List(Of IContextMenuItem))
+        contextMenuDict.Add(IxbeDor.Classes.Constants.ClientContextMenuTransferCommandCategory, New List(Of IContextMenuItem))
+        contextMenuDict.Add(IxbeDor.Classes.Constants.ClientContextMenuObjectSettingsCategory, New List(Of IContextMenuItem))
 
         ' Filter by type.
         Dim contextMenuItems As New List(Of IxbeDor.Integrations.Interfaces.IContextMenuItem)
@@ -51,12 +51,12 @@ Module ContextMenuServiceHelper
             If rootItem Is Nothing Then Continue For
 
             Select Case rootItem.ContextMenuCategory
-                Case Constants.ClientContextMenuSecondaryCategory
-                    PopulateContextMenuDict(contextMenuDict, Constants.ClientContextMenuSecondaryCategory, item, contextMenuItems)
-                Case Constants.ClientContextMenuTransferCommandCategory
-                    PopulateContextMenuDict(contextMenuDict, Constants.ClientContextMenuTransferCommandCategory, item, contextMenuItems)
-                Case Constants.ClientContextMenuObjectSettingsCategory
-                    PopulateContextMenuDict(contextMenuDict, Constants.ClientContextMenuObjectSettingsCategory, item, contextMenuItems)
+                Case IxbeDor.Classes.Constants.ClientContextMenuSecondaryCategory
+                    PopulateContextMenuDict(contextMenuDict, IxbeDor.Classes.Constants.ClientContextMenuSecondaryCategory, item, contextMenuItems)
+                Case IxbeDor.Classes.Constants.ClientContextMenuTransferCommandCategory
+                    PopulateContextMenuDict(contextMenuDict, IxbeDor.Classes.Constants.ClientContextMenuTransferCommandCategory, item, contextMenuItems)
+                Case IxbeDor.Classes.Constants.ClientContextMenuObjectSettingsCategory
+                    PopulateContextMenuDict(contextMenuDict, IxbeDor.Classes.Constants.ClientContextMenuObjectSettingsCategory, item, contextMenuItems)
             End Select
         Next
 
@@ -305,7 +305,7 @@ Module ContextMenuServiceHelper
                     parentFolderIdVal = 0
                 End If
                 ' One TargetedObject is built per target id, each carrying the same script id.
-                Dim folder = New ContextMenuItem(scriptNameVal, New RunScriptCommandWrapper(TryCast(CommandHelpers.GetCommand(Constants.RunScriptCommandGuid, Nothing), RunScriptCommand), folderIdVal), targetIds.Select(Function(x) New TargetedObject(x, targetType, folderIdVal)), False)
+                Dim folder = New ContextMenuItem(scriptNameVal, New RunScriptCommandWrapper(TryCast(CommandHelpers.GetCommand(IxbeDor.Classes.Constants.RunScriptCommandGuid, Nothing), RunScriptCommand), folderIdVal), targetIds.Select(Function(x) New TargetedObject(x, targetType, folderIdVal)), False)
                 If folders.ContainsKey(parentFolderIdVal) Then
                     folders(parentFolderIdVal).Children.Add(folder, False)
                 Else
@@ -354,7 +354,7 @@ Module ContextMenuServiceHelper
     Public Function GetDataViewFolderSubMenu(commandParameter As Object, dal As IControlCenterDAL, localizer As ILocalizationService) As IContextMenuItem
         Dim dataviewFolderTitle As String = localizer.GetString("Global", "Dataviews", True)
         Dim dataviewFolderMenu = New ContextMenuItem(dataviewFolderTitle, Nothing, Nothing)
-        Dim openDataviewCommand As IPermissionCommand = CommandHelpers.GetPermissionCommand(Constants.OpenDataviewCommandGuid)
+        Dim openDataviewCommand As IPermissionCommand = CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.OpenDataviewCommandGuid)
 
         ' Without the open command, the titled folder is returned with no children.
         If openDataviewCommand Is Nothing Then
@@ -426,7 +426,7 @@ Module ContextMenuServiceHelper
         ' A Static initializer runs only once, so the command is resolved on the first call and
         ' kept for the module's lifetime. That includes a Nothing result, which makes every later
         ' call return empty.
-        Static custom As CustomCommandCommand = TryCast(CommandServiceSingleton.Instance.GetCommand(Constants.CustomCommandCommandGuid), CustomCommandCommand)
+        Static custom As CustomCommandCommand = TryCast(CommandServiceSingleton.Instance.GetCommand(IxbeDor.Classes.Constants.CustomCommandCommandGuid), CustomCommandCommand)
 
         If custom Is Nothing Then
             Return Enumerable.Empty(Of IContextMenuItem)()
@@ -460,7 +460,7 @@ Module ContextMenuServiceHelper
 
             Select Case targetType
                 Case EvvaLin.Interfaces.ManagedType.Computer, EvvaLin.Interfaces.ManagedType.NetworkDevice
-                    Dim runRedirector = TryCast(CommandHelpers.GetPermissionCommand(Constants.RunRedirectorCommandGuid), RunRedirectorCommand)
+                    Dim runRedirector = TryCast(CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.RunRedirectorCommandGuid), RunRedirectorCommand)
                     Dim redirectorsList As IEnumerable(Of Redirector) = Nothing
 
                     If targetType = EvvaLin.Interfaces.ManagedType.Computer Then

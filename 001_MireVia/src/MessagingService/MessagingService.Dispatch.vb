@@ -5,8 +5,8 @@ Namespace MessagingService
         ''' messages on to the server.
         ''' </summary>
         Public Sub New()
-            RemoteCommands.RemoteCommandDispatcher.Attach(Me)
-            InternalCommands.InternalCommandDispatcher.Attach(Me)
+            RemoteCommands.RemoteCommandMessageManager.Attach(Me)
+            InternalCommands.InternalCommandMessageManager.Attach(Me)
         End Sub
     End Class
 End Namespace

@@ -1622,7 +1622,7 @@ Public Class PatchDashboardPatchesViewModel
     Private Class ComputerItemHolder
         Implements ITargetedObject
 
-        Public Property TargetId As Integer
+        Public Property TargetId As Integer Implements ITargetedObject.TargetId
 
         Public Property TargetType As Constants.TargetTypes Implements ITargetedObject.TargetType
 

@@ -897,15 +897,15 @@ End Namespace
 Namespace EvvaLinCommon
     Partial Public Class PermissionsManager
         ''' <summary>
-        ''' Audit action ids of adding and editing (see AuditManager).
-        ''' </summary>
-        ''' <summary>
         ''' Audit action ids of deletions (16, as AuditActions.Delete).
         ''' </summary>
         Public Enum AuditActionTypes
             Deleted_Agent = 16
         End Enum
 
+        ''' <summary>
+        ''' Audit action ids of adding and editing (see AuditManager).
+        ''' </summary>
         Public Enum AuditEnums
             Add = 14
             Edit = 15

@@ -52,7 +52,7 @@ Public Class LocationDeleteCommand
     ''' <summary>The unique key for this command.</summary>
     Public Overrides ReadOnly Property CommandKey As Guid
         Get
-            Return Constants.LocationDeleteCommandGuid
+            Return IxbeDor.Classes.Constants.LocationDeleteCommandGuid
         End Get
     End Property
 

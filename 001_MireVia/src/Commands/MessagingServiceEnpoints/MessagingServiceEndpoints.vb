@@ -6,7 +6,7 @@ Imports MireVia.MessagingService.RemoteCommands
 Namespace Commands.MessagingServiceEnpoints
     ''' <summary>
     ''' The actions of the command classes on computers: agent commands are published on the
-    ''' message bus as remote command messages (RemoteCommandDispatcher queues them for the agents);
+    ''' message bus as remote command messages (RemoteCommandMessageManager queues them for the agents);
     ''' maintenance mode is written to the maintenancemode table the server reads.
     ''' </summary>
     Public NotInheritable Class MessagingServiceEndpoints

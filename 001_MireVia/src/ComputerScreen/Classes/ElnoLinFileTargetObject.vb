@@ -11,7 +11,7 @@ Namespace ComputerScreen.Classes
         Public Property LastModified As DateTimeOffset
         Public Property Name As String
         Public Property Size As Long
-        Public Property TargetId As Integer
+        Public Property TargetId As Integer Implements ITargetedObject.TargetId
         Public Property TargetType As TargetTypes Implements ITargetedObject.TargetType
 
         Public Sub New()

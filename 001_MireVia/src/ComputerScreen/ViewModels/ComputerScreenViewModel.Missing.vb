@@ -15,7 +15,6 @@ Imports MireVia.ComputerScreen.Controls
 Imports MireVia.ComputerScreen.Interfaces
 Imports MireVia.ComputerScreen.ViewModels.Tiles.Data
 Imports MireVia.MessagingService.Notifications
-Imports MireVia.MessagingService.RemoteCommands
 Imports MireVia.RemoteConnections.Tunnels
 Imports MireVia.RemoteConnections.Tunnels.Controls.ViewModels
 
@@ -126,8 +125,8 @@ Namespace ComputerScreen.ViewModels
             Dim index As Integer
             If Not _selectedUserLookup.TryGetValue(_computerId, index) Then index = If(Users.Count > 0, 0, -1)
             If index >= Users.Count Then index = Users.Count - 1
+            ' The setter also updates GeneralComputerInfo.User and the context menu's console.
             SelectedUserIndex = index
-            UpdateComputerUser()
         End Sub
 
         ''' <summary>
@@ -406,7 +405,7 @@ Namespace ComputerScreen.ViewModels
         Private Sub MaybeSendFasTalk(ByVal info As Classes.GeneralComputerInfo)
             Try
                 If info Is Nothing OrElse info.InFasTalk OrElse Not info.IsOnline Then Return
-                If info.HeartbeatRunning AndAlso Not objConfig.HBForceFasTalk Then Return
+                If info.HeartbeatRunning AndAlso Val(objConfig.HBForceFasTalk) = 0 Then Return
 
                 If CBool(objConfig.Windows("AutoFastTalk")) Then
                     sendCommand(info.ComputerId, 35, "1")
@@ -422,7 +421,8 @@ Namespace ComputerScreen.ViewModels
 
         Private Sub ToggleFasTalkAction(ByVal param As Object)
             If Not g_Permissions.ComputerAccess(ComputerPermissions.SendCommands, _computerId) Then Return
-            MessagingService.Publish(Of IRemoteCommandMessage)(RemoteCommandMessageEncoder.CreateToggleFasTalkRemoteCommandMessage(_computerId, Global.MireVia.MessagingService.Constants.TargetTypes.Computer))
+            ' Command 35 with "1" turns FasTalk on and with "0" off, as in the legacy computer window.
+            sendCommand(_computerId, 35, If(GeneralComputerInfo.InFasTalk, "0", "1"))
         End Sub
 
         Private Sub RunAction(ByVal param As Object)
@@ -431,7 +431,7 @@ Namespace ComputerScreen.ViewModels
             Dim vm As New EditValueModalViewModel(String.Empty)
             DialogService.ShowDialog(Localize("ComputerScreen", "Run"), vm)
             If vm.DialogResult <> IDialogService.DialogResult.OK OrElse String.IsNullOrWhiteSpace(vm.ReturnString) Then Return
-            sendCommand(_computerId, 2, vm.ReturnString, GetConsoleId())
+            sendCommand(_computerId, CInt(ManagedEnums.RemoteCommandIDs.execute), vm.ReturnString, GetConsoleId())
         End Sub
 
         Private Sub EditConfigurationAction(ByVal param As Object)
@@ -674,8 +674,6 @@ Namespace ComputerScreen.ViewModels
                 If message.TargetType <> Global.MireVia.MessagingService.Constants.TargetTypes.Computer Then Return
                 If message.RemoteCommandStatus <> ManagedEnums.RemoteCommandStatus.Completed Then Return
 
-                Dim pending As Object = Nothing
-                _pendingAccountFlagUpdates.TryRemove(message.CommandId, pending)
                 If Await GeneralComputerInfo.UpdateActiveData(0) Then NotifyPropertyChanged("IsComputerConnected")
             Catch ex As Exception
                 Log("HandleRemoteCommandModifiedMessage: {0}", ex.Message)

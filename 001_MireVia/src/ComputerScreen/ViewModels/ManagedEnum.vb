@@ -13,7 +13,7 @@ Namespace ComputerScreen.ViewModels
         ''' TargetId reads and writes the same field as the device id, so both names always refer to
         ''' one stored value.
         ''' </summary>
-        Public Property TargetId As Integer
+        Public Property TargetId As Integer Implements MireVia.Classes.ContextMenuHelper.Interfaces.ITargetedObject.TargetId
             Get
                 Return _DeviceId
             End Get

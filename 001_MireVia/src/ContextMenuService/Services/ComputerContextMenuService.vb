@@ -167,10 +167,10 @@ Public Class ComputerContextMenuService
 
         Return New List(Of IContextMenuItem) From {
             New ContextMenuItem(LocalizationService.GetString("Global", "Open"),
-                                Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerOpenCommandGuid),
+                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerOpenCommandGuid),
                                 computers),
             New ContextMenuItem("Open in New Window",
-                                Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerOpenInNewWindowCommandGuid),
+                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerOpenInNewWindowCommandGuid),
                                 computers)}
 
     End Function
@@ -238,7 +238,7 @@ Public Class ComputerContextMenuService
 
         If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.EditTickets) Then
             secondaryMenuList.Add(New ContextMenuItem(LocalizationService.GetString("Global", "CreateTicket"),
-                                                      Commands.CommandHelpers.GetPermissionCommand(Constants.CreateNewTicketCommandGuid),
+                                                      Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.CreateNewTicketCommandGuid),
                                                       computers))
         End If
 
@@ -252,7 +252,7 @@ Public Class ComputerContextMenuService
 
         ' A plugin failure is logged and does not remove the items already built in this category.
         Try
-            Dim pluginItems = ContextMenuServiceHelper.GetPluginMenuItemsFromCache(IxbeDor.Integrations.Interfaces.IContextMenuItem.Type.Computer, Constants.ClientContextMenuSecondaryCategory, computers)
+            Dim pluginItems = ContextMenuServiceHelper.GetPluginMenuItemsFromCache(IxbeDor.Integrations.Interfaces.IContextMenuItem.Type.Computer, IxbeDor.Classes.Constants.ClientContextMenuSecondaryCategory, computers)
             If pluginItems IsNot Nothing AndAlso pluginItems.Count > 0 Then
                 secondaryMenuList.AddRange(pluginItems)
             End If
@@ -275,7 +275,7 @@ Public Class ComputerContextMenuService
         If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Inventory) Then
             If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Groups) Then
                 transferFileMenuItem.Children.Add(New ContextMenuItem(LocalizationService.GetString("Global", "Group"),
-                                                                      Commands.CommandHelpers.GetPermissionCommand(Constants.SendToGroup),
+                                                                      Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.SendToGroup),
                                                                       computers))
             End If
 
@@ -295,7 +295,7 @@ Public Class ComputerContextMenuService
         End If
 
         Try
-            Dim pluginItems = ContextMenuServiceHelper.GetPluginMenuItemsFromCache(IxbeDor.Integrations.Interfaces.IContextMenuItem.Type.Computer, Constants.ClientContextMenuTransferCommandCategory, computers)
+            Dim pluginItems = ContextMenuServiceHelper.GetPluginMenuItemsFromCache(IxbeDor.Integrations.Interfaces.IContextMenuItem.Type.Computer, IxbeDor.Classes.Constants.ClientContextMenuTransferCommandCategory, computers)
             If pluginItems IsNot Nothing AndAlso pluginItems.Count > 0 Then
                 transferCommandsCategory.AddRange(pluginItems)
             End If
@@ -315,21 +315,21 @@ Public Class ComputerContextMenuService
         Dim objectSettingsCategory As New List(Of IContextMenuItem)
 
         objectSettingsCategory.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "EditConfiguration"),
-                                                       Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerOpenEditConfigWindowCommandGuid),
+                                                       Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerOpenEditConfigWindowCommandGuid),
                                                        computers))
 
         ' MaintenanceModeFolderCommand returns a fresh command for each menu built.
         Dim maintenanceFolder = New ContextMenuItem(LocalizationService.GetString("Global", "MaintenanceMode"), MaintenanceModeFolderCommand, computers)
         maintenanceFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("Global", "Set"),
-                                           Commands.CommandHelpers.GetPermissionCommand(Constants.SetMaintenanceModeCommandGuid),
+                                           Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.SetMaintenanceModeCommandGuid),
                                            computers))
         maintenanceFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("Maintenance", "ClearAll"),
-                                   Commands.CommandHelpers.GetPermissionCommand(Constants.ClearMaintenanceModeCommandGuid),
+                                   Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ClearMaintenanceModeCommandGuid),
                                    computers))
         objectSettingsCategory.Add(maintenanceFolder)
 
         Try
-            Dim pluginItems = ContextMenuServiceHelper.GetPluginMenuItemsFromCache(IxbeDor.Integrations.Interfaces.IContextMenuItem.Type.Computer, Constants.ClientContextMenuObjectSettingsCategory, computers)
+            Dim pluginItems = ContextMenuServiceHelper.GetPluginMenuItemsFromCache(IxbeDor.Integrations.Interfaces.IContextMenuItem.Type.Computer, IxbeDor.Classes.Constants.ClientContextMenuObjectSettingsCategory, computers)
             If pluginItems IsNot Nothing AndAlso pluginItems.Count > 0 Then
                 objectSettingsCategory.AddRange(pluginItems)
             End If
@@ -350,7 +350,7 @@ Public Class ComputerContextMenuService
 
         If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Retire) Then
             objectCommandsCategory.Add(New ContextMenuItem(LocalizationService.GetString("ContextMenu", "Retire"),
-                                                           Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerRetireCommandGuid),
+                                                           Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerRetireCommandGuid),
                                                            computers))
         End If
 
@@ -368,55 +368,55 @@ Public Class ComputerContextMenuService
         inventoryCommandFolder.Children.SuppressCollectionChanged = True
 
         inventoryCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "ResendEverything"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerResendEverythingCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerResendEverythingCommandGuid),
                                                                 computers), False)
 
         inventoryCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "ResendEvents"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerResendEventsCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerResendEventsCommandGuid),
                                                                 computers), False)
 
         inventoryCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "ResendHardware"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerResendHardwareCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerResendHardwareCommandGuid),
                                                                 computers), False)
 
         inventoryCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "ResendPrinters"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerResendPrintersCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerResendPrintersCommandGuid),
                                                                 computers), False)
 
         inventoryCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "ResendProcesses"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerResendProcessesCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerResendProcessesCommandGuid),
                                                                 computers), False)
 
         inventoryCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("RemoteCommand", "ResendPatches"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerResendPatchesCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerResendPatchesCommandGuid),
                                                                 computers), False)
 
         inventoryCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "ResendServices"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerResendServicesCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerResendServicesCommandGuid),
                                                                 computers), False)
 
         inventoryCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "ResendStartupList"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerResendStartupListCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerResendStartupListCommandGuid),
                                                                 computers), False)
 
         inventoryCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "ResendDiskInfo"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerResendDiskInfoCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerResendDiskInfoCommandGuid),
                                                                 computers), False)
 
         inventoryCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "ResendSoftware"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerResendSoftwareCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerResendSoftwareCommandGuid),
                                                                 computers), False)
 
         inventoryCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "ResendSystemInfo"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerResendSystemInfoCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerResendSystemInfoCommandGuid),
                                                                 computers), False)
 
         inventoryCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "ResendNetworkInfo"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerResendNetworkInfoCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerResendNetworkInfoCommandGuid),
                                                                 computers), False)
 
         inventoryCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "UpdateConfig"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerUpdateConfigCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerUpdateConfigCommandGuid),
                                                                 computers), False)
 
         ' The separator is added only together with custom commands, so the folder never ends in a
@@ -449,53 +449,53 @@ Public Class ComputerContextMenuService
         deployPatchesFolder.Children.SuppressCollectionChanged = True
 
         windowsUpdateSettingsFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "DisableUserAccessToWindowsUpdate"),
-                                                                     Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerDisableAccessToWindowsUpdateCommandGuid),
+                                                                     Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerDisableAccessToWindowsUpdateCommandGuid),
                                                                      computers), False)
 
         windowsUpdateSettingsFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "EnableUserAccessToWindowsUpdate"),
-                                                                     Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerEnableAccessToWindowsUpdateCommandGuid),
+                                                                     Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerEnableAccessToWindowsUpdateCommandGuid),
                                                                      computers), False)
 
         windowsUpdateSettingsFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "ForceWindowsUpdateToRun"),
-                                                                     Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerForceWindowsUpdateToRunCommandGuid),
+                                                                     Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerForceWindowsUpdateToRunCommandGuid),
                                                                      computers), False)
 
         windowsUpdateSettingsFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "SetWSUSServerAddress"),
-                                                                     Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerSetWsusServerAddressCommandGuid),
+                                                                     Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerSetWsusServerAddressCommandGuid),
                                                                      computers), False)
 
         windowsUpdateSettingsFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "SetWindowsUpdateForEvvaLinOnly"),
-                                                                     Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerSetWindowsUpdateForEvvaLinOnlyCommandGuid),
+                                                                     Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerSetWindowsUpdateForEvvaLinOnlyCommandGuid),
                                                                      computers), False)
 
         windowsUpdateSettingsFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "DisableWindowsUpdate"),
-                                                                     Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerDisableWindowsUpdateCommandGuid),
+                                                                     Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerDisableWindowsUpdateCommandGuid),
                                                                      computers), False)
 
         windowsUpdateSettingsFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "InstallTheWindowsUpdateAgent"),
-                                                                     Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerInstallWindowsUpdateAgentCommandGuid),
+                                                                     Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerInstallWindowsUpdateAgentCommandGuid),
                                                                      computers), False)
 
         deployPatchesFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "DeployAllSecurityPatches"),
-                                                             Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerDeployAllSecurityPatchesCommandGuid),
+                                                             Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerDeployAllSecurityPatchesCommandGuid),
                                                              computers), False)
 
         deployPatchesFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "DeployApprovedPatches"),
-                                                             Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerDeployApprovedPatchesCommandGuid),
+                                                             Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerDeployApprovedPatchesCommandGuid),
                                                              computers), False)
 
         systemToolsCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "OpenFileExplorer"),
-                                                                  Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerOpenFileManagerCommandGuid),
+                                                                  Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerOpenFileManagerCommandGuid),
                                                                   computers), False)
 
         systemToolsCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "OpenRegistryEditor"),
-                                                                  Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerOpenRegistryEditorCommandGuid),
+                                                                  Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerOpenRegistryEditorCommandGuid),
                                                                   computers), False)
 
         systemToolsCommandFolder.Children.Add(New ContextMenuSeparator(), False)
 
         systemToolsCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "SetWindowsUpdateDefaults"),
-                                                                  Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerSetWindowsUpdateDefaultsCommandGuid),
+                                                                  Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerSetWindowsUpdateDefaultsCommandGuid),
                                                                   computers), False)
 
         systemToolsCommandFolder.Children.Add(windowsUpdateSettingsFolder, False)
@@ -503,7 +503,7 @@ Public Class ComputerContextMenuService
         systemToolsCommandFolder.Children.Add(New ContextMenuSeparator(), False)
 
         systemToolsCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "ReattemptFailedPatches"),
-                                                                  Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerReattemptFailedPatchesCommandGuid),
+                                                                  Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerReattemptFailedPatchesCommandGuid),
                                                                   computers), False)
 
         systemToolsCommandFolder.Children.Add(deployPatchesFolder, False)
@@ -511,15 +511,15 @@ Public Class ComputerContextMenuService
         systemToolsCommandFolder.Children.Add(New ContextMenuSeparator(), False)
 
         systemToolsCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "ScheduleTask"),
-                                                                  Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerScheduleTaskCommandGuid),
+                                                                  Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerScheduleTaskCommandGuid),
                                                                   computers), False)
 
         systemToolsCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "FullSystemVirusScan"),
-                                                                  Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerFullSystemVirusScanCommandGuid),
+                                                                  Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerFullSystemVirusScanCommandGuid),
                                                                   computers), False)
 
         systemToolsCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "UpdateVirusDefs"),
-                                                                  Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerUpdateVirusDefsCommandGuid),
+                                                                  Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerUpdateVirusDefsCommandGuid),
                                                                   computers), False)
 
         Dim customCommands = ContextMenuServiceHelper.GetCustomCommands(ManagedEnums.CustomCommandCategory.System_Tools, _restDal)
@@ -551,17 +551,17 @@ Public Class ComputerContextMenuService
                                                            computers), False)
 
         manageFilesFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "FindAFile"),
-                                                           Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerFindFileCommandGuid),
+                                                           Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerFindFileCommandGuid),
                                                            computers), False)
 
         manageFilesFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "DiskCleanup"),
-                                                           Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerDiskCleanupCommandGuid),
+                                                           Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerDiskCleanupCommandGuid),
                                                            computers), False)
 
         ' This uses the same command as Open File Explorer under System Tools, so a change to that
         ' command affects both entries.
         manageFilesFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "OpenFileExplorer"),
-                                                           Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerOpenFileManagerCommandGuid),
+                                                           Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerOpenFileManagerCommandGuid),
                                                            computers), False)
 
         Dim customCommands = ContextMenuServiceHelper.GetCustomCommands(ManagedEnums.CustomCommandCategory.File_Commands, _restDal)
@@ -610,7 +610,7 @@ Public Class ComputerContextMenuService
                                                               computers), False)
 
         networkCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "WakeOnLANPacket"),
-                                                              Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerWakeOnLANPacketCommandGuid),
+                                                              Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerWakeOnLANPacketCommandGuid),
                                                               computers), False)
 
         Dim customCommands = ContextMenuServiceHelper.GetCustomCommands(ManagedEnums.CustomCommandCategory.Network, _restDal)
@@ -631,35 +631,35 @@ Public Class ComputerContextMenuService
         shutdownRadminFolder.Children.SuppressCollectionChanged = True
 
         shutdownRadminFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "Hibernate"),
-                                                            Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerHibernateCommandGuid),
+                                                            Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerHibernateCommandGuid),
                                                             computers), False)
 
         shutdownRadminFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "Logoff"),
-                                                            Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerLogoffCommandGuid),
+                                                            Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerLogoffCommandGuid),
                                                             computers), False)
 
         shutdownRadminFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "Reboot"),
-                                                            Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerRebootCommandGuid),
+                                                            Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerRebootCommandGuid),
                                                             computers), False)
 
         shutdownRadminFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "RebootToSafeMode"),
-                                                            Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerRebootToSafemodeCommandGuid),
+                                                            Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerRebootToSafemodeCommandGuid),
                                                             computers), False)
 
         shutdownRadminFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "RebootToSafeModeCommandPrompt"),
-                                                            Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerRebootToSafemodeCommandPromptCommandGuid),
+                                                            Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerRebootToSafemodeCommandPromptCommandGuid),
                                                             computers), False)
 
         shutdownRadminFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "LastKnownGood"),
-                                                            Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerRebootToLastKnownGoodCommandGuid),
+                                                            Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerRebootToLastKnownGoodCommandGuid),
                                                             computers), False)
 
         shutdownRadminFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "Suspend"),
-                                                            Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerSuspendCommandGuid),
+                                                            Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerSuspendCommandGuid),
                                                             computers), False)
 
         shutdownRadminFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "Shutdown"),
-                                                            Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerShutdownCommandGuid),
+                                                            Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerShutdownCommandGuid),
                                                             computers), False)
 
         Dim customCommands = ContextMenuServiceHelper.GetCustomCommands(ManagedEnums.CustomCommandCategory.Shutdown, _restDal)
@@ -683,27 +683,27 @@ Public Class ComputerContextMenuService
         remoteAgentCommandFolder.Children.SuppressCollectionChanged = True
 
         remoteAgentCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "ForceRemoteToUpdate"),
-                                                                  Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerForceRemoteAgentUpdateCommandGuid),
+                                                                  Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerForceRemoteAgentUpdateCommandGuid),
                                                                   computers), False)
 
         remoteAgentCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "SendRemoteAgentErrorLog"),
-                                                                  Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerSendRemoteAgentErrorLogCommandGuid),
+                                                                  Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerSendRemoteAgentErrorLogCommandGuid),
                                                                   computers), False)
 
         remoteAgentCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "UninstallRemoteAgent"),
-                                                                  Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerUninstallRemoteAgentCommandGuid),
+                                                                  Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerUninstallRemoteAgentCommandGuid),
                                                                   computers), False)
 
         remoteAgentCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "RestartRemoteAgent"),
-                                                                  Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerRestartRemoteAgentCommandGuid),
+                                                                  Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerRestartRemoteAgentCommandGuid),
                                                                   computers), False)
 
         remoteAgentCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "UpdatePlugins"),
-                                                                  Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerUpdatePluginsCommandGuid),
+                                                                  Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerUpdatePluginsCommandGuid),
                                                                   computers), False)
 
         remoteAgentCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "Tracing"),
-                                                                  Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerTracingCommandGuid),
+                                                                  Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerTracingCommandGuid),
                                                                   computers), False)
 
         remoteAgentCommandFolder.Children.SuppressCollectionChanged = False
@@ -714,7 +714,7 @@ Public Class ComputerContextMenuService
 
     Private Function GetSendMessageCommand(computers As IEnumerable(Of EvvaLin.Models.Computer)) As IContextMenuItem
         Return New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "SendMessage"),
-                                   Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerSendMessageCommandGuid),
+                                   Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerSendMessageCommandGuid),
                                    computers)
     End Function
 
@@ -768,7 +768,7 @@ Public Class ComputerContextMenuService
         ' A Static local in an instance method is initialized once per service instance. The
         ' command lookup therefore happens on the first call only, and every later menu reuses
         ' that result, even Nothing.
-        Static localCustomMenuCommandCommand As Commands.CustomMenuCommands.CustomMenuCommandCommand = TryCast(CommandServiceSingleton.Instance.GetCommand(Constants.CustomMenuCommandGuid), Commands.CustomMenuCommands.CustomMenuCommandCommand)
+        Static localCustomMenuCommandCommand As Commands.CustomMenuCommands.CustomMenuCommandCommand = TryCast(CommandServiceSingleton.Instance.GetCommand(IxbeDor.Classes.Constants.CustomMenuCommandGuid), Commands.CustomMenuCommands.CustomMenuCommandCommand)
 
         If customMenuCommands.Count > 0 Then ctxItems.Add(New ContextMenuSeparator)
 
@@ -800,15 +800,15 @@ Public Class ComputerContextMenuService
         monitorFolder.Children.SuppressCollectionChanged = True
 
         monitorFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("frmMain", "ViewMonitors"),
-                                                       Commands.CommandHelpers.GetPermissionCommand(Constants.OpenMonitorsCommandGuid),
+                                                       Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.OpenMonitorsCommandGuid),
                                                        computers), False)
 
         monitorFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("Global", "CreateMonitor"),
-                                                       Commands.CommandHelpers.GetPermissionCommand(Constants.AddCustomMonitorCommandGuid),
+                                                       Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.AddCustomMonitorCommandGuid),
                                                        computers), False)
 
         monitorFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("frmMain", "CreateMonitorViaWizard"),
-                                                       Commands.CommandHelpers.GetPermissionCommand(Constants.OpenMonitorWizardCommandGuid),
+                                                       Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.OpenMonitorWizardCommandGuid),
                                                        computers), False)
 
 
@@ -833,15 +833,15 @@ Public Class ComputerContextMenuService
         Dim tunnelStatusFolder As New ContextMenuItem(LocalizationService.GetString("ContextMenu", "TunnelStatus"), New RelayCommand(AddressOf DoNothing, Nothing, AddressOf IsTunnelOpen, True), computers)
 
         tunnelStatusFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ContextMenu", "ShowTunnelStatus"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.ShowTunnelStatusCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ShowTunnelStatusCommandGuid),
                                                                 computers))
 
         tunnelStatusFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ContextMenu", "CopyTunnelStatus"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.CopyTunnelStatusCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.CopyTunnelStatusCommandGuid),
                                                                 computers))
 
         tunnelStatusFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ContextMenu", "ShowRealTimePing"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.ShowRealTimePingCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ShowRealTimePingCommandGuid),
                                                                 computers))
 
         redirectorFolder.Children.Add(tunnelStatusFolder)
@@ -849,7 +849,7 @@ Public Class ComputerContextMenuService
         Dim bandwidthTestFolder As New ContextMenuItem(LocalizationService.GetString("ContextMenu", "BandwidthTest"), New RelayCommand(AddressOf DoNothing, Nothing, AddressOf IsTunnelOpen, True), computers)
 
         bandwidthTestFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ContextMenu", "StartBandwidthTest"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.StartBandwidthTestCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.StartBandwidthTestCommandGuid),
                                                                 computers))
 
         redirectorFolder.Children.Add(bandwidthTestFolder)
@@ -857,7 +857,7 @@ Public Class ComputerContextMenuService
         Dim pingRequestFolder As New ContextMenuItem(LocalizationService.GetString("ContextMenu", "PingRequest"), New RelayCommand(AddressOf DoNothing, Nothing, AddressOf IsTunnelOpen, True), computers)
 
         pingRequestFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ContextMenu", "SendPingRequest"),
-                                                                Commands.CommandHelpers.GetPermissionCommand(Constants.PingRequestCommandGuid),
+                                                                Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.PingRequestCommandGuid),
                                                                 computers))
 
         redirectorFolder.Children.Add(pingRequestFolder)
@@ -865,21 +865,21 @@ Public Class ComputerContextMenuService
         Dim tunnelLoggingFolder As New ContextMenuItem(LocalizationService.GetString("ContextMenu", "TunnelLogging"), New RelayCommand(AddressOf DoNothing, Nothing, AddressOf IsTunnelOpen, True), computers)
 
         tunnelLoggingFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ContextMenu", "EnableLogging"),
-                                                             Commands.CommandHelpers.GetPermissionCommand(Constants.EnableTunnelLoggingCommandGuid),
+                                                             Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.EnableTunnelLoggingCommandGuid),
                                                              computers))
 
         tunnelLoggingFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ContextMenu", "EnableVerboseLogging"),
-                                                             Commands.CommandHelpers.GetPermissionCommand(Constants.EnableVerboseTunnelLoggingCommandGuid),
+                                                             Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.EnableVerboseTunnelLoggingCommandGuid),
                                                              computers))
 
         tunnelLoggingFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ContextMenu", "DisableLogging"),
-                                                             Commands.CommandHelpers.GetPermissionCommand(Constants.DisableTunnelLoggingCommandGuid),
+                                                             Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.DisableTunnelLoggingCommandGuid),
                                                              computers))
 
         redirectorFolder.Children.Add(tunnelLoggingFolder)
 
         redirectorFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ContextMenu", "CloseTunnel"),
-                                                          Commands.CommandHelpers.GetPermissionCommand(Constants.CloseTunnelCommandGuid),
+                                                          Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.CloseTunnelCommandGuid),
                                                           computers))
 
         redirectorFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ContextMenu", "TunnelOnly"),

@@ -6,10 +6,10 @@ Namespace MessagingService.InternalCommands
     ''' <summary>
     ''' Sends the internal command messages published on the bus to the server: each becomes a row of
     ''' the internalcommands queue (the command id, the message type, its values as JSON, its tags
-    ''' and the user) that the server reads and carries out, as RemoteCommandDispatcher does for the
+    ''' and the user) that the server reads and carries out, as RemoteCommandMessageManager does for the
     ''' agents' commands.
     ''' </summary>
-    Public Class InternalCommandDispatcher
+    Public Class InternalCommandMessageManager
         Private ReadOnly m_Settings As Func(Of EvvaLinCommon.IEvvaLinConnectionSettings)
         Private ReadOnly m_ConnectionFactory As EvvaLinCommon.IEvvaLinConnectionFactory
 
@@ -22,7 +22,7 @@ Namespace MessagingService.InternalCommands
         ''' Subscribes a dispatcher of the session (objConfig) to the internal command messages of a bus.
         ''' </summary>
         Public Shared Sub Attach(bus As IMessagingService)
-            Dim dispatcher As New InternalCommandDispatcher(Function() objConfig, New EvvaLinConnection.EvvaLinConnectionFactory())
+            Dim dispatcher As New InternalCommandMessageManager(Function() objConfig, New EvvaLinConnection.EvvaLinConnectionFactory())
             Dim handler As Action(Of IInternalCommandMessage) = AddressOf dispatcher.Send
             bus.Register(Of IInternalCommandMessage)(dispatcher, Nothing, handler)
         End Sub

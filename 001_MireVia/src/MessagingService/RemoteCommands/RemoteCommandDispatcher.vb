@@ -8,7 +8,7 @@ Namespace MessagingService.RemoteCommands
     ''' or search's command is handed to the server's sp_RunCommand* procedure, which queues it for
     ''' each computer the user may reach there.
     ''' </summary>
-    Public Class RemoteCommandDispatcher
+    Public Class RemoteCommandMessageManager
         Private ReadOnly m_Settings As Func(Of EvvaLinCommon.IEvvaLinConnectionSettings)
         Private ReadOnly m_ConnectionFactory As EvvaLinCommon.IEvvaLinConnectionFactory
 
@@ -21,10 +21,26 @@ Namespace MessagingService.RemoteCommands
         ''' Subscribes a dispatcher of the session (objConfig) to the remote command messages of a bus.
         ''' </summary>
         Public Shared Sub Attach(bus As IMessagingService)
-            Dim dispatcher As New RemoteCommandDispatcher(Function() objConfig, New EvvaLinConnection.EvvaLinConnectionFactory())
+            Dim dispatcher As New RemoteCommandMessageManager(Function() objConfig, New EvvaLinConnection.EvvaLinConnectionFactory())
             Dim handler As Action(Of IRemoteCommandMessage) = AddressOf dispatcher.Send
             bus.Register(Of IRemoteCommandMessage)(dispatcher, Nothing, handler)
         End Sub
+
+        ''' <summary>
+        ''' The name of a command's target (computer, client, location or group) for messages and
+        ''' logs; "Type id" when it has no name.
+        ''' </summary>
+        Public Shared Function GetTargetName(targetType As Constants.TargetTypes, targetId As Integer, objdb As db) As String
+            Dim name As String = ""
+            Select Case targetType
+                Case Constants.TargetTypes.Computer : name = getComputerName(targetId, objdb)
+                Case Constants.TargetTypes.Client : name = getClientName(targetId, "", objdb)
+                Case Constants.TargetTypes.Location : name = getLocationName(targetId, "", objdb)
+                Case Constants.TargetTypes.Group : name = getGroupName(targetId, objdb)
+            End Select
+            If String.IsNullOrEmpty(name) Then name = targetType.ToString() & " " & targetId
+            Return name
+        End Function
 
         Public Sub Send(message As IRemoteCommandMessage)
             Dim settings As EvvaLinCommon.IEvvaLinConnectionSettings = m_Settings()

@@ -242,6 +242,37 @@ Namespace MessagingService.RemoteCommands
             Return rcMessage
         End Function
 
+        ''' <summary>
+        ''' Turns a computer's network probe on: the Toggle Probe command with parameter 1.
+        ''' </summary>
+        Public Shared Function CreateEnableNetworkProbeRemoteCommandMessage(ByVal TargetId As Integer, ByVal TargetType As Constants.TargetTypes) As IRemoteCommandMessage
+            Return CreateSimpleRemoteCommandMessage(TargetId, TargetType, modEnums.RemoteCommandIDs.ToggleProbe, "1")
+        End Function
+
+        ''' <summary>
+        ''' Turns a computer's network probe off: the Toggle Probe command with parameter 0.
+        ''' </summary>
+        Public Shared Function CreateDisabledNetworkProbeRemoteCommandMessage(ByVal TargetId As Integer, ByVal TargetType As Constants.TargetTypes) As IRemoteCommandMessage
+            Return CreateSimpleRemoteCommandMessage(TargetId, TargetType, modEnums.RemoteCommandIDs.ToggleProbe, "0")
+        End Function
+
+        ''' <summary>
+        ''' Switches the agent's fast talk (the Fast Talk command).
+        ''' </summary>
+        Public Shared Function CreateToggleFasTalkRemoteCommandMessage(ByVal TargetId As Integer, ByVal TargetType As Constants.TargetTypes) As IRemoteCommandMessage
+            Return CreateSimpleRemoteCommandMessage(TargetId, TargetType, modEnums.RemoteCommandIDs.FastTalk, "")
+        End Function
+
+        Private Shared Function CreateSimpleRemoteCommandMessage(ByVal TargetId As Integer, ByVal TargetType As Constants.TargetTypes, ByVal command As Integer, ByVal parameters As String) As IRemoteCommandMessage
+            Dim rcMessage As IRemoteCommandMessage = New RemoteCommandMessage
+            rcMessage.RemoteCommandID = CType(command, EvvaLinCommon.ManagedEnums.RemoteCommandIDs)
+            rcMessage.Parameters = parameters
+            rcMessage.TargetId = TargetId
+            rcMessage.TargetType = TargetType
+            DetermineTargetTypeMessageTags(TargetType, rcMessage)
+            Return rcMessage
+        End Function
+
         Public Shared Function CreateResendPrintersRemoteCommandMessage(ByVal TargetId As Integer, ByVal TargetType As Constants.TargetTypes) As IRemoteCommandMessage
             Dim rcMessage As IRemoteCommandMessage = New RemoteCommandMessage
 

@@ -56,7 +56,7 @@ End Class
 ''' Targets a computer by default, but TargetType can still be changed after construction.
 ''' </summary>
 Public Class TargetedComputer : Implements Interfaces.ITargetedObject
-    Public Property TargetId As Integer
+    Public Property TargetId As Integer Implements Interfaces.ITargetedObject.TargetId
     Public Property TargetType As MessagingService.Constants.TargetTypes = MessagingService.Constants.TargetTypes.Computer Implements Interfaces.ITargetedObject.TargetType
     Public Property ConsoleId As Integer
 

@@ -6,5 +6,6 @@ Namespace Classes.ContextMenuHelper.Interfaces
     ''' </summary>
     Public Interface ITargetedObject
         Property TargetType As MessagingService.Constants.TargetTypes
+        Property TargetId As Integer
     End Interface
 End Namespace

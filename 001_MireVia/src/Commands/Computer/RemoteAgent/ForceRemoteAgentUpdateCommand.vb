@@ -23,7 +23,7 @@ Namespace Commands.Computer.RemoteAgent
 
 #Region "Overrides"
 		Public Overrides ReadOnly Property CommandName As String = "Force Remote Agent to Update"
-		Public Overrides ReadOnly Property CommandKey() As Guid = Constants.ComputerForceRemoteAgentUpdateCommandGuid
+		Public Overrides ReadOnly Property CommandKey() As Guid = IxbeDor.Classes.Constants.ComputerForceRemoteAgentUpdateCommandGuid
 		Public Overrides ReadOnly Property CommandId() As RemoteCommandIDs = 1
 
 		Private ReadOnly Property EvvaLinConnectionFactory As IEvvaLinConnectionFactory = New EvvaLinConnectionFactory()

@@ -1,5 +1,5 @@
 Imports EvvaLinCommon
-Imports EvvaLinCommon.EvvaLinComparer
+Imports MireVia.EvvaLinComparer
 Imports MireVia.MessagingService.InternalCommands.Abstract
 
 Namespace MessagingService.InternalCommands.NetworkProbe

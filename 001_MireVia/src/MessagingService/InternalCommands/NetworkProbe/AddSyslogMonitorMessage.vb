@@ -20,7 +20,7 @@ Namespace MessagingService.InternalCommands.NetworkProbe
         Public Property Facility As EvvaLinCommon.ManagedEnums.SyslogMonitorFacility
         Public Property Severity As EvvaLinCommon.ManagedEnums.SyslogMonitorSeverity
 
-        Public Property Comparison As EvvaLinCommon.EvvaLinComparer.Comparers
+        Public Property Comparison As EvvaLinComparer.Comparers
         Public Property ComparisonResult As String
 
         Public Property AlertActionId As Integer
@@ -36,7 +36,7 @@ Namespace MessagingService.InternalCommands.NetworkProbe
             End Get
         End Property
 
-        Public Sub New(ProbeId As Integer, Name As String, EvaluationOrder As Integer, IpAddress As String, Facility As EvvaLinCommon.ManagedEnums.SyslogMonitorFacility, Severity As EvvaLinCommon.ManagedEnums.SyslogMonitorSeverity, Comparison As EvvaLinCommon.EvvaLinComparer.Comparers, ComparisonResult As String, AlertActionId As Integer, AlertMessage As String)
+        Public Sub New(ProbeId As Integer, Name As String, EvaluationOrder As Integer, IpAddress As String, Facility As EvvaLinCommon.ManagedEnums.SyslogMonitorFacility, Severity As EvvaLinCommon.ManagedEnums.SyslogMonitorSeverity, Comparison As EvvaLinComparer.Comparers, ComparisonResult As String, AlertActionId As Integer, AlertMessage As String)
             ' ProbeId goes only to the base class.
             MyBase.New(ProbeId)
             
