@@ -2212,6 +2212,29 @@ CREATE TABLE IF NOT EXISTS `maintenancewindows` (
   `WindowID` INT NOT NULL DEFAULT 0
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
+-- managedservicedefinitions: 001_MireVia/src/ManagedServiceRepository.vb (R/W; the managed service catalog)
+CREATE TABLE IF NOT EXISTS `managedservicedefinitions` (
+  `ServiceDefinitionID` INT NOT NULL AUTO_INCREMENT,
+  `ServiceDefinitionGuid` VARCHAR(36) NOT NULL DEFAULT '',
+  `SKU` VARCHAR(255) NOT NULL DEFAULT '',
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Description` TEXT NULL,
+  `ServiceType` INT NOT NULL DEFAULT 0,
+  `IsDeployed` TINYINT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ServiceDefinitionID`),
+  KEY `SKU` (`SKU`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- managedservicexref: 001_MireVia/src/ManagedServiceRepository.vb (R/W; a definition applied to a client (TargetTypeFlags 256), location (2) or group (32))
+CREATE TABLE IF NOT EXISTS `managedservicexref` (
+  `ServiceDefinitionID` INT NOT NULL DEFAULT 0,
+  `TargetID` INT NOT NULL DEFAULT 0,
+  `TargetTypeFlags` INT NOT NULL DEFAULT 0,
+  `SearchID` INT NOT NULL DEFAULT 0,
+  `ApplyCount` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ServiceDefinitionID`, `TargetID`, `TargetTypeFlags`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
 -- mastergroups: 001_MireVia/src/frmMain.24.vb (R/W, 185 SQL refs in 32 files, EF MasterGroup)
 CREATE TABLE IF NOT EXISTS `mastergroups` (
   `GroupID` INT NOT NULL AUTO_INCREMENT,

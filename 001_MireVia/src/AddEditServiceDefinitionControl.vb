@@ -79,7 +79,7 @@ Public Class AddEditServiceDefinitionControl
     ''' Call once, after a constructor, before showing the panel. A second call would add the data
     ''' bindings again, and WinForms rejects two bindings to the same property.
     ''' </summary>
-    Public Sub Init()
+    Public Sub Init() Implements IValidateControl.Init
         SetInputValidationRules()
         TypeObjectList = New List(Of ComboboxItem)
 
@@ -281,7 +281,7 @@ Public Class AddEditServiceDefinitionControl
             _DialogStyle = value
         End Set
     End Property
-    Public Property NeedsSaving As Boolean = False
+    Public Property NeedsSaving As Boolean = False Implements IValidateControl.NeedsSaving
 #End Region
 
     Private Sub ValueChanged(sender As Object, e As EventArgs) Handles _

@@ -49,7 +49,7 @@ Public Class AddManagedServiceControl
     ''' <summary>
     ''' Call once after construction. Calling it again would add a second DataSource binding.
     ''' </summary>
-    Public Sub Init()
+    Public Sub Init() Implements IValidateControl.Init
 
         'Configure data binding control
         SetDataBindings()
@@ -120,7 +120,7 @@ Public Class AddManagedServiceControl
 
     Private Property SearchComplete As Boolean = False
 
-    Public Property NeedsSaving As Boolean = False
+    Public Property NeedsSaving As Boolean = False Implements IValidateControl.NeedsSaving
 
     Public Property ClientServicesList As List(Of MasterServiceDefinition)
         Get
@@ -216,7 +216,7 @@ Public Class AddManagedServiceControl
 
 #Region "ITabControls and IUserControl methods"
 
-    Public Function GetFieldData() As Object
+    Public Function GetFieldData() As Object Implements IValidateControl.GetFieldData
         Dim searchitem As ManagedServiceUtility.ComboboxItem
 
         Select Case ServiceType
@@ -279,7 +279,7 @@ Public Class AddManagedServiceControl
     ''' Provides a pop out edit.
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub AuxillaryButtonClick()
+    Public Sub AuxillaryButtonClick() Implements IValidateControl.AuxillaryButtonClick
 
         Dim control As AddEditServiceDefinitionControl
 

@@ -247,7 +247,7 @@ Public Class GroupDeviceMonitors
         For Each comparor As Comparors In System.Enum.GetValues(GetType(EvvaLinComparer.Comparers))
             ComparorCombo.Items.Add(New modUtil.SimpleDataHolder(CInt(comparor), comparorsDictionary(CInt(comparor))))
         Next
-        modUtil.SimpleComboBoxEnsureIdSelected(ComparorCombo, EvvaLinComparer.Comparers.Equal)
+        modUtil.SimpleComboBoxEnsureIdSelected(ComparorCombo, EvvaLinComparer.Comparers.Equals)
 
         ComparerData.SetComparor(modUtil.SimpleComboboxGetSelectedId(ComparorCombo))
         modUtil.SimpleComboBoxEnsureIdSelected(CheckActionCombo, ALL_CHECK_TYPES)

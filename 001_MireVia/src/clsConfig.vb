@@ -467,10 +467,11 @@ Public Class clsConfig
 End Class
 
 ''' <summary>
-''' Keys of clsConfig.Branding.
+''' Keys of clsConfig.Branding (the numbers the forms read: 2 the window title, 3 the startup
+''' note, 4 the icon, 7 the tips file, 8 no auto update, 12 the Control Center logo).
 ''' </summary>
 Public Enum BrandingKeys
-    Title = 1
+    Title = 2
     Icon = 4
     DisableAutoUpdate = 8
 End Enum

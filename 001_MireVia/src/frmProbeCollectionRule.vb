@@ -77,14 +77,11 @@ Friend Class frmProbeCollectionRule
             ' Initialize ucComparerControl
             Dim dictionary As Dictionary(Of Integer, String) = EvvaLinComparer.GetDictionaryOfOptions(Nothing)
             Dim newComparerOption As comboboxObject
-            ' Every comparer except OK is offered. SelectedIndex = 0 below assumes at least one
-            ' such option exists.
+            ' Every comparer is offered (EvvaLinComparer has no OK comparer to leave out).
+            ' SelectedIndex = 0 below assumes at least one option exists.
             For Each opComparer In dictionary.Keys
-                'If comparer option is not OK then Add into combobox 
-                If (opComparer <> EvvaLinCommon.EvvaLinComparer.Comparers.OK) Then
-                    newComparerOption = New comboboxObject(dictionary(opComparer), opComparer)
-                    cbxComparor.Items.Add(newComparerOption)
-                End If
+                newComparerOption = New comboboxObject(dictionary(opComparer), opComparer)
+                cbxComparor.Items.Add(newComparerOption)
             Next
             cbxComparor.SelectedIndex = 0
 

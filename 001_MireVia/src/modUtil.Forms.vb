@@ -327,4 +327,30 @@ Partial Module modUtil
         Return objFrmMain.PopUpMessage(message, title, buttons)
     End Function
 
+    ''' <summary>
+    ''' The name of an agent command: its row of remotecommands (cached), else its name in
+    ''' RemoteCommandIDs, else "Command " and the number.
+    ''' </summary>
+    Public Function getCommandName(commandId As Integer) As String
+        Try
+            If objCache IsNot Nothing AndAlso objCache.RSRemoteCommands IsNot Nothing AndAlso objCache.RSRemoteCommands.Tables.Count > 0 Then
+                Dim rows As DataRow() = objCache.RSRemoteCommands.Tables(0).Select("ID=" & commandId.ToString())
+                If rows.Length > 0 AndAlso Not IsDBNull(rows(0)("Name")) Then Return rows(0)("Name").ToString()
+            End If
+        Catch ex As Exception
+            LogEvent("getCommandName: " & ex.Message)
+        End Try
+        Dim name As String = [Enum].GetName(GetType(EvvaLinCommon.ManagedEnums.RemoteCommandIDs), commandId)
+        Return If(name, "Command " & commandId.ToString())
+    End Function
+
+    ''' <summary>
+    ''' A console link (LT_webConsole) that opens a window: "ltc://form/&lt;form&gt;/&lt;args&gt;/"
+    ''' with args as name=value pairs joined by ";" (frmConsole.Link_Click reads them). The text is
+    ''' shown HTML-encoded.
+    ''' </summary>
+    Public Function getFormLink(text As String, formName As String, args As String) As String
+        Return "<a target=_blank href=""ltc://form/" & formName & "/" & args & "/"">" & Net.WebUtility.HtmlEncode(If(text, "")) & "</a>"
+    End Function
+
 End Module

@@ -39,7 +39,7 @@ Public Class ucQuestion
         'Populate Options
         Dim objTemp As Control = Nothing
         Select Case m_Question.Type
-            Case modEnums.QuestionType.RadioButton, modEnums.QuestionType.CheckBox, modEnums.QuestionType.Combo
+            Case modEnums.QuestionType.RadioButton, modEnums.QuestionType.CheckBox, modEnums.QuestionType.DropDownList
                 If (m_Question.TypeData.Length > 0) Then
                     ' A TypeData with no "|" gets one appended, so "Yes" becomes "Yes|" and splits
                     ' to {"Yes", ""}. The empty entry is skipped below. This changes the
@@ -102,10 +102,10 @@ Public Class ucQuestion
                     Else
                         ' With five or fewer entries, Combo gets one ComboBox. Radio and check
                         ' questions get one control per option from getControl.
-                        If (m_Question.Type = modEnums.QuestionType.Combo) Then objTemp = New ComboBox()
+                        If (m_Question.Type = modEnums.QuestionType.DropDownList) Then objTemp = New ComboBox()
                         For Each strOpt As String In strOptions
                             If (strOpt.Length > 0) Then
-                                If (m_Question.Type = modEnums.QuestionType.Combo) Then
+                                If (m_Question.Type = modEnums.QuestionType.DropDownList) Then
                                     'Add to the control
                                     If strOpt.Contains("~") Then
                                         DirectCast(objTemp, ComboBox).Items.Add(strOpt.Split(CChar("~"))(0) & vbNullChar & strOpt.Split(CChar("~"))(1))
@@ -144,7 +144,7 @@ Public Class ucQuestion
                                 End If
                             End If
                         Next
-                        If (m_Question.Type = modEnums.QuestionType.Combo) Then
+                        If (m_Question.Type = modEnums.QuestionType.DropDownList) Then
                             With DirectCast(objTemp, ComboBox)
                                 ' Only an item whose whole text equals Answer is reselected.
                                 ' IndexOf gives -1 otherwise, which leaves nothing selected.
@@ -157,7 +157,7 @@ Public Class ucQuestion
                         End If
                     End If
                 End If
-            Case modEnums.QuestionType.Date
+            Case modEnums.QuestionType.DateAndTime
                 objTemp = New DateTimePicker()
                 Me.pnlOptions.Controls.Add(objTemp)
                 With DirectCast(objTemp, DateTimePicker)
@@ -178,7 +178,7 @@ Public Class ucQuestion
                         .Value = CDate(m_Question.Answer)
                     End If
                 End With
-            Case modEnums.QuestionType.Text
+            Case modEnums.QuestionType.Textbox
                 objTemp = New TextBox()
                 Me.pnlOptions.Controls.Add(objTemp)
                 With DirectCast(objTemp, TextBox)

@@ -59,6 +59,10 @@ Namespace Classes
             RunBatch(Sub() MyBase.Move(source, destination), silent, False)
         End Sub
 
+        Public Overloads Sub Clear(silent As Boolean)
+            RunBatch(Sub() MyBase.Clear(), silent, False)
+        End Sub
+
         Public Sub ReplaceWith(items As IEnumerable(Of T), Optional silent As Boolean = False) Implements IBindableCollection(Of T).ReplaceWith
             Dim toAdd = If(items Is Nothing, New List(Of T), items.ToList())
             RunBatch(Sub()

@@ -63,6 +63,10 @@ Namespace Services
             Return Show(title, ModalWindowHost.MessageView(message), Nothing, buttons, defaultResult)
         End Function
 
+        Public Function ShowDialog(message As String, title As String, buttons As Integer) As IDialogService.DialogResult Implements IDialogService.ShowDialog
+            Return ShowDialog(message, title, CType(buttons, IDialogService.DialogButtons))
+        End Function
+
         ''' <summary>
         ''' The window's close box counts as Cancel (No for Yes/No), like the cancel button, unless
         ''' a default result is given: that button is the default one and closing gives it.
@@ -74,6 +78,7 @@ Namespace Services
                 Case IDialogService.DialogButtons.OkCancel : results = {IDialogService.DialogResult.Ok, IDialogService.DialogResult.Cancel}
                 Case IDialogService.DialogButtons.YesNo : results = {IDialogService.DialogResult.Yes, IDialogService.DialogResult.No}
                 Case IDialogService.DialogButtons.YesNoCancel : results = {IDialogService.DialogResult.Yes, IDialogService.DialogResult.No, IDialogService.DialogResult.Cancel}
+                Case IDialogService.DialogButtons.Continue : results = {IDialogService.DialogResult.Continue, IDialogService.DialogResult.Cancel}
                 Case Else : results = {IDialogService.DialogResult.Ok}
             End Select
             Dim specs = results.Select(Function(r, i) New ModalWindowHost.ButtonSpec With {

@@ -60,6 +60,11 @@ Namespace Services
         Function ShowDialog(message As String, title As String, buttons As DialogButtons, defaultResult As DialogResult, UseWin8Style As Boolean?) As DialogResult
 
         ''' <summary>
+        ''' The message overload for callers that give the buttons by their number (2 = YesNo).
+        ''' </summary>
+        Function ShowDialog(message As String, title As String, buttons As Integer) As DialogResult
+
+        ''' <summary>
         ''' Initializes window object which will be used to show dialog. View will be loaded into window. Set this value if you need to use <see cref="Window.ShowDialogInOwner" /> or <see cref="ShowDialog(System.Collections.Generic.IEnumerable{DevExpress.Mvvm.UICommand},string,object,System.Nullable{bool})" /> extension methods.
         ''' </summary>
         ''' <param name="window">Window which will be used to show dialog.</param>
@@ -72,6 +77,7 @@ Namespace Services
             OkCancel
             YesNo
             YesNoCancel
+            [Continue]
         End Enum
 
         ''' <summary>
@@ -83,6 +89,7 @@ Namespace Services
             Cancel
             Yes
             No
+            [Continue]
         End Enum
     End Interface
 End Namespace

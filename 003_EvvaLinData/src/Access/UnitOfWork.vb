@@ -29,6 +29,15 @@ Namespace Access
             Return DirectCast(found, Global.EvvaLin.Data.Interfaces.IRepository(Of T))
         End Function
 
+        Private _unitContainer As Global.EvvaLin.Data.Access.Default.UnitContainer
+
+        Public ReadOnly Property UnitContainer As Global.EvvaLin.Data.Access.Default.UnitContainer Implements IUnitOfWork.UnitContainer
+            Get
+                If _unitContainer Is Nothing Then _unitContainer = New Global.EvvaLin.Data.Access.Default.UnitContainer(_context)
+                Return _unitContainer
+            End Get
+        End Property
+
         Public Sub CommitChanges(Optional validateEntities As Boolean = True) Implements IUnitOfWork.CommitChanges
             Dim validate As Boolean = _context.Configuration.ValidateOnSaveEnabled
             _context.Configuration.ValidateOnSaveEnabled = validateEntities

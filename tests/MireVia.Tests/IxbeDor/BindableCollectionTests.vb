@@ -45,6 +45,10 @@ Namespace IxbeDor
             collection.SuppressCollectionChanged = False
             collection.Add(7)
             Assert.Equal({NotifyCollectionChangedAction.Add}, actions.ToArray())
+
+            collection.Clear(True)
+            Assert.Empty(collection)
+            Assert.Equal({NotifyCollectionChangedAction.Add}, actions.ToArray())
         End Sub
 
         <Fact>

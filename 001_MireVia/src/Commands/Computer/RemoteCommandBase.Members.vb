@@ -11,6 +11,22 @@ Namespace Commands.Computer
         Protected dal As IControlCenterDAL
 
         ''' <summary>
+        ''' The same data access under the names some commands use (ProcedureResults from the days
+        ''' the helpers took the procedure results form).
+        ''' </summary>
+        Protected ReadOnly Property ProcedureResults As IControlCenterDAL
+            Get
+                Return dal
+            End Get
+        End Property
+
+        Protected ReadOnly Property _lcDAL As IControlCenterDAL
+            Get
+                Return dal
+            End Get
+        End Property
+
+        ''' <summary>
         ''' Set by the commands that confirm with the user or open a window.
         ''' </summary>
         Protected _windowOpener As ControlCenter.IOpenWindow

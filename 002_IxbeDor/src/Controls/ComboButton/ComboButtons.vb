@@ -54,13 +54,15 @@ Namespace Controls.ComboButton.Classes
         Inherits ViewModelBase
         Implements Interfaces.IComboButtonViewModel, ICommandHolder
 
-        Private ReadOnly _command As ICommand
+        Private ReadOnly _command As IPermissionCommand
         Private ReadOnly _header As String
         Private _commandParameter As Object
         Private ReadOnly _children As New BindableCollection(Of IContextMenuItem)
 
         Public Sub New(command As ICommand, header As String, iconProviderGuid As Guid, iconValue As Integer)
-            _command = command
+            ' A plain ICommand (an add-on's) is wrapped, so Command is always a permission command.
+            _command = If(TryCast(command, IPermissionCommand),
+                          If(command Is Nothing, Nothing, New RelayCommand(AddressOf command.Execute, AddressOf command.CanExecute)))
             _header = header
             Me.IconProviderGuid = iconProviderGuid
             Me.IconValue = iconValue
@@ -78,9 +80,15 @@ Namespace Controls.ComboButton.Classes
             End Get
         End Property
 
-        Public Overridable ReadOnly Property Command As ICommand Implements Interfaces.IComboButtonViewModel.Command, ICommandHolder.Command
+        Public Overridable ReadOnly Property Command As IPermissionCommand
             Get
                 Return _command
+            End Get
+        End Property
+
+        Private ReadOnly Property HeldCommand As ICommand Implements Interfaces.IComboButtonViewModel.Command, ICommandHolder.Command
+            Get
+                Return Command
             End Get
         End Property
 
@@ -134,13 +142,13 @@ Namespace Controls.ComboButton.Classes
         Private ReadOnly _openCommand As RelayCommand
         Private _isOpen As Boolean
 
-        Public Sub New(children As IEnumerable(Of IContextMenuItem), header As String, iconProviderGuid As Guid, iconValue As Integer, Optional requiresSelection As Boolean = True)
+        Public Sub New(children As IEnumerable(Of IContextMenuItem), header As String, iconProviderGuid As Guid, Optional iconValue As Integer = 0, Optional requiresSelection As Boolean = True)
             MyBase.New(children, header, iconProviderGuid, iconValue)
             _requiresSelection = requiresSelection
             _openCommand = New RelayCommand(Sub(p) IsOpen = Not IsOpen, AddressOf CommandCanExecute)
         End Sub
 
-        Public Overrides ReadOnly Property Command As ICommand
+        Public Overrides ReadOnly Property Command As IPermissionCommand
             Get
                 Return _openCommand
             End Get

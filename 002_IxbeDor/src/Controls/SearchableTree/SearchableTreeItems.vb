@@ -15,6 +15,8 @@ Namespace Controls.SearchableTree.Enums
         SelectableContainers
         ''' <summary>After a load the first child of the default (root) item is selected.</summary>
         AutoSelectFirstChildOfDefaultSelection
+        ''' <summary>Another name for Single.</summary>
+        SingleSelect = [Single]
     End Enum
 
     Public Enum TreeDisplayMode
@@ -68,7 +70,7 @@ Namespace Controls.SearchableTree.Interfaces
         ''' <summary>
         ''' The items ticked in a multiple-selection tree.
         ''' </summary>
-        ReadOnly Property CheckedItems As IEnumerable(Of ISearchableTreeItem)
+        ReadOnly Property CheckedItems As IList(Of ISearchableTreeItem)
         Property IsLoading As Boolean
     End Interface
 
@@ -107,7 +109,7 @@ Namespace Controls.SearchableTree.Classes
         Private ReadOnly _doubleClickCommand As IPermissionCommand
         Private ReadOnly _children As BindableCollection(Of Interfaces.ISearchableTreeItem)
 
-        Public Sub New(header As String, key As Integer, Optional isEnabled As Boolean = True, Optional isEditable As Boolean = False,
+        Public Sub New(header As String, Optional key As Integer = 0, Optional isEnabled As Boolean = True, Optional isEditable As Boolean = False,
                        Optional command As IPermissionCommand = Nothing, Optional doubleClickCommand As IPermissionCommand = Nothing,
                        Optional showKey As Boolean = False, Optional isSelectable As Boolean = True)
             _header = header

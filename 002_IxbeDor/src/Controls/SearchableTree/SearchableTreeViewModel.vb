@@ -92,12 +92,12 @@ Namespace Controls.SearchableTree.Classes
             End Get
         End Property
 
-        Public ReadOnly Property CheckedItems As IEnumerable(Of ISearchableTreeItem) Implements ISearchableTreeViewModel.CheckedItems
+        Public ReadOnly Property CheckedItems As IList(Of ISearchableTreeItem) Implements ISearchableTreeViewModel.CheckedItems
             Get
                 If TreeSelectionMode <> TreeSelectionMode.Multiple AndAlso TreeSelectionMode <> TreeSelectionMode.MultiSelectDefault Then
-                    Return If(_selectedItem Is Nothing, Enumerable.Empty(Of ISearchableTreeItem)(), {_selectedItem})
+                    Return If(_selectedItem Is Nothing, New List(Of ISearchableTreeItem), New List(Of ISearchableTreeItem) From {_selectedItem})
                 End If
-                Return SelectedItems
+                Return SelectedItems.ToList()
             End Get
         End Property
 

@@ -61,6 +61,10 @@ Namespace Integrations.Interfaces
     Public Interface IComputerScreenPluginDataTileViewModel
         Inherits IDataTileViewModel
         ReadOnly Property View As IDataTileView
+        ''' <summary>
+        ''' Hands the tile the console (plugin host) and the computer it shows.
+        ''' </summary>
+        Sub Initialize(host As EvvaLin.Interfaces.IControlCenter6, computerId As Integer)
         Function ChangeContext(computerId As Integer) As Task
     End Interface
 End Namespace

@@ -14,6 +14,11 @@ Namespace Access.Interfaces
         ''' </summary>
         Sub CommitChanges(Optional validateEntities As Boolean = True)
 
+        ''' <summary>
+        ''' The list queries of the computer screen's grids (events, commands, tickets, scripts).
+        ''' </summary>
+        ReadOnly Property UnitContainer As Global.EvvaLin.Data.Access.Default.UnitContainer
+
         ReadOnly Property InstallSoftwarePolicies As Global.EvvaLin.Data.Interfaces.IRepository(Of InstallSoftwarePolicy)
         ReadOnly Property RebootPolicies As Global.EvvaLin.Data.Interfaces.IRepository(Of RebootPolicy)
         ReadOnly Property ApprovalPolicies As Global.EvvaLin.Data.Interfaces.IRepository(Of ApprovalPolicy)

@@ -41,7 +41,7 @@ Namespace Commands.Computer.General
             _connectionInformation = connectionInformation
         End Sub
 
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 Throw New NotImplementedException(String.Concat(CommandName, " command does not require a command Id."))
             End Get

@@ -37,7 +37,7 @@ Namespace Commands.Computer.Inventory
         ''' ResendEverythingCommand.CommandListing names this enum value itself, so a change here
         ''' must be made in that list too.
         ''' </summary>
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 Return RemoteCommandIDs.ResendInstalledHotfixes
             End Get
@@ -81,7 +81,7 @@ Namespace Commands.Computer.Inventory
             End Get
         End Property
 
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 Return RemoteCommandIDs.ResendDiskInfo
             End Get
@@ -124,7 +124,7 @@ Namespace Commands.Computer.Inventory
             End Get
         End Property
 
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 Return RemoteCommandIDs.ResendEvents
             End Get
@@ -165,7 +165,7 @@ Namespace Commands.Computer.Inventory
         ''' Overrides CommandId property.
         ''' </summary>
         ''' <value>Not supported; throws a <see cref="NotImplementedException"/>.</value>
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 'ResendEverything Command doesn't have a CommandId so throw exception if invoked.
                 Throw New NotImplementedException(String.Concat(CommandName, " command utilizes every RemoteCommandId for command level check."))
@@ -296,7 +296,7 @@ Namespace Commands.Computer.Inventory
             End Get
         End Property
 
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 Return RemoteCommandIDs.ResendHardware
             End Get
@@ -338,7 +338,7 @@ Namespace Commands.Computer.Inventory
             End Get
         End Property
 
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 Return RemoteCommandIDs.ResendNetworkInfo
             End Get
@@ -380,7 +380,7 @@ Namespace Commands.Computer.Inventory
             End Get
         End Property
 
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 Return RemoteCommandIDs.ResendPrinters
             End Get
@@ -423,7 +423,7 @@ Namespace Commands.Computer.Inventory
             End Get
         End Property
 
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 Return RemoteCommandIDs.ResendProcesses
             End Get
@@ -465,7 +465,7 @@ Namespace Commands.Computer.Inventory
             End Get
         End Property
 
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 Return RemoteCommandIDs.ResendServices
             End Get
@@ -507,7 +507,7 @@ Namespace Commands.Computer.Inventory
             End Get
         End Property
 
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 Return RemoteCommandIDs.ResendSoftware
             End Get
@@ -549,7 +549,7 @@ Namespace Commands.Computer.Inventory
             End Get
         End Property
 
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 Return RemoteCommandIDs.ResendStartupList
             End Get
@@ -591,7 +591,7 @@ Namespace Commands.Computer.Inventory
             End Get
         End Property
 
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 Return RemoteCommandIDs.ResendSystemInfo
             End Get
@@ -635,7 +635,7 @@ Namespace Commands.Computer.Inventory
             End Get
         End Property
 
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 Return RemoteCommandIDs.UpdateConfig
             End Get

@@ -35,7 +35,7 @@ Namespace Commands.Computer.Open
 		''' <summary>
 		''' This command has no remote command id, and reading the property throws.
 		''' </summary>
-		Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+		Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
 			Get
 				Throw New NotImplementedException()
 			End Get

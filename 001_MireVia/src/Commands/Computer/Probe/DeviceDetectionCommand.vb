@@ -187,7 +187,7 @@ Namespace Commands.Computer.Probe
         ''' Overrides CommandId property.
         ''' </summary>
         ''' <value>A <c>RemoteCommandIDs</c> reference to ProbeCommand (126).</value>
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 Return RemoteCommandIDs.ProbeCommand
             End Get

@@ -24,7 +24,7 @@ Namespace Commands.Computer.RemoteAgent
 #Region "Overrides"
 		Public Overrides ReadOnly Property CommandName As String = "Force Remote Agent to Update"
 		Public Overrides ReadOnly Property CommandKey() As Guid = IxbeDor.Classes.Constants.ComputerForceRemoteAgentUpdateCommandGuid
-		Public Overrides ReadOnly Property CommandId() As RemoteCommandIDs = 1
+		Public Overrides ReadOnly Property CommandId() As EvvaLinCommon.ManagedEnums.RemoteCommandIDs = 1
 
 		Private ReadOnly Property EvvaLinConnectionFactory As IEvvaLinConnectionFactory = New EvvaLinConnectionFactory()
 

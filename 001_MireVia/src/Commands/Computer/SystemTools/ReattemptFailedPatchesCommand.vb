@@ -30,7 +30,7 @@ Namespace Commands.Computer.SystemTools
 
         Private ReadOnly Property EvvaLinConnectionFactory As IEvvaLinConnectionFactory = New MireVia.EvvaLinConnection.EvvaLinConnectionFactory()
 
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 Return CType(0, RemoteCommandIDs)
             End Get

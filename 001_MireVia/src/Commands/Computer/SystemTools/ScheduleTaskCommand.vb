@@ -50,7 +50,7 @@ Namespace Commands.Computer.SystemTools
         ''' Reference command ID 0 if this command does NOT use the EvvaLinCommon.Classes.RemoteCommand model
         ''' for storing parameters.
         ''' </summary>
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 ' A nonzero ID means this command uses the RemoteCommand model for its stored
                 ' parameters, unlike ID 0.

@@ -42,7 +42,7 @@ Namespace Commands.Computer.SystemTools
         ''' Reference command ID 0 if this command does NOT use the EvvaLinCommon.Classes.RemoteCommand model
         ''' for storing parameters.
         ''' </summary>
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 ' ID 83 is shared with the other Windows Update and WSUS commands here. Changing
                 ' it for one command alone would separate that command's stored parameters from

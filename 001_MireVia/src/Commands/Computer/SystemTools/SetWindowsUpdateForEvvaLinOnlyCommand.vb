@@ -43,7 +43,7 @@ Namespace Commands.Computer.SystemTools
         ''' Reference command ID 0 if this command does NOT use the EvvaLinCommon.Classes.RemoteCommand model
         ''' for storing parameters.
         ''' </summary>
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 ' The ID is the same 83 as the defaults and WSUS commands. Only the argument
                 ' passed in Execute separates this setting from them.

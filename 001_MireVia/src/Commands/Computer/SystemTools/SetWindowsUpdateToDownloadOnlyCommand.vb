@@ -47,7 +47,7 @@ Namespace Commands.Computer.SystemTools
         ''' Reference command ID 0 if this command does NOT use the EvvaLinCommon.Classes.RemoteCommand model
         ''' for storing parameters.
         ''' </summary>
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 ' The ID is shared with the other Windows Update commands. Execute never calls
                 ' ExecuteWithParameters, so nothing is sent under this ID from this class.

@@ -24,7 +24,7 @@ Namespace Commands.Computer.UserDesktop
             _windowService = windowService
         End Sub
 
-        Public Overrides ReadOnly Property CommandId As RemoteCommandIDs
+        Public Overrides ReadOnly Property CommandId As EvvaLinCommon.ManagedEnums.RemoteCommandIDs
             Get
                 Return RemoteCommandIDs.SendText
             End Get

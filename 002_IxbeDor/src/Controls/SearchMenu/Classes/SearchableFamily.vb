@@ -10,7 +10,7 @@ Public Class SearchableFamily
     Implements ISearchableFamily
 
     Public Sub New(ByVal DisplayText As String, ByRef Glyph As Object,
-                   ByVal Children As IEnumerable(Of ISearchable))
+                   Optional ByVal Children As IEnumerable(Of ISearchable) = Nothing)
         _displayText = DisplayText
         _glyph = Glyph
         If Children IsNot Nothing Then
