@@ -169,37 +169,6 @@ Partial Class frmMain
 
 #End Region
 
-#Region " Scripts tree "
-
-
-    ''' <summary>
-    ''' Deletes the script of node after a confirmation and takes the node out of the tree.
-    ''' </summary>
-    Private Sub DeleteScript(ByVal n As TreeNode)
-        Try
-            If n Is Nothing OrElse n.Tag Is Nothing OrElse Not IsNumeric(n.Tag) Then Return
-            If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Scripts_Execute) Then
-                ExclamationMessage(FormLocalizer.GetString("Global.AccessDenied"))
-                Return
-            End If
-            If ConfirmMessage("Delete the script " & n.Text & "?") <> DialogResult.Yes Then Return
-            Dim scriptId As Integer = CInt(n.Tag)
-            Dim backup As String = modUtil.GenerateBackup("lt_scripts", scriptId, "ScriptID", objDB)
-            Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "DELETE FROM lt_scripts WHERE ScriptID=@sid"}
-            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@sid", scriptId.ToString()))
-            If objDB.ParameterizedNonQuery(query) Then
-                g_Audit.AuditAction("Delete Script " & n.Text, 64, scriptId, objDB, backup)
-                objCache.ReloadScripts = True
-                n.Remove()
-            End If
-        Catch ex As Exception
-            g_Logger.LogEventHandler("DeleteScript", ex)
-        End Try
-    End Sub
-
-
-#End Region
-
 #Region " Bookmarks "
 
     ''' <summary>

@@ -152,4 +152,14 @@ Module modDBaseHelper
         If openAfter Then modUtil.RunProcess(fileName, "")
         Return True
     End Function
+
+    ''' <summary>
+    ''' The client of a network device (through its location); 0 when the device or its location
+    ''' is not found.
+    ''' </summary>
+    Public Function GetClientIDFromNetworkDevice(deviceId As Integer, Optional objdb As db = Nothing) As Integer
+        Dim clientId As Integer
+        If Integer.TryParse(Lookup("SELECT l.ClientID FROM networkdevices n JOIN locations l ON l.LocationID = n.LocationID WHERE n.DeviceID=" & deviceId, "0", objdb), clientId) Then Return clientId
+        Return 0
+    End Function
 End Module

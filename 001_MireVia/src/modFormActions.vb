@@ -181,4 +181,32 @@ Module modFormActions
         Return True
     End Function
 
+
+    ''' <summary>
+    ''' Deletes the script of node after a confirmation (the caller takes the node out of the tree
+    ''' or refreshes it). True when deleted.
+    ''' </summary>
+    Friend Function DeleteScript(ByVal n As TreeNode) As Boolean
+        Try
+            If n Is Nothing OrElse n.Tag Is Nothing OrElse Not IsNumeric(n.Tag) Then Return False
+            If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Scripts_Execute) Then
+                MessageBox.Show("Access denied.", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Return False
+            End If
+            If MessageBox.Show("Delete the script " & n.Text & "?", "", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Return False
+            Dim scriptId As Integer = CInt(n.Tag)
+            Dim backup As String = modUtil.GenerateBackup("lt_scripts", scriptId, "ScriptID", objdbfrm)
+            Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "DELETE FROM lt_scripts WHERE ScriptID=@sid"}
+            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@sid", scriptId.ToString()))
+            If objdbfrm.ParameterizedNonQuery(query) Then
+                g_Audit.AuditAction("Delete Script " & n.Text, 64, scriptId, objdbfrm, backup)
+                objCache.ReloadScripts = True
+                Return True
+            End If
+        Catch ex As Exception
+            g_Logger.LogEventHandler("DeleteScript", ex)
+        End Try
+        Return False
+    End Function
+
 End Module

@@ -602,18 +602,6 @@ Namespace ViewModels
             End Set
         End Property
 
-        Private _DialogService As IxbeDor.Services.IDialogService
-        Public Property DialogService As IxbeDor.Services.IDialogService
-            Get
-                Return _DialogService
-            End Get
-            Set(value As IxbeDor.Services.IDialogService)
-                ' This is a plain field write that raises no change notification, so a binding to
-                ' DialogService does not see a later replacement.
-                _DialogService = value
-            End Set
-        End Property
-
 #End Region
 
         Private Event WorkComplete As WorkCompleteEventHandler

@@ -263,6 +263,29 @@ Namespace MessagingService.RemoteCommands
             Return CreateSimpleRemoteCommandMessage(TargetId, TargetType, modEnums.RemoteCommandIDs.FastTalk, "")
         End Function
 
+        ''' <summary>
+        ''' Asks an agent (TargetId, a computer on the sleeping one's network) to send the wake-on-LAN
+        ''' packet to a network card: parameters "MAC", or "MAC|IP" when the card's address is known.
+        ''' </summary>
+        Public Shared Function CreateWakeOnLanRemoteCommandMessage(ByVal TargetId As Integer, ByVal TargetType As Constants.TargetTypes, ByVal MAC As String, ByVal IPAddress As String) As IRemoteCommandMessage
+            Dim parameters As String = If(MAC, "").Trim()
+            If Not String.IsNullOrWhiteSpace(IPAddress) Then parameters &= "|" & IPAddress.Trim()
+            Return CreateSimpleRemoteCommandMessage(TargetId, TargetType, EvvaLinCommon.ManagedEnums.RemoteCommandIDs.WakeOnLan, parameters)
+        End Function
+
+        ''' <summary>
+        ''' Installs (install 1) or removes (install 0) patches: the Install Hotfix command with
+        ''' "1|id,id,..." or "0|id,id,..." as the console's Remove/Install Patch Now sends it. A
+        ''' fastTalk of 0 or more is sent with the command; -1 leaves the agent's own setting.
+        ''' </summary>
+        Public Shared Function CreateInstallHotfixCommandRemoteCommandMessage(ByVal TargetId As Integer, ByVal TargetType As Constants.TargetTypes, ByVal install As Integer,
+                                                                              ByVal patchIds As IEnumerable(Of String), ByVal fastTalk As Integer) As IRemoteCommandMessage
+            Dim parameters As String = If(install <> 0, "1", "0") & "|" & String.Join(",", If(patchIds, Enumerable.Empty(Of String)()))
+            Dim rcMessage As IRemoteCommandMessage = CreateSimpleRemoteCommandMessage(TargetId, TargetType, modEnums.RemoteCommandIDs.InstallHotFix, parameters)
+            If fastTalk >= 0 Then rcMessage.FastTalk = fastTalk
+            Return rcMessage
+        End Function
+
         Private Shared Function CreateSimpleRemoteCommandMessage(ByVal TargetId As Integer, ByVal TargetType As Constants.TargetTypes, ByVal command As Integer, ByVal parameters As String) As IRemoteCommandMessage
             Dim rcMessage As IRemoteCommandMessage = New RemoteCommandMessage
             rcMessage.RemoteCommandID = CType(command, EvvaLinCommon.ManagedEnums.RemoteCommandIDs)

@@ -37,7 +37,7 @@ Namespace Controls.CategoryExplorer.Interfaces
     Public Interface ICategory
         Inherits ICategoryExplorerObject
         ReadOnly Property Command As ICommand
-        ReadOnly Property Children As IBindableCollection(Of ICategoryItem)
+        ReadOnly Property Children As IBindableCollection(Of ICategoryExplorerObject)
         ReadOnly Property IconProviderGuid As Guid
         ReadOnly Property IconValue As Integer
         Property IsExpanded As Boolean
@@ -114,7 +114,7 @@ Namespace Controls.CategoryExplorer.Classes
 
         Private _additionalData As Object
         Private _isExpanded As Boolean
-        Private ReadOnly _children As New BindableCollection(Of Interfaces.ICategoryItem)
+        Private ReadOnly _children As New BindableCollection(Of Interfaces.ICategoryExplorerObject)
 
         Public Sub New(header As String, guid As Guid, command As ICommand, iconProviderGuid As Guid, iconValue As Integer,
                        Optional children As IEnumerable(Of Interfaces.ICategoryItem) = Nothing, Optional isExpanded As Boolean = False)
@@ -151,7 +151,7 @@ Namespace Controls.CategoryExplorer.Classes
             End Set
         End Property
 
-        Public ReadOnly Property Children As IBindableCollection(Of Interfaces.ICategoryItem) Implements Interfaces.ICategory.Children
+        Public ReadOnly Property Children As IBindableCollection(Of Interfaces.ICategoryExplorerObject) Implements Interfaces.ICategory.Children
             Get
                 Return _children
             End Get
