@@ -24,8 +24,8 @@ Partial Public Class frmMain
 
 
         Try
-            Dim dsHUDS As Data.DataSet
-            Dim objDR As Data.DataRow
+            Dim dsHUDS As DataSet
+            Dim objDR As DataRow
 
             Dim objMenuItem As MenuItem
             Dim objMIDisabled As MenuItem = Nothing

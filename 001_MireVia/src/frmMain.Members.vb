@@ -15,6 +15,37 @@ Partial Class frmMain
     End Enum
 
     ''' <summary>
+    ''' Tags of the dataview leaves the navigation tree adds under a computer.
+    ''' </summary>
+    Friend Enum Nav
+        NewAlerts = 1
+        OpenAlerts = 2
+        StalledAlerts = 3
+        FinishedAlerts = 4
+        AllAlerts = 5
+        ComputerProcesses = 6
+        ComputerServices = 7
+        ComputerSoftware = 8
+        ComputerHotfixes = 9
+        ComputerApplicationEventLog = 10
+        ComputerSystemEventLog = 11
+        ComputerSecurityEventLog = 12
+        ComputerSyslog = 13
+        ComputerWindowsUpdateLog = 14
+        HardDisks = 15
+        ComputerPrinters = 16
+        StartupItems = 17
+        HardwareChanges = 18
+        ComputerTasks = 19
+        ComputerMonitors = 20
+        ComputerScriptsRunning = 21
+        ComputerScriptsQueue = 22
+        ComputerScriptLogs = 23
+        ComputerScriptsScheduled = 24
+        ComputerCommands = 25
+    End Enum
+
+    ''' <summary>
     ''' Image indexes (of the tree's image list, see LTImgIndex) used by the navigation tree.
     ''' </summary>
     Friend Enum NavImage

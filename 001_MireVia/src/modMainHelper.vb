@@ -13,7 +13,7 @@ Module modMainHelper
     ''' <summary>
     ''' Asks for one line of text; passwordChar hides it when not a space. Returns "" on Cancel.
     ''' </summary>
-    Public Function InputBox(prompt As String, title As String, defaultResponse As String, passwordChar As Char, owner As IWin32Window) As String
+    Public Function InputBox(prompt As String, title As String, defaultResponse As String, Optional passwordChar As Char = " "c, Optional owner As IWin32Window = Nothing) As String
         Using dlg As New frmInputBox()
             dlg.Text = title
             dlg.lblTextLabel.Text = prompt

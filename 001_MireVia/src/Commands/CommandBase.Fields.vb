@@ -18,6 +18,15 @@ Namespace Commands
         Protected _windowOpener As ControlCenter.IOpenWindow
         ''' <summary>The bus the command publishes its object events and remote commands on.</summary>
         Protected _messagingService As IMessagingService
+        ''' <summary>The models CanExecute accepts (CommandHelpers.IsParameterAnAcceptableModel), by model type; the flag tells whether a collection of that model is accepted.</summary>
+        Friend _acceptableModels As Dictionary(Of CommandHelpers.ModelType, Boolean)
+        ''' <summary>The name the command gives itself in logs.</summary>
+        Protected _name As String
+        ''' <summary>The window opener under the name some commands use.</summary>
+        Protected _openWindow As ControlCenter.IOpenWindow
+        Protected _messageService As IMessagingService
+        Protected _localizationService As EvvaLin.Interfaces.Localization.ILocalizationService
+        Protected _evvaLinConnectionFactory As EvvaLinCommon.IEvvaLinConnectionFactory
 
     End Class
 End Namespace

@@ -175,21 +175,21 @@ Friend Module CommandHelpers
                         Return True
                     End If
                 Case ModelType.Client
-                    If TypeOf parameter Is Client Then
-                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, Client).Id, commandName)
-                    ElseIf TypeOf parameter Is IEnumerable(Of Client) Then
+                    If TypeOf parameter Is EvvaLin.Models.Client Then
+                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, EvvaLin.Models.Client).Id, commandName)
+                    ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Client) Then
                         If Not GenericModelCollectionCheck(parameter, modelEntry.Value, commandName) Then Return False
-                        For Each item In DirectCast(parameter, IEnumerable(Of Client))
+                        For Each item In DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Client))
                             If Not IsModelIdValidPositiveInteger(item.Id, commandName) Then Return False
                         Next
                         Return True
                     End If
                 Case ModelType.Computer
-                    If TypeOf parameter Is Computer Then
-                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, Computer).Id, commandName)
-                    ElseIf TypeOf parameter Is IEnumerable(Of Computer) Then
+                    If TypeOf parameter Is EvvaLin.Models.Computer Then
+                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, EvvaLin.Models.Computer).Id, commandName)
+                    ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) Then
                         If Not GenericModelCollectionCheck(parameter, modelEntry.Value, commandName) Then Return False
-                        For Each item In DirectCast(parameter, IEnumerable(Of Computer))
+                        For Each item In DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Computer))
                             If Not IsModelIdValidPositiveInteger(item.Id, commandName) Then Return False
                         Next
                         Return True
@@ -205,11 +205,11 @@ Friend Module CommandHelpers
                         Return True
                     End If
                 Case ModelType.DataView
-                    If TypeOf parameter Is DataView Then
-                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, DataView).Id, commandName)
-                    ElseIf TypeOf parameter Is IEnumerable(Of DataView) Then
+                    If TypeOf parameter Is EvvaLin.Models.DataView Then
+                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, EvvaLin.Models.DataView).Id, commandName)
+                    ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.DataView) Then
                         If Not GenericModelCollectionCheck(parameter, modelEntry.Value, commandName) Then Return False
-                        For Each item In DirectCast(parameter, IEnumerable(Of DataView))
+                        For Each item In DirectCast(parameter, IEnumerable(Of EvvaLin.Models.DataView))
                             If Not IsModelIdValidPositiveInteger(item.Id, commandName) Then Return False
                         Next
                         Return True
@@ -245,11 +245,11 @@ Friend Module CommandHelpers
                         Return True
                     End If
                 Case ModelType.Location
-                    If TypeOf parameter Is Location Then
-                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, Location).Id, commandName)
-                    ElseIf TypeOf parameter Is IEnumerable(Of Location) Then
+                    If TypeOf parameter Is EvvaLin.Models.Location Then
+                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, EvvaLin.Models.Location).Id, commandName)
+                    ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Location) Then
                         If Not GenericModelCollectionCheck(parameter, modelEntry.Value, commandName) Then Return False
-                        For Each item In DirectCast(parameter, IEnumerable(Of Location))
+                        For Each item In DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Location))
                             If Not IsModelIdValidPositiveInteger(item.Id, commandName) Then Return False
                         Next
                         Return True
@@ -305,21 +305,21 @@ Friend Module CommandHelpers
                         Return True
                     End If
                 Case ModelType.Script
-                    If TypeOf parameter Is Script Then
-                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, Script).Id, commandName)
-                    ElseIf TypeOf parameter Is IEnumerable(Of Script) Then
+                    If TypeOf parameter Is EvvaLin.Models.Script Then
+                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, EvvaLin.Models.Script).Id, commandName)
+                    ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Script) Then
                         If Not GenericModelCollectionCheck(parameter, modelEntry.Value, commandName) Then Return False
-                        For Each item In DirectCast(parameter, IEnumerable(Of Script))
+                        For Each item In DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Script))
                             If Not IsModelIdValidPositiveInteger(item.Id, commandName) Then Return False
                         Next
                         Return True
                     End If
                 Case ModelType.ScriptFolder
-                    If TypeOf parameter Is ScriptFolder Then
-                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, ScriptFolder).Id, commandName)
-                    ElseIf TypeOf parameter Is IEnumerable(Of ScriptFolder) Then
+                    If TypeOf parameter Is EvvaLin.Models.ScriptFolder Then
+                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, EvvaLin.Models.ScriptFolder).Id, commandName)
+                    ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.ScriptFolder) Then
                         If Not GenericModelCollectionCheck(parameter, modelEntry.Value, commandName) Then Return False
-                        For Each item In DirectCast(parameter, IEnumerable(Of ScriptFolder))
+                        For Each item In DirectCast(parameter, IEnumerable(Of EvvaLin.Models.ScriptFolder))
                             If Not IsModelIdValidPositiveInteger(item.Id, commandName) Then Return False
                         Next
                         Return True
@@ -366,11 +366,11 @@ Friend Module CommandHelpers
                         Return True
                     End If
                 Case ModelType.User
-                    If TypeOf parameter Is User Then
-                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, User).Id, commandName)
-                    ElseIf TypeOf parameter Is IEnumerable(Of User) Then
+                    If TypeOf parameter Is EvvaLin.Models.User Then
+                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, EvvaLin.Models.User).Id, commandName)
+                    ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.User) Then
                         If Not GenericModelCollectionCheck(parameter, modelEntry.Value, commandName) Then Return False
-                        For Each item In DirectCast(parameter, IEnumerable(Of User))
+                        For Each item In DirectCast(parameter, IEnumerable(Of EvvaLin.Models.User))
                             If Not IsModelIdValidPositiveInteger(item.Id, commandName) Then Return False
                         Next
                         Return True

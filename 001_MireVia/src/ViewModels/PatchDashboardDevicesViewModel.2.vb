@@ -339,7 +339,7 @@ Namespace ViewModels
                                 ' with the card's IP, through the peer. All cards are loaded and
                                 ' then filtered in memory.
                                 Dim cards = From c In GetUnitOfWork.InventoryNetworkCards.GetAll().ToList Where c.ComputerId = cwr.ComputerID
-                                For Each c In cards
+                                For Each c As InventoryNetworkCard In cards
                                     If String.IsNullOrEmpty(c.MAC) = False Then
                                         ' An "err" MAC, in any letter case, is skipped, as is an
                                         ' empty or missing one.

@@ -823,7 +823,7 @@ Public Class PatchDashboardPatchesViewModel
 
             Try
 
-                For Each Deployment In SelectedDeployments
+                For Each Deployment As PMPatchDeviceSummaryViewModel In SelectedDeployments
 
                     ' Create the RebootMessage
                     Dim controlMessage As RemoteCommands.IRemoteCommandMessage = RemoteCommands.RemoteCommandMessageEncoder.CreateRebootRemoteCommandMessage(Deployment.ComputerID, Constants.TargetTypes.Computer, 99)
@@ -868,7 +868,7 @@ Public Class PatchDashboardPatchesViewModel
                 ' if the patch is 3rd party, check that the devices have a third party policy applied
                 If SelectedPatch.IsThirdParty Then
                     Dim uow = GetUnitOfWork()
-                    For Each Deployment In SelectedDeployments
+                    For Each Deployment As PMPatchDeviceSummaryViewModel In SelectedDeployments
                         Dim patchingGroupCount = uow.V_PMComputerPatchingGroups.GetAll.Count(Function(x) x.ComputerID = Deployment.ComputerID AndAlso x.SoftwarePolicyID <> -1)
 
                         If patchingGroupCount = 0 Then
@@ -891,7 +891,7 @@ Public Class PatchDashboardPatchesViewModel
                         }
 
                 Try
-                    For Each Deployment In SelectedDeployments
+                    For Each Deployment As PMPatchDeviceSummaryViewModel In SelectedDeployments
                         ' The third argument is 0 for uninstall here and 1 for install in
                         ' InstallPatchAction.
                         _messagingService.Publish(RemoteCommands.RemoteCommandMessageEncoder.CreateInstallHotfixCommandRemoteCommandMessage(Deployment.ComputerID, Constants.TargetTypes.Computer, 0, _products, -1))
@@ -932,7 +932,7 @@ Public Class PatchDashboardPatchesViewModel
                 ' if the patch is 3rd party, check that the devices have a third party policy applied
                 If SelectedPatch.IsThirdParty Then
                     Dim uow = GetUnitOfWork()
-                    For Each Deployment In SelectedDeployments
+                    For Each Deployment As PMPatchDeviceSummaryViewModel In SelectedDeployments
                         Dim patchingGroupCount = uow.V_PMComputerPatchingGroups.GetAll.Count(Function(x) x.ComputerID = Deployment.ComputerID AndAlso x.SoftwarePolicyID <> -1)
 
                         If patchingGroupCount = 0 Then
@@ -997,7 +997,7 @@ Public Class PatchDashboardPatchesViewModel
                 Dim auditString As String = $"{If(SelectedPatch.IsThirdParty, "Third Party", SelectedPatch.KBID)} - {SelectedPatch.Title}"
 
                 Try
-                    For Each Deployment In SelectedDeployments
+                    For Each Deployment As PMPatchDeviceSummaryViewModel In SelectedDeployments
                         ' The third argument is 1 for install here and 0 for uninstall in
                         ' RemovePatchAction. Both use the same encoder.
                         _messagingService.Publish(RemoteCommands.RemoteCommandMessageEncoder.CreateInstallHotfixCommandRemoteCommandMessage(Deployment.ComputerID, Constants.TargetTypes.Computer, 1, _products, -1))
@@ -1042,7 +1042,7 @@ Public Class PatchDashboardPatchesViewModel
 
                 Try
 
-                    For Each Deployment In SelectedDeployments
+                    For Each Deployment As PMPatchDeviceSummaryViewModel In SelectedDeployments
 
                         If Deployment.IsVProEnabled Then
 

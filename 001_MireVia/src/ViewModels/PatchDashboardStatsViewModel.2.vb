@@ -50,13 +50,9 @@ Namespace ViewModels
         Private Property _workNeededToBeDone As Integer = 6
 
         ' For dashboard
-        Public Property CurrentTreeItem As LTTreeViewItem
 
-        Public Property CurrentPatchFilter As PatchUserFilterViewModel
 
-        Public Property PatchSortComplianceChecked As Boolean
 
-        Public Property PatchPageNumber As Integer
 
         Private _currentPatchSort As PatchSortOptions = PatchSortOptions.Compliance
 

@@ -15,6 +15,11 @@ Partial Public Class PatchDashboardStatsViewModel
     Public Delegate Sub WorkCompleteEventHandler()
 
     Public Delegate Sub PiePieceClickedEventHandler(stage As String, section As String)
+    Public Event PiePieceClicked As PiePieceClickedEventHandler
+
+    Private Overloads Function SetProperty(Of T)(ByRef field As T, value As T, propertyExpression As System.Linq.Expressions.Expression(Of Func(Of T))) As Boolean
+        Return SetProperty(field, value, DirectCast(propertyExpression.Body, System.Linq.Expressions.MemberExpression).Member.Name)
+    End Function
 
     Protected Async Function LoadDeploymentStatsAsync() As Task
         Try

@@ -11,7 +11,6 @@ Namespace ViewModels
 
 #Region " Private Variables "
 
-        Private Property _loading As Boolean
 
         ''' <summary>
         ''' Each background load has its own worker, completion event and time field. Because every
@@ -19,37 +18,23 @@ Namespace ViewModels
         ''' starting.
         ''' </summary>
         Private WithEvents _loadStatusItemsWorkTime As String
-        Private WithEvents _loadStatusItemsWork As BackgroundWorker
-        Private WithEvents _loadStatusItemsWorkCompleted As AutoResetEvent
 
         Private WithEvents _loadDeploymentStatsWorkTime As String
-        Private WithEvents _loadDeploymentStatsWork As BackgroundWorker
-        Private WithEvents _loadDeploymentStatsWorkCompleted As AutoResetEvent
 
         Private WithEvents _loadPatchComplianceListWorkTime As String
-        Private WithEvents _loadPatchComplianceListWork As BackgroundWorker
-        Private WithEvents _loadPatchComplianceListWorkCompleted As AutoResetEvent
 
         Private WithEvents _loadBarGraphsWorkTime As String
 
-        Private WithEvents _loadSeverityBarGraphsWork As BackgroundWorker
-        Private WithEvents _loadSeverityBarGraphsWorkCompleted As AutoResetEvent
 
         Private WithEvents _loadCvssBarGraphsWorkTime As String
-        Private WithEvents _loadCvssBarGraphsWork As BackgroundWorker
-        Private WithEvents _loadCvssBarGraphsWorkCompleted As AutoResetEvent
 
         Private WithEvents _loadPatchPageCountWorkTime As String
-        Private WithEvents _loadPatchPageCountWork As BackgroundWorker
-        Private WithEvents _loadPatchPageCountWorkCompleted As AutoResetEvent
 
-        Private WithEvents _unitOfWorkFactory As EvvaLin.Data.Access.Interfaces.IUnitOfWorkFactory
 
 
         Private Property _complianceDecimalFormatString As String
         Private Property _deploymentDecimalFormatString As String
 
-        Private Property _workNeededToBeDone As Integer
 #End Region
 
 #Region " Public Properties "

@@ -13,7 +13,7 @@ Public Class PatchManagerConfigurationViewModel
     Inherits IxbeDor.ViewModelBase
 
 
-    Dim _unitOfWorkFactory As Interfaces.IUnitOfWorkFactory
+    Dim _unitOfWorkFactory As EvvaLin.Data.Access.Interfaces.IUnitOfWorkFactory
 
     Dim _showOverlayAction, _hideOverlayAction, _showLoadAction, _hideLoadAction, _backAction As Action
     Dim _initialSetupNeeded As Boolean
@@ -247,7 +247,7 @@ Public Class PatchManagerConfigurationViewModel
     ''' Only the callbacks and the factory are stored here. No page exists until
     ''' AfterInitialCreationSetup runs.
     ''' </summary>
-    Sub New(showOverlay As Action, hideObject As Action, backAction As Action, showLoad As Action, hideLoad As Action, ByVal unitOfWorkFactory As Interfaces.IUnitOfWorkFactory)
+    Sub New(showOverlay As Action, hideObject As Action, backAction As Action, showLoad As Action, hideLoad As Action, ByVal unitOfWorkFactory As EvvaLin.Data.Access.Interfaces.IUnitOfWorkFactory)
         _unitOfWorkFactory = unitOfWorkFactory
         _showOverlayAction = showOverlay
         _hideOverlayAction = hideObject
@@ -589,7 +589,7 @@ Public Class PatchManagerConfigurationViewModel
     End Sub
 
 
-    Private Function GetUnitOfWork() As Interfaces.IUnitOfWork
+    Private Function GetUnitOfWork() As EvvaLin.Data.Access.Interfaces.IUnitOfWork
         ' Each call gets a new unit of work from the factory.
         Return _unitOfWorkFactory.CreateUnitOfWork()
     End Function

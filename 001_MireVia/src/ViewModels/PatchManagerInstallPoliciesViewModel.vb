@@ -28,7 +28,7 @@ Public Class PatchManagerInstallPoliciesViewModel
     Private _loading As Boolean = True
     Private _unitOfWorkFactory As IUnitOfWorkFactory
     Private _scriptPermission As Boolean = True
-    Private _scriptsQueryable As IQueryable(Of LT_Script)
+    Private _scriptsQueryable As IQueryable(Of EvvaLin.Data.Models.LT_Script)
     Private _patchGroupPoliciesQueryable As IQueryable(Of PatchGroupPolicy)
     ''' <summary>
     ''' This holds policy IDs in the same name order as InstallPolicyNameList, so index i in both
@@ -1057,7 +1057,7 @@ Public Class PatchManagerInstallPoliciesViewModel
 
         If _scriptPermission Then
             _scriptsQueryable = GetUnitOfWork.CurrentScripts.GetAll
-            Dim s = From c As LT_Script In _scriptsQueryable.OrderBy(
+            Dim s = From c As EvvaLin.Data.Models.LT_Script In _scriptsQueryable.OrderBy(
                          Function(sc) sc.ScriptName) Select c.ScriptName
             ' "None" takes index 0, which is why the script indices are offset by one at save.
             Dim scriptList As New List(Of String) From {"None"}

@@ -81,7 +81,7 @@ Public Class PatchManagerRebootPoliciesViewModel
             RebootPolicyNameList = New ObservableCollection(Of PolicyListItem)(rps.OrderBy(Function(p) p.Item2).Select(Function(i) New PolicyListItem(i.Item1, i.Item2)))
 
             If _scriptPermission Then
-                Dim scripts As IList(Of LT_Script) =
+                Dim scripts As IList(Of EvvaLin.Data.Models.LT_Script) =
                 (From s In GetUnitOfWork().CurrentScripts.GetAll()
                  Order By s.ScriptName).ToList
 
@@ -1736,7 +1736,7 @@ Public Class PatchManagerRebootPoliciesViewModel
         If _scriptPermission Then
             If guid.Length = 36 Then
                 Try
-                    Dim curScript As LT_Script = GetUnitOfWork().CurrentScripts.GetAll().FirstOrDefault(Function(i) i.ScriptGuid = guid)
+                    Dim curScript As EvvaLin.Data.Models.LT_Script = GetUnitOfWork().CurrentScripts.GetAll().FirstOrDefault(Function(i) i.ScriptGuid = guid)
                     ind = ScriptNames.FindIndex(Function(c As String) c = curScript.ScriptName)
                 Catch
                     ind = 0

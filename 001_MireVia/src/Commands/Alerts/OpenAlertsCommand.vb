@@ -56,16 +56,16 @@ Namespace Commands.Alerts
                 ElseIf param.TargetType = ManagedType.Location Then
                     OpenAlerts(DirectCast(param.TargetId, Integer), modEnums.AlertType.Location)
                 End If
-            ElseIf TypeOf parameter Is Client Then
-                OpenAlerts(Convert.ToInt32(DirectCast(parameter, Client).Id), modEnums.AlertType.Client)
-            ElseIf TypeOf parameter Is IEnumerable(Of Client) Then
+            ElseIf TypeOf parameter Is EvvaLin.Models.Client Then
+                OpenAlerts(Convert.ToInt32(DirectCast(parameter, EvvaLin.Models.Client).Id), modEnums.AlertType.Client)
+            ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Client) Then
                 ' Single throws unless the collection holds exactly one element. The same applies
                 ' to locations below.
-                OpenAlerts(Convert.ToInt32(DirectCast(parameter, IEnumerable(Of Client)).Single().Id), modEnums.AlertType.Client)
-            ElseIf TypeOf parameter Is Location Then
-                OpenAlerts(Convert.ToInt32(DirectCast(parameter, Location).Id), modEnums.AlertType.Location)
-            ElseIf TypeOf parameter Is IEnumerable(Of Location) Then
-                OpenAlerts(Convert.ToInt32(DirectCast(parameter, IEnumerable(Of Location)).Single().Id), modEnums.AlertType.Location)
+                OpenAlerts(Convert.ToInt32(DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Client)).Single().Id), modEnums.AlertType.Client)
+            ElseIf TypeOf parameter Is EvvaLin.Models.Location Then
+                OpenAlerts(Convert.ToInt32(DirectCast(parameter, EvvaLin.Models.Location).Id), modEnums.AlertType.Location)
+            ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Location) Then
+                OpenAlerts(Convert.ToInt32(DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Location)).Single().Id), modEnums.AlertType.Location)
             End If
 
         End Sub

@@ -46,9 +46,9 @@ Namespace Commands.CustomCommands
 
             'The basic elements of this is really just if you've got something that knows
             'how to give me back a list of computers, than you can execute on it. 
-            Return TypeOf parameter Is Location OrElse
-                TypeOf parameter Is Client OrElse
-                (TypeOf parameter Is IEnumerable(Of Computer) AndAlso DirectCast(parameter, IEnumerable(Of Computer)).Count > 0)
+            Return TypeOf parameter Is EvvaLin.Models.Location OrElse
+                TypeOf parameter Is EvvaLin.Models.Client OrElse
+                (TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) AndAlso DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Computer)).Count > 0)
         End Function
 
         ''' <summary>
@@ -73,16 +73,16 @@ Namespace Commands.CustomCommands
 
             'Check the type of the input object and return the appropriate list.
             Dim lcs As IEnumerable(Of Integer)
-            If TypeOf target Is IEnumerable(Of Computer) Then
-                Dim c As IEnumerable(Of Computer) = DirectCast(target, IEnumerable(Of Computer))
+            If TypeOf target Is IEnumerable(Of EvvaLin.Models.Computer) Then
+                Dim c As IEnumerable(Of EvvaLin.Models.Computer) = DirectCast(target, IEnumerable(Of EvvaLin.Models.Computer))
                 ' Select is lazy: Convert.ToInt32 runs when the base command enumerates TargetIds,
                 ' so a conversion failure surfaces there.
                 lcs = c.Select(Function(p) Convert.ToInt32(p.Id))
-            ElseIf TypeOf target Is Location Then
-                Dim l As Location = DirectCast(target, Location)
+            ElseIf TypeOf target Is EvvaLin.Models.Location Then
+                Dim l As EvvaLin.Models.Location = DirectCast(target, EvvaLin.Models.Location)
                 lcs = Await _dal.GetAllComputerIdsForLocationIdAsync(Convert.ToInt32(l.Id))
-            ElseIf TypeOf target Is Client Then
-                Dim c As Client = DirectCast(target, Client)
+            ElseIf TypeOf target Is EvvaLin.Models.Client Then
+                Dim c As EvvaLin.Models.Client = DirectCast(target, EvvaLin.Models.Client)
                 lcs = Await _dal.GetAllComputerIdsForClientIdAsync(Convert.ToInt32(c.Id))
             Else
                 lcs = New List(Of Integer)

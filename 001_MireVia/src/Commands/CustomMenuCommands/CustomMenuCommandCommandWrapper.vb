@@ -36,8 +36,8 @@ Public Class CustomMenuCommandCommandWrapper
     ''' </summary>
     Public Overrides Function CanExecute(ByVal parameter As Object) As Boolean
         Return parameter IsNot Nothing AndAlso
-               TypeOf parameter Is IEnumerable(Of Computer) AndAlso
-               CType(parameter, IEnumerable(Of Computer)).Any() AndAlso
+               TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) AndAlso
+               CType(parameter, IEnumerable(Of EvvaLin.Models.Computer)).Any() AndAlso
                Classes.CustomMenus.CustomMenuBehavior.CustomMenuCommand.CanExecute(_customMenuCommand)
     End Function
 
@@ -62,9 +62,9 @@ Public Class CustomMenuCommandCommandWrapper
     End Sub
 
     Private Async Function GetComputerIdsForTargetAsync(ByVal target As Object) As Task(Of IEnumerable(Of Integer))
-        If TypeOf target Is IEnumerable(Of Computer) Then
+        If TypeOf target Is IEnumerable(Of EvvaLin.Models.Computer) Then
             ' Each Id is converted to Int32 lazily, as the loop in Execute enumerates it.
-            Return CType(target, IEnumerable(Of Computer)).Select(Function(c) Convert.ToInt32(c.Id))
+            Return CType(target, IEnumerable(Of EvvaLin.Models.Computer)).Select(Function(c) Convert.ToInt32(c.Id))
         End If
 
         ' Any other parameter gives no targets, and the base command still runs with an empty

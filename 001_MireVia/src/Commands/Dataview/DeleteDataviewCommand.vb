@@ -50,34 +50,34 @@ Partial Public Class DeleteDataviewCommand
     ''' whole selection.
     ''' </summary>
     Public Overrides Function CanExecute(ByVal parameter As Object) As Boolean
-        If TypeOf parameter Is IEnumerable(Of DataView) Then
-            Dim dataviews As IEnumerable(Of DataView) = CType(parameter, IEnumerable(Of DataView))
+        If TypeOf parameter Is IEnumerable(Of EvvaLin.Models.DataView) Then
+            Dim dataviews As IEnumerable(Of EvvaLin.Models.DataView) = CType(parameter, IEnumerable(Of EvvaLin.Models.DataView))
 
             If dataviews.Count = 0 Then
                 Return False
             End If
 
-            For Each dataview As DataView In dataviews
+            For Each dataview As EvvaLin.Models.DataView In dataviews
                 If Convert.ToInt32(dataview.Id) <= 0 Then
                     Return False
                 End If
             Next
 
             Return True
-        ElseIf TypeOf parameter Is DataView Then
-            Return Convert.ToInt32(CType(parameter, DataView).Id) > 0
+        ElseIf TypeOf parameter Is EvvaLin.Models.DataView Then
+            Return Convert.ToInt32(CType(parameter, EvvaLin.Models.DataView).Id) > 0
         End If
 
         Return False
     End Function
 
     Public Overrides Async Sub Execute(ByVal parameter As Object)
-        Dim dataviews As IEnumerable(Of DataView)
+        Dim dataviews As IEnumerable(Of EvvaLin.Models.DataView)
 
-        If TypeOf parameter Is IEnumerable(Of DataView) Then
-            dataviews = CType(parameter, IEnumerable(Of DataView))
-        ElseIf TypeOf parameter Is DataView Then
-            dataviews = {DirectCast(parameter, DataView)}
+        If TypeOf parameter Is IEnumerable(Of EvvaLin.Models.DataView) Then
+            dataviews = CType(parameter, IEnumerable(Of EvvaLin.Models.DataView))
+        ElseIf TypeOf parameter Is EvvaLin.Models.DataView Then
+            dataviews = {DirectCast(parameter, EvvaLin.Models.DataView)}
         Else
             Throw New ArgumentException("An invalid parameter was given to the DeleteDataviewCommand.Execute function.", "parameter")
         End If
@@ -94,12 +94,12 @@ Partial Public Class DeleteDataviewCommand
             End If
         End If
 
-        Dim input As List(Of DataView) = New List(Of DataView)
+        Dim input As List(Of EvvaLin.Models.DataView) = New List(Of EvvaLin.Models.DataView)
         Dim errorCountSystemViews As Integer = 0
 
         '*******************************************************************
         ' System dataviews may not be deleted by end users
-        For Each dataview As DataView In dataviews
+        For Each dataview As EvvaLin.Models.DataView In dataviews
             ' Views below MAX_SYSTEM_DATAVIEW_ID are counted and skipped rather than deleted. The
             ' rest of the selection is still deleted.
             If Convert.ToInt32(dataview.Id) < (MAX_SYSTEM_DATAVIEW_ID) Then
@@ -129,7 +129,7 @@ Partial Public Class DeleteDataviewCommand
     ''' Starts every delete at once and returns how many reported False, so 0 means all succeeded.
     ''' If a task faults, awaiting it rethrows and the count is not returned.
     ''' </summary>
-    Public Async Function DeleteAsync(ByVal dataviewsToDelete As IEnumerable(Of DataView)) As Task(Of Integer)
+    Public Async Function DeleteAsync(ByVal dataviewsToDelete As IEnumerable(Of EvvaLin.Models.DataView)) As Task(Of Integer)
         Dim tasks As List(Of Task(Of Boolean)) = New List(Of Task(Of Boolean))()
         Dim errors As Integer = 0
 

@@ -63,27 +63,27 @@ Public Class ClearMaintenanceModeCommand
             If clientId = 0 Then Return False
             Return g_Permissions.ClientAccess(, clientId)
 
-        ElseIf TypeOf parameter Is Computer
-            Dim computerModel = TryCast(parameter, Computer)
+        ElseIf TypeOf parameter Is EvvaLin.Models.Computer
+            Dim computerModel = TryCast(parameter, EvvaLin.Models.Computer)
             ' Both the computer id and its client id must be positive integers before the client
             ' permission is checked.
             If Not CommandHelpers.IsModelIdValidPositiveInteger(computerModel.Id, CommandName) OrElse Not CommandHelpers.IsModelIdValidPositiveInteger(computerModel.Client.Id, CommandName) Then Return False
             Return g_Permissions.ClientAccess(, Convert.ToInt32(computerModel.Client.Id))
 
-        ElseIf TypeOf parameter Is IEnumerable(Of Computer)
-            For Each computerModel In TryCast(parameter, IEnumerable(Of Computer))
+        ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer)
+            For Each computerModel In TryCast(parameter, IEnumerable(Of EvvaLin.Models.Computer))
                 If Not CommandHelpers.IsModelIdValidPositiveInteger(computerModel.Id, CommandName) OrElse Not CommandHelpers.IsModelIdValidPositiveInteger(computerModel.Client.Id, CommandName) Then Return False
                 If Not g_Permissions.ClientAccess(, Convert.ToInt32(computerModel.Client.Id)) Then Return False
             Next
             Return True
 
-        ElseIf TypeOf parameter Is Client
-            Dim clientModel = CType(parameter, Client)
+        ElseIf TypeOf parameter Is EvvaLin.Models.Client
+            Dim clientModel = CType(parameter, EvvaLin.Models.Client)
             If Not CommandHelpers.IsModelIdValidPositiveInteger(clientModel.Id, CommandName) Then Return False
             Return g_Permissions.ClientAccess(, Convert.ToInt32(clientModel.Id))
 
-        ElseIf TypeOf parameter Is Location
-            Dim locationModel = CType(parameter, Location)
+        ElseIf TypeOf parameter Is EvvaLin.Models.Location
+            Dim locationModel = CType(parameter, EvvaLin.Models.Location)
             If Not CommandHelpers.IsModelIdValidPositiveInteger(locationModel.Id, CommandName) OrElse Not CommandHelpers.IsModelIdValidPositiveInteger(locationModel.Client.Id, CommandName) Then Return False
             Return g_Permissions.ClientAccess(, Convert.ToInt32(locationModel.Client.Id))
 
@@ -189,17 +189,17 @@ Public Class ClearMaintenanceModeCommand
             ClearMaintenanceMode(computerIds)
             Return
 
-        ElseIf TypeOf parameter Is Computer
-            ClearMaintenanceMode({DirectCast(parameter, Computer)})
+        ElseIf TypeOf parameter Is EvvaLin.Models.Computer
+            ClearMaintenanceMode({DirectCast(parameter, EvvaLin.Models.Computer)})
             Return
 
-        ElseIf TypeOf parameter Is IEnumerable(Of Computer)
-            ClearMaintenanceMode(CType(parameter, IEnumerable(Of Computer)).ToList())
+        ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer)
+            ClearMaintenanceMode(CType(parameter, IEnumerable(Of EvvaLin.Models.Computer)).ToList())
             Return
 
-        ElseIf TypeOf parameter Is Client
+        ElseIf TypeOf parameter Is EvvaLin.Models.Client
             ' Get all computers for client
-            Dim clientModel = DirectCast(parameter, Client)
+            Dim clientModel = DirectCast(parameter, EvvaLin.Models.Client)
 
             ' Client, Location and Group models are cleared one computer at a time through the
             ' single-id overload, the same as a TargetedObject of that type.
@@ -208,9 +208,9 @@ Public Class ClearMaintenanceModeCommand
             Next
             Return
 
-        ElseIf TypeOf parameter Is Location
+        ElseIf TypeOf parameter Is EvvaLin.Models.Location
             ' Get all computers for location
-            Dim locationModel = DirectCast(parameter, Location)
+            Dim locationModel = DirectCast(parameter, EvvaLin.Models.Location)
             For Each computerId In _dal.GetAllComputerIdsForLocationId(Convert.ToInt32(locationModel.Id))
                 ClearMaintenanceMode(computerId)
             Next
@@ -238,8 +238,8 @@ Public Class ClearMaintenanceModeCommand
         Try
             ' The published Computer carries only the id, as a string, and the cleared flag, so
             ' listeners get no other fields from this model.
-            Dim computerModel = New Computer() With {.Id = computerId.ToString(), .IsMaintenanceModeEnabled = False}
-            MessagingService.MessagingService.Instance.Publish(New ObjectModifiedEventMessage(Of Computer)(computerModel, Nothing))
+            Dim computerModel = New EvvaLin.Models.Computer() With {.Id = computerId.ToString(), .IsMaintenanceModeEnabled = False}
+            MessagingService.MessagingService.Instance.Publish(New ObjectModifiedEventMessage(Of EvvaLin.Models.Computer)(computerModel, Nothing))
         Catch ex As Exception
             g_Logger.LogException(ex, $"COMPUTER_ID={computerId}")
         End Try
@@ -258,7 +258,7 @@ Public Class ClearMaintenanceModeCommand
     ''' blocks a clear. The models sequence is walked twice, so callers pass an array or a list. The
     ''' caller's models are changed in place to show maintenance mode off.
     ''' </summary>
-    Private Sub ClearMaintenanceMode(models As IEnumerable(Of Computer))
+    Private Sub ClearMaintenanceMode(models As IEnumerable(Of EvvaLin.Models.Computer))
 
         For Each model In models
             MessagingServiceEndpoints.ClearMaintenanceMode(Convert.ToInt32(model.Id))
@@ -267,7 +267,7 @@ Public Class ClearMaintenanceModeCommand
         Try
             For Each model In models
                 model.IsMaintenanceModeEnabled = False
-                MessagingService.MessagingService.Instance.Publish(New ObjectModifiedEventMessage(Of Computer)(model, Nothing))
+                MessagingService.MessagingService.Instance.Publish(New ObjectModifiedEventMessage(Of EvvaLin.Models.Computer)(model, Nothing))
             Next
         Catch ex As Exception
             ' One Try covers the whole publish loop, so the first failure skips publishing for the

@@ -76,27 +76,27 @@ Public Class SetMaintenanceModeCommand
             If clientId = 0 Then Return False
             Return g_Permissions.ClientAccess(, clientId)
 
-        ElseIf TypeOf parameter Is Computer
-            Dim computerModel = TryCast(parameter, Computer)
+        ElseIf TypeOf parameter Is EvvaLin.Models.Computer
+            Dim computerModel = TryCast(parameter, EvvaLin.Models.Computer)
             ' Both the computer id and its client id must be positive integers before the client
             ' permission is checked.
             If Not CommandHelpers.IsModelIdValidPositiveInteger(computerModel.Id, CommandName) OrElse Not CommandHelpers.IsModelIdValidPositiveInteger(computerModel.Client.Id, CommandName) Then Return False
             Return g_Permissions.ClientAccess(, Convert.ToInt32(computerModel.Client.Id))
 
-        ElseIf TypeOf parameter Is IEnumerable(Of Computer)
-            For Each computerModel In TryCast(parameter, IEnumerable(Of Computer))
+        ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer)
+            For Each computerModel In TryCast(parameter, IEnumerable(Of EvvaLin.Models.Computer))
                 If Not CommandHelpers.IsModelIdValidPositiveInteger(computerModel.Id, CommandName) OrElse Not CommandHelpers.IsModelIdValidPositiveInteger(computerModel.Client.Id, CommandName) Then Return False
                 If Not g_Permissions.ClientAccess(, Convert.ToInt32(computerModel.Client.Id)) Then Return False
             Next
             Return True
 
-        ElseIf TypeOf parameter Is Client
-            Dim clientModel = CType(parameter, Client)
+        ElseIf TypeOf parameter Is EvvaLin.Models.Client
+            Dim clientModel = CType(parameter, EvvaLin.Models.Client)
             If Not CommandHelpers.IsModelIdValidPositiveInteger(clientModel.Id, CommandName) Then Return False
             Return g_Permissions.ClientAccess(, Convert.ToInt32(clientModel.Id))
 
-        ElseIf TypeOf parameter Is Location
-            Dim locationModel = CType(parameter, Location)
+        ElseIf TypeOf parameter Is EvvaLin.Models.Location
+            Dim locationModel = CType(parameter, EvvaLin.Models.Location)
             If Not CommandHelpers.IsModelIdValidPositiveInteger(locationModel.Id, CommandName) OrElse Not CommandHelpers.IsModelIdValidPositiveInteger(locationModel.Client.Id, CommandName) Then Return False
             Return g_Permissions.ClientAccess(, Convert.ToInt32(locationModel.Client.Id))
 
@@ -158,18 +158,18 @@ Public Class SetMaintenanceModeCommand
             computerIds = DirectCast(parameter, IEnumerable(Of Integer)).ToList()
         ElseIf TypeOf parameter Is Integer Then
             computerIds.Add(DirectCast(parameter, Integer))
-        ElseIf TypeOf parameter Is Computer Then
-            computerIds.Add(Convert.ToInt32(DirectCast(parameter, Computer).Id))
-        ElseIf TypeOf parameter Is IEnumerable(Of Computer) Then
-            For Each computerModel In DirectCast(parameter, IEnumerable(Of Computer))
+        ElseIf TypeOf parameter Is EvvaLin.Models.Computer Then
+            computerIds.Add(Convert.ToInt32(DirectCast(parameter, EvvaLin.Models.Computer).Id))
+        ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) Then
+            For Each computerModel In DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Computer))
                 If Not computerIds.Contains(Convert.ToInt32(computerModel.Id)) Then
                     computerIds.Add(Convert.ToInt32(computerModel.Id))
                 End If
             Next
-        ElseIf TypeOf parameter Is Client
-            computerIds = _dal.GetAllComputerIdsForClientId(Convert.ToInt32(DirectCast(parameter, Client).Id))
-        ElseIf TypeOf parameter Is Location
-            computerIds = _dal.GetAllComputerIdsForLocationId(Convert.ToInt32(DirectCast(parameter, Location).Id))
+        ElseIf TypeOf parameter Is EvvaLin.Models.Client
+            computerIds = _dal.GetAllComputerIdsForClientId(Convert.ToInt32(DirectCast(parameter, EvvaLin.Models.Client).Id))
+        ElseIf TypeOf parameter Is EvvaLin.Models.Location
+            computerIds = _dal.GetAllComputerIdsForLocationId(Convert.ToInt32(DirectCast(parameter, EvvaLin.Models.Location).Id))
         ElseIf TypeOf parameter Is Group
             computerIds = _dal.GetAllComputerIdsForGroupId(Convert.ToInt32(DirectCast(parameter, Group).Id))
         Else
@@ -202,7 +202,7 @@ Public Class SetMaintenanceModeCommand
                 ' Models are reloaded from the DAL by id after the requests are sent, rather than
                 ' built here, and the ids go in as strings.
                 For Each model In _dal.GetComputersByIds(computerIds.Select(Function(converter) converter.ToString()))
-                    Dim message As New ObjectModifiedEventMessage(Of Computer)(model, Nothing)
+                    Dim message As New ObjectModifiedEventMessage(Of EvvaLin.Models.Computer)(model, Nothing)
                     MessagingService.MessagingService.Instance.Publish(message)
                 Next
             Catch ex As Exception

@@ -9,11 +9,9 @@ Namespace Commands.MessagingServiceEnpoints
     ''' message bus as remote command messages (RemoteCommandMessageManager queues them for the agents);
     ''' maintenance mode is written to the maintenancemode table the server reads.
     ''' </summary>
-    Public NotInheritable Class MessagingServiceEndpoints
-        Private Sub New()
-        End Sub
+    Public Module MessagingServiceEndpoints
 
-        Private Shared Sub Send(targetId As Integer, targetType As TargetTypes, command As AgentCommand, Optional parameters As String = "")
+        Private Sub Send(targetId As Integer, targetType As TargetTypes, command As AgentCommand, Optional parameters As String = "")
             Dim message As IRemoteCommandMessage = New RemoteCommandMessage With {
                 .TargetId = targetId,
                 .TargetType = targetType,
@@ -25,35 +23,35 @@ Namespace Commands.MessagingServiceEnpoints
         End Sub
 
 #Region "Power"
-        Public Shared Sub Hibernate(targetId As Integer, targetType As TargetTypes)
+        Public Sub Hibernate(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.Hibernate)
         End Sub
 
-        Public Shared Sub Logoff(targetId As Integer, targetType As TargetTypes)
+        Public Sub Logoff(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.Logoff)
         End Sub
 
-        Public Shared Sub Reboot(targetId As Integer, targetType As TargetTypes)
+        Public Sub Reboot(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.Reboot)
         End Sub
 
-        Public Shared Sub RebootToSafemode(targetId As Integer, targetType As TargetTypes)
+        Public Sub RebootToSafemode(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.Reboot, "safemode")
         End Sub
 
-        Public Shared Sub RebootToSafemodeCommandPrompt(targetId As Integer, targetType As TargetTypes)
+        Public Sub RebootToSafemodeCommandPrompt(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.Reboot, "safemodecmd")
         End Sub
 
-        Public Shared Sub LastKnownGood(targetId As Integer, targetType As TargetTypes)
+        Public Sub LastKnownGood(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.Reboot, "lastknowngood")
         End Sub
 
-        Public Shared Sub Shutdown(targetId As Integer, targetType As TargetTypes)
+        Public Sub Shutdown(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.Shutdown)
         End Sub
 
-        Public Shared Sub Suspend(targetId As Integer, targetType As TargetTypes)
+        Public Sub Suspend(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.Suspend)
         End Sub
 #End Region
@@ -62,86 +60,86 @@ Namespace Commands.MessagingServiceEnpoints
         ''' <summary>
         ''' Shows a text message to the user at the target's computers ("message|priority").
         ''' </summary>
-        Public Shared Sub SendMessage(targetId As Integer, targetType As TargetTypes, priority As Integer, message As String)
+        Public Sub SendMessage(targetId As Integer, targetType As TargetTypes, priority As Integer, message As String)
             Send(targetId, targetType, AgentCommand.SendText, message & "|" & priority)
         End Sub
 #End Region
 
 #Region "Agent"
-        Public Shared Sub ForceRemoteUpdate(targetId As Integer, targetType As TargetTypes)
+        Public Sub ForceRemoteUpdate(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.DownloadandInstallLTechAgentUpdate)
         End Sub
 
-        Public Shared Sub RestartEvvaLinAgent(targetId As Integer, targetType As TargetTypes)
+        Public Sub RestartEvvaLinAgent(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.RestartAgent)
         End Sub
 
-        Public Shared Sub SendEvvaLinErrorLog(targetId As Integer, targetType As TargetTypes)
+        Public Sub SendEvvaLinErrorLog(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.RetrieveErrorLog)
         End Sub
 
-        Public Shared Sub Tracing(targetId As Integer, targetType As TargetTypes, commandArguments As String)
+        Public Sub Tracing(targetId As Integer, targetType As TargetTypes, commandArguments As String)
             Send(targetId, targetType, AgentCommand.EnableAgentTracing, commandArguments)
         End Sub
 
-        Public Shared Sub UninstallEvvaLin(targetId As Integer, targetType As TargetTypes)
+        Public Sub UninstallEvvaLin(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.UnInstall)
         End Sub
 
-        Public Shared Sub UpdatePlugins(targetId As Integer, targetType As TargetTypes)
+        Public Sub UpdatePlugins(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.UpdatePlugins)
         End Sub
 
-        Public Shared Sub FindFile(targetId As Integer, targetType As TargetTypes, searchPath As String, fileName As String)
+        Public Sub FindFile(targetId As Integer, targetType As TargetTypes, searchPath As String, fileName As String)
             Send(targetId, targetType, AgentCommand.FindFile, searchPath & "|" & fileName)
         End Sub
 
         ''' <summary>
         ''' Asks the probe of a network device to leave the device out of its scans.
         ''' </summary>
-        Public Shared Sub IgnoreNetworkDevice(deviceId As Integer, probeComputerId As Integer, macAddress As String)
+        Public Sub IgnoreNetworkDevice(deviceId As Integer, probeComputerId As Integer, macAddress As String)
             Send(probeComputerId, TargetTypes.Computer, AgentCommand.IgnoreDevice, deviceId & "|" & macAddress)
         End Sub
 #End Region
 
 #Region "Virus scanning and Windows Update"
-        Public Shared Sub FullSystemVirusScan(targetId As Integer, targetType As TargetTypes, scanCommand As String, scanTemplate As String)
+        Public Sub FullSystemVirusScan(targetId As Integer, targetType As TargetTypes, scanCommand As String, scanTemplate As String)
             Send(targetId, targetType, AgentCommand.FullSystemVirusScan, scanCommand & "|" & scanTemplate)
         End Sub
 
-        Public Shared Sub UpdateVirusDefs(targetId As Integer, targetType As TargetTypes, updateCommand As String)
+        Public Sub UpdateVirusDefs(targetId As Integer, targetType As TargetTypes, updateCommand As String)
             Send(targetId, targetType, AgentCommand.UpdateVirusDefs, updateCommand)
         End Sub
 
-        Public Shared Sub ForceWindowsUpdateToRun(targetId As Integer, targetType As TargetTypes)
+        Public Sub ForceWindowsUpdateToRun(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.RunWindowsUpdate)
         End Sub
 
-        Public Shared Sub SetWindowsUpdateDefaults(targetId As Integer, targetType As TargetTypes)
+        Public Sub SetWindowsUpdateDefaults(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.rcSetWindowsUpdateDefaults)
         End Sub
 
-        Public Shared Sub SetWindowsUpdateToEvvaLinOnly(targetId As Integer, targetType As TargetTypes)
+        Public Sub SetWindowsUpdateToEvvaLinOnly(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.rcSetWindowsUpdateDefaults, "evvalinonly")
         End Sub
 
-        Public Shared Sub SetWsusServerAddress(targetId As Integer, targetType As TargetTypes, serverAddress As String)
+        Public Sub SetWsusServerAddress(targetId As Integer, targetType As TargetTypes, serverAddress As String)
             Send(targetId, targetType, AgentCommand.rcSetWindowsUpdateDefaults, "wsus|" & serverAddress)
         End Sub
 
-        Public Shared Sub DisableAccessToWindowsUpdate(targetId As Integer, targetType As TargetTypes)
+        Public Sub DisableAccessToWindowsUpdate(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.rcSetWindowsUpdateDefaults, "disableaccess")
         End Sub
 
-        Public Shared Sub EnableAccessToWindowsUpdate(targetId As Integer, targetType As TargetTypes)
+        Public Sub EnableAccessToWindowsUpdate(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.rcSetWindowsUpdateDefaults, "enableaccess")
         End Sub
 
-        Public Shared Sub DisableWindowsUpdate(targetId As Integer, targetType As TargetTypes)
+        Public Sub DisableWindowsUpdate(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.rcSetWindowsUpdateDefaults, "disable")
         End Sub
 
-        Public Shared Sub InstallWindowsUpdateAgent(targetId As Integer, targetType As TargetTypes)
+        Public Sub InstallWindowsUpdateAgent(targetId As Integer, targetType As TargetTypes)
             Send(targetId, targetType, AgentCommand.rcSetWindowsUpdateDefaults, "installagent")
         End Sub
 #End Region
@@ -151,7 +149,7 @@ Namespace Commands.MessagingServiceEnpoints
         ''' Puts a computer in maintenance mode (alerts of the ignored kinds are held) from start
         ''' for duration minutes.
         ''' </summary>
-        Public Shared Sub SetMaintenanceMode(computerId As Integer, mode As Integer, start As Date, duration As Integer, userId As Integer, comments As String, queueId As Integer)
+        Public Sub SetMaintenanceMode(computerId As Integer, mode As Integer, start As Date, duration As Integer, userId As Integer, comments As String, queueId As Integer)
             Dim objdb As db = If(objdbCMD, objdbfrm)
             objdb.Execute("DELETE FROM maintenancemode WHERE ComputerID=" & computerId)
             Dim q As New ParameterizedQuery With {
@@ -167,12 +165,95 @@ Namespace Commands.MessagingServiceEnpoints
             End If
         End Sub
 
-        Public Shared Sub ClearMaintenanceMode(computerId As Integer, Optional queueId As Integer = 0, Optional mode As Integer = 0, Optional timeStart As Date = Nothing, Optional duration As Integer = 0)
+        Public Sub ClearMaintenanceMode(computerId As Integer, Optional queueId As Integer = 0, Optional mode As Integer = 0, Optional timeStart As Date = Nothing, Optional duration As Integer = 0)
             Dim objdb As db = If(objdbCMD, objdbfrm)
             If objdb.Execute("DELETE FROM maintenancemode WHERE ComputerID=" & computerId) > 0 AndAlso g_Audit IsNot Nothing Then
                 g_Audit.AuditAction("Maintenance mode cleared", AuditActions.ClearMaintenance, computerId, objdb, "")
             End If
         End Sub
 #End Region
-    End Class
+#Region "Inventory"
+        Public Sub ResendHotfixes(targetId As Integer, targetType As TargetTypes)
+            Send(targetId, targetType, AgentCommand.ResendInstalledHotfixes)
+        End Sub
+        Public Sub ResendDiskInfo(targetId As Integer, targetType As TargetTypes)
+            Send(targetId, targetType, AgentCommand.ResendDiskInfo)
+        End Sub
+        Public Sub ResendEvents(targetId As Integer, targetType As TargetTypes)
+            Send(targetId, targetType, AgentCommand.ResendEvents)
+        End Sub
+        ''' <summary>The single agent command that asks for all inventory at once.</summary>
+        Public Sub ResendEverything(targetId As Integer, targetType As TargetTypes)
+            Send(targetId, targetType, AgentCommand.Resend_Inventory)
+        End Sub
+        Public Sub ResendHardware(targetId As Integer, targetType As TargetTypes)
+            Send(targetId, targetType, AgentCommand.ResendHardware)
+        End Sub
+        Public Sub ResendNetworkInfo(targetId As Integer, targetType As TargetTypes)
+            Send(targetId, targetType, AgentCommand.ResendNetworkInfo)
+        End Sub
+        Public Sub ResendPrinters(targetId As Integer, targetType As TargetTypes)
+            Send(targetId, targetType, AgentCommand.ResendPrinters)
+        End Sub
+        Public Sub ResendProcesses(targetId As Integer, targetType As TargetTypes)
+            Send(targetId, targetType, AgentCommand.ResendProcesses)
+        End Sub
+        Public Sub ResendServices(targetId As Integer, targetType As TargetTypes)
+            Send(targetId, targetType, AgentCommand.ResendServices)
+        End Sub
+        Public Sub ResendSoftware(targetId As Integer, targetType As TargetTypes)
+            Send(targetId, targetType, AgentCommand.ResendSoftware)
+        End Sub
+        Public Sub ResendStartupList(targetId As Integer, targetType As TargetTypes)
+            Send(targetId, targetType, AgentCommand.ResendStartupList)
+        End Sub
+        Public Sub ResendSystemInfo(targetId As Integer, targetType As TargetTypes)
+            Send(targetId, targetType, AgentCommand.ResendSystemInfo)
+        End Sub
+        Public Sub UpdateConfig(targetId As Integer, targetType As TargetTypes)
+            Send(targetId, targetType, AgentCommand.UpdateConfig)
+        End Sub
+#End Region
+
+#Region "Network probe"
+        ' The probe commands go to the probe on the computer as network probe command messages
+        ' (NetworkProbeCommandMessageManager tracks them).
+        Private Sub SendProbe(message As MessagingService.NetworkProbeCommands.INetworkProbeCommandMessage)
+            MessagingService.MessagingService.Instance.Publish(Of MessagingService.NetworkProbeCommands.INetworkProbeCommandMessage)(message)
+        End Sub
+        Public Sub RunDeviceDetection(probeId As Integer)
+            SendProbe(MessagingService.NetworkProbeCommands.NetworkProbeCommandMessageEncoder.CreateRedetectDevicesNetworkProbeCommandMessage(probeId))
+        End Sub
+        Public Sub ProbeFasTalk(probeId As Integer, tracingOn As Boolean)
+            SendProbe(MessagingService.NetworkProbeCommands.NetworkProbeCommandMessageEncoder.CreateFasTalkNetworkProbeCommandMessage(probeId, tracingOn))
+        End Sub
+        Public Sub DisableCollection(probeId As Integer)
+            SendProbe(MessagingService.NetworkProbeCommands.NetworkProbeCommandMessageEncoder.CreateDisableDeviceCollectionNetworkProbeCommandMessage(probeId))
+        End Sub
+        Public Sub EnableCollection(probeId As Integer)
+            SendProbe(MessagingService.NetworkProbeCommands.NetworkProbeCommandMessageEncoder.CreateEnableDeviceCollectionNetworkProbeCommandMessage(probeId))
+        End Sub
+        Public Sub ProbeTracing(probeId As Integer, commandArguments As String)
+            SendProbe(MessagingService.NetworkProbeCommands.NetworkProbeCommandMessageEncoder.CreateToggleDebuggingNetworkProbeCommandMessage(probeId, commandArguments))
+        End Sub
+        Public Sub PurgeDevices(probeId As Integer)
+            SendProbe(MessagingService.NetworkProbeCommands.NetworkProbeCommandMessageEncoder.CreatePurgeDevicesNetworkProbeCommandMessage(probeId))
+        End Sub
+        Public Sub PushRemoteAgentToPC(probeId As Integer, host As String)
+            SendProbe(MessagingService.NetworkProbeCommands.NetworkProbeCommandMessageEncoder.CreatePushRemoteAgentProbeCommandMessage(probeId, host))
+        End Sub
+        Public Sub RefreshConfiguration(probeId As Integer)
+            SendProbe(MessagingService.NetworkProbeCommands.NetworkProbeCommandMessageEncoder.CreateRefreshConfigNetworkProbeCommandMessage(probeId))
+        End Sub
+        Public Sub RefreshPushInstaller(probeId As Integer)
+            SendProbe(MessagingService.NetworkProbeCommands.NetworkProbeCommandMessageEncoder.CreateUpdateAgentInstallerNetworkProbeCommandMessage(probeId))
+        End Sub
+        Public Sub StartNetworkScan(probeId As Integer)
+            SendProbe(MessagingService.NetworkProbeCommands.NetworkProbeCommandMessageEncoder.CreateRescanNetworkNetworkProbeCommandMessage(probeId))
+        End Sub
+        Public Sub TraceDump(probeId As Integer)
+            SendProbe(MessagingService.NetworkProbeCommands.NetworkProbeCommandMessageEncoder.CreateTraceDumpNetworkProbeCommandMessage(probeId))
+        End Sub
+#End Region
+    End Module
 End Namespace

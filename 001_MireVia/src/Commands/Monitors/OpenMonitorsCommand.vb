@@ -115,12 +115,12 @@ Public Class OpenMonitorsCommand
                 If computer.Client IsNot Nothing AndAlso Not String.IsNullOrEmpty(computer.Client.Id) Then
                     Int32.TryParse(computer.Client.Id, intClientId)
                 End If
-            ElseIf TypeOf param Is Client Then
-                Dim client As Client = DirectCast(param, Client)
+            ElseIf TypeOf param Is EvvaLin.Models.Client Then
+                Dim client As EvvaLin.Models.Client = DirectCast(param, EvvaLin.Models.Client)
                 strDescription = client.Name
                 Int32.TryParse(client.Id, intClientId)
-            ElseIf TypeOf param Is Location Then
-                Dim location As Location = DirectCast(param, Location)
+            ElseIf TypeOf param Is EvvaLin.Models.Location Then
+                Dim location As EvvaLin.Models.Location = DirectCast(param, EvvaLin.Models.Location)
                 strDescription = location.Name
                 intLocationId = location.Id
 

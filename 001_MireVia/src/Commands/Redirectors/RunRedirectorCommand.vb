@@ -586,11 +586,11 @@ Namespace Commands.Redirectors
         Public Overrides Function CanExecute(parameter As Object) As Boolean
             ' Only single items or collections of exactly one element are accepted. Empty and
             ' multiple selections are refused.
-            If TypeOf parameter Is Computer OrElse TypeOf parameter Is ComputerModel OrElse
+            If TypeOf parameter Is EvvaLin.Models.Computer OrElse TypeOf parameter Is ComputerModel OrElse
                     TypeOf parameter Is NetworkDevice OrElse TypeOf parameter Is NetworkDeviceModel Then
                 Return _backingCommand.CanExecute(NormalizeParameter(parameter))
-            ElseIf (TypeOf parameter Is IEnumerable(Of Computer) OrElse TypeOf parameter Is IEnumerable(Of ComputerModel)) Then ' We'll allow selecting a single computer (in AC) or network device (in ND)
-                If DirectCast(parameter, IEnumerable(Of Computer)).Count <> 1 Then
+            ElseIf (TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) OrElse TypeOf parameter Is IEnumerable(Of ComputerModel)) Then ' We'll allow selecting a single computer (in AC) or network device (in ND)
+                If DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Computer)).Count <> 1 Then
                     Return False
                 End If
                 Return _backingCommand.CanExecute(NormalizeParameter(parameter))
@@ -610,16 +610,16 @@ Namespace Commands.Redirectors
         ''' its address from TunnelTools.
         ''' </summary>
         Private Function NormalizeParameter(parameter As Object) As RedirectorRunInfo
-            If TypeOf parameter Is Computer OrElse TypeOf parameter Is ComputerModel Then
-                Dim computer = DirectCast(parameter, Computer)
+            If TypeOf parameter Is EvvaLin.Models.Computer OrElse TypeOf parameter Is ComputerModel Then
+                Dim computer = DirectCast(parameter, EvvaLin.Models.Computer)
                 Return New RedirectorRunInfo(ManagedEnums.ManagedTargetType.ttComputer, Convert.ToInt32(computer.Id), _redirectorId) _
                     With {.IpAddress = computer.LocalIPAddress}
             ElseIf TypeOf parameter Is NetworkDevice OrElse TypeOf parameter Is NetworkDeviceModel Then
                 Dim device = DirectCast(parameter, NetworkDevice)
                 Return New RedirectorRunInfo(ManagedEnums.ManagedTargetType.ttNetworkDevice, Convert.ToInt32(device.Id), _redirectorId) _
                     With {.IpAddress = device.LocalIPAddress}
-            ElseIf (TypeOf parameter Is IEnumerable(Of Computer) OrElse TypeOf parameter Is IEnumerable(Of ComputerModel)) Then
-                Dim computers = DirectCast(parameter, IEnumerable(Of Computer))
+            ElseIf (TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) OrElse TypeOf parameter Is IEnumerable(Of ComputerModel)) Then
+                Dim computers = DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Computer))
                 If computers.Count = 1 Then
                     Dim computer = computers.First()
                     Return New RedirectorRunInfo(ManagedEnums.ManagedTargetType.ttComputer, Convert.ToInt32(computer.Id), _redirectorId) _

@@ -61,10 +61,10 @@ Namespace Commands.RemoteConnections
         Public Overrides Function MayExecute(parameter As Object) As Boolean
 
             ' Check if the provided computer has an open tunnel
-            If TypeOf parameter Is Computer Then
-                Return CheckComputerMayExecute(DirectCast(parameter, Computer))
-            ElseIf TypeOf parameter Is IEnumerable(Of Computer) Then
-                Dim mixedTarget = DirectCast(parameter, IEnumerable(Of Computer))
+            If TypeOf parameter Is EvvaLin.Models.Computer Then
+                Return CheckComputerMayExecute(DirectCast(parameter, EvvaLin.Models.Computer))
+            ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) Then
+                Dim mixedTarget = DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Computer))
                 If mixedTarget.Count <> 1 Then
                     Return False
 
@@ -91,7 +91,7 @@ Namespace Commands.RemoteConnections
 
 #End Region
 
-        Private Function CheckComputerMayExecute(model As Computer) As Boolean
+        Private Function CheckComputerMayExecute(model As EvvaLin.Models.Computer) As Boolean
             ' A blank computer name can never match a tunnel, so it is refused before the tag is
             ' built.
             If String.IsNullOrWhiteSpace(model.ComputerName) Then Return False
@@ -106,7 +106,7 @@ Namespace Commands.RemoteConnections
         ''' Returns "" when the computer name is blank. Otherwise it builds the tag from the current
         ''' tunnel id, the configured user name, the computer name and the parsed id.
         ''' </summary>
-        Public Function GetTunnelTagForModel(model As Computer) As String
+        Public Function GetTunnelTagForModel(model As EvvaLin.Models.Computer) As String
             If String.IsNullOrWhiteSpace(model.ComputerName) Then Return ""
 
             Dim tmp = -1

@@ -58,12 +58,12 @@ Namespace Commands.RemoteConnections
         Public Overrides Sub Execute(parameter As Object)
             ' Only the first computer of a collection is handled. MayExecute accepts a collection
             ' only when it holds exactly one computer.
-            If TypeOf parameter Is Computer Then
+            If TypeOf parameter Is EvvaLin.Models.Computer Then
                 ' When the computer name is blank, the tag is "", and it is passed unchanged to
                 ' the existence check.
-                CloseTunnelAction(GetTunnelTagForModel(DirectCast(parameter, Computer)))
-            ElseIf TypeOf parameter Is IEnumerable(Of Computer) Then
-                CloseTunnelAction(GetTunnelTagForModel(DirectCast(parameter, IEnumerable(Of Computer)).First))
+                CloseTunnelAction(GetTunnelTagForModel(DirectCast(parameter, EvvaLin.Models.Computer)))
+            ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) Then
+                CloseTunnelAction(GetTunnelTagForModel(DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Computer)).First))
             ElseIf TypeOf parameter Is String Then
                 ' A String parameter is taken as the tunnel tag itself.
                 CloseTunnelAction(DirectCast(parameter, String))

@@ -60,10 +60,10 @@ Namespace Commands.RemoteConnections
         Public Overrides Sub Execute(parameter As Object)
             ' Unlike Close Tunnel, a collection here has every computer handled. Any other
             ' parameter type shows a dialog instead of logging.
-            If TypeOf parameter Is Computer Then
-                DisableLoggingAction(DirectCast(parameter, Computer))
-            ElseIf TypeOf parameter Is IEnumerable(Of Computer) Then
-                DisableLoggingAction(DirectCast(parameter, IEnumerable(Of Computer)))
+            If TypeOf parameter Is EvvaLin.Models.Computer Then
+                DisableLoggingAction(DirectCast(parameter, EvvaLin.Models.Computer))
+            ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) Then
+                DisableLoggingAction(DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Computer)))
             ElseIf TypeOf parameter Is String Then
                 DisableLoggingAction(DirectCast(parameter, String))
             Else
@@ -86,7 +86,7 @@ Namespace Commands.RemoteConnections
             End Try
         End Sub
 
-        Private Sub DisableLoggingAction(computerModel As Computer)
+        Private Sub DisableLoggingAction(computerModel As EvvaLin.Models.Computer)
             If computerModel Is Nothing Then Return
             ' Int32.Parse throws on a non-numeric Id, and nothing in this method catches it.
             Dim computerId = Int32.Parse(computerModel.Id)
@@ -98,10 +98,10 @@ Namespace Commands.RemoteConnections
             DisableLoggingAction(tag)
         End Sub
 
-        Private Sub DisableLoggingAction(computerModels As IEnumerable(Of Computer))
+        Private Sub DisableLoggingAction(computerModels As IEnumerable(Of EvvaLin.Models.Computer))
             If computerModels Is Nothing Then Return
             ' A Parse failure on one computer stops the loop for the computers after it.
-            For Each computerModel As Computer In computerModels
+            For Each computerModel As EvvaLin.Models.Computer In computerModels
                 Dim computerId = Int32.Parse(computerModel.Id)
                 Dim computerName = computerModel.ComputerName
                 Dim tag = TunnelTools.GetTunnelTag(TunnelId, UserName, computerName, computerId)

@@ -41,8 +41,8 @@ Namespace Commands.Script
             ElseIf TypeOf parameter Is Integer Then
                 Dim folderId = CInt(parameter)
                 Return folderId > 0
-            ElseIf TypeOf parameter Is ScriptFolder Then
-                Dim scriptFolder = DirectCast(parameter, ScriptFolder)
+            ElseIf TypeOf parameter Is EvvaLin.Models.ScriptFolder Then
+                Dim scriptFolder = DirectCast(parameter, EvvaLin.Models.ScriptFolder)
                 Dim folderId As Integer
                 If Integer.TryParse(scriptFolder.Id, folderId) AndAlso folderId > 0 Then
                     Return True
@@ -60,8 +60,8 @@ Namespace Commands.Script
             Dim folderId As Integer = -1
             If TypeOf parameter Is Integer Then
                 folderId = CInt(parameter)
-            ElseIf TypeOf parameter Is ScriptFolder Then
-                Dim scriptFolder = DirectCast(parameter, ScriptFolder)
+            ElseIf TypeOf parameter Is EvvaLin.Models.ScriptFolder Then
+                Dim scriptFolder = DirectCast(parameter, EvvaLin.Models.ScriptFolder)
                 ' A ScriptFolder Id that is not numeric ends the command without the log entry
                 ' below.
                 If Not Integer.TryParse(scriptFolder.Id, folderId) Then Return

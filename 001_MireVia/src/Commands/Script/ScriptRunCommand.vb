@@ -464,16 +464,16 @@ Namespace Commands.Script
 
       If TypeOf (parameter) Is TargetedObject OrElse TypeOf (parameter) Is IEnumerable(Of TargetedObject) Then
         Return parameter
-      ElseIf TypeOf (parameter) Is Computer Then
-        Return New TargetedObject(Integer.Parse(DirectCast(parameter, Computer).Id), ManagedType.Computer, scriptId)
+      ElseIf TypeOf (parameter) Is EvvaLin.Models.Computer Then
+        Return New TargetedObject(Integer.Parse(DirectCast(parameter, EvvaLin.Models.Computer).Id), ManagedType.Computer, scriptId)
       ElseIf TypeOf (parameter) Is Contact Then
         Return New TargetedObject(Integer.Parse(DirectCast(parameter, Contact).Id), ManagedType.Contact, scriptId)
       ElseIf TypeOf (parameter) Is NetworkDevice Then
         Return New TargetedObject(
             Integer.Parse(DirectCast(parameter, NetworkDevice).Id), ManagedType.NetworkDevice, scriptId)
-      ElseIf TypeOf (parameter) Is IEnumerable(Of Computer) Then
+      ElseIf TypeOf (parameter) Is IEnumerable(Of EvvaLin.Models.Computer) Then
         Dim tlist As New List(Of TargetedObject)
-        For Each obj In DirectCast(parameter, IEnumerable(Of Computer))
+        For Each obj In DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Computer))
           tlist.Add(New TargetedObject(Integer.Parse(obj.Id), ManagedType.Computer, scriptId))
         Next
         Return tlist

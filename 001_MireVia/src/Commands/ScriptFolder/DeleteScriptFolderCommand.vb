@@ -127,7 +127,7 @@ Namespace Commands.ScriptFolder
                     .BypassCache = True,
                     .Condition = Expression.Create(String.Format("folder.id = {0}", folderId))}
                 ' Both queries start before either is awaited, so they run at the same time.
-                Dim scriptsTask As Task(Of IEnumerable(Of Script)) = ScriptRepository.GetAllAsync(scriptOptions)
+                Dim scriptsTask As Task(Of IEnumerable(Of EvvaLin.Models.Script)) = ScriptRepository.GetAllAsync(scriptOptions)
                 Dim folderOptions As New RepositoryQueryOptions() With {
                     .IncludedFields = New List(Of String) From {
                         "id"},
@@ -135,7 +135,7 @@ Namespace Commands.ScriptFolder
                     .BypassCache = True,
                     .Condition = Expression.Create(String.Format("ParentId = {0}", folderId))}
                 Dim foldersTask = ScriptFolderRepository.GetAllAsync(folderOptions)
-                Dim scripts As IEnumerable(Of Script) = Await scriptsTask
+                Dim scripts As IEnumerable(Of EvvaLin.Models.Script) = Await scriptsTask
                 Dim folders As IEnumerable(Of EvvaLin.Models.ScriptFolder) = Await foldersTask
                 If (Not scripts Is Nothing AndAlso scripts.Count() > 0) OrElse
                    (Not folders Is Nothing AndAlso folders.Count() > 0) Then

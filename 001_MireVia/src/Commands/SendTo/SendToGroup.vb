@@ -601,7 +601,7 @@ Namespace Commands.SendTo
                 ' checks that both lists are non-empty before calling.
                 For Each groupId In groupIds
                     command.Append(GROUPAGENTS_INSERT)
-                    command.AppendFormat(GROUPAGENTS_INSERT_SELECT_FORMATTED, groupId, String.Join(",", monitorIds))
+                    command.Append(String.Join(",", monitorIds.Select(Function(m) "(" & String.Format(GROUPAGENTS_INSERT_SELECT_FORMATTED, groupId, m) & ")")))
                     command.Append(";")
                 Next
 

@@ -89,8 +89,8 @@ Namespace Commands.SendTo
                 End With
             ElseIf TypeOf parameter Is IEnumerable(Of ComputerModel) OrElse
                     TypeOf parameter Is ComputerModel OrElse
-                    TypeOf parameter Is Computer OrElse
-                    TypeOf parameter Is IEnumerable(Of Computer) Then
+                    TypeOf parameter Is EvvaLin.Models.Computer OrElse
+                    TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) Then
                 Return modMain.g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Location_Assign_Computers) AndAlso modMain.g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Edit_Location)
             ElseIf TypeOf parameter Is IEnumerable(Of ContactModel) OrElse
                     TypeOf parameter Is ContactModel OrElse
@@ -163,13 +163,13 @@ Namespace Commands.SendTo
                         Case EvvaLin.Interfaces.ManagedType.Computer
                             ' The computer name comes from objCache.Computers so that probe
                             ' dialogs can show it.
-                            Await PerformCommand({New Computer() With {.Id = targetId.ToString(),
+                            Await PerformCommand({New EvvaLin.Models.Computer() With {.Id = targetId.ToString(),
                                 .ComputerName = objCache.Computers.GetValue(targetId)}})
                     End Select
-                ElseIf TypeOf parameter Is Computer Then
-                    Await PerformCommand({DirectCast(parameter, Computer)})
-                ElseIf TypeOf parameter Is IEnumerable(Of Computer) Then
-                    Await PerformCommand(DirectCast(parameter, IEnumerable(Of Computer)).ToList())
+                ElseIf TypeOf parameter Is EvvaLin.Models.Computer Then
+                    Await PerformCommand({DirectCast(parameter, EvvaLin.Models.Computer)})
+                ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) Then
+                    Await PerformCommand(DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Computer)).ToList())
                 ElseIf TypeOf parameter Is Contact Then
                     Await PerformCommand({DirectCast(parameter, Contact)})
                 ElseIf TypeOf parameter Is IEnumerable(Of Contact) Then
@@ -197,12 +197,12 @@ Namespace Commands.SendTo
             Return (CType(searchableTreeItem, IKeyedItem).Key)
         End Function
 
-        Private Async Function GetLocation(locationId As Integer) As Task(Of Location)
+        Private Async Function GetLocation(locationId As Integer) As Task(Of EvvaLin.Models.Location)
             Try
                 ' The cached location list is tried first. Only if the location is missing there
                 ' are all locations fetched, and First throws if it is still absent. The catch
                 ' turns that into Nothing.
-                Dim location As Location = _dal.GetAllLocationsCache().Where(Function(match) match.Id = locationId).FirstOrDefault()
+                Dim location As EvvaLin.Models.Location = _dal.GetAllLocationsCache().Where(Function(match) match.Id = locationId).FirstOrDefault()
                 If location Is Nothing Then
                     location = (Await _dal.GetAllLocationsAsync()).Where(Function(match) match.Id = locationId).First()
                 End If
@@ -217,7 +217,7 @@ Namespace Commands.SendTo
 
         Private Async Function PerformCommand(models As IEnumerable(Of Contact)) As Task(Of Boolean)
             Dim selectedLocationId = PromptLocationSelection()
-            Dim location As Location = Await GetLocation(selectedLocationId)
+            Dim location As EvvaLin.Models.Location = Await GetLocation(selectedLocationId)
             If location Is Nothing Then Return False
 
             Dim sw As New Stopwatch()
@@ -284,13 +284,13 @@ Namespace Commands.SendTo
             Return True
         End Function
 
-        Private Async Function PerformCommand(models As IEnumerable(Of Computer)) As Task(Of Boolean)
+        Private Async Function PerformCommand(models As IEnumerable(Of EvvaLin.Models.Computer)) As Task(Of Boolean)
             ' Validation runs before the location prompt, so a selection the user cannot move
             ' never asks for a location.
             If Not ValidateComputers(models) Then Return False
 
             Dim selectedLocationId = PromptLocationSelection()
-            Dim location As Location = Await GetLocation(selectedLocationId)
+            Dim location As EvvaLin.Models.Location = Await GetLocation(selectedLocationId)
             If location Is Nothing Then Return False
 
             Dim sw As New Stopwatch()
@@ -329,7 +329,7 @@ Namespace Commands.SendTo
             ' =========================== END===================
             Dim computerIds As New List(Of String)
 
-            For Each computer As Computer In models
+            For Each computer As EvvaLin.Models.Computer In models
                 ' Network probes are never moved. A known IsNetworkProbe flag decides, and if it
                 ' is unset, a True result from objCache(id, objdbCMD, False) marks the computer as
                 ' a probe. ValidateComputers uses the same test, so both must change together.
@@ -392,13 +392,13 @@ Namespace Commands.SendTo
             FullTreeRefresh(Nothing)
 
             'This is just broadcasting the event for UI and cache changes, the messaged receivers are acting on the messages.
-            For Each computer As Computer In models
+            For Each computer As EvvaLin.Models.Computer In models
                 ' Only computers that were actually updated get a Location and an event, so
                 ' skipped probes keep their old location in the UI and caches.
                 If computerIds.Contains(computer.Id) Then
                     computer.Location = location
                     Try
-                        MessageService.Publish(Of ObjectModifiedEventMessage(Of Computer))(New ObjectModifiedEventMessage(Of Computer)(computer, Nothing))
+                        MessageService.Publish(Of ObjectModifiedEventMessage(Of EvvaLin.Models.Computer))(New ObjectModifiedEventMessage(Of EvvaLin.Models.Computer)(computer, Nothing))
                     Catch ex As Exception
                         LogEvent($"Listener of Computer Modified Event Message incurred an unhandled error and was captured at {CommandName} command. Message: {ex.Message}")
                     End Try
@@ -412,12 +412,12 @@ Namespace Commands.SendTo
             Return True
         End Function
 
-        Private Function ValidateComputers(models As IEnumerable(Of Computer)) As Boolean
+        Private Function ValidateComputers(models As IEnumerable(Of EvvaLin.Models.Computer)) As Boolean
             ' With a single computer, a probe produces an informational dialog and the command
             ' stops.
             If models.Count() = 1 Then
                 Dim isProbe = False
-                Dim getter As Computer = models.ElementAt(0)
+                Dim getter As EvvaLin.Models.Computer = models.ElementAt(0)
                 Dim nullableFlag = getter.IsNetworkProbe
 
                 If nullableFlag.HasValue Then
@@ -435,7 +435,7 @@ Namespace Commands.SendTo
                 Dim ids As New System.Text.StringBuilder()
                 Dim probeCount = 0
 
-                For Each computer As Computer In models
+                For Each computer As EvvaLin.Models.Computer In models
                     Dim nullableFlag = computer.IsNetworkProbe
                     Dim isProbe As Boolean = False
 

@@ -49,12 +49,12 @@ Public Class SendToScriptFolder
             Return False
         End If
 
-        Dim scripts As IEnumerable(Of Script)
-        If TypeOf parameter Is Script Then
+        Dim scripts As IEnumerable(Of EvvaLin.Models.Script)
+        If TypeOf parameter Is EvvaLin.Models.Script Then
             ' A single script is wrapped in an array so both input forms share the same loop.
-            scripts = New Script() {DirectCast(parameter, Script)}
-        ElseIf (TypeOf parameter Is IEnumerable(Of Script)) Then
-            scripts = DirectCast(parameter, IEnumerable(Of Script))
+            scripts = New EvvaLin.Models.Script() {DirectCast(parameter, EvvaLin.Models.Script)}
+        ElseIf (TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Script)) Then
+            scripts = DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Script))
         Else
             Return False
         End If
@@ -95,8 +95,8 @@ Public Class SendToScriptFolder
     Public Overrides Function CanExecute(parameter As Object) As Boolean
         If parameter Is Nothing Then
             Return False
-        ElseIf TypeOf parameter Is IEnumerable(Of Script) Then
-            Dim scripts = DirectCast(parameter, IEnumerable(Of Script))
+        ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Script) Then
+            Dim scripts = DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Script))
             If scripts.Count = 0 Then
                 Return False
             End If
@@ -108,8 +108,8 @@ Public Class SendToScriptFolder
                     Return False
                 End If
             Next
-        ElseIf TypeOf parameter Is Script Then
-            Dim s = DirectCast(parameter, Script)
+        ElseIf TypeOf parameter Is EvvaLin.Models.Script Then
+            Dim s = DirectCast(parameter, EvvaLin.Models.Script)
             If Convert.ToInt32(s.Id) <= 0 Then
                 Return False
             End If
@@ -126,11 +126,11 @@ Public Class SendToScriptFolder
             Return
         End If
 
-        Dim scripts As IEnumerable(Of Script)
-        If TypeOf parameter Is Script Then
-            scripts = New Script() {DirectCast(parameter, Script)}
-        ElseIf (TypeOf parameter Is IEnumerable(Of Script)) Then
-            scripts = DirectCast(parameter, IEnumerable(Of Script))
+        Dim scripts As IEnumerable(Of EvvaLin.Models.Script)
+        If TypeOf parameter Is EvvaLin.Models.Script Then
+            scripts = New EvvaLin.Models.Script() {DirectCast(parameter, EvvaLin.Models.Script)}
+        ElseIf (TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Script)) Then
+            scripts = DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Script))
         Else
             Return
         End If
@@ -176,7 +176,7 @@ Public Class SendToScriptFolder
             End If
 
             'Change of plan now, use the restdal
-            Dim tasks As New List(Of Task(Of Script))
+            Dim tasks As New List(Of Task(Of EvvaLin.Models.Script))
             ' One operation list is shared by every patch call. Each script gets the same replace
             ' of its folder id with the selected folder's key.
             Dim ops = New List(Of RepositoryPatchOperation)

@@ -62,13 +62,13 @@ Namespace Commands.SendTo
         Public Overrides Function CanExecute(parameter As Object) As Boolean
             If parameter Is Nothing Then
                 Return False
-            ElseIf TypeOf parameter Is IEnumerable(Of User) Then
-                For Each u As User In CType(parameter, IEnumerable(Of User))
+            ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.User) Then
+                For Each u As EvvaLin.Models.User In CType(parameter, IEnumerable(Of EvvaLin.Models.User))
                     If Convert.ToInt32(u.Id) <= 0 Then Return False
                 Next
                 Return True
-            ElseIf TypeOf parameter Is User Then
-                Return Convert.ToInt32(CType(parameter, User).Id) > 0
+            ElseIf TypeOf parameter Is EvvaLin.Models.User Then
+                Return Convert.ToInt32(CType(parameter, EvvaLin.Models.User).Id) > 0
             ElseIf TypeOf parameter Is Integer Then
                 Return DirectCast(parameter, Integer) > 0
             End If
@@ -80,13 +80,13 @@ Namespace Commands.SendTo
             If parameter Is Nothing Then Exit Sub
             ' A single User is wrapped in an array so both parameter shapes share one path; any
             ' other type exits here.
-            Dim u As IEnumerable(Of User) = If(TypeOf parameter Is User, New User() {CType(parameter, User)}, If(TypeOf parameter Is IEnumerable(Of User), CType(parameter, IEnumerable(Of User)), Nothing))
+            Dim u As IEnumerable(Of EvvaLin.Models.User) = If(TypeOf parameter Is EvvaLin.Models.User, New EvvaLin.Models.User() {CType(parameter, EvvaLin.Models.User)}, If(TypeOf parameter Is IEnumerable(Of EvvaLin.Models.User), CType(parameter, IEnumerable(Of EvvaLin.Models.User)), Nothing))
             If u Is Nothing Then Exit Sub
 
             Await MoveUsersToFolder(u)
         End Sub
 
-        Private Async Function MoveUsersToFolder(usersToMove As IEnumerable(Of User)) As Task(Of Boolean)
+        Private Async Function MoveUsersToFolder(usersToMove As IEnumerable(Of EvvaLin.Models.User)) As Task(Of Boolean)
             Dim databaseAccess As New DatabaseAccess()
 
             ' Select is deferred, so every later use of users builds new SSO models from
@@ -127,7 +127,7 @@ Namespace Commands.SendTo
                 }
             }
 
-            Dim resultList = New List(Of Task(Of User))
+            Dim resultList = New List(Of Task(Of EvvaLin.Models.User))
 
             ' All patches start at once and share one operation list.
             For Each userToMove In usersToMove
@@ -171,7 +171,7 @@ Namespace Commands.SendTo
             'Publish ObjectModifiedMessage
             For Each updatedUser In Await _dal.GetAllUsersByIdsAsync(usersToMove.Select(Function(getIds) getIds.Id))
                 Try
-                    MessagingService.Publish(Of ObjectModifiedEventMessage(Of User))(New ObjectModifiedEventMessage(Of User)(updatedUser, Nothing))
+                    MessagingService.Publish(Of ObjectModifiedEventMessage(Of EvvaLin.Models.User))(New ObjectModifiedEventMessage(Of EvvaLin.Models.User)(updatedUser, Nothing))
                 Catch ex As Exception
                     g_Logger.LogEvent($"{CommandName} command intercepted error message from listener of User Modified Event Message. Error message: {ex.Message}", EventLogEntryType.Error, 1, False)
                 End Try

@@ -108,14 +108,14 @@ Partial Public Class CreateCommand
             Return
         End If
 
-        If TypeOf parameter Is Client Then
-            Dim model = CType(parameter, Client)
+        If TypeOf parameter Is EvvaLin.Models.Client Then
+            Dim model = CType(parameter, EvvaLin.Models.Client)
             CreateNewTicket(Convert.ToInt32(model.Id), -2)
             Return
         End If
 
-        If TypeOf parameter Is Location Then
-            Dim model = CType(parameter, Location)
+        If TypeOf parameter Is EvvaLin.Models.Location Then
+            Dim model = CType(parameter, EvvaLin.Models.Location)
             ' As with a targeted location, the ticket goes to the location's client.
             CreateNewTicket(Convert.ToInt32(model.Client.Id), -2)
             Return

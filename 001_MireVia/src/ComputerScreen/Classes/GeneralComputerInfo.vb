@@ -1046,7 +1046,7 @@ Public Class GeneralComputerInfo
     Public Async Function UpdateActiveData(contactInterval As Integer) As Task(Of Boolean)
         If Await UpdateCheckinFieldsAsync(contactInterval) Then
 
-            Await ExecuteOnUiThreadAsync(
+            Await AsyncHelpers.ExecuteOnUiThreadAsync(
                 Sub()
                     NotifyPropertyChanged("ComputerMaintenanceState")
                     NotifyPropertyChanged("ComputerMaintenceModeSubText")
@@ -1118,7 +1118,7 @@ Public Class GeneralComputerInfo
         End If
 
         Try
-            Using activeDataSet = Await GetDataSetAsync(sql)
+            Using activeDataSet = Await AsyncHelpers.GetDataSetAsync(sql)
                 ' An empty result returns False, but _lastForcedCheck has already moved, so the
                 ' next forced query waits another interval.
                 If Not SqlHelper.IsDataSetPopulated(activeDataSet) Then

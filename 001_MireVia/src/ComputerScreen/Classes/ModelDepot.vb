@@ -72,9 +72,9 @@ Namespace ComputerScreen.Classes
         ''' Filled and emptied only by RefreshComputerAsync within this class. Callers get the live
         ''' dictionary, not a copy.
         ''' </summary>
-        Private ReadOnly _computers As New ConcurrentDictionary(Of Integer, Computer)
+        Private ReadOnly _computers As New ConcurrentDictionary(Of Integer, EvvaLin.Data.Access.Models.Computer)
 
-        Public ReadOnly Property Computers() As ConcurrentDictionary(Of Integer, Computer)
+        Public ReadOnly Property Computers() As ConcurrentDictionary(Of Integer, EvvaLin.Data.Access.Models.Computer)
             Get
                 Return _computers
             End Get
@@ -521,7 +521,7 @@ Namespace ComputerScreen.Classes
 
         Public Async Function RefreshCustomCommandsAsync() As Task
             Dim returnValue As New Dictionary(Of Integer, DataRow)
-            Using result As DataSet = Await GetDataSetAsync("SELECT `ID`, `Name`, `Command`, `Parameters`, `Local`, `OutPutFile`, `AppID`, `DataToSend` FROM `customcommands` WHERE `ID` > 500 ORDER BY `Name`;")
+            Using result As DataSet = Await AsyncHelpers.GetDataSetAsync("SELECT `ID`, `Name`, `Command`, `Parameters`, `Local`, `OutPutFile`, `AppID`, `DataToSend` FROM `customcommands` WHERE `ID` > 500 ORDER BY `Name`;")
                 If SqlHelper.IsDataSetPopulated(result) Then
                     For Each commandRow As DataRow In result.Tables(0).Rows
                         returnValue.Add(Convert.ToInt32(commandRow("ID")), commandRow)
@@ -555,7 +555,7 @@ Namespace ComputerScreen.Classes
             ' TryGetValue left lastRefresh at DateTime.MinValue, which matches the TryAdd above.
             ' If another caller stamped the id in between, its timestamp is kept.
             ComputerRefreshDates.TryUpdate(id, now, lastRefresh)
-            Dim model As Computer = Nothing
+            Dim model As EvvaLin.Data.Access.Models.Computer = Nothing
             model = Await unitOfWork.Computers.GetAll().Where(Function(c) c.ComputerID = id).FirstOrDefaultAsync()
             If model Is Nothing Then
                 ' A computer that no longer exists is dropped from the cache, and no message is
@@ -563,7 +563,7 @@ Namespace ComputerScreen.Classes
                 Computers.TryRemove(id, model)
             Else
                 Computers(id) = model
-                MessagingService.Publish(New ModelModifiedEventMessage(Of Computer)(id, Nothing))
+                MessagingService.Publish(New ModelModifiedEventMessage(Of EvvaLin.Data.Access.Models.Computer)(id, Nothing))
                 Return True
             End If
             Return False

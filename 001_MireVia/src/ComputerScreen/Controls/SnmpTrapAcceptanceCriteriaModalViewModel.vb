@@ -26,6 +26,14 @@ Public Class SnmpTrapAcceptanceCriteriaModalViewModel : Inherits IxbeDor.ViewMod
         End Get
     End Property
     Public ReadOnly Property AlertTemplates As ObservableCollection(Of AlertTemplateViewModel)
+    ''' <summary>
+    ''' The comparisons offered for the OID, generic and specific values.
+    ''' </summary>
+    Public ReadOnly Property Comparers As IEnumerable(Of EvvaLinComparer.Comparers)
+        Get
+            Return [Enum].GetValues(GetType(EvvaLinComparer.Comparers)).Cast(Of EvvaLinComparer.Comparers)()
+        End Get
+    End Property
 
     Private Property UnitOfWorkFactory As IUnitOfWorkFactory
     Public Property Name As String

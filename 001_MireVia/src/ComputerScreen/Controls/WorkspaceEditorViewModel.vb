@@ -569,13 +569,13 @@ Namespace ComputerScreen.Controls
 		iQuery.Parameters.Add(New QueryParameter("@icon", CInt(newWorkspace.Icon).ToString))
 		' Each insert is awaited in turn. The view is only updated after all three complete, so an
 		' insert that throws leaves the list unchanged.
-		Await ExecuteNonQueryAsync(iQuery)
+		Await AsyncHelpers.ExecuteNonQueryAsync(iQuery)
 
 		'Add the workspace to the clients DB
 		Dim pQuery = New ParameterizedQuery() With {.Query = "INSERT INTO `workspacepermissions` (`WorkspaceGUID`, `UserId`, `ClassId`, `IsDefault`, `IsGlobal`) VALUES (@guid, @userId, 0, 0, 0);"}
 		pQuery.Parameters.Add(New QueryParameter("@guid", newWorkspace.WorkspaceGUID.ToString))
 		pQuery.Parameters.Add(New QueryParameter("@userId", g_Permissions.User.UserID.ToString))
-		Await ExecuteNonQueryAsync(pQuery)
+		Await AsyncHelpers.ExecuteNonQueryAsync(pQuery)
 
 		'Insert default datatiles
 		Dim sb = New System.Text.StringBuilder("INSERT INTO `workspacedatatilerelations` (`WorkspaceGUID`, `DatatileGUID`, `Order`) VALUES ")
@@ -596,7 +596,7 @@ Namespace ComputerScreen.Controls
 		sb.Remove(sb.Length - 2, 2) 'remove the last comma and space
 
 		tQuery.Query = sb.ToString
-		Await ExecuteNonQueryAsync(tQuery)
+		Await AsyncHelpers.ExecuteNonQueryAsync(tQuery)
 
 		'Update the view since everything has succeeded
 		WorkspaceSettings.Add(newWorkspace)

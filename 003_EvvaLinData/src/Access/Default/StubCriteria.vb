@@ -112,7 +112,7 @@ Namespace Access.Default
 
         Private Shared Function FieldName(identifier As String) As String
             Dim dot As Integer = identifier.LastIndexOf("."c)
-            Return If(dot >= 0, identifier.Substring(dot + 1), identifier)
+            Return If(dot >= 0, identifier.Substring(dot + 1), identifier).Trim("`"c)
         End Function
 
         Private Shared Function ValueOf(row As Object, identifier As String) As Object

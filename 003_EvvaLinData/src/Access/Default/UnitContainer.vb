@@ -19,12 +19,14 @@ Namespace Access.Default
             CommandStubs = New CommandStubQueries(Me)
             TicketStubs = New TicketStubQueries(Me)
             ScriptStubs = New ScriptStubQueries(Me)
+            Hotfixes = New HotfixQueries(Me)
         End Sub
 
         Public ReadOnly Property EventLogStubs As EventLogStubQueries
         Public ReadOnly Property CommandStubs As CommandStubQueries
         Public ReadOnly Property TicketStubs As TicketStubQueries
         Public ReadOnly Property ScriptStubs As ScriptStubQueries
+        Public ReadOnly Property Hotfixes As HotfixQueries
 
         ''' <summary>
         ''' Runs the select and fills one T per row: each column sets the writable property of the
@@ -64,6 +66,11 @@ Namespace Access.Default
                                     value = [Enum].ToObject(target, Convert.ToInt32(value))
                                 ElseIf target Is GetType(DateTimeOffset) Then
                                     value = New DateTimeOffset(Convert.ToDateTime(value))
+                                ElseIf target Is GetType(Guid) Then
+                                    ' An id that is no GUID leaves the property empty.
+                                    Dim id As Guid
+                                    If Not Guid.TryParse(Convert.ToString(value), id) Then Continue For
+                                    value = id
                                 Else
                                     value = Convert.ChangeType(value, target)
                                 End If

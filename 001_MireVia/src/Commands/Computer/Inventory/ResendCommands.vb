@@ -239,7 +239,7 @@ Namespace Commands.Computer.Inventory
         ''' Resends Inventory data for each computer for each Client.
         ''' </summary>
         ''' <param name="clients">Selected Clients.</param>
-        Protected Overrides Sub ClientPerformCommand(ByVal clients As IEnumerable(Of Client))
+        Protected Overrides Sub ClientPerformCommand(ByVal clients As IEnumerable(Of EvvaLin.Models.Client))
             ' Same per-id loop as for searches, applied to the selected clients.
             For Each RC In CommandListing
                 PerformCommandOnClients(clients, RC, ProcedureResults, "")
@@ -250,7 +250,7 @@ Namespace Commands.Computer.Inventory
         ''' Resends Inventory data for each computer for each Location.
         ''' </summary>
         ''' <param name="locations">Selected Locations.</param>
-        Protected Overrides Sub LocationPerformCommand(ByVal locations As IEnumerable(Of Location))
+        Protected Overrides Sub LocationPerformCommand(ByVal locations As IEnumerable(Of EvvaLin.Models.Location))
             ' Same per-id loop, applied to the selected locations.
             For Each RC In CommandListing
                 PerformCommandOnLocations(locations, RC, ProcedureResults, "")

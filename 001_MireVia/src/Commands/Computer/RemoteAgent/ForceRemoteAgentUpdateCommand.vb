@@ -32,7 +32,7 @@ Namespace Commands.Computer.RemoteAgent
 			MessagingServiceEnpoints.MessagingServiceEndpoints.ForceRemoteUpdate(targetId, MessagingService.Constants.TargetTypes.Computer)
 		End Sub
 
-		Protected Overrides Sub ClientPerformCommand(clients As IEnumerable(Of Client))
+		Protected Overrides Sub ClientPerformCommand(clients As IEnumerable(Of EvvaLin.Models.Client))
 			' An empty selection does nothing: no connection is opened and nothing is written to
 			' the console.
 			If clients.Any() Then
@@ -41,7 +41,7 @@ Namespace Commands.Computer.RemoteAgent
 					' is queued only once. The value is the target version string for that
 					' computer.
 					Dim computerListing As New Dictionary(Of Integer, String)()
-					For Each model As Client In clients
+					For Each model As EvvaLin.Models.Client In clients
 						AddValuesToDictionaryForItem(computerListing, ManagedType.Client, model.Id, model.Name, connection)
 					Next
 					' The failure message appears only when computers were collected. When none
@@ -55,11 +55,11 @@ Namespace Commands.Computer.RemoteAgent
 			End If
 		End Sub
 
-		Protected Overrides Sub LocationPerformCommand(locations As IEnumerable(Of Location))
+		Protected Overrides Sub LocationPerformCommand(locations As IEnumerable(Of EvvaLin.Models.Location))
 			If locations.Any() Then
 				Using connection = EvvaLinConnectionFactory.CreateConnection(objConfig)
 					Dim computerListing As New Dictionary(Of Integer, String)()
-					For Each model As Location In locations
+					For Each model As EvvaLin.Models.Location In locations
 						' modelId is a String parameter, so ids are passed as text and parsed back
 						' to integers inside AddValuesToDictionaryForItem.
 						AddValuesToDictionaryForItem(computerListing, ManagedType.Location, model.Id.ToString(), model.Name, connection)

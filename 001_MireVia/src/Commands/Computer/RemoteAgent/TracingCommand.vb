@@ -31,7 +31,7 @@ Namespace Commands.Computer.RemoteAgent
                     TypeOf parameter Is Integer OrElse
                     TypeOf parameter Is IEnumerable(Of Integer) OrElse
                    (TypeOf parameter Is TargetedObject AndAlso CType(parameter, TargetedObject).TargetType = ManagedType.Computer) Then
-                    For Each computerId As Integer In HelperMethods.GetComputersList(parameter, CommandName, lastComputerId)
+                    For Each computerId As Integer In HelperMethods.GetComputersList(parameter, CommandName, dal)
                         ComputerPerformCommand(computerId, dialog.CommandArgumentString)
                     Next
                 Else

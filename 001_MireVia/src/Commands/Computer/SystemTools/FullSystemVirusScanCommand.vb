@@ -98,11 +98,11 @@ Namespace Commands.Computer.SystemTools
             End Using
         End Sub
 
-        Protected Overrides Sub LocationPerformCommand(ByVal locations As IEnumerable(Of Location))
+        Protected Overrides Sub LocationPerformCommand(ByVal locations As IEnumerable(Of EvvaLin.Models.Location))
             If Not locations.Any Then Exit Sub
             Using connection As IEvvaLinConnection = EvvaLinConnectionFactory.CreateConnection(objConfig)
                 Dim computersListing As New Dictionary(Of Int32, String)
-                For Each model As Location In locations
+                For Each model As EvvaLin.Models.Location In locations
                     ' The id parameter is a String that is parsed back to an Integer, so the id is
                     ' passed as text here.
                     AddValuesToDictionaryForItem(computersListing, ManagedType.Location, model.Id.ToString, model.Name, connection)

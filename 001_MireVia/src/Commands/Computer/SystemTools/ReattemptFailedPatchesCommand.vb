@@ -88,8 +88,8 @@ Namespace Commands.Computer.SystemTools
             Next
         End Sub
 
-        Protected Overrides Sub ClientPerformCommand(clients As IEnumerable(Of Client))
-            For Each client As Client In clients
+        Protected Overrides Sub ClientPerformCommand(clients As IEnumerable(Of EvvaLin.Models.Client))
+            For Each client As EvvaLin.Models.Client In clients
                 Try
                     ' IDs of zero or below are dropped and duplicates are removed before the list
                     ' is joined. For example, {5, 0, 5, 7} becomes "5,7".
@@ -100,8 +100,8 @@ Namespace Commands.Computer.SystemTools
             Next
         End Sub
 
-        Protected Overrides Sub LocationPerformCommand(locations As IEnumerable(Of Location))
-            For Each location As Location In locations
+        Protected Overrides Sub LocationPerformCommand(locations As IEnumerable(Of EvvaLin.Models.Location))
+            For Each location As EvvaLin.Models.Location In locations
                 Try
                     ExecuteAgainstComputerList(dal.GetAllComputerIdsForLocationId(Convert.ToInt32(location.Id)).Where(Function(i) i > 0).Distinct())
                 Catch ex As Exception

@@ -74,7 +74,7 @@ Namespace Commands.Computer.UserDesktop
             PerformCommandOnGroups(groups, RemoteCommandIDs.SendText, ProcedureResults, $"{message}|0")
         End Sub
 
-        Protected Overrides Sub ClientPerformCommand(clients As IEnumerable(Of Client))
+        Protected Overrides Sub ClientPerformCommand(clients As IEnumerable(Of EvvaLin.Models.Client))
             If Not clients.Any Then
                 g_Logger.LogEvent("Unable to Send Message to Client, No Clients Selected", EventLogEntryType.Information, 1, False)
                 Return
@@ -88,7 +88,7 @@ Namespace Commands.Computer.UserDesktop
             PerformCommandOnClients(clients, RemoteCommandIDs.SendText, ProcedureResults, $"{message}|0")
         End Sub
 
-        Protected Overrides Sub LocationPerformCommand(locations As IEnumerable(Of Location))
+        Protected Overrides Sub LocationPerformCommand(locations As IEnumerable(Of EvvaLin.Models.Location))
             If Not locations.Any Then
                 g_Logger.LogEvent("Unable to Send Message to Location, No Locations Selected", EventLogEntryType.Information, 1, False)
                 Return

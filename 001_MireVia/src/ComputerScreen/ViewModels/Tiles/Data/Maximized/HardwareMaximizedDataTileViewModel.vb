@@ -674,7 +674,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
 #End Region
 #Region "Commands - HardDrives"
 
-        Private ReadOnly _scanDriveCommand As New RelayCommand(New Action(Of Object)(AddressOf ScanDriveAction), New Func(Of Object, Boolean)(AddressOf CanScanDrive))
+        Private ReadOnly _scanDriveCommand As New RelayCommand(New Action(Of Object)(AddressOf ScanDriveAction), New Predicate(Of Object)(AddressOf CanScanDrive))
         Public ReadOnly Property ScanDriveCommand As Windows.Input.ICommand
             Get
                 Return Me._scanDriveCommand
@@ -704,7 +704,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             End Get
         End Property
 
-        Private ReadOnly _defragDriveCommand As New RelayCommand(New Action(Of Object)(AddressOf DefragDriveAction), New Func(Of Object, Boolean)(AddressOf CanDefragDrive))
+        Private ReadOnly _defragDriveCommand As New RelayCommand(New Action(Of Object)(AddressOf DefragDriveAction), New Predicate(Of Object)(AddressOf CanDefragDrive))
         Public ReadOnly Property DefragDriveCommand As Windows.Input.ICommand
             Get
                 Return Me._defragDriveCommand
@@ -732,7 +732,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             End Get
         End Property
 
-        Private ReadOnly _ejectDiskCommand As New RelayCommand(New Action(Of Object)(AddressOf EjectDiskAction), New Func(Of Object, Boolean)(AddressOf CanEjectDisk))
+        Private ReadOnly _ejectDiskCommand As New RelayCommand(New Action(Of Object)(AddressOf EjectDiskAction), New Predicate(Of Object)(AddressOf CanEjectDisk))
         Public ReadOnly Property EjectDiskCommand As Windows.Input.ICommand
             Get
                 Return Me._ejectDiskCommand
@@ -758,7 +758,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             End Get
         End Property
 
-        Private ReadOnly _deleteDriveCommand As New RelayCommand(New Action(Of Object)(AddressOf DeleteDriveAction), New Func(Of Object, Boolean)(AddressOf CanDeleteDrive))
+        Private ReadOnly _deleteDriveCommand As New RelayCommand(New Action(Of Object)(AddressOf DeleteDriveAction), New Predicate(Of Object)(AddressOf CanDeleteDrive))
         Public ReadOnly Property DeleteDriveCommand As Windows.Input.ICommand
             Get
                 Return Me._deleteDriveCommand
@@ -791,7 +791,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             Return sender IsNot Nothing AndAlso CType(sender, System.Collections.IEnumerable).Cast(Of HardDriveViewModel).Any(Function(d) Not IsMappedDrive(d))
         End Function
 
-        Private ReadOnly _unmapDriveCommand As New RelayCommand(New Action(Of Object)(AddressOf UnmapDriveAction), New Func(Of Object, Boolean)(AddressOf CanUnmapDrive))
+        Private ReadOnly _unmapDriveCommand As New RelayCommand(New Action(Of Object)(AddressOf UnmapDriveAction), New Predicate(Of Object)(AddressOf CanUnmapDrive))
         Public ReadOnly Property UnmapDriveCommand As Windows.Input.ICommand
             Get
                 Return Me._unmapDriveCommand
@@ -814,7 +814,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             Return sender IsNot Nothing AndAlso CType(sender, System.Collections.IEnumerable).Cast(Of HardDriveViewModel).Any(Function(d) IsMappedDrive(d))
         End Function
 
-        Private ReadOnly _setSSDDriveCommand As New RelayCommand(New Action(Of Object)(AddressOf SetSSDDriveAction), New Func(Of Object, Boolean)(AddressOf CanSetSsd))
+        Private ReadOnly _setSSDDriveCommand As New RelayCommand(New Action(Of Object)(AddressOf SetSSDDriveAction), New Predicate(Of Object)(AddressOf CanSetSsd))
         Public ReadOnly Property SetSSDDriveCommand As Windows.Input.ICommand
             Get
                 Return Me._setSSDDriveCommand
@@ -839,7 +839,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             Return sender IsNot Nothing AndAlso CType(sender, System.Collections.IEnumerable).Cast(Of HardDriveViewModel).Any(Function(d) IsStorageDrive(d) AndAlso Not d.IsSsd AndAlso Not String.Equals(d.FileSystem, "NetFS"))
         End Function
 
-        Private ReadOnly _unsetSSDDriveCommand As New RelayCommand(New Action(Of Object)(AddressOf UnsetSSDDriveAction), New Func(Of Object, Boolean)(AddressOf CanUnsetSsd))
+        Private ReadOnly _unsetSSDDriveCommand As New RelayCommand(New Action(Of Object)(AddressOf UnsetSSDDriveAction), New Predicate(Of Object)(AddressOf CanUnsetSsd))
         Public ReadOnly Property UnsetSSDDriveCommand As Windows.Input.ICommand
             Get
                 Return Me._unsetSSDDriveCommand
@@ -861,7 +861,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             Return sender IsNot Nothing AndAlso CType(sender, System.Collections.IEnumerable).Cast(Of HardDriveViewModel).Any(Function(d) IsStorageDrive(d) AndAlso d.IsSsd AndAlso Not String.Equals(d.FileSystem, "NetFS"))
         End Function
 
-        Private ReadOnly _setInternalDriveCommand As New RelayCommand(New Action(Of Object)(AddressOf SetInternalDriveAction), New Func(Of Object, Boolean)(AddressOf CanSetInternal))
+        Private ReadOnly _setInternalDriveCommand As New RelayCommand(New Action(Of Object)(AddressOf SetInternalDriveAction), New Predicate(Of Object)(AddressOf CanSetInternal))
         Public ReadOnly Property SetInternalDriveCommand As Windows.Input.ICommand
             Get
                 Return Me._setInternalDriveCommand
@@ -884,7 +884,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             Return sender IsNot Nothing AndAlso CType(sender, System.Collections.IEnumerable).Cast(Of HardDriveViewModel).Any(Function(d) Not d.IsInternal AndAlso Not String.Equals(d.FileSystem, "NetFS"))
         End Function
 
-        Private ReadOnly _unsetInternalDriveCommand As New RelayCommand(New Action(Of Object)(AddressOf UnsetInternalDriveAction), New Func(Of Object, Boolean)(AddressOf CanUnsetInternal))
+        Private ReadOnly _unsetInternalDriveCommand As New RelayCommand(New Action(Of Object)(AddressOf UnsetInternalDriveAction), New Predicate(Of Object)(AddressOf CanUnsetInternal))
         Public ReadOnly Property UnsetInternalDriveCommand As Windows.Input.ICommand
             Get
                 Return Me._unsetInternalDriveCommand

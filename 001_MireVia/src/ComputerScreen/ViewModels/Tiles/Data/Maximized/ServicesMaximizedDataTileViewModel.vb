@@ -25,6 +25,7 @@ Imports MireVia.MessagingService.InternalCommands.Service
 Imports MireVia.MessagingService.Interfaces
 Imports MireVia.MessagingService.RemoteCommands
 Imports Interfaces
+Imports MireVia.ViewModels.Tiles.Data
 Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
 Partial Public Class ServicesMaximizedDataTileViewModel
     Inherits ComputerScreenMaximizedDataTileViewModelBase
