@@ -155,11 +155,11 @@ Public NotInheritable Class LibWrap
     End Function
 
     ''' <summary>
-    ''' Moves a window into another; elsewhere the windows stay where they are (IntPtr.Zero).
+    ''' Moves a window into another; elsewhere the windows stay where they are (0).
     ''' </summary>
-    Public Shared Function SetParent(hWndChild As IntPtr, hWndNewParent As IntPtr) As IntPtr
-        If IsWindows Then Return Native.SetParent(hWndChild, hWndNewParent)
-        Return IntPtr.Zero
+    Public Shared Function SetParent(hWndChild As IntPtr, hWndNewParent As IntPtr) As Integer
+        If IsWindows Then Return Native.SetParent(hWndChild, hWndNewParent).ToInt32()
+        Return 0
     End Function
     ''' <summary>
     ''' Scroll bar position of a window; elsewhere than Windows the vertical position of a list view

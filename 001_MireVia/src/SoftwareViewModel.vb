@@ -5,6 +5,17 @@ Public NotInheritable Class SoftwareViewModel
 #Region " SoftwareId "
 
     Public Property SoftwareId As Long
+    ''' <summary>
+    ''' The same id as SoftwareId, by the name the tile's black and white lists use.
+    ''' </summary>
+    Public Property Id As Long
+        Get
+            Return SoftwareId
+        End Get
+        Set(value As Long)
+            SoftwareId = value
+        End Set
+    End Property
 
 #End Region
 

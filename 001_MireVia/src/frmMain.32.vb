@@ -245,7 +245,7 @@ Partial Public Class frmMain
     ''' UserID arrive as 0, since Nothing on an Integer is 0.
     ''' </summary>
     Public Function PluginCreateTicket(clientid As Integer, ComputerID As Integer, ProjectID As Integer, Email As String, CCEmails As String, Subject As String, Priority As Integer, Optional level As Integer = Nothing, Optional UserID As Integer = Nothing) As Integer Implements EvvaLin.Interfaces.IProgramForm.CreateTicket
-        Return CreateTicket(clientid, ComputerID, ProjectID, Email, CCEmails, Subject, Priority, objdbTik.Conn, level, UserID, 0, 0, 0)
+        Return modTicket.CreateTicket(clientid, ComputerID, ProjectID, Email, CCEmails, Subject, Priority, objdbTik.Conn, level, UserID, 0, 0, 0)
     End Function
     ''' <summary>
     ''' Plugin entry point for ticket items, again routed through objdbTik.Conn. TimeWhen defaults
@@ -374,7 +374,7 @@ Partial Public Class frmMain
 
                 ' The audit entry is written only when the window is first created, not when it is
                 ' reused.
-                g_Audit.AuditAction(windowName & "-" & frmChild.Text, Enums.AuditActions.OpenWindow, 0,
+                g_Audit.AuditAction(windowName & "-" & frmChild.Text, AuditActions.OpenWindow, 0,
                                     objDB, "")
             End If
         Catch ex As Exception

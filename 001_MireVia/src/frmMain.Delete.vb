@@ -2,9 +2,11 @@
 ''' <summary>
 ''' Delete actions of the navigation tree (the Delete key and menu of frmMain.13/14): computers,
 ''' network devices, monitors, schedules, templates, custom commands and searches, and the
-''' auto-join search of a group.
+''' auto-join search of a group. The main form is also the IProgramForm that plug-ins reach
+''' (its members are in frmMain.32).
 ''' </summary>
 Partial Class frmMain
+    Implements EvvaLin.Interfaces.IProgramForm
 
     ' Runs sql with its @p0, @p1 ... parameters against the main window's connection.
     Private Function DeleteRows(ByVal sql As String, ByVal ParamArray values As Object()) As Boolean
@@ -26,7 +28,7 @@ Partial Class frmMain
     Private Sub DeletePC(ByVal n As TreeNode)
         If n Is Nothing OrElse Not IsNumeric(n.Tag) Then Exit Sub
         Dim computerId As Integer = CInt(n.Tag)
-        If Not g_Permissions.ComputerAccess(PermissionsManager.ComputerPermissions.Computer_Delete, computerId) Then
+        If Not g_Permissions.ComputerAccess(PermissionsManager.ComputerPermissions.ComputerDelete, computerId) Then
             ExclamationMessage(FormLocalizer.GetString("Global.AccessDenied"))
             Exit Sub
         End If
@@ -34,7 +36,7 @@ Partial Class frmMain
         Dim backup As String = modUtil.GenerateBackup("computers", computerId, "ComputerID", objDB)
         If DeleteRows("DELETE FROM computers WHERE ComputerID=@p0", computerId) Then
             DeleteRows("DELETE FROM subgroups WHERE ComputerID=@p0", computerId)
-            g_Audit.AuditAction("Delete Computer " & n.Text, EvvaLinCommon.AuditManager.AuditType.Computer, computerId, objDB, backup)
+            g_Audit.AuditAction("Delete Computer " & n.Text, AuditActionTypes.RecordDeleted, computerId, objDB, backup)
             n.Remove()
         End If
     End Sub
@@ -48,7 +50,7 @@ Partial Class frmMain
         Dim deviceId As Integer = CInt(n.Tag)
         Dim backup As String = modUtil.GenerateBackup("networkdevices", deviceId, "DeviceID", objDB)
         If DeleteRows("DELETE FROM networkdevices WHERE DeviceID=@p0", deviceId) Then
-            g_Audit.AuditAction("Delete Network Device " & n.Text, EvvaLinCommon.AuditManager.AuditType.NetworkDevice, deviceId, objDB, backup)
+            g_Audit.AuditAction("Delete Network Device " & n.Text, AuditActionTypes.RecordDeleted, deviceId, objDB, backup)
             n.Remove()
         End If
     End Sub
@@ -60,7 +62,7 @@ Partial Class frmMain
         If Not ConfirmDelete("the monitor #" & agentId) Then Exit Sub
         Dim backup As String = modUtil.GenerateBackup("agents", agentId, "AgentID", objDB)
         If DeleteRows("DELETE FROM agents WHERE AgentID=@p0", agentId) Then
-            g_Audit.AuditAction("Delete Monitor #" & agentId, EvvaLinCommon.AuditManager.AuditType.Monitor, agentId, objDB, backup)
+            g_Audit.AuditAction("Delete Monitor #" & agentId, PermissionsManager.AuditActionTypes.Deleted_Agent, agentId, objDB, backup)
             FullTreeRefresh()
         End If
     End Sub
@@ -78,7 +80,7 @@ Partial Class frmMain
     Private Sub DeleteSchedule(ByVal n As TreeNode)
         If n Is Nothing OrElse Not IsNumeric(n.Tag) OrElse Not ConfirmDelete("the schedule " & n.Text) Then Exit Sub
         If DeleteRows("DELETE FROM schedules WHERE ScheduleID=@p0", CInt(n.Tag)) Then
-            g_Audit.AuditAction("Delete Schedule " & n.Text, EvvaLinCommon.AuditManager.AuditType.Schedule, CInt(n.Tag), objDB)
+            g_Audit.AuditAction("Delete Schedule " & n.Text, AuditActionTypes.RecordDeleted, CInt(n.Tag), objDB)
             n.Remove()
         End If
     End Sub
@@ -90,7 +92,7 @@ Partial Class frmMain
         If n Is Nothing OrElse Not IsNumeric(n.Tag) OrElse Not ConfirmDelete("the template " & n.Text) Then Exit Sub
         Dim backup As String = modUtil.GenerateBackup("templates", CInt(n.Tag), "TemplateID", objDB)
         If DeleteRows("DELETE FROM templates WHERE TemplateID=@p0", CInt(n.Tag)) Then
-            g_Audit.AuditAction("Delete Template " & n.Text, EvvaLinCommon.AuditManager.AuditType.Template, CInt(n.Tag), objDB, backup)
+            g_Audit.AuditAction("Delete Template " & n.Text, AuditActionTypes.RecordDeleted, CInt(n.Tag), objDB, backup)
             n.Remove()
         End If
     End Sub
@@ -101,7 +103,7 @@ Partial Class frmMain
     Private Sub DeleteCommand(ByVal n As TreeNode)
         If n Is Nothing OrElse Not IsNumeric(n.Tag) OrElse Not ConfirmDelete("the command " & n.Text) Then Exit Sub
         If DeleteRows("DELETE FROM customcommands WHERE ID=@p0", CInt(n.Tag)) Then
-            g_Audit.AuditAction("Delete Custom Command " & n.Text, EvvaLinCommon.AuditManager.AuditType.CustomCommand, CInt(n.Tag), objDB)
+            g_Audit.AuditAction("Delete Custom Command " & n.Text, AuditActionTypes.RecordDeleted, CInt(n.Tag), objDB)
             objCache.ReloadCCommands = True
             n.Remove()
         End If
@@ -115,7 +117,7 @@ Partial Class frmMain
         Dim backup As String = modUtil.GenerateBackup("sensorchecks", searchId, "SensID", objDB)
         If DeleteRows("DELETE FROM sensorchecks WHERE SensID=@p0", searchId) Then
             DeleteRows("DELETE FROM searches WHERE SearchID=@p0", searchId)
-            g_Audit.AuditAction("Delete Search #" & searchId, EvvaLinCommon.AuditManager.AuditType.Search, searchId, objDB, backup)
+            g_Audit.AuditAction("Delete Search #" & searchId, AuditActionTypes.RecordDeleted, searchId, objDB, backup)
             FullTreeRefresh()
         End If
     End Sub
@@ -127,6 +129,14 @@ Partial Class frmMain
     Private Sub SearchGroupAdd(ByVal searchId As String, ByVal groupId As Object, ByVal master As Object, ByVal limitToParent As Boolean, ByVal db As db)
         SendDBAgentCommand(16, groupId.ToString())
         g_Audit.AuditAction("Auto-join search " & searchId & If(limitToParent, " (limited to parent)", ""), EvvaLinCommon.AuditManager.AuditType.Group, CInt(groupId), db)
+    End Sub
+
+    ''' <summary>
+    ''' Checks for (and fetches) the Solution Center client and opens it, through the console's
+    ''' window opener.
+    ''' </summary>
+    Private Sub MarketplaceExecutableVersionCheck()
+        IoC.Instance.GetInstance(Of ControlCenter.IOpenWindow)().MarketplaceExecutableVersionCheck()
     End Sub
 
 End Class

@@ -127,8 +127,8 @@ Partial Public Module modEnums
     End Enum
 
     Public Enum CustomActionTypes
-        Days = 0
-        Dates = 1
+        Dates = 0
+        Days = 1
     End Enum
 
     Public Enum RebootPolicyAction

@@ -209,4 +209,48 @@ Module modFormActions
         Return False
     End Function
 
+    ''' <summary>
+    ''' Stores a client's document (documents table). fileName Nothing deletes documentId (0 when
+    ''' deleted); documentId Nothing or 0 adds the file as a new document; else the document's data
+    ''' is replaced by the file. Returns the DocumentID (0 when nothing was stored).
+    ''' </summary>
+    Friend Function UpdateDocument(ByVal documentId As Object, ByVal fileName As String, ByVal fileDate As Date, ByVal clientId As Integer) As Integer
+        Try
+            Dim id As Integer = If(documentId Is Nothing OrElse Not IsNumeric(documentId), 0, CInt(documentId))
+            Dim query As New EvvaLin.Interfaces.ParameterizedQuery
+            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@did", id.ToString()))
+            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@cid", clientId.ToString()))
+            If fileName Is Nothing Then
+                query.Query = "DELETE FROM documents WHERE DocumentID=@did AND ClientID=@cid"
+                Return If(objdbfrm.ParameterizedNonQuery(query), 0, id)
+            End If
+            ' Kept as text in code page 1252, the way OpenDocument reads it back.
+            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@data", System.Text.Encoding.GetEncoding(1252).GetString(IO.File.ReadAllBytes(fileName))))
+            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@name", IO.Path.GetFileName(fileName)))
+            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@user", If(g_Permissions.User Is Nothing, "", g_Permissions.User.Name)))
+            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@when", fileDate.ToString(MySQLDateFormat)))
+            If id = 0 Then
+                query.Query = "INSERT INTO documents (ClientID, Data, Filename, Last_User, lastedit) VALUES (@cid, @data, @name, @user, @when); SELECT LAST_INSERT_ID();"
+                Return CInt(Val(objdbfrm.ParameterizedScalar(query, "0")))
+            End If
+            query.Query = "UPDATE documents SET Data=@data, Filename=@name, Last_User=@user, lastedit=@when WHERE DocumentID=@did"
+            Return If(objdbfrm.ParameterizedNonQuery(query), id, 0)
+        Catch ex As Exception
+            g_Logger.LogEventHandler("UpdateDocument", ex)
+        End Try
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Renames a node of the main tree (from any thread); nothing for a node not in the tree.
+    ''' </summary>
+    Friend Sub ChangeTreeNodeText(ByVal node As TreeNode, ByVal text As String)
+        If node Is Nothing Then Return
+        If node.TreeView IsNot Nothing AndAlso node.TreeView.InvokeRequired Then
+            node.TreeView.Invoke(New Action(Sub() node.Text = text))
+        Else
+            node.Text = text
+        End If
+    End Sub
+
 End Module

@@ -5,8 +5,8 @@
 Module modRedirectorMenus
     ''' <summary>Redirectors for computers: RedirectorID, name.</summary>
     Public RedirectorAgent As DataTable
-    ''' <summary>Redirectors for network devices: RedirectorID, name.</summary>
-    Public RedirectorDevice As DataTable
+    ''' <summary>"Redirectors" menu of network devices (entry Tag = RedirectorID).</summary>
+    Public RedirectorDevice As MenuItem
 
     ''' <summary>
     ''' Reads the redirector definitions again.
@@ -16,15 +16,15 @@ Module modRedirectorMenus
             Dim agent As New DataTable("RedirectorAgent")
             agent.Columns.Add("RedirectorID", GetType(Integer))
             agent.Columns.Add("Name", GetType(String))
-            Dim device As DataTable = agent.Clone()
-            device.TableName = "RedirectorDevice"
+            Dim device As New MenuItem("Redirectors")
             If ds IsNot Nothing AndAlso ds.Tables.Count > 0 Then
                 For Each dr As DataRow In ds.Tables(0).Rows
                     If dr("Computer").ToString() = "1" Then agent.Rows.Add(CInt(dr("RedirectorID")), dr("name").ToString())
-                    If dr("Device").ToString() = "1" Then device.Rows.Add(CInt(dr("RedirectorID")), dr("name").ToString())
+                    If dr("Device").ToString() = "1" Then device.MenuItems.Add(New MenuItem(dr("name").ToString(), AddressOf startRedirector) With {.Tag = CInt(dr("RedirectorID"))})
                 Next
             End If
             RedirectorAgent = agent
+            device.Enabled = device.MenuItems.Count > 0
             RedirectorDevice = device
         End Using
     End Sub

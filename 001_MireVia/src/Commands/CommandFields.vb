@@ -34,3 +34,20 @@ Namespace Commands.Computer.Open
         Protected InNewScreen As Boolean
     End Class
 End Namespace
+
+Namespace Commands.NetworkDevices
+    Partial Public Class IgnoreNetworkDeviceCommandBase
+        ''' <summary>
+        ''' The probe computer of the network device's location (locations.ProbeID); 0 when the
+        ''' device or its location is not found.
+        ''' </summary>
+        Private Function GetProbeIDFromNetworkDevice(deviceId As Integer) As Integer
+            Dim q As New EvvaLin.Interfaces.ParameterizedQuery With {
+                .Query = "SELECT l.ProbeID FROM networkdevices d JOIN locations l ON l.LocationID = d.LocationID WHERE d.DeviceID = @device;"
+            }
+            q.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@device", deviceId.ToString()))
+            Dim probeId As Integer
+            Return If(Integer.TryParse(If(_db, objdbCMD).ParameterizedScalar(q, "0"), probeId), probeId, 0)
+        End Function
+    End Class
+End Namespace

@@ -84,7 +84,7 @@ Namespace ViewModels
                             lstOfComputerIDs = New List(Of String)
                             lstOfComputerIDs.Add(_selectedDevice.ComputerID.ToString)
                         Else
-                            lstOfComputerIDs = (From d In _selectedDevices Select d.ComputerID.ToString).ToList
+                            lstOfComputerIDs = (From d In _selectedDevices Select id = d.ComputerID.ToString).ToList
                         End If
                         ' Example: stage 2 for computers 5 and 9 gives "UPDATE
                         ' ComputerPatchingStats SET Stage = 2 WHERE ComputerID IN (5,9);".

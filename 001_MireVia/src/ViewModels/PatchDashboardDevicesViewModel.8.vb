@@ -179,7 +179,7 @@ Partial Public Class PatchDashboardDevicesViewModel
 
         Dim patchingQuery As New List(Of PatchingFilterItem)
         Dim item As PatchingFilterItem
-        For Each filter In query
+        For Each filter As PatchFilterItemViewModel In query
             item = Nothing
             If filter.IsSelected Then
                 Select Case filter.CategoryID

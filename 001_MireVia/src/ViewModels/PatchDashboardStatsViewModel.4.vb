@@ -49,7 +49,7 @@ Partial Public Class PatchDashboardStatsViewModel
         ' hasOSFilters is only set when a condition was added, so OSFilters(0) exists here.
         If hasOSFilters Then
             Dim osFilter As Expression(Of Func(Of EvvaLin.Data.Access.Models.Hotfix, Boolean)) = OSFilters(0)
-            For Each filter In OSFilters.Skip(1)
+            For Each filter As Expression(Of Func(Of EvvaLin.Data.Access.Models.Hotfix, Boolean)) In OSFilters.Skip(1)
                 osFilter = PredicateBuilder.Or(osFilter, filter)
             Next
             source = source.Where(osFilter)

@@ -34,7 +34,7 @@ Partial Public Class PatchDashboardStatsViewModel
                 SetLoadingVariables()
 
                 ' Settings finish reloading before any data load starts.
-                Await Repositories.PatchManagerSettingsRepository.Instance.ReloadSettingsAsync()
+                Await PatchManagerSettingsRepository.Instance.ReloadSettingsAsync()
                 Await UpdateViewModelDataAsync()
 
             Else

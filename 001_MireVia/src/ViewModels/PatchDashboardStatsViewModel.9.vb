@@ -15,7 +15,6 @@ Partial Public Class PatchDashboardStatsViewModel
     Public Delegate Sub WorkCompleteEventHandler()
 
     Public Delegate Sub PiePieceClickedEventHandler(stage As String, section As String)
-    Public Event PiePieceClicked As PiePieceClickedEventHandler
 
     Private Overloads Function SetProperty(Of T)(ByRef field As T, value As T, propertyExpression As System.Linq.Expressions.Expression(Of Func(Of T))) As Boolean
         Return SetProperty(field, value, DirectCast(propertyExpression.Body, System.Linq.Expressions.MemberExpression).Member.Name)
@@ -102,7 +101,7 @@ Partial Public Class PatchDashboardStatsViewModel
             ' This list has no loading flag of its own, only the shared counter.
             _asyncPatchComplianceCount += 1
             UpdateIsAnythingAsyncLoadingProperty()
-            Await Task.Run(AddressOf LoadPatchComplianceList)
+            Await Task.Run(AddressOf LoadGlobalPatchComplianceListView)
             _asyncPatchComplianceCount -= 1
             UpdateIsAnythingAsyncLoadingProperty()
 
@@ -118,7 +117,7 @@ Partial Public Class PatchDashboardStatsViewModel
 
             _asyncPatchLoadingCount += 1
             UpdateIsAnythingAsyncLoadingProperty()
-            Await Task.Run(AddressOf LoadPatchPageCount)
+            Await Task.Run(AddressOf DoPatchPageCountWork)
             _asyncPatchLoadingCount -= 1
             UpdateIsAnythingAsyncLoadingProperty()
 
@@ -193,12 +192,12 @@ Public Class PatchDeploymentStatsViewModel
         End Set
     End Property
 
-    Private _disabledGridVisibility As Visibility = Visibility.Collapsed
-    Public Property DisabledGridVisibility As Visibility
+    Private _disabledGridVisibility As System.Windows.Visibility = System.Windows.Visibility.Collapsed
+    Public Property DisabledGridVisibility As System.Windows.Visibility
         Get
             Return _disabledGridVisibility
         End Get
-        Set(ByVal value As Visibility)
+        Set(ByVal value As System.Windows.Visibility)
             SetProperty(_disabledGridVisibility, value)
         End Set
     End Property
@@ -215,7 +214,7 @@ Public Class PatchDeploymentStatsViewModel
         ' The disabled grid becomes visible only when all three counts add up to zero. Otherwise
         ' it keeps its Collapsed default.
         If successCount + failedCount + notAttemptedCount = 0 Then
-            Me.DisabledGridVisibility = Visibility.Visible
+            Me.DisabledGridVisibility = System.Windows.Visibility.Visible
         End If
 
 

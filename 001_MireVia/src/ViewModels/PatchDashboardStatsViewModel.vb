@@ -593,7 +593,7 @@ Namespace ViewModels
 
 #Region " Commands "
 
-        Private Event PiePieceClicked As PiePieceClickedEventHandler
+        Public Event PiePieceClicked As PiePieceClickedEventHandler
 
 #End Region
 

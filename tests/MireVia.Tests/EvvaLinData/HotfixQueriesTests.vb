@@ -33,6 +33,7 @@ Namespace EvvaLinData
                 TestDatabase.Scalar("INSERT INTO hotfixdata (HotFixID, OS, Title) VALUES (@hf, 'Windows 10', @title)",
                                     New MySqlParameter("@hf", row(0)), New MySqlParameter("@title", row(3)))
             Next
+            ' The form EvvaLinCriteria.ConvertToExpression gives CreateCriteriaEquals("`Patch`.`ComputerID`", id).
             Dim criteria As String = $"EQ(`&t;Patch&t;.&t;ComputerID&t;`,""{_computerId}"")"
 
             Using uow = New UnitOfWorkFactory("http://127.0.0.1/", "admin", "admin").CreateUnitOfWork()

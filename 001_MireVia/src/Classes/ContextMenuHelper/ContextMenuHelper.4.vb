@@ -62,7 +62,7 @@ Namespace Classes.ContextMenuHelper
                             ' The item parameter holds the menu text and the plugin GUID separated
                             ' by vbNullChar, for example "Scan" & vbNullChar & "{guid}". Both
                             ' values travel in one string.
-                            subMenu.AddMenuItem(menuName, AddressOf PluginComputerCommand, String.Concat(command.MenuText, vbNullChar, command.MenuGUID))
+                            subMenu.AddMenuItem(menuName, PluginComputerCommand, String.Concat(command.MenuText, vbNullChar, command.MenuGUID))
                         End If
                     End If
                 Next

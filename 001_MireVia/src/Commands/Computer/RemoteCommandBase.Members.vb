@@ -27,10 +27,9 @@ Namespace Commands.Computer
         End Property
 
         ''' <summary>
-        ''' Set by the commands that confirm with the user or open a window.
+        ''' Set by the commands that read through units of work (the window opener and window
+        ''' service are CommandBase's).
         ''' </summary>
-        Protected _windowOpener As ControlCenter.IOpenWindow
-        Protected _windowService As IWindowService
         Protected _unitOfWorkFactory As IUnitOfWorkFactory
 
         ''' <summary>

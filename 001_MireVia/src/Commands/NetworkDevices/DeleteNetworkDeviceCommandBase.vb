@@ -110,7 +110,7 @@ Namespace Commands.NetworkDevices
         Private Async Function DeleteNetworkDevices(devices As IEnumerable(Of NetworkDevice)) As Task(Of Boolean)
             Dim errors = New Text.StringBuilder()
             Dim successFullyDeleted = New List(Of NetworkDevice)
-            For Each c In devices
+            For Each c As NetworkDevice In devices
                 Dim id = Convert.ToInt32(c.Id)
                 Dim name = $" {c.Name} ({c.Id})"
                 ' The backup is taken before the delete so its name can go into the audit entry.

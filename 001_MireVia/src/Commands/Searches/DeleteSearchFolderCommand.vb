@@ -168,7 +168,7 @@ Public Class DeleteSearchFolderCommand
             ' Populate the selectorTreeItems with each search (as a child) in the appropriate parent.
             For Each selectorFolder In selectorTreeItems
                 Dim folderSearches As New List(Of Search)
-                For Each search In allSearches
+                For Each search As Search In allSearches
                     If search.SearchFolder IsNot Nothing AndAlso Not String.IsNullOrEmpty(search.SearchFolder.Id) Then
                         If search.SearchFolder.Id = folderToMoveFrom.Id Then foundQueries.Add(search)
 

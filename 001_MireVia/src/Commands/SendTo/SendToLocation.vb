@@ -87,13 +87,13 @@ Namespace Commands.SendTo
                             Return modMain.g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Edit_Contact)
                     End Select
                 End With
-            ElseIf TypeOf parameter Is IEnumerable(Of ComputerModel) OrElse
-                    TypeOf parameter Is ComputerModel OrElse
+            ElseIf TypeOf parameter Is IEnumerable(Of ControlCenter.ViewModels.Dataviews.ComputerModel) OrElse
+                    TypeOf parameter Is ControlCenter.ViewModels.Dataviews.ComputerModel OrElse
                     TypeOf parameter Is EvvaLin.Models.Computer OrElse
                     TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) Then
                 Return modMain.g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Location_Assign_Computers) AndAlso modMain.g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Edit_Location)
-            ElseIf TypeOf parameter Is IEnumerable(Of ContactModel) OrElse
-                    TypeOf parameter Is ContactModel OrElse
+            ElseIf TypeOf parameter Is IEnumerable(Of ControlCenter.ViewModels.Dataviews.ContactModel) OrElse
+                    TypeOf parameter Is ControlCenter.ViewModels.Dataviews.ContactModel OrElse
                     TypeOf parameter Is Contact OrElse
                     TypeOf parameter Is IEnumerable(Of Contact) Then
                 Return modMain.g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Edit_Contact)
@@ -126,19 +126,19 @@ Namespace Commands.SendTo
                         Return TypeOf targetedObject.TargetId Is Integer AndAlso DirectCast(targetedObject.TargetId, Integer) > 0
                 End Select
                 Return False
-            ElseIf TypeOf parameter Is IEnumerable(Of ComputerModel) Then
-                Dim computerModels As IEnumerable(Of ComputerModel) = DirectCast(parameter, IEnumerable(Of ComputerModel))
+            ElseIf TypeOf parameter Is IEnumerable(Of ControlCenter.ViewModels.Dataviews.ComputerModel) Then
+                Dim computerModels As IEnumerable(Of ControlCenter.ViewModels.Dataviews.ComputerModel) = DirectCast(parameter, IEnumerable(Of ControlCenter.ViewModels.Dataviews.ComputerModel))
 
-                For Each getter As ComputerModel In computerModels
+                For Each getter As ControlCenter.ViewModels.Dataviews.ComputerModel In computerModels
                     ' A single id below 1 disables the command for the whole selection. An empty
                     ' selection still returns True.
                     If getter.AgentID < 1 Then Return False
                 Next
                 Return True
-            ElseIf TypeOf parameter Is IEnumerable(Of ContactModel) Then
-                Dim contacts As IEnumerable(Of ContactModel) = DirectCast(parameter, IEnumerable(Of ContactModel))
+            ElseIf TypeOf parameter Is IEnumerable(Of ControlCenter.ViewModels.Dataviews.ContactModel) Then
+                Dim contacts As IEnumerable(Of ControlCenter.ViewModels.Dataviews.ContactModel) = DirectCast(parameter, IEnumerable(Of ControlCenter.ViewModels.Dataviews.ContactModel))
 
-                For Each getter As ContactModel In contacts
+                For Each getter As ControlCenter.ViewModels.Dataviews.ContactModel In contacts
                     If getter.ContactID < 1 Then Return False
                 Next
                 Return True

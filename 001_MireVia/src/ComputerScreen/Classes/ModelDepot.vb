@@ -30,7 +30,7 @@ Namespace ComputerScreen.Classes
             _unitOfWorkFactory = New UnitOfWorkFactory(CType(objConfig.WebServerAddress, String), CType(objConfig.Username, String), CType(objConfig.Password, String))
             ' These subscriptions keep the password and alert template caches in step with changes
             ' published elsewhere.
-            MessagingService.Register(Of ModelModifiedEventMessage(Of Password))(Me, Nothing, AddressOf PasswordsModifiedHandler)
+            MessagingService.Register(Of ModelModifiedEventMessage(Of EvvaLin.Data.Models.Password))(Me, Nothing, AddressOf PasswordsModifiedHandler)
             MessagingService.Register(Of ModelModifiedEventMessage(Of AlertTemplate))(Me, Nothing, AddressOf AlertTemplatesModifiedHandler)
         End Sub
 
@@ -264,8 +264,8 @@ Namespace ComputerScreen.Classes
         End Sub
 
         Private ReadOnly _virusScannersSyncObject As New Object()
-        Private _virusScanners As IDictionary(Of Integer, VirusScanner)
-        Public ReadOnly Property VirusScanners() As IDictionary(Of Integer, VirusScanner)
+        Private _virusScanners As IDictionary(Of Integer, EvvaLin.Data.Models.VirusScanner)
+        Public ReadOnly Property VirusScanners() As IDictionary(Of Integer, EvvaLin.Data.Models.VirusScanner)
             Get
                 SyncLock _virusScannersSyncObject
                     If _virusScanners Is Nothing Then
@@ -280,16 +280,16 @@ Namespace ComputerScreen.Classes
         End Property
 
         Private _passwordsSyncObject As New Object()
-        Private _passwords As IDictionary(Of Integer, IDictionary(Of Integer, IEnumerable(Of Password))) = New Dictionary(Of Integer, IDictionary(Of Integer, IEnumerable(Of Password)))
+        Private _passwords As IDictionary(Of Integer, IDictionary(Of Integer, IEnumerable(Of EvvaLin.Data.Models.Password))) = New Dictionary(Of Integer, IDictionary(Of Integer, IEnumerable(Of EvvaLin.Data.Models.Password)))
 
-        Public Function GetClientLocationPasswords(clientId As Integer, locationId As Integer) As IEnumerable(Of Password)
+        Public Function GetClientLocationPasswords(clientId As Integer, locationId As Integer) As IEnumerable(Of EvvaLin.Data.Models.Password)
             SyncLock _passwordsSyncObject
                 ' Location 0 holds a client's passwords that apply to every location. The result
                 ' is those plus the ones for the requested location. When locationId is 0, both
                 ' halves are the same list, so each of those passwords appears twice.
                 Dim allClients As Integer = 0
                 If Not _passwords.ContainsKey(clientId) Then
-                    _passwords.Add(clientId, New Dictionary(Of Integer, IEnumerable(Of Password)))
+                    _passwords.Add(clientId, New Dictionary(Of Integer, IEnumerable(Of EvvaLin.Data.Models.Password)))
                 End If
                 If Not _passwords(clientId).ContainsKey(allClients) Then
                     _passwords(clientId).Add(allClients, GetLocationPasswords(clientId, allClients))
@@ -303,7 +303,7 @@ Namespace ComputerScreen.Classes
             End SyncLock
         End Function
 
-        Private Function GetLocationPasswords(clientId As Integer, locationId As Integer) As IEnumerable(Of Password)
+        Private Function GetLocationPasswords(clientId As Integer, locationId As Integer) As IEnumerable(Of EvvaLin.Data.Models.Password)
             Return GetUnitOfWork().Passwords.GetAll().Where(Function(p) p.ClientID.Value = clientId AndAlso p.LocationID.Value = locationId).ToList()
         End Function
 
@@ -327,8 +327,8 @@ Namespace ComputerScreen.Classes
         End Property
 
         Private ReadOnly _ticketStautsesSyncObject As New Object()
-        Private _ticketStatuses As IDictionary(Of Integer, TicketStatus)
-        Public ReadOnly Property TicketStatuses() As IDictionary(Of Integer, TicketStatus)
+        Private _ticketStatuses As IDictionary(Of Integer, EvvaLin.Data.Models.TicketStatus)
+        Public ReadOnly Property TicketStatuses() As IDictionary(Of Integer, EvvaLin.Data.Models.TicketStatus)
             Get
                 SyncLock _ticketStautsesSyncObject
                     If _ticketStatuses Is Nothing Then
@@ -340,8 +340,8 @@ Namespace ComputerScreen.Classes
         End Property
 
         Private ReadOnly _ticketPrioritiesSyncObject As New Object()
-        Private _ticketPriorities As IDictionary(Of Integer, TicketPriority)
-        Public ReadOnly Property TicketPriorities() As IDictionary(Of Integer, TicketPriority)
+        Private _ticketPriorities As IDictionary(Of Integer, EvvaLin.Data.Models.TicketPriority)
+        Public ReadOnly Property TicketPriorities() As IDictionary(Of Integer, EvvaLin.Data.Models.TicketPriority)
             Get
                 SyncLock _ticketPrioritiesSyncObject
                     If _ticketPriorities Is Nothing Then
@@ -450,11 +450,11 @@ Namespace ComputerScreen.Classes
         ReadOnly ComputerRefreshDates As New ConcurrentDictionary(Of Integer, DateTime)
         ReadOnly ProbeRefreshDates As New ConcurrentDictionary(Of Integer, DateTime)
 
-        Private Sub PasswordsModifiedHandler(message As ModelModifiedEventMessage(Of Password))
+        Private Sub PasswordsModifiedHandler(message As ModelModifiedEventMessage(Of EvvaLin.Data.Models.Password))
             SyncLock _passwordsSyncObject
                 ' Any password change drops the cache for every client and location. Each pair is
                 ' reloaded on its next request.
-                _passwords = New Dictionary(Of Integer, IDictionary(Of Integer, IEnumerable(Of Password)))
+                _passwords = New Dictionary(Of Integer, IDictionary(Of Integer, IEnumerable(Of EvvaLin.Data.Models.Password)))
             End SyncLock
         End Sub
 

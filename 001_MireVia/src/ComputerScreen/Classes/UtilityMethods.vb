@@ -246,7 +246,7 @@ Namespace ComputerScreen.Classes
         ''' Checking first avoids the duplicate-key exception Add would throw, so this either
         ''' inserts or overwrites.
         ''' </summary>
-        Public Sub AddReplace(Of TKey, TValue)(dictionary As IDictionary(Of TKey, TValue), key As TKey, value As TValue)
+        <Runtime.CompilerServices.Extension> Public Sub AddReplace(Of TKey, TValue)(dictionary As IDictionary(Of TKey, TValue), key As TKey, value As TValue)
             If dictionary.ContainsKey(key) Then
                 dictionary.Item(key) = value
             Else

@@ -14,7 +14,7 @@ Public Class SoftwareListingToIconConverter
         If value Is Nothing Then
             Return Constants.Icons.ENVELOPE
         End If
-        Dim software As ViewModels.SoftwareViewModel = CType(value, ViewModels.SoftwareViewModel)
+        Dim software As Global.MireVia.SoftwareViewModel = CType(value, Global.MireVia.SoftwareViewModel)
         If software.Blacklisted Then
             Return Constants.Icons.EXCLAMATION_SHIELD
         ElseIf software.Whitelisted Then

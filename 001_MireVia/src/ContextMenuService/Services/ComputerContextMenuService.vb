@@ -281,7 +281,7 @@ Public Class ComputerContextMenuService
 
             If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ViewLocation) Then
                 transferFileMenuItem.Children.Add(New ContextMenuItem(LocalizationService.GetString("Global", "Location"),
-                                                                      Commands.CommandHelpers.GetPermissionCommand(Constants.SendToLocation),
+                                                                      Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.SendToLocation),
                                                                       computers))
                 ' This submenu is reserved for commands. Do not attempt to add anything other than a transfer command to this submenu.
             End If
@@ -543,11 +543,11 @@ Public Class ComputerContextMenuService
         manageFilesFolder.Children.SuppressCollectionChanged = True
 
         manageFilesFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "DownloadFileFromElnoLin"),
-                                                           Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerDownloadFileFromElnoLinCommandGuid),
+                                                           Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerDownloadFileFromElnoLinCommandGuid),
                                                            computers), False)
 
         manageFilesFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "DownloadFileFromAddress"),
-                                                           Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerDownloadFileFromAddressCommandGuid),
+                                                           Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerDownloadFileFromAddressCommandGuid),
                                                            computers), False)
 
         manageFilesFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "FindAFile"),
@@ -582,31 +582,31 @@ Public Class ComputerContextMenuService
         networkCommandFolder.Children.SuppressCollectionChanged = True
 
         networkCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "IpConfig"),
-                                                              Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerIPConfigCommandGuid),
+                                                              Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerIPConfigCommandGuid),
                                                               computers), False)
 
         networkCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "IpRenew"),
-                                                              Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerIPRenewCommandGuid),
+                                                              Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerIPRenewCommandGuid),
                                                               computers), False)
 
         networkCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "QuickPing"),
-                                                              Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerQuickPingCommandCommandGuid),
+                                                              Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerQuickPingCommandCommandGuid),
                                                               computers), False)
 
         networkCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "ResolveHostnameDNS"),
-                                                              Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerResolveHostnameCommandGuid),
+                                                              Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerResolveHostnameCommandGuid),
                                                               computers), False)
 
         networkCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "ScanForHosts"),
-                                                              Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerScanForHostsCommandGuid),
+                                                              Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerScanForHostsCommandGuid),
                                                               computers), False)
 
         networkCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "PortScan"),
-                                                              Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerPortScanCommandGuid),
+                                                              Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerPortScanCommandGuid),
                                                               computers), False)
 
         networkCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "StartSniffer"),
-                                                              Commands.CommandHelpers.GetPermissionCommand(Constants.ComputerStartSnifferCommandGuid),
+                                                              Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ComputerStartSnifferCommandGuid),
                                                               computers), False)
 
         networkCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "WakeOnLANPacket"),
@@ -723,32 +723,32 @@ Public Class ComputerContextMenuService
         ' The probe folder uses ProbeMenuCommand, so it is enabled only for a single selection
         ' that contains a probe.
         Dim networkProbeCommandFolder As New ContextMenuItem(LocalizationService.GetString("Global", "Probe"), ProbeMenuCommand, computers)
-        networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "FasTalk"), Commands.CommandHelpers.GetPermissionCommand(Constants.ProbeFasTalkCommandGuid), computers), False)
-        networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "InitiateNetworkScan"), Commands.CommandHelpers.GetPermissionCommand(Constants.ProbeStartNetworkScanCommandGuid), computers), False)
-        networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "RunDeviceDetection"), Commands.CommandHelpers.GetPermissionCommand(Constants.ProbeRunDeviceDetectionCommandGuid), computers), False)
-        networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "PushEvvaLin"), Commands.CommandHelpers.GetPermissionCommand(Constants.ProbePushRemoteAgentToPcCommandGuid), computers), False)
-        networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "RefreshLtSilent"), Commands.CommandHelpers.GetPermissionCommand(Constants.ProbeRefreshPushInstallerCommandGuid), computers), False)
-        networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "EnableCollection"), Commands.CommandHelpers.GetPermissionCommand(Constants.ProbeEnableCollectionCommandGuid), computers), False)
-        networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "DisableCollection"), Commands.CommandHelpers.GetPermissionCommand(Constants.ProbeDisableCollectionCommandGuid), computers), False)
+        networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "FasTalk"), Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ProbeFasTalkCommandGuid), computers), False)
+        networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "InitiateNetworkScan"), Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ProbeStartNetworkScanCommandGuid), computers), False)
+        networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "RunDeviceDetection"), Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ProbeRunDeviceDetectionCommandGuid), computers), False)
+        networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "PushEvvaLin"), Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ProbePushRemoteAgentToPcCommandGuid), computers), False)
+        networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "RefreshLtSilent"), Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ProbeRefreshPushInstallerCommandGuid), computers), False)
+        networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "EnableCollection"), Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ProbeEnableCollectionCommandGuid), computers), False)
+        networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "DisableCollection"), Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ProbeDisableCollectionCommandGuid), computers), False)
 
         ' The seven children above are added before suppression is switched on, so only the four
         ' below are batched.
         networkProbeCommandFolder.Children.SuppressCollectionChanged = True
 
         networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "PurgeDevices"),
-                                                                   Commands.CommandHelpers.GetPermissionCommand(Constants.ProbePurgeDevicesCommandGuid),
+                                                                   Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ProbePurgeDevicesCommandGuid),
                                                                    computers), False)
 
         networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "TraceDump"),
-                                                                   Commands.CommandHelpers.GetPermissionCommand(Constants.ProbeTraceDumpCommandGuid),
+                                                                   Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ProbeTraceDumpCommandGuid),
                                                                    computers), False)
 
         networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "ToggleDebugging"),
-                                                                   Commands.CommandHelpers.GetPermissionCommand(Constants.ProbeTracingCommandGuid),
+                                                                   Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ProbeTracingCommandGuid),
                                                                    computers), False)
 
         networkProbeCommandFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("NetworkProbeCommand", "RefreshConfig"),
-                                                                   Commands.CommandHelpers.GetPermissionCommand(Constants.ProbeRefreshConfigurationCommandGuid),
+                                                                   Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ProbeRefreshConfigurationCommandGuid),
                                                                    computers), False)
 
         networkProbeCommandFolder.Children.SuppressCollectionChanged = False
@@ -773,7 +773,7 @@ Public Class ComputerContextMenuService
         If customMenuCommands.Count > 0 Then ctxItems.Add(New ContextMenuSeparator)
 
         For Each row As DataRow In customMenuCommands
-            Dim customMenuVM As Classes.CustomMenus.CustomMenuViewModel = New Classes.CustomMenus.CustomMenuViewModel With {
+            Dim customMenuVM As MireVia.Classes.CustomMenus.CustomMenuViewModel = New MireVia.Classes.CustomMenus.CustomMenuViewModel With {
                 .Args = Convert.ToString(row("Args")),
                 .Filename = Convert.ToString(row("FileName")),
                 .Guid = If(String.IsNullOrEmpty(row("GUID").ToString()), Nothing, Guid.Parse(row("GUID").ToString())),
@@ -825,7 +825,7 @@ Public Class ComputerContextMenuService
         Dim redirectorFolder As New ContextMenuItem(LocalizationService.GetString("ComputerScreen", "Redirectors"), New RelayCommand(AddressOf DoNothing, AddressOf ShouldRedirectorMenuShow), computers)
 
         redirectorFolder.Children.Add(New ContextMenuItem(LocalizationService.GetString("ContextMenu", "ShowLoggedInUsers"),
-                                                  Commands.CommandHelpers.GetPermissionCommand(Constants.ShowLoggedInUsersCommandGuid),
+                                                  Commands.CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.ShowLoggedInUsersCommandGuid),
                                                   computers))
 
         ' The tunnel sub-folders pass IsTunnelOpen as the third RelayCommand argument, so they

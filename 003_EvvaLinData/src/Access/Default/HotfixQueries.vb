@@ -15,6 +15,7 @@ Namespace Access.Default
         Private Const PatchData As String =
             " (SELECT hd.Title FROM hotfixdata hd WHERE hd.HotFixID = h.HotFixID LIMIT 1) AS Title," &
             " (SELECT hd.kbID FROM hotfixdata hd WHERE hd.HotFixID = h.HotFixID LIMIT 1) AS KBID," &
+            " (SELECT hd.Bulletin FROM hotfixdata hd WHERE hd.HotFixID = h.HotFixID LIMIT 1) AS Bulletin," &
             " (SELECT hd.Severity FROM hotfixdata hd WHERE hd.HotFixID = h.HotFixID LIMIT 1) AS Severity," &
             " (SELECT hd.CategoryName FROM hotfixdata hd WHERE hd.HotFixID = h.HotFixID LIMIT 1) AS CategoryName," &
             " (SELECT hd.Manufacturer FROM hotfixdata hd WHERE hd.HotFixID = h.HotFixID LIMIT 1) AS Manufacturer," &
@@ -30,6 +31,19 @@ Namespace Access.Default
                     Dim wanted As New HashSet(Of String)(keys, StringComparer.OrdinalIgnoreCase)
                     Return read().Where(Function(row) wanted.Contains(key(row))).ToList()
                 End Function)
+        End Function
+
+        ''' <summary>
+        ''' The condition on h.ComputerID for the computer the criteria names, or none.
+        ''' </summary>
+        Private Shared Function ComputerCondition(criteria As String) As String
+            If criteria Is Nothing OrElse Not UnitContainer.ComputerIdOf(criteria).HasValue Then Return ""
+            Return " AND h.ComputerID = @computerId"
+        End Function
+
+        Private Shared Function ComputerIdOf(criteria As String) As Object
+            If criteria Is Nothing Then Return Nothing
+            Return UnitContainer.ComputerIdOf(criteria)
         End Function
 
 #Region "devices"
@@ -69,8 +83,8 @@ Namespace Access.Default
             Return _container.ReadRows(Of PMDevicePatchSummaryViewModel)(
                 "SELECT h.ComputerID, h.HotFixID AS PatchGUID, h.os AS OS, h.Installed <> 0 AS Installed, h.Failed <> 0 AS Failed, h.Approved," &
                 " IF(YEAR(h.InstallDate) = 0, NULL, h.InstallDate) AS InstallDate," & PatchData &
-                " FROM hotfix h WHERE (@computerId IS NULL OR h.ComputerID = @computerId)",
-                UnitContainer.Parameter("@computerId", If(criteria Is Nothing, Nothing, UnitContainer.ComputerIdOf(criteria))))
+                " FROM hotfix h WHERE 1 = 1" & ComputerCondition(criteria),
+                UnitContainer.Parameter("@computerId", ComputerIdOf(criteria)))
         End Function
 
         Private Shared Function DevicePatchKey(p As PMDevicePatchSummaryViewModel) As String
@@ -95,7 +109,6 @@ Namespace Access.Default
         Private Function ReadPatches(startDate As String, endDate As String) As List(Of PMPatchSummaryViewModel)
             Dim rows = _container.ReadRows(Of PMPatchSummaryViewModel)(
                 "SELECT h.HotFixID AS PatchGUID, h.os AS OS," & PatchData & "," &
-                " (SELECT hd.Bulletin FROM hotfixdata hd WHERE hd.HotFixID = h.HotFixID LIMIT 1) AS Bulletin," &
                 " (SELECT hd.LTProductKey FROM hotfixdata hd WHERE hd.HotFixID = h.HotFixID LIMIT 1) AS LTProductKey," &
                 " SUM(h.Installed <> 0) AS PatchesStatCurrentSuccess, SUM(h.Installed = 0 AND h.Failed <> 0) AS PatchesStatCurrentFailed," &
                 " SUM(h.Installed = 0 AND h.Failed = 0) AS PatchesStatCurrentUnattempted" &
@@ -134,6 +147,7 @@ Namespace Access.Default
         Private Function ReadPatchDevices() As List(Of PMPatchDeviceSummaryViewModel)
             Return _container.ReadRows(Of PMPatchDeviceSummaryViewModel)(
                 "SELECT h.ComputerID, c.Name AS ComputerName, cl.Name AS ClientName, h.HotFixID AS PatchGUID, h.HotFixID AS HotfixID, h.os AS OS," &
+                " c.MAC, (c.Flags & 4) <> 0 AS IsVProEnabled," &
                 " h.Installed <> 0 AS Installed, h.Failed <> 0 AS Failed, IF(YEAR(h.InstallDate) = 0, NULL, h.InstallDate) AS InstallDate" &
                 " FROM hotfix h JOIN computers c ON c.ComputerID = h.ComputerID LEFT JOIN clients cl ON cl.ClientID = c.ClientID ORDER BY c.Name")
         End Function
@@ -158,8 +172,8 @@ Namespace Access.Default
                 "SELECT h.ComputerID, h.HotFixID AS UpdateID, h.FinishedDate AS ActionDate, h.Installed <> 0 AS Success," &
                 " (SELECT hd.Title FROM hotfixdata hd WHERE hd.HotFixID = h.HotFixID LIMIT 1) AS Title," &
                 " (SELECT hd.kbID FROM hotfixdata hd WHERE hd.HotFixID = h.HotFixID LIMIT 1) AS KBID" &
-                " FROM hotfix h WHERE YEAR(h.FinishedDate) > 0 AND (@computerId IS NULL OR h.ComputerID = @computerId) ORDER BY h.FinishedDate DESC",
-                UnitContainer.Parameter("@computerId", If(criteria Is Nothing, Nothing, UnitContainer.ComputerIdOf(criteria))))
+                " FROM hotfix h WHERE YEAR(h.FinishedDate) > 0" & ComputerCondition(criteria) & " ORDER BY h.FinishedDate DESC",
+                UnitContainer.Parameter("@computerId", ComputerIdOf(criteria)))
         End Function
 
         Private Shared Function HistoryKey(p As PMPatchHistoryViewModel) As String
@@ -183,7 +197,7 @@ Namespace Access.Default
         ''' </summary>
         Private Function ReadDiscovered() As List(Of DiscoveredPatchViewModel)
             Return _container.ReadRows(Of DiscoveredPatchViewModel)(
-                "SELECT ap.ID AS ApprovalPolicyID, hd.HotFixID AS PatchGUID, hd.OS, hd.Title, hd.kbID AS KBID, hd.Severity, hd.CVSS," &
+                "SELECT ap.ID AS ApprovalPolicyID, hd.HotFixID AS PatchGUID, hd.OS, hd.Title, hd.kbID AS KBID, hd.Bulletin, hd.LTProductKey, hd.Severity, hd.CVSS," &
                 " hd.CategoryName, hd.Manufacturer, hd.IsThirdParty, IFNULL(pas.Approval, 0) AS Approval" &
                 " FROM hotfixdata hd CROSS JOIN approvalpolicies ap" &
                 " LEFT JOIN patchapprovalsettings pas ON pas.hotfixid = hd.HotFixID AND pas.os = hd.OS AND pas.ApprovalPolicyID = ap.ID" &

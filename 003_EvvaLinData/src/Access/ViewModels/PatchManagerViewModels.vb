@@ -38,6 +38,7 @@ Namespace Access.ViewModels
         Public Property PatchGUID As Guid
         Public Property Title As String
         Public Property KBID As String
+        Public Property Bulletin As String
         Public Property OS As String
         Public Property Severity As String
         Public Property CategoryName As String
@@ -69,6 +70,8 @@ Namespace Access.ViewModels
         Public Property PatchGUID As Guid
         Public Property HotfixID As String
         Public Property OS As String
+        Public Property MAC As String
+        Public Property IsVProEnabled As Boolean
         Public Property Installed As Boolean
         Public Property Failed As Boolean
         Public Property InstallDate As DateTime?
@@ -118,8 +121,9 @@ Namespace Access.ViewModels
     End Class
 
     ''' <summary>
-    ''' A patch found on devices (hotfixdata) with the approval a policy gives it
-    ''' (patchapprovalsettings); ApprovalPolicyID is 0 where no policy set it.
+    ''' A patch found on devices (hotfixdata)
+    ''' under one approval policy (approvalpolicies) with the setting the policy gives it
+    ''' (patchapprovalsettings).
     ''' </summary>
     Public Class DiscoveredPatchViewModel
         Public Property ApprovalPolicyID As Integer
@@ -127,6 +131,8 @@ Namespace Access.ViewModels
         Public Property OS As String
         Public Property Title As String
         Public Property KBID As String
+        Public Property Bulletin As String
+        Public Property LTProductKey As String
         Public Property Severity As String
         Public Property CVSS As Double
         Public Property CategoryName As String

@@ -55,7 +55,7 @@ Namespace Commands.Computer.General
 
         Public Overrides ReadOnly Property CommandKey As Guid
             Get
-                Return Constants.ShowLoggedInUsersCommandGuid
+                Return IxbeDor.Classes.Constants.ShowLoggedInUsersCommandGuid
             End Get
         End Property
 

@@ -31,7 +31,7 @@ Namespace Commands.Computer.Probe
         ''' <value>A <c>Guid</c> reference to ProbeRunDeviceDetectionCommandGuid value.</value>
         Public Overrides ReadOnly Property CommandKey As Guid
             Get
-                Return Constants.ProbeRunDeviceDetectionCommandGuid
+                Return IxbeDor.Classes.Constants.ProbeRunDeviceDetectionCommandGuid
             End Get
         End Property
 
@@ -72,7 +72,7 @@ Namespace Commands.Computer.Probe
         ''' <value>A <c>Guid</c> reference to ProbeFasTalkCommandGuid value.</value>
         Public Overrides ReadOnly Property CommandKey As Guid
             Get
-                Return Constants.ProbeFasTalkCommandGuid
+                Return IxbeDor.Classes.Constants.ProbeFasTalkCommandGuid
             End Get
         End Property
 
@@ -119,7 +119,7 @@ Namespace Commands.Computer.Probe
         ''' <value>A <c>Guid</c> reference to ProbeDisableCollectionCommandGuid value.</value>
         Public Overrides ReadOnly Property CommandKey As Guid
             Get
-                Return Constants.ProbeDisableCollectionCommandGuid
+                Return IxbeDor.Classes.Constants.ProbeDisableCollectionCommandGuid
             End Get
         End Property
 
@@ -156,7 +156,7 @@ Namespace Commands.Computer.Probe
         ''' <value>A <c>Guid</c> reference to ProbeEnableCollectionCommandGuid value.</value>
         Public Overrides ReadOnly Property CommandKey As Guid
             Get
-                Return Constants.ProbeEnableCollectionCommandGuid
+                Return IxbeDor.Classes.Constants.ProbeEnableCollectionCommandGuid
             End Get
         End Property
 
@@ -264,7 +264,7 @@ Namespace Commands.Computer.Probe
         ''' <value>A <c>Guid</c> reference to ProbeTracingCommandGuid value.</value>
         Public Overrides ReadOnly Property CommandKey As Guid
             Get
-                Return Constants.ProbeTracingCommandGuid
+                Return IxbeDor.Classes.Constants.ProbeTracingCommandGuid
             End Get
         End Property
 
@@ -338,7 +338,7 @@ Namespace Commands.Computer.Probe
         ''' <value>A <c>Guid</c> reference to ProbePurgeDevicesCommandGuid value.</value>
         Public Overrides ReadOnly Property CommandKey As Guid
             Get
-                Return Constants.ProbePurgeDevicesCommandGuid
+                Return IxbeDor.Classes.Constants.ProbePurgeDevicesCommandGuid
             End Get
         End Property
 
@@ -400,7 +400,7 @@ Namespace Commands.Computer.Probe
         ''' <value>A <c>Guid</c> reference to ProbePushRemoteAgentToPcCommandGuid value.</value>
         Public Overrides ReadOnly Property CommandKey As Guid
             Get
-                Return Constants.ProbePushRemoteAgentToPcCommandGuid
+                Return IxbeDor.Classes.Constants.ProbePushRemoteAgentToPcCommandGuid
             End Get
         End Property
 
@@ -459,7 +459,7 @@ Namespace Commands.Computer.Probe
         ''' <value>A <c>Guid</c> reference to ProbeRefreshConfigurationCommandGuid value.</value>
         Public Overrides ReadOnly Property CommandKey As Guid
             Get
-                Return Constants.ProbeRefreshConfigurationCommandGuid
+                Return IxbeDor.Classes.Constants.ProbeRefreshConfigurationCommandGuid
             End Get
         End Property
 
@@ -496,7 +496,7 @@ Namespace Commands.Computer.Probe
         ''' <value>A <c>Guid</c> reference to ProbeRefreshPushInstallerCommandGuid value.</value>
         Public Overrides ReadOnly Property CommandKey As Guid
             Get
-                Return Constants.ProbeRefreshPushInstallerCommandGuid
+                Return IxbeDor.Classes.Constants.ProbeRefreshPushInstallerCommandGuid
             End Get
         End Property
 
@@ -534,7 +534,7 @@ Namespace Commands.Computer.Probe
         ''' <value>A <c>Guid</c> reference to ProbeStartNetworkScanCommandGuid value.</value>
         Public Overrides ReadOnly Property CommandKey As Guid
             Get
-                Return Constants.ProbeStartNetworkScanCommandGuid
+                Return IxbeDor.Classes.Constants.ProbeStartNetworkScanCommandGuid
             End Get
         End Property
 
@@ -572,7 +572,7 @@ Namespace Commands.Computer.Probe
         ''' <value>A <c>Guid</c> reference to ProbeTraceDumpCommandGuid value.</value>
         Public Overrides ReadOnly Property CommandKey As Guid
             Get
-                Return Constants.ProbeTraceDumpCommandGuid
+                Return IxbeDor.Classes.Constants.ProbeTraceDumpCommandGuid
             End Get
         End Property
 

@@ -21,6 +21,14 @@ Public NotInheritable Class ServiceViewModel
     Public Property Type As String
     Public Property User As String
     Public Property Driver As Integer
+    ''' <summary>
+    ''' The services table marks kernel drivers with a non-zero Driver.
+    ''' </summary>
+    Public ReadOnly Property KernelDriver As Boolean
+        Get
+            Return Driver <> 0
+        End Get
+    End Property
 
     Public Property LastDate As Date
     Public Property RunLevel As String

@@ -135,7 +135,7 @@ Namespace ViewModels.ListSources.Sources.PatchManager
             Next objectValue
             items = _uow.UnitContainer.Hotfixes.GetPatchHistoryByKeys(keyList).Execute()
 
-            For Each item In items
+            For Each item As PMPatchHistoryViewModel In items
                 ' Rows are indexed by the same string key GetAllKeys handed out. If the server
                 ' returns a key twice, the first row wins.
                 Dim key As String = Convert.ToString(GetItemKey(item))

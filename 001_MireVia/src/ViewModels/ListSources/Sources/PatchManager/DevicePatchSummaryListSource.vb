@@ -88,12 +88,12 @@ Public Class DevicePatchSummaryListSource
         Dim dic = New Dictionary(Of Object, PMDevicePatchSummaryViewModel)
         Dim data As IEnumerable(Of PMDevicePatchSummaryViewModel)
         Dim keyStrings As New List(Of String)
-        For Each item In keys
+        For Each item As Object In keys
             keyStrings.Add(Convert.ToString(item))
         Next
 
         data = _uow.UnitContainer.Hotfixes.GetDevicePatchSummariesByKeys(keyStrings).Execute
-        For Each item In data
+        For Each item As PMDevicePatchSummaryViewModel In data
             ' Keys are stored as strings so they match the string keys sent to the store in
             ' GetPageRowsByKeys.
             Dim newKey = Convert.ToString(GetItemKey(item))

@@ -145,7 +145,7 @@ Namespace ViewModels.ListSources.Sources.PatchManager
             Next objectValue
             items = _uow.UnitContainer.Hotfixes.GetDeviceSummariesByKeys(keyList, 0, 0).Execute()
 
-            For Each item In items
+            For Each item As PMDeviceSummaryViewModel In items
                 SetPMDeviceSummaryVisibleDeploymentAndComplianceScores(item)
                 ' In case the user is not visible to see 100%, we should round it down to 99% to not display 100%.
                 If item.OverallCompliance > 99 AndAlso item.OverallCompliance < 100 AndAlso compliance <> "1" AndAlso compliance <> "2" Then

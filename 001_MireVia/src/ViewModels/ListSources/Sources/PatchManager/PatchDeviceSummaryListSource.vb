@@ -138,7 +138,7 @@ Namespace ViewModels.ListSources.Sources.PatchManager
             Next objectValue
             items = _uow.UnitContainer.Hotfixes.GetPatchDeviceSummariesByKeys(keyList).Execute()
 
-            For Each item In items
+            For Each item As PMPatchDeviceSummaryViewModel In items
                 Dim key As String = Convert.ToString(GetItemKey(item))
                 ' If the server returns a key twice, the first row wins.
                 If output.ContainsKey(key) = False Then

@@ -148,7 +148,7 @@ Namespace ViewModels.ListSources.Sources.PatchManager
             ' Uses the same date arguments as GetAllKeys.
             items = _uow.UnitContainer.Hotfixes.GetPatchSummariesByKeys(keyList, _legacyDateValue, _legacyDateValue).Execute()
 
-            For Each item In items
+            For Each item As PMPatchSummaryViewModel In items
                 SetPMPatchSummaryVisibleDeploymentAndComplianceScores(item)
                 Dim key As String = Convert.ToString(GetItemKey(item))
                 ' If the server returns a key twice, the first row wins.

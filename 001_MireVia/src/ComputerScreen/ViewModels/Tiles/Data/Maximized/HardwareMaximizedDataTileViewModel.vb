@@ -1187,7 +1187,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 Await Task.WhenAll(tasks.ToArray)
 
             Catch ex As Exception
-                LogException("HardwareMaximizedTile.SetProperties", ex)
+                UtilityMethods.LogException("HardwareMaximizedTile.SetProperties", ex)
             Finally
                 ' Raising view notifications in Finally refreshes the bindings even after a failed
                 ' load, so partially loaded sections still appear.

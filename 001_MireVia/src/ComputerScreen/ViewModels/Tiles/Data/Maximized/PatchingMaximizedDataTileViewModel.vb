@@ -889,7 +889,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             Catch ex As Exception
                 ' Errors are logged and swallowed, so one failing query does not stop the view
                 ' from updating with whatever caches were filled.
-                LogException("PatchingMaximizedTile.SetProperties", ex, False)
+                UtilityMethods.LogException("PatchingMaximizedTile.SetProperties", ex, False)
             Finally
                 ' The current computer is recorded even after a failure. The next call then treats
                 ' this computer as already shown.

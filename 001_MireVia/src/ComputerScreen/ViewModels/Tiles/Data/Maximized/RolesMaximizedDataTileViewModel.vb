@@ -39,8 +39,8 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             ' changes nothing.
             _roleDefinitionDetectionTypes = [Enum].GetValues(GetType(RoleAdministerType)).Cast(Of Object).Where(Function(e) CType(e, RoleAdministerType) <> RoleAdministerType.DetectAndApply).Select(Function(e) e).ToArray()
             _selection = New ObservableCollection(Of DetectedRoleViewModel)
-            _roleDefinitionsLists = New Dictionary(Of Integer, ObservableCollection(Of RoleDefinition))
-            _computerRoleDefinitionsLists = New Dictionary(Of Integer, ObservableCollection(Of ComputerRoleDefinition))
+            _roleDefinitionsLists = New Dictionary(Of Integer, ObservableCollection(Of EvvaLin.Data.Models.RoleDefinition))
+            _computerRoleDefinitionsLists = New Dictionary(Of Integer, ObservableCollection(Of EvvaLin.Data.Models.ComputerRoleDefinition))
             _detectedRolesLists = New Dictionary(Of Integer, ObservableCollection(Of DetectedRoleViewModel))
             _inventoryDates = New Dictionary(Of Integer, Date?)
             ' Registration lets a completed inventory sync reload this tile without user action.
@@ -98,7 +98,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             End Get
         End Property
 
-        Public Property SelectedRoleDefinitionToAdd As RoleDefinition
+        Public Property SelectedRoleDefinitionToAdd As EvvaLin.Data.Models.RoleDefinition
 
         Public Property SelectedRoleAdministerTypeToAdd As RoleAdministerType
 
@@ -121,8 +121,8 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
         End Property
 
         <DataTileBackingField>
-        Private _roleDefinitionsLists As IDictionary(Of Integer, ObservableCollection(Of RoleDefinition))
-        Public ReadOnly Property RoleDefinitions As ObservableCollection(Of RoleDefinition)
+        Private _roleDefinitionsLists As IDictionary(Of Integer, ObservableCollection(Of EvvaLin.Data.Models.RoleDefinition))
+        Public ReadOnly Property RoleDefinitions As ObservableCollection(Of EvvaLin.Data.Models.RoleDefinition)
             Get
                 ' This returns Nothing until SetProperties has loaded data for the current
                 ' ObjectId.
@@ -131,8 +131,8 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
         End Property
 
         <DataTileBackingField>
-        Private _computerRoleDefinitionsLists As IDictionary(Of Integer, ObservableCollection(Of ComputerRoleDefinition))
-        Public ReadOnly Property ComputerRoleDefinitions As ObservableCollection(Of ComputerRoleDefinition)
+        Private _computerRoleDefinitionsLists As IDictionary(Of Integer, ObservableCollection(Of EvvaLin.Data.Models.ComputerRoleDefinition))
+        Public ReadOnly Property ComputerRoleDefinitions As ObservableCollection(Of EvvaLin.Data.Models.ComputerRoleDefinition)
             Get
                 Return If(_computerRoleDefinitionsLists.ContainsKey(ObjectId), _computerRoleDefinitionsLists(ObjectId), Nothing)
             End Get
@@ -588,20 +588,20 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             End Try
         End Function
 
-        Private Async Function GetRoleDefinitions(unitOfWork As IUnitOfWork) As Task(Of ObservableCollection(Of RoleDefinition))
+        Private Async Function GetRoleDefinitions(unitOfWork As IUnitOfWork) As Task(Of ObservableCollection(Of EvvaLin.Data.Models.RoleDefinition))
             ' Support definitions (IsSupport other than 0) are never listed, added or joined into
             ' detected roles.
             Dim result = Await unitOfWork.RoleDefinitions.GetAll.Where(Function(RD) RD.IsSupport = 0).ToListAsync()
 
-            Return New ObservableCollection(Of RoleDefinition)(result)
+            Return New ObservableCollection(Of EvvaLin.Data.Models.RoleDefinition)(result)
         End Function
 
-        Private Async Function GetComputerRoleDefinitions(unitOfWork As IUnitOfWork) As Task(Of ObservableCollection(Of ComputerRoleDefinition))
+        Private Async Function GetComputerRoleDefinitions(unitOfWork As IUnitOfWork) As Task(Of ObservableCollection(Of EvvaLin.Data.Models.ComputerRoleDefinition))
             ' Only assignments for the current ObjectId are loaded, matching the key the result is
             ' cached under.
             Dim result = Await unitOfWork.ComputerRoleDefinitions.GetAll.Where(Function(CRD) CRD.ComputerId = Me.ObjectId).ToListAsync()
 
-            Return New ObservableCollection(Of ComputerRoleDefinition)(result)
+            Return New ObservableCollection(Of EvvaLin.Data.Models.ComputerRoleDefinition)(result)
         End Function
 
 #End Region

@@ -120,7 +120,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                 End If
             Catch ex As Exception
                 ' Errors are logged and swallowed, so the tile keeps its last values.
-                LogException("MonitorsNormalTile.SetProperties", ex, False)
+                UtilityMethods.LogException("MonitorsNormalTile.SetProperties", ex, False)
             End Try
         End Function
 
