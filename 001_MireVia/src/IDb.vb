@@ -9,7 +9,7 @@ Public Interface IDb
     Function Execute(sql As String, Optional logErrors As Boolean = True) As Integer
     Function ExecuteNonQuery(sql As String, Optional logErrors As Boolean = True) As Integer
     Function ExecuteSQLL(sql As String, Optional logErrors As Boolean = True) As Integer
-    Function CommandExecute(sql As String, parameterName As String, data As Byte()) As Boolean
+    Function CommandExecute(sql As String, parameterName As String, data As Byte(), Optional logErrors As Boolean = True) As Boolean
     Function ParameterizedNonQuery(query As IParameterizedQuery, Optional logErrors As Boolean = True) As Boolean
     Function ExecuteDataTable(sql As String, Optional logErrors As Boolean = True) As DataSet
     Function ExecuteDataSet(sql As String, Optional logErrors As Boolean = True) As DataSet

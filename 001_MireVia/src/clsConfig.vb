@@ -46,7 +46,7 @@ Public Class clsConfig
     Public Property UPNPPort As String = ""
     Public Property UPNPHost As String = ""
     Public Property Printer As String = ""
-    Public Property HBForceFasTalk As String = "0"
+    Public Property HBForceFasTalk As Boolean
     Public Property IsLicensedForAppCare As Boolean
     Public Property globallyShowIds As Boolean
     Public Property Dev As Boolean

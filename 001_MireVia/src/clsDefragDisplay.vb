@@ -72,7 +72,7 @@ Public Class clsDefragDisplay
         G.FillRectangle(Brushes.White, New Rectangle(0, 0, Width, Height))
 
         ' Seeds from the seconds since midnight, so each redraw scatters the blocks differently.
-        Randomize(Timer)
+        Randomize(DateAndTime.Timer)
 
         For I As Integer = 1 To TotalBlocks
 

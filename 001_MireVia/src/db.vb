@@ -189,14 +189,14 @@ Public Class db
     ''' <summary>
     ''' Runs a statement with one binary parameter (attachments, files, images).
     ''' </summary>
-    Public Function CommandExecute(sql As String, parameterName As String, data As Byte()) As Boolean Implements Global.MireVia.IDb.CommandExecute
+    Public Function CommandExecute(sql As String, parameterName As String, data As Byte(), Optional logErrors As Boolean = True) As Boolean Implements Global.MireVia.IDb.CommandExecute
         m_Busy = True
         Try
             LogSql(sql)
             Connection.ExecuteNonQuery(sql, parameterName, data)
             Return True
         Catch ex As Exception
-            LogSqlError(sql, ex)
+            If logErrors Then LogSqlError(sql, ex)
             Return False
         Finally
             m_Busy = False

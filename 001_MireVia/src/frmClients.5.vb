@@ -25,7 +25,7 @@ Partial Public Class frmClients
                     ' Entries are stored as name, a null character, then the numeric ID; an entry
                     ' that cannot be split or converted is logged and skipped, so the rest of the
                     ' list still loads.
-                    replyParts = Split(statusStr, ControlChars.Null)
+                    replyParts = Split(statusStr, ControlChars.NullChar)
                     statusOption = New SimpleDataHolder(CInt(replyParts(1)), replyParts(0))
                     TicketCategoryComboBox.Items.Add(statusOption)
                 Catch ex As Exception

@@ -6,6 +6,7 @@
 Partial Module modCommands
 
     Public Class EvvaLinCommandArgs
+        Inherits EventArgs
         Public Property CommandName As String = ""
         Public Property CommandID As Integer
         Public Property CommandArguments As String()

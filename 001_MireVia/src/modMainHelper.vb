@@ -107,4 +107,30 @@ Module modMainHelper
             If node.TreeView IsNot Nothing Then node.Remove()
         End If
     End Sub
+
+    ''' <summary>
+    ''' True when text holds a character other than a letter or digit (or a space, when allowSpace).
+    ''' </summary>
+    Public Function hasSpecialCharacters(text As String, allowSpace As Boolean) As Boolean
+        For Each c As Char In If(text, "")
+            If Not (Char.IsLetterOrDigit(c) OrElse (allowSpace AndAlso c = " "c)) Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' The state of a key (negative while it is held down), see LibWrap.GetAsyncKeyState.
+    ''' </summary>
+    Public Function GetAsyncKeyState(vKey As Integer) As Short
+        Return LibWrap.GetAsyncKeyState(vKey)
+    End Function
+
+    ''' <summary>
+    ''' Unhandled exceptions of the WPF dispatcher (App.OnStartup): logged, and the console goes on.
+    ''' </summary>
+    Public Sub DispatcherExceptionHandler(sender As Object, e As System.Windows.Threading.DispatcherUnhandledExceptionEventArgs)
+        g_Logger.LogEventHandler("DispatcherUnhandledException", e.Exception)
+        e.Handled = True
+    End Sub
+
 End Module
