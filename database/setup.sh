@@ -6,6 +6,11 @@ set -euo pipefail
 here="$(cd "$(dirname "$0")" && pwd)"
 conf=/etc/mysql/mariadb.conf.d/99-mirevia.cnf
 if [ ! -f "$conf" ]; then
+  # a server started before these settings (apt starts one) must restart to take them
+  if mariadb-admin ping >/dev/null 2>&1; then
+    mariadb-admin shutdown || true
+    for _ in $(seq 1 30); do mariadb-admin ping >/dev/null 2>&1 || break; sleep 1; done
+  fi
   cat > "$conf" <<'CNF'
 [mysqld]
 lower_case_table_names = 1
