@@ -58,6 +58,8 @@ CREATE TABLE IF NOT EXISTS `agentgroups` (
 -- agentignore: 001_MireVia/src/frmOutput.21.vb (R, 1 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `agentignore` (
   `ID` INT NOT NULL AUTO_INCREMENT,
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
   PRIMARY KEY (`ID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
@@ -150,6 +152,14 @@ CREATE TABLE IF NOT EXISTS `antivirustemplatepolicy` (
 -- antivirustemplatepolicydata: 001_MireVia/src/frmTemplate.4.vb (R/W, 1 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `antivirustemplatepolicydata` (
   `TemplatePolicyId` INT NOT NULL DEFAULT 0
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- appcareusage: 001_MireVia/src/ViewModels/PatchManagerGeneralSettingsViewModel.vb (R, 003 Access model)
+CREATE TABLE IF NOT EXISTS `appcareusage` (
+  `AppCareUsageId` INT NOT NULL AUTO_INCREMENT,
+  `Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `UsageCount` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`AppCareUsageId`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- applicationblacklist: 001_MireVia/src/modCommands.6.vb (R/W, 5 SQL refs in 3 files, EF ApplicationBlackList)
@@ -371,6 +381,8 @@ CREATE TABLE IF NOT EXISTS `autoagentsoverrides` (
 -- autofixignore: 001_MireVia/src/frmOutput.21.vb (R, 1 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `autofixignore` (
   `ID` INT NOT NULL AUTO_INCREMENT,
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
   PRIMARY KEY (`ID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
@@ -393,13 +405,21 @@ CREATE TABLE IF NOT EXISTS `autoservicesblacklist` (
 CREATE TABLE IF NOT EXISTS `autostartup` (
   `AutoStartID` INT NOT NULL AUTO_INCREMENT,
   `ComputerID` INT NOT NULL DEFAULT 0,
+  `AutoDefID` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Value` VARCHAR(255) NOT NULL DEFAULT '',
+  `Filename` VARCHAR(255) NOT NULL DEFAULT '',
+  `Last_date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
   PRIMARY KEY (`AutoStartID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- autostartupdefs: 001_MireVia/src/frmScripts.3.vb (R, 4 SQL refs in 2 files)
 CREATE TABLE IF NOT EXISTS `autostartupdefs` (
   `AUTODEFID` INT NOT NULL DEFAULT 0,
-  `Name` VARCHAR(255) NOT NULL DEFAULT ''
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `Location` VARCHAR(255) NOT NULL DEFAULT '',
+  `LType` INT NOT NULL DEFAULT 0,
+  `RemoveMethod` INT NOT NULL DEFAULT 0
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- availableapps: 001_MireVia/src/modExpansion.vb (R/W, 15 SQL refs in 8 files)
@@ -637,6 +657,19 @@ CREATE TABLE IF NOT EXISTS `computerpatchingstats` (
   PRIMARY KEY (`computerid`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
+-- computerpatchingstatshistory: 001_MireVia/src/ViewModels/PatchDashboardStatsViewModel.5.vb (R, 003 Access model)
+CREATE TABLE IF NOT EXISTS `computerpatchingstatshistory` (
+  `ComputerID` INT NOT NULL,
+  `DaytimePatching` INT NOT NULL DEFAULT 0,
+  `JobsRunning` INT NOT NULL DEFAULT 0,
+  `NoPatchInventory` INT NOT NULL DEFAULT 0,
+  `PendingReboot` INT NOT NULL DEFAULT 0,
+  `WSUSEnabled` INT NOT NULL DEFAULT 0,
+  `OutOfDateWUA` INT NOT NULL DEFAULT 0,
+  `MissingBaseline` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ComputerID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
 -- computerroledefinitions: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Normal/RolesNormalDataTileViewModel.vb (R, 3 SQL refs in 1 files, EF ComputerRoleDefinition)
 CREATE TABLE IF NOT EXISTS `computerroledefinitions` (
   `ComputerID` INT NOT NULL DEFAULT 0,
@@ -865,7 +898,7 @@ CREATE TABLE IF NOT EXISTS `controlcenterconfig` (
   `MasterMenu` VARCHAR(255) NOT NULL DEFAULT '',
   `MEMBar` VARCHAR(255) NOT NULL DEFAULT '',
   `MissingDrive` VARCHAR(255) NOT NULL DEFAULT '',
-  `NavigationMenu` VARCHAR(255) NOT NULL DEFAULT '',
+  `NavigationMenu` MEDIUMTEXT NOT NULL DEFAULT '',
   `NavOffline` INT NOT NULL DEFAULT 0,
   `NoNetworkTree` VARCHAR(255) NOT NULL DEFAULT '',
   `NoUpdate` INT NOT NULL DEFAULT 0,
@@ -917,7 +950,13 @@ CREATE TABLE IF NOT EXISTS `custommenus` (
 
 -- databasealerts: 001_MireVia/src/frmDAgents.3.vb (R, 1 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `databasealerts` (
-  `AgentID` INT NOT NULL DEFAULT 0
+  `AlertId` INT NOT NULL AUTO_INCREMENT,
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `AlertTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `FieldName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Result` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`AlertId`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- databasealertsignored: 001_MireVia/src/frmViewAlert.vb (R/W, 2 SQL refs in 2 files, EF IgnoredAlert)
@@ -1051,7 +1090,14 @@ CREATE TABLE IF NOT EXISTS `dependancy` (
 
 -- devicelibrary: 001_MireVia/src/frmProbeControlCenter.vb (R, 1 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `devicelibrary` (
-  `DeviceName` VARCHAR(255) NOT NULL DEFAULT ''
+  `Id` INT NOT NULL AUTO_INCREMENT,
+  `GUID` VARCHAR(64) NOT NULL DEFAULT '',
+  `ParentGuid` VARCHAR(64) NOT NULL DEFAULT '',
+  `DeviceName` VARCHAR(255) NOT NULL DEFAULT '',
+  `ManufacturerId` VARCHAR(64) NOT NULL DEFAULT '',
+  `DeviceCode` VARCHAR(64) NOT NULL DEFAULT '',
+  `CustomTable` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`Id`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- documents: 001_MireVia/src/frmLocation.6.vb (R, 14 SQL refs in 5 files)
@@ -1191,8 +1237,8 @@ CREATE TABLE IF NOT EXISTS `groupagents` (
   `Comparor` INT NOT NULL DEFAULT 0,
   `ContactID` INT NOT NULL DEFAULT 0,
   `DataCollector` VARCHAR(255) NOT NULL DEFAULT '',
-  `DataIn` INT NOT NULL DEFAULT 0,
-  `DataOut` INT NOT NULL DEFAULT 0,
+  `DataIn` TEXT NULL,
+  `DataOut` TEXT NULL,
   `GroupID` INT NOT NULL DEFAULT 0,
   `GUID` VARCHAR(64) NOT NULL DEFAULT '',
   `IDField` VARCHAR(255) NOT NULL DEFAULT '',
@@ -1202,7 +1248,7 @@ CREATE TABLE IF NOT EXISTS `groupagents` (
   `ScriptTarget` INT NOT NULL DEFAULT 0,
   `SearchID` INT NOT NULL DEFAULT 0,
   `TicketCategory` INT NOT NULL DEFAULT 0,
-  `What` INT NOT NULL DEFAULT 0,
+  `What` VARCHAR(255) NOT NULL DEFAULT '',
   `Where` VARCHAR(255) NOT NULL DEFAULT '',
   PRIMARY KEY (`AgentID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
@@ -1446,6 +1492,7 @@ CREATE TABLE IF NOT EXISTS `h_patching` (
   `Patches` VARCHAR(255) NOT NULL DEFAULT '',
   `QueuedDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
   `Result` VARCHAR(255) NOT NULL DEFAULT '',
+  `Status` INT NOT NULL DEFAULT 0,
   `Success` INT NOT NULL DEFAULT 0,
   PRIMARY KEY (`HisId`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
@@ -2092,11 +2139,14 @@ CREATE TABLE IF NOT EXISTS `locations` (
 -- lookupdevicecode: 001_MireVia/src/frmProbeControlCenter.vb (R, 1 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `lookupdevicecode` (
   `ID` INT NOT NULL AUTO_INCREMENT,
+  `DeviceCode` VARCHAR(64) NOT NULL DEFAULT '',
+  `DeviceType` VARCHAR(255) NOT NULL DEFAULT '',
   PRIMARY KEY (`ID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- lookupiananumbers: 001_MireVia/src/frmProbeControlCenter.vb (R, 1 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `lookupiananumbers` (
+  `Number` VARCHAR(64) NOT NULL DEFAULT '',
   `Name` VARCHAR(255) NOT NULL DEFAULT ''
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
@@ -2126,7 +2176,7 @@ CREATE TABLE IF NOT EXISTS `lt_patchinformation` (
 
 -- lt_scriptdebugging: 001_MireVia/src/frmScripts.5.vb (R, 1 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `lt_scriptdebugging` (
-  `DebuggingInformation` VARCHAR(255) NOT NULL DEFAULT '',
+  `DebuggingInformation` MEDIUMTEXT NOT NULL DEFAULT '',
   `ScriptId` INT NOT NULL DEFAULT 0,
   `UserId` INT NOT NULL DEFAULT 0
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
@@ -2262,6 +2312,35 @@ CREATE TABLE IF NOT EXISTS `mastergroups` (
   PRIMARY KEY (`GroupID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
+-- monitortrendingdata: 001_MireVia/src/frmAgents.TrendChart.vb (R, TrendChart.vb TrendingData): a monitor's
+-- trending samples, one row per period (PeriodId = 1 + day*24 + hour, day 0 = continuous)
+CREATE TABLE IF NOT EXISTS `monitortrendingdata` (
+  `AgentID` INT NOT NULL DEFAULT 0,
+  `ComputerID` INT NOT NULL DEFAULT 0,
+  `PeriodId` INT NOT NULL DEFAULT 0,
+  `SampleDateZero` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `SampleDateOne` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `SampleDateTwo` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `SampleDateThree` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `SampleDateFour` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `SampleDateFive` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `SampleDateSix` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `SampleDateSeven` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `SampleDateEight` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `SampleDateNine` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `DataPointZero` DOUBLE NOT NULL DEFAULT 0,
+  `DataPointOne` DOUBLE NOT NULL DEFAULT 0,
+  `DataPointTwo` DOUBLE NOT NULL DEFAULT 0,
+  `DataPointThree` DOUBLE NOT NULL DEFAULT 0,
+  `DataPointFour` DOUBLE NOT NULL DEFAULT 0,
+  `DataPointFive` DOUBLE NOT NULL DEFAULT 0,
+  `DataPointSix` DOUBLE NOT NULL DEFAULT 0,
+  `DataPointSeven` DOUBLE NOT NULL DEFAULT 0,
+  `DataPointEight` DOUBLE NOT NULL DEFAULT 0,
+  `DataPointNine` DOUBLE NOT NULL DEFAULT 0,
+  `SmoothedValue` DOUBLE NOT NULL DEFAULT 0,
+  PRIMARY KEY (`AgentID`, `ComputerID`, `PeriodId`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 -- mobileconfig: 003_EvvaLinData/src/Models/MobileConfig.vb (R, EF model MobileConfig)
 CREATE TABLE IF NOT EXISTS `mobileconfig` (
   `APNSCert` VARCHAR(255) NOT NULL DEFAULT '',
@@ -2494,7 +2573,7 @@ CREATE TABLE IF NOT EXISTS `patchgrouppolicies` (
 CREATE TABLE IF NOT EXISTS `patchmanagersettings` (
   `Name` VARCHAR(255) NOT NULL DEFAULT '',
   `UserId` INT NOT NULL DEFAULT 0,
-  `Value` INT NOT NULL DEFAULT 0
+  `Value` VARCHAR(255) NOT NULL DEFAULT ''
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- pendingscripts: 001_MireVia/src/modExpansion.vb (R/W, 5 SQL refs in 4 files, EF PendingScript)
@@ -2578,10 +2657,10 @@ CREATE TABLE IF NOT EXISTS `probe_events` (
 
 -- probe_receivedsnmptraps: 001_MireVia/src/frmOutput.23.vb (R/W, 3 SQL refs in 3 files)
 CREATE TABLE IF NOT EXISTS `probe_receivedsnmptraps` (
-  `Oid` INT NOT NULL DEFAULT 0,
+  `Oid` VARCHAR(255) NOT NULL DEFAULT '',
   `ProbeId` INT NOT NULL DEFAULT 0,
   `RecTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `TrapOid` INT NOT NULL DEFAULT 0,
+  `TrapOid` VARCHAR(255) NOT NULL DEFAULT '',
   `TrapValue` TEXT NULL
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
@@ -2593,13 +2672,44 @@ CREATE TABLE IF NOT EXISTS `probealerts` (
 -- probecollectedsnmp: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `probecollectedsnmp` (
   `Id` INT NOT NULL AUTO_INCREMENT,
+  `DeviceId` INT NOT NULL DEFAULT 0,
+  `Oid` VARCHAR(255) NOT NULL DEFAULT '',
+  `OidName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Value` VARCHAR(255) NOT NULL DEFAULT '',
+  `ValueAverage` DOUBLE NOT NULL DEFAULT 0,
+  `ValueCount` INT NOT NULL DEFAULT 0,
+  `ValueMin` DOUBLE NOT NULL DEFAULT 0,
+  `ValueMax` DOUBLE NOT NULL DEFAULT 0,
+  `ValueLast` VARCHAR(255) NOT NULL DEFAULT '',
+  `InterpretAs` INT NOT NULL DEFAULT 0,
+  `LastUpdate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
   PRIMARY KEY (`Id`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- probecollectionrules: 001_MireVia/src/frmProbeControlCenter.vb (R/W, 2 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `probecollectionrules` (
+  `TemplateId` INT NOT NULL DEFAULT 0,
+  `RuleNumber` INT NOT NULL DEFAULT 0,
   `GetName` VARCHAR(255) NOT NULL DEFAULT '',
-  `TemplateId` INT NOT NULL DEFAULT 0
+  `IsActive` INT NOT NULL DEFAULT 0,
+  `SNMPVersion` INT NOT NULL DEFAULT 0,
+  `CollectionType` INT NOT NULL DEFAULT 0,
+  `MonitorInterval` INT NOT NULL DEFAULT 0,
+  `CollectionInterval` INT NOT NULL DEFAULT 0,
+  `HistoricalInterval` INT NOT NULL DEFAULT 0,
+  `ComparisonOperator` INT NOT NULL DEFAULT 0,
+  `ComparisonValue` TEXT NULL,
+  `UseExpression` INT NOT NULL DEFAULT 0,
+  `AlertTemplateId` INT NOT NULL DEFAULT 0,
+  `AlertStyleId` INT NOT NULL DEFAULT 0,
+  `ReportCategoryId` INT NOT NULL DEFAULT 0,
+  `TicketCategoryId` INT NOT NULL DEFAULT 0,
+  `ScriptId` INT NOT NULL DEFAULT 0,
+  `Arg1` TEXT NULL,
+  `Arg2` TEXT NULL,
+  `Arg3` TEXT NULL,
+  `ParseAs` INT NOT NULL DEFAULT 0,
+  `ParseSupport` TEXT NULL
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- probecollectiontemplates: 001_MireVia/src/frmProbeControlCenter.vb (R/W, 4 SQL refs in 3 files, EF ProbeCollectionTemplate)
@@ -2639,6 +2749,7 @@ CREATE TABLE IF NOT EXISTS `probeconfig` (
   `CollectionPorts` VARCHAR(255) NOT NULL DEFAULT '',
   `CollectPortData` LONGTEXT NULL,
   `CommunityStrings` VARCHAR(255) NOT NULL DEFAULT '',
+  `Comment` TEXT NULL,
   `DisabledFeatures` TINYINT NOT NULL DEFAULT 0,
   `EvvalinPush` VARCHAR(255) NOT NULL DEFAULT '',
   `IpPorts` VARCHAR(255) NOT NULL DEFAULT '',
@@ -2662,15 +2773,20 @@ CREATE TABLE IF NOT EXISTS `probeconfiguration` (
 
 -- probedetectionrules: 001_MireVia/src/frmProbeControlCenter.vb (R/W, 2 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `probedetectionrules` (
-  `Id` INT NOT NULL AUTO_INCREMENT,
+  `Id` INT NOT NULL DEFAULT 0,
   `RuleName` VARCHAR(255) NOT NULL DEFAULT '',
-  PRIMARY KEY (`Id`)
+  `RuleCode` INT NOT NULL DEFAULT 0,
+  `Arg1` TEXT NULL,
+  `Arg2` TEXT NULL
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- probedetectiontemplates: 001_MireVia/src/frmProbeControlCenter.vb (R/W, 2 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `probedetectiontemplates` (
   `Id` INT NOT NULL AUTO_INCREMENT,
   `TemplateName` VARCHAR(255) NOT NULL DEFAULT '',
+  `AppliesToGuid` VARCHAR(64) NOT NULL DEFAULT '',
+  `ResultsInGuid` VARCHAR(64) NOT NULL DEFAULT '',
+  `ProtocolType` INT NOT NULL DEFAULT 0,
   PRIMARY KEY (`Id`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
@@ -2712,7 +2828,9 @@ CREATE TABLE IF NOT EXISTS `probeinternal_pingresults` (
 
 -- probeinternal_printererrors: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `probeinternal_printererrors` (
-  `DeviceId` INT NOT NULL DEFAULT 0
+  `DeviceId` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `State` VARCHAR(255) NOT NULL DEFAULT ''
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- probeinternal_printermarkers: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
@@ -2722,7 +2840,11 @@ CREATE TABLE IF NOT EXISTS `probeinternal_printermarkers` (
 
 -- probeinternal_printermarkersupplies: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `probeinternal_printermarkersupplies` (
-  `DeviceId` INT NOT NULL DEFAULT 0
+  `DeviceId` INT NOT NULL DEFAULT 0,
+  `SupplyIndex` INT NOT NULL DEFAULT 0,
+  `Description` VARCHAR(255) NOT NULL DEFAULT '',
+  `Level` INT NOT NULL DEFAULT 0,
+  `MaxCapacity` INT NOT NULL DEFAULT 0
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- probeinternal_sampledinterface: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
@@ -2732,7 +2854,14 @@ CREATE TABLE IF NOT EXISTS `probeinternal_sampledinterface` (
 
 -- probeinternal_storageareas: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `probeinternal_storageareas` (
-  `DeviceId` INT NOT NULL DEFAULT 0
+  `DeviceId` INT NOT NULL DEFAULT 0,
+  `StorageIndex` INT NOT NULL DEFAULT 0,
+  `StorageType` VARCHAR(255) NOT NULL DEFAULT '',
+  `Description` VARCHAR(255) NOT NULL DEFAULT '',
+  `AllocationUnits` INT NOT NULL DEFAULT 0,
+  `Size` BIGINT NOT NULL DEFAULT 0,
+  `Used` BIGINT NOT NULL DEFAULT 0,
+  `AllocationFailures` INT NOT NULL DEFAULT 0
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- probeinternal_systeminfo: 001_MireVia/src/modMessageParser.vb (R/W, 3 SQL refs in 3 files)
@@ -2757,7 +2886,11 @@ CREATE TABLE IF NOT EXISTS `proberemotecommands` (
 
 -- probewalkresults: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `probewalkresults` (
-  `DeviceId` INT NOT NULL DEFAULT 0
+  `DeviceId` INT NOT NULL DEFAULT 0,
+  `Oid` VARCHAR(255) NOT NULL DEFAULT '',
+  `Value` TEXT NULL,
+  `ValueType` VARCHAR(64) NOT NULL DEFAULT '',
+  `UpdateDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00'
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- processes: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Normal/ProcessesNormalDataTileViewModel.vb (R, 4 SQL refs in 2 files, EF Process)
@@ -3367,6 +3500,9 @@ CREATE TABLE IF NOT EXISTS `software` (
   `Size` INT NOT NULL DEFAULT 0,
   `Uninstall` VARCHAR(255) NOT NULL DEFAULT '',
   `Version` VARCHAR(255) NOT NULL DEFAULT '',
+  `InstallType` INT NOT NULL DEFAULT 0,
+  `UninstallDateTime` DATETIME NULL,
+  `Language` VARCHAR(255) NOT NULL DEFAULT '',
   PRIMARY KEY (`AppId`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
@@ -3723,7 +3859,7 @@ CREATE TABLE IF NOT EXISTS `users_extend` (
   `Login` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
   `Logout` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
   `Messages` VARCHAR(255) NOT NULL DEFAULT '',
-  `NavigationMenu` VARCHAR(255) NOT NULL DEFAULT '',
+  `NavigationMenu` MEDIUMTEXT NOT NULL DEFAULT '',
   `Online` TINYINT NOT NULL DEFAULT 0,
   `Status` INT NOT NULL DEFAULT 0,
   `StatusMSG` VARCHAR(255) NOT NULL DEFAULT '',
@@ -3885,6 +4021,22 @@ CREATE OR REPLACE VIEW `v_extradataclients` AS SELECT `ClientID` AS `clientid` F
 CREATE OR REPLACE VIEW `v_extradatalocations` AS SELECT `LocationID` AS `locationid` FROM `locations`;
 CREATE OR REPLACE VIEW `v_extradatanetdevice` AS SELECT `DeviceID` AS `id` FROM `networkdevices`;
 CREATE OR REPLACE VIEW `v_extradataprobe` AS SELECT `ComputerID` AS `computerid` FROM `computers`;
+-- 003 Access model V_PatchGroupInfo (patch manager groups): each patching group with its
+-- policies by ID and by name and the number of approval policies set on it.
+CREATE OR REPLACE VIEW `v_patchgroupinfo` AS
+  SELECT pgp.`GroupID`, pgp.`GroupName`, IFNULL(mg.`FullName`, pgp.`GroupName`) AS `FullName`,
+         pgp.`Membership`, pgp.`Priority`,
+         pgp.`InstallPolicy`, IFNULL(ip.`Name`, '') AS `InstallPolicyName`,
+         pgp.`SoftwarePolicy`, IFNULL(sp.`Name`, '') AS `SoftWarePolicyName`,
+         pgp.`RebootPolicy`, IFNULL(rp.`Name`, '') AS `RebootPolicyName`,
+         (SELECT COUNT(*) FROM `patchgroupapprovalpolicies` pga
+           WHERE pga.`GroupID` = pgp.`GroupID` AND pga.`ComputerLevelOverride` = 0) AS `ApprovalPolicies`
+    FROM `patchgrouppolicies` pgp
+    LEFT JOIN `mastergroups` mg ON mg.`GroupID` = pgp.`GroupID`
+    LEFT JOIN `installsoftwarepolicies` ip ON ip.`ID` = pgp.`InstallPolicy`
+    LEFT JOIN `installsoftwarepolicies` sp ON sp.`ID` = pgp.`SoftwarePolicy`
+    LEFT JOIN `rebootpolicies` rp ON rp.`ID` = pgp.`RebootPolicy`
+   WHERE pgp.`computerLeveloverride` = 0;
 -- 003 Access models V_PMComputerPatchingGroup / V_PMComputerLevelOverride (patch manager device
 -- view): the patching groups of each computer and the computer-level overrides, with the names of
 -- their install, software (third-party install) and reboot policies (-1 = none) and the number of

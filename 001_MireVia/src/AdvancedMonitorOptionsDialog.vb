@@ -273,6 +273,20 @@ Public Class AdvancedMonitorOptionsDialog
         e.Effect = DragDropEffects.Move
     End Sub
 
+    ''' <summary>
+    ''' Remembers the row under the left button (fromIndex) and the drag box around the point; a
+    ''' press outside the rows clears the box, so no drag starts.
+    ''' </summary>
+    Private Sub DataGridView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        fromIndex = LanguageValuesDV.HitTest(e.X, e.Y).RowIndex
+        If fromIndex > -1 AndAlso (e.Button And MouseButtons.Left) = MouseButtons.Left Then
+            Dim dragSize As Size = SystemInformation.DragSize
+            dragRect = New Rectangle(New Point(e.X - dragSize.Width \ 2, e.Y - dragSize.Height \ 2), dragSize)
+        Else
+            dragRect = Rectangle.Empty
+        End If
+    End Sub
+
     Private Sub DataGridView1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LanguageValuesDV.MouseMove
 
         ' A drag starts only after the left button leaves dragRect. An empty rectangle means no

@@ -8,7 +8,7 @@ Imports System.Threading
 Public Class AsyncUIBaseControl
     Inherits UserControl
 
-    Private ReadOnly m_Tasks As New List(Of KeyValuePair(Of Action(Of Object), Object))
+    Private ReadOnly m_Tasks As New List(Of Tuple(Of Action(Of Object), Object, Action(Of Object)))
     Private ReadOnly m_Lock As New Object
     Private m_Running As Boolean
 
@@ -22,12 +22,14 @@ Public Class AsyncUIBaseControl
     End Property
 
     ''' <summary>
-    ''' Queues a task with its argument; False (nothing queued) while tasks are running.
+    ''' Queues a task with its argument, and optionally an action that runs on the control's
+    ''' thread with the same argument once the task has finished; False (nothing queued) while
+    ''' tasks are running.
     ''' </summary>
-    Protected Function AddTask(task As Action(Of Object), state As Object) As Boolean
+    Protected Function AddTask(task As Action(Of Object), state As Object, Optional completed As Action(Of Object) = Nothing) As Boolean
         SyncLock m_Lock
             If m_Running Then Return False
-            m_Tasks.Add(New KeyValuePair(Of Action(Of Object), Object)(task, state))
+            m_Tasks.Add(Tuple.Create(task, state, completed))
             Return True
         End SyncLock
     End Function
@@ -37,18 +39,19 @@ Public Class AsyncUIBaseControl
     ''' wait cursor meanwhile. An exception of a task is logged and the next task runs.
     ''' </summary>
     Protected Sub StartAsyncTasks()
-        Dim tasks As List(Of KeyValuePair(Of Action(Of Object), Object))
+        Dim tasks As List(Of Tuple(Of Action(Of Object), Object, Action(Of Object)))
         SyncLock m_Lock
             If m_Running OrElse m_Tasks.Count = 0 Then Return
             m_Running = True
-            tasks = New List(Of KeyValuePair(Of Action(Of Object), Object))(m_Tasks)
+            tasks = New List(Of Tuple(Of Action(Of Object), Object, Action(Of Object)))(m_Tasks)
             m_Tasks.Clear()
         End SyncLock
         RunInvokeOrNot(Sub() Me.Cursor = Cursors.WaitCursor)
         Dim worker As New Thread(Sub()
-                                     For Each t As KeyValuePair(Of Action(Of Object), Object) In tasks
+                                     For Each t As Tuple(Of Action(Of Object), Object, Action(Of Object)) In tasks
                                          Try
-                                             t.Key.Invoke(t.Value)
+                                             t.Item1.Invoke(t.Item2)
+                                             If t.Item3 IsNot Nothing Then RunInvokeOrNot(Sub() t.Item3.Invoke(t.Item2))
                                          Catch ex As Exception
                                              LogEvent("Error in background task of " & Me.Name & ": " & ex.Message)
                                          End Try

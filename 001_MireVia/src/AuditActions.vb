@@ -2,6 +2,8 @@
 ''' Audit action ids of h_users.AuditAction (levels in auditactions).
 ''' </summary>
 Public Enum AuditActions
+    ' A redirector or tunnel (a remote session) was run against an agent.
+    RemoteControl = 7
     Delete = 16
     OpenWindow = 17
     EnableSso = 197
@@ -36,3 +38,25 @@ Public Enum SnmpVersion
     V2 = 2
     V3 = 3
 End Enum
+
+''' <summary>
+''' Audit action ids by what was changed: clients and groups (with their monitors), and tickets
+''' (ActionTypes).
+''' </summary>
+Public NotInheritable Class AuditItems
+    Private Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' A client or group, or a monitor of a group, was changed (the edit id, 15, as
+    ''' PermissionsManager.AuditEnums.Edit).
+    ''' </summary>
+    Public Const Clients_and_Groups_Update As Integer = 15
+
+    ''' <summary>
+    ''' Ticket changes (audited as 6, as the ticket status changes are).
+    ''' </summary>
+    Public Enum ActionTypes
+        TICKET_COMBINE = 6
+    End Enum
+End Class

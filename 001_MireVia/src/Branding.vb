@@ -28,3 +28,11 @@ Partial Public Module modEnums
         Icon = 4
     End Enum
 End Module
+
+''' <summary>
+''' The branded pictures by what they show (the system information windows show the program's
+''' icon).
+''' </summary>
+Public Enum PictureType
+    SystemInfo = 4
+End Enum

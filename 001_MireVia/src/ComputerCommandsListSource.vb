@@ -81,7 +81,7 @@ Public Class ComputerCommandsListSource
             ids.Add(objKey)
         Next
         cmdItems = _uow.UnitContainer.CommandStubs.GetCommandsViewByKeys(ids).Execute
-        For Each item In cmdItems
+        For Each item As CommandViewModel In cmdItems
             ' Only the first row for each CommandId is kept. Keys with no matching row are absent
             ' from the result.
             If Not pageRows.ContainsKey(item.CommandId) Then pageRows.Add(item.CommandId, item)

@@ -109,7 +109,7 @@ Public Class ComputerEventsListSource
             listKeys.Add(key.ToString)
         Next
         resultlist = _uow.UnitContainer.EventLogStubs.GetEventLogStubsEventViewByKeys(listKeys, Criteria.ConvertToExpression).Execute
-        For Each item In resultlist
+        For Each item As EventLogViewModel In resultlist
             ' Only the first row for each Md5Key is kept. A requested key with no returned row is
             ' simply missing from the result.
             If Not results.ContainsKey(item.Md5Key) Then

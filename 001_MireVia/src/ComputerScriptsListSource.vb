@@ -95,7 +95,7 @@ Public Class ComputerScriptsListSource
         Next
         ' Rows are selected by key alone; searchFilter is not passed on.
         resultlist = _uow.UnitContainer.ScriptStubs.GetScriptStateViewsByKeys(listScriptkeys).Execute
-        For Each item In resultlist
+        For Each item As ScriptStateViewModel In resultlist
             ' The key is rebuilt from the row so that it equals the requested pair. Only the first
             ' row per pair is kept.
             Dim currentKey = New KeyValuePair(Of Integer, Integer)(item.ScriptState, item.RelevantIdentifier)

@@ -113,7 +113,7 @@ Public Class ComputerTicketsListSource
         Next
         ' Rows are selected by key alone; ltcFilter is not passed on.
         resultlist = _uow.UnitContainer.TicketStubs.GetTicketsViewByKeys(listKeys).Execute
-        For Each item In resultlist
+        For Each item As TicketExtendedViewModel In resultlist
             ' Only the first row per TicketId is kept. A key with no returned row is missing from
             ' the result.
             If Not results.ContainsKey(item.TicketId) Then

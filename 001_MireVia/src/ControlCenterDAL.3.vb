@@ -41,7 +41,7 @@ Partial Public Class ControlCenterDAL
     ' Gets the total number of users.
     ' </summary>
     ' <returns>The number of users in the database.</returns>
-    Public Function GetAllUsersCount() As Integer
+    Public Function GetAllUsersCount() As Integer Implements IControlCenterDAL.GetAllUsersCount
         Throw New NotImplementedException
     End Function
 

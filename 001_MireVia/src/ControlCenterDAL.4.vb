@@ -11,7 +11,7 @@ Partial Public Class ControlCenterDAL
 
 #Region "Methods used for UserTabControl"
 
-    Public Async Function GetCustomCommandsAsync() As Task(Of List(Of CustomCommand))
+    Public Async Function GetCustomCommandsAsync() As Task(Of List(Of CustomCommand)) Implements IControlCenterDAL.GetCustomCommandsAsync
         Dim customCommands As List(Of CustomCommand) = New List(Of CustomCommand)
         Try
             Dim custComDS As DataSet = Await _dataBaseConnection.ExecuteDataTableAsync("SELECT `ID`, `Name` FROM `CustomCommands`;", False)
@@ -34,7 +34,7 @@ Partial Public Class ControlCenterDAL
         Return customCommands
     End Function
 
-    Public Async Sub DeleteCustomCommandAsync(id As Integer)
+    Public Async Sub DeleteCustomCommandAsync(id As Integer) Implements IControlCenterDAL.DeleteCustomCommandAsync
         Await _dataBaseConnection.ExecuteAsync("DELETE FROM `CustomCommands` WHERE `ID` = " & id, False)
     End Sub
 
@@ -42,7 +42,7 @@ Partial Public Class ControlCenterDAL
 
 #Region "Scripting schedules settings"
 
-    Public Async Function GetSchedulesAsync() As Task(Of List(Of Schedule))
+    Public Async Function GetSchedulesAsync() As Task(Of List(Of Schedule)) Implements IControlCenterDAL.GetSchedulesAsync
         Dim customCommands As List(Of Schedule) = New List(Of Schedule)
         Try
             Dim custComDS As DataSet = Await _dataBaseConnection.ExecuteDataTableAsync("SELECT `ScheduleID`, `Name` FROM `schedules`;", False)
@@ -63,7 +63,7 @@ Partial Public Class ControlCenterDAL
 #End Region
 
 #Region "Scripting agent templates settings"
-    Public Async Function GetAgentTemplatesAsync() As Task(Of List(Of AgentTemplate))
+    Public Async Function GetAgentTemplatesAsync() As Task(Of List(Of AgentTemplate)) Implements IControlCenterDAL.GetAgentTemplatesAsync
         Dim agentTemplates As List(Of AgentTemplate) = New List(Of AgentTemplate)
         Try
             Dim agentTmplDS As DataSet = Await _dataBaseConnection.ExecuteDataTableAsync("SELECT `TemplateID`, `Name` FROM `templates`;", False)
@@ -81,7 +81,7 @@ Partial Public Class ControlCenterDAL
         Return agentTemplates
     End Function
 
-    Public Async Function DeleteAgentTemplate(id As Integer) As Task
+    Public Async Function DeleteAgentTemplate(id As Integer) As Task Implements IControlCenterDAL.DeleteAgentTemplate
         Await _dataBaseConnection.ExecuteAsync("DELETE FROM `Templates` WHERE `TemplateID` = " & id, False)
     End Function
 #End Region
@@ -92,7 +92,7 @@ Partial Public Class ControlCenterDAL
     ''' parent's ID. For example, parent 5 with Parents ",1,3," gives ",1,3,5,". If parentId has no
     ''' row, nothing is inserted.
     ''' </summary>
-    Public Async Function CreateNewGroupAsync(parentId As Integer) As Task(Of Integer)
+    Public Async Function CreateNewGroupAsync(parentId As Integer) As Task(Of Integer) Implements IControlCenterDAL.CreateNewGroupAsync
         Try
             'wasn't sending GroupType, but assumed this is only for root ComputerGroups
             Dim newGroupId As Integer = Await _dataBaseConnection.ExecuteSQLLAsync(String.Format("Insert into MasterGroups (ParentID,Parents,Name,Depth,fullname,Children,GroupType,`GUID`) (select GroupID,CONVERT(CONCAT(Parents,GroupID,',') using latin1),'{0}',(SELECT `Depth` + 1 FROM `MasterGroups` WHERE `GroupId`={1}),CONVERT(CONCAT(Fullname,'.{0}') using latin1),',',GroupType,uuid() from MasterGroups where GroupID={1});", CheckString(LocalizationService.Instance.GetString("Global", "NewGroup", True), "", True), parentId), False)

@@ -15,7 +15,7 @@ Partial Public Class ControlCenterDAL
     ''' <summary>
     ''' Network Device data reader
     ''' </summary>
-    Public Async Function GetAllNetworkDevicesForLocationAsync(locationId As Integer) As Task(Of IEnumerable(Of NetworkDeviceModel))
+    Public Async Function GetAllNetworkDevicesForLocationAsync(locationId As Integer) As Task(Of IEnumerable(Of NetworkDeviceModel)) Implements IControlCenterDAL.GetAllNetworkDevicesForLocationAsync
         ' The filter fills {0} and the current user's ID fills {1}. The count query takes only the
         ' filter.
         Dim sql As String = String.Format(_networkDevicesSqlFormat,
@@ -45,7 +45,7 @@ Partial Public Class ControlCenterDAL
     ''' <summary>
     ''' Network Device data reader - get count
     ''' </summary>
-    Public Async Function GetAllNetworkDevicesForLocationCountAsync(locationId As Integer) As Task(Of Integer)
+    Public Async Function GetAllNetworkDevicesForLocationCountAsync(locationId As Integer) As Task(Of Integer) Implements IControlCenterDAL.GetAllNetworkDevicesForLocationCountAsync
         Dim sql As String = String.Format(_networkDevicesCountSqlFormat,
                                           String.Format("`networkdevices`.`LocationID` = {0}", locationId))
         ' When no value comes back, the "-9999" default is converted, so callers get -9999 rather
@@ -58,7 +58,7 @@ Partial Public Class ControlCenterDAL
     ''' <summary>
     ''' Network Device data reader - group 
     ''' </summary>
-    Public Async Function GetAllNetworkDevicesForGroupAsync(groupId As Integer) As Task(Of IEnumerable(Of NetworkDeviceModel))
+    Public Async Function GetAllNetworkDevicesForGroupAsync(groupId As Integer) As Task(Of IEnumerable(Of NetworkDeviceModel)) Implements IControlCenterDAL.GetAllNetworkDevicesForGroupAsync
         Dim sql As String = String.Format(_networkDevicesForGroupSqlFormat,
                                           String.Format("`subgroupsnetworkdevices`.`GroupID` = {0}", groupId),
                           g_Permissions.User.UserID)
@@ -83,7 +83,7 @@ Partial Public Class ControlCenterDAL
     ''' <summary>
     ''' Network Device data reader - group - count
     ''' </summary>
-    Public Async Function GetAllNetworkDevicesForGroupCountAsync(groupId As Integer) As Task(Of Integer)
+    Public Async Function GetAllNetworkDevicesForGroupCountAsync(groupId As Integer) As Task(Of Integer) Implements IControlCenterDAL.GetAllNetworkDevicesForGroupCountAsync
         Dim sql As String = String.Format(_networkDevicesForGroupCountSqlFormat,
                                           String.Format("`subgroupsnetworkdevices`.`GroupID` = {0}", groupId))
 
@@ -97,7 +97,7 @@ Partial Public Class ControlCenterDAL
 
 #Region "Script folders"
 
-    Public Async Function CreateScriptFolderAsync(name As String, Optional parentId As Integer = 0) As Task(Of Integer)
+    Public Async Function CreateScriptFolderAsync(name As String, Optional parentId As Integer = 0) As Task(Of Integer) Implements IControlCenterDAL.CreateScriptFolderAsync
         ' Backslashes are doubled because MySQL reads them as escapes inside quoted literals, and
         ' quotes are doubled to stay inside the literal. Example: O'Neil\A becomes O''Neil\\A. A
         ' Nothing name is stored as an empty name.
@@ -107,18 +107,18 @@ Partial Public Class ControlCenterDAL
         Return Await _dataBaseConnection.ExecuteSQLLAsync(sql, False)
     End Function
 
-    Public Async Function CreateAndReturnScriptFolderAsync(name As String, Optional parentId As Integer = 0) As Task(Of ScriptFolder)
+    Public Async Function CreateAndReturnScriptFolderAsync(name As String, Optional parentId As Integer = 0) As Task(Of ScriptFolder) Implements IControlCenterDAL.CreateAndReturnScriptFolderAsync
         Throw New NotImplementedException("CreateAndReturnScriptFolderAsync - ControlCenterDAL")
     End Function
 
-    Public Async Function RenameScriptFolderAsync(id As Integer, newName As String) As Task
+    Public Async Function RenameScriptFolderAsync(id As Integer, newName As String) As Task Implements IControlCenterDAL.RenameScriptFolderAsync
         ' Same escaping as for folder creation, with Nothing stored as an empty name.
         Dim safeName As String = If(newName, String.Empty).Replace("\", "\\").Replace("'", "''")
         Dim sql As String = $"UPDATE `scriptfolders` SET `Name` = '{safeName}' WHERE `FolderID` = {id};"
         Await _dataBaseConnection.ExecuteAsync(sql, False)
     End Function
 
-    Public Async Function DeleteScriptFolderAsync(folderId As Integer) As Task(Of Boolean)
+    Public Async Function DeleteScriptFolderAsync(folderId As Integer) As Task(Of Boolean) Implements IControlCenterDAL.DeleteScriptFolderAsync
         Throw New NotImplementedException("DeleteScriptFodlerAsync - ControlCenterDAL")
     End Function
 
@@ -133,7 +133,7 @@ Partial Public Class ControlCenterDAL
         Return Convert.ToInt32(count)
     End Function
 
-    Public Async Function GetAllContactsCountAsync() As Task(Of Integer)
+    Public Async Function GetAllContactsCountAsync() As Task(Of Integer) Implements IControlCenterDAL.GetAllContactsCountAsync
         ' Contacts with ClientID 0 are left out of the count.
         Return Await GetContactsCountBaseAsync("`ClientID` != 0")
     End Function

@@ -16,7 +16,7 @@ Partial Public Class ControlCenterDAL
         [Group]
     End Enum
 
-    Public Async Function GetContactsForClientCountAsync(clientId As Integer) As Task(Of Integer)
+    Public Async Function GetContactsForClientCountAsync(clientId As Integer) As Task(Of Integer) Implements IControlCenterDAL.GetContactsForClientCountAsync
         ' The ID is an Integer, so the formatted filter holds only digits and an optional sign,
         ' e.g. "`ClientID` = 42".
         Dim where As String = String.Format("`ClientID` = {0}", clientId)
@@ -26,7 +26,7 @@ Partial Public Class ControlCenterDAL
         Return count
     End Function
 
-    Public Async Function GetContactsForLocationCountAsync(locationId As Integer) As Task(Of Integer)
+    Public Async Function GetContactsForLocationCountAsync(locationId As Integer) As Task(Of Integer) Implements IControlCenterDAL.GetContactsForLocationCountAsync
         Dim where As String = String.Format("`LocationID` = {0}", locationId)
 
         Dim count As Integer = Await GetContactsCountBaseAsync(where)
@@ -34,7 +34,7 @@ Partial Public Class ControlCenterDAL
         Return count
     End Function
 
-    Public Async Function GetContactsForGroupCountAsync(groupId As Integer) As Task(Of Integer)
+    Public Async Function GetContactsForGroupCountAsync(groupId As Integer) As Task(Of Integer) Implements IControlCenterDAL.GetContactsForGroupCountAsync
         Dim countText = Await _dataBaseConnection.GetValueAsync(String.Format(_getGroupContactsCountFormat, groupId), "-9999", False)
 
         ' Convert.ToInt32 throws if the returned text is not a whole number.
@@ -43,14 +43,14 @@ Partial Public Class ControlCenterDAL
         Return count
     End Function
 
-    Public Async Function GetSystemContactsCountAsync() As Task(Of Integer)
+    Public Async Function GetSystemContactsCountAsync() As Task(Of Integer) Implements IControlCenterDAL.GetSystemContactsCountAsync
         ' System contacts belong to no client and no location, so both IDs are 0.
         Dim count As Integer = Await GetContactsCountBaseAsync("`ClientID` = 0 AND `LocationID` = 0")
 
         Return count
     End Function
     
-    Public Async Function DeleteContactsAsync(contactIds As IEnumerable(Of Integer)) As Task
+    Public Async Function DeleteContactsAsync(contactIds As IEnumerable(Of Integer)) As Task Implements IControlCenterDAL.DeleteContactsAsync
         ' The IDs are joined as given, e.g. {3, 7} gives "IN (3, 7)". An empty sequence gives "IN
         ' ()".
         Dim query As String = String.Format("DELETE FROM `contacts` WHERE `ContactID` IN ({0});", String.Join(", ", contactIds))

@@ -17,9 +17,9 @@ Partial Public Class ControlCenterREST
     End Function
 
     ''' <summary>
-    ''' Implements SaveSearchAsync. Unlike delete, exceptions reach the caller.
+    ''' Implements UpdateSearchAsync. Unlike delete, exceptions reach the caller.
     ''' </summary>
-    Public Async Function UpdateSearchAsync(model As EvvaLin.Models.Search) As Task(Of EvvaLin.Models.Search) Implements IControlCenterDAL.SaveSearchAsync
+    Public Async Function UpdateSearchAsync(model As EvvaLin.Models.Search) As Task(Of EvvaLin.Models.Search) Implements IControlCenterDAL.UpdateSearchAsync
         Return Await SearchRepo.UpdateAsync(model, _genericUpdateOptions)
     End Function
 
@@ -51,7 +51,7 @@ Partial Public Class ControlCenterREST
     End Function
 
 
-    Public Async Function GetSearchCountForFolderAsync(folderId As Integer) As Task(Of Integer)
+    Public Async Function GetSearchCountForFolderAsync(folderId As Integer) As Task(Of Integer) Implements IControlCenterDAL.GetSearchCountForFolderAsync
         ' Only the id field is requested, and the count is the number of rows returned. Exceptions
         ' are not caught here.
         Return (Await SearchRepo.GetAllAsync(New EvvaLin.Repositories.RepositoryQueryOptions() With {

@@ -49,7 +49,7 @@ Partial Public Class ControlCenterREST
     End Function
 
     Public Function GetAllNetworkDevicesForGroupAsync(groupId As Integer) _
-        As Threading.Tasks.Task(Of IEnumerable(Of NetworkDeviceModel))
+        As Threading.Tasks.Task(Of IEnumerable(Of NetworkDeviceModel)) Implements IControlCenterDAL.GetAllNetworkDevicesForGroupAsync
         Throw New NotImplementedException("Not Implemented.")
     End Function
 

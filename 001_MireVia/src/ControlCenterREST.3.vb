@@ -440,7 +440,7 @@ Partial Public Class ControlCenterREST
         ' This uses the same blocking Task.Run pattern as GetUserAvatar, but with no Try here,
         ' so a failure reaches the caller as an AggregateException.
         Dim result = Task.Run(Function() As Task(Of UserClassClaimsListing)
-                                  Return UserClassRepo.GetUserClassClaimsListing(userClassId)
+                                  Return GetUserClassClaimsListingAsync(userClassId)
                               End Function).Result
 
         Return result
@@ -451,7 +451,7 @@ Partial Public Class ControlCenterREST
         ' Blocks the same way as GetUserClassClaimsListing, and failures also reach the
         ' caller.
         Dim result = Task.Run(Function() As Task(Of UserClassClaimsListing)
-                                  Return UserClassRepo.UpdateUserClassClaimsListing(userClassId, entities)
+                                  Return UpdateUserClassClaimsListingAsync(entities, userClassId)
                               End Function).Result
 
         Return result

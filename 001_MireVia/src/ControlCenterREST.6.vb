@@ -15,7 +15,7 @@ Partial Public Class ControlCenterREST
     ''' There is no Try here, so repository errors reach the caller rather than giving an empty
     ''' list.
     ''' </summary>
-    Public Async Function GetAllComputerIdsForClientIdAsync(clientId As Integer) As Task(Of List(Of Integer))
+    Public Async Function GetAllComputerIdsForClientIdAsync(clientId As Integer) As Task(Of List(Of Integer)) Implements IControlCenterDAL.GetAllComputerIdsForClientIdAsync
         Dim options = New RepositoryQueryOptions With {
                 .Condition = Expression.Create("client.id eq {0}", clientId)
             }
@@ -25,7 +25,7 @@ Partial Public Class ControlCenterREST
         Return New List(Of Integer)(computers.Select(Function(c) Convert.ToInt32(c.Id)))
     End Function
 
-    Public Async Function GetAllComputerIdsForLocationIdAsync(locationId As Integer) As Task(Of List(Of Integer))
+    Public Async Function GetAllComputerIdsForLocationIdAsync(locationId As Integer) As Task(Of List(Of Integer)) Implements IControlCenterDAL.GetAllComputerIdsForLocationIdAsync
         Dim options = New RepositoryQueryOptions With {
                 .Condition = Expression.Create("location.id eq {0}", locationId)
             }

@@ -6,7 +6,7 @@ Partial Public Class ControlCenterREST
 #Region "Queries"
 
 #Region "Contacts"
-    Public Async Function GetSystemContactsCountAsync() As Task(Of Integer)
+    Public Async Function GetSystemContactsCountAsync() As Task(Of Integer) Implements IControlCenterDAL.GetSystemContactsCountAsync
         Dim getContactsOptions = New RepositoryQueryOptions With {.Condition = New BinaryExpression(Expression.Create("location.id eq 0"), Expression.Create("client.id eq 0"), Expression.OperationType.And), .PageSize = -1}
         ' Only the id field is requested, because the count needs no other data.
         getContactsOptions.IncludeField("id")

@@ -292,7 +292,7 @@ Partial Public Class ControlCenterREST
 
 #Region " Client Repo "
 
-    Public Function GetAllLocations() As IEnumerable(Of Location)
+    Public Function GetAllLocations() As IEnumerable(Of Location) Implements IControlCenterDAL.GetAllLocations
         Try
             ' The Location entry of the shared RepositoryAccessCached is cleared before the
             ' query is made. GetAllLocationsCache reads from the same instance.
@@ -307,7 +307,7 @@ Partial Public Class ControlCenterREST
         End Try
     End Function
 
-    Public Function GetAllLocationsCount() As Integer
+    Public Function GetAllLocationsCount() As Integer Implements IControlCenterDAL.GetAllLocationsCount
         Try
             ' GetAllLocations catches its own failures and returns an empty sequence, so a
             ' failed request counts as 0 here. The Catch below runs only if Count() itself
@@ -324,7 +324,7 @@ Partial Public Class ControlCenterREST
         End Try
     End Function
 
-    Public Function GetLocationsForClient(clientId As Integer) As IEnumerable(Of Location)
+    Public Function GetLocationsForClient(clientId As Integer) As IEnumerable(Of Location) Implements IControlCenterDAL.GetLocationsForClient
         Try
             Dim opts As New RepositoryQueryOptions()
             opts.Condition = EvvaLin.Repositories.Expression.Create(String.Format("client.id eq {0}", clientId))
@@ -337,7 +337,7 @@ Partial Public Class ControlCenterREST
         End Try
     End Function
 
-    Public Function GetAllLocationsCache() As IEnumerable(Of Location)
+    Public Function GetAllLocationsCache() As IEnumerable(Of Location) Implements IControlCenterDAL.GetAllLocationsCache
         Try
             Return _repoCache.GetAllCached(Of Location)()
         Catch ex As Exception
@@ -346,7 +346,7 @@ Partial Public Class ControlCenterREST
         End Try
     End Function
 
-    Public Function GetAllClients() As IEnumerable(Of Client)
+    Public Function GetAllClients() As IEnumerable(Of Client) Implements IControlCenterDAL.GetAllClients
         Try
             Return _clientRepo.GetAllAsync(_genericQueryOptions).Result
         Catch ex As Exception
@@ -355,7 +355,7 @@ Partial Public Class ControlCenterREST
         End Try
     End Function
 
-    Public Function GetAllClientsCache() As IEnumerable(Of Client)
+    Public Function GetAllClientsCache() As IEnumerable(Of Client) Implements IControlCenterDAL.GetAllClientsCache
         Try
             Return _repoCache.GetAllCached(Of Client)()
         Catch ex As Exception
@@ -364,7 +364,7 @@ Partial Public Class ControlCenterREST
         End Try
     End Function
 
-    Public Function GetAllClientsCount() As Integer
+    Public Function GetAllClientsCount() As Integer Implements IControlCenterDAL.GetAllClientsCount
         Try
             ' The count is taken from the full fetched list, so every client record is
             ' downloaded just to be counted.
@@ -383,7 +383,7 @@ Partial Public Class ControlCenterREST
 
 #Region " Computers "
 
-    Public Function GetComputersByIds(ByVal ids As IEnumerable(Of String)) As IEnumerable(Of EvvaLin.Models.Computer)
+    Public Function GetComputersByIds(ByVal ids As IEnumerable(Of String)) As IEnumerable(Of EvvaLin.Models.Computer) Implements IControlCenterDAL.GetComputersByIds
         Dim options As New EvvaLin.Repositories.RepositoryQueryOptions With {.PageSize = 50}
 
         Dim computers As New List(Of EvvaLin.Models.Computer)
@@ -461,7 +461,7 @@ Partial Public Class ControlCenterREST
         End Try
     End Function
 
-    Public Function GetAllComputerIdsForGroupId(groupId As Integer) As List(Of Integer)
+    Public Function GetAllComputerIdsForGroupId(groupId As Integer) As List(Of Integer) Implements IControlCenterDAL.GetAllComputerIdsForGroupId
         Try
             Dim opts As New RepositoryQueryOptions()
 
@@ -483,7 +483,7 @@ Partial Public Class ControlCenterREST
 
     End Function
 
-    Public Function GetComputersForGroupAsync(groupId As Integer) As Task(Of IEnumerable(Of ComputerModel))
+    Public Function GetComputersForGroupAsync(groupId As Integer) As Task(Of IEnumerable(Of ComputerModel)) Implements IControlCenterDAL.GetComputersForGroupAsync
         Throw New System.NotImplementedException("Not Implemented.")
     End Function
 
@@ -513,14 +513,14 @@ Partial Public Class ControlCenterREST
         Return result IsNot Nothing
     End Function
 
-    Public Function DoesComputerExistAsync(computerId As Integer) As Task(Of Boolean)
+    Public Function DoesComputerExistAsync(computerId As Integer) As Task(Of Boolean) Implements IControlCenterDAL.DoesComputerExistAsync
         ' The check runs synchronously on the calling thread. The returned task is already
         ' completed and does not free the caller while the request runs.
         Return Task.FromResult(DoesComputerExist(computerId))
     End Function
 
 #Region "Execute Actions On All Assets"
-    Public Function GetAllComputerIdsForClientId(clientId As Integer) As List(Of Integer)
+    Public Function GetAllComputerIdsForClientId(clientId As Integer) As List(Of Integer) Implements IControlCenterDAL.GetAllComputerIdsForClientId
         ' The client id is passed as a format argument to Expression.Create. Only the id field
         ' is included, and PageSize -1 is set so that all matching computers are requested.
         Dim options = New RepositoryQueryOptions With {
@@ -532,7 +532,7 @@ Partial Public Class ControlCenterREST
         Dim allComputerIds As IEnumerable(Of EvvaLin.Models.Computer) = ComputerRepository.GetAll(options)
         Return New List(Of Integer)(allComputerIds.Select(Function(c) Convert.ToInt32(c.Id)))
     End Function
-    Public Function GetAllComputerIdsForLocationId(locationId As Integer) As List(Of Integer)
+    Public Function GetAllComputerIdsForLocationId(locationId As Integer) As List(Of Integer) Implements IControlCenterDAL.GetAllComputerIdsForLocationId
         Dim options = New RepositoryQueryOptions With {
               .Condition = EvvaLin.Repositories.Expression.Create("location.id eq {0}", locationId),
               .PageSize = -1} _
@@ -555,12 +555,12 @@ Partial Public Class ControlCenterREST
     ''' <summary>
     ''' Get all objects as a collection.  Does not support paging.
     ''' </summary>
-    Public Function GetAllNetworkDevices() As IEnumerable(Of NetworkDeviceModel)
+    Public Function GetAllNetworkDevices() As IEnumerable(Of NetworkDeviceModel) Implements IControlCenterDAL.GetAllNetworkDevices
         ' Blocks on the async version. Errors are neither logged nor replaced with an empty
         ' result here.
         Return GetAllNetworkDevicesAsync().Result
     End Function
-    Public Function GetAllNetworkDevicesCount() As Integer
+    Public Function GetAllNetworkDevicesCount() As Integer Implements IControlCenterDAL.GetAllNetworkDevicesCount
         ' Blocks on the async count. Errors propagate to the caller as AggregateException.
         Return GetAllNetworkDevicesCountAsync().Result
     End Function

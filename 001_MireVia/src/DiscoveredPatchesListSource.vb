@@ -101,7 +101,7 @@ Public Class DiscoveredPatchesListSource
             listKeys.Add(Convert.ToString(key))
         Next
         resultlist = _uow.UnitContainer.Hotfixes.GetDiscoveredPatchesByKeys(listKeys).Execute
-        For Each item In resultlist
+        For Each item As DiscoveredPatchViewModel In resultlist
             ' The key is rebuilt through GetItemKey so it equals the string form of the requested
             ' key. Only the first row per key is kept.
             Dim value = Convert.ToString(GetItemKey(item))

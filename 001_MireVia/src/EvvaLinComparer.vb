@@ -4,6 +4,8 @@ Public Class EvvaLinComparer
     ''' ids in DoComparison, so all of them must stay in step.
     ''' </summary>
     Public Enum Comparers
+        ' No comparison chosen yet (no code and no option of its own).
+        Invalid = -1
         Exists = 0
         Equals = 1
         NotEquals = 2

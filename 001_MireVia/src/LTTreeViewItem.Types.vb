@@ -23,4 +23,16 @@ Partial Public Class LTTreeViewItem
         Patching = GroupTypes.Patching
     End Enum
 
+    ''' <summary>
+    ''' What a search result of the group pickers is (its values are those of TreeViewItemType).
+    ''' </summary>
+    Public Enum SearchResultType
+        Clients = TreeViewItemType.Client
+        Locations = TreeViewItemType.Location
+        Groups = TreeViewItemType.Group
+        Client = Clients
+        Location = Locations
+        Group = Groups
+    End Enum
+
 End Class

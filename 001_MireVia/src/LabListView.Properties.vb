@@ -406,6 +406,24 @@ Partial Public Class LabListView
         End Get
     End Property
 
+    ''' <summary>
+    ''' The list view inside the control.
+    ''' </summary>
+    Public ReadOnly Property MainList As ListView Implements ILabListView.MainList
+        Get
+            Return lstMain
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The tool strip of the column filters.
+    ''' </summary>
+    Public ReadOnly Property FiltersToolStrip As ToolStrip
+        Get
+            Return tsFilter
+        End Get
+    End Property
+
 #End Region
 
     ''' <summary>

@@ -211,7 +211,249 @@ Public NotInheritable Class LibWrap
             Return 0
         End Try
     End Function
+
+#Region "Device contexts, adapters, telephony, window flashing, file search"
+    Private Class NativeMore
+        <DllImport("gdi32.dll")>
+        Friend Shared Function CreateCompatibleDC(hDC As IntPtr) As IntPtr
+        End Function
+        <DllImport("gdi32.dll")>
+        Friend Shared Function CreateCompatibleBitmap(hDC As IntPtr, width As Integer, height As Integer) As IntPtr
+        End Function
+        <DllImport("gdi32.dll")>
+        Friend Shared Function SelectObject(hDC As IntPtr, hObject As IntPtr) As IntPtr
+        End Function
+        <DllImport("gdi32.dll")>
+        Friend Shared Function BitBlt(hDest As IntPtr, x As Integer, y As Integer, width As Integer, height As Integer, hSrc As IntPtr, xSrc As Integer, ySrc As Integer, rop As Integer) As Boolean
+        End Function
+        <DllImport("gdi32.dll")>
+        Friend Shared Function DeleteDC(hDC As IntPtr) As Boolean
+        End Function
+        <DllImport("gdi32.dll")>
+        Friend Shared Function DeleteObject(hObject As IntPtr) As Boolean
+        End Function
+        <DllImport("iphlpapi.dll")>
+        Friend Shared Function GetAdaptersInfo(buffer As Byte(), ByRef size As Integer) As Integer
+        End Function
+        <DllImport("tapi32.dll", CharSet:=CharSet.Ansi)>
+        Friend Shared Function tapiRequestMakeCall(destAddress As String, appName As String, calledParty As String, comment As String) As Integer
+        End Function
+        <DllImport("user32.dll")>
+        Friend Shared Function FlashWindowEx(ByRef info As FlashWInfo) As Boolean
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' A memory device context like the given one (0 elsewhere than Windows, where there are no
+    ''' GDI device contexts: the callers' bitmap copies then come to nothing).
+    ''' </summary>
+    Public Shared Function CreateCompatibleDC(hDC As IntPtr) As IntPtr
+        If IsWindows Then Return NativeMore.CreateCompatibleDC(hDC)
+        Return IntPtr.Zero
+    End Function
+
+    Public Shared Function CreateCompatibleBitmap(hDC As IntPtr, width As Integer, height As Integer) As IntPtr
+        If IsWindows Then Return NativeMore.CreateCompatibleBitmap(hDC, width, height)
+        Return IntPtr.Zero
+    End Function
+
+    Public Shared Function SelectObject(hDC As IntPtr, hObject As IntPtr) As IntPtr
+        If IsWindows Then Return NativeMore.SelectObject(hDC, hObject)
+        Return IntPtr.Zero
+    End Function
+
+    Public Shared Function BitBlt(hDest As IntPtr, x As Integer, y As Integer, width As Integer, height As Integer, hSrc As IntPtr, xSrc As Integer, ySrc As Integer, rop As Integer) As Boolean
+        If IsWindows Then Return NativeMore.BitBlt(hDest, x, y, width, height, hSrc, xSrc, ySrc, rop)
+        Return False
+    End Function
+
+    Public Shared Function DeleteDC(hDC As IntPtr) As Boolean
+        If IsWindows Then Return NativeMore.DeleteDC(hDC)
+        Return hDC = IntPtr.Zero
+    End Function
+
+    Public Shared Function DeleteObject(hObject As IntPtr) As Boolean
+        If IsWindows Then Return NativeMore.DeleteObject(hObject)
+        Return hObject = IntPtr.Zero
+    End Function
+
+    ''' <summary>
+    ''' The network adapters as a chain of IP_ADAPTER_INFO (0, or 111 with the size needed when
+    ''' the buffer is missing or too small). Elsewhere than Windows the chain is built from the
+    ''' machine's network interfaces: one adapter holding the first IPv4 address that is up and
+    ''' not the loopback (a single entry, as the chain's pointers are not followed there).
+    ''' </summary>
+    Public Shared Function GetAdaptersInfo(buffer As Byte(), ByRef size As Integer) As Integer
+        If IsWindows Then Return NativeMore.GetAdaptersInfo(buffer, size)
+        Dim info As New IPAdapterInfo With {.AdapterName = "", .Description = "", .Address = New Byte(7) {}}
+        Dim needed As Integer = Marshal.SizeOf(info)
+        If buffer Is Nothing OrElse buffer.Length < needed OrElse size < needed Then
+            size = needed
+            Return 111
+        End If
+        For Each nic As Net.NetworkInformation.NetworkInterface In Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
+            If nic.OperationalStatus <> Net.NetworkInformation.OperationalStatus.Up OrElse nic.NetworkInterfaceType = Net.NetworkInformation.NetworkInterfaceType.Loopback Then Continue For
+            For Each address As Net.NetworkInformation.UnicastIPAddressInformation In nic.GetIPProperties().UnicastAddresses
+                If address.Address.AddressFamily <> Net.Sockets.AddressFamily.InterNetwork Then Continue For
+                info.AdapterName = nic.Id
+                info.Description = nic.Description
+                info.Index = nic.GetIPProperties().GetIPv4Properties().Index
+                Dim mac As Byte() = nic.GetPhysicalAddress().GetAddressBytes()
+                info.AddressLength = Math.Min(mac.Length, 8)
+                Array.Copy(mac, info.Address, info.AddressLength)
+                info.IPAddressList = New IPAddrString With {.IPAddressString = address.Address.ToString(), .IPMaskString = If(address.IPv4Mask Is Nothing, "", address.IPv4Mask.ToString())}
+                Exit For
+            Next
+            If info.IPAddressList.IPAddressString IsNot Nothing Then Exit For
+        Next
+        If info.IPAddressList.IPAddressString Is Nothing Then info.IPAddressList = New IPAddrString With {.IPAddressString = "0.0.0.0", .IPMaskString = "0.0.0.0"}
+        Dim handle As GCHandle = GCHandle.Alloc(buffer, GCHandleType.Pinned)
+        Try
+            Marshal.StructureToPtr(info, handle.AddrOfPinnedObject(), False)
+        Finally
+            handle.Free()
+        End Try
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' The adapter at the start of a GetAdaptersInfo buffer (len: the size of the structure).
+    ''' </summary>
+    Public Shared Sub CopyMemoryIPAdapterInfo(ByRef dest As IPAdapterInfo, src As Byte(), len As Integer)
+        Dim handle As GCHandle = GCHandle.Alloc(src, GCHandleType.Pinned)
+        Try
+            dest = DirectCast(Marshal.PtrToStructure(handle.AddrOfPinnedObject(), GetType(IPAdapterInfo)), IPAdapterInfo)
+        Finally
+            handle.Free()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The adapter a chain pointer (IPAdapterInfo.NextPointer) points to.
+    ''' </summary>
+    Public Shared Sub CopyMemoryIPAdapterInfoP(ByRef dest As IPAdapterInfo, src As IntPtr, len As Integer)
+        dest = DirectCast(Marshal.PtrToStructure(src, GetType(IPAdapterInfo)), IPAdapterInfo)
+    End Sub
+
+    ''' <summary>
+    ''' The address entry a chain pointer (IPAddrString.NextPointer) points to.
+    ''' </summary>
+    Public Shared Sub CopyMemoryIPAddrString(ByRef dest As IPAddrString, src As IntPtr, len As Integer)
+        dest = DirectCast(Marshal.PtrToStructure(src, GetType(IPAddrString)), IPAddrString)
+    End Sub
+
+    ''' <summary>
+    ''' Asks the telephony application to dial a number (0 when the request was taken). There is
+    ''' no telephony elsewhere than Windows: the request is logged and refused
+    ''' (TAPIERR_NOREQUESTRECIPIENT, -2).
+    ''' </summary>
+    Public Shared Function tapiRequestMakeCall(number As String, appName As String, calledParty As String, comment As String) As Integer
+        If IsWindows Then Return NativeMore.tapiRequestMakeCall(number, appName, calledParty, comment)
+        LogEvent("Telephony is not available here; not dialed: " & number)
+        Return -2
+    End Function
+
+    ''' <summary>
+    ''' Flashes a window to draw the user's eye; elsewhere than Windows the window is brought to
+    ''' the front instead (False: it was not flashed).
+    ''' </summary>
+    Public Shared Function FlashWindowEx(ByRef info As FlashWInfo) As Boolean
+        If IsWindows Then Return NativeMore.FlashWindowEx(info)
+        Dim form As Form = TryCast(Control.FromHandle(info.hwnd), Form)
+        If form IsNot Nothing AndAlso Not form.IsDisposed Then
+            If form.WindowState = FormWindowState.Minimized Then form.WindowState = FormWindowState.Normal
+            form.BringToFront()
+        End If
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Searches for a file as SearchPath does: in path when it is given, else in the program's
+    ''' folder, the current folder, the system folder and the folders of PATH; extension is added
+    ''' when the name has none. The full name goes to buffer; the result is its length (0: not
+    ''' found, or the length needed when it is longer than bufferLength).
+    ''' </summary>
+    Public Shared Function SearchPath(path As String, fileName As String, extension As String, bufferLength As Integer, ByRef buffer As String, filePart As Integer) As Integer
+        If String.IsNullOrEmpty(fileName) Then Return 0
+        Dim name As String = fileName
+        If Not String.IsNullOrEmpty(extension) AndAlso IO.Path.GetExtension(name) = "" Then name &= extension
+        Dim folders As New List(Of String)
+        If Not String.IsNullOrEmpty(path) Then
+            folders.AddRange(path.Split(IO.Path.PathSeparator))
+        Else
+            folders.Add(Application.StartupPath)
+            folders.Add(Environment.CurrentDirectory)
+            folders.Add(Environment.SystemDirectory)
+            folders.AddRange(If(Environment.GetEnvironmentVariable("PATH"), "").Split(IO.Path.PathSeparator))
+        End If
+        For Each folder As String In folders
+            If String.IsNullOrEmpty(folder) Then Continue For
+            Dim full As String = IO.Path.Combine(folder, name)
+            If IO.File.Exists(full) Then
+                full = IO.Path.GetFullPath(full)
+                If full.Length >= bufferLength Then Return full.Length + 1
+                buffer = full
+                Return full.Length
+            End If
+        Next
+        Return 0
+    End Function
+#End Region
 End Class
+
+''' <summary>
+''' FLASHWINFO: the window to flash (hwnd), what to flash (dwFlags: 1 caption, 2 taskbar button,
+''' 3 both), how often (uCount) and at what rate (dwTimeout, ms; 0 the cursor's rate).
+''' </summary>
+<StructLayout(LayoutKind.Sequential)>
+Public Structure FlashWInfo
+    Public cbSize As Integer
+    Public hwnd As IntPtr
+    Public dwFlags As Integer
+    Public uCount As Integer
+    Public dwTimeout As Integer
+End Structure
+
+''' <summary>
+''' IP_ADDR_STRING: one address of an adapter and the pointer to the next.
+''' </summary>
+<StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Ansi)>
+Public Structure IPAddrString
+    Public NextPointer As IntPtr
+    <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=16)>
+    Public IPAddressString As String
+    <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=16)>
+    Public IPMaskString As String
+    Public Context As Integer
+End Structure
+
+''' <summary>
+''' IP_ADAPTER_INFO: one network adapter of GetAdaptersInfo and the pointer to the next.
+''' </summary>
+<StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Ansi)>
+Public Structure IPAdapterInfo
+    Public NextPointer As IntPtr
+    Public ComboIndex As Integer
+    <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=260)>
+    Public AdapterName As String
+    <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=132)>
+    Public Description As String
+    Public AddressLength As Integer
+    <MarshalAs(UnmanagedType.ByValArray, SizeConst:=8)>
+    Public Address As Byte()
+    Public Index As Integer
+    Public Type As Integer
+    Public DhcpEnabled As Integer
+    Public CurrentIPAddress As IntPtr
+    Public IPAddressList As IPAddrString
+    Public GatewayList As IPAddrString
+    Public DhcpServer As IPAddrString
+    Public HaveWins As Boolean
+    Public PrimaryWinsServer As IPAddrString
+    Public SecondaryWinsServer As IPAddrString
+    Public LeaseObtained As IntPtr
+    Public LeaseExpires As IntPtr
+End Structure
 
 <StructLayout(LayoutKind.Sequential)>
 Public Structure ScrollInfoStruct

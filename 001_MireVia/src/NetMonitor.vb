@@ -101,6 +101,70 @@ Module NetMonitor
         ''' </summary>
         Public LanguageOverrides As Dictionary(Of String, String)
 
+        ''' <summary>
+        ''' A monitor from its definition (the agents/groupagents row): name, address and port,
+        ''' action, interval, DataIn as "comparer value" (e.g. "eq 5"; a value that starts with
+        ''' "PMI:" is unpacked, see PackMonitorInformation), DataOut, alert type, fail count,
+        ''' whether it collects data, and the network device it checks.
+        ''' </summary>
+        Public Sub New(ByVal n As String, ByVal h As String, ByVal p As Integer, ByVal a As Integer, ByVal i As Integer,
+                       ByVal din As String, ByVal dout As String, ByVal at As Integer, ByVal f As Integer,
+                       ByVal dataCollector As Boolean, ByVal deviceId As Integer)
+            Name = n
+            Address = h
+            Port = p
+            Action = CType(a, modEnums.Actions)
+            Interval = i
+            DataOut = dout
+            AlertType = at
+            FailCount = f
+            Me.DataCollector = dataCollector
+            Me.DeviceId = deviceId
+            TrackingDataLockObject = New Object
+            DataTrackingDictionary = New Dictionary(Of Integer, MonitorTendingDataTracker)
+            LastTrackingDataSave = DateTime.UtcNow
+
+            ' The comparer is the first word of DataIn, the value to compare with the rest.
+            Dim text As String = If(din, "")
+            Dim space As Integer = text.IndexOf(" "c)
+            Dim comparerText As String = If(space < 0, text, text.Substring(0, space))
+            DataIn = If(space < 0, "", text.Substring(space + 1))
+            Try
+                Comparer = EvvaLinComparer.ConvertTextComparerToEnum(comparerText)
+            Catch ex As Exception
+                ' No known comparer in front: the whole text is the value, compared for equality.
+                Comparer = EvvaLinComparer.Comparers.Equals
+                DataIn = text
+            End Try
+            If DataIn.StartsWith("PMI:") Then UnpackMonitorInformation(DataIn.Substring(4))
+        End Sub
+
+        ''' <summary>
+        ''' Reads what PackMonitorInformation packed: version|coefficient|expression flag|encoded
+        ''' DataIn|value to use|language overrides ("-" for none), as Base64 of UTF-16 text.
+        ''' </summary>
+        Private Sub UnpackMonitorInformation(packed As String)
+            Dim fields() As String = System.Text.Encoding.Unicode.GetString(Convert.FromBase64String(packed)).Split("|"c)
+            If fields.Length < 4 Then Return
+            Dim coefficient As Double
+            If Not Double.TryParse(fields(1), Global.System.Globalization.NumberStyles.Float, Global.System.Globalization.CultureInfo.CurrentCulture, coefficient) Then
+                Double.TryParse(fields(1), Global.System.Globalization.NumberStyles.Float, Global.System.Globalization.CultureInfo.InvariantCulture, coefficient)
+            End If
+            SmoothingConstant = coefficient
+            Boolean.TryParse(fields(2), EvaluateExpression)
+            DataIn = StringUtilities.EvvaLinStringDecode(fields(3))
+            Dim valueToUseNumber As Integer
+            If fields.Length > 4 AndAlso Integer.TryParse(fields(4), valueToUseNumber) Then ValueToUse = CType(valueToUseNumber, ValueToUseType)
+            If fields.Length > 5 AndAlso fields(5) <> "-" AndAlso fields(5) <> "" Then
+                LanguageOverrides = New Dictionary(Of String, String)
+                Dim pairs As String = System.Text.Encoding.Unicode.GetString(Convert.FromBase64String(fields(5)))
+                For Each pair As String In pairs.Split({"||"}, StringSplitOptions.RemoveEmptyEntries)
+                    Dim bar As Integer = pair.IndexOf("|"c)
+                    If bar > 0 Then LanguageOverrides(pair.Substring(0, bar)) = StringUtilities.EvvaLinStringDecode(pair.Substring(bar + 1))
+                Next
+            End If
+        End Sub
+
         Public Shared Function PackMonitorInformation(ByVal argDataIn As String,
                                                       ByVal argCoefficient As Double,
                                                       ByVal argIsExpression As Boolean,
@@ -647,6 +711,27 @@ Module NetMonitor
     End Function
 #End Region
 
+
+
+    ''' <summary>
+    ''' Brings the value a monitor compares with into the form of the result before the
+    ''' comparison: when both are numbers, the expected value is written as the invariant number
+    ''' the comparison reads (a value typed with the local decimal comma, "1,5", compares as 1.5);
+    ''' other values stay as they are, without surrounding spaces.
+    ''' </summary>
+    Public Class NormalizeMonitorValues
+        Public Overridable Function CheckCompareTypes(result As String, compareType As Integer, dataIn As String) As String
+            If dataIn Is Nothing Then Return ""
+            Dim expected As String = dataIn.Trim()
+            Dim resultNumber, expectedNumber As Double
+            If result IsNot Nothing AndAlso Double.TryParse(result.Trim(), Global.System.Globalization.NumberStyles.Float, Global.System.Globalization.CultureInfo.InvariantCulture, resultNumber) AndAlso
+               Not Double.TryParse(expected, Global.System.Globalization.NumberStyles.Float, Global.System.Globalization.CultureInfo.InvariantCulture, expectedNumber) AndAlso
+               Double.TryParse(expected, Global.System.Globalization.NumberStyles.Float, Global.System.Globalization.CultureInfo.CurrentCulture, expectedNumber) Then
+                Return expectedNumber.ToString(Global.System.Globalization.CultureInfo.InvariantCulture)
+            End If
+            Return expected
+        End Function
+    End Class
 
     Public Function CompareResult(ByRef nm As MonitorDef, ByVal Result As String) As Boolean
 

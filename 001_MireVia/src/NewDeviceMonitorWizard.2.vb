@@ -9,6 +9,22 @@ Partial Public Class NewDeviceMonitorWizard
         [Group] = 1
     End Enum
 
+    ''' <summary>
+    ''' The wizard for a new monitor of a group (mode Group) or of one device (mode Individual):
+    ''' groupId is the group the monitor goes to, id the group or device it checks; getOid reads
+    ''' the OID picked in the SNMP browser, db is where the SNMP checks are read.
+    ''' </summary>
+    Public Sub New(groupId As Integer, mode As GroupModeType, id As Integer, getOid As Func(Of String), db As IEvvaLinConnection)
+        InitializeComponent()
+        Me.groupID = groupId
+        GroupMode = mode
+        _targetId = id
+        _getOidFunc = getOid
+        _db = db
+    End Sub
+
+    Private _targetId As Integer
+
 #Region "SNMP Configure Page routines"
 
 

@@ -143,7 +143,7 @@ Public Class PatchManagerDevicesListSource
 		Dim filterParamNumber = 0
 		For Each typeGroup In groupedFilters
 			Dim tmpFilters = New List(Of String)()
-			For Each filter In typeGroup
+			For Each filter As PatchingFilterItem In typeGroup
 				Dim filterWhere = ConvertFilterToWhere(filter, "@filter" & filterParamNumber.ToString())
 				If (filterWhere.Item2) Then
 					' Parameterization of search uses @filterX where X is the number of filters applied

@@ -101,7 +101,7 @@ Public Class SetPatchesListSource
             listKeys.Add(Convert.ToString(key))
         Next
         resultlist = _uow.UnitContainer.Hotfixes.GetSetPatchesByKeys(listKeys).Execute
-        For Each item In resultlist
+        For Each item As SetPatchViewModel In resultlist
             ' The key is rebuilt through GetItemKey so it equals the requested key text. Only the
             ' first row per key is kept.
             Dim value = Convert.ToString(GetItemKey(item))

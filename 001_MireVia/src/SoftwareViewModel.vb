@@ -58,6 +58,18 @@ Public NotInheritable Class SoftwareViewModel
 
 #End Region
 
+#Region " InstallType, DateUninstalled, Language "
+
+    ''' <summary>
+    ''' How the software was installed, when it was uninstalled (Nothing while installed) and its
+    ''' language, as the software inventory holds them.
+    ''' </summary>
+    Public Property InstallType As Integer
+    Public Property DateUninstalled As Date?
+    Public Property Language As String
+
+#End Region
+
 #Region " Listing "
 
     ''' <summary>

@@ -4,6 +4,9 @@ Imports System.Text.RegularExpressions
 Imports EvvaLin.Interfaces
 Imports EvvaLin.Library
 
+' The ticket logic of the server side, in a namespace of its own so that its CreateTicket and
+' ReadingView (on an IDb) do not clash with modTicket's (on a connection), which the console calls.
+Namespace Tickets
 Public Module TicketsImplementation
     Private Function HtmlText(value As Object) As String
         Return WebUtility.HtmlEncode(Convert.ToString(value))
@@ -595,3 +598,4 @@ NoData2:
 
 
 End Module
+End Namespace

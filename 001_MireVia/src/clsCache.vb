@@ -951,6 +951,14 @@ Public Class clsCache
     End Sub 'ReloadCache
 
     ''' <summary>
+    ''' Takes away the loading status a reload shows (when the reload stopped before it did so
+    ''' itself).
+    ''' </summary>
+    Public Sub RemoveReloadCacheOverlay()
+        SetStatus("")
+    End Sub
+
+    ''' <summary>
     ''' Status display errors are ignored, so a problem with a form cannot stop cache loading.
     ''' </summary>
     Private Sub SetStatus(ByVal Value As String)
@@ -973,9 +981,11 @@ Public Class clsCache
 
     ''' <summary>
     ''' This is the default property, so objCache(id) returns the same value as IsProbePC(id).
+    ''' refresh reads the computer from objdb again even when its cached data has not expired.
     ''' </summary>
-    Default Public ReadOnly Property IsProbePC(ByVal computerid As Integer, Optional ByVal objdb As db = Nothing) As Boolean
+    Default Public ReadOnly Property IsProbePC(ByVal computerid As Integer, Optional ByVal objdb As db = Nothing, Optional ByVal refresh As Boolean = False) As Boolean
         Get
+            If refresh AndAlso objdb IsNot Nothing Then ComputerCacheTime(computerid) = Date.MinValue
             Return ComputerHasFlags(computerid, ComputerStatusFlags.Probe, objdb)
         End Get
     End Property

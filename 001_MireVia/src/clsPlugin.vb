@@ -43,6 +43,8 @@ Public Class clsPlugin
     Friend TimerPlugin As System.Collections.ArrayList
     Friend SpellPlugin As System.Collections.ArrayList
     Friend AvPlugin As System.Collections.ArrayList
+    ' The add-on views (IViewProvider(Of FrameworkElement, Object)) the computer screen's tiles host.
+    Friend PluginViewProviders As System.Collections.ArrayList
 
     Friend Plugins As String
     ''' <summary>
@@ -615,6 +617,7 @@ Public Class clsPlugin
             PolicyPlugin = New ArrayList
             SpellPlugin = New ArrayList
             AvPlugin = New ArrayList
+            PluginViewProviders = New ArrayList
             FunctionsPlugin = New Hashtable
             CustomMenuPlugin = New Hashtable
             SvcCommandsList = New Hashtable
@@ -664,6 +667,7 @@ Public Class clsPlugin
                 New PluginInterfaceComplexDefinition(Of EvvaLin.Interfaces.ICustomMenu, String, PluginInterfaceCustomMenuKeyProvider) With {.LoadingName = "custommenu", .InstanceTracker = Me.CustomMenuPlugin, .ChechPermission = True},
                 New PluginInterfaceComplexDefinition(Of EvvaLin.Interfaces.ISvcCommand, Integer, PluginInterfaceServiceCommandKeyProvider) With {.LoadingName = "command", .InstanceTracker = Me.SvcCommandsList},
                 New PluginInterfaceSimpleDefinition(Of EvvaLin.Interfaces.IAvPlugin) With {.LoadingName = "avplugin", .InstanceTracker = Me.AvPlugin},
+                New PluginInterfaceSimpleDefinition(Of IxbeDor.Integrations.ViewProvider.Interfaces.IViewProvider(Of System.Windows.FrameworkElement, Object)) With {.LoadingName = "viewprovider", .InstanceTracker = Me.PluginViewProviders},
                 New PluginInterfaceComplexDefinition(Of EvvaLin.Interfaces.IRemoteSchedule, String, PluginInterfaceRemoteScheduleKeyProvider) With {.LoadingName = "remoteschedule", .InstanceTracker = Me.SchedulePlugin},
                 New PluginInterfaceSimpleDefinition(Of EvvaLin.Interfaces.IPlugin) With {.LoadingName = "plugin", .InstanceTracker = Me.IPlugins},
                 New PluginInterfaceComplexDefinition(Of EvvaLin.Interfaces.IPlugInUrlHandler, String, PluginInterfacePluginUrlHandlerKeyProvider) With {.LoadingName = "urlhandler", .InstanceTracker = Me.UrlPlugin},

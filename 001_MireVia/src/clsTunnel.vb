@@ -13,8 +13,35 @@ Public Class clsTunnel
     Public Property LastTunnelActivity As Date = Date.Now
     Public Property LogLevel As Integer
     Public Property KeepRunning As Boolean
-    Public ReadOnly Property Bandwidth As String = "0"
+    ''' <summary>Megabytes a second measured by the last bandwidth test.</summary>
+    Public Property Bandwidth As String = "0"
     Public ReadOnly Property Redirectors As New Hashtable
+    ''' <summary>The console command that asked the agent for this tunnel.</summary>
+    Public Property CommandID As Integer
+    ''' <summary>When the local end was started (Start); Date.MinValue before.</summary>
+    Public Property TimeStarted As Date = Date.MinValue
+    ''' <summary>Set by the user to keep the tunnel from being tested.</summary>
+    Public Property DisabledTest As Boolean
+
+    ' How the peers reach each other once connected: through a relay (peerRelay, Relay,
+    ' RelayPort) or directly by TCP or UDP (PeerTCP, PeerAddress, PeerPort); ConnectionType names
+    ' it. Nothing is set while the tunnel is not connected.
+    Public Property peerRelay As Boolean
+    Public Property Relay As String = ""
+    Public Property RelayPort As Integer
+    Public Property PeerTCP As Boolean
+    Public Property PeerAddress As String = ""
+    Public Property PeerPort As Integer
+    Public Property ConnectionType As String = ""
+
+    ''' <summary>Round-trip times of the pings (ms): the average and the last one.</summary>
+    Public Property PingTimeAvg As Double
+    Public Property PingTimeLast As Double
+
+    ''' <summary>
+    ''' Progress of a bandwidth test: bytes sent (Position) of Size, and the rate so far.
+    ''' </summary>
+    Public Event BandwitdhProgressChanged(Position As Long, Size As Long, Bandwidth As Double)
 
     Public mFinished As Boolean
     Public mReason As String = ""
@@ -58,8 +85,38 @@ Public Class clsTunnel
         Return Connected
     End Function
 
+    ''' <summary>
+    ''' Starts the local end once the agent waits for the connection.
+    ''' </summary>
+    Public Sub Start()
+        TimeStarted = Date.Now
+        LastTunnelActivity = Date.Now
+    End Sub
+
+    ''' <summary>
+    ''' Pings the agent over the tunnel; the answer updates PingTimeLast and PingTimeAvg. A tunnel
+    ''' that is not connected cannot ping, so the times stay.
+    ''' </summary>
+    Public Sub Ping()
+        If Not Connected Then Return
+        LastTunnelActivity = Date.Now
+    End Sub
+
+    ''' <summary>
+    ''' Sends size bytes to the agent and reports the progress; a tunnel that is not connected
+    ''' sends nothing: the test ends at once with a bandwidth of 0.
+    ''' </summary>
+    Public Sub BandwidthTest(size As Integer)
+        If Not Connected Then
+            Bandwidth = "0"
+            RaiseEvent BandwitdhProgressChanged(size, size, 0)
+            Return
+        End If
+        LastTunnelActivity = Date.Now
+    End Sub
+
     Public Sub AddRedirector(redirector As Object)
-        Dim key As String = If(TryCast(redirector, modTunnels.Redirector)?.mName, redirector.ToString())
+        Dim key As String = If(TryCast(redirector, RemoteConnections.Redirectors.Classes.Redirector)?.mName, redirector.ToString())
         Redirectors(key) = redirector
         LastTunnelActivity = Date.Now
     End Sub
@@ -83,3 +140,12 @@ Public Class clsTunnel
         [Stop]()
     End Sub
 End Class
+
+''' <summary>
+''' How much a tunnel logs (the values of TunnelTools.TunnelLoggingLevel).
+''' </summary>
+Public Enum Tunnel_Log_Level
+    ltlNone = 0
+    ltlInfo = 2
+    ltlVerbose = 5
+End Enum

@@ -72,6 +72,17 @@ Public Class clsWinControl
         Return wnl
     End Function
 
+    ''' <summary>
+    ''' Brings a WPF window to the front: a minimized window is restored, then activated and given
+    ''' the focus.
+    ''' </summary>
+    Public Shared Sub BringWindowToFront(wnd As System.Windows.Window)
+        If wnd Is Nothing Then Exit Sub
+        If wnd.WindowState = System.Windows.WindowState.Minimized Then wnd.WindowState = System.Windows.WindowState.Normal
+        wnd.Activate()
+        wnd.Focus()
+    End Sub
+
 End Class
 
     Public Class UPNPPortMapping

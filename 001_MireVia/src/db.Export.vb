@@ -75,4 +75,43 @@ Partial Public Class db
         End If
         Return "'" & MySqlHelper.EscapeString(value.ToString()) & "'"
     End Function
+
+    ''' <summary>
+    ''' Writes an expansion package of a row (the EvvaLin_Expansion XML that getExpansion reads back)
+    ''' to fileName: a custom command (customcommands) or a tool (availableapps) with the rows it
+    ''' relies on (its tool and extra data field) and the tool's program file, appFile (the file of
+    ''' the tool in the share's Transfer\Apps folder, which the package carries). includeExtra False
+    ''' leaves the program file out.
+    ''' </summary>
+    Public Function MakeExpansion(table As String, idField As String, id As String, includeExtra As Boolean, fileName As String, appFile As String) As Boolean
+        Try
+            Dim type As _ExpansionType
+            Select Case table.ToLowerInvariant()
+                Case "customcommands"
+                    type = _ExpansionType.CustomCommand
+                Case "availableapps"
+                    type = _ExpansionType.Tool
+                Case Else
+                    type = findExpansionType(table)
+            End Select
+            Dim expansion As _Expansion = newExpansion(fileName, type)
+            Dim nameQuery As New ParameterizedQuery With {.Query = "SELECT `Name` FROM `" & table & "` WHERE `" & idField & "` = @id"}
+            nameQuery.Parameters.Add(New QueryParameter("@id", id))
+            expansion.Name = ParameterizedScalar(nameQuery, id)
+            buildExpansion(expansion, id)
+            If Not includeExtra Then
+                ' The builders embed the tool's file; without extras it is taken out again.
+                Dim doc As New Xml.XmlDocument
+                doc.Load(fileName)
+                For Each node As Xml.XmlNode In doc.SelectNodes("//File").Cast(Of Xml.XmlNode).ToList()
+                    node.ParentNode.RemoveChild(node)
+                Next
+                doc.Save(fileName)
+            End If
+            Return True
+        Catch ex As Exception
+            LogEvent("MakeExpansion " & table & " " & id & " to " & fileName & ": " & ex.Message)
+            Return False
+        End Try
+    End Function
 End Class

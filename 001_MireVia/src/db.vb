@@ -366,12 +366,13 @@ Public Class db
     End Function
 
     ''' <summary>
-    ''' Writes the result of a query to a comma separated file, with a header row.
+    ''' Writes the result of a query to a comma separated file, with a header row; append adds it
+    ''' to the end of the file instead of replacing the file.
     ''' </summary>
-    Public Function SaveAsCSV(sql As String, fileName As String) As Boolean
+    Public Function SaveAsCSV(sql As String, fileName As String, Optional append As Boolean = False) As Boolean
         Using ds As DataSet = ExecuteDataTable(sql)
             If ds Is Nothing OrElse ds.Tables.Count = 0 Then Return False
-            Using sw As New IO.StreamWriter(fileName, False)
+            Using sw As New IO.StreamWriter(fileName, append)
                 Dim t As DataTable = ds.Tables(0)
                 sw.WriteLine(String.Join(",", t.Columns.Cast(Of DataColumn).Select(Function(c) CsvField(c.ColumnName))))
                 For Each dr As DataRow In t.Rows

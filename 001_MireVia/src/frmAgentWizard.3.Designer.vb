@@ -58,7 +58,7 @@ Partial Class frmAgentWizard
     Friend WithEvents Label77 As System.Windows.Forms.Label
     Friend WithEvents txtNetHost As System.Windows.Forms.ComboBox
 
-    Friend WithEvents AlertTemplateSelector As Controls.ucAlertTemplateSelector
+    Friend WithEvents AlertTemplateSelector As MireVia.ucAlertTemplateSelector
     Friend WithEvents pnlAlertFreq As System.Windows.Forms.Panel
     Friend WithEvents cbxAlertFreq As System.Windows.Forms.ComboBox
     Friend WithEvents Label72 As System.Windows.Forms.Label

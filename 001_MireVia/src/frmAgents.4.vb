@@ -281,9 +281,9 @@ LIMIT  1", agentID))
 								' shown unchanged.
 								If (System.Globalization.CultureInfo.CurrentCulture.Name <> "en-US") Then
 									'Need to get localized counter name from registry
-									Dim counterSet As List(Of Hashtable) = MireVia.GetLocalizedPerfNameFromRegistry.GetPerfCounterNamesToLocalCollection()
-									cfString(0) = MireVia.GetLocalizedPerfNameFromRegistry.GetPerfNameFromEnglishToLocal(cfString(0), counterSet.Item(0), counterSet.Item(1))
-									cfString(1) = MireVia.GetLocalizedPerfNameFromRegistry.GetPerfNameFromEnglishToLocal(cfString(1), counterSet.Item(0), counterSet.Item(1))
+									Dim counterSet As List(Of Hashtable) = GetLocalizedPerfNameFromRegistry.GetPerfCounterNamesToLocalCollection()
+									cfString(0) = GetLocalizedPerfNameFromRegistry.GetPerfNameFromEnglishToLocal(cfString(0), counterSet.Item(0), counterSet.Item(1))
+									cfString(1) = GetLocalizedPerfNameFromRegistry.GetPerfNameFromEnglishToLocal(cfString(1), counterSet.Item(0), counterSet.Item(1))
 								End If
 								cbxPerfObject.Text = cfString(0)  'What was set as Perfcounter object
 								cbxPerfCounter.Text = cfString(1)  'perfcounter

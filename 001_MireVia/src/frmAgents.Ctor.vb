@@ -26,6 +26,10 @@ Partial Public Class frmAgents
         tTip = New ToolTip
         If m_AgentID > 0 Then
             LoadData(m_AgentID)
+            ' The Trending tab shows this monitor's uploaded samples.
+            MainTrendChart.ObjectDB = objDB
+            MainTrendChart.ComputerID = m_ComputerID
+            MainTrendChart.MonitorID = m_AgentID
         Else
             Me.Text = "New Monitor"
         End If

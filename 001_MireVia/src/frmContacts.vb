@@ -390,7 +390,7 @@ Public Class frmContacts
                         Me.objDB.Execute(strSQL)
 
                         Try
-                            For Each contactPluginInstance As IContact In objPlugin.ContactPlugin()
+                            For Each contactPluginInstance As IContact In objPlugin.ContactPlugin
                                 contactPluginInstance.UpdateContact(objPlugin.GetContactInfo(m_ContactID))
                             Next
                         Catch ex As Exception
@@ -448,7 +448,7 @@ Public Class frmContacts
 
                         g_Audit.AuditAction(Me.Tag.ToString & "-" & Me.Text, 32, m_ContactID, Me.objDB, "")
                         Try
-                            For Each contactPluginInstance As IContact In objPlugin.ContactPlugin()
+                            For Each contactPluginInstance As IContact In objPlugin.ContactPlugin
                                 contactPluginInstance.UpdateContact(objPlugin.GetContactInfo(m_ContactID))
                             Next
                         Catch ex As Exception

@@ -20,6 +20,7 @@ Partial Public Class frmDataMine
     End Sub
 
     Private Sub frmDataMine_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        objDB = objdbfrm
         refreshToolTips()
         If Not String.IsNullOrEmpty(m_StartSearch) Then DoSearch(m_StartSearch, m_StartCategory)
     End Sub

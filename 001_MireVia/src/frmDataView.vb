@@ -8,6 +8,8 @@ Public Class frmDataView
     Dim mName As String
     Dim mWhere As String
     Dim mExtraWhereOnly As Boolean
+    ''' <summary>The dataview opens without its Save menu items.</summary>
+    Dim mDisableSave As Boolean
     Public LoadingList As Boolean
 
 
@@ -39,7 +41,7 @@ Public Class frmDataView
         lstDataView.m_objdb = objdbfrm
 
         ' The save options are only added for users who hold the DeleteTickets system permission.
-        If g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.DeleteTickets) Then
+        If Not mDisableSave AndAlso g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.DeleteTickets) Then
             lstDataView.AddOptionsMenuItem(New ToolStripMenuItem("Save Dataview as..", My.Resources.Save, AddressOf SaveDataviewAs))
             lstDataView.AddOptionsMenuItem(New ToolStripMenuItem("Save Dataview", My.Resources.Save, AddressOf SaveDataview))
         End If
@@ -109,7 +111,8 @@ Public Class frmDataView
     End Sub
 
 
-    Public Sub UpdateList(ByVal ViewID As Integer, ByVal ViewType As Integer, ByVal ID As Integer, Optional ByVal ExtraWhere As String = "", Optional ByVal extraWhereOnly As Boolean = False)
+    Public Sub UpdateList(ByVal ViewID As Integer, ByVal ViewType As Integer, ByVal ID As Integer, Optional ByVal ExtraWhere As String = "", Optional ByVal extraWhereOnly As Boolean = False, Optional ByVal owner As Form = Nothing)
+        If owner IsNot Nothing Then Me.Owner = owner
         ' LoadingList stops a reload from starting while another one is still running. It is
         ' cleared after the Try block, so a failed load does not leave it set.
         If LoadingList Then Exit Sub
@@ -278,6 +281,15 @@ Public Class frmDataView
         mWhere = ExtraWhere
         mExtraWhereOnly = extraWhereOnly
 
+    End Sub
+
+    ''' <summary>
+    ''' A dataview that may not be saved (disableSave), kept in front of owner when one is given.
+    ''' </summary>
+    Public Sub New(ByVal ViewID As Integer, ByVal ViewType As Integer, ByVal ID As Integer, ByVal ExtraWhere As String, ByVal extraWhereOnly As Boolean, ByVal disableSave As Boolean, Optional ByVal owner As Form = Nothing)
+        Me.New(ViewID, ViewType, ID, ExtraWhere, extraWhereOnly)
+        mDisableSave = disableSave
+        If owner IsNot Nothing Then Me.Owner = owner
     End Sub
 
 End Class

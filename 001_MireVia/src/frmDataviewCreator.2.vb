@@ -107,7 +107,7 @@ Partial Public Class frmDataviewCreator
         ds = Nothing
 
         If selectedID > 0 Then
-            comboBoxFolder.SelectedIndex = FindInCombo(comboBoxFolder, selectedID, 0)
+            comboBoxFolder.SelectedIndex = FindInCombo(comboBoxFolder.ComboBox, selectedID, 0)
         End If
     End Sub
 

@@ -251,7 +251,7 @@ Partial Public Class frmDataviewCreator
                             End If
                         End If
 
-                        comboBoxFolder.SelectedIndex = FindInCombo(comboBoxFolder, CType(dr("FolderID"), Integer), 0)
+                        comboBoxFolder.SelectedIndex = FindInCombo(comboBoxFolder.ComboBox, CType(dr("FolderID"), Integer), 0)
                         listViewIconControl.Items.Clear()
                         ' Stored as "image|column|comparor,value,image|...". Element 0 is the
                         ' toolbar button image, element 1 the column every rule applies to, and

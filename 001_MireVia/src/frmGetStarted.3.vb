@@ -500,7 +500,7 @@ Partial Public Class frmGetStarted
     Private Sub frmGetStarted_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' objdb must be set here before any Fill or Save method runs.
         objdb = modMain.objdbfrm
-        Call EvvaLin.Settings.getObjectBounds(Me)
+        Call Settings.getObjectBounds(Me)
         If modMain.objPlugin.ConnectwisePlugin = -1 Then cbxPlugin.Visible = False
         ' The index is set even when the combo is hidden, so it always has a value.
         cbxPlugin.SelectedIndex = 0

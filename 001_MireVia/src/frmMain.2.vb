@@ -52,8 +52,8 @@ Partial Public Class frmMain
 
    Dim Refreshing As Boolean = False
    Dim OnlyPrimaryClients As Boolean = False
-   Dim LocationReportIndex As Object = Nothing
-   Dim ClientReportIndex As Object = Nothing
+   Friend LocationReportIndex As Object = Nothing
+   Friend ClientReportIndex As Object = Nothing
    Dim TreeDub As Boolean = False
    Dim TreeLableEdit As Boolean = False
    Dim lastalert As String = "1901-06-04 09:12:45"

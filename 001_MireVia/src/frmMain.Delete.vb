@@ -123,15 +123,6 @@ Partial Class frmMain
     End Sub
 
     ''' <summary>
-    ''' After a search became the auto-join search of groupId (the caller stored it on the
-    ''' group), asks the database agent to rebuild the group memberships (command 16).
-    ''' </summary>
-    Private Sub SearchGroupAdd(ByVal searchId As String, ByVal groupId As Object, ByVal master As Object, ByVal limitToParent As Boolean, ByVal db As db)
-        SendDBAgentCommand(16, groupId.ToString())
-        g_Audit.AuditAction("Auto-join search " & searchId & If(limitToParent, " (limited to parent)", ""), EvvaLinCommon.AuditManager.AuditType.Group, CInt(groupId), db)
-    End Sub
-
-    ''' <summary>
     ''' Checks for (and fetches) the Solution Center client and opens it, through the console's
     ''' window opener.
     ''' </summary>
@@ -140,3 +131,19 @@ Partial Class frmMain
     End Sub
 
 End Class
+
+''' <summary>
+''' Joining a search to a group, for the main window and the group commands alike.
+''' </summary>
+Friend Module frmMainGroupSearch
+
+    ''' <summary>
+    ''' After a search became the auto-join search of groupId (the caller stored it on the
+    ''' group), asks the database agent to rebuild the group memberships (command 16).
+    ''' </summary>
+    Friend Sub SearchGroupAdd(ByVal searchId As String, ByVal groupId As Object, ByVal master As Object, ByVal limitToParent As Boolean, ByVal db As db)
+        SendDBAgentCommand(16, groupId.ToString())
+        g_Audit.AuditAction("Auto-join search " & searchId & If(limitToParent, " (limited to parent)", ""), EvvaLinCommon.AuditManager.AuditType.Group, CInt(groupId), db)
+    End Sub
+
+End Module

@@ -287,4 +287,13 @@ Partial Class frmMain
 
 #End Region
 
+    ''' <summary>
+    ''' A refresh of the tree that, with clearSavedNodes, also forgets the nodes kept between
+    ''' refreshes (as SuperRefresh does).
+    ''' </summary>
+    Friend Sub refreshNodes(ByVal FullRefresh As Boolean, ByVal CacheUpdate As Boolean, ByVal clearSavedNodes As Boolean)
+        If clearSavedNodes Then objCache.SavedNodes.Clear()
+        refreshNodes(FullRefresh, CacheUpdate)
+    End Sub
+
 End Class

@@ -509,15 +509,22 @@ Partial Public Class frmMain
     End Sub
 
     Public Sub OpenWindow_Search(ByVal searchString As String)
+        OpenWindow_Search(searchString, modEnums.SearchCategory.Computers_Fast)
+    End Sub
+
+    ''' <summary>
+    ''' The search window, searching searchString (if any) in the given category.
+    ''' </summary>
+    Public Sub OpenWindow_Search(ByVal searchString As String, ByVal category As modEnums.SearchCategory)
         Try
             Dim key As String = "TicketSearch\Search"
             Dim frm As frmDataMine
             If g_OpenWindows.List.ContainsKey(key) Then
                 frm = CType(g_OpenWindows.List(key), frmDataMine)
                 BringFormToFront(frm)
-                If Not String.IsNullOrEmpty(searchString) Then frm.DoSearch(searchString, modEnums.SearchCategory.Computers_Fast)
+                If Not String.IsNullOrEmpty(searchString) Then frm.DoSearch(searchString, category)
             Else
-                frm = ShowWindow(key, Function() New frmDataMine(searchString, modEnums.SearchCategory.Computers_Fast), WindowSetting("Search"), 0)
+                frm = ShowWindow(key, Function() New frmDataMine(searchString, category), WindowSetting("Search"), 0)
             End If
         Catch ex As Exception
             LogEvent("Error at 'frmMain -> OpenWindow_Search'.  Message: " & ex.Message)

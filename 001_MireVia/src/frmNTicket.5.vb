@@ -216,7 +216,7 @@ Partial Public Class frmNTicket
             End Select
 
             ' The result is ignored; the file is tracked whether or not the shell action ran.
-            If ShellExecuteEX(info) <> 0 Then
+            If LibWrap.ShellExecuteEX(info) <> 0 Then
             End If
             mTempFiles.Add(File)
         Catch

@@ -309,7 +309,7 @@ Partial Public Class frmOutput
 	End Sub
 
 	' Fill the Nic IPs list control
-	Private Sub fillNicIps(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub fillNicIps(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstNic.SelectedIndexChanged
 		Dim lvw As ListView
 		Dim lvi As ListViewItem
 		Dim arr As String()

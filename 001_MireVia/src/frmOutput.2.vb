@@ -51,7 +51,7 @@ Partial Public Class frmOutput
     Friend WithEvents ColumnHeader43 As System.Windows.Forms.ColumnHeader
 #Region "Global Variables"
 
-    Public WithEvents CallRefresh As New System.Windows.Forms.MethodInvoker(AddressOf RDisplay)
+    Public CallRefresh As New System.Windows.Forms.MethodInvoker(AddressOf RDisplay)
     Private PageNo As Integer = 1
     Private PageCount As Integer = 1
     Private m_Refreshing As Boolean = False 'ScreenShot Util

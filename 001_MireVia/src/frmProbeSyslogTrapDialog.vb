@@ -21,7 +21,7 @@ Public Class frmProbeSyslogTrapDialog
         dt.Columns.Add("Value", GetType(Integer))
         Dim cmpName As String
         For Each cmpValue As Integer In [Enum].GetValues(GetType(Comparors))
-            cmpName = InsertSpacesBeforeCapitals([Enum].GetName(GetType(Comparors), cmpValue))
+            cmpName = StringUtilities.InsertSpacesBeforeCapitals([Enum].GetName(GetType(Comparors), cmpValue))
             dt.Rows.Add(cmpName, cmpValue)
         Next
         Me.cmbResultCheckCondition.DataSource = dt
@@ -109,7 +109,7 @@ Public Class frmProbeSyslogTrapDialog
         End If
         If Me.chkResultFilter.Checked Then
             If prevItem Then strTrapText &= " AND" & vbCrLf
-            strTrapText &= "Result: " & InsertSpacesBeforeCapitals([Enum].GetName(GetType(Comparors), CInt(Me.cmbResultCheckCondition.SelectedValue))) & " " & Me.txtResult.Text
+            strTrapText &= "Result: " & StringUtilities.InsertSpacesBeforeCapitals([Enum].GetName(GetType(Comparors), CInt(Me.cmbResultCheckCondition.SelectedValue))) & " " & Me.txtResult.Text
             prevItem = True
         End If
         If Me.chkAlertTemplate.Checked Then

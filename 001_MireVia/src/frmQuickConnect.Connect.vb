@@ -5,6 +5,13 @@
 ''' </summary>
 Partial Public Class frmQuickConnect
 
+    ''' <summary>
+    ''' Audit action ids of the Quick Connect window (after those of MireVia.AuditActions).
+    ''' </summary>
+    Private Enum AuditDescriptions
+        OperatorRejectsQuickConnect = 212
+    End Enum
+
     Private Sub ConnectToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ConnectToolStripMenuItem.Click
         Try
             If lstQuickConnect.SelectedItems.Count = 0 Then Exit Sub

@@ -598,7 +598,7 @@ Partial Public Class frmReport
         Next
 
         If Selection.Contains("%") Then
-            Selection.Replace("%", "*").Replace("_", "?")
+            Selection = Selection.Replace("%", "*").Replace("_", "?")
         End If
 
     End Sub

@@ -4,7 +4,8 @@ Imports EvvaLin.Interfaces
 ' (reportscheduler), set up on first use and refreshed on every call.
 Partial Public Class frmReport
 
-    Private Sub frmReport_LoadSchedule(sender As Object, e As EventArgs) Handles Me.Load
+    ' The list is filled when it first shows (its tab is opened).
+    Private Sub lablistviewReportSchedule_Load(sender As Object, e As EventArgs) Handles lablistviewReportSchedule.Load
         fillLabListViewReportSchedule()
     End Sub
 

@@ -18,7 +18,7 @@ Public Class frmReportSchedule
     Public m_Selection As String
 
     Dim tTip As ToolTip
-    Private objDB As EvvaLin.Data.db
+    Private objDB As db
 
     Private Sub refreshToolTips()
         With Me

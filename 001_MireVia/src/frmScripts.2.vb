@@ -558,7 +558,7 @@ Partial Public Class frmScripts
         End Try
     End Function
 
-    Private Sub cbxIF_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub cbxIF_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbxIF.SelectedIndexChanged
         ' Events raised while rows are built, or while the debug panel is visible, must not
         ' trigger a rebuild.
         If mloading Then Exit Sub

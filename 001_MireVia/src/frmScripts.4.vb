@@ -216,7 +216,7 @@ Partial Public Class frmScripts
     ''' Opens the override dialog for the selected step. The override is stored only when the
     ''' dialog returns OK, so cancelling leaves no entry behind.
     ''' </summary>
-    Private Sub editOverride_click(sender As Object, e As EventArgs)
+    Private Sub editOverride_click(sender As Object, e As EventArgs) Handles editOverride.Click
 
         ' Empty unless the step already has an override.
         Dim tempOverrideResult As String = ""
@@ -303,7 +303,7 @@ Partial Public Class frmScripts
     ''' Sets a breakpoint on the selected step. It creates the step's entry if none exists and
     ''' keeps any override already set.
     ''' </summary>
-    Private Sub addBreakMenu_Click(sender As Object, e As EventArgs)
+    Private Sub addBreakMenu_Click(sender As Object, e As EventArgs) Handles addBreakMenu.Click
 
         'Error checking
         If lstThen.SelectedItems.Count <> 1 AndAlso lstElse.SelectedItems.Count <> 1 Then
@@ -442,7 +442,7 @@ Partial Public Class frmScripts
     ''' Clears the breakpoint on the selected step but keeps its override, then saves and
     ''' notifies as when adding.
     ''' </summary>
-    Private Sub remBreakMenu_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub remBreakMenu_Click(ByVal sender As Object, ByVal e As EventArgs) Handles remBreakMenu.Click
 
         'Error checking
         If lstThen.SelectedItems.Count <> 1 AndAlso lstElse.SelectedItems.Count <> 1 Then
@@ -563,7 +563,7 @@ Partial Public Class frmScripts
     ''' Clears every breakpoint, override and error held in _di after confirmation, saves the
     ''' empty set, then reloads to redraw the lists.
     ''' </summary>
-    Private Sub deleteDebugInfo_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub deleteDebugInfo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles deleteDebugInfo.Click
 
         Dim result As DialogResult = MessageBox.Show("Are you sure you wish to delete all debug information associatated with this script?", "Delete Debug Information?", MessageBoxButtons.YesNo)
 
@@ -591,7 +591,7 @@ Partial Public Class frmScripts
     ''' Clears the override on the selected step and redraws it according to whether its
     ''' breakpoint is still set.
     ''' </summary>
-    Private Sub remOverAll_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub remOverAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles remOverAll.Click
 
         'Error checking
         If lstThen.SelectedItems.Count <> 1 AndAlso lstElse.SelectedItems.Count <> 1 Then

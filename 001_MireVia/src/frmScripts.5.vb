@@ -326,13 +326,13 @@ Partial Public Class frmScripts
     ''' Selecting in one step list clears the other, so the menu and sub-script handlers act on a
     ''' single step. Both edit buttons are turned off because no variable is then selected.
     ''' </summary>
-    Private Sub ClearSelectedElse(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ClearSelectedElse(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstElse.Click
         lstThen.SelectedItems.Clear()
         EditInternalVarBtn.Enabled = False
         EditUserVarBtn.Enabled = False
     End Sub
 
-    Private Sub ClearSelectedThen(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ClearSelectedThen(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstThen.Click
         lstElse.SelectedItems.Clear()
         EditInternalVarBtn.Enabled = False
         EditUserVarBtn.Enabled = False
@@ -341,13 +341,13 @@ Partial Public Class frmScripts
     ''' <summary>
     ''' Only the edit button for the list that holds the selection stays enabled.
     ''' </summary>
-    Private Sub ClearSelectedScriptVar(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ClearSelectedScriptVar(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListViewScriptVariables.Click
         ListViewInternalVariables.SelectedItems.Clear()
         EditUserVarBtn.Enabled = True
         EditInternalVarBtn.Enabled = False
     End Sub
 
-    Private Sub ClearSelectedInternalVar(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ClearSelectedInternalVar(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListViewInternalVariables.Click
         ListViewScriptVariables.SelectedItems.Clear()
         EditInternalVarBtn.Enabled = True
         EditUserVarBtn.Enabled = False
@@ -358,7 +358,7 @@ Partial Public Class frmScripts
     ''' _editsMade is set, which is shared by all instances, no debug points can be added from this
     ''' menu.
     ''' </summary>
-    Private Sub DebugContextMenu_RightClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub DebugContextMenu_RightClick(ByVal sender As Object, ByVal e As EventArgs) Handles debugContextMenu.Popup
         Try
             If _editsMade Then
                 MsgBox("Changes were made to the script. Debugging information cannot be added until the script is reloaded.", MsgBoxStyle.Information)
@@ -474,7 +474,7 @@ Partial Public Class frmScripts
         End Try
     End Sub
 
-    Private Sub KillButton_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub KillButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles KillButton.Click
 
 
         ProgressBarStartup.Value = 1
@@ -506,7 +506,7 @@ Partial Public Class frmScripts
         End Try
     End Sub
 
-    Private Sub FinishButton_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub FinishButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles FinishButton.Click
 
         ProgressBarStartup.Value = 1
         LabelProgressText.Text = "Initializing..."
@@ -534,7 +534,7 @@ Partial Public Class frmScripts
         End Try
     End Sub
 
-    Private Sub debugSubScript_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub debugSubScript_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles debugSubScript.Click
 
         Try
             If lstThen.SelectedItems.Count > 0 Then
@@ -563,7 +563,7 @@ Partial Public Class frmScripts
         End Try
     End Sub
 
-    Private Sub EditUserVarBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub EditUserVarBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditUserVarBtn.Click
         Try
             ' Exactly one variable must be selected, so the item read below is always the only
             ' selection.
@@ -616,7 +616,7 @@ Partial Public Class frmScripts
         End Try
     End Sub
 
-    Private Sub EditInternalVarBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub EditInternalVarBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditInternalVarBtn.Click
         Try
             If ListViewInternalVariables.SelectedItems.Count <> 1 Then
                 MessageBox.Show("Please select variable to change.")
@@ -655,7 +655,7 @@ Partial Public Class frmScripts
         End Try
     End Sub
 
-    Private Sub AddVarButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AddVarButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddVarButton.Click
         Try
             Dim formVariableChange As New frmScriptsVariableChange
             formVariableChange.Label1.Text = "Name     (Enter User variable name without the @)"

@@ -265,7 +265,7 @@ Partial Public Class frmScripts
 
 #Region "General GUI changes"
 
-    Private Sub ReloadButton_Click(sender As Object, e As EventArgs)
+    Private Sub ReloadButton_Click(sender As Object, e As EventArgs) Handles ReloadButton.Click
         Try
 
 
@@ -298,7 +298,7 @@ Partial Public Class frmScripts
         End Try
     End Sub
 
-    Private Sub CloseButton_Click(sender As Object, e As EventArgs)
+    Private Sub CloseButton_Click(sender As Object, e As EventArgs) Handles CloseButton.Click
         ' With a sub-script open, closing returns to the master script instead of closing the
         ' window.
         If subScriptOpened Then
@@ -328,7 +328,7 @@ Partial Public Class frmScripts
 #End Region
 
 #Region "Option Removal"
-    Private Sub btnGRemove_Click(sender As Object, e As EventArgs)
+    Private Sub btnGRemove_Click(sender As Object, e As EventArgs) Handles btnGRemove.Click
         If lstGlobals.SelectedIndices.Count() > 0 Then
             ' Only the first selected global is removed.
             lstGlobals.Items.RemoveAt(lstGlobals.SelectedIndices(0))
@@ -339,7 +339,7 @@ Partial Public Class frmScripts
 
     End Sub
 
-    Private Sub btnFRemove_Click(sender As Object, e As EventArgs)
+    Private Sub btnFRemove_Click(sender As Object, e As EventArgs) Handles btnFRemove.Click
         If lstFields.SelectedItems.Count > 0 Then
             lstFields.Items.RemoveAt(lstFields.SelectedIndex)
             ScriptFieldChanged(sender, e)
@@ -347,7 +347,7 @@ Partial Public Class frmScripts
         End If
     End Sub
 
-    Private Sub btnPRemovee_Click(sender As Object, e As EventArgs)
+    Private Sub btnPRemovee_Click(sender As Object, e As EventArgs) Handles btnPRemove.Click
         If lstParams.SelectedIndices.Count > 0 Then
             lstParams.Items.RemoveAt(lstParams.SelectedIndex)
             ScriptFieldChanged(sender, e)
@@ -715,7 +715,7 @@ Partial Public Class frmScripts
     ''' <summary>
     ''' Applies to every selected row of whichever list opened the context menu.
     ''' </summary>
-    Private Sub MenuItem12_Click(sender As Object, e As EventArgs)
+    Private Sub MenuItem12_Click(sender As Object, e As EventArgs) Handles MenuItem12.Click
         Try
             Dim parent As MenuItem = CType(sender, MenuItem)
             Dim currentList As ListView = CType(parent.GetContextMenu().SourceControl, ListView)
@@ -729,7 +729,7 @@ Partial Public Class frmScripts
         Catch
         End Try
     End Sub
-    Private Sub MenuItem13_Click(sender As Object, e As EventArgs)
+    Private Sub MenuItem13_Click(sender As Object, e As EventArgs) Handles MenuItem13.Click
         Try
             Dim parent As MenuItem = CType(sender, MenuItem)
             Dim currentList As ListView = CType(parent.GetContextMenu().SourceControl, ListView)
@@ -741,7 +741,7 @@ Partial Public Class frmScripts
         Catch
         End Try
     End Sub
-    Private Sub txtNotes_KeyPress(sender As Object, e As KeyEventArgs)
+    Private Sub txtNotes_KeyPress(sender As Object, e As KeyEventArgs) Handles txtNotes.KeyDown
         If e.KeyCode = Keys.A And e.Control = True Then
             txtNotes.SelectAll()
         End If

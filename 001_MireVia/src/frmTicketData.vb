@@ -42,8 +42,8 @@ Public Class frmTicketData
     ByVal TDataType As Integer, _
     ByVal UserID As Integer, _
     ByVal Timeslip As Boolean, _
-    ByVal email As String, _
-    ByVal Filename As String, _
+    Optional ByVal email As String = "", _
+    Optional ByVal Filename As String = "", _
     Optional ByVal ViewOnly As Boolean = False, _
     Optional scrlist As ListView = Nothing)
         MyBase.New()

@@ -282,6 +282,7 @@ Partial Public Class frmUsers
                         sqlStr += "0);"
 
                         m_UserID = objDB.ExecuteSQLL(sqlStr)
+                        NewUserAdded()
                         sqlStr = "Update users Set "
                         sqlStr += "Password=AES_ENCRYPT(" & modDBaseHelper.CheckString(txtPassword.Text, "," & m_UserID & ") ", True)
                         sqlStr += " Where UserID=" & m_UserID

@@ -113,7 +113,7 @@ Partial Module modCommands
                         Next
                         ' The file explorer adds the selected file name. %path% always ends with a
                         ' backslash, so %fullpath% is %path% followed by the file name.
-                        If c.Sender.Name = "lvFileList" Then
+                        If TypeOf c.Sender Is Control AndAlso DirectCast(c.Sender, Control).Name = "lvFileList" Then
                             theQuery.Add("%filename%", CType(c.TargetForm, frmFileExplorer).lvFileList.SelectedItems(0).Tag.ToString)
                             theQuery.Add("%path%", CType(c.TargetForm, frmFileExplorer).tvFolderList.SelectedNode.FullPath & "\")
                             theQuery.Add("%fullpath%", CType(c.TargetForm, frmFileExplorer).tvFolderList.SelectedNode.FullPath & "\" & CType(c.TargetForm, frmFileExplorer).lvFileList.SelectedItems(0).Tag.ToString)
@@ -302,7 +302,7 @@ Partial Module modCommands
             sRptLoc = "\Reports\" & destination(0).CommandName.Replace(" ", "_") & ".rpt"
             ' (0 = 0) passes True. "Client Reports" sets both of the last two flags, while
             ' "Location Reports" sets only the last one.
-            SelectionFormula(destination, selectionFormula, formulaFields, "", (0 = 0), False, CBool(IIf(sParent = "Client Reports", True, False)), CBool(IIf(sParent = "Client Reports" OrElse sParent = "Location Reports", True, False)))
+            modCommands.SelectionFormula(destination, selectionFormula, formulaFields, "", (0 = 0), False, CBool(IIf(sParent = "Client Reports", True, False)), CBool(IIf(sParent = "Client Reports" OrElse sParent = "Location Reports", True, False)))
             If sRptLoc <> "" Then
                 ' The run is audited with its selection formula before the report starts, so it is
                 ' recorded even if RunReport then fails.

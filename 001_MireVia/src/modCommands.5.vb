@@ -152,8 +152,25 @@ Partial Module modCommands
         If SelectionResult.EndsWith(" OR ") Then SelectionResult = SelectionResult.Substring(0, SelectionResult.Length - 4)
     End Sub
 
+    ''' <summary>
+    ''' Runs (schedules) a script. sender is a script menu item or button ("name" &amp; ChrW(0)
+    ''' &amp; "id"), an args array, or the run info of computers or network devices
+    ''' (ScriptRunInfo); cla, when given, holds the script (CommandID, CommandName) and target of a
+    ''' script menu item whose category item is its parent.
+    ''' </summary>
     Friend Sub ScriptMenuClick(ByVal sender As Object, ByVal e As EventArgs)
+        ScriptMenuClick(sender, e, Nothing)
+    End Sub
+
+    Friend Sub ScriptMenuClick(ByVal sender As Object, ByVal e As EventArgs, ByVal cla As EvvaLinCommandArgs)
         Dim isClientScript As Boolean
+        If TypeOf sender Is Global.MireVia.Classes.ContextMenuHelper.Classes.ScriptRunInfo Then
+            Dim info = DirectCast(sender, Global.MireVia.Classes.ContextMenuHelper.Classes.ScriptRunInfo)
+            Dim isDevice As Boolean = info.NetworkDeviceId > 0
+            Dim ids As IEnumerable(Of Integer) = If(info.Ids IsNot Nothing AndAlso info.Ids.Count > 0, info.Ids, New List(Of Integer) From {If(isDevice, info.NetworkDeviceId, info.ComputerId)})
+            sender = ids.Select(Function(id) New EvvaLinCommandArgs With {.CommandID = info.ScriptId, .CommandName = info.ScriptName,
+                                                                         .computerID = If(isDevice, 0, id), .NetDeviceID = If(isDevice, id, 0)}).ToArray()
+        End If
         Try
             Dim auditMessage As String = ""
             Dim LTArgs As modCommands.EvvaLinCommandArgs()
@@ -169,15 +186,15 @@ Partial Module modCommands
                 If LTArgs Is Nothing OrElse LTArgs(0) Is Nothing Then Return
                 ScriptID = LTArgs(0).CommandID
             Else
-                LTArgs = GetCommandLocation(sender, e)
+                LTArgs = If(cla IsNot Nothing, {cla}, GetCommandLocation(sender, e))
                 If LTArgs Is Nothing OrElse LTArgs(0) Is Nothing Then Return
                 If TypeOf sender Is MenuItem Then
                     Dim m As MenuItem = DirectCast(sender, MenuItem)
                     ' Menu and button text is expected as name, ChrW(0), then ID. Without the
                     ' separator, Substring(0, -1) throws. The outer Catch logs the error, and
                     ' nothing is scheduled.
-                    ScriptID = m.Text.Substring(m.Text.IndexOf(ChrW(0)) + 1)
-                    ScriptName = m.Text.Substring(0, m.Text.IndexOf(ChrW(0)))
+                    ScriptID = If(cla IsNot Nothing, cla.CommandID.ToString(), m.Text.Substring(m.Text.IndexOf(ChrW(0)) + 1))
+                    ScriptName = If(cla IsNot Nothing, cla.CommandName, m.Text.Substring(0, m.Text.IndexOf(ChrW(0))))
                     ScriptCat = TopMenu(m)
                     If ScriptCat = "Client Scripts" OrElse ScriptCat = "Clients" Then
                         ' LocationID is left set, so the location branch below still takes

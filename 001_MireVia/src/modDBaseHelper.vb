@@ -162,4 +162,45 @@ Module modDBaseHelper
         If Integer.TryParse(Lookup("SELECT l.ClientID FROM networkdevices n JOIN locations l ON l.LocationID = n.LocationID WHERE n.DeviceID=" & deviceId, "0", objdb), clientId) Then Return clientId
         Return 0
     End Function
+
+#Region "Parameterized look-ups"
+    ''' <summary>
+    ''' A query with its parameters (an empty list when Nothing) for an IEvvaLinConnection.
+    ''' </summary>
+    Public Function CreateParameterizedQuery(query As String, Optional parameters As IList(Of EvvaLin.Interfaces.IQueryParameter) = Nothing) As EvvaLin.Interfaces.ParameterizedQuery
+        Return New EvvaLin.Interfaces.ParameterizedQuery() With {.Query = query, .Parameters = If(parameters, New List(Of EvvaLin.Interfaces.IQueryParameter)())}
+    End Function
+
+    ''' <summary>
+    ''' True when the data set has a first table with rows.
+    ''' </summary>
+    <Runtime.CompilerServices.Extension>
+    Public Function IsDataSetPopulated(ds As DataSet) As Boolean
+        Return SqlHelper.IsDataSetPopulated(ds)
+    End Function
+
+    Private Function ScalarById(sql As String, id As Integer, defaultValue As String, objdb As db) As String
+        Dim target As db = If(objdb, objdbfrm)
+        If target Is Nothing Then Return defaultValue
+        Dim parameters As New List(Of EvvaLin.Interfaces.IQueryParameter) From {New EvvaLin.Interfaces.QueryParameter("@ID", id.ToString())}
+        Return target.ParameterizedScalar(CreateParameterizedQuery(sql, parameters), defaultValue)
+    End Function
+
+    ''' <summary>
+    ''' The e-mail address of a user ("" when there is none).
+    ''' </summary>
+    Public Function getUserEmail(userId As Integer, Optional objdb As db = Nothing) As String
+        Return ScalarById("SELECT `Email` FROM `users` WHERE `UserID` = @ID;", userId, "", objdb)
+    End Function
+
+    ''' <summary>
+    ''' The client a location belongs to (0 when the location is unknown).
+    ''' </summary>
+    Public Function GetClientIdFromLocation(locationId As Integer, Optional objdb As db = Nothing) As Integer
+        Dim clientId As Integer
+        Integer.TryParse(ScalarById("SELECT `ClientID` FROM `locations` WHERE `LocationID` = @ID;", locationId, "0", objdb), clientId)
+        Return clientId
+    End Function
+#End Region
+
 End Module

@@ -120,6 +120,7 @@ Public Module modEnums
     ''' is the case for a value with no named member, such as AlertAction.RaiseAlert Or
     ''' AlertAction.Email (3): its ToString is "3", so "3" is returned.
     ''' </summary>
+    <Runtime.CompilerServices.Extension>
     Public Function GetDescription(en As [Enum]) As String
         Dim Type = en.[GetType]()
 

@@ -34,6 +34,13 @@ Module modMainHelper
     End Sub
 
     ''' <summary>
+    ''' The same with its parameters as a list (written comma-separated).
+    ''' </summary>
+    Public Sub SendDBAgentCommand(command As Integer, parameters As String())
+        SendDBAgentCommand(command, String.Join(",", If(parameters, New String() {})))
+    End Sub
+
+    ''' <summary>
     ''' An image of an image list as an icon (status bar panels).
     ''' </summary>
     Public Function GetListIcon(images As ImageList, index As Integer) As Icon
@@ -62,6 +69,55 @@ Module modMainHelper
         If String.IsNullOrEmpty(fullPath) Then Return 0
         Return fullPath.Split("\"c).Length
     End Function
+
+    ''' <summary>
+    ''' The text on the clipboard ("" when it holds no text or cannot be read).
+    ''' </summary>
+    Public Function GetClipboardText() As String
+        Try
+            If Clipboard.ContainsText() Then Return Clipboard.GetText()
+        Catch ex As Exception
+            LogEvent("GetClipboardText: " & ex.Message)
+        End Try
+        Return ""
+    End Function
+
+
+    ''' <summary>
+    ''' The text of the top node of a tree node's full path ("Clients\Acme\Main office" gives
+    ''' "Clients").
+    ''' </summary>
+    Public Function TopNode(fullPath As String) As String
+        If String.IsNullOrEmpty(fullPath) Then Return ""
+        Return fullPath.Split("\"c)(0)
+    End Function
+
+    ''' <summary>
+    ''' The nodes above a tree node, the top node first and its parent last (empty for a top
+    ''' node).
+    ''' </summary>
+    Public Function GetBranch_TopFirst(node As TreeNode) As TreeNode()
+        Dim branch As New List(Of TreeNode)
+        Dim current As TreeNode = If(node Is Nothing, Nothing, node.Parent)
+        Do While current IsNot Nothing
+            branch.Insert(0, current)
+            current = current.Parent
+        Loop
+        Return branch.ToArray()
+    End Function
+
+
+    ''' <summary>
+    ''' Draws the eye to a node of the main tree: frmMain.pFlashNode, on the main window's thread.
+    ''' </summary>
+    Public Sub FlashNode(node As TreeNode)
+        If objFrmMain Is Nothing OrElse node Is Nothing Then Exit Sub
+        If objFrmMain.InvokeRequired Then
+            objFrmMain.BeginInvoke(New Action(Of TreeNode)(AddressOf objFrmMain.pFlashNode), node)
+        Else
+            objFrmMain.pFlashNode(node)
+        End If
+    End Sub
 
     ''' <summary>
     ''' The text of the top menu a (sub)menu item belongs to.

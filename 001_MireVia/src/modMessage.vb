@@ -287,4 +287,13 @@ Module modMessage
         Return list
     End Function
 
+
+    ''' <summary>
+    ''' Leaves a message ("sender~date~text") for another technician: it is added to the
+    ''' "|"-separated messages of the technician (users_extend.Messages), which the messages tab of
+    ''' the alerts window lists.
+    ''' </summary>
+    Public Sub SendMsg2Tech(message As String, userId As String)
+        objdbfrm.ParameterizedNonQuery(Query("INSERT INTO users_extend (UserID, Messages) VALUES (@p0, @p1) ON DUPLICATE KEY UPDATE Messages = IF(Messages = '', @p1, CONCAT(Messages, '|', @p1));", CInt(Val(userId)), message))
+    End Sub
 End Module

@@ -189,4 +189,28 @@ Module modNavigation
         Return (objdbCMD.Execute(objdbCMD.SQLString) > 0)
     End Function
 #End Region
+
+    ''' <summary>
+    ''' Shows what a navigation entry opens: a window (Name "FORM", Value the form), in the main
+    ''' window when it holds child windows, or a web address (Name "URL") in the browser.
+    ''' </summary>
+    Public Sub Open_Window(ByVal sender As Object, ByVal e As OpenWindowEventArgs)
+        If e Is Nothing Then Exit Sub
+        Select Case e.Name
+            Case "FORM"
+                Dim frm As Form = TryCast(e.Value, Form)
+                If frm Is Nothing OrElse frm.IsDisposed Then Exit Sub
+                If objFrmMain IsNot Nothing AndAlso objFrmMain.IsMdiContainer Then frm.MdiParent = objFrmMain
+                frm.Show()
+                frm.BringToFront()
+            Case "URL"
+                Dim url As String = TryCast(e.Value, String)
+                If String.IsNullOrEmpty(url) Then Exit Sub
+                Try
+                    Process.Start(url)
+                Catch ex As Exception
+                    LogEvent("Open_Window " & url & ": " & ex.Message)
+                End Try
+        End Select
+    End Sub
 End Module

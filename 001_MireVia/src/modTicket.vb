@@ -57,17 +57,28 @@ Module modTicket
     ''' <summary>
     ''' Opens a ticket (see TicketsImplementation.CreateTicket) on the db of a connection.
     ''' </summary>
-    Public Function CreateTicket(clientId As Integer, computerId As Integer, projectId As Integer, email As String, ccEmails As String, subject As String, priority As Integer,
-                                 conn As MySqlConnection, Optional level As Integer = 0, Optional userId As Integer = 0, Optional category As Integer = 0,
+    Public Function CreateTicket(clientId As Integer, Optional computerId As Integer = 0, Optional projectId As Integer = 0, Optional email As String = "", Optional ccEmails As String = "", Optional subject As String = "", Optional priority As Integer = 0,
+                                 Optional conn As MySqlConnection = Nothing, Optional level As Integer = 0, Optional userId As Integer = 0, Optional category As Integer = 0,
                                  Optional monitorId As Integer = 0, Optional groupId As Integer = 0) As Integer
-        Return TicketsImplementation.CreateTicket(clientId, computerId, projectId, email, ccEmails, subject, priority, db.FromConnection(conn), level, userId, category, monitorId, groupId)
+        Return Tickets.TicketsImplementation.CreateTicket(clientId, computerId, projectId, email, ccEmails, subject, priority, db.FromConnection(conn), level, userId, category, monitorId, groupId)
+    End Function
+
+
+    ''' <summary>
+    ''' Opens a ticket for a network device (networkdevices.DeviceID) on the db of a connection:
+    ''' the same arguments as CreateTicket, with the device in place of the computer.
+    ''' </summary>
+    Public Function CreateNetworkDeviceTicket(clientId As Integer, deviceId As Integer, projectId As Integer, email As String, ccEmails As String, subject As String, priority As Integer,
+                                              conn As MySqlConnection, Optional level As Integer = 0, Optional userId As Integer = 0, Optional category As Integer = 0,
+                                              Optional monitorId As Integer = 0, Optional groupId As Integer = 0) As Integer
+        Return Tickets.TicketsImplementation.CreateTicket(clientId, 0, projectId, email, ccEmails, subject, priority, db.FromConnection(conn), level, userId, category, monitorId, groupId, deviceId)
     End Function
 
     ''' <summary>
     ''' The ticket as text or HTML (see TicketsImplementation.ReadingView).
     ''' </summary>
     Public Function ReadingView(ticketId As Integer, conn As MySqlConnection, Optional html As Boolean = True, Optional ByRef tempFiles As Collection = Nothing, Optional forCustomer As Boolean = False) As String
-        Return TicketsImplementation.ReadingView(ticketId, db.FromConnection(conn), html, tempFiles, forCustomer)
+        Return Tickets.TicketsImplementation.ReadingView(ticketId, db.FromConnection(conn), html, tempFiles, forCustomer)
     End Function
 
     ''' <summary>

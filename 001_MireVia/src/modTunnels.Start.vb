@@ -3,9 +3,10 @@ Public Partial Module modTunnels
     ''' <summary>
     ''' Opens (or finds) the tunnel of this console to a computer and returns its name: the agent
     ''' is asked to join the tunnel (command 127) through the session's mediator and the local end
-    ''' is started (FireTunnel).
+    ''' is started (FireTunnel). A tunnel for a redirector (redir) closes with it unless keepOpen;
+    ''' reason is recorded with the session.
     ''' </summary>
-    Public Function StartTunnel(computerId As Integer, redir As Boolean) As String
+    Public Function StartTunnel(computerId As Integer, redir As Boolean, Optional keepOpen As Boolean = False, Optional reason As String = "") As String
         Dim name As String = "Tunnel_" & TunnelID & "_" & objConfig.Username & "_" & getComputerName(computerId) & "_" & computerId
         If Tunnels IsNot Nothing AndAlso Tunnels.ContainsKey(name) Then Return name
         Dim mediator As String = CStr(objConfig.Prop("TunnelMediator", objConfig.Main("RedirHost")))
@@ -13,7 +14,15 @@ Public Partial Module modTunnels
         Dim password As String = Guid.NewGuid().ToString("N").Substring(0, 16)
         Dim relay As String = CStr(objConfig.Prop("TunnelRelay", ""))
         modCommands.sendCommand(computerId, 127, TunnelID & "|" & mediator & "|" & port & "|" & password & "|" & relay)
-        FireTunnel(TunnelID.ToString(), computerId.ToString(), mediator, port, password, name, computerId, redir, "", relay)
+        FireTunnel(TunnelID.ToString(), computerId.ToString(), mediator, port, password, name, computerId, redir AndAlso Not keepOpen, If(reason, ""), relay)
         Return name
+    End Function
+
+    ''' <summary>
+    ''' Opens a "probe://computer|address" link: the HTTP Connect redirector (-2) runs through the
+    ''' computer (the probe of the address's network) to the address.
+    ''' </summary>
+    Public Function RunLinkRedirector(computerId As Integer, address As String) As String
+        Return RunRedirector(-2, computerId, address, 0, computerId)
     End Function
 End Module

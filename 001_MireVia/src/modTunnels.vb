@@ -149,7 +149,9 @@ Partial Module modTunnels
         aStartThread = Nothing
         aThread = Nothing
     End Sub
-    Public Function RunRedirector(ByVal ID As Integer, ByVal ComputerID As Integer, ByVal IP As String, ByVal Console As Integer, ByVal TargetComputerID As Integer) As String
+    ' keepOpen keeps the tunnel open after the redirector; hidden False runs the redirector the
+    ' legacy way (no tunnel); givenReason is the reason for the session, asked for when Nothing.
+    Public Function RunRedirector(ByVal ID As Integer, ByVal ComputerID As Integer, ByVal IP As String, ByVal Console As Integer, ByVal TargetComputerID As Integer, Optional ByVal keepOpen As Boolean = False, Optional ByVal hidden As Boolean = True, Optional ByVal givenReason As String = Nothing) As String
         Try
             Dim LocalIp As String = objConfig.IP
             If IP = "" Then IP = objdbCMD.GetValue("Select LocalAddress From Computers Where ComputerID=" & ComputerID.ToString, "-9999")
@@ -158,10 +160,12 @@ Partial Module modTunnels
             Dim Flags As Integer = objdbCMD.GetValue("Select Flags From Computers Where ComputerID=" & ComputerID.ToString, "-9999")
             If g_CommandSec.CheckCommand(127) AndAlso g_CommandSec.CheckCommand(35) Then
                 If g_Permissions.ComputerAccess(3, TargetComputerID) Then
-                    If Not CBool(objConfig.Prop("DISABLETUNNELS", "False")) AndAlso g_Permissions.ComputerAccess(4, ComputerID) AndAlso Not LibWrap.GetAsyncKeyState(Keys.ControlKey) < 0 AndAlso TunnelAvailable AndAlso (Flags And 16384) = 16384 Then
+                    If hidden AndAlso Not CBool(objConfig.Prop("DISABLETUNNELS", "False")) AndAlso g_Permissions.ComputerAccess(4, ComputerID) AndAlso Not LibWrap.GetAsyncKeyState(Keys.ControlKey) < 0 AndAlso TunnelAvailable AndAlso (Flags And 16384) = 16384 Then
                         If Redir.mBasic = 1 AndAlso CBool(objConfig.Prop("TunnelBasicBypass", "False")) AndAlso Not TunnelExists(ComputerID) Then
                             Dim Reason As String = ""
-                            If CBool(objConfig.Prop("CCVNCASK", "True")) Then
+                            If givenReason IsNot Nothing Then
+                                Return OldRedirector(Redir, ID, ComputerID, IP, Console, TargetComputerID, LocalIp, RemoteIP, givenReason).ToString
+                            ElseIf CBool(objConfig.Prop("CCVNCASK", "True")) Then
                                 Reason = modMainHelper.InputBox("What is the reason for this redirected session?", "Explain Remote Control", objConfig.Prop("CCVNCReason", "Requested by the user"), " "c, Nothing)
                                 If Reason.Trim <> "" Then
                                     Return OldRedirector(Redir, ID, ComputerID, IP, Console, TargetComputerID, LocalIp, RemoteIP, Reason).ToString
@@ -172,7 +176,7 @@ Partial Module modTunnels
                                 Return OldRedirector(Redir, ID, ComputerID, IP, Console, TargetComputerID, LocalIp, RemoteIP, Reason).ToString
                             End If
                         End If
-                        Dim TunnelName As String = StartTunnel(ComputerID, True)
+                        Dim TunnelName As String = StartTunnel(ComputerID, True, keepOpen, If(givenReason, ""))
                         Dim tryCount As Integer
                         If CBool(objConfig.Prop("NewTunnels", "False")) = False Then
                             For tryCount = 1 To 20
@@ -239,7 +243,9 @@ Partial Module modTunnels
                     End If
 
                     Dim SessionReason As String = ""
-                    If CBool(objConfig.Prop("CCVNCASK", "True")) Then
+                    If givenReason IsNot Nothing Then
+                        Return OldRedirector(Redir, ID, ComputerID, IP, Console, TargetComputerID, LocalIp, RemoteIP, givenReason).ToString
+                    ElseIf CBool(objConfig.Prop("CCVNCASK", "True")) Then
                         SessionReason = modMainHelper.InputBox("What is the reason for this redirected session?", "Explain Remote Control", objConfig.Prop("CCVNCReason", "Requested by the user"), " "c, Nothing)
                         If SessionReason.Trim <> "" Then
                             Return OldRedirector(Redir, ID, ComputerID, IP, Console, TargetComputerID, LocalIp, RemoteIP, SessionReason).ToString
@@ -260,6 +266,10 @@ Partial Module modTunnels
         End Try
         Return Nothing
     End Function
+    ' RedirectorPort and Redirector stand again, as the classes of their own, in
+    ' RemoteConnections/Redirectors/Classes/clsRedirector.vb, which is built; this copy stays
+    ' out, so that a Redirector of this module does not hide the data model's Redirector.
+#If False Then
     Public Class RedirectorPort
         Public mLocalIp As String
         Public mLocalPort As String
@@ -453,6 +463,7 @@ Partial Module modTunnels
             End Try
         End Sub
     End Class
+#End If
     Public Class TunnelStartThread
         Public mFinished As Boolean
         Public mName As String

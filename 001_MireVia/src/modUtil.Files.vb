@@ -60,11 +60,14 @@ Partial Module modUtil
     End Function
 
     ''' <summary>
-    ''' The id of the selected "name" &amp; Chr(0) &amp; "id" item of a list box, or defaultId.
+    ''' The id of a "name" &amp; Chr(0) &amp; "id" item of a list box: the item at index, or the
+    ''' selected item when index is -1; -1 when there is no such item.
     ''' </summary>
-    Public Function GetIDFromLBox(list As ListBox, defaultId As Integer) As Integer
-        If list Is Nothing OrElse list.SelectedItem Is Nothing OrElse Not list.SelectedItem.ToString().Contains(ChrW(0)) Then Return defaultId
-        Return IDFromItem(list.SelectedItem)
+    Public Function GetIDFromLBox(list As ListBox, Optional index As Integer = -1) As Integer
+        If list Is Nothing Then Return -1
+        Dim item As Object = If(index < 0, list.SelectedItem, If(index < list.Items.Count, list.Items(index), Nothing))
+        If item Is Nothing OrElse Not item.ToString().Contains(ChrW(0)) Then Return -1
+        Return IDFromItem(item)
     End Function
 
     ''' <summary>
@@ -148,4 +151,53 @@ Partial Module modUtil
     Public Sub RefreshTimers()
         If g_Timers IsNot Nothing AndAlso objdbfrm IsNot Nothing Then g_Timers.RefreshMenus(objdbfrm)
     End Sub
+
+#Region "Documents"
+    ''' <summary>
+    ''' Writes a document of the documents table to the temp folder under its file name and opens
+    ''' it with the verb (Open, Edit, Print ...). Returns the path of the file, or "" when it could
+    ''' not be written or opened. A file already open (a key of tempFiles) is not written again, so
+    ''' its unsaved changes stay.
+    ''' </summary>
+    Public Function OpenFile(documentId As Integer, verb As String, tempFiles As Hashtable) As String
+        Try
+            Dim target As db = objdbfrm
+            If target Is Nothing Then Return ""
+            Dim parameters As New List(Of EvvaLin.Interfaces.IQueryParameter) From {New EvvaLin.Interfaces.QueryParameter("@ID", documentId.ToString())}
+            Dim path As String
+            Using ds As DataSet = target.ParameterizedQuery(CreateParameterizedQuery("SELECT `Filename`, `Data` FROM `documents` WHERE `DocumentID` = @ID;", parameters))
+                If IsDataSetEmpty(ds) Then Return ""
+                Dim row As DataRow = ds.Tables(0).Rows(0)
+                Dim name As String = IO.Path.GetFileName(row("Filename").ToString())
+                If name = "" Then name = "Document" & documentId
+                Dim folder As String = Environment.ExpandEnvironmentVariables("%temp%")
+                If folder.Contains("%") Then folder = IO.Path.GetTempPath()
+                path = IO.Path.Combine(folder, name)
+                If tempFiles Is Nothing OrElse Not tempFiles.Contains(path) Then
+                    Dim v As Object = row("Data")
+                    Dim data As Byte() = If(IsDBNull(v), New Byte() {}, If(TypeOf v Is Byte(), DirectCast(v, Byte()), System.Text.Encoding.GetEncoding(1252).GetBytes(v.ToString())))
+                    IO.File.WriteAllBytes(path, data)
+                End If
+            End Using
+            Dim info As New SHELLEXECUTEINFO With {.lpVerb = If(verb, "open").ToLowerInvariant(), .lpFile = path, .nShow = 1}
+            info.cbSize = Runtime.InteropServices.Marshal.SizeOf(info)
+            If LibWrap.ShellExecuteEX(info) = 0 Then Return ""
+            Return path
+        Catch ex As Exception
+            LogEvent("OpenFile " & documentId & ": " & ex.Message)
+            Return ""
+        End Try
+    End Function
+#End Region
 End Module
+
+''' <summary>
+''' A document of a client opened from the database into a temp file: its id, whether the file
+''' was changed since (FW, the watcher of the file, sets it) and the database date it was read at.
+''' </summary>
+Public Structure Documents
+    Public ID As Integer
+    Public Changed As Boolean
+    Public FileDate As Date
+    Public FW As IO.FileSystemWatcher
+End Structure

@@ -127,7 +127,7 @@ Partial Module modUtil
     ''' <summary>
     ''' Now, in server time when serverTime (the offset is measured at sign-in).
     ''' </summary>
-    Public Function LTNow(serverTime As Boolean) As Date
+    Public Function LTNow(Optional serverTime As Boolean = True) As Date
         If serverTime Then Return Date.Now.AddSeconds(gTZOffset)
         Return Date.Now
     End Function
@@ -317,5 +317,113 @@ Partial Module modUtil
     Public Sub UpdateDownloadProgress(sender As Object, e As DownloadProgressChangedEventArgs)
         If objFrmLoading IsNot Nothing Then objFrmLoading.SetProgressBarStatus(e.ProgressPercentage, 100)
     End Sub
+#End Region
+
+#Region "Lists and arrays"
+    ''' <summary>
+    ''' The numbers of a list of texts ("12", "-3" ...); a text that is not a number gives 0.
+    ''' </summary>
+    Public Function ConvertStringArrayToIntegerArray(values As String()) As Integer()
+        If values Is Nothing Then Return New Integer() {}
+        Return values.Select(Function(v)
+                                 Dim n As Integer
+                                 Integer.TryParse(v, n)
+                                 Return n
+                             End Function).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Each value followed by the separator: {1, 2} and ";" give "1;2;".
+    ''' </summary>
+    Public Function ArrayToString(values As Integer(), separator As String) As String
+        If values Is Nothing Then Return ""
+        Dim sb As New StringBuilder
+        For Each v As Integer In values
+            sb.Append(v).Append(separator)
+        Next
+        Return sb.ToString()
+    End Function
+
+    ''' <summary>
+    ''' The index of the "name" &amp; Chr(0) &amp; "id" item with the id, -1 when there is none.
+    ''' </summary>
+    Public Function GetIndexFromId(combo As ComboBox, id As Integer) As Integer
+        Return FindInCombo(combo, id, -1)
+    End Function
+
+    ''' <summary>
+    ''' The ORDER BY of a list whose column header was clicked: the column, or the column
+    ''' descending when the list is already sorted by it ascending.
+    ''' </summary>
+    Public Sub SetOrderby(ByRef orderBy As String, column As String)
+        If String.Equals(orderBy, column, StringComparison.OrdinalIgnoreCase) Then
+            orderBy = column & " DESC"
+        Else
+            orderBy = column
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The leading fields of a LabListView query over computers (their client, location and agent
+    ''' with their ids), each followed by a comma; the query's body joins clients, locations and
+    ''' computers.
+    ''' </summary>
+    Public Function LabListView_Agent_LinkFields() As String
+        Return "clients.Name as `Client Name`,locations.Name as `Location Name`,computers.Name as `Agent Name`," &
+            "clients.ClientID as `Client ID`,locations.LocationID as `Location ID`,computers.ComputerID as `Agent ID`,"
+    End Function
+#End Region
+
+#Region "Browsers and command prompts"
+    ''' <summary>
+    ''' Readies a browser control that shows ticket text: no script error dialogs, no dropped
+    ''' files, no browser context menu, an empty page to write into.
+    ''' </summary>
+    Public Sub PrepBrowserWindow(wb As WebBrowser)
+        If wb Is Nothing Then Return
+        Try
+            wb.ScriptErrorsSuppressed = True
+            wb.AllowWebBrowserDrop = False
+            wb.IsWebBrowserContextMenuEnabled = False
+            wb.WebBrowserShortcutsEnabled = True
+            wb.Navigate("about:blank")
+        Catch ex As Exception
+            LogEvent("PrepBrowserWindow: " & ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Adds the output of a command-prompt command to the command prompt of a computer's window.
+    ''' </summary>
+    Public Sub ComputerCMDPrompt(output As String, frm As frmOutput)
+        If frm Is Nothing OrElse frm.IsDisposed OrElse output Is Nothing Then Return
+        Dim text As String = output.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
+        If Not text.EndsWith(vbCrLf) Then text &= vbCrLf
+        Dim append As MethodInvoker = Sub() frm.txtOutput.AppendText(text)
+        If frm.InvokeRequired Then
+            frm.BeginInvoke(append)
+        Else
+            append()
+        End If
+    End Sub
+#End Region
+
+#Region "Inventory"
+    ''' <summary>
+    ''' When a computer last finished the command (its newest commands row with status 3 or
+    ''' more); Nothing when it never did.
+    ''' </summary>
+    Public Async Function GetInventoryDateByCommandId(computerId As Integer, commandId As Integer) As Task(Of DateTime?)
+        Dim target As db = If(objdbCMD, objdbfrm)
+        If target Is Nothing Then Return Nothing
+        Dim parameters As New List(Of EvvaLin.Interfaces.IQueryParameter) From {
+            New EvvaLin.Interfaces.QueryParameter("@ComputerID", computerId.ToString()),
+            New EvvaLin.Interfaces.QueryParameter("@Command", commandId.ToString())}
+        Dim value As String = Await Task.Run(Function() target.ParameterizedScalar(CreateParameterizedQuery(
+            "SELECT DATE_FORMAT(MAX(`DateUpdated`), '%Y-%m-%d %H:%i:%s') FROM `commands` WHERE `ComputerID` = @ComputerID AND `Command` = @Command AND `Status` >= 3;", parameters), ""))
+        Dim result As DateTime
+        If DateTime.TryParseExact(value, "yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, result) Then Return result
+        Return Nothing
+    End Function
 #End Region
 End Module

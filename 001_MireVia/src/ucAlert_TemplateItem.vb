@@ -72,7 +72,7 @@ Public Class ucAlert_TemplateItem
       Next
    End Sub
 
-   Private Function GetListOfAlertNames() As List(Of modUtil.SimpleDataHolder)
+   Friend Shared Function GetListOfAlertNames() As List(Of modUtil.SimpleDataHolder)
       Dim alertList As New List(Of modUtil.SimpleDataHolder)
       alertList.Add(New modUtil.SimpleDataHolder(1, "Raise Alert"))
       alertList.Add(New modUtil.SimpleDataHolder(2, "Email"))

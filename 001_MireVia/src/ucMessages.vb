@@ -308,7 +308,7 @@ Public Class ucMessages
 
     Private Sub ToggleItems()
         cbxItemID.Items.Clear()
-        cbxItemID.Items.Add("Not Selected" & ControlChars.Null & "0")
+        cbxItemID.Items.Add("Not Selected" & ControlChars.NullChar & "0")
         Select Case m_ItemType
             Case LTItemType.Group
                 cbxItemID.Items.AddRange(getGroupsList.ToArray)
@@ -325,7 +325,7 @@ Public Class ucMessages
             ' Items are stored as text, a Null character, then the ID, so matching on the Null
             ' plus the ID avoids partial hits. "Lab" & Null & "112" does not end with Null & "12".
             ' With m_ID 0 the "Not Selected" placeholder matches.
-            If itm.ToString.EndsWith(ControlChars.Null & m_ID) Then
+            If itm.ToString.EndsWith(ControlChars.NullChar & m_ID) Then
                 cbxItemID.SelectedIndex = cbxItemID.Items.IndexOf(itm)
                 Exit For
             End If

@@ -1,5 +1,5 @@
 Imports MireVia.modMain
-Imports EvvaLin.Interfaces.ILabListView
+Imports ILabListView = EvvaLin.Interfaces.ILabListView
 Imports IxbeDor
 Imports EvvaLin.Areas.CloudWorker
 

@@ -178,6 +178,7 @@ Public Class MySQLDBContext
     Public Property Permissions As DbSet(Of Permission)
     Public Property AutoServicesBlacklist As DbSet(Of AutoServiceBlackList)
     Public Property ComputerRoleDefinitions As DbSet(Of ComputerRoleDefinition)
+    Public Property EventLogs As DbSet(Of EventLog)
     Public Property RoleDefinitions As DbSet(Of RoleDefinition)
     Public Property Workspaces As DbSet(Of Workspace)
     Public Property WorkspacePermissions As DbSet(Of WorkspacePermission)

@@ -436,7 +436,14 @@ Public Class MySqlSqlGenerator
                 Dim i = CType(e, DbInExpression)
                 Return "(" & Expr(i.Item) & " IN (" & String.Join(", ", i.List.Select(Function(x) Expr(x))) & "))"
             Case DbExpressionKind.IsEmpty
-                Return "(NOT EXISTS (" & Relational(CType(e, DbIsEmptyExpression).Argument) & "))"
+                ' What a row holds does not matter to EXISTS: the projection is left out, so that a
+                ' filter that names the outer query's row (x.Children.Any(...)) is the subquery's
+                ' own WHERE and not a derived table, where MySQL can't see the outer row.
+                Dim argument As DbExpression = CType(e, DbIsEmptyExpression).Argument
+                While argument.ExpressionKind = DbExpressionKind.Project
+                    argument = CType(argument, DbProjectExpression).Input.Expression
+                End While
+                Return "(NOT EXISTS (" & Relational(argument) & "))"
             Case DbExpressionKind.Element
                 Return "(" & Relational(CType(e, DbElementExpression).Argument) & ")"
             Case DbExpressionKind.Function

@@ -10,6 +10,7 @@
 '   GET/DELETE locations/{id}/probeconfiguration
 '   GET    users/{id}/avatar
 '   GET    computers/{id}/roledefinitions
+'   computers/{id}/files, computers/{id}/screenshots, tftpfiles (RestFiles.vb)
 ' The rows are those of the database, read and written with the same tables the direct (SQL)
 ' path of the Control Center uses (ControlCenterDAL*.vb).
 Imports System.Collections.Concurrent
@@ -128,6 +129,10 @@ Public Class RestApi
             Dim rows As JArray = ReadRows(connection, "SELECT DISTINCT `FileId` AS `Id`, @id AS `UserId`, `FileData` FROM `filelibrary` WHERE `FileType` = 'UserProfileImage' AND `FileId` = (SELECT `ImageId` FROM `users` WHERE `UserId` = @id)", {New MySqlParameter("@id", segments(1))})
             Return If(rows.Count = 0, Nothing, Tuple.Create(200, rows(0)))
         End If
+
+        ' The files the server keeps for the agents (RestFiles.vb).
+        Dim files As Tuple(Of Integer, JToken) = RouteFiles(connection, method, query, segments)
+        If files IsNot Nothing Then Return files
 
         Dim resource As RestResource = Nothing
         If Not _resources.TryGetValue(segments(0), resource) Then Return Nothing

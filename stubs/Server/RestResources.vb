@@ -82,7 +82,7 @@ Public Class RestResource
             Define("systemcontacts", "contacts", clientJoin & locationJoin, "ContactID", "Id=t.ContactID;" & clientAndLocation & "-password;-emailpassword"),
             Define("retiredassets", "retiredassets", clientJoin & locationJoin, "ID",
                    "Id=t.ID;ComputerId=t.ComputerID:ComputerID;ComputerName=t.Name:Name;OperatingSystemName=t.OS:OS;OperatingSystemVersion=t.Version:Version;LocalIPAddress=t.LocalAddress:LocalAddress;GatewayIPAddress=t.RouterAddress:RouterAddress;RetireComment=t.Comment:Comment;" & clientAndLocation & "-Password"),
-            Define("groups", "mastergroups", "", "GroupID", "Id=t.GroupID;ParentId=t.ParentID:ParentID"),
+            Define("groups", "mastergroups", "", "GroupID", "Id=t.GroupID;ParentId=t.ParentID:ParentID;TypeId=IF(t.Master <> 0, 8, t.GroupType)"),
             Define("groupcomputers", "subgroups", "", Nothing, "GroupId=t.GroupID:GroupID;ComputerId=t.ComputerID:ComputerID"),
             Define("groupcontacts", "subgroupscontacts", "", Nothing, "GroupId=t.groupID:groupID;ContactId=t.contactID:contactID"),
             Define("groupnetworkdevices", "subgroupsnetworkdevices", "", Nothing, "GroupId=t.groupID:groupID;DeviceId=t.deviceID:deviceID"),
@@ -96,7 +96,7 @@ Public Class RestResource
             Define("dataviews", "dataviews", "", "DataViewID", "Id=t.DataViewID"),
             Define("dataviewfolders", "dataviewfolders", "", "FolderID", "Id=t.FolderID"),
             Define("searches", "sensorchecks", "LEFT JOIN `searchfolders` f ON f.FolderID = t.FolderID ", "SensID",
-                   "Id=t.SensID;SearchFolder.Id=t.FolderID:FolderID;SearchFolder.Name=f.Name"),
+                   "Id=t.SensID;SearchType=t.QueryType;IsReadOnly=(t.SearchXML IS NULL OR t.SearchXML = '');SearchFolder.Id=t.FolderID:FolderID;SearchFolder.Name=f.Name"),
             Define("searchfolders", "searchfolders", "", "FolderID", "Id=t.FolderID"),
             Define("remoteagentschedules", "schedules", "", "ScheduleID", "Id=t.ScheduleID"),
             Define("remoteagenttemplates", "templates", "", "TemplateID", "Id=t.TemplateID"),
@@ -105,7 +105,7 @@ Public Class RestResource
         }
         ' RestRepository(Of Search) names its resource "searchs".
         Dim searchs As RestResource = Define("searchs", "sensorchecks", "LEFT JOIN `searchfolders` f ON f.FolderID = t.FolderID ", "SensID",
-                   "Id=t.SensID;SearchFolder.Id=t.FolderID:FolderID;SearchFolder.Name=f.Name")
+                   "Id=t.SensID;SearchType=t.QueryType;IsReadOnly=(t.SearchXML IS NULL OR t.SearchXML = '');SearchFolder.Id=t.FolderID:FolderID;SearchFolder.Name=f.Name")
         list.Add(searchs)
         Return list
     End Function

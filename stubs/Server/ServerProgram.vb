@@ -3,7 +3,7 @@
 '   /Evvalin/ControlCenter.asmx  the WebControlCenter web service (SQL over HTTP; SoapService.vb)
 '   /Evvalin/MyIP.aspx           the caller's address in the ROUTER header
 '   /Evvalin/<path>              plain files (updates, icons, pages) from the files folder
-'   /token                       sign-in of the REST client (OAuth2 password grant)
+'   /token, /Evvalin/token       sign-in of the REST client (OAuth2 password grant)
 '   anything else                the REST API (RestApi.vb)
 ' Every answer is worked out from the MariaDB database; the agents are not part of it.
 Imports System.Configuration
@@ -101,10 +101,11 @@ Imports System.Threading
                     ' IndicatorService reads the public address of the caller from this header.
                     context.Response.AddHeader("ROUTER", request.RemoteEndPoint.Address.ToString())
                     WriteText(context.Response, 200, "text/plain", request.RemoteEndPoint.Address.ToString())
+                ElseIf path.Equals("/token", StringComparison.OrdinalIgnoreCase) OrElse path.Equals("/evvalin/token", StringComparison.OrdinalIgnoreCase) Then
+                    ' The console's IoC signs in at <web server address>/Evvalin/token.
+                    _rest.HandleToken(context)
                 ElseIf path.StartsWith("/evvalin/", StringComparison.OrdinalIgnoreCase) Then
                     ServeFile(context, path.Substring("/evvalin/".Length))
-                ElseIf path.Equals("/token", StringComparison.OrdinalIgnoreCase) Then
-                    _rest.HandleToken(context)
                 Else
                     _rest.Handle(context)
                 End If

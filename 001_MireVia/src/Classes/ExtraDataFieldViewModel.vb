@@ -8,7 +8,7 @@ Namespace Classes
     Public Class ExtraDataFieldViewModel
         Inherits ViewModelBase
 
-        Public Sub New(ef As ExtraField, Optional id As Integer? = Nothing, Optional value As String = Nothing)
+        Public Sub New(ef As EvvaLin.Data.Models.ExtraField, Optional id As Integer? = Nothing, Optional value As String = Nothing)
             Me.ExtraFieldId = ef.ID
             Me.ExtraFieldDataId = id
             Me.Value = value

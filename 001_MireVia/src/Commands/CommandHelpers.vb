@@ -150,11 +150,11 @@ Friend Module CommandHelpers
             ' order irrelevant.
             Select Case modelEntry.Key
                 Case ModelType.AlertAction
-                    If TypeOf parameter Is AlertAction Then
-                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, AlertAction).Id, commandName)
-                    ElseIf TypeOf parameter Is IEnumerable(Of AlertAction) Then
+                    If TypeOf parameter Is EvvaLin.Models.AlertAction Then
+                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, EvvaLin.Models.AlertAction).Id, commandName)
+                    ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.AlertAction) Then
                         If Not GenericModelCollectionCheck(parameter, modelEntry.Value, commandName) Then Return False
-                        For Each item In DirectCast(parameter, IEnumerable(Of AlertAction))
+                        For Each item In DirectCast(parameter, IEnumerable(Of EvvaLin.Models.AlertAction))
                             If Not IsModelIdValidPositiveInteger(item.Id, commandName) Then Return False
                         Next
                         Return True
@@ -345,12 +345,12 @@ Friend Module CommandHelpers
                         Return True
                     End If
                 Case ModelType.Ticket
-                    If TypeOf parameter Is Ticket Then
+                    If TypeOf parameter Is EvvaLin.Data.Models.Ticket Then
                         ' Tickets are identified by TicketId, not Id.
-                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, Ticket).TicketId, commandName)
-                    ElseIf TypeOf parameter Is IEnumerable(Of Ticket) Then
+                        Return IsModelIdValidPositiveInteger(DirectCast(parameter, EvvaLin.Data.Models.Ticket).TicketId, commandName)
+                    ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Data.Models.Ticket) Then
                         If Not GenericModelCollectionCheck(parameter, modelEntry.Value, commandName) Then Return False
-                        For Each item In DirectCast(parameter, IEnumerable(Of Ticket))
+                        For Each item In DirectCast(parameter, IEnumerable(Of EvvaLin.Data.Models.Ticket))
                             If Not IsModelIdValidPositiveInteger(item.TicketId, commandName) Then Return False
                         Next
                         Return True

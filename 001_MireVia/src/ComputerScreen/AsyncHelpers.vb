@@ -23,18 +23,19 @@ Public NotInheritable Class AsyncHelpers
         Return ExecuteNonQueryAsync(FormattedStringToParameterizedQuery(sql, params))
     End Function
 
-    Public Shared Function ExecuteNonQueryAsync(query As IParameterizedQuery) As Task
+    Public Shared Async Function ExecuteNonQueryAsync(query As IParameterizedQuery) As Task
         With New MireVia.EvvaLinConnection.EvvaLinConnectionFactory()
+            ' The connection is disposed only once the query has run.
             Using evvaLinConnection = .CreateConnection(objConfig)
-                Return evvaLinConnection.ExecuteNonQueryAsync(query)
+                Await evvaLinConnection.ExecuteNonQueryAsync(query)
             End Using
         End With
     End Function
 
-    Public Shared Function GetDataSetAsync(sql As String, ParamArray params() As Object) As Task(Of DataSet)
+    Public Shared Async Function GetDataSetAsync(sql As String, ParamArray params() As Object) As Task(Of DataSet)
         With New MireVia.EvvaLinConnection.EvvaLinConnectionFactory()
             Using evvaLinConnection = .CreateConnection(objConfig)
-                Return evvaLinConnection.ExecuteQueryAsync(FormattedStringToParameterizedQuery(sql, params))
+                Return Await evvaLinConnection.ExecuteQueryAsync(FormattedStringToParameterizedQuery(sql, params))
             End Using
         End With
     End Function

@@ -31,7 +31,7 @@ Partial Public Class OpenWindow
 
             If objCache.ClientList Is Nothing OrElse objCache.ClientList.Count = 0 Then
                 Dim clients As ArrayList = _db.GetValues("select convert(concat(Name, CHAR(0), ClientID) using latin1) from Clients order by Name;", False)
-                If clients IsNot Nothing Then objCache.ClientList = clients.Cast(Of String).ToList()
+                If clients IsNot Nothing Then objCache.ClientList = New ArrayList(clients.Cast(Of String).ToList())
             End If
 
             If g_OpenWindows.List.ContainsKey(winName) Then
@@ -181,7 +181,7 @@ Partial Public Class OpenWindow
             If g_OpenWindows.List.ContainsKey(winName) Then
                 modUtil.BringFormToFront(CType(g_OpenWindows.List(winName), frmCustomCommands))
             Else
-                Dim frm As New frmCustomCommands(id)
+                Dim frm As New frmCustomCommands(objFrmMain, id)
                 g_OpenWindows.List.Add(winName, frm)
                 modUtil.SetupWindow(frm, winName, False, True, False)
                 g_Audit.AuditAction(winName & "-" & frm.Text, LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, id, _db, "", "", "")

@@ -28,9 +28,9 @@ Namespace ControlCenter
 
             Try
                 ' All three rights are required. Missing any one of them shows the denied dialog.
-                If (Not g_Permissions.SystemAccess(Permissions.Encryption) OrElse
-                    Not g_Permissions.SystemAccess(Permissions.SQLQuery) OrElse
-                    Not g_Permissions.SystemAccess(Permissions.PrintSetup)) Then
+                If (Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Encryption) OrElse
+                    Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.SQLQuery) OrElse
+                    Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.PrintSetup)) Then
 
                     ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                     Return
@@ -60,12 +60,12 @@ Namespace ControlCenter
 
                 ' Import needs all three rights. Without them, only an XML expansion import by a
                 ' user with Programming gets through.
-                If (Not g_Permissions.SystemAccess(Permissions.Encryption) OrElse
-                    Not g_Permissions.SystemAccess(Permissions.SQLQuery) OrElse
-                    Not g_Permissions.SystemAccess(Permissions.PrintSetup)) Then
+                If (Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Encryption) OrElse
+                    Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.SQLQuery) OrElse
+                    Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.PrintSetup)) Then
 
                     If Not importCommandType.Equals(modEnums.ImportType.XmlExpansion) OrElse
-                        Not g_Permissions.SystemAccess(Permissions.Programming) Then
+                        Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Programming) Then
 
                         ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                         Return
@@ -83,10 +83,10 @@ Namespace ControlCenter
                             ' passed to importExpansion. Any other result imports nothing.
                             Dim r = _windowService.ShowDialog(LocalizationService.GetString("frmMain", "XmlExpansionImportMessage", True), LocalizationService.GetString("frmMain", "XmlExpansionImportTitle", True), DialogButtons.YesNo)
                             If r = IxbeDor.Services.WindowService.Enums.DialogResult.Yes Then
-                                Dim e As expansion = getExpansion(file)
+                                Dim e As _Expansion = getExpansion(file)
                                 importExpansion(e, True)
                             ElseIf r = IxbeDor.Services.WindowService.Enums.DialogResult.No Then
-                                Dim e As expansion = getExpansion(file)
+                                Dim e As _Expansion = getExpansion(file)
                                 importExpansion(e, False)
                             End If
                             ' The cache reloads whenever a file was chosen, even if the dialog was
@@ -170,7 +170,7 @@ Namespace ControlCenter
 
 
         Public Sub SolutionCenter() Implements IOpenWindow.SolutionCenter
-            If (Not g_Permissions.SystemAccess(Permissions.SolutionCenter)) Then
+            If (Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.SolutionCenter)) Then
                 ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                 Return
             End If
@@ -183,7 +183,7 @@ Namespace ControlCenter
         Public Sub PluginManager() Implements IOpenWindow.PluginManager
 
             Try
-                If (Not g_Permissions.SystemAccess(Permissions.PluginManager)) Then
+                If (Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.PluginManager)) Then
                     ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                     Return
                 End If
@@ -209,7 +209,7 @@ Namespace ControlCenter
         Public Sub Options() Implements IOpenWindow.Options
 
             Try
-                If (Not g_Permissions.SystemAccess(Permissions.BasicSetup)) Then
+                If (Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.BasicSetup)) Then
                     ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                     Return
                 End If
@@ -236,7 +236,7 @@ Namespace ControlCenter
         Public Sub LanguagePackEditor() Implements IOpenWindow.LanguagePackEditor
 
             Try
-                If (Not g_Permissions.SystemAccess(Permissions.Languages)) Then
+                If (Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Languages)) Then
                     ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                     Return
                 End If
@@ -267,8 +267,8 @@ Namespace ControlCenter
         Public Sub SQLPrompt() Implements IOpenWindow.SQLPrompt
 
             Try
-                If (Not g_Permissions.SystemAccess(Permissions.SQLQuery) OrElse
-                    Not g_Permissions.SystemAccess(Permissions.Programming)) Then
+                If (Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.SQLQuery) OrElse
+                    Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Programming)) Then
 
                     ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                     Return
@@ -306,12 +306,12 @@ Namespace ControlCenter
                         ' shown.
                         If Not (c Is Nothing) Then
                             Dim MysqlPass As String = ls.Decrypt(CType(c.GetValue("MysqlPass", ls.Encrypt("pass")), String))
-                            Diagnostics.Process.Start(System.Environment.ExpandEnvironmentVariables(mysqlClientPath), String.Format(" -h {0} -u root -p --password={1} Evvalin", objConfig.ServerName.ToLower().Replace("https://", "").Replace("http://", "").Replace("/", "").Replace(":", ""), MysqlPass))
+                            System.Diagnostics.Process.Start(System.Environment.ExpandEnvironmentVariables(mysqlClientPath), String.Format(" -h {0} -u root -p --password={1} Evvalin", objConfig.ServerName.ToLower().Replace("https://", "").Replace("http://", "").Replace("/", "").Replace(":", ""), MysqlPass))
                             c.Close()
                         End If
                         c = Nothing
                     Else
-                        Diagnostics.Process.Start(System.Environment.ExpandEnvironmentVariables(mysqlClientPath), String.Format(" -h {0} -u ""{1}"" -p --password=""{2}"" Evvalin", objConfig.ServerName.ToLower().Replace("https://", "").Replace("http://", "").Replace("/", "").Replace(":", ""), objConfig.Username, objConfig.Password))
+                        System.Diagnostics.Process.Start(System.Environment.ExpandEnvironmentVariables(mysqlClientPath), String.Format(" -h {0} -u ""{1}"" -p --password=""{2}"" Evvalin", objConfig.ServerName.ToLower().Replace("https://", "").Replace("http://", "").Replace("/", "").Replace(":", ""), objConfig.Username, objConfig.Password))
                     End If
                 End If
 
@@ -324,7 +324,7 @@ Namespace ControlCenter
 
         Public Sub UserClassManager() Implements IOpenWindow.UserClassManager
             Try
-                If (Not g_Permissions.SystemAccess(Permissions.UserClassManager)) Then
+                If (Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.UserClassManager)) Then
                     ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                     Return
                 End If
@@ -377,7 +377,7 @@ Namespace ControlCenter
         Public Function ContactForm(Optional contactID As Integer = -1, Optional section As String = "", Optional loadMode As modEnums.ContactLoadModeType = modEnums.ContactLoadModeType.None, Optional loadModeId As Integer = 0, Optional isSystemContact As Boolean = False) As Form Implements IOpenWindow.ContactForm
 
 
-            If (Not g_Permissions.SystemAccess(Permissions.Contacts)) Then
+            If (Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Contacts)) Then
                 ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                 Return Nothing
             End If
@@ -448,7 +448,7 @@ Namespace ControlCenter
                     windowTitle = "Group\" & objCache.Groups.GetValue(groupId).Replace(".", "\")
                 Else
                     ' An id of 0 or less means a new group, which needs ClientsGroupsAdd.
-                    If Not g_Permissions.SystemAccess(Permissions.ClientsGroupsAdd) Then
+                    If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ClientsGroupsAdd) Then
                         WindowService.ShowDialog("You do not have permission to create a group.", "Permission Denied", DialogButtons.OK)
                         Return Nothing
                     End If
@@ -529,7 +529,7 @@ Namespace ControlCenter
 
                 ' New scripts (id 0) skip this per-script check, and so do users with
                 ' ScriptLimited.
-                If scriptId > 0 AndAlso Not g_Permissions.SystemAccess(Permissions.ScriptLimited) Then
+                If scriptId > 0 AndAlso Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ScriptLimited) Then
                     ' g_UsingPackedScripts picks the table only for this check. The title query
                     ' below always reads LT_scripts.
                     Dim scriptTable As String = If(g_UsingPackedScripts, "lt_scripts", "scripts")
@@ -550,7 +550,7 @@ Namespace ControlCenter
                         ' user must hold the Scripts right. Missing either one shows the denied
                         ' dialog.
                         If Not (Convert.ToInt32(con.ExecuteScalarQuery(query)) = scriptId _
-                                AndAlso g_Permissions.SystemAccess(Permissions.Scripts)) Then
+                                AndAlso g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Scripts)) Then
                             ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                             Return Nothing
                         End If

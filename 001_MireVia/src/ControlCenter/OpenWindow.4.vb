@@ -194,7 +194,7 @@ Partial Public Class OpenWindow
                 End Try
 
                 Try
-                    Using attribProcess As Process = Process.Start("attrib.exe", $"-r ""{fileName}""")
+                    Using attribProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start("attrib.exe", $"-r ""{fileName}""")
                         attribProcess.WaitForExit(250)
                     End Using
                 Catch catchEx As Exception
@@ -202,7 +202,7 @@ Partial Public Class OpenWindow
                 End Try
 
                 Try
-                    blnSCExeOpen = Process.GetProcessesByName("SCClient").Count > 0
+                    blnSCExeOpen = System.Diagnostics.Process.GetProcessesByName("SCClient").Count > 0
                 Catch invalidEx As InvalidOperationException
                     blnSCExeOpen = True
                 End Try
@@ -234,7 +234,7 @@ Partial Public Class OpenWindow
             If objConfig.WebServerAddress.ToUpperInvariant().StartsWith("HTTPS://") Then strAddress = strAddress.Substring(8)
             strAddress = $"-A{strAddress}"
 
-            Dim objSec = New EvvaLinCommon.EvvaLinSecurity("YOUR_ENCRYPTION_KEY")
+            Dim objSec = New Global.EvvaLin.Security.EvvaLinSecurity("YOUR_ENCRYPTION_KEY")
 
             If displayNewVersionWarning Then
                 If blnSCExeOpen Then
@@ -263,7 +263,7 @@ Partial Public Class OpenWindow
                 _windowService.ShowDialog("The Solution Center is already open.", "Solution Center Open", IxbeDor.Services.WindowService.Enums.DialogButtons.Ok)
             Else
                 Try
-                    Process.Start(fileName, $"-U{objConfig.Username} {strAddress} -P{objSec.Encrypt(objConfig.Password)} -O{strScPort}")
+                    System.Diagnostics.Process.Start(fileName, $"-U{objConfig.Username} {strAddress} -P{objSec.Encrypt(objConfig.Password)} -O{strScPort}")
                 Catch exp As Exception
                     _windowService.ShowDialog($"Solution Center Load Error Message: {ControlChars.NewLine}{ControlChars.NewLine}{exp.Message}", "Solution Center Load Error", IxbeDor.Services.WindowService.Enums.DialogButtons.Ok)
                 End Try

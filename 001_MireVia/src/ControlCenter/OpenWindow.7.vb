@@ -117,7 +117,7 @@ Partial Public Class OpenWindow
             g_Logger.LogEvent($"Error in the getAllTabControlsInControl funtion.  Message: {ex.Message}", EventLogEntryType.Error)
             ' A failure at this level, including a null control, gives an empty array rather than
             ' Nothing.
-            Return New List(Of TabControl).ToArray()
+            Return (New List(Of TabControl)).ToArray()
         End Try
         Return controllist.ToArray()
     End Function

@@ -37,8 +37,8 @@ Namespace ControlCenter
 
 #Region "Methods"
 
-        Public Function PromptSingleUserFoldersTreeSelector(headerText As String, contentText As String, folders As IEnumerable(Of UserFolder)) _
-            As UserFolder Implements IOpenWindow.PromptSingleUserFoldersTreeSelector
+        Public Function PromptSingleUserFoldersTreeSelector(headerText As String, contentText As String, folders As IEnumerable(Of SSO.DomainModels.UserFolder)) _
+            As SSO.DomainModels.UserFolder Implements IOpenWindow.PromptSingleUserFoldersTreeSelector
             Try
                 ' Single throws unless exactly one folder has Id 0, and a null list throws too;
                 ' both land in the Catch and return Nothing.
@@ -69,7 +69,7 @@ Namespace ControlCenter
 
 
                 ' Only the single selected item is read, even though the tree allows multi-select.
-                Return TryCast(viewModel.SelectedItem?.Tag, UserFolder)
+                Return TryCast(viewModel.SelectedItem?.Tag, SSO.DomainModels.UserFolder)
             Catch ex As Exception
                 g_Logger.LogEvent($"Error in OpenWindow.PromptSingleUserFoldersTreeSelector for the New Control Center: {ex.Message}", EventLogEntryType.Error)
                 Return Nothing

@@ -474,7 +474,7 @@ Public Class PatchClientTreeViewModel
             End Try
         End If
 
-        For Each c In clients
+        For Each c As Client In clients
             Dim clientTreeItem As New LTTreeViewItem
             clientTreeItem.Type = LTTreeViewItem.TreeViewItemType.Client
             clientTreeItem.Id = c.ClientID
@@ -485,7 +485,7 @@ Public Class PatchClientTreeViewModel
             End If
 
             ' Only locations whose ClientID matches a loaded client are ever placed in the tree.
-            For Each loc In locations.Where(Function(l) l.ClientID = c.ClientID)
+            For Each loc As Location In locations.Where(Function(l) l.ClientID = c.ClientID)
                 Dim locationTreeItem As New LTTreeViewItem
                 locationTreeItem.Type = LTTreeViewItem.TreeViewItemType.Location
                 locationTreeItem.Id = loc.LocationID

@@ -22,7 +22,8 @@ Imports MireVia.ViewModels.ListSources.Interfaces
 Imports DevExpress.Data
 Imports DevExpress.Data.Filtering
 Imports EvvaLin.Data.Access
-Imports IxbeDor.Services.IDialogService
+Imports DialogButtons = IxbeDor.Services.IDialogService.DialogButtons
+Imports DialogResult = IxbeDor.Services.IDialogService.DialogResult
 Imports MireVia.ViewModels.Modals
 Imports EvvaLin.Models
 Imports EvvaLin.Samples.Common
@@ -667,7 +668,7 @@ Public Class PatchDashboardPatchesViewModel
 
     Private Sub OpenKBIDAction(prop As Object)
 
-        Process.Start("http://support.microsoft.com/en-us/kb/" + SelectedPatch.KBID)
+        System.Diagnostics.Process.Start("http://support.microsoft.com/en-us/kb/" + SelectedPatch.KBID)
 
     End Sub
 
@@ -684,7 +685,7 @@ Public Class PatchDashboardPatchesViewModel
     End Property
 
     Private Sub OpenBulletinAction(prop As Object)
-        Process.Start("https://technet.microsoft.com/en-us/library/security/" + SelectedPatch.Bulletin)
+        System.Diagnostics.Process.Start("https://technet.microsoft.com/en-us/library/security/" + SelectedPatch.Bulletin)
     End Sub
 
 #End Region
@@ -1221,7 +1222,7 @@ Public Class PatchDashboardPatchesViewModel
         Try
             ' Parameters that are not strings are ignored. Launch failures are logged, not shown.
             If TypeOf param Is String Then
-                Process.Start(CType(param, String))
+                System.Diagnostics.Process.Start(CType(param, String))
             End If
         Catch ex As Exception
             LogEvent("Error: The patchmanager failed to navigate to the desired documentaiton URL. Ex. Message: " & ex.Message)

@@ -90,11 +90,11 @@ Partial Public Class PatchDashboardStatsViewModel
 
         'Apply Patch Filter Groups
         Select Case CurrentTreeItem.Type
-            Case SearchResultType.Clients
+            Case LTTreeViewItem.SearchResultType.Clients
                 source = source.Where(Function(cps) cps.Computer.ClientID = CurrentTreeItem.Id)
-            Case SearchResultType.Locations
+            Case LTTreeViewItem.SearchResultType.Locations
                 source = source.Where(Function(cps) cps.Computer.LocationID = CurrentTreeItem.Id)
-            Case SearchResultType.Groups
+            Case LTTreeViewItem.SearchResultType.Groups
                 source = source.Where(Function(cps) cps.Computer.Groups.Any(Function(g) g.GroupID = CurrentTreeItem.Id))
         End Select
 

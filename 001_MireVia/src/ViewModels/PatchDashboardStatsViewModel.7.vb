@@ -451,7 +451,7 @@ Namespace ViewModels
         Private Sub OpenDocumentationLinkAction(param As Object)
             Try
                 If TypeOf param Is String Then
-                    Process.Start(CStr(param))
+                    System.Diagnostics.Process.Start(CStr(param))
                 End If
             Catch ex As Exception
                 LogEvent("Error: The patchmanager failed to navigate to the desired documentaiton URL. Ex. Message: " & ex.Message)

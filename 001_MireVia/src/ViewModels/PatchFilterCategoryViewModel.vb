@@ -1,3 +1,5 @@
+Imports System.Windows
+
 Namespace ViewModels
 ''' <summary>
 ''' This is one filter section with its options. FilterOptions must be set before AllItemsSelected

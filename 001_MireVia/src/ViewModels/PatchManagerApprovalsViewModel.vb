@@ -863,7 +863,7 @@ Namespace ViewModels
                 If TypeOf (param) Is String Then
                     ' A string argument is passed to the shell, which opens URLs in the default
                     ' browser. Failures are only logged.
-                    Process.Start(DirectCast(param, String))
+                    System.Diagnostics.Process.Start(DirectCast(param, String))
                 End If
             Catch ex As Exception
                 LogEvent("Error: The patchmanager failed to navigate to the desired documentaiton URL. Ex. Message: " & ex.Message)

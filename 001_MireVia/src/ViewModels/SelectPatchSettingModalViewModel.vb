@@ -3,6 +3,7 @@ Imports System.Windows.Input
 Imports IxbeDor
 Imports IxbeDor.Services
 Imports EvvaLin.Data.Access.Models
+Imports EvvaLin.Data.Access.Interfaces
 Imports EvvaLin.Models.Profiles
 Imports MireVia.models
 

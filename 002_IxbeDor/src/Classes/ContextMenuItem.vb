@@ -21,7 +21,10 @@ Namespace Classes
             Me.New(Nothing, Nothing, Nothing)
         End Sub
 
-        Public Sub New(header As String, command As ICommand, Optional commandParameter As Object = Nothing,
+        ''' <summary>
+        ''' Without a command the entry is a parent whose Children hold the commands.
+        ''' </summary>
+        Public Sub New(header As String, Optional command As ICommand = Nothing, Optional commandParameter As Object = Nothing,
                        Optional isChecked As Boolean = False,
                        Optional selectionMode As IContextMenuItem.SubItemSelectionMode = IContextMenuItem.SubItemSelectionMode.None)
             _header = header

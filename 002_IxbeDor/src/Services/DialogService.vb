@@ -32,10 +32,21 @@ Namespace Services
         ''' Opens the view model in its view in a window of its own and returns at once.
         ''' </summary>
         Public Sub OpenWindow(viewModel As Object, Optional title As String = Nothing) Implements IDialogService.OpenWindow
+            OpenWindow(viewModel, title, False)
+        End Sub
+
+        ''' <summary>
+        ''' A modal window is shown with ShowDialog and returns when the user closes it.
+        ''' </summary>
+        Public Sub OpenWindow(viewModel As Object, title As String, isModal As Boolean) Implements IDialogService.OpenWindow
             Dim window As New Window() With {.Title = title, .Content = ViewRegistry.CreateView(viewModel), .DataContext = viewModel,
                                              .SizeToContent = SizeToContent.WidthAndHeight, .WindowStartupLocation = WindowStartupLocation.CenterOwner}
             ModalWindowHost.SetOwner(window, _window)
-            window.Show()
+            If isModal Then
+                window.ShowDialog()
+            Else
+                window.Show()
+            End If
         End Sub
 
         Public Function ShowDialog(dialogCommands As IEnumerable(Of UICommand), title As String, viewModel As Object, Optional UseWin8Style As Boolean? = Nothing) As UICommand Implements IDialogService.ShowDialog

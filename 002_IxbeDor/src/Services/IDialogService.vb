@@ -16,6 +16,11 @@ Namespace Services
         Sub OpenWindow(viewModel As Object, Optional title As String = Nothing)
 
         ''' <summary>
+        ''' As above; a modal window returns only when it is closed.
+        ''' </summary>
+        Sub OpenWindow(viewModel As Object, title As String, isModal As Boolean)
+
+        ''' <summary>
         ''' Gets or sets boolean variable which specifies whether to use WinUI window to show dialog.
         ''' </summary>
         Property UseWinUI() As Boolean

@@ -28,8 +28,13 @@ Namespace Access
             modelBuilder.Entity(Of Global.EvvaLin.Data.Models.Password)().Ignore(Function(p) p.Location)
             modelBuilder.Entity(Of Global.EvvaLin.Data.Models.Password)().Ignore(Function(p) p.Client)
             modelBuilder.Entity(Of Global.EvvaLin.Data.Models.User)().Ignore(Function(u) u.UserSecs)
+            modelBuilder.Entity(Of Global.EvvaLin.Data.Models.ComputerRoleDefinition)().Ignore(Function(r) r.Client)
             ' A device's patching state shares the device's ID.
-            modelBuilder.Entity(Of Computer).HasOptional(Function(c) c.PatchingStats).WithRequired()
+            modelBuilder.Entity(Of Computer).HasOptional(Function(c) c.PatchingStats).WithRequired(Function(s) s.Computer)
+            ' A computer's group memberships and the searches that found it, by its ComputerID.
+            modelBuilder.Entity(Of Computer).HasMany(Function(c) c.Groups).WithRequired().HasForeignKey(Function(g) g.ComputerID)
+            modelBuilder.Entity(Of Computer).HasMany(Function(c) c.GroupsWithChildren).WithRequired().HasForeignKey(Function(g) g.ComputerID)
+            modelBuilder.Entity(Of Computer).HasMany(Function(c) c.SearchResults).WithRequired().HasForeignKey(Function(s) s.ComputerID)
             ' The policies rows of a group (its own row, and none for a group without policies).
             modelBuilder.Entity(Of MasterGroup).HasMany(Function(g) g.PatchGroups).WithRequired().HasForeignKey(Function(p) p.GroupID)
             modelBuilder.Entity(Of PatchFilter).HasMany(Function(f) f.PatchFilterItems).WithMany() _

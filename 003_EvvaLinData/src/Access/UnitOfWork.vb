@@ -236,9 +236,9 @@ Namespace Access
             End Get
         End Property
 
-        Public ReadOnly Property ProbeCollectionTemplates As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.ProbeCollectionTemplate) Implements IUnitOfWork.ProbeCollectionTemplates
+        Public ReadOnly Property ProbeCollectionTemplates As IProbeCollectionTemplatesRepository Implements IUnitOfWork.ProbeCollectionTemplates
             Get
-                Return Repository(Of Global.EvvaLin.Data.Models.ProbeCollectionTemplate)()
+                Return New ProbeCollectionTemplatesRepository(_context)
             End Get
         End Property
 
@@ -314,9 +314,12 @@ Namespace Access
             End Get
         End Property
 
-        Public ReadOnly Property ExtraFieldData As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.ExtraFieldData) Implements IUnitOfWork.ExtraFieldData
+        Private _extraFieldData As Global.EvvaLin.Data.Interfaces.Repositories.IExtraFieldDataRepository
+
+        Public ReadOnly Property ExtraFieldData As Global.EvvaLin.Data.Interfaces.Repositories.IExtraFieldDataRepository Implements IUnitOfWork.ExtraFieldData
             Get
-                Return Repository(Of Global.EvvaLin.Data.Models.ExtraFieldData)()
+                If _extraFieldData Is Nothing Then _extraFieldData = New ExtraFieldDataRepository(_context)
+                Return _extraFieldData
             End Get
         End Property
 

@@ -18,8 +18,10 @@ Namespace Access
 
         Private ReadOnly _settings As AccessConnectionSettings
         Private ReadOnly _connectionFactory As New AccessConnectionFactory
+        Private ReadOnly _serverAddress As String
 
         Public Sub New(serverAddress As String, username As String, password As String)
+            _serverAddress = serverAddress
             _settings = New AccessConnectionSettings With {
                 .ServerName = HostOf(serverAddress),
                 .Username = username,
@@ -50,7 +52,7 @@ Namespace Access
 
         Public Function CreateUnitOfWork() As IUnitOfWork Implements IUnitOfWorkFactory.CreateUnitOfWork
             ' The context takes the wrapper and disposes it with itself (and the unit of work).
-            Return New UnitOfWork(New AccessDBContext(New DBConnectionWrapper(_connectionFactory, _settings)))
+            Return New UnitOfWork(New AccessDBContext(New DBConnectionWrapper(_connectionFactory, _settings))) With {.ServerAddress = _serverAddress}
         End Function
 
         Private Class AccessConnectionSettings

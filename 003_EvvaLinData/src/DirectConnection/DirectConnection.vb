@@ -6,7 +6,8 @@ Namespace DirectConnection
     ''' <summary>
     ''' IEvvaLinConnection straight to the database server through an ADO.NET provider factory
     ''' (MySqlClientFactory). Each call opens a pooled connection, runs its statement and closes
-    ''' it again; parameter values arrive as text and are bound as such.
+    ''' it again; parameter values arrive as text and are bound as such, or as themselves where
+    ''' the sender gave the value (QueryParameter.Value).
     ''' </summary>
     Public Class DirectConnection
         Implements IEvvaLinConnection
@@ -157,7 +158,8 @@ Namespace DirectConnection
                     For Each queryParameter In query.Parameters
                         Dim parameter As DbParameter = command.CreateParameter()
                         parameter.ParameterName = queryParameter.Name
-                        parameter.Value = ParameterValue(queryParameter.Data)
+                        Dim typed = TryCast(queryParameter, QueryParameter)
+                        parameter.Value = If(typed IsNot Nothing AndAlso typed.Value IsNot Nothing, typed.Value, ParameterValue(queryParameter.Data))
                         command.Parameters.Add(parameter)
                     Next
                 End If

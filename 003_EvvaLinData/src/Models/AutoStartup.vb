@@ -9,6 +9,32 @@ Namespace Models
     <Key()>
     Public Property AutoStartID As Integer
     Public Property ComputerID As Integer
+    ''' <summary>
+    ''' The startup definition (autostartupdefs) the entry was found under.
+    ''' </summary>
+    Public Property AutoDefID As Integer
+    Public Property Name As String
+    Public Property Value As String
+    Public Property Filename As String
+    Public Property Last_date As Date
+    <ForeignKey("AutoDefID")>
+    Public Overridable Property AutoDefinition As AutoStartupDefinition
+  End Class
+
+  ''' <summary>
+  ''' Where the agent looks for programs that start with Windows (table autostartupdefs): the
+  ''' registry key or folder, what kind of place it is and how an entry is removed.
+  ''' </summary>
+  <Table("AutoStartupDefs")>
+  Public Class AutoStartupDefinition
+    <Key()>
+    <DatabaseGenerated(DatabaseGeneratedOption.None)>
+    <Column("AUTODEFID")>
+    Public Property AutoDefID As Integer
+    Public Property Name As String
+    Public Property Location As String
+    Public Property LType As EvvaLinCommon.ManagedEnums.AutoStartupLocationType
+    Public Property RemoveMethod As EvvaLinCommon.ManagedEnums.AutoStartupRemovalType
   End Class
 
   ''' <summary>

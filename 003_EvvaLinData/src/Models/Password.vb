@@ -5,8 +5,12 @@ Namespace Models
   Public Class Password
     <Key()>
     Public Property PasswordID As Integer
-    Public Property ClientID As Integer
-    Public Property LocationID As Integer
+    ''' <summary>
+    ''' The client and location the password belongs to (0 for none); callers read them as
+    ''' optional values.
+    ''' </summary>
+    Public Property ClientID As Integer?
+    Public Property LocationID As Integer?
     Public Property Title As String
     Public Property UserName As String
     Public Property URL As String

@@ -11,6 +11,7 @@ Namespace Global.HttpClients
     Public Interface IHttpClient
         ReadOnly Property BaseAddress As Uri
         Function GetAsync(requestUri As String) As Task(Of HttpResponseMessage)
+        Function GetAsync(requestUri As String, headers As IDictionary(Of String, String), cancellationToken As Threading.CancellationToken) As Task(Of HttpResponseMessage)
         Function DeleteAsync(requestUri As String) As Task(Of HttpResponseMessage)
         Function PostAsync(Of T)(requestUri As String, content As T, Optional headers As IDictionary(Of String, String) = Nothing, Optional mediaType As String = Nothing) As Task(Of HttpResponseMessage)
         Function PutAsync(Of T)(requestUri As String, content As T, Optional headers As IDictionary(Of String, String) = Nothing, Optional mediaType As String = Nothing) As Task(Of HttpResponseMessage)
@@ -40,7 +41,7 @@ Namespace Global.HttpClients
 
         Public ReadOnly Property BaseAddress As Uri Implements IHttpClient.BaseAddress
 
-        Private Async Function SendAsync(method As HttpMethod, requestUri As String, content As HttpContent, headers As IDictionary(Of String, String)) As Task(Of HttpResponseMessage)
+        Private Async Function SendAsync(method As HttpMethod, requestUri As String, content As HttpContent, headers As IDictionary(Of String, String), Optional cancellationToken As Threading.CancellationToken = Nothing) As Task(Of HttpResponseMessage)
             Using request As New HttpRequestMessage(method, requestUri)
                 request.Content = content
                 Dim token As String = Await GetTokenAsync().ConfigureAwait(False)
@@ -50,7 +51,7 @@ Namespace Global.HttpClients
                         request.Headers.TryAddWithoutValidation(header.Key, header.Value)
                     Next
                 End If
-                Return Await _client.SendAsync(request).ConfigureAwait(False)
+                Return Await _client.SendAsync(request, cancellationToken).ConfigureAwait(False)
             End Using
         End Function
 
@@ -73,6 +74,13 @@ Namespace Global.HttpClients
 
         Public Function GetAsync(requestUri As String) As Task(Of HttpResponseMessage) Implements IHttpClient.GetAsync
             Return SendAsync(HttpMethod.Get, requestUri, Nothing, Nothing)
+        End Function
+
+        ''' <summary>
+        ''' A GET with extra request headers (Nothing for none) that the token can cancel.
+        ''' </summary>
+        Public Function GetAsync(requestUri As String, headers As IDictionary(Of String, String), cancellationToken As Threading.CancellationToken) As Task(Of HttpResponseMessage) Implements IHttpClient.GetAsync
+            Return SendAsync(HttpMethod.Get, requestUri, Nothing, headers, cancellationToken)
         End Function
 
         Public Function DeleteAsync(requestUri As String) As Task(Of HttpResponseMessage) Implements IHttpClient.DeleteAsync

@@ -18,6 +18,8 @@ Namespace EvvaLin.Interfaces
         Sub AddOptionsMenuItem(menu As ToolStripMenuItem)
         Sub ClearList()
         Sub RefreshList()
+        ''' <summary>The list control itself.</summary>
+        ReadOnly Property MainList As ListView
         ''' <summary>The rows selected in the list.</summary>
         ReadOnly Property SelectedItems As ListView.SelectedListViewItemCollection
         ''' <summary>The id column of the first selected row ("" when none).</summary>

@@ -1,9 +1,16 @@
 Namespace EvvaLin.Interfaces
     ''' <summary>
+    ''' The first plug-in host interface; IControlCenter6 and the later ones extend it.
+    ''' </summary>
+    Public Interface IControlCenter
+    End Interface
+
+    ''' <summary>
     ''' What the Control Center offers to its plug-ins (clsPluginHost): data of clients,
     ''' computers, tickets..., SQL, commands, screens, permissions of the signed-in user.
     ''' </summary>
     Public Interface IControlCenter6
+        Inherits IControlCenter
         Property ClientExternalIDUsed As Boolean
         Property ClientGUIDUsed As Boolean
         Property ContactExternalIDUsed As Boolean

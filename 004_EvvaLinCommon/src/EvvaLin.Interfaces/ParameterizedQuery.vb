@@ -20,6 +20,12 @@ Namespace EvvaLin.Interfaces
 
         Public Property Name As String Implements IQueryParameter.Name
         Public Property Data As String Implements IQueryParameter.Data
+
+        ''' <summary>
+        ''' The value itself, for a connection that binds it unchanged (bytes stay bytes, a date a
+        ''' date); Nothing when Data is all there is. A NULL has Data and Value both Nothing.
+        ''' </summary>
+        Public Property Value As Object
     End Class
 
     ''' <summary>

@@ -175,7 +175,11 @@ Namespace EvvaLin.Interfaces
     End Interface
 
     Public Interface IAvTemplate
-        ReadOnly Property TemplateId As Integer
+        Property TemplateId As Integer
+        ''' <summary>The icon of the antivirus solution.</summary>
+        ReadOnly Property AvImage As System.Drawing.Image
+        ''' <summary>The display name of the antivirus solution.</summary>
+        ReadOnly Property Description As String
         Function GetSections() As IEnumerable(Of IAvSection)
         Function GetTreeNodes() As TreeNode
         Property TemplateName As String
@@ -233,7 +237,10 @@ Namespace EvvaLin.Interfaces
 
     Public Interface IReport
         Inherits IPlugin
-        Sub ViewReport(reportName As String, selectionFormula As String, parameters As String, title As String, Optional options As String = "")
+        ''' <summary>
+        ''' Opens the report and returns its window.
+        ''' </summary>
+        Function ViewReport(reportName As String, selectionFormula As String, parameters As String, title As String, Optional options As String = "") As System.Windows.Forms.Form
     End Interface
 
     Public Interface IExport

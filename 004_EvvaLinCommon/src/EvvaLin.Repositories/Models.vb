@@ -142,15 +142,33 @@ Namespace EvvaLin.Models
 
     Public Class Group
         Inherits GroupPartial
-        Public Property TypeId As Integer
+        ''' <summary>
+        ''' The kind of group (a GroupType value); none when the server did not say.
+        ''' </summary>
+        Public Property TypeId As Integer?
         ''' <summary>The groups above this one, the top first.</summary>
         Public Property Parents As List(Of GroupPartial)
         Public Property ComputersAutoJoinSearch As Search
         Public Property Computers As List(Of Computer)
         Public Property NetworkDevices As List(Of NetworkDevice)
         Public Property Contacts As List(Of Contact)
-        Public Property GroupType As Integer
         Public Property ParentId As String
+
+        ''' <summary>
+        ''' The kinds of group: the mastergroups GroupType values, and System for the groups the
+        ''' product itself keeps (mastergroups.Master set), which only users with system access see.
+        ''' </summary>
+        Public Enum GroupType
+            Original = 0
+            Permissions = 1
+            Exclusions = 2
+            Patching = 3
+            Organizational = 4
+            Monitoring = 5
+            Automation = 6
+            Template = 7
+            System = 8
+        End Enum
     End Class
 
     Public Class GroupComputer
@@ -196,20 +214,26 @@ Namespace EvvaLin.Models
     Public Class Script
         Inherits BaseModel
         Public Property Id As String
-        Public Property IsComputerScript As Boolean
-        Public Property IsNetworkDeviceScript As Boolean
-        Public Property IsMobileDeviceScript As Boolean
-        Public Property IsLocationScript As Boolean
-        Public Property IsContactScript As Boolean
-        Public Property IsFunctionScript As Boolean
-        Public Property IsSystemScript As Boolean
-        Public Property IsMaintenanceScript As Boolean
-        Public Property IsPublicSharable As Boolean
-        Public Property IsOffline As Boolean
+        ' What the script is for and how it is shared; not known when the server left them out.
+        Public Property IsComputerScript As Boolean?
+        Public Property IsNetworkDeviceScript As Boolean?
+        Public Property IsMobileDeviceScript As Boolean?
+        Public Property IsLocationScript As Boolean?
+        Public Property IsContactScript As Boolean?
+        Public Property IsFunctionScript As Boolean?
+        Public Property IsSystemScript As Boolean?
+        Public Property IsMaintenanceScript As Boolean?
+        Public Property IsPublicSharable As Boolean?
+        Public Property IsOffline As Boolean?
         ''' <summary>The user classes that may edit the script (empty: everyone).</summary>
         Public Property Permission As New List(Of Integer)
         Public Property Name As String
-        Public Property EditPermission As String
+        ''' <summary>
+        ''' The user classes that may edit the script (lt_scripts.EditPermission, a list such as
+        ''' "1,5,"; "0" stands for none).
+        ''' </summary>
+        <Newtonsoft.Json.JsonConverter(GetType(IntegerListConverter))>
+        Public Property EditPermission As New List(Of Integer)
         Public Property Folder As ScriptFolder
     End Class
 
@@ -223,7 +247,8 @@ Namespace EvvaLin.Models
     Public Class DataView
         Inherits BaseModel
         Public Property Id As String
-        Public Property FolderId As String
+        ''' <summary>The folder the data view is filed in (none: not in a folder).</summary>
+        Public Property FolderId As Integer?
         Public Property ParentID As String
         Public Property Name As String
     End Class
@@ -238,9 +263,59 @@ Namespace EvvaLin.Models
         Inherits BaseModel
         Public Property Id As String
         Public Property Name As String
-        Public Property SearchType As Integer
-        Public Property IsReadOnly As Boolean
+        ''' <summary>
+        ''' What the search returns (a SearchType value: the sensorchecks QueryType).
+        ''' </summary>
+        Public Property SearchType As Integer?
+        ''' <summary>
+        ''' Whether the search can't be changed (renamed, deleted); not known when the server
+        ''' didn't say.
+        ''' </summary>
+        Public Property IsReadOnly As Boolean?
         Public Property SearchFolder As SearchFolder
+    End Class
+
+    ''' <summary>
+    ''' An alert action (alert template) of the server.
+    ''' </summary>
+    Public Class AlertAction
+        Inherits BaseModel
+        Public Property Id As Integer
+        Public Property Name As String
+    End Class
+
+    ''' <summary>
+    ''' A list of integers that the server may send as a JSON array or as the comma separated
+    ''' text of its column ("1,5,"); written back as an array.
+    ''' </summary>
+    Public Class IntegerListConverter
+        Inherits Newtonsoft.Json.JsonConverter
+
+        Public Overrides Function CanConvert(objectType As Type) As Boolean
+            Return GetType(IEnumerable(Of Integer)).IsAssignableFrom(objectType)
+        End Function
+
+        Public Overrides Function ReadJson(reader As Newtonsoft.Json.JsonReader, objectType As Type, existingValue As Object, serializer As Newtonsoft.Json.JsonSerializer) As Object
+            Dim result As New List(Of Integer)
+            Dim token = Newtonsoft.Json.Linq.JToken.Load(reader)
+            Dim parts As IEnumerable(Of String)
+            If token.Type = Newtonsoft.Json.Linq.JTokenType.Array Then
+                parts = token.Select(Function(t) t.ToString())
+            ElseIf token.Type = Newtonsoft.Json.Linq.JTokenType.Null Then
+                parts = {}
+            Else
+                parts = token.ToString().Split(","c)
+            End If
+            For Each part In parts
+                Dim value As Integer
+                If Integer.TryParse(part.Trim(), value) AndAlso value <> 0 Then result.Add(value)
+            Next
+            Return result
+        End Function
+
+        Public Overrides Sub WriteJson(writer As Newtonsoft.Json.JsonWriter, value As Object, serializer As Newtonsoft.Json.JsonSerializer)
+            serializer.Serialize(writer, If(value, New List(Of Integer)))
+        End Sub
     End Class
 
     Public Class SearchFolder
@@ -318,6 +393,20 @@ Namespace EvvaLin.Models.TemporaryApiContracts.WebExtensions
         Public Property ExtensionClaimTypeId As Integer
         Public Property IsAssigned As Boolean
         Public Property IsDefaultClaim As Boolean
+
+        Private _displayName As String
+
+        ''' <summary>
+        ''' The text the claim is shown with; its name when the server gave none.
+        ''' </summary>
+        Public Property DisplayName As String
+            Get
+                Return If(String.IsNullOrEmpty(_displayName), Name, _displayName)
+            End Get
+            Set(value As String)
+                _displayName = value
+            End Set
+        End Property
     End Class
 
     Public Class UserClassWebExtension
@@ -332,7 +421,8 @@ Namespace EvvaLin.Models.TemporaryApiContracts.WebExtensions
 
     Public Class AssignedWebExtension
         Public Property WebExtensionId As String
-        Public Property AssignedClaimIdList As New List(Of String)
+        ''' <summary>The claim types (ExtensionClaimTypeId) the user class holds.</summary>
+        Public Property AssignedClaimIdList As New List(Of Integer)
     End Class
 
     Public Class UserClassWebExtensionRequest
@@ -355,4 +445,16 @@ Namespace EvvaLin.Models
         Public Property Id As Integer?
         Public Property Name As String
     End Class
+End Namespace
+
+Namespace EvvaLin.Models.Common.ManagedEnums
+    ''' <summary>
+    ''' What a search (sensorchecks row) returns: the QueryType values of its row.
+    ''' </summary>
+    Public Enum SearchType
+        All = 0
+        Computers = 4
+        NetDevices = 20
+        Contacts = 23
+    End Enum
 End Namespace

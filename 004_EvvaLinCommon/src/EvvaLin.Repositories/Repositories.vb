@@ -242,7 +242,8 @@ Namespace EvvaLin.Repositories
         Function GetByIdsAsync(ids As IEnumerable(Of String), Optional options As RepositoryQueryOptions = Nothing, Optional cancellationToken As CancellationToken = Nothing) As Task(Of IEnumerable(Of T))
         Function AddAsync(entity As T, Optional options As RepositoryAddOptions = Nothing, Optional cancellationToken As CancellationToken = Nothing) As Task(Of T)
         Function UpdateAsync(entity As T, Optional options As RepositoryUpdateOptions = Nothing, Optional cancellationToken As CancellationToken = Nothing) As Task(Of T)
-        Function PatchAsync(id As String, options As RepositoryPatchOptions, Optional cancellationToken As CancellationToken = Nothing) As Task
+        ''' <summary>Applies the operations; the entity as the server has it afterwards (Nothing when it sends none).</summary>
+        Function PatchAsync(id As String, options As RepositoryPatchOptions, Optional cancellationToken As CancellationToken = Nothing) As Task(Of T)
         Function DeleteAsync(id As String, Optional options As RepositoryDeleteOptions = Nothing, Optional cancellationToken As CancellationToken = Nothing) As Task
     End Interface
 
@@ -265,6 +266,9 @@ Namespace EvvaLin.Repositories.Interfaces
 
     Public Interface IUserClassWebExtensionRepository
         Function GetUserClassWebExtensionListAsync(userClassId As Integer, options As RepositoryQueryOptions) As Task(Of IEnumerable(Of EvvaLin.Models.TemporaryApiContracts.WebExtensions.UserClassWebExtension))
-        Function SendUserClassWebExtensionRequestAsync(userClassId As Integer, request As EvvaLin.Models.TemporaryApiContracts.WebExtensions.UserClassWebExtensionRequest) As Task(Of Boolean)
+        ''' <summary>
+        ''' Sets the claims the user class holds; the class's web extensions as they are afterwards.
+        ''' </summary>
+        Function SendUserClassWebExtensionRequestAsync(request As EvvaLin.Models.TemporaryApiContracts.WebExtensions.UserClassWebExtensionRequest, userClassId As Integer, options As RepositoryUpdateOptions) As Task(Of IEnumerable(Of EvvaLin.Models.TemporaryApiContracts.WebExtensions.UserClassWebExtension))
     End Interface
 End Namespace

@@ -19,8 +19,15 @@ Namespace EvvaLin.RepositoryAccess
         Sub ClearCacheEntity(Of T As {BaseModel, New})()
     End Interface
 
+    ''' <summary>
+    ''' Entities read from the REST API.
+    ''' </summary>
+    Public Interface IRepositoryAccess
+        Function GetAllAsync(Of T As {BaseModel, New})(options As RepositoryQueryOptions) As Task(Of IEnumerable(Of T))
+    End Interface
+
     Public Class RepositoryAccessCached
-        Implements IRepositoryAccessCached
+        Implements IRepositoryAccessCached, IRepositoryAccess
 
         Private ReadOnly _factory As RepositoryFactory
         Private ReadOnly _cache As New ConcurrentDictionary(Of Type, ConcurrentDictionary(Of String, Object))
@@ -40,7 +47,7 @@ Namespace EvvaLin.RepositoryAccess
         ''' <summary>
         ''' Reads the entities from the server and keeps them.
         ''' </summary>
-        Public Async Function GetAllAsync(Of T As {BaseModel, New})(options As RepositoryQueryOptions) As Task(Of IEnumerable(Of T))
+        Public Async Function GetAllAsync(Of T As {BaseModel, New})(options As RepositoryQueryOptions) As Task(Of IEnumerable(Of T)) Implements IRepositoryAccess.GetAllAsync
             Dim result As IEnumerable(Of T) = Await _factory.Create(Of T)().GetAllAsync(options).ConfigureAwait(False)
             For Each entity As T In result
                 CacheEntity(entity)
@@ -65,10 +72,12 @@ Namespace EvvaLin.RepositoryAccess
             Return entity
         End Function
 
-        Public Async Function GetByIdsAsync(Of T As {BaseModel, New})(ids As IEnumerable(Of String), options As RepositoryQueryOptions) As Task(Of IEnumerable(Of T))
-            Dim result As IEnumerable(Of T) = Await _factory.Create(Of T)().GetByIdsAsync(ids, options).ConfigureAwait(False)
+        Public Async Function GetByIdsAsync(Of T As BaseModel)(ids As IEnumerable(Of String), options As RepositoryQueryOptions) As Task(Of IEnumerable(Of T))
+            ' The factory wants a type it can make (New); T is one of the entity types, which all are.
+            Dim repository = CType(GetType(RepositoryFactory).GetMethod(NameOf(RepositoryFactory.Create)).MakeGenericMethod(GetType(T)).Invoke(_factory, Nothing), IRepository(Of T))
+            Dim result As IEnumerable(Of T) = Await repository.GetByIdsAsync(ids, options).ConfigureAwait(False)
             For Each entity As T In result
-                CacheEntity(entity)
+                If entity IsNot Nothing Then Entries(Of T)()(IdOf(entity)) = entity
             Next
             Return result
         End Function
@@ -91,8 +100,8 @@ Namespace EvvaLin.RepositoryAccess
         ''' <summary>
         ''' Deletes on the server and forgets the entity.
         ''' </summary>
-        Public Async Function DeleteAsync(Of T As {BaseModel, New})(id As String) As Task
-            Await _factory.Create(Of T)().DeleteAsync(id).ConfigureAwait(False)
+        Public Async Function DeleteAsync(Of T As {BaseModel, New})(id As String, Optional options As RepositoryDeleteOptions = Nothing) As Task
+            Await _factory.Create(Of T)().DeleteAsync(id, options).ConfigureAwait(False)
             Dim removed As Object = Nothing
             Entries(Of T)().TryRemove(id, removed)
         End Function

@@ -105,11 +105,11 @@ Namespace EvvaLin.Repositories.REST
         ''' <summary>
         ''' Sends the operations as a JSON patch document (op, path, value).
         ''' </summary>
-        Public Async Function PatchAsync(id As String, options As RepositoryPatchOptions, Optional cancellationToken As CancellationToken = Nothing) As Task Implements IRepository(Of T).PatchAsync
+        Public Async Function PatchAsync(id As String, options As RepositoryPatchOptions, Optional cancellationToken As CancellationToken = Nothing) As Task(Of T) Implements IRepository(Of T).PatchAsync
             Dim document As New JArray(options.Operations.Select(Function(o) New JObject From {
                 {"op", If(o.PatchType = RepositoryPatchOperationType.Update, "replace", o.PatchType.ToString().ToLowerInvariant())}, {"path", o.Path}, {"value", If(o.Value Is Nothing, JValue.CreateNull(), JToken.FromObject(o.Value))}}))
             Using response As HttpResponseMessage = Await HttpClient.PatchAsync(Url(Uri.EscapeDataString(id)), document.ToString(Formatting.None), Nothing, "application/json-patch+json").ConfigureAwait(False)
-                Await ReadAsync(Of JToken)(response).ConfigureAwait(False)
+                Return Await ReadAsync(Of T)(response).ConfigureAwait(False)
             End Using
         End Function
 
@@ -306,10 +306,17 @@ Namespace EvvaLin.Repositories.REST
             End Using
         End Function
 
-        Public Async Function SendUserClassWebExtensionRequestAsync(userClassId As Integer, request As UserClassWebExtensionRequest) As Task(Of Boolean) Implements IUserClassWebExtensionRepository.SendUserClassWebExtensionRequestAsync
+        Public Async Function SendUserClassWebExtensionRequestAsync(request As UserClassWebExtensionRequest, userClassId As Integer, options As RepositoryUpdateOptions) As Task(Of IEnumerable(Of UserClassWebExtension)) Implements IUserClassWebExtensionRepository.SendUserClassWebExtensionRequestAsync
             Using response As HttpResponseMessage = Await _httpClient.PutAsync(Url(userClassId), request).ConfigureAwait(False)
-                Return response.IsSuccessStatusCode
+                response.EnsureSuccessStatusCode()
+                Dim text As String = Await response.Content.ReadAsStringAsync().ConfigureAwait(False)
+                ' The server answers with the listing; when it sends none, it is read afresh.
+                If Not String.IsNullOrWhiteSpace(text) Then
+                    Dim listing = JsonConvert.DeserializeObject(Of List(Of UserClassWebExtension))(text)
+                    If listing IsNot Nothing Then Return listing
+                End If
             End Using
+            Return Await GetUserClassWebExtensionListAsync(userClassId, Nothing).ConfigureAwait(False)
         End Function
     End Class
 End Namespace
@@ -382,6 +389,13 @@ Namespace EvvaLin.Repositories.Interfaces
         Public Function PatchUserSettingAsync(userId As Integer, settingName As String, options As RepositoryPatchOptions) As Task
             Return PatchAsync(userId & "/" & Uri.EscapeDataString(settingName), options)
         End Function
+
+        ''' <summary>
+        ''' Applies the one operation to the user's setting.
+        ''' </summary>
+        Public Function PatchUserSettingAsync(userId As Integer, settingName As String, operation As RepositoryPatchOperation) As Task
+            Return PatchUserSettingAsync(userId, settingName, New RepositoryPatchOptions With {.Operations = New List(Of RepositoryPatchOperation) From {operation}})
+        End Function
     End Class
 
     ''' <summary>
@@ -394,10 +408,13 @@ Namespace EvvaLin.Repositories.Interfaces
             _httpClient = httpClient
         End Sub
 
-        Public Function GetById(userId As Object) As UserAvatar
-            Using response As HttpResponseMessage = _httpClient.GetAsync(String.Format("{0}/users/{1}/avatar", _httpClient.BaseAddress.ToString().TrimEnd("/"c), userId)).ConfigureAwait(False).GetAwaiter().GetResult()
+        ''' <summary>
+        ''' The user's picture; Nothing when the user has none.
+        ''' </summary>
+        Public Async Function GetById(userId As Object) As Task(Of UserAvatar)
+            Using response As HttpResponseMessage = Await _httpClient.GetAsync(String.Format("{0}/users/{1}/avatar", _httpClient.BaseAddress.ToString().TrimEnd("/"c), userId)).ConfigureAwait(False)
                 If Not response.IsSuccessStatusCode Then Return Nothing
-                Return JsonConvert.DeserializeObject(Of UserAvatar)(response.Content.ReadAsStringAsync().ConfigureAwait(False).GetAwaiter().GetResult())
+                Return JsonConvert.DeserializeObject(Of UserAvatar)(Await response.Content.ReadAsStringAsync().ConfigureAwait(False))
             End Using
         End Function
     End Class

@@ -229,6 +229,26 @@ Namespace EvvaLinCommon.ManagedEnums
         UpdateSnmpTrapAcceptanceCriteria = 58
         UpdateSyslogMonitor = 59
         ViewWorkOrder = 60
+        ' The computer screen's alert, drive, role, self collection and ticket dialog messages.
+        AlertDelete = 61
+        AlertIgnore = 62
+        DriveDelete = 63
+        DriveUnmap = 64
+        DriveModifyType = 65
+        DriveModifyLocality = 66
+        ComputerRoleDelete = 67
+        ComputerRoleCreate = 68
+        ChangeSelfCollection = 69
+        CommentDialog = 70
+        AssignDialog = 71
+    End Enum
+
+    ''' <summary>
+    ''' The kind of a drive (drives.SSD: 1 a solid state drive, 0 not known).
+    ''' </summary>
+    Public Enum DriveType
+        Unknown = 0
+        Ssd = 1
     End Enum
 
     Public Enum InventoryTypes

@@ -38,6 +38,7 @@ Namespace EvvaLinCommon
             ManageSystemTools = 1
             PermChangeSensitiveSettings = 1
             SystemAdmin = 1
+            BasicSetup = 1
             SystemSettings = 1
             ' Security Config: configure security classes
             Clients_ChangeSecurity = 2
@@ -236,6 +237,7 @@ Namespace EvvaLinCommon
             TrayScripts = 24
             View = 24
             View_Scripts = 24
+            Scripts = 24
             View_Tiles_Scripts_Registered = 24
             ' Scripts: modify
             AllowEditScript = 25
@@ -246,6 +248,8 @@ Namespace EvvaLinCommon
             Edit_Scripts = 25
             EditAndPerformScripts = 25
             EditScript = 25
+            Programming = 25
+            ScriptLimited = 25
             EditScriptCommands = 25
             EditScripts = 25
             EditSystemScripts = 25
@@ -441,6 +445,7 @@ Namespace EvvaLinCommon
             CreateTreeNode = 64
             GROUP_ADD = 64
             ltAdmin_SystemGroupsTab_AddGroup = 64
+            ClientsGroupsAdd = 64
             ' Groups: delete
             AllowGroupDelete = 65
             Can_delete_groups = 65
@@ -562,6 +567,7 @@ Namespace EvvaLinCommon
             Patch_Manager_Detail_Group_Approval_Policy_Overrides_Create = 89
             ' Language Pack Editor
             LanguagePackEditor = 90
+            Languages = 90
             ' Managed Services Catalog
             Library_ManagedService_Create = 91
             LibraryAccess = 91
@@ -581,11 +587,16 @@ Namespace EvvaLinCommon
             Marketplace = 97
             MarketplaceAccess = 97
             PluginManagerAccess = 97
+            PluginManager = 97
             PurchaseAccess = 97
             ' Solution Center
             Start_the_Getting_Started_Wizard = 98
+            SolutionCenter = 98
             ' Database (SQL debugger, import/export)
             Backup = 99
+            Encryption = 99
+            PrintSetup = 99
+            SQLQuery = 99
             DBImport = 99
             DBModifyMaintenance = 99
             DBSaveMaintenance = 99
@@ -611,6 +622,7 @@ Namespace EvvaLinCommon
             AppListCfg = 109
             ' Config: App Lists
             DashboardAppLists = 110
+            CanManageSoftwareWhiteAndBlackLists = 110
             ' Config: Event Blacklist
             CanBlacklistServices = 111
             EditMasterBlacklistEvents = 111
@@ -620,6 +632,7 @@ Namespace EvvaLinCommon
             TabToggleTechCenter = 112
             ' User Classes: view (User Class Manager)
             UserClassManagerAccess = 114
+            UserClassManager = 114
             ' User Classes: delete
             UserClassDelete = 115
         End Enum
@@ -810,6 +823,7 @@ Namespace EvvaLinCommon
             Remote = 3
             Remote_Control = 3
             RemoteControl = 3
+            RemoteControlAll = 3
             RemoteControlComputer = 3
             RemoteView = 3
             StartRedirectorSessions = 3

@@ -171,7 +171,7 @@ Namespace Classes.ContextMenuHelper
             For Each t In Targets
                 ' One target can yield several messages. They are published in the order the
                 ' encoder returns them.
-                For Each c In RemoteCommands.RemoteCommandMessageEncoder.CreateCustomCommandMessageSet(t.TargetId, t.TargetType, commandId)
+                For Each c As RemoteCommands.IRemoteCommandMessage In RemoteCommands.RemoteCommandMessageEncoder.CreateCustomCommandMessageSet(t.TargetId, t.TargetType, commandId)
                     _messagingService.Publish(c)
                 Next
 

@@ -1,6 +1,6 @@
 Imports System.Runtime.CompilerServices
 
-Namespace Classes.ContextMenuHelper
+Namespace Classes
 
     <Obsolete>
     Friend Module ContextMenuHelperExtensions
@@ -10,14 +10,14 @@ Namespace Classes.ContextMenuHelper
         ''' other item becomes a separator.
         ''' </summary>
         <Extension>
-        Public Function ToLpfItem(ByRef item As Interfaces.IContextMenuBaseItem) As IxbeDor.Interfaces.IContextMenuItem
+        Public Function ToLpfItem(ByRef item As ContextMenuHelper.Interfaces.IContextMenuBaseItem) As IxbeDor.Interfaces.IContextMenuItem
             Dim rtn As IxbeDor.Interfaces.IContextMenuItem = Nothing
-            Dim subMenu = TryCast(item, Interfaces.IContextSubMenu)
+            Dim subMenu = TryCast(item, ContextMenuHelper.Interfaces.IContextSubMenu)
             If subMenu IsNot Nothing Then
                 rtn = New IxbeDor.Classes.ContextMenuItem(item.DisplayText, Nothing, Nothing, False, IxbeDor.Interfaces.IContextMenuItem.SubItemSelectionMode.None)
                 rtn.Children.AddRange(subMenu.Children.Select(Function(i) i.ToLpfItem()), True)
             Else
-                Dim basicItem = TryCast(item, Interfaces.IContextMenuItem)
+                Dim basicItem = TryCast(item, ContextMenuHelper.Interfaces.IContextMenuItem)
                 If basicItem IsNot Nothing Then
                     ' The command must be a RelayCommand or Nothing, otherwise CType throws
                     ' InvalidCastException.

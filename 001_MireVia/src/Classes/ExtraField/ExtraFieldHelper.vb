@@ -20,7 +20,7 @@ Public Class ExtraFieldHelper
     ExtraFieldVM.SaveCommand.Execute(Nothing)
   End Sub
 
-  Private Shared Function GetSQLItemsForEDFComboBox(TargetId As Integer, ByVal edfDefinition As ExtraFieldDefinition, ByVal items As IList(Of String)) As Dictionary(Of String, String)
+  Private Shared Function GetSQLItemsForEDFComboBox(TargetId As Integer, ByVal edfDefinition As EvvaLin.Data.Models.ExtraField, ByVal items As IList(Of String)) As Dictionary(Of String, String)
 
     Dim EvvaLinConnectionFactory = New EvvaLinConnection.EvvaLinConnectionFactory()
     Dim comboBoxItems = New Dictionary(Of String, String)

@@ -134,7 +134,7 @@ Public Class ClearMaintenanceModeCommand
                 Dim locationId = DirectCast(targetObject.TargetId, Integer)
                 ' A location missing from objCache.LocationClientID is refused rather than looked
                 ' up.
-                Return objCache.LocationClientID.ContainsKey(locationId) AndAlso g_Permissions.ClientAccess(, objCache.LocationClientID(locationId))
+                Return objCache.LocationClientID.ContainsKey(locationId) AndAlso g_Permissions.ClientAccess(, CInt(objCache.LocationClientID(locationId)))
 
             Case ManagedType.Group
                 Return g_Permissions.GroupAccess(, DirectCast(targetObject.TargetId, Integer))

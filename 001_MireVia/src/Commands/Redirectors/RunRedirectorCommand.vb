@@ -89,7 +89,7 @@ Namespace Commands.Redirectors
             End If
 
             Dim runInfo = DirectCast(parameter, RedirectorRunInfo)
-            Dim redirector As Redirector = Nothing
+            Dim redirector As EvvaLin.Data.Access.Models.Redirector = Nothing
             ' The lookup leaves redirector as Nothing when the id is not in the list, which
             ' includes -1.
             For Each entry In _tunnelManager.Redirectors
@@ -223,7 +223,7 @@ Namespace Commands.Redirectors
                 ' Bail if no reason provided
                 If String.IsNullOrWhiteSpace(reason) Then
                     ' A missing reason is audited even though no session starts.
-                    g_Audit.AuditAction(String.Format("Redirector/Tunnel ({0}) - No Reason Given", info.RedirectorId), modEnums.AuditAction.RemoteControl, info.TargetId, objdbCMD, "", "", "")
+                    g_Audit.AuditAction(String.Format("Redirector/Tunnel ({0}) - No Reason Given", info.RedirectorId), AuditActions.RemoteControl, info.TargetId, objdbCMD, "", "", "")
                     Return
                 End If
 
@@ -320,7 +320,7 @@ Namespace Commands.Redirectors
 
                     ' Bail if no reason provided
                     If String.IsNullOrWhiteSpace(reason) Then
-                        g_Audit.AuditAction(String.Format("Redirector/Tunnel ({0}) - No Reason Given", info.RedirectorId), modEnums.AuditAction.RemoteControl, info.TargetId, objdbCMD, "", "", "")
+                        g_Audit.AuditAction(String.Format("Redirector/Tunnel ({0}) - No Reason Given", info.RedirectorId), AuditActions.RemoteControl, info.TargetId, objdbCMD, "", "", "")
                         Return
                     End If
 
@@ -554,7 +554,7 @@ Namespace Commands.Redirectors
             If _redirectorId = -1 Then
                 Return _tunnelManager.TunnelsEnabled()
             Else
-                Dim redirector As Redirector = Nothing
+                Dim redirector As EvvaLin.Data.Access.Models.Redirector = Nothing
                 For Each entry In _tunnelManager.Redirectors
                     If entry.RedirectorID = _redirectorId Then
                         redirector = entry

@@ -191,7 +191,7 @@ Namespace Commands.SendTo
             ' The outer handler covers fetching the plugin list. The inner one keeps a single
             ' failing plugin from skipping the others.
             Try
-                For Each objPlugin As EvvaLin.Interfaces.IContact In modMain.objPlugin.ContactPlugin()
+                For Each objPlugin As EvvaLin.Interfaces.IContact In modMain.objPlugin.ContactPlugin
                     Try
                         objPlugin.UpdateContact(modMain.objPlugin.GetContactInfo(contactId))
                     Catch ex As Exception

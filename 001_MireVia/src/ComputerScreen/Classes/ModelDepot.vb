@@ -475,7 +475,7 @@ Namespace ComputerScreen.Classes
                     ' duplicate ID throws, which the Catch logs before the database query below
                     ' runs. The ID > 500 filter and name order apply only to the database query,
                     ' not to cached rows.
-                    Return (From x As DataRow In (New DataView(cachedData.Tables(0)).ToTable(False, {"ID", "Name", "Command", "Parameters", "Local", "OutPutFile", "AppID", "DataToSend"}).Select())
+                    Return (From x As DataRow In (New System.Data.DataView(cachedData.Tables(0)).ToTable(False, {"ID", "Name", "Command", "Parameters", "Local", "OutPutFile", "AppID", "DataToSend"}).Select())
                             Select x).ToDictionary(Function(x) Convert.ToInt32(x("ID")), Function(x) x)
                 End If
             Catch ex As Exception
@@ -499,7 +499,7 @@ Namespace ComputerScreen.Classes
                     ' DataTable.Select keeps only location 0 rows, matching the WHERE clause of
                     ' the database query below. A missing column or a duplicate MenuID is logged,
                     ' and then the database is used.
-                    Return (From x As DataRow In (New DataView(cachedData.Tables(0)).ToTable(False, {"MenuID", "MenuLocation", "Name", "FileName", "Args", "GUID"}).Select("MenuLocation=0"))
+                    Return (From x As DataRow In (New System.Data.DataView(cachedData.Tables(0)).ToTable(False, {"MenuID", "MenuLocation", "Name", "FileName", "Args", "GUID"}).Select("MenuLocation=0"))
                             Select x).ToDictionary(Function(x) Convert.ToInt32(x("MenuID")), Function(x) x)
                 Catch ex As Exception
                     LogEvent($"Failed to load Custom Menu from cache. Please make sure to Reload the System Cache if the problem persists. Ex:{ex.Message}")

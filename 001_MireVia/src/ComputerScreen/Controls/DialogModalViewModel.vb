@@ -16,7 +16,7 @@ Namespace ComputerScreen.Controls
             Cancel
         End Enum
 
-        Property Prompt As String Implements IPredefinedButtonsDialogViewModel.Prompt
+        Property Prompt As String
 
         ReadOnly Property UICommands As IEnumerable(Of UICommand) Implements IDialogViewModel.UICommands
             Get

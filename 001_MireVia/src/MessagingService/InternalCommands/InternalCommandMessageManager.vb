@@ -33,7 +33,7 @@ Namespace MessagingService.InternalCommands
         Public Shared Function Describe(message As IInternalCommandMessage) As String
             Dim values As New SortedDictionary(Of String, Object)
             For Each p As Reflection.PropertyInfo In message.GetType().GetProperties(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
-                If p.GetIndexParameters().Length > 0 OrElse p.Name = "Tags" OrElse p.Name = "SentDate" OrElse p.Name = "InternalCommandId" Then Continue For
+                If p.GetIndexParameters().Length > 0 OrElse p.Name = "Tags" OrElse p.Name = "SentDate" OrElse p.Name = "InternalCommandId" OrElse GetType([Delegate]).IsAssignableFrom(p.PropertyType) Then Continue For
                 Try
                     values(p.Name) = p.GetValue(message, Nothing)
                 Catch ex As Exception

@@ -10,6 +10,8 @@ Public Module TunnelTools
 
     Public Enum TunnelLoggingLevel
         Disabled = 0
+        ' The same level under the name the logging commands use.
+        None = 0
         Enabled = 2
         Verbose = 5
     End Enum

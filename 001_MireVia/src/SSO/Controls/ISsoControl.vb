@@ -22,6 +22,10 @@ Public Interface ISsoConfigControl
 
     Event ReloadRequested As EventHandler
 
+    ''' <summary>Whether the control holds changes that Save or Cancel would act on.</summary>
+    ReadOnly Property CanSave As Boolean
+    ReadOnly Property CanCancel As Boolean
+
     ''' <summary>
     ''' Adds database access and an HTTP helper. The base Init(config) from ISsoControl stays part
     ''' of the contract.

@@ -29,7 +29,7 @@ Public Class InitialConfig : Implements IDisposable, ISsoConfigControl
     End Sub
 
     ' Properties
-    Public Property CanSave As Boolean
+    Public Property CanSave As Boolean Implements ISsoConfigControl.CanSave
         Get
             ' Save is enabled only when the flag is set and the token box holds text, so clearing
             ' the box disables Save even after an edit.
@@ -41,7 +41,7 @@ Public Class InitialConfig : Implements IDisposable, ISsoConfigControl
         End Set
     End Property
 
-    Public Property CanCancel As Boolean
+    Public Property CanCancel As Boolean Implements ISsoConfigControl.CanCancel
         Private Set(value As Boolean)
             _canCancel = value
             NotifyCancel()

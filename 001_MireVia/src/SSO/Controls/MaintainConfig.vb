@@ -34,7 +34,7 @@ Public Class MaintainConfig
         Dock = DockStyle.Fill
     End Sub
 
-    Public Property CanSave As Boolean
+    Public Property CanSave As Boolean Implements ISsoConfigControl.CanSave
         Get
             Return _canSave
         End Get
@@ -44,7 +44,7 @@ Public Class MaintainConfig
         End Set
     End Property
 
-    Public Property CanCancel As Boolean
+    Public Property CanCancel As Boolean Implements ISsoConfigControl.CanCancel
         Get
             Return _canCancel
         End Get

@@ -28,5 +28,13 @@ Namespace Access.Interfaces
         Public Function TakeAsync(Of T)(source As IQueryable(Of T), count As Integer) As Task(Of List(Of T))
             Return System.Data.Entity.QueryableExtensions.ToListAsync(source.Take(count))
         End Function
+
+        ''' <summary>
+        ''' The query filtered by the predicate when apply is True, else the query as it is.
+        ''' </summary>
+        <Extension()>
+        Public Function Where(Of T)(source As IQueryable(Of T), predicate As System.Linq.Expressions.Expression(Of Func(Of T, Boolean)), apply As Boolean) As IQueryable(Of T)
+            Return If(apply, System.Linq.Queryable.Where(source, predicate), source)
+        End Function
     End Module
 End Namespace

@@ -42,7 +42,7 @@ Namespace Access.Interfaces
         ReadOnly Property Passwords As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.Password)
         ReadOnly Property RoleDefinitions As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.RoleDefinition)
         ReadOnly Property IgniteGuids As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.IgniteGuid)
-        ReadOnly Property ProbeCollectionTemplates As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.ProbeCollectionTemplate)
+        ReadOnly Property ProbeCollectionTemplates As IProbeCollectionTemplatesRepository
         ReadOnly Property Users As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.User)
         ReadOnly Property Alerts As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.Alert)
         ReadOnly Property CurrentScripts As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.LT_Script)
@@ -55,7 +55,7 @@ Namespace Access.Interfaces
         ReadOnly Property ProbeCommands As Global.EvvaLin.Data.Interfaces.IRepository(Of ProbeCommand)
         ReadOnly Property SubGroups As Global.EvvaLin.Data.Interfaces.IRepository(Of SubGroup)
         ReadOnly Property SubGroupsWithChildren As Global.EvvaLin.Data.Interfaces.IRepository(Of SubGroupsWithChildren)
-        ReadOnly Property ExtraFieldData As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.ExtraFieldData)
+        ReadOnly Property ExtraFieldData As Global.EvvaLin.Data.Interfaces.Repositories.IExtraFieldDataRepository
         ReadOnly Property PatchCVSSInfos As Global.EvvaLin.Data.Interfaces.IRepository(Of PatchCVSSInfo)
         ReadOnly Property ThirdPartyCvssInfos As Global.EvvaLin.Data.Interfaces.IRepository(Of ThirdPartyCvssInfo)
         ReadOnly Property Computers As Global.EvvaLin.Data.Interfaces.IRepository(Of Computer)

@@ -96,6 +96,98 @@ Namespace Access.Models
         <ForeignKey("LocationID")>
         Public Overridable Property Location As Location
         Public Overridable Property PatchingStats As ComputerPatchingStats
+        ''' <summary>The groups the computer is a member of (subgroups).</summary>
+        Public Overridable Property Groups As ICollection(Of SubGroup)
+        ''' <summary>The groups the computer is in, with the groups above them (subgroupwchildren).</summary>
+        Public Overridable Property GroupsWithChildren As ICollection(Of SubGroupsWithChildren)
+        ''' <summary>The searches that found the computer (searches).</summary>
+        Public Overridable Property SearchResults As ICollection(Of SearchResult)
+
+        ''' <summary>
+        ''' The agent's own status, which it writes to Permissions as "running checks|pending
+        ''' checks|remote monitors|probe position|start time|active threads" (as the computer
+        ''' window reads it); the part at index, or "" when there is none.
+        ''' </summary>
+        Private Function StatusPart(index As Integer) As String
+            Dim parts As String() = If(Permissions, "").Split("|"c)
+            Return If(index < parts.Length, parts(index), "")
+        End Function
+
+        Private Function StatusCount(index As Integer) As Integer
+            Dim value As Integer
+            Integer.TryParse(StatusPart(index), value)
+            Return value
+        End Function
+
+        <NotMapped>
+        Public ReadOnly Property RunningCommandsCount As Integer
+            Get
+                Return StatusCount(0)
+            End Get
+        End Property
+
+        <NotMapped>
+        Public ReadOnly Property PendingCommandsCount As Integer
+            Get
+                Return StatusCount(1)
+            End Get
+        End Property
+
+        <NotMapped>
+        Public ReadOnly Property RemoteMonitorsRunningCount As Integer
+            Get
+                Return StatusCount(2)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Where the probe's scan is ("Done" when it has finished: -1).
+        ''' </summary>
+        <NotMapped>
+        Public ReadOnly Property ProbeScannerPosition As String
+            Get
+                Dim position As String = StatusPart(3)
+                Return If(position.Trim() = "-1", "Done", position)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' When the agent's service started: a date, or a Windows file time (UTC).
+        ''' </summary>
+        <NotMapped>
+        Public ReadOnly Property ServiceRunningTime As String
+            Get
+                Return StatusPart(4)
+            End Get
+        End Property
+
+        <NotMapped>
+        Public ReadOnly Property ActiveThreadsCount As Integer
+            Get
+                Return StatusCount(5)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The workgroup or domain the computer shows under in the network neighborhood.
+        ''' </summary>
+        <NotMapped>
+        Public ReadOnly Property NetworkNeighborhoodName As String
+            Get
+                Return Domain
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>
+    ''' A computer found by a search (searches).
+    ''' </summary>
+    <Table("searches")>
+    Public Class SearchResult
+        <Key, Column("SearchID", Order:=0)>
+        Public Property SearchId As Integer
+        <Key, Column(Order:=1)>
+        Public Property ComputerID As Integer
     End Class
 
     <Table("clients")>
@@ -226,6 +318,7 @@ Namespace Access.Models
         Public Property UserApproved As Integer
         Public Property LTProductKey As String
         Public Property ApprovalPolicyCount As Integer
+        Public Property Manufacturer As String
     End Class
 
     <Table("h_patching")>
@@ -240,6 +333,10 @@ Namespace Access.Models
         Public Property Patches As String
         Public Property FinishedDate As Date
         Public Property Install As Integer
+        ''' <summary>
+        ''' The remote command (its id) the patch job ran as.
+        ''' </summary>
+        Public Property Status As Integer
     End Class
 
     <Table("inv_networkcard")>

@@ -216,6 +216,7 @@ Namespace Access.Models
         <Key()>
         <DatabaseGenerated(DatabaseGeneratedOption.None)>
         Public Property ComputerID As Integer
+        Public Overridable Property Computer As Computer
         Public Property OS As String
         Public Property WUAVersion As String
         Public Property Stage As Integer
@@ -309,6 +310,15 @@ Namespace Access.Models
         Public Property TFTPFiles As String
         Public Property SyslogPort As Integer?
         Public Property SyslogIpFilter As String
+        ''' <summary>
+        ''' The ports the probe scans ("80,443,1000-1010").
+        ''' </summary>
+        Public Property IpPorts As String
+        Public Property StatusFlags As Integer
+        ''' <summary>
+        ''' The technicians' notes on the probe.
+        ''' </summary>
+        Public Property Comment As String
     End Class
 End Namespace
 

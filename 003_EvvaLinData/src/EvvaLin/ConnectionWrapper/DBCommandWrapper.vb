@@ -180,11 +180,14 @@ Public Class DBCommandWrapper
     Private Function GetParameterizedQuery() As EvvaLin.Interfaces.IParameterizedQuery
         Dim parameters As New List(Of EvvaLin.Interfaces.IQueryParameter)
 
-        ' Each value is sent as text through ToString; the parameter name is passed on unchanged.
+        ' Each value goes as text (for a connection that reads only text) and as itself, so a
+        ' NULL stays NULL and bytes stay bytes; the parameter name is passed on unchanged.
         For Each param As DbParameter In Me.WrappedCommand.Parameters
+            Dim value As Object = If(TypeOf param.Value Is DBNull, Nothing, param.Value)
             parameters.Add(New EvvaLin.Interfaces.QueryParameter With {
                 .Name = param.ParameterName,
-                .Data = param.Value.ToString
+                .Data = If(value Is Nothing OrElse TypeOf value Is Byte(), Nothing, value.ToString),
+                .Value = value
             })
         Next
         ' The command text goes unchanged; placeholders are left for the connection service to

@@ -71,5 +71,16 @@ Public Class SearchableResult : Inherits ViewModelBase : Implements ISearchableR
         _tag = Tag
     End Sub
 
+    ''' <summary>
+    ''' A result that runs a command when chosen; id (a tile's GUID, a menu item's tag) is kept
+    ''' as its Tag.
+    ''' </summary>
+    Public Sub New(displayText As String, command As System.Windows.Input.ICommand, Optional glyph As Object = Nothing, Optional keywords As IList(Of String) = Nothing, Optional id As Object = Nothing)
+        Me.New(displayText, glyph, keywords,
+               Sub(param)
+                   If command IsNot Nothing AndAlso command.CanExecute(param) Then command.Execute(param)
+               End Sub, id)
+    End Sub
+
 End Class
 End Namespace

@@ -17,7 +17,7 @@ Namespace RemoteConnections.Tunnels.Controls.ViewModels
     ''' </summary>
     Public Class TunnelContextMenuItemViewModel
         Inherits ViewModelBase
-        Implements ITunnelContextMenuItemViewModel
+        Implements ITunnelContextMenuItemViewModel, Global.MireVia.Classes.ContextMenuHelper.Interfaces.IContextMenuBaseItem
 
         Private _tunnelManager As ITunnelManager
 
@@ -96,13 +96,13 @@ Namespace RemoteConnections.Tunnels.Controls.ViewModels
             End Set
         End Property
 
-        Public ReadOnly Property Header As String
+        Public ReadOnly Property Header As String Implements INamedItem.Header
             Get
                 Return TargetName
             End Get
         End Property
 
-        Public ReadOnly Property Children As IBindableCollection(Of IContextMenuItem)
+        Public ReadOnly Property Children As IBindableCollection(Of IContextMenuItem) Implements IParent(Of IContextMenuItem).Children
             Get
                 Return _children
             End Get
@@ -114,7 +114,7 @@ Namespace RemoteConnections.Tunnels.Controls.ViewModels
             End Get
         End Property
 
-        Public Property CommandParameter As Object
+        Public Property CommandParameter As Object Implements IContextMenuItem.CommandParameter
             Get
                 Return Nothing
             End Get
@@ -122,7 +122,7 @@ Namespace RemoteConnections.Tunnels.Controls.ViewModels
             End Set
         End Property
 
-        Public Property Parent As IContextMenuItem
+        Public Property Parent As IContextMenuItem Implements IContextMenuItem.Parent
             Get
                 Return Nothing
             End Get
@@ -130,15 +130,15 @@ Namespace RemoteConnections.Tunnels.Controls.ViewModels
             End Set
         End Property
 
-        Public ReadOnly Property Type As System.Type
+        Public ReadOnly Property Type As System.Type Implements IContextMenuItem.Type
             Get
                 Return GetType(TunnelContextMenuItemViewModel)
             End Get
         End Property
 
-        Public Property DisplayText As String Implements IContextMenuBaseItem.DisplayText
-        Public Property Tag As Object Implements IContextMenuBaseItem.Tag
-        Public Property Icon As IxbeDor.Classes.Constants.Icons? Implements IContextMenuBaseItem.Icon
+        Public Property DisplayText As String Implements Global.MireVia.Classes.ContextMenuHelper.Interfaces.IContextMenuBaseItem.DisplayText
+        Public Property Tag As Object Implements Global.MireVia.Classes.ContextMenuHelper.Interfaces.IContextMenuBaseItem.Tag
+        Public Property Icon As IxbeDor.Classes.Constants.Icons? Implements Global.MireVia.Classes.ContextMenuHelper.Interfaces.IContextMenuBaseItem.Icon
         Private Property ContextMenuCommand As ICommand Implements IContextMenuItem.Command
 #End Region
 

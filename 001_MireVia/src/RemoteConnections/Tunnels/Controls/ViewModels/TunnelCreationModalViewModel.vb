@@ -9,7 +9,7 @@ Imports IxbeDor.Services.WindowService.Interfaces
 Namespace RemoteConnections.Tunnels.Controls.ViewModels
     Public Class TunnelCreationModalViewModel
         Inherits IxbeDor.ViewModelBase
-        Implements IDialogButtonProvider
+        Implements IDialogButtonProvider, INotifyPropertyChanged, IDisposable
 
 
         ''' <summary>

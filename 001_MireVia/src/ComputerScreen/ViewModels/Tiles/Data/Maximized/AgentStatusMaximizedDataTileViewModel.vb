@@ -151,7 +151,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
 
             File.WriteAllBytes(path, data)
 
-            Process.Start(path)
+            Diagnostics.Process.Start(path)
         End Sub
 
         Private Function GetRunningTime(recordString As String) As Long

@@ -218,7 +218,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             Dim removeCommand As IInternalCommandMessage
             ' Only selected rows with StatusId 0 are deleted, the same test CanRemoveCommand uses.
             ' Other selected rows are skipped, but the whole selection is still cleared below.
-            For Each command In Selection.Where(Function(c) c.StatusId = 0)
+            For Each command As CommandViewModel In Selection.Where(Function(c) c.StatusId = 0)
                 removeCommand = New MessagingService.InternalCommands.RemoteCommand.DeleteMessage(command.CommandId)
                 MessagingService.Publish(Of IInternalCommandMessage)(removeCommand)
             Next
@@ -259,7 +259,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             ' and t2 are enqueued as t1, t2, t3.
             temp.Sort(Function(x, y) x.DateUpdated.CompareTo(y.DateUpdated))
 
-            For Each c In temp
+            For Each c As CommandViewModel In temp
                 SavedScript.Enqueue(New LTScriptStep(c.RemoteCommandId, c.Parameters))
             Next c
 

@@ -40,7 +40,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
         ''' empty list disables Save.
         ''' </summary>
         Private Property PendingChanges As New List(Of Integer)
-        Private ReadOnly _windowService As IWindowService = New WindowService.WindowService
+        Private ReadOnly _windowService As IWindowService = New WindowService
         Private _currentSection As String
 #End Region
 

@@ -11,7 +11,7 @@ Imports EvvaLin.Repositories
 
 Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
     Partial Public Class NetworkProbeMaximizedDataTileViewModel
-        Inherits ComputerScreenMaximizedDataTileViewModelBase
+        Inherits BaseClasses.ComputerScreenMaximizedDataTileViewModelBase
 
         ''' <summary>
         ''' Each editable value is kept in a dictionary keyed by ObjectId, so unsaved edits for one

@@ -23,7 +23,7 @@ Imports LinkFormatGenerator = MireVia.ComputerScreen.Classes.LinkFormatGenerator
 Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
     Partial Public Class NetworkProbeMaximizedDataTileViewModel
         Inherits ComputerScreenMaximizedDataTileViewModelBase
-        Implements IGridControlMenuProvider
+        Implements IxbeDor.Controls.IGridControlMenuProvider
 
 #Region "Commands"
 

@@ -375,7 +375,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
 				Return
 			End If
 
-            For Each script In ScriptSelection
+            For Each script As EvvaLin.Data.Access.ViewModels.ScriptStateViewModel In ScriptSelection
                 ' Rows in other states are skipped without notice, so a mixed selection deletes
                 ' only its removable rows.
                 If ScriptStatesPermittingRemoval.Contains(script.ScriptState) Then

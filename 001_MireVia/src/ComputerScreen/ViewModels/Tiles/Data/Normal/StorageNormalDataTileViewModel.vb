@@ -114,7 +114,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                                                                                            .PercentUsed = 100 - driveItem.FreePercentage,
                                                                                            .PercentFree = driveItem.FreePercentage
                                                                                        }
-                                                                                       Where driveItem.Size > 0 AndAlso Not driveItem.Missing AndAlso driveItem.Internal)
+                                                                                       Where driveItem.Size > 0 AndAlso Not driveItem.Missing AndAlso driveItem.Internal Select i)
                 For Each item In filteredHardDrives
                     item.SpaceData = New ObservableCollection(Of KeyValuePair(Of String, Long)) From {
                     New KeyValuePair(Of String, Long)("Used", item.PercentUsed),
