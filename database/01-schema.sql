@@ -2199,7 +2199,7 @@ CREATE TABLE IF NOT EXISTS `lt_scripts` (
   `ScriptFlags` INT NOT NULL DEFAULT 0,
   `ScriptGuid` VARCHAR(255) NOT NULL DEFAULT '',
   `ScriptName` VARCHAR(255) NOT NULL DEFAULT '',
-  `ScriptNotes` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScriptNotes` TEXT NULL,
   `ScriptVersion` INT NOT NULL DEFAULT 0,
   PRIMARY KEY (`ScriptID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
@@ -2760,8 +2760,13 @@ CREATE TABLE IF NOT EXISTS `probeconfig` (
   `ResourceUsage` VARCHAR(255) NOT NULL DEFAULT '',
   `ScanFrequency` INT NOT NULL DEFAULT 0,
   `StatusFlags` INT NOT NULL DEFAULT 0,
-  `Subnets` VARCHAR(255) NOT NULL DEFAULT '',
-  `Usernames` TINYINT NOT NULL DEFAULT 0
+  `Subnets` TEXT NULL,
+  `Usernames` TINYINT NOT NULL DEFAULT 0,
+  `SyslogFilter` TEXT NULL,
+  `TFTPFilter` TEXT NULL,
+  `AlertActions` VARCHAR(255) NOT NULL DEFAULT '',
+  `NetflowInPort` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScanWindow` VARCHAR(255) NOT NULL DEFAULT ''
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- probeconfiguration: 001_MireVia/src/ComputerScreen/Classes/GeneralComputerInfo.vb (R, 1 SQL refs in 1 files)
@@ -3335,15 +3340,15 @@ CREATE TABLE IF NOT EXISTS `scriptfolders` (
 CREATE TABLE IF NOT EXISTS `scripts` (
   `ScriptID` INT NOT NULL AUTO_INCREMENT,
   `ComputerScript` INT NOT NULL DEFAULT 0,
-  `EditPermission` INT NOT NULL DEFAULT 0,
+  `EditPermission` VARCHAR(255) NOT NULL DEFAULT '',
   `ExtraDataFields` TEXT NULL,
   `FolderID` INT NOT NULL DEFAULT 0,
   `Globals` VARCHAR(255) NOT NULL DEFAULT '',
   `GUID` VARCHAR(64) NOT NULL DEFAULT '',
   `Name` VARCHAR(255) NOT NULL DEFAULT '',
   `Notes` TEXT NULL,
-  `Parameters` INT NOT NULL DEFAULT 0,
-  `Permission` BIGINT NOT NULL DEFAULT 0,
+  `Parameters` TEXT NULL,
+  `Permission` VARCHAR(255) NOT NULL DEFAULT '',
   `Version` VARCHAR(255) NOT NULL DEFAULT '',
   PRIMARY KEY (`ScriptID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
@@ -3379,14 +3384,15 @@ CREATE TABLE IF NOT EXISTS `scriptsteps` (
   `Continue` VARCHAR(255) NOT NULL DEFAULT '',
   `FunctionID` INT NOT NULL DEFAULT 0,
   `OSLimit` INT NOT NULL DEFAULT 0,
-  `Param1` INT NOT NULL DEFAULT 0,
-  `Param2` INT NOT NULL DEFAULT 0,
-  `Param3` INT NOT NULL DEFAULT 0,
-  `PAram4` INT NOT NULL DEFAULT 0,
-  `Param5` INT NOT NULL DEFAULT 0,
+  `Param1` TEXT NULL,
+  `Param2` TEXT NULL,
+  `Param3` TEXT NULL,
+  `PAram4` TEXT NULL,
+  `Param5` TEXT NULL,
   `ScriptID` INT NOT NULL DEFAULT 0,
   `Sort` INT NOT NULL DEFAULT 0,
-  `StepID` INT NOT NULL DEFAULT 0
+  `StepID` INT NOT NULL AUTO_INCREMENT,
+  PRIMARY KEY (`StepID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- searches: 001_MireVia/src/ucStatusItem.vb (R, 12 SQL refs in 8 files)

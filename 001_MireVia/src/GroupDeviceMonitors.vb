@@ -242,9 +242,10 @@ Public Class GroupDeviceMonitors
         Next
 
         Dim comparorsDictionary = EvvaLinComparer.GetDictionaryOfOptions(Nothing)
-        ' Text is looked up per value of EvvaLinComparer.Comparers, so a comparer missing from the
-        ' dictionary throws KeyNotFoundException.
+        ' Text is looked up per value of EvvaLinComparer.Comparers; a value with no option (Invalid,
+        ' "none chosen") is not offered.
         For Each comparor As Comparors In System.Enum.GetValues(GetType(EvvaLinComparer.Comparers))
+            If Not comparorsDictionary.ContainsKey(CInt(comparor)) Then Continue For
             ComparorCombo.Items.Add(New modUtil.SimpleDataHolder(CInt(comparor), comparorsDictionary(CInt(comparor))))
         Next
         modUtil.SimpleComboBoxEnsureIdSelected(ComparorCombo, EvvaLinComparer.Comparers.Equals)

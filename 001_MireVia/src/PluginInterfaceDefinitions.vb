@@ -181,6 +181,40 @@ Public Class PluginInterfaceCustomMenuKeyProvider
         End Set
     End Property
 End Class
+''' <summary>
+''' The key of an add-on's category explorer entry: its own Guid.
+''' </summary>
+Public Class PluginInterfaceCategoryExplorerItemKeyProvider
+    Implements IPluginInterfaceKeyProvider(Of Guid)
+    Public Item As IxbeDor.Integrations.Interfaces.ICategoryExplorerItem
+    Public ReadOnly Property Key As Guid Implements IPluginInterfaceKeyProvider(Of Guid).Key
+        Get
+            Return Me.Item.MyGuid
+        End Get
+    End Property
+    Public WriteOnly Property Instance As Object Implements IPluginInterfaceKeyProvider(Of Guid).Instance
+        Set(value As Object)
+            Me.Item = CType(value, IxbeDor.Integrations.Interfaces.ICategoryExplorerItem)
+        End Set
+    End Property
+End Class
+''' <summary>
+''' The key of an add-on's New menu entry: its Guid.
+''' </summary>
+Public Class PluginInterfaceNewActionItemKeyProvider
+    Implements IPluginInterfaceKeyProvider(Of Guid)
+    Public Item As IxbeDor.Integrations.Interfaces.INewActionItem
+    Public ReadOnly Property Key As Guid Implements IPluginInterfaceKeyProvider(Of Guid).Key
+        Get
+            Return Me.Item.Guid
+        End Get
+    End Property
+    Public WriteOnly Property Instance As Object Implements IPluginInterfaceKeyProvider(Of Guid).Instance
+        Set(value As Object)
+            Me.Item = CType(value, IxbeDor.Integrations.Interfaces.INewActionItem)
+        End Set
+    End Property
+End Class
 Public Class PluginInterfaceCustomPermissionKeyProvider
     Implements IPluginInterfaceKeyProvider(Of Guid)
     Public CustomPermission As ICustomPermissions 'EvvaLin.Interfaces.ICustomPermissions

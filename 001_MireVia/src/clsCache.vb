@@ -146,6 +146,14 @@ Public Class clsCache
     Friend RSUserClasses As DataSet
     Private LastTimeCheck As DateTime
     'Seperate variables for Reloading cache components that are vital in change capture (specifically the treeview)
+    ''' <summary>
+    ''' The user's preference that a computer opens in a window of its own (no context switching).
+    ''' </summary>
+    Public DisableComputerContextSwitching As Boolean
+    ''' <summary>
+    ''' Raised with True when a reload of the cache starts and with False when it has ended.
+    ''' </summary>
+    Public Event ReloadingCache(starting As Boolean)
     Public ReloadHuds As Boolean
     Public ReloadCMenus As Boolean
     Public ReloadCCommands As Boolean
@@ -418,6 +426,7 @@ Public Class clsCache
     End Sub 'SaveCache
 
     Friend Sub ReloadCache(ByRef objdb As db)
+        RaiseEvent ReloadingCache(True)
         ' Check to make sure that CacheControl has at least 1 value.  There are instances where a partial 
         ' (or failed) upgrade drops data from the table.  If the information isn't present, generate it.
         Try
@@ -948,14 +957,16 @@ Public Class clsCache
         CurrentCacheDates = DatabaseCacheDates
 
         SetStatus("")
+        RaiseEvent ReloadingCache(False)
     End Sub 'ReloadCache
 
     ''' <summary>
-    ''' Takes away the loading status a reload shows (when the reload stopped before it did so
-    ''' itself).
+    ''' Takes away the loading status and the waiting of the windows (ReloadingCache False) a reload
+    ''' shows, when the reload stopped before it did so itself.
     ''' </summary>
     Public Sub RemoveReloadCacheOverlay()
         SetStatus("")
+        RaiseEvent ReloadingCache(False)
     End Sub
 
     ''' <summary>

@@ -45,6 +45,10 @@ Public Class clsPlugin
     Friend AvPlugin As System.Collections.ArrayList
     ' The add-on views (IViewProvider(Of FrameworkElement, Object)) the computer screen's tiles host.
     Friend PluginViewProviders As System.Collections.ArrayList
+    ' The add-ons' entries of the category explorer (ICategoryExplorerItem) and of the New menu
+    ' (INewActionItem), by their Guid.
+    Friend CategoryExplorerPlugins As System.Collections.Hashtable
+    Friend NewActionPlugins As System.Collections.Hashtable
 
     Friend Plugins As String
     ''' <summary>
@@ -618,6 +622,8 @@ Public Class clsPlugin
             SpellPlugin = New ArrayList
             AvPlugin = New ArrayList
             PluginViewProviders = New ArrayList
+            CategoryExplorerPlugins = New Hashtable
+            NewActionPlugins = New Hashtable
             FunctionsPlugin = New Hashtable
             CustomMenuPlugin = New Hashtable
             SvcCommandsList = New Hashtable
@@ -668,6 +674,8 @@ Public Class clsPlugin
                 New PluginInterfaceComplexDefinition(Of EvvaLin.Interfaces.ISvcCommand, Integer, PluginInterfaceServiceCommandKeyProvider) With {.LoadingName = "command", .InstanceTracker = Me.SvcCommandsList},
                 New PluginInterfaceSimpleDefinition(Of EvvaLin.Interfaces.IAvPlugin) With {.LoadingName = "avplugin", .InstanceTracker = Me.AvPlugin},
                 New PluginInterfaceSimpleDefinition(Of IxbeDor.Integrations.ViewProvider.Interfaces.IViewProvider(Of System.Windows.FrameworkElement, Object)) With {.LoadingName = "viewprovider", .InstanceTracker = Me.PluginViewProviders},
+                New PluginInterfaceComplexDefinition(Of IxbeDor.Integrations.Interfaces.ICategoryExplorerItem, Guid, PluginInterfaceCategoryExplorerItemKeyProvider) With {.LoadingName = "categoryexplorer", .InstanceTracker = Me.CategoryExplorerPlugins},
+                New PluginInterfaceComplexDefinition(Of IxbeDor.Integrations.Interfaces.INewActionItem, Guid, PluginInterfaceNewActionItemKeyProvider) With {.LoadingName = "newaction", .InstanceTracker = Me.NewActionPlugins},
                 New PluginInterfaceComplexDefinition(Of EvvaLin.Interfaces.IRemoteSchedule, String, PluginInterfaceRemoteScheduleKeyProvider) With {.LoadingName = "remoteschedule", .InstanceTracker = Me.SchedulePlugin},
                 New PluginInterfaceSimpleDefinition(Of EvvaLin.Interfaces.IPlugin) With {.LoadingName = "plugin", .InstanceTracker = Me.IPlugins},
                 New PluginInterfaceComplexDefinition(Of EvvaLin.Interfaces.IPlugInUrlHandler, String, PluginInterfacePluginUrlHandlerKeyProvider) With {.LoadingName = "urlhandler", .InstanceTracker = Me.UrlPlugin},

@@ -207,7 +207,7 @@ Partial Public Class frmAgents
         clear.Parameters.Add(New QueryParameter("@id", m_AgentID.ToString()))
         objDB.ParameterizedNonQuery(clear)
         If Not chkDataCollection.Checked Then Exit Sub
-        Dim insert As New ParameterizedQuery With {.Query = "INSERT INTO datacollectors (AgentID, ValueName, UnitName, MaxValue, YValueID) VALUES (@id, @name, @unit, @max, @axis)"}
+        Dim insert As New ParameterizedQuery With {.Query = "INSERT INTO datacollectors (AgentID, ValueName, UnitName, `MaxValue`, YValueID) VALUES (@id, @name, @unit, @max, @axis)"}
         insert.Parameters.Add(New QueryParameter("@id", m_AgentID.ToString()))
         insert.Parameters.Add(New QueryParameter("@name", txtdcValueName.Text))
         insert.Parameters.Add(New QueryParameter("@unit", txtdcUnitName.Text))
@@ -398,7 +398,7 @@ Partial Public Class frmAgents
     ''' </summary>
     Private Sub btnBandwidthIndexWalk_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnBandwidthIndexWalk.Click
         cbxBandwidthInterfaceIndex.Items.Clear()
-        Dim query As New ParameterizedQuery With {.Query = "SELECT DISTINCT s.InterfaceIndex FROM probeinternal_sampledinterface s JOIN networkdevices d ON d.DeviceID=s.DeviceId WHERE d.IPAddress=@ip ORDER BY s.InterfaceIndex"}
+        Dim query As New ParameterizedQuery With {.Query = "SELECT DISTINCT s.InterfaceIndex FROM h_probeinternal_sampledinterface s JOIN networkdevices d ON d.DeviceID=s.DeviceID WHERE d.IPAddress=@ip ORDER BY s.InterfaceIndex"}
         query.Parameters.Add(New QueryParameter("@ip", txtBandwidthIPAddress.Text.Trim))
         Dim ds As DataSet = objDB.ParameterizedQuery(query, False)
         If ds IsNot Nothing AndAlso ds.Tables.Count > 0 Then

@@ -10,6 +10,8 @@ Public Class frmDataView
     Dim mExtraWhereOnly As Boolean
     ''' <summary>The dataview opens without its Save menu items.</summary>
     Dim mDisableSave As Boolean
+    ''' <summary>The workspace the dataview was opened from (Empty: none).</summary>
+    Dim mWorkspaceGuid As Guid
     Public LoadingList As Boolean
 
 
@@ -111,8 +113,8 @@ Public Class frmDataView
     End Sub
 
 
-    Public Sub UpdateList(ByVal ViewID As Integer, ByVal ViewType As Integer, ByVal ID As Integer, Optional ByVal ExtraWhere As String = "", Optional ByVal extraWhereOnly As Boolean = False, Optional ByVal owner As Form = Nothing)
-        If owner IsNot Nothing Then Me.Owner = owner
+    Public Sub UpdateList(ByVal ViewID As Integer, ByVal ViewType As Integer, ByVal ID As Integer, Optional ByVal ExtraWhere As String = "", Optional ByVal extraWhereOnly As Boolean = False, Optional ByVal workspaceGuid As Guid = Nothing)
+        mWorkspaceGuid = workspaceGuid
         ' LoadingList stops a reload from starting while another one is still running. It is
         ' cleared after the Try block, so a failed load does not leave it set.
         If LoadingList Then Exit Sub
@@ -166,6 +168,8 @@ Public Class frmDataView
                     Else
                         .SettingsName = "MAINDV" & curRow("Name").ToString & "_" & mType & "_" & mID
                     End If
+                    ' A dataview of a workspace keeps its own list settings.
+                    If mWorkspaceGuid <> Guid.Empty Then .SettingsName &= "_" & mWorkspaceGuid.ToString("N")
 
 
                     .FieldList = New ArrayList(curRow("FieldList").ToString.Trim().Split(New Char() {","c}))
@@ -284,12 +288,12 @@ Public Class frmDataView
     End Sub
 
     ''' <summary>
-    ''' A dataview that may not be saved (disableSave), kept in front of owner when one is given.
+    ''' A dataview that may not be saved (disableSave), of a workspace when workspaceGuid is given.
     ''' </summary>
-    Public Sub New(ByVal ViewID As Integer, ByVal ViewType As Integer, ByVal ID As Integer, ByVal ExtraWhere As String, ByVal extraWhereOnly As Boolean, ByVal disableSave As Boolean, Optional ByVal owner As Form = Nothing)
+    Public Sub New(ByVal ViewID As Integer, ByVal ViewType As Integer, ByVal ID As Integer, ByVal ExtraWhere As String, ByVal extraWhereOnly As Boolean, ByVal disableSave As Boolean, Optional ByVal workspaceGuid As Guid = Nothing)
         Me.New(ViewID, ViewType, ID, ExtraWhere, extraWhereOnly)
         mDisableSave = disableSave
-        If owner IsNot Nothing Then Me.Owner = owner
+        mWorkspaceGuid = workspaceGuid
     End Sub
 
 End Class

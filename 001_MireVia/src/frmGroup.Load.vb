@@ -57,7 +57,8 @@ Partial Public Class frmGroup
             {tpgComputersPatches, AddressOf LoadPatchesTab},
             {tpgComputersMembers, AddressOf LoadComputerMembers},
             {tpgNetworkDevicesMembers, AddressOf LoadNetworkDeviceMembers},
-            {tpgContactsMembers, AddressOf LoadContactMembers}}
+            {tpgContactsMembers, AddressOf LoadContactMembers},
+            {tpgStatus, AddressOf LoadGroupStatus}}
         Try
             FillSearchCombo(cbxAutoJoinSearch, 4)
             FillSearchCombo(cbxAutoJoinNetworkDevices, 20)
@@ -65,10 +66,24 @@ Partial Public Class frmGroup
             cbxTemplate.Items.Clear()
             cbxTemplate.Items.Add("Non Defined" & vbNullChar & "0")
             cbxTemplate.Items.AddRange(objDB.GetValues("SELECT CONVERT(CONCAT(Name, CHAR(0), TemplateID) USING utf8) FROM templates ORDER BY Name").ToArray)
-            InitRemoteMonitorEditor()
             LoadGroup()
         Catch ex As Exception
             LogEvent("Error loading group " & m_GroupID & ": " & ex.Message)
+        End Try
+        Try
+            ' The permissions box shows and edits the permissions of the group's user classes.
+            If m_GroupID > 0 Then
+                permsDao = New GroupPermissionDAO(m_GroupID, objDB)
+                permViewModel = New PermissionsViewModel(permsDao)
+                PermsEdit.AttachViewModel(permViewModel)
+            End If
+        Catch ex As Exception
+            LogEvent("Error loading the permissions of group " & m_GroupID & ": " & ex.Message)
+        End Try
+        Try
+            InitRemoteMonitorEditor()
+        Catch ex As Exception
+            LogEvent("Error filling the remote monitor editor of group " & m_GroupID & ": " & ex.Message)
         End Try
         m_Loading = False
         btnSave.Enabled = (m_GroupID = 0)
@@ -210,6 +225,14 @@ Partial Public Class frmGroup
             g_Audit.AuditAction("Group " & txtName.Text, 17, m_GroupID, objDB, "")
         Else
             g_Audit.AuditAction("Group " & txtName.Text, 31, m_GroupID, objDB, "")
+        End If
+        If permsDao IsNot Nothing Then
+            PermsEdit.SaveChanges(permsDao)
+        ElseIf m_GroupID > 0 Then
+            ' A new group gets its permissions box once it has its row.
+            permsDao = New GroupPermissionDAO(m_GroupID, objDB)
+            permViewModel = New PermissionsViewModel(permsDao)
+            PermsEdit.AttachViewModel(permViewModel)
         End If
         Me.Text = "Group - " & txtName.Text.Trim
         btnSave.Enabled = False

@@ -1,6 +1,6 @@
 ''' <summary>
-''' The member lists of the group window (computers, network devices, contacts), read when
-''' their tab is first shown.
+''' The member lists of the group window (computers, network devices, contacts) and its status
+''' gauges, read when their tab is first shown.
 ''' </summary>
 Partial Public Class frmGroup
 
@@ -46,6 +46,16 @@ Partial Public Class frmGroup
             {"Contact Name", "Client Name", "Email", "Phone"},
             "from subgroupscontacts join contacts on contacts.ContactID=subgroupscontacts.contactID left join clients on clients.ClientID=contacts.ClientID",
             "contacts.ContactID", "subgroupscontacts.groupID=" & m_GroupID)
+    End Sub
+
+    ''' <summary>
+    ''' The status gauges of the group's computers (scope 4: a group), started once.
+    ''' </summary>
+    Private Sub LoadGroupStatus()
+        If UcStatus1.IsActive Then Exit Sub
+        UcStatus1.SetID(m_GroupID, 4)
+        UcStatus1.StartDisplay(objdbtmr)
+        If g_Permissions.AllowSaveStatus Then UcStatus1.MakeEditable()
     End Sub
 
 End Class

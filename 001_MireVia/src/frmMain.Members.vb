@@ -296,4 +296,22 @@ Partial Class frmMain
         refreshNodes(FullRefresh, CacheUpdate)
     End Sub
 
+    ''' <summary>
+    ''' A dataview (as the six-argument overload) that may not be saved (disableSave) and belongs
+    ''' to a workspace (workspaceGuid, Empty for none).
+    ''' </summary>
+    Public Sub OpenWindow_DataView(ByVal ViewID As Integer, ByVal Type As Integer, ByVal ID As Integer, ByVal NodeKey As String, ByVal ExtraWhere As String, ByVal extraWhereOnly As Boolean, ByVal disableSave As Boolean, ByVal workspaceGuid As Guid)
+        If String.IsNullOrEmpty(NodeKey) Then NodeKey = "Dataview\" & ViewID & "\" & Type & "\" & ID
+        If g_OpenWindows.List.ContainsKey(NodeKey) Then
+            Dim f As frmDataView = DirectCast(g_OpenWindows.List(NodeKey), frmDataView)
+            If NodeKey = "Dataview Main" AndAlso Not f.LoadingList Then f.UpdateList(ViewID, Type, ID, ExtraWhere, extraWhereOnly, workspaceGuid)
+            BringFormToFront(f)
+        Else
+            Dim frm As New frmDataView(ViewID, Type, ID, ExtraWhere, extraWhereOnly, disableSave, workspaceGuid)
+            g_OpenWindows.List.Add(NodeKey, frm)
+            SetupWindow(frm, NodeKey, NodeKey = "Dataview Main" OrElse NodeKey.Contains("navigation\"), True, False)
+            g_Audit.AuditAction(NodeKey & "-" & frm.Text, 17, ViewID, objDB, "")
+        End If
+    End Sub
+
 End Class

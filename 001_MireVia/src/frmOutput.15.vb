@@ -13,7 +13,7 @@ Partial Public Class frmOutput
     ''' Buttons are matched by their Text, so renaming a button silently disconnects it. "Edit" and
     ''' unmatched buttons do nothing.
     ''' </summary>
-    Private Sub ToolBar2_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs)
+    Private Sub ToolBar2_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar2.ButtonClick
         Try
             Select Case e.Button.Text
                 Case "Execute", "Run"
@@ -297,7 +297,7 @@ Partial Public Class frmOutput
         End Try
     End Sub
 
-    Private Sub txtBackupPath_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtBackupPath_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBackupPath.TextChanged
         ' Extension choices are disabled while a backup path is entered.
         If txtBackupPath.Text.Length > 0 Then
             gbxExtensions.Enabled = False

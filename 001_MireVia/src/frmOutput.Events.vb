@@ -379,16 +379,16 @@ Partial Public Class frmOutput
     End Sub
 
     ''' <summary>
-    ''' The menu items that act on a row are offered only while a row is selected (the first,
-    ''' resend item always).
+    ''' The menu items that act on a row are offered only while a row is selected (those that
+    ''' resend the whole list, or toggle all rows, always).
     ''' </summary>
     Private Sub InventoryList_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lstDrives.SelectedIndexChanged, lstPrinters.SelectedIndexChanged, lstProcesses.SelectedIndexChanged
         Dim list As ListView = DirectCast(sender, ListView)
         If list.ContextMenu Is Nothing Then Exit Sub
         Dim hasSelection As Boolean = list.SelectedItems.Count > 0
-        For i As Integer = 1 To list.ContextMenu.MenuItems.Count - 1
-            Dim item As MenuItem = list.ContextMenu.MenuItems(i)
-            If item.Text <> "-" AndAlso item.Text <> "Toggle All" Then item.Enabled = hasSelection
+        For Each item As MenuItem In list.ContextMenu.MenuItems
+            If item.Text = "-" OrElse item.Text.StartsWith("Resend") OrElse item.Text = "Toggle All" Then Continue For
+            item.Enabled = hasSelection
         Next
     End Sub
 

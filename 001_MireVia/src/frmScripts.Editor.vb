@@ -249,12 +249,21 @@ Partial Public Class frmScripts
     End Sub
 
     ''' <summary>
-    ''' Ctrl+A selects the whole text of a step input.
+    ''' Ctrl+A selects the whole text of a step input; F2 puts the variable chosen in the
+    ''' variable list in at the caret (or, with none chosen, goes to the list).
     ''' </summary>
     Private Sub ScriptStepFieldCtrlA(ByVal sender As Object, ByVal e As KeyEventArgs)
-        If e.Control AndAlso e.KeyCode = Keys.A AndAlso TypeOf sender Is TextBox Then
+        If Not TypeOf sender Is TextBox Then Exit Sub
+        If e.Control AndAlso e.KeyCode = Keys.A Then
             DirectCast(sender, TextBox).SelectAll()
             e.SuppressKeyPress = True
+        ElseIf e.KeyCode = Keys.F2 Then
+            e.SuppressKeyPress = True
+            If lstReplacements.SelectedItems.Count > 0 Then
+                DirectCast(sender, TextBox).SelectedText = lstReplacements.SelectedItems(0).Text
+            Else
+                lstReplacements.Focus()
+            End If
         End If
     End Sub
 

@@ -276,11 +276,11 @@ Partial Public Class frmUsers
         End Try
     End Sub
 
-    Private Sub cbxTicketLevel_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cbxTicketLevel_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxTicketLevel.SelectionChangeCommitted
         If Not cbxTicketLevel.SelectedIndex = 1 Then MsgBox("Changing the ticket level to anything other than 'Start' will make it so this user will not see new tickets.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly)
     End Sub
 
-    Private Sub chkTicketRouter_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkTicketRouter_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkTicketRouter.Click
         If Not chkTicketRouter.Checked Then MsgBox("If the User is not a ticket router then all tickets that are unassigned will be hidden from this user.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly)
     End Sub
 

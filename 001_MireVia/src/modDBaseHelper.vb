@@ -201,6 +201,14 @@ Module modDBaseHelper
         Integer.TryParse(ScalarById("SELECT `ClientID` FROM `locations` WHERE `LocationID` = @ID;", locationId, "0", objdb), clientId)
         Return clientId
     End Function
+
+    ''' <summary>
+    ''' The name of a saved search (sensorchecks), "" when there is none.
+    ''' </summary>
+    Public Function getSearchName(searchId As Integer, Optional objdb As db = Nothing) As String
+        Return ScalarById("SELECT `Name` FROM `sensorchecks` WHERE `SensID` = @ID;", searchId, "", objdb)
+    End Function
+
 #End Region
 
 End Module

@@ -55,6 +55,17 @@ Module modMain
     Friend g_ScriptResultManager As MessagingService.ScriptResults.ScriptResultManager
     Friend g_NetworkProbeCommandMessageManager As MessagingService.NetworkProbeCommands.NetworkProbeCommandMessageManager
     Friend SQLDBWin As frmSqlDebug
+    ''' <summary>
+    ''' The SQL debug window under the name the Control Center's view model uses (SQLDBWin).
+    ''' </summary>
+    Friend Property sqlDebuggerWindow As frmSqlDebug
+        Get
+            Return SQLDBWin
+        End Get
+        Set(value As frmSqlDebug)
+            SQLDBWin = value
+        End Set
+    End Property
 #Region "Login Vars"
     Friend g_bLoggedIn As Boolean
     Friend g_bLogOut As Boolean

@@ -117,7 +117,7 @@ Public Class ucAlert_ExtraProperties
         txtSubjectFailure.SelectAll()
     End Sub
 
-    Private Sub txtSubjectSuccess_LostFocus(sender As Object, e As EventArgs)
+    Private Sub txtSubjectSuccess_LostFocus(sender As Object, e As EventArgs) Handles txtSubjectSuccess.LostFocus
         If txtSubjectSuccess.Text = "" Then
             txtSubjectSuccess.Text = successSubject
         End If

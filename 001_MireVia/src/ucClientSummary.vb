@@ -277,6 +277,7 @@ Partial Class ucClientSummary
                             pnlSummary.Controls.Add(tmpLTAlertBar)
                             AddHandler tmpLTAlertBar.SummaryStateChanged, AddressOf State_Changed
                             AddHandler tmpLTAlertBar.AlertBarDoubleClick, AddressOf AlertBar_DoubleClick
+                            AddHandler tmpLTAlertBar.ClientDataDoubleClick, AddressOf ClientData_Click
                             tmpLTAlertBar.BringToFront()
                         End If
                         intCount += 1

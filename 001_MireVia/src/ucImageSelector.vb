@@ -68,7 +68,7 @@ radLocal.Click
         End Select
     End Sub
 
-    Private Sub cbxURL_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub cbxURL_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cbxURL.KeyUp
         Select Case e.KeyCode
             Case Keys.Enter
                 LoadImage(btnURL, e)

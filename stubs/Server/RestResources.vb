@@ -75,7 +75,7 @@ Public Class RestResource
             Define("locations", "locations", clientJoin, "LocationID", "Id=t.LocationID;Client.Id=t.ClientID:ClientID;Client.Name=cl.Name"),
             Define("computers", "computers", clientJoin & locationJoin & friendlyNameJoin, "ComputerID",
                    "Id=t.ComputerID;ComputerName=t.Name:Name;FriendlyName=fn.Value;" & clientAndLocation &
-                   "OperatingSystemName=t.OS:OS;LocalIPAddress=t.LocalAddress:LocalAddress;IsNetworkProbe=(lo.ProbeID = t.ComputerID AND t.ComputerID <> 0);-Password"),
+                   "OperatingSystemName=t.OS:OS;LocalIPAddress=t.LocalAddress:LocalAddress;SystemUptime=t.UpTime;IsNetworkProbe=(lo.ProbeID = t.ComputerID AND t.ComputerID <> 0);-Password"),
             Define("networkdevices", "networkdevices", locationJoin & "LEFT JOIN `clients` cl ON cl.ClientID = lo.ClientID ", "DeviceID",
                    "Id=t.DeviceID;MACAddress=t.MAC:MAC;LocalIPAddress=t.IPAddress:IPAddress;Client.Id=lo.ClientID;Client.Name=cl.Name;Location.Id=t.LocationID:LocationID;Location.Name=lo.Name;-SnmpV3AuthPassword;-SnmpV3EncryptPassword"),
             Define("contacts", "contacts", clientJoin & locationJoin, "ContactID", "Id=t.ContactID;" & clientAndLocation & "-password;-emailpassword"),

@@ -30,7 +30,7 @@ Namespace MessagingService
         Throw New ArgumentException(NameOf(type))
       End If
 
-      Dim cacheItem As Dictionary(Of Integer, String) = Nothing
+      Dim cacheItem As Hashtable = Nothing
 
       Select Case type
         Case Constants.TargetTypes.Computer

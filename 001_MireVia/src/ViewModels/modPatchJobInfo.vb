@@ -35,11 +35,12 @@ Public Module modPatchJobInfo
 
         Dim job As EvvaLinCommon.PatchJob = If(patchJobs, New List(Of EvvaLinCommon.PatchJob)).FirstOrDefault(Function(j) j.StartDate.ToString() = entry)
         If job IsNot Nothing Then
-            vm.Status = "Queued"
+            ' A job is a queued or running install command (JobId is its CmdID); its parameters
+            ' name the patches.
+            Dim jobCommand As Command = unitOfWork.Commands.GetAll().Where(Function(c) c.CmdID = job.JobId).FirstOrDefault()
+            vm.Status = If(job.StartDate > DateTimeOffset.MinValue, "Running", "Queued")
             vm.FinishedDate = String.Empty
-            ' The patches of a job are read from the history row its command left, when there is one.
-            Dim jobHistory As HotfixHistory = unitOfWork.PatchingHistory.GetAll().Where(Function(h) h.ComputerId = job.ComputerId AndAlso h.CmdID = job.JobId).FirstOrDefault()
-            vm.Patches = SplitPatches(If(jobHistory Is Nothing, String.Empty, jobHistory.Patches))
+            vm.Patches = SplitPatches(If(jobCommand Is Nothing, String.Empty, jobCommand.Parameters))
             vm.Results = String.Empty
             vm.ErrorMessage = String.Empty
             vm.SuccessStatus = 2
@@ -74,9 +75,13 @@ Public Module modPatchJobInfo
                           .GroupBy(Function(h) h.HisId).Select(Function(g) g.First()).ToList()
     End Function
 
-    ''' <summary>A comma separated patch list as the panel's Patches, blanks left out.</summary>
+    ''' <summary>
+    ''' A patch list as the panel's Patches, blanks left out: "id,id" of a history row, or the
+    ''' "install|id,id" parameters of an install command.
+    ''' </summary>
     Private Function SplitPatches(patches As String) As ObservableCollection(Of String)
         If String.IsNullOrWhiteSpace(patches) Then Return New ObservableCollection(Of String)
+        If patches.Contains("|"c) Then patches = patches.Substring(patches.IndexOf("|"c) + 1)
         Return New ObservableCollection(Of String)(patches.Split(","c).Select(Function(p) p.Trim()).Where(Function(p) p.Length > 0))
     End Function
 End Module

@@ -22,7 +22,7 @@ Namespace Access
         Public Property SyslogMonitors As DbSet(Of SyslogMonitor)
         Public Property SnmpTrapAcceptanceCriterias As DbSet(Of SnmpTrapAcceptanceCriteria)
         Public Property HotfixGroups As DbSet(Of HotfixGroup)
-        Public Property NetworkDevices As DbSet(Of NetworkDevice)
+        Public Property NetworkDevices As DbSet(Of NetworkDeviceRecord)
 
         ''' <summary>
         ''' The first column of the first row of the statement, as T (its default for no row or

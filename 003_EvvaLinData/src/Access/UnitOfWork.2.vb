@@ -157,9 +157,9 @@ Namespace Access
             End Get
         End Property
 
-        Public ReadOnly Property NetworkDevices As Global.EvvaLin.Data.Interfaces.IRepository(Of NetworkDevice) Implements IUnitOfWork.NetworkDevices
+        Public ReadOnly Property NetworkDevices As Global.EvvaLin.Data.Interfaces.IRepository(Of NetworkDeviceRecord) Implements IUnitOfWork.NetworkDevices
             Get
-                Return Repository(Of NetworkDevice)()
+                Return Repository(Of NetworkDeviceRecord)()
             End Get
         End Property
 

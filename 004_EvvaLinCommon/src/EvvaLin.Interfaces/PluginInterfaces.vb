@@ -116,6 +116,16 @@ Namespace EvvaLin.Interfaces
     End Interface
 
     ''' <summary>
+    ''' A plug-in menu of the context menus that also decides per computer whether it is shown
+    ''' and enabled.
+    ''' </summary>
+    Public Interface ICustomMenu2
+        Inherits ICustomMenu
+        Function ShowMenu(commandLevel As Integer, userClasses As String, computerId As Integer) As Boolean
+        Function IsEnabled(computerId As Integer) As Boolean
+    End Interface
+
+    ''' <summary>
     ''' Menu entries a plug-in adds to the main window's Tools, main and View menus.
     ''' </summary>
     Public Interface IMenu

@@ -31,6 +31,8 @@ Namespace EvvaLin.Models
         Public Property Id As String
         Public Property ComputerName As String
         Public Property FriendlyName As String
+        ''' <summary>How long the agent's computer has been up, in minutes (computers.UpTime).</summary>
+        Public Property SystemUptime As Long?
         Public Property Client As Client
         Public Property Location As Location
         Public Property Status As String

@@ -168,6 +168,16 @@ Namespace EvvaLin.Repositories.REST
     End Class
 
     ''' <summary>
+    ''' The contacts of the clients.
+    ''' </summary>
+    Public Class ContactRepository
+        Inherits RestRepository(Of Contact)
+        Public Sub New(httpClient As IHttpClient)
+            MyBase.New(httpClient)
+        End Sub
+    End Class
+
+    ''' <summary>
     ''' The contacts of the system itself (technicians), not of a client.
     ''' </summary>
     Public Class SystemContactRepository
@@ -250,6 +260,7 @@ Namespace EvvaLin.Repositories.REST
                 Case NameOf(NetworkDevice) : typed = New NetworkDeviceRepository(_httpClient)
                 Case NameOf(Group) : typed = New GroupRepository(_httpClient)
                 Case NameOf(RetiredAsset) : typed = New RetiredAssetRepository(_httpClient)
+                Case NameOf(Contact) : typed = New ContactRepository(_httpClient)
                 Case NameOf(GroupComputer) : typed = New GroupComputerRepository(_httpClient)
                 Case NameOf(GroupContact) : typed = New GroupContactRepository(_httpClient)
                 Case NameOf(GroupNetworkDevice) : typed = New GroupNetworkDeviceRepository(_httpClient)

@@ -96,7 +96,7 @@ Namespace EvvaLinCommon
                     New MySqlParameter("@reg", 1L << CInt(PermissionsManager.ComputerPermissions.RegEditor)),
                     New MySqlParameter("@comp", computerId), New MySqlParameter("@hidden", hidden), New MySqlParameter("@client", clientId), New MySqlParameter("@user", userId))
 
-                Dim p As New PermissionsManager(name, New PermissionRepository(Nothing, New DirectFactory, New ManagedSqlContext(New MySqlRepository)))
+                Dim p As New Global.EvvaLinCommon.PermissionsManager(name, New PermissionRepository(Nothing, New DirectFactory, New ManagedSqlContext(New MySqlRepository)))
 
                 Assert.True(p.SystemAccess(PermissionsManager.UserPermissions.Reports))
                 Assert.True(p.SystemAccess(PermissionsManager.UserPermissions.UserClassManagerAccess))

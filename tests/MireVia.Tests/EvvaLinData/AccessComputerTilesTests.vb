@@ -17,7 +17,8 @@ Namespace EvvaLinData
             For Each statement In {"DELETE FROM networkdevices WHERE ComputerID = @id", "DELETE FROM eventlogs WHERE ComputerID = @id",
                                    "DELETE FROM probe_receivedsnmptraps WHERE ProbeId = @id", "DELETE FROM drives WHERE ComputerID = @id",
                                    "DELETE FROM computers WHERE ComputerID = @id", "DELETE FROM subgroupwchildren WHERE ComputerID = @id",
-                                   "DELETE FROM computerpatchingstats WHERE ComputerID = @id"}
+                                   "DELETE FROM computerpatchingstats WHERE ComputerID = @id", "DELETE FROM locations WHERE LocationID = @id",
+                                   "DELETE FROM clients WHERE ClientID = @id"}
                 TestDatabase.Scalar(statement, New MySqlParameter("@id", _computerId))
             Next
         End Sub
@@ -48,7 +49,9 @@ Namespace EvvaLinData
 
         <Fact>
         Public Sub PatchingStats_FilteredByTheGroupsOfTheirComputer_AndAgentStatusIsRead()
-            TestDatabase.Scalar("INSERT INTO computers (ComputerID, Name, ClientID, Domain, Permissions) VALUES (@id, 'A-test', 7, 'WORKGROUP', '3|1|2|-1|2026-12-15 10:00:00|12')", New MySqlParameter("@id", _computerId))
+            TestDatabase.Scalar("INSERT INTO clients (ClientID, Name) VALUES (@id, 'A-test client')", New MySqlParameter("@id", _computerId))
+            TestDatabase.Scalar("INSERT INTO locations (LocationID, ClientID, Name) VALUES (@id, @id, 'A-test site')", New MySqlParameter("@id", _computerId))
+            TestDatabase.Scalar("INSERT INTO computers (ComputerID, Name, ClientID, LocationID, Domain, Permissions) VALUES (@id, 'A-test', @id, @id, 'WORKGROUP', '3|1|2|-1|2026-12-15 10:00:00|12')", New MySqlParameter("@id", _computerId))
             TestDatabase.Scalar("INSERT INTO subgroupwchildren (GroupID, ComputerID) VALUES (@group, @id)", New MySqlParameter("@group", _computerId Mod 100000), New MySqlParameter("@id", _computerId))
             TestDatabase.Scalar("INSERT INTO computerpatchingstats (ComputerID) VALUES (@id)", New MySqlParameter("@id", _computerId))
 
@@ -56,13 +59,18 @@ Namespace EvvaLinData
                 Dim groupId As Integer = _computerId Mod 100000
                 Dim stats = uow.ComputerPatchingStats.GetAll().Where(Function(cps) cps.Computer.GroupsWithChildren.Any(Function(g) g.GroupID = groupId)).ToList()
                 Assert.Equal(_computerId, stats.Single().ComputerID)
-                Assert.Equal(7, stats.Single().Computer.ClientID)
+                Assert.Equal(_computerId, stats.Single().Computer.ClientID)
 
                 Dim computer As Computer = stats.Single().Computer
                 Assert.Equal(3, computer.RunningCommandsCount)
                 Assert.Equal(1, computer.PendingCommandsCount)
                 Assert.Equal("Done", computer.ProbeScannerPosition)
                 Assert.Equal(12, computer.ActiveThreadsCount)
+
+                ' The membership window's list of computers (with client and location names).
+                Dim stub = uow.ComputerStubs.GetAll().Where(Function(c) c.ComputerID = _computerId).Single()
+                Assert.Equal("A-test", stub.ComputerName)
+                Assert.Equal("A-test site", stub.Location)
             End Using
         End Sub
     End Class

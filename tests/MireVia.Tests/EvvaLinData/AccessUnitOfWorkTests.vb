@@ -170,9 +170,9 @@ Namespace EvvaLinData
         <Fact>
         Public Sub DeviceCommands_AreCountedByStateAndTheLatestComeFirst()
             Dim computerId As Integer = 600000 + New Random().Next(99999)
-            For Each c In {New With {.Status = 2, .Updated = "2026-01-01 10:00:00"}, New With {.Status = 4, .Updated = "2026-01-02 10:00:00"}, New With {.Status = 0, .Updated = "2026-01-03 10:00:00"}}
+            For Each cmd In {New With {.Status = 2, .Updated = "2026-01-01 10:00:00"}, New With {.Status = 4, .Updated = "2026-01-02 10:00:00"}, New With {.Status = 0, .Updated = "2026-01-03 10:00:00"}}
                 TestDatabase.Scalar("INSERT INTO commands (ComputerID, Command, Status, DateUpdated, Parameters, output) VALUES (@c, 100, @s, @d, '', '')",
-                                    New MySqlParameter("@c", computerId), New MySqlParameter("@s", c.Status), New MySqlParameter("@d", c.Updated))
+                                    New MySqlParameter("@c", computerId), New MySqlParameter("@s", cmd.Status), New MySqlParameter("@d", cmd.Updated))
             Next
             Try
                 Using uow = CreateFactory().CreateUnitOfWork()

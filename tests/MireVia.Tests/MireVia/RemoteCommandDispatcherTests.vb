@@ -19,12 +19,12 @@ Public Class RemoteCommandDispatcherTests
         Dim message As New RemoteCommandMessage With {
             .TargetId = ComputerId,
             .TargetType = TargetTypes.Computer,
-            .RemoteCommandID = EvvaLinCommon.ManagedEnums.RemoteCommandIDs.Reboot,
+            .RemoteCommandID = Global.EvvaLinCommon.ManagedEnums.RemoteCommandIDs.Reboot,
             .Parameters = "now"
         }
         Try
             bus.Publish(Of IRemoteCommandMessage)(message)
-            Assert.Equal(1L, Convert.ToInt64(Run("SELECT COUNT(*) FROM commands WHERE ComputerID=@p0 AND Command=@p1 AND Parameters='now' AND Status=0", ComputerId, CInt(EvvaLinCommon.ManagedEnums.RemoteCommandIDs.Reboot))))
+            Assert.Equal(1L, Convert.ToInt64(Run("SELECT COUNT(*) FROM commands WHERE ComputerID=@p0 AND Command=@p1 AND Parameters='now' AND Status=0", ComputerId, CInt(Global.EvvaLinCommon.ManagedEnums.RemoteCommandIDs.Reboot))))
             Assert.True(message.CommandId > 0)
         Finally
             Run("DELETE FROM commands WHERE ComputerID=@p0", ComputerId)

@@ -35,7 +35,7 @@ Namespace ComputerScreen.ViewModels
         Public Property AgentDefaultGUID() As String
         Public Property WarningCount() As Int32
         Public Property DeviceId() As Int32
-        Public Property MonitorHistory() As MonitorHistory
+        Public Property MonitorHistory() As EvvaLin.Data.Models.MonitorHistory
 
         ''' <summary>
         ''' Each History accessor falls back to 0 or Nothing when no MonitorHistory is attached, so

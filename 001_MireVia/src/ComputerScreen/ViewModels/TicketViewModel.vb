@@ -44,7 +44,7 @@ Namespace ComputerScreen.ViewModels
                 SetProperty(_ticketStatusText, Value)
             End Set
         End Property
-        Public Property TicketPriority As EvvaLin.Data.Access.Models.TicketPriority
+        Public Property TicketPriority As EvvaLin.Data.Models.TicketPriority
         Public Property TicketEmail As String
         Public Property TicketCCEmail As String
         Private _ticketLevel As Integer
@@ -76,8 +76,8 @@ Namespace ComputerScreen.ViewModels
         Public Property TicketClientId As Integer
         Public Property TicketClientName As String
 
-        Public Property TicketData As ObjectModel.ObservableCollection(Of TicketData)
-        Public Property TicketTimers As ObjectModel.ObservableCollection(Of Timer)
+        Public Property TicketData As ObjectModel.ObservableCollection(Of EvvaLin.Data.Models.TicketData)
+        Public Property TicketTimers As ObjectModel.ObservableCollection(Of EvvaLin.Data.Models.Timer)
         Public Property TicketExternalId As Integer
 
 

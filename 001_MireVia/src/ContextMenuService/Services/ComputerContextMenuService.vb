@@ -1061,7 +1061,7 @@ Public Class ComputerContextMenuService
 
         ' The tag combines the tunnel id, the console user, the computer name and the computer id.
         ' A tunnel opened under another user or name is not matched.
-        Return objConfig.TunnelManager.DoesTunnelExist(Tunnels.TunnelTools.GetTunnelTag(modTunnels.TunnelID, objConfig.Username, selectedComputer.ComputerName, ComputerId))
+        Return objConfig.TunnelManager.DoesTunnelExist(RemoteConnections.Tunnels.TunnelTools.GetTunnelTag(modTunnels.TunnelID, objConfig.Username, selectedComputer.ComputerName, ComputerId))
 
     End Function
 

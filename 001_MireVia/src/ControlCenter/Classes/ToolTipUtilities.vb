@@ -12,7 +12,7 @@ Public NotInheritable Class ToolTipUtilities
     Public Shared Sub RegisterToolTipDuration()
         ' Overriding on DependencyObject changes the default for every element. OverrideMetadata
         ' throws if repeated, so call this once.
-        Controls.ToolTipService.ShowDurationProperty.OverrideMetadata(GetType(DependencyObject),
+        System.Windows.Controls.ToolTipService.ShowDurationProperty.OverrideMetadata(GetType(DependencyObject),
             New FrameworkPropertyMetadata(Integer.MaxValue))
     End Sub
 
@@ -23,7 +23,7 @@ Public NotInheritable Class ToolTipUtilities
     ''' 
     Public Shared Sub RegisterToolTipShowDelay()
         ' The delay is in milliseconds. Like the duration override, this can only run once.
-        Controls.ToolTipService.InitialShowDelayProperty.OverrideMetadata(GetType(DependencyObject),
+        System.Windows.Controls.ToolTipService.InitialShowDelayProperty.OverrideMetadata(GetType(DependencyObject),
             New FrameworkPropertyMetadata(500))
     End Sub
 

@@ -211,7 +211,7 @@ Namespace ControlCenter.ViewModels
                                           ByRef masterCollection As Dictionary(Of Guid, ICategory))
             Try
 
-                For Each c In masterCollection.Keys
+                For Each c As Guid In masterCollection.Keys
 
                     ' The favorites category gets "Remove From Favorites" on its direct children
                     ' only. Other categories get the add or remove toggle on each leaf.

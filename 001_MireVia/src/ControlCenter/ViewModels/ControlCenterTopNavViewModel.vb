@@ -514,8 +514,8 @@ Namespace ControlCenter.ViewModels
             Try
                 Dim auditCategory = "Shell Toolbar - New - Group"
                 g_Audit.AuditAction(auditCategory, 185, 3, Nothing, "", "", auditCategory)
-                Dim searchableTreeitem = Await windowOpener.GetGroupTreeAsync(False, False, True)
-                Dim groupSelectorViewModel = New TreeSelectorViewModel(New SearchableTreeViewModel({searchableTreeitem}), "Select where to create group", "NEXT")
+                Dim searchableTreeitem = Await windowOpener.GetGroupTreeAsync(False, False, True, False)
+                Dim groupSelectorViewModel = New TreeSelectorViewModel(New SearchableTreeViewModel({searchableTreeitem}, False), "Select where to create group", "NEXT")
                 Dim result = WindowService.ShowModal(groupSelectorViewModel, "Create Group")
                 If result = DialogResult.Ok Then
                     Dim selectedGroup As ISearchableTreeItem = Nothing
@@ -559,7 +559,7 @@ Namespace ControlCenter.ViewModels
                 ' Locations are ordered by name, then id, so each client's children appear
                 ' alphabetically.
                 Dim orderedLocations = (Await _restDal.GetAllLocationsAsync).OrderBy(Function(order) order.Name).ThenBy(Function(secondOrder) secondOrder.Id)
-                For Each loc In orderedLocations
+                For Each loc As EvvaLin.Models.Location In orderedLocations
                     Dim cId = Convert.ToInt32(loc.Id)
                     Dim lId = Convert.ToInt32(loc.Client.Id)
                     ' Locations whose client is not in the client list are left out.
@@ -571,7 +571,7 @@ Namespace ControlCenter.ViewModels
 
                 Dim clientTreeItems = clientTreeItemsKV.Values.OrderBy(Function(c) c.Header).ThenBy(Function(x) x.Key)
 
-                Dim locationSelectorViewModel = New TreeSelectorViewModel(New SearchableTreeViewModel(clientTreeItems), "Select where to create location", "NEXT")
+                Dim locationSelectorViewModel = New TreeSelectorViewModel(New SearchableTreeViewModel(clientTreeItems, False), "Select where to create location", "NEXT")
 
                 Dim result = WindowService.ShowModal(locationSelectorViewModel, "Create Location")
                 If result = DialogResult.Ok Then
@@ -753,7 +753,7 @@ Namespace ControlCenter.ViewModels
             If Integer.TryParse(SearchText, agentId) Then
                 Dim doesExist = Await _dal.DoesComputerExistAsync(agentId)
                 If doesExist Then
-                    modMain.objFrmMain.OpenWindow_NewComputerScreen(New Integer() {agentId}, False)
+                    modMain.objFrmMain.OpenWindow_NewComputerScreen(New Integer() {agentId}, False, Nothing, Nothing, Nothing)
                 Else
                     WindowService.ShowDialog($"Agent ID {agentId} not found.", "Agent Not Found")
                 End If

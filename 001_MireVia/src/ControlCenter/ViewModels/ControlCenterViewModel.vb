@@ -405,7 +405,7 @@ Namespace ControlCenter.ViewModels
 #End Region
         Private Sub HandleShowIdsChangedEventMessage(message As ShowIdsChangedEventMessage)
             For Each viewModel In _treeViewModels
-                For Each item In viewModel.Items
+                For Each item As ISearchableTreeItem In viewModel.Items
                     SetShowKey(item, message.State)
                 Next
             Next

@@ -38,7 +38,7 @@ Namespace MessagingService.NetworkProbeCommands
         ''' Snapshot from the latest poll, limited to the monitored ids.
         ''' </summary>
         Private _networkProbeCommandsData As Dictionary(Of Integer, ProbeCommand)
-        Private _monitoringTimer As Timer
+        Private _monitoringTimer As System.Timers.Timer
 
 #Region "Handlers"
         ''' <summary>
@@ -222,7 +222,7 @@ Namespace MessagingService.NetworkProbeCommands
             BuildNetworkProbeCommandMessageHandlersJumpTable()
 
             ' Interval in milliseconds: 10000 gives one poll every 10 seconds.
-            _monitoringTimer = New Timer(10000)
+            _monitoringTimer = New System.Timers.Timer(10000)
 
             AddHandler _monitoringTimer.Elapsed, AddressOf CheckMonitoredNetworkProbeCommandMessage
 
@@ -446,7 +446,7 @@ Namespace MessagingService.NetworkProbeCommands
             If clientId = 0 OrElse _cacheRepo Is Nothing Then
                 clientName = modDBaseHelper.getClientName(clientId, "New Client")
             Else
-                Dim cachedClient As Client = _cacheRepo.GetByIdCached(Of Client)(clientId.ToString())
+                Dim cachedClient As EvvaLin.Models.Client = _cacheRepo.GetByIdCached(Of EvvaLin.Models.Client)(clientId.ToString())
                 If cachedClient Is Nothing OrElse String.IsNullOrEmpty(cachedClient.Name) Then
                     clientName = modDBaseHelper.getClientName(clientId, "New Client")
                 Else

@@ -74,6 +74,13 @@ Namespace Controls.ComboButton.Classes
             If children IsNot Nothing Then _children.AddRange(children, True)
         End Sub
 
+        ''' <summary>
+        ''' A button that only opens its children: no header text, no icon.
+        ''' </summary>
+        Public Sub New(children As IEnumerable(Of IContextMenuItem))
+            Me.New(children, Nothing, Guid.Empty, 0)
+        End Sub
+
         Public Overridable ReadOnly Property Header As String Implements Interfaces.IComboButtonViewModel.Header
             Get
                 Return _header

@@ -24,12 +24,41 @@ Namespace Controls.TabControl.Classes
         Inherits ViewModelBase
 
         Public Sub New(header As String, content As Object)
+            Me.New(header, content, True, True)
+        End Sub
+
+        ''' <summary>
+        ''' A tab that may start hidden or disabled (its header shown greyed).
+        ''' </summary>
+        Public Sub New(header As String, content As Object, isVisible As Boolean, isEnabled As Boolean)
             Me.Header = header
             Me.Content = content
+            _isVisible = isVisible
+            _isEnabled = isEnabled
         End Sub
 
         Public ReadOnly Property Header As String
         Public ReadOnly Property Content As Object
+
+        Public Property IsVisible As Boolean
+            Get
+                Return _isVisible
+            End Get
+            Set(value As Boolean)
+                SetProperty(_isVisible, value, "IsVisible")
+            End Set
+        End Property
+        Private _isVisible As Boolean
+
+        Public Property IsEnabled As Boolean
+            Get
+                Return _isEnabled
+            End Get
+            Set(value As Boolean)
+                SetProperty(_isEnabled, value, "IsEnabled")
+            End Set
+        End Property
+        Private _isEnabled As Boolean
     End Class
 
     ''' <summary>

@@ -40,7 +40,7 @@ Namespace Access.Interfaces
         ReadOnly Property SyslogMonitors As Global.EvvaLin.Data.Interfaces.IRepository(Of SyslogMonitor)
         ReadOnly Property SnmpTrapAcceptanceCriterias As Global.EvvaLin.Data.Interfaces.IRepository(Of SnmpTrapAcceptanceCriteria)
         ReadOnly Property HotfixGroups As Global.EvvaLin.Data.Interfaces.IRepository(Of HotfixGroup)
-        ReadOnly Property NetworkDevices As Global.EvvaLin.Data.Interfaces.IRepository(Of NetworkDevice)
+        ReadOnly Property NetworkDevices As Global.EvvaLin.Data.Interfaces.IRepository(Of NetworkDeviceRecord)
         ReadOnly Property ExtraFieldDefinitions As Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Models.ExtraField)
     End Interface
 

@@ -113,6 +113,15 @@ Namespace Access.ViewModels
         Public Property Name As String
         Public Property Client As String
         Public Property Location As String
+
+        ''' <summary>
+        ''' The computer's name (Name), as the membership window binds it.
+        ''' </summary>
+        Public ReadOnly Property ComputerName As String
+            Get
+                Return Name
+            End Get
+        End Property
     End Class
 End Namespace
 
@@ -256,9 +265,11 @@ Namespace Access.Models
 
     ''' <summary>
     ''' A network device (networkdevices): its location, and the probe computer that looks after it.
+    ''' Not named NetworkDevice: code that imports this namespace and EvvaLin.Models means the REST
+    ''' model by that name.
     ''' </summary>
     <Table("networkdevices")>
-    Public Class NetworkDevice
+    Public Class NetworkDeviceRecord
         <Key()>
         Public Property DeviceID As Integer
         Public Property Name As String

@@ -314,7 +314,10 @@ Namespace Access.Models
         ''' The ports the probe scans ("80,443,1000-1010").
         ''' </summary>
         Public Property IpPorts As String
-        Public Property StatusFlags As Integer
+        ''' <summary>
+        ''' The probe's state flags (bit 0: busy scanning).
+        ''' </summary>
+        Public Property StatusFlags As Integer?
         ''' <summary>
         ''' The technicians' notes on the probe.
         ''' </summary>

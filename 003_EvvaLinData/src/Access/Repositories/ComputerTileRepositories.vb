@@ -84,6 +84,8 @@ Namespace Access.Repositories
         End Sub
 
         Public Function GetAll() As IQueryable(Of Global.EvvaLin.Data.Access.ViewModels.ComputerViewModel) Implements Global.EvvaLin.Data.Interfaces.IRepository(Of Global.EvvaLin.Data.Access.ViewModels.ComputerViewModel).GetAll
+            ' A computer's client and location are required (the model's keys): a computer whose
+            ' rows are missing is not listed.
             Return From c In _context.Computers
                    Select New Global.EvvaLin.Data.Access.ViewModels.ComputerViewModel With {
                        .ComputerID = c.ComputerID, .Name = c.Name, .Client = c.Client.Name, .Location = c.Location.Name}

@@ -53,7 +53,7 @@ Namespace ControlCenter.DAL.InfiniteScrolling
             Dim keys As New List(Of Object)
             Dim opt As OptionOrderBy
             ' With no usable sort criteria, keys come back ordered by ComputerName ascending.
-            If sortOrder Is Nothing OrElse sortOrder.Values Is Nothing OrElse sortOrder.Values.Count = 0 OrElse sortOrder.CriteriaOperator = CriteriaOperator.None Then
+            If sortOrder Is Nothing OrElse sortOrder.Values Is Nothing OrElse sortOrder.Values.Count = 0 OrElse sortOrder.CriteriaOperator = EvvaLinCriteria.CriteriaOperators.Empty Then
                 opt = New OptionOrderBy("ComputerName", OptionOrderBy.OrderType.Ascending)
             Else
                 opt = CriteriaConverter.ConvertSortOrder(sortOrder)

@@ -63,7 +63,7 @@ Namespace ControlCenter.DAL.InfiniteScrolling
 
             Dim col As OptionOrderBy
 
-            If sortOrder Is Nothing OrElse sortOrder.Values Is Nothing OrElse sortOrder.Values.Count = 0 OrElse sortOrder.CriteriaOperator = EvvalinCriteriaOperator.None Then
+            If sortOrder Is Nothing OrElse sortOrder.Values Is Nothing OrElse sortOrder.Values.Count = 0 OrElse sortOrder.CriteriaOperator = EvvaLinCriteria.CriteriaOperators.Empty Then
                 ' Falls back to sorting by LastName when the sort criteria are missing, empty or
                 ' have no operator.
                 col = New OptionOrderBy("LastName")

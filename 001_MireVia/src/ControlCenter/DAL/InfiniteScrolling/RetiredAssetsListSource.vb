@@ -42,7 +42,7 @@ Namespace ControlCenter.DAL.InfiniteScrolling
             Dim sortorderby As OptionOrderBy
 
             ' Missing, empty or operator-None sort criteria fall back to ascending ComputerName.
-            If sortOrder Is Nothing OrElse sortOrder.Values Is Nothing OrElse sortOrder.Values.Count = 0 OrElse (sortOrder.CriteriaOperator = CriteriaOperatorType.None) Then
+            If sortOrder Is Nothing OrElse sortOrder.Values Is Nothing OrElse sortOrder.Values.Count = 0 OrElse (sortOrder.CriteriaOperator = EvvaLinCriteria.CriteriaOperators.Empty) Then
                 sortorderby = New OptionOrderBy("ComputerName", OptionOrderBy.OrderType.Ascending)
             Else
                 sortorderby = CriteriaConverter.ConvertSortOrder(sortOrder)

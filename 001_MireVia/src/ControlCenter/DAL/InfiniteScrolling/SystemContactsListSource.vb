@@ -54,7 +54,7 @@ Namespace ControlCenter.DAL.InfiniteScrolling
 
             ' Missing, empty or operator-None sort criteria all fall back to ascending LastName,
             ' so the key order is always defined.
-            If sortOrder Is Nothing OrElse sortOrder.Values Is Nothing OrElse sortOrder.Values.Count = 0 OrElse (sortOrder.CriteriaOperator = CriteriaOperatorType.None) Then
+            If sortOrder Is Nothing OrElse sortOrder.Values Is Nothing OrElse sortOrder.Values.Count = 0 OrElse (sortOrder.CriteriaOperator = EvvaLinCriteria.CriteriaOperators.Empty) Then
                 sortorderby = New EvvaLin.Repositories.OptionOrderBy("LastName", EvvaLin.Repositories.OptionOrderBy.OrderType.Ascending)
             Else
                 sortorderby = MireVia.ControlCenter.DAL.InfiniteScrolling.Helpers.CriteriaConverter.ConvertSortOrder(sortOrder)

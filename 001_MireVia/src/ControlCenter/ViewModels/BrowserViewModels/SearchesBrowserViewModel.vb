@@ -171,7 +171,7 @@ Namespace ControlCenter.ViewModels.BrowserViewModels
                 Dim searches = If(_firstRun, _dal.GetAllSearchFoldersCache(), Await _dal.GetAllSearchFoldersAsync())
 
                 ' Sorting by Id after Name keeps the order stable when two folders share a name.
-                For Each search In searches.OrderBy(Function(order) order.Name).ThenBy(Function(secondOrder) secondOrder.Id)
+                For Each search As EvvaLin.Models.SearchFolder In searches.OrderBy(Function(order) order.Name).ThenBy(Function(secondOrder) secondOrder.Id)
                     Dim key As Integer
                     ' Folders whose Id does not parse as an integer are skipped silently, because
                     ' the tree key must be an Integer.

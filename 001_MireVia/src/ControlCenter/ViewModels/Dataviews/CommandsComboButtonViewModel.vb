@@ -144,7 +144,7 @@ Public Class CommandsComboButtonViewModel
             If device.Client Is Nothing OrElse Not Integer.TryParse(device.Client.Id, clientId) OrElse
                     clientId < 1 Then _
                 Return False
-            If device.Location Is Nothing OrElse device.Location.Id < 1 Then Return False
+            If device.Location Is Nothing OrElse Val(device.Location.Id) < 1 Then Return False
 
             Return g_Permissions.ClientAccess(EvvaLinCommon.PermissionsManager.ClientPermissions.Remote, clientId)
         Else

@@ -208,10 +208,10 @@ Public Class CustomCommandGridControlViewModel
     Public Sub LoadButtons()
 
         'Add Custom Command
-        AddCustomCommandComboButtonViewModel = New ComboButtonViewModel(AddCustomCommandCommand, LocalizationService.GetString(SECTION_TEXT_GLOBAL, BUTTON_ADD))
+        AddCustomCommandComboButtonViewModel = New ComboButtonViewModel(AddCustomCommandCommand, LocalizationService.GetString(SECTION_TEXT_GLOBAL, BUTTON_ADD), Guid.Empty, 0)
 
         'Remove Custom Command
-        DeleteCustomCommandComboButtonViewModel = New ComboButtonViewModel(DeleteCustomCommandCommand, LocalizationService.GetString(SECTION_TEXT_GLOBAL, BUTTON_DELETE)) With {.CommandParameter = Selection}
+        DeleteCustomCommandComboButtonViewModel = New ComboButtonViewModel(DeleteCustomCommandCommand, LocalizationService.GetString(SECTION_TEXT_GLOBAL, BUTTON_DELETE), Guid.Empty, 19) With {.CommandParameter = Selection}
         ' Change notifications are off only while the two buttons replace the previous header
         ' items, and they are turned back on right after.
         HeaderItems.SuppressCollectionChanged = True
@@ -445,9 +445,9 @@ Public Class HeadsUpDisplayGridControlViewModel
             ' One selected item gets a dialog naming it, and several get a dialog with the count.
             ' Cancel in either one returns before any audit or delete.
             If hudIds.Count = 1 Then
-                If CInt(WindowOpener.DeletionDialogSingleSelect("Heads Up Display", hudIds(0).Name, NameOf(Resources.DeleteConfirmationTitleText), NameOf(Resources.DeleteConfirmationBodyText))) = Constants.IDCANCEL Then Return
+                If CInt(WindowOpener.DeletionDialogSingleSelect("Heads Up Display", hudIds(0).Name, Nothing, Nothing)) = Constants.IDCANCEL Then Return
             Else
-                If CInt(WindowOpener.DeletionDialogMultipleSelected("Heads Up Displays", hudIds.Count, NameOf(Resources.DeleteConfirmationTitleText), NameOf(Resources.DeleteConfirmationBodyText))) = Constants.IDCANCEL Then Return
+                If CInt(WindowOpener.DeletionDialogMultipleSelected("Heads Up Displays", hudIds.Count, Nothing, Nothing)) = Constants.IDCANCEL Then Return
             End If
 
             ' Each HUD is audited before it is deleted. The backup SQL is built as an argument to

@@ -22,8 +22,8 @@ Namespace ControlCenter.ViewModels.Dataviews
         Inherits BaseVolatileGridControlViewModel(Of NetworkDeviceModel)
         Implements IxbeDor.Controls.EmptyResultSetIndicator.Interfaces.IEmptyResultSpecs
 
-        Private _dal As MireVia.ControlCenter.DAL.IControlCenterDAL
-        Private _windowOpener As MireVia.WindowOpeners.Interfaces.IOpenWindow
+        Private _dal As Global.MireVia.IControlCenterDAL
+        Private _windowOpener As Global.MireVia.ControlCenter.IOpenWindow
         Private _itemsUpdating As Boolean = False
         Private _timedContextAndButtonReload As TimedAction
         Private _timedRefresh As TimedAction
@@ -64,7 +64,7 @@ Namespace ControlCenter.ViewModels.Dataviews
 
         Private _contextGenerator As ContextMenuService.ContextMenuService
 
-        Public Sub New(dal As MireVia.ControlCenter.DAL.IControlCenterDAL, windowService As IWindowService, windowOpener As MireVia.WindowOpeners.Interfaces.IOpenWindow)
+        Public Sub New(dal As Global.MireVia.IControlCenterDAL, windowService As IWindowService, windowOpener As Global.MireVia.ControlCenter.IOpenWindow)
             MyBase.New(Constants.NetworkDeviceGridControlGuid, Nothing, infiniteScrolling:=True)
             _dal = dal
             _windowService = windowService
@@ -502,7 +502,7 @@ Namespace ControlCenter.ViewModels.Dataviews
                 itemKey >= 1 AndAlso
                 Not String.IsNullOrEmpty(message.Item.Name) AndAlso
                 (Target.Type <> ManagedType.Client OrElse Target.Key = itemKey OrElse Target.Key = 0) AndAlso
-                (Target.Type <> ManagedType.Location OrElse (Modules.modMain.objCache.LocationClientID.ContainsKey(Target.Key) AndAlso Modules.modMain.objCache.LocationClientID(Target.Key) = itemKey)) Then
+                (Target.Type <> ManagedType.Location OrElse (modMain.objCache.LocationClientID.ContainsKey(Target.Key) AndAlso modMain.objCache.LocationClientID(Target.Key) = itemKey)) Then
 
                 _timedRefresh.Start()
             End If

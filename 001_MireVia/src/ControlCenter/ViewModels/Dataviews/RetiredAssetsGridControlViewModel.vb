@@ -445,7 +445,7 @@ Public Class RetiredAssetsGridControlViewModel
         End If
 
         ' An explicit refresh request always refreshes, whatever rows are loaded.
-        If message.Action = RetireAssetEventMessage.EventAction.Refresh Then
+        If message.Action = RetireAssetEventMessage.ActionType.Refresh Then
             _timedRefresh.Start()
         ElseIf Items Is Nothing OrElse _retiredAssetsListSource Is Nothing OrElse _retiredAssetsListSource.CurrentKeys.Count = 0 Then
             Return

@@ -306,8 +306,8 @@ Namespace ControlCenter.ViewModels.Dataviews
         Private Sub HandleModifyContactEventMessage(message As ModifyContactEventMessage)
             ' Added changes pass even when the grid is empty, because a new contact may become its
             ' first row. Added changes, and any contact id below 1, always refresh.
-            If _systemContactsListSource IsNot Nothing AndAlso _systemContactsListSource.CurrentKeys IsNot Nothing AndAlso (_systemContactsListSource.CurrentKeys.Count <> 0 OrElse message.Type = ModifyContactEventMessage.ChangeType.Added) Then
-                If message.Type = ModifyContactEventMessage.ChangeType.Added OrElse message.ContactId < 1 Then
+            If _systemContactsListSource IsNot Nothing AndAlso _systemContactsListSource.CurrentKeys IsNot Nothing AndAlso (_systemContactsListSource.CurrentKeys.Count <> 0 OrElse message.Type = ModifyContactEventMessage.ActionType.Add) Then
+                If message.Type = ModifyContactEventMessage.ActionType.Add OrElse message.ContactId < 1 Then
                     _timedRefresh.Start()
                 Else
                     For Each key As Integer In _systemContactsListSource.CurrentKeys.Select(Function(converter) Convert.ToInt32(converter))

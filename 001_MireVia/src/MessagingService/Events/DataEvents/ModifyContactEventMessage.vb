@@ -14,6 +14,7 @@ Namespace MessagingService.Events.DataEvents
       Add
       Delete
       Update
+      None
     End Enum
 
     ''' <summary>

@@ -43,6 +43,7 @@ Namespace MessagingService.Events.DataEvents
       Add
       Delete
       Update
+      Create = Add
     End Enum
 
     ''' <summary>

@@ -78,6 +78,8 @@ Namespace MessagingService.Events.DataEvents
       Add
       Delete
       Update
+      Rename
+      MoveStatus
     End Enum
 
     Public Enum ScriptPropertyName

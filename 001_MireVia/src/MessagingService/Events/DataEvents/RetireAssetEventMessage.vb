@@ -13,6 +13,7 @@ Namespace MessagingService.Events.DataEvents
       Retire
       Restore
       Delete
+      Refresh
     End Enum
     Public Enum AssetType
       Computer

@@ -80,9 +80,9 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             Dim receivedSyslogs As New ObservableCollection(Of ReceivedSyslogViewModel)
             ' Syslog entries are event log rows with source "Syslog Monitor" keyed to this probe,
             ' loaded without ordering or limit.
-            For Each receivedSyslog As Model.EventLog In Await uow.EventLogs.GetAll.Where(Function(e) e.Source = "Syslog Monitor" AndAlso e.ComputerKey = ObjectId).ToListAsync()
+            For Each receivedSyslog As Model.EventLog In Await uow.EventLogs.GetAll.Where(Function(e) e.EventSource = "Syslog Monitor" AndAlso e.ComputerID = ObjectId).ToListAsync()
                 ' FormattedSysLog always starts empty here.
-                Dim readlsyslogViewModel As New ReceivedSyslogViewModel With {.DateRecorded = receivedSyslog.LocalTime, .SysLog = receivedSyslog.Message, .FormattedSysLog = ""}
+                Dim readlsyslogViewModel As New ReceivedSyslogViewModel With {.DateRecorded = receivedSyslog.TimeGen, .SysLog = receivedSyslog.Message, .FormattedSysLog = ""}
                 receivedSyslogs.Add(readlsyslogViewModel)
             Next
             Return receivedSyslogs

@@ -329,7 +329,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                     Dim iMessage As IInternalCommandMessage = New IgnoreMessage(Me.ObjectId, selectedDR.RoleDefinitionId)
                     Me.MessagingService.Publish(iMessage)
                 Else
-                    Dim iMessage As IInternalCommandMessage = New DeleteMessage(Me.ObjectId, selectedDR.RoleDefinitionId)
+                    Dim iMessage As IInternalCommandMessage = New ComputerRole.DeleteMessage(Me.ObjectId, selectedDR.RoleDefinitionId)
                     Me.MessagingService.Publish(iMessage)
                 End If
             Next
