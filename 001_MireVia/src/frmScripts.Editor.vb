@@ -28,7 +28,7 @@ Partial Public Class frmScripts
         m_SavedItems = New List(Of ListViewItem)
         VarInternalCompare = New Hashtable
         VarUserCompare = New Hashtable
-        UserId = g_Permissions.User.UserID
+        UserId = If(g_Permissions IsNot Nothing AndAlso g_Permissions.User IsNot Nothing, g_Permissions.User.UserID, 0)
     End Sub
 
     Private Sub frmScripts_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
