@@ -1686,7 +1686,7 @@ CREATE TABLE IF NOT EXISTS `hotfixdata` (
 CREATE TABLE IF NOT EXISTS `hotfixgroups` (
   `Approved` TINYINT NOT NULL DEFAULT 0,
   `GroupID` INT NOT NULL DEFAULT 0,
-  `HotFixID` INT NOT NULL DEFAULT 0
+  `HotFixID` VARCHAR(255) NOT NULL DEFAULT ''
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- hotfixscripts: 001_MireVia/src/modCommands.6.vb (R, 2 SQL refs in 1 files)
@@ -2662,6 +2662,27 @@ CREATE TABLE IF NOT EXISTS `probe_receivedsnmptraps` (
   `RecTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
   `TrapOid` VARCHAR(255) NOT NULL DEFAULT '',
   `TrapValue` TEXT NULL
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probe_snmptrapacceptancecriteria: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Maximized/NetworkProbeMaximizedDataTileViewModel.10.vb (R, 003 Access model SnmpTrapAcceptanceCriteria)
+CREATE TABLE IF NOT EXISTS `probe_snmptrapacceptancecriteria` (
+  `SnmpTrapAcceptanceCriteriaID` INT NOT NULL AUTO_INCREMENT,
+  `NetworkProbeID` INT NOT NULL DEFAULT 0,
+  `AcceptanceType` INT NOT NULL DEFAULT 0,
+  `Value` VARCHAR(255) NOT NULL DEFAULT '',
+  `IgnoreCase` TINYINT(1) NOT NULL DEFAULT 0,
+  PRIMARY KEY (`SnmpTrapAcceptanceCriteriaID`)
+) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+
+-- probe_syslogmonitors: 001_MireVia/src/ComputerScreen/ViewModels/Tiles/Data/Maximized/NetworkProbeMaximizedDataTileViewModel.10.vb (R, 003 Access model SyslogMonitor)
+CREATE TABLE IF NOT EXISTS `probe_syslogmonitors` (
+  `SyslogMonitorID` INT NOT NULL AUTO_INCREMENT,
+  `NetworkProbeID` INT NOT NULL DEFAULT 0,
+  `Level` INT NOT NULL DEFAULT 0,
+  `Keyword` VARCHAR(255) NOT NULL DEFAULT '',
+  `Facility` INT NOT NULL DEFAULT 0,
+  `ExcludeConfiguredActionsOnMatch` TINYINT(1) NOT NULL DEFAULT 0,
+  PRIMARY KEY (`SyslogMonitorID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- probealerts: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)

@@ -19,7 +19,9 @@ Partial Public Class frmAgents
             cbxBandwidthInterfaceIndex.TextChanged, cbxCheckAction.TextChanged, cbxEvtLogFile.TextChanged, cbxExeToRun.TextChanged, cbxPerfCounter.TextChanged, cbxPerfInstance.TextChanged, cbxPerfObject.TextChanged, cbxRegistryHive.TextChanged, cbxSrvProcName.TextChanged, cbxWMIQuery.TextChanged,
             cbxAlertStyle.SelectedIndexChanged, cbxEvtType.SelectedIndexChanged, cbxdcYAxis.SelectedIndexChanged, cbxComputers.SelectedIndexChanged, cbxBandwidthDataWatch.SelectedIndexChanged, cbxBandwidthSnmpAuthMethod.SelectedIndexChanged, cbxBandwidthSnmpEncMethod.SelectedIndexChanged,
             chkNetSNMPV2.CheckedChanged, AlertTemplateSelector.AlertTemplateChanged
-        If Loading Then Exit Sub
+        ' Changes made while the designer code builds the window (before it has a handle) are no
+        ' edits of the user.
+        If Loading OrElse Not IsHandleCreated Then Exit Sub
         ' Only a user who may add and edit monitors gets the button (as in frmDAgents).
         If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Add_Edit_Delete_Monitors) Then Exit Sub
         btnAddSaveClose.Enabled = True

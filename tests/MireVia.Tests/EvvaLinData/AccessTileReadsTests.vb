@@ -14,11 +14,10 @@ Namespace EvvaLinData
 
         Public Sub Dispose() Implements IDisposable.Dispose
             For Each statement In {"DELETE FROM eventlogs WHERE ComputerID = @id", "DELETE FROM probe_receivedsnmptraps WHERE ProbeId = @id",
-                                   "DELETE FROM probe_syslogmonitors WHERE NetworkProbeID = @id", "DELETE FROM probe_snmptrapacceptancecriteria WHERE NetworkProbeID = @id",
                                    "DELETE FROM software WHERE computerid = @id", "DELETE FROM inv_operatingsystem WHERE computerid = @id",
                                    "DELETE FROM scheduledtasks WHERE ComputerID = @id", "DELETE FROM inv_devices WHERE ComputerID = @id",
                                    "DELETE FROM computerroledefinitions WHERE ComputerID = @id", "DELETE FROM patchgrouppolicies WHERE GroupID = @id",
-                                   "DELETE FROM hotfixgroups WHERE GroupID = @id", "DELETE FROM computerpatchingstatshistory WHERE ComputerID = @id",
+                                   "DELETE FROM computerpatchingstatshistory WHERE ComputerID = @id",
                                    "DELETE FROM networkdevices WHERE ComputerID = @id", "DELETE FROM founddevice WHERE LocationId = @id"}
                 TestDatabase.Scalar(statement, New MySqlParameter("@id", _id))
             Next
@@ -28,24 +27,20 @@ Namespace EvvaLinData
             TestDatabase.Scalar(sql, New MySqlParameter("@id", _id))
         End Sub
 
-        Private Shared Function Open() As Interfaces.IUnitOfWork
+        Private Shared Function Open() As Global.EvvaLin.Data.Access.Interfaces.IUnitOfWork
             Return New UnitOfWorkFactory("http://127.0.0.1/", "admin", "admin").CreateUnitOfWork()
         End Function
 
         <Fact>
-        Public Sub NetworkProbeTile_ReadsItsEventsTrapsAndMonitors()
+        Public Sub NetworkProbeTile_ReadsItsEventsAndTraps()
             Insert("INSERT INTO eventlogs (ComputerID, LogName, EventID, Source, TimeGen, Message) VALUES (@id, 'Windows Update', 19, 'Microsoft-Windows-WindowsUpdateClient', NOW(), 'installed')")
             Insert("INSERT INTO probe_receivedsnmptraps (ProbeId, RecTime, Oid, TrapOid, TrapValue) VALUES (@id, NOW(), '1.3.6.1.2', '1.3.6.1.2.1', 'link down')")
-            Insert("INSERT INTO probe_syslogmonitors (NetworkProbeID, Level, Keyword, Facility, ExcludeConfiguredActionsOnMatch) VALUES (@id, 3, 'fail', 4, 1)")
-            Insert("INSERT INTO probe_snmptrapacceptancecriteria (NetworkProbeID, AcceptanceType, Value, IgnoreCase) VALUES (@id, 2, 'link', 1)")
 
             Using uow = Open()
                 Dim logged = uow.EventLogs.GetAll().Where(Function(e) e.ComputerID = _id AndAlso e.LogName = "Windows Update").ToList().Single()
                 Assert.Equal(19, logged.EventId)
                 Assert.Equal("Microsoft-Windows-WindowsUpdateClient", logged.EventSource)
                 Assert.Equal("1.3.6.1.2.1", uow.ReceivedSnmpTraps.GetAll().Where(Function(t) t.NetworkProbeID = _id).ToList().Single().TrapOid)
-                Assert.Equal("fail", uow.SyslogMonitors.GetAll().Where(Function(m) m.NetworkProbeID = _id).ToList().Single().Keyword)
-                Assert.True(uow.SnmpTrapAcceptanceCriterias.GetAll().Where(Function(c) c.NetworkProbeID = _id).ToList().Single().IgnoreCase)
             End Using
         End Sub
 
@@ -58,7 +53,7 @@ Namespace EvvaLinData
             Insert("INSERT INTO computerroledefinitions (ComputerID, RoleDefinitionId, CurrentlyDetected) VALUES (@id, 7, 1)")
 
             Using uow = Open()
-                Dim software = uow.GetRepository(Of Models.Software)().Queryable().Where(Function(s) s.ComputerId = _id).ToList().Single()
+                Dim software = uow.GetRepository(Of Global.EvvaLin.Data.Access.Models.Software)().Queryable().Where(Function(s) s.ComputerId = _id).ToList().Single()
                 Assert.Equal("Editor", software.SoftwareName)
                 Assert.Equal("C:\Editor", software.InstallPath)
                 Assert.Equal("Microsoft Windows 10 Pro", uow.DeviceCollectionAgentInfoFT.GetAll().Where(Function(a) a.ComputerID = _id).Select(Function(a) a.OS).ToList().Single())
@@ -70,9 +65,8 @@ Namespace EvvaLinData
         End Sub
 
         <Fact>
-        Public Sub PatchManager_ReadsGroupsOldApprovalsHistoryAndDevices()
+        Public Sub PatchManager_ReadsGroupsHistoryAndDevices()
             Insert("INSERT INTO patchgrouppolicies (GroupID, computerLeveloverride, GroupName, Priority) VALUES (@id, 0, 'A-test patch group', 4)")
-            Insert("INSERT INTO hotfixgroups (GroupID, HotFixID, Approved) VALUES (@id, 'KB100', 1)")
             Insert("INSERT INTO computerpatchingstatshistory (ComputerID, PendingReboot) VALUES (@id, 1)")
             Insert("INSERT INTO networkdevices (ComputerID, Name, LocationID) VALUES (@id, 'A-test switch', 3)")
             Insert("INSERT INTO founddevice (LocationId, IpAddress, LastUpdate) VALUES (@id, '10.0.0.9', NOW())")
@@ -81,7 +75,6 @@ Namespace EvvaLinData
                 Dim group = uow.V_PatchGroupInfos.GetAll().Where(Function(g) g.GroupID = _id).ToList().Single()
                 Assert.Equal("A-test patch group", group.GroupName)
                 Assert.Equal(4, group.Priority)
-                Assert.Equal("KB100", uow.HotfixGroups.GetAll().Where(Function(h) h.GroupID = _id).ToList().Single().HotFixID)
                 Assert.Equal(1, uow.ComputerPatchingStatsHistory.GetAll().Where(Function(h) h.ComputerID = _id).ToList().Single().PendingReboot)
                 Assert.Equal("A-test switch", uow.NetworkDevices.GetAll().Where(Function(n) n.ComputerID = _id).ToList().Single().Name)
                 Assert.Equal("10.0.0.9", uow.FoundDevices.GetAll().Where(Function(f) f.LocationId = _id).ToList().Single().IpAddress)

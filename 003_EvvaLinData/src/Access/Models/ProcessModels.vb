@@ -67,7 +67,8 @@ Namespace Access.Models
         Public Property SoftWarePolicyName As String
         Public Property RebootPolicy As Integer
         Public Property RebootPolicyName As String
-        Public Property ApprovalPolicies As Integer
+        ''' <summary>The number of approval policies set on the group (a COUNT: BIGINT).</summary>
+        Public Property ApprovalPolicies As Long
     End Class
 End Namespace
 
