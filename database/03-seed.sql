@@ -21,6 +21,10 @@ INSERT INTO `users` (`UserID`, `ClientID`, `Name`, `Password`, `Email`, `Flags`,
 VALUES (1, '1,2,4,9', 'admin', AES_ENCRYPT('admin', 1), '', 1, '', 1, 0, 0, '1,', 'Default', 4, 0,
         0, 0, 5, 0, 0, 0, NOW(), 'admin');
 
+-- Class 1 of the first user's classes (as frmGetStarted.3.vb gives them) holds the super-admin
+-- right (UserPermissions.SuperAdmin, bit 0), so that the first user may set up everything else.
+INSERT INTO `userclasses` (`ClassID`, `Name`, `Permissions`, `PermissionsHigh`) VALUES (1, 'Super Admin', 1, 0);
+
 -- modMain.StartMe sets Online/Status/Login/HostName here after sign-in.
 INSERT INTO `users_extend` (`UserID`) VALUES (1);
 

@@ -1,5 +1,8 @@
 Imports MireVia
 
+' The console's globals (objConfig, g_Permissions, objCache ...) are shared by the tests: run them one at a time.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The session globals the console code reads (objConfig, g_Logger), pointed at the test
 ''' database, and a plain connection for arranging rows.
