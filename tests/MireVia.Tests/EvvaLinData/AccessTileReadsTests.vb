@@ -18,7 +18,9 @@ Namespace EvvaLinData
                                    "DELETE FROM scheduledtasks WHERE ComputerID = @id", "DELETE FROM inv_devices WHERE ComputerID = @id",
                                    "DELETE FROM computerroledefinitions WHERE ComputerID = @id", "DELETE FROM patchgrouppolicies WHERE GroupID = @id",
                                    "DELETE FROM computerpatchingstatshistory WHERE ComputerID = @id",
-                                   "DELETE FROM networkdevices WHERE ComputerID = @id", "DELETE FROM founddevice WHERE LocationId = @id"}
+                                   "DELETE FROM networkdevices WHERE ComputerID = @id", "DELETE FROM founddevice WHERE LocationId = @id",
+                                   "DELETE FROM probe_syslogmonitors WHERE NetworkProbeID = @id", "DELETE FROM probe_snmptrapacceptancecriteria WHERE NetworkProbeID = @id",
+                                   "DELETE FROM hotfixgroups WHERE GroupID = @id"}
                 TestDatabase.Scalar(statement, New MySqlParameter("@id", _id))
             Next
         End Sub
@@ -35,12 +37,16 @@ Namespace EvvaLinData
         Public Sub NetworkProbeTile_ReadsItsEventsAndTraps()
             Insert("INSERT INTO eventlogs (ComputerID, LogName, EventID, Source, TimeGen, Message) VALUES (@id, 'Windows Update', 19, 'Microsoft-Windows-WindowsUpdateClient', NOW(), 'installed')")
             Insert("INSERT INTO probe_receivedsnmptraps (ProbeId, RecTime, Oid, TrapOid, TrapValue) VALUES (@id, NOW(), '1.3.6.1.2', '1.3.6.1.2.1', 'link down')")
+            Insert("INSERT INTO probe_syslogmonitors (NetworkProbeID, Level, Keyword, Facility) VALUES (@id, 3, 'denied', 4)")
+            Insert("INSERT INTO probe_snmptrapacceptancecriteria (NetworkProbeID, AcceptanceType, Value, IgnoreCase) VALUES (@id, 1, 'linkDown', 1)")
 
             Using uow = Open()
                 Dim logged = uow.EventLogs.GetAll().Where(Function(e) e.ComputerID = _id AndAlso e.LogName = "Windows Update").ToList().Single()
                 Assert.Equal(19, logged.EventId)
                 Assert.Equal("Microsoft-Windows-WindowsUpdateClient", logged.EventSource)
                 Assert.Equal("1.3.6.1.2.1", uow.ReceivedSnmpTraps.GetAll().Where(Function(t) t.NetworkProbeID = _id).ToList().Single().TrapOid)
+                Assert.Equal("denied", uow.SyslogMonitors.GetAll().Where(Function(m) m.NetworkProbeID = _id).ToList().Single().Keyword)
+                Assert.True(uow.SnmpTrapAcceptanceCriterias.GetAll().Where(Function(c) c.NetworkProbeID = _id).ToList().Single().IgnoreCase)
             End Using
         End Sub
 
@@ -70,6 +76,7 @@ Namespace EvvaLinData
             Insert("INSERT INTO computerpatchingstatshistory (ComputerID, PendingReboot) VALUES (@id, 1)")
             Insert("INSERT INTO networkdevices (ComputerID, Name, LocationID) VALUES (@id, 'A-test switch', 3)")
             Insert("INSERT INTO founddevice (LocationId, IpAddress, LastUpdate) VALUES (@id, '10.0.0.9', NOW())")
+            Insert("INSERT INTO hotfixgroups (GroupID, HotFixID, Approved) VALUES (@id, 'KB5034441', 1)")
 
             Using uow = Open()
                 Dim group = uow.V_PatchGroupInfos.GetAll().Where(Function(g) g.GroupID = _id).ToList().Single()
@@ -78,6 +85,7 @@ Namespace EvvaLinData
                 Assert.Equal(1, uow.ComputerPatchingStatsHistory.GetAll().Where(Function(h) h.ComputerID = _id).ToList().Single().PendingReboot)
                 Assert.Equal("A-test switch", uow.NetworkDevices.GetAll().Where(Function(n) n.ComputerID = _id).ToList().Single().Name)
                 Assert.Equal("10.0.0.9", uow.FoundDevices.GetAll().Where(Function(f) f.LocationId = _id).ToList().Single().IpAddress)
+                Assert.Equal("KB5034441", uow.HotfixGroups.GetAll().Where(Function(h) h.GroupID = _id).ToList().Single().HotFixID)
             End Using
         End Sub
     End Class
