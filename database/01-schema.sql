@@ -4053,6 +4053,15 @@ CREATE OR REPLACE VIEW `v_extradataclients` AS SELECT `ClientID` AS `clientid` F
 CREATE OR REPLACE VIEW `v_extradatalocations` AS SELECT `LocationID` AS `locationid` FROM `locations`;
 CREATE OR REPLACE VIEW `v_extradatanetdevice` AS SELECT `DeviceID` AS `id` FROM `networkdevices`;
 CREATE OR REPLACE VIEW `v_extradataprobe` AS SELECT `ComputerID` AS `computerid` FROM `computers`;
+-- 003 Access model V_PatchDeploymentInfo (patch dashboard filter): each patch of a computer with
+-- the approval policy (id as text) set on the computer's patching groups, the first by priority.
+CREATE OR REPLACE VIEW `v_patchdeploymentinfo` AS
+  SELECT h.`ComputerID`, h.`HotFixID`,
+         IFNULL((SELECT CAST(pga.`approvalpolicyID` AS CHAR) FROM `subgroupwchildren` sg
+                   JOIN `patchgrouppolicies` pgp ON pgp.`GroupID` = sg.`GroupID` AND pgp.`computerLeveloverride` = 0
+                   JOIN `patchgroupapprovalpolicies` pga ON pga.`GroupID` = sg.`GroupID` AND pga.`ComputerLevelOverride` = 0
+                  WHERE sg.`ComputerID` = h.`ComputerID` ORDER BY pgp.`Priority` LIMIT 1), '') AS `ApprovalPolicy`
+    FROM `hotfix` h;
 -- 003 Access model V_PatchGroupInfo (patch manager groups): each patching group with its
 -- policies by ID and by name and the number of approval policies set on it.
 CREATE OR REPLACE VIEW `v_patchgroupinfo` AS
