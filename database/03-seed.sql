@@ -32,3 +32,12 @@ INSERT INTO `users_extend` (`UserID`) VALUES (1);
 -- database there is no client yet: one row for no client and no computer lets the first user
 -- in to add them; sp_UpdateUserSec rebuilds the rows once clients exist.
 INSERT INTO `usersec` (`UserID`, `ClientID`, `ComputerID`, `Permission`) VALUES (1, 0, 0, 0);
+
+-- The console's defaults (clsConfig.LoadConfig: the status colours as signed ARGB, tool tips):
+-- red for failures and old tickets, green for OK and work, orange for warnings.
+INSERT INTO `controlcenterconfig` (`AgentFail`, `AgentOK`, `AgentWarning`, `Alert1`, `Alert2`, `Alert3`, `Alert4`,
+                                   `HighPriority`, `NavOffline`, `TechCenterWaste`, `TechCenterWork`, `TimerActive`,
+                                   `DriveFree`, `DriveUsed`, `MissingDrive`, `TicketOld`, `TicketOverDue`, `TicketUpdated`, `ShowToolTips`)
+VALUES (-65536, -16744448, -23296, -256, -23296, -65536, -7667712,
+        -65536, -8355712, -65536, -16744448, -16744448,
+        -16744448, -16776961, '-8355712', '-65536', '-7667712', '-16776961', 1);

@@ -156,7 +156,7 @@ Public Class clsConfig
 
 #Region "Load and save"
     Private Sub SetWindowDefaults()
-        For Each name As String In {"ShowToolTips", "ShowFastTalk", "AutoFastTalk", "OpenTicket", "SaveWarning", "AutoRefresh", "OfflineRefresh", "VNCAutoScale", "VNCShared", "VNCClipboard"}
+        For Each name As String In {"Navigation_Visible", "ShowToolTips", "ShowFastTalk", "AutoFastTalk", "OpenTicket", "SaveWarning", "AutoRefresh", "OfflineRefresh", "VNCAutoScale", "VNCShared", "VNCClipboard"}
             Windows(name) = True
         Next
         For Each name As String In {"SQLDebug", "LoadWord", "ShowPasswords", "DisableClients", "LegacyCategory", "VNCSwapmouse", "VNCNoToolBar", "VNCNoStatus", "WebConnect"}
@@ -263,7 +263,7 @@ Public Class clsConfig
             For Each name As String In {"AgentFail", "AgentOK", "AgentWarning", "Alert1", "Alert2", "Alert3", "Alert4", "HighPriority", "NavOffline", "TechCenterWaste", "TechCenterWork", "TicketOld", "TicketUpdated", "TimerActive", "TicketOverDue", "MissingDrive", "DriveFree", "DriveUsed"}
                 If cc.ContainsKey(name) AndAlso Not IsDBNull(cc(name)) Then
                     Dim argb As Integer
-                    If Integer.TryParse(cc(name).ToString(), argb) Then Colors(name) = Color.FromArgb(argb)
+                    If Integer.TryParse(cc(name).ToString(), argb) Then Colors(name) = argb
                 End If
             Next
             If Not Colors.ContainsKey("AlertWarning") AndAlso Colors.ContainsKey("Alert2") Then Colors("AlertWarning") = Colors("Alert2")

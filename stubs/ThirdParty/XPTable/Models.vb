@@ -183,6 +183,7 @@ Namespace XPTable.Models
     ''' <summary>The table control: the columns of ColumnModel over the rows of TableModel.</summary>
     Public Class Table
         Inherits System.Windows.Forms.UserControl
+        Implements System.ComponentModel.ISupportInitialize
 
         Private ReadOnly _grid As New System.Windows.Forms.DataGridView With {
             .Dock = System.Windows.Forms.DockStyle.Fill,
@@ -279,6 +280,16 @@ Namespace XPTable.Models
                 Return result.ToArray()
             End Get
         End Property
+
+        ''' <summary>The designer's settings are taken in one go: the grid is rebuilt once at EndInit.</summary>
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+            _refreshing = True
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            _refreshing = False
+            RefreshGrid()
+        End Sub
 
         Private Sub Model_Changed(sender As Object, e As EventArgs)
             If Not _refreshing Then RefreshGrid()

@@ -1,0 +1,68 @@
+Imports System.Windows.Forms
+Imports MireVia
+Imports Xunit
+
+''' <summary>
+''' Device and computer windows, search, quick connect and the script manager: the SNMPv3
+''' "show passwords" boxes unmask the passwords, a quick-connect request is taken, the type of
+''' an advanced search is chosen, and a selected script enables its tools.
+''' </summary>
+<Collection("Forms")>
+Public Class DeviceFormsTests
+    Public Sub New()
+        SignInForForms()
+        Run("DELETE FROM quickconnect WHERE FromID=990777")
+    End Sub
+
+    <Fact>
+    Public Sub NetDeviceAndComputer_ShowPasswordsUnmasksTheSnmpV3Passwords()
+        Using frm As New frmNetDevice(0), closer As New DialogCloser()
+            frm.chkSnmpV3ShowPasswords.Checked = True
+            Assert.False(frm.txtSnmpV3AuthPassword.UseSystemPasswordChar)
+            frm.chkSnmpV3ShowPasswords.Checked = False
+            Assert.True(frm.txtSnmpV3EncPassword.UseSystemPasswordChar)
+        End Using
+        Using frm As New frmOutput(0), closer As New DialogCloser()
+            frm.chkSNMPV3ShowPasswords.Checked = True
+            Assert.False(frm.txtSNMPV3AuthPassword.UseSystemPasswordChar)
+            frm.chkSNMPV3ShowPasswords.Checked = False
+            Assert.True(frm.txtSNMPV3EncPassword.UseSystemPasswordChar)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub QuickConnect_ConnectMarksTheRequestTaken()
+        Run("INSERT INTO quickconnect (FromID, Status) VALUES (990777, 1)")
+        Using frm As New frmQuickConnect(), closer As New DialogCloser()
+            ShowWindow(frm)
+            Dim item As ListViewItem = frm.lstQuickConnect.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(1).Tag IsNot Nothing AndAlso i.SubItems(1).Tag.ToString() = "990777")
+            item.Selected = True
+            frm.ConnectToolStripMenuItem.PerformClick()
+        End Using
+        Assert.Equal(2, CInt(Run("SELECT Status FROM quickconnect WHERE FromID=990777")))
+        Run("DELETE FROM quickconnect WHERE FromID=990777")
+    End Sub
+
+    <Fact>
+    Public Sub DataMine_TypeOfSearchSetsTheAdvancedSearch()
+        Using frm As New frmDataMine("", modEnums.SearchCategory.Computers_Fast), closer As New DialogCloser()
+            frm.TypeOfSearchComboBox.Text = "Contacts"
+            frm.TypeOfSearchComboBox.SelectedIndex = frm.TypeOfSearchComboBox.FindStringExact("Contacts")
+            Dim field = GetType(frmDataMine).GetField("advancedSearchType", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Assert.Equal(modEnums.SearchTypes.AdvancedContacts, CType(field.GetValue(frm), modEnums.SearchTypes))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ScriptManager_SelectedScriptEnablesDeleteAndCopy()
+        Using host As New Form(), uc As New ucScriptManager()
+            host.Controls.Add(uc)
+            ShowWindow(host)
+            Dim node As New TreeNode("ftest script") With {.ImageIndex = 63, .Tag = 0}
+            uc.treeMain.Nodes.Add(node)
+            uc.treeMain.SelectedNode = node
+            Assert.True(uc.btnDelete.Enabled)
+            Assert.True(uc.CopyToolStripMenuItem.Enabled)
+        End Using
+    End Sub
+End Class

@@ -1,0 +1,82 @@
+Imports MireVia
+Imports System.Windows.Forms
+
+''' <summary>
+''' The session the console's windows read after sign-in, set up as StartMe does it: the
+''' connections, the permissions of admin, the configuration, the cache and the open-window list.
+''' The windows need a display (the tests run under xvfb-run); dialogs they raise are closed.
+''' </summary>
+Friend Module FormsSession
+    Private m_CacheLoaded As Boolean
+
+    Friend Sub SignInForForms()
+        SignIn()
+        modMain.g_bLoggedIn = True
+        If modMain.g_OpenWindows Is Nothing Then modMain.g_OpenWindows = New clsWinControl
+        If modMain.g_ActiveUsers Is Nothing Then modMain.g_ActiveUsers = New Hashtable
+        If modMain.g_SelectedComputers Is Nothing Then modMain.g_SelectedComputers = New ArrayList()
+        ' Fresh connections each time: other tests close the ones they set.
+        modMain.objdbfrm = New db : modMain.objdbMain = New db : modMain.objdbCMD = New db
+        modMain.objdbtmr = New db : modMain.objdbConsole = New db : modMain.objdbTik = New db
+        modMain.objdbfrmauto = modMain.objdbfrm
+        ' The windows' rights: a user of the tests whose class holds every right (super admin).
+        If CInt(Run("SELECT COUNT(*) FROM userclasses WHERE ClassID=990901")) = 0 Then
+            Run("INSERT INTO userclasses (ClassID, Name, Permissions, PermissionsHigh) VALUES (990901, 'ftest super admins', -1, -1)")
+        End If
+        If CInt(Run("SELECT COUNT(*) FROM users WHERE Name='ftestadmin'")) = 0 Then
+            Run("INSERT INTO users (Name, ClientID, Email) VALUES ('ftestadmin', '990901', '')")
+            Run("INSERT INTO usersec (UserID, ClientID, ComputerID, Permission) SELECT UserID, 0, 0, 0 FROM users WHERE Name='ftestadmin'")
+        End If
+        Dim context As New Global.EvvaLinCommon.ManagedSqlContext(New ManagedSQLConnection(modMain.objConfig))
+        modMain.g_Permissions = New PermissionsManager("ftestadmin", New Global.EvvaLinCommon.PermissionRepository(modMain.objConfig, New EvvaLinConnection.EvvaLinConnectionFactory, context))
+        modMain.objConfig.LoadConfig(modMain.objdbfrm, False)
+        If Not m_CacheLoaded OrElse modMain.objCache Is Nothing Then
+            modMain.objCache = New clsCache
+            modMain.objCache.LoadCache(modMain.objdbfrm)
+            modMain.objCache.ReloadCache(modMain.objdbfrm)
+            m_CacheLoaded = True
+        End If
+        ' Windows take shared parts (image lists) from the main window, as StartMe builds it first.
+        If modMain.objFrmMain Is Nothing OrElse modMain.objFrmMain.IsDisposed Then modMain.objFrmMain = New frmMain()
+    End Sub
+
+    ''' <summary>
+    ''' Closes every message box the code under test opens (they are modal) and keeps their count.
+    ''' </summary>
+    Friend Class DialogCloser
+        Implements IDisposable
+        Private ReadOnly m_Timer As New Timer With {.Interval = 100}
+        Public Closed As Integer
+
+        Public Sub New()
+            AddHandler m_Timer.Tick, Sub()
+                                         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                             If f.Modal AndAlso f.GetType().Name.Contains("MessageBox") Then
+                                                 Closed += 1
+                                                 f.Close()
+                                             End If
+                                         Next
+                                     End Sub
+            m_Timer.Start()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            m_Timer.Dispose()
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' Raises a control's Click as a click of the user does (also on a wizard page not shown yet).
+    ''' </summary>
+    Friend Sub RaiseClick(ctl As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ctl, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' Shows the window (its Load runs) and lets it process its pending messages.
+    ''' </summary>
+    Friend Sub ShowWindow(frm As Form)
+        frm.Show()
+        Application.DoEvents()
+    End Sub
+End Module

@@ -1,0 +1,64 @@
+Imports System.Windows.Forms
+Imports MireVia
+Imports Xunit
+
+''' <summary>
+''' The wizards: the kind of check chosen in the device monitor wizard shows on its pages, the
+''' monitor wizard's alert frequency picks the alert style, the getting-started wizard's "disable
+''' e-mail" switches off the mail fields, and the deployment wizard's Finish writes the script.
+''' </summary>
+<Collection("Forms")>
+Public Class WizardFormsTests
+    Public Sub New()
+        SignInForForms()
+        Run("DELETE FROM lt_scripts WHERE ScriptName='ftest deploy'")
+    End Sub
+
+    <Fact>
+    Public Sub DeviceMonitorWizard_CheckTypeRadioNamesTheCheck()
+        Using frm As New NewDeviceMonitorWizard(0, NewDeviceMonitorWizard.GroupModeType.Group, 0, Function() "", New EvvaLinConnection.EvvaLinConnectionFactory().CreateConnection(modMain.objConfig)), closer As New DialogCloser()
+            frm.WBEMRadio.Checked = True
+            frm.PingRadio.Checked = True
+            Assert.Equal(frm.PingRadio.Text.Split("-"c)(0).Trim(), frm.CheckTypeValueLabel.Text)
+            Assert.False(frm.NamespaceTextbox.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AgentWizard_AlertFrequencySelectsTheAlertStyle()
+        Using frm As New frmAgentWizard(0), closer As New DialogCloser()
+            ShowWindow(frm)
+            Assert.True(frm.cbxAlertStyle.Items.Count > 2)
+            frm.cbxAlertFreq.SelectedIndex = 2
+            Assert.Equal(2, frm.cbxAlertStyle.SelectedIndex)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GetStarted_DisableEmailClearsAndLocksTheMailFields()
+        Using frm As New frmGetStarted(), closer As New DialogCloser()
+            frm.txtPOPMailServer.Text = "mail.example"
+            frm.chkDisableEmail.Checked = True
+            Assert.Equal("", frm.txtPOPMailServer.Text)
+            Assert.False(frm.txtPOPMailServer.Enabled)
+            Assert.False(frm.btnPOPTest.Enabled)
+            frm.chkDisableEmail.Checked = False
+            Assert.True(frm.txtPOPMailServer.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeployWizard_FinishWritesTheInstallScript()
+        Using frm As New frmDeployWizard(), closer As New DialogCloser()
+            ShowWindow(frm)
+            frm.txtScriptName.Text = "ftest deploy"
+            frm.txtFileName.Text = "\\server\share\setup.msi"
+            frm.cbxType.SelectedIndex = 0
+            RaiseClick(frm.btnFinish)
+            Application.DoEvents()
+            Assert.Equal(1, closer.Closed)
+        End Using
+        Assert.Equal(1L, Convert.ToInt64(Run("SELECT COUNT(*) FROM lt_scripts WHERE ScriptName='ftest deploy'")))
+        Run("DELETE FROM lt_scripts WHERE ScriptName='ftest deploy'")
+    End Sub
+End Class
