@@ -23,6 +23,13 @@ Partial Public Class frmDataMine
         Next
     End Sub
 
+    ''' <summary>
+    ''' An item chosen in the table's item list goes into the edited cell at once.
+    ''' </summary>
+    Private Sub cboItems_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboItems.SelectedIndexChanged
+        table.StopEditing()
+    End Sub
+
 #End Region
 
 #Region "Saved searches"

@@ -281,6 +281,11 @@ Namespace XPTable.Models
             End Get
         End Property
 
+        ''' <summary>Ends the edit of the current cell: its text is written to the row's cell.</summary>
+        Public Sub StopEditing()
+            _grid.EndEdit()
+        End Sub
+
         ''' <summary>The designer's settings are taken in one go: the grid is rebuilt once at EndInit.</summary>
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
             _refreshing = True
