@@ -779,6 +779,8 @@ Partial Public Class LTGauge
 
     Private Sub SetSize()
         Try
+            ' Also a container that docks the gauge keeps to this size (else it and this Resize handler set the size back and forth).
+            Me.MaximumSize = New System.Drawing.Size(75 * m_Mode, 75)
             Me.Height = 75
             Me.Width = 75 * m_Mode
             If Savedbmp IsNot Nothing Then Savedbmp.Dispose()
