@@ -505,7 +505,7 @@ Partial Public Class LabListView
                     subItem.Name = colName
                 ElseIf m_PrepareSubItem IsNot Nothing Then
                     subItem = m_PrepareSubItem(item, colName, value, True)
-                    If subItem Is Nothing Then subItem = item.SubItems.Add(value)
+                    If subItem Is Nothing Then subItem = item.SubItems.Add(value) Else item.SubItems.Add(subItem)
                     subItem.Name = colName
                 Else
                     subItem = item.SubItems.Add(value)
@@ -513,7 +513,8 @@ Partial Public Class LabListView
                 End If
                 ApplyFormat(item, subItem, colName, row.IsNull(colName) OrElse Not table.Columns.Contains(colName))
             Next
-            If Not String.IsNullOrEmpty(m_IDColumn) AndAlso table.Columns.Contains(m_IDColumn) Then item.Tag = row(m_IDColumn)
+            ' The query reads the id column first (BuildSQLFields); MySQL names it without its table.
+            If Not String.IsNullOrEmpty(m_IDColumn) AndAlso table.Columns.Count > 0 Then item.Tag = row(0)
             If m_IconControl IsNot Nothing Then
                 item.ImageIndex = m_IconControl.DefaultIconIndex
                 If m_IconControl.ColumnName.Length > 0 AndAlso table.Columns.Contains(m_IconControl.ColumnName) Then

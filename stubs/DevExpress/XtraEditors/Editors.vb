@@ -193,6 +193,12 @@ Namespace DevExpress.XtraEditors
             _inner.Bounds = r
         End Sub
 
+        ''' <summary>Lays out again when shown: while a parent is hidden, the buttons count as hidden.</summary>
+        Protected Overrides Sub OnVisibleChanged(e As EventArgs)
+            MyBase.OnVisibleChanged(e)
+            If Visible Then PerformLayout()
+        End Sub
+
         Protected Overrides Sub OnFontChanged(e As EventArgs)
             MyBase.OnFontChanged(e)
             If _inner IsNot Nothing Then _inner.Font = Font
@@ -675,6 +681,8 @@ Namespace DevExpress.XtraEditors
                     If other IsNot Nothing AndAlso other IsNot Me AndAlso other.Properties.RadioGroupIndex = Properties.RadioGroupIndex Then other.Checked = False
                 Next
             End If
+            ' A radio item cannot be cleared by clicking it again; one the group cleared can be checked.
+            If Properties.RadioGroupIndex >= 0 Then CheckBox.AutoCheck = Not Properties.ReadOnly AndAlso Not CheckBox.Checked
             RaiseEvent CheckedChanged(Me, e)
             If Not IsUpdatingValue Then RaiseEditValueChanged()
         End Sub
@@ -713,12 +721,6 @@ Namespace DevExpress.XtraEditors
                 Properties.Caption = value
             End Set
         End Property
-
-        Protected Overrides Sub OnClick(e As EventArgs)
-            MyBase.OnClick(e)
-            ' A radio item cannot be cleared by clicking it again.
-            If Properties.RadioGroupIndex >= 0 Then CheckBox.AutoCheck = Not CheckBox.Checked
-        End Sub
     End Class
 
     ''' <summary>A text box with a drop-down button that shows Properties.PopupControl.</summary>

@@ -62,6 +62,28 @@ Namespace DevExpress.XtraGrid
             _split.Panel2.Controls.Add(_detailTabs)
             Controls.Add(_split)
             Size = New Size(400, 200)
+            AddHandler DataBindings.CollectionChanged, AddressOf DataBindings_CollectionChanged
+        End Sub
+
+        ''' <summary>
+        ''' A binding of DataSource to a property of an object that raises PropertyChanged reads the
+        ''' property again when it changes (Mono's Binding does not listen to PropertyChanged).
+        ''' </summary>
+        Private Sub DataBindings_CollectionChanged(sender As Object, e As CollectionChangeEventArgs)
+            Dim b = TryCast(e.Element, Binding)
+            If e.Action <> CollectionChangeAction.Add OrElse b Is Nothing OrElse b.PropertyName <> "DataSource" Then Return
+            Dim source = TryCast(b.DataSource, INotifyPropertyChanged)
+            If source Is Nothing Then Return
+            AddHandler source.PropertyChanged,
+                Sub(s, pe)
+                    If Not String.IsNullOrEmpty(pe.PropertyName) AndAlso pe.PropertyName <> b.BindingMemberInfo.BindingField Then Return
+                    If IsDisposed OrElse b.Control IsNot Me Then Return
+                    If InvokeRequired Then
+                        BeginInvoke(New MethodInvoker(AddressOf b.ReadValue))
+                    Else
+                        b.ReadValue()
+                    End If
+                End Sub
         End Sub
 
         Public ReadOnly Property LevelTree As New GridLevelTree()

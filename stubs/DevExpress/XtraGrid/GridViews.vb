@@ -537,6 +537,7 @@ Namespace DevExpress.XtraGrid.Views.Base
             AddHandler Grid.CurrentCellChanged, AddressOf Grid_CurrentCellChanged
             AddHandler DirectCast(Grid, GridDisplay).RowDoubleClick, AddressOf Grid_MouseDoubleClick
             AddHandler Grid.CellClick, AddressOf Grid_CellClick
+            AddHandler Grid.MouseDown, AddressOf Grid_MouseDown
             AddHandler Grid.ColumnHeaderMouseClick, AddressOf Grid_ColumnHeaderMouseClick
             AddHandler Grid.DataError, Sub(s, e) e.ThrowException = False
             _findBox = New TextBox() With {.Dock = DockStyle.Fill}
@@ -685,6 +686,12 @@ Namespace DevExpress.XtraGrid.Views.Base
         End Sub
 
         Friend Overridable Sub LeadCellClick(rowHandle As Integer, columnIndex As Integer)
+        End Sub
+
+        ''' <summary>A plain press on a row's indicator focuses the row (Mono's grid only selects it).</summary>
+        Private Sub Grid_MouseDown(sender As Object, e As MouseEventArgs)
+            Dim hit = Grid.HitTest(e.X, e.Y)
+            If e.Button = MouseButtons.Left AndAlso Control.ModifierKeys = Keys.None AndAlso hit.Type = DataGridViewHitTestType.RowHeader AndAlso hit.RowIndex >= 0 AndAlso hit.RowIndex <> _focusedRowHandle Then FocusedRowHandle = hit.RowIndex
         End Sub
 
         ''' <summary>A header click sorts by that column: ascending, then descending.</summary>
