@@ -753,6 +753,10 @@ Namespace DevExpress.XtraEditors
                 _dropDown.Items.Clear()
                 If pc.Parent IsNot Nothing Then pc.Parent.Controls.Remove(pc)
                 pc.Visible = True
+                ' It keeps the place it had on the form otherwise (Mono's host doesn't move it), and
+                ' the editor's font, not the drop-down's.
+                pc.Location = Point.Empty
+                pc.Font = Font
                 _host = New ToolStripControlHost(pc) With {.AutoSize = False, .Margin = Padding.Empty, .Padding = Padding.Empty, .Size = pc.Size}
                 _dropDown.Items.Add(_host)
             End If
