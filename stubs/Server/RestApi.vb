@@ -248,12 +248,16 @@ Public Class RestApi
         Dim page As Integer = 1
         If Not String.IsNullOrEmpty(query("pagesize")) Then pageSize = CInt(query("pagesize"))
         If Not String.IsNullOrEmpty(query("page")) Then page = Math.Max(1, CInt(query("page")))
-        Dim limit As String = If(pageSize < 0, "", String.Format(" LIMIT {0}, {1}", (page - 1) * pageSize, pageSize))
+        Dim limit As String = If(pageSize < 0, "", " LIMIT @offset, @pagesize")
 
         Using cmd As New MySqlCommand("SELECT COUNT(*) FROM " & resource.FromClause & where, connection)
             cmd.Parameters.AddRange(parameters.Select(Function(p) DirectCast(p.Clone(), MySqlParameter)).ToArray())
             total = CInt(cmd.ExecuteScalar())
         End Using
+        If pageSize >= 0 Then
+            parameters.Add(New MySqlParameter("@offset", (page - 1) * pageSize))
+            parameters.Add(New MySqlParameter("@pagesize", pageSize))
+        End If
         Dim selectList As String = String.Join(", ", fields.Select(Function(f) f.Sql & " AS `" & f.Path & "`"))
         Dim items As JArray = ReadRows(connection, "SELECT " & selectList & " FROM " & resource.FromClause & where & order & limit, parameters)
 

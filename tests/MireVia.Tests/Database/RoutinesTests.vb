@@ -29,13 +29,14 @@ Public Class RoutinesTests
     ''' the rows named rt-* go, of usersec only the test user's (baseId).
     ''' </summary>
     Private Shared Sub Clean(cn As MySqlConnection, baseId As Integer)
-        Dim ids As String = String.Join(",", Enumerable.Range(baseId, 10))
-        For Each sql As String In {"DELETE FROM commands WHERE ComputerID IN ({0})", "DELETE FROM usersec WHERE UserID = " & baseId,
+        Dim ids As Object() = Enumerable.Range(baseId, 10).Cast(Of Object)().ToArray()
+        Dim names As String = String.Join(",", Enumerable.Range(0, ids.Length).Select(Function(i) "@p" & i))
+        For Each sql As String In {"DELETE FROM commands WHERE ComputerID IN ({0})", "DELETE FROM usersec WHERE UserID = @p0",
                                    "DELETE FROM users WHERE UserID IN ({0}) AND Name LIKE 'rt-%'", "DELETE FROM clients WHERE ClientID IN ({0}) AND Name LIKE 'rt-%'",
                                    "DELETE FROM permissions WHERE PermID IN ({0})", "DELETE FROM computers WHERE ComputerID IN ({0})",
                                    "DELETE FROM mastergroups WHERE GroupID IN ({0}) AND Name LIKE 'rt-%'", "DELETE FROM subgroups WHERE ComputerID IN ({0})",
                                    "DELETE FROM subgroupwchildren WHERE ComputerID IN ({0})"}
-            Run(cn, String.Format(sql, ids))
+            Run(cn, String.Format(sql, names), ids)
         Next
     End Sub
 
@@ -126,7 +127,9 @@ Public Class RoutinesTests
                 Run(cn, "INSERT INTO usersec (UserID, ClientID, ComputerID) VALUES (@p0, @p0, @p1), (@p0, @p0, @p2)", b, b + 1, b + 2)
                 Dim ids As New List(Of Integer)
                 For page As Integer = 1 To 3
-                    Using cmd As New MySqlCommand("call sp_ComputerSimpleSearch('srchpc', " & page & ", 1, " & b & ")", cn)
+                    Using cmd As New MySqlCommand("call sp_ComputerSimpleSearch('srchpc', @p0, 1, @p1)", cn)
+                        cmd.Parameters.AddWithValue("@p0", page)
+                        cmd.Parameters.AddWithValue("@p1", b)
                         Using rd = cmd.ExecuteReader()
                             While rd.Read()
                                 ids.Add(rd.GetInt32(0))

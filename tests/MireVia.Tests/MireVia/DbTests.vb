@@ -41,7 +41,7 @@ Public Class DbTests
             Dim id As Integer = objdb.ExecuteSQLL("INSERT INTO timers (Notes) VALUES ('ftest_db')")
             Try
                 Assert.True(id > 0)
-                Assert.Equal("ftest_db", objdb.GetValue("SELECT Notes FROM timers WHERE TimerID=" & id))
+                Assert.Equal("ftest_db", CStr(Run("SELECT Notes FROM timers WHERE TimerID=@p0", id)))
             Finally
                 Run("DELETE FROM timers WHERE Notes='ftest_db'")
             End Try

@@ -41,7 +41,7 @@ Namespace Server
             connection.ExecuteNonQuery(query)
 
             Assert.True(query.LastInsertedId > 0)
-            Assert.Equal("Web inserted", CStr(ServerStandIn.Execute("SELECT Name FROM clients WHERE ClientID = " & query.LastInsertedId)))
+            Assert.Equal("Web inserted", CStr(ServerStandIn.Execute("SELECT Name FROM clients WHERE ClientID = @id", New MySql.Data.MySqlClient.MySqlParameter("@id", query.LastInsertedId))))
         End Sub
 
         <Fact>

@@ -89,8 +89,8 @@ Namespace Access.Repositories
                                           " SUM(h.Installed = 0 AND h.Failed = 0 AND h.Pushed = 0) AS NotAttemptedCount," &
                                           " ROUND(SUM(h.Installed <> 0) * 100 / COUNT(*), 2) AS Compliance"
                                 Dim tail = " GROUP BY h.HotFixID, h.OS ORDER BY " & If(sort = 0, "Title, h.HotFixID", "Compliance, Title, h.HotFixID") &
-                                           String.Format(" LIMIT {0} OFFSET {1}", Math.Max(0, take), Math.Max(0, skip))
-                                Return (From row As DataRow In Query(sql, filterItems, tail).Rows
+                                           " LIMIT @take OFFSET @skip"
+                                Return (From row As DataRow In Query(sql, filterItems, tail, Math.Max(0, take), Math.Max(0, skip)).Rows
                                         Select New PatchComplianceItem With {
                                             .HotFixID = Convert.ToString(row("HotFixID")),
                                             .OS = Convert.ToString(row("OS")),
@@ -148,10 +148,19 @@ Namespace Access.Repositories
 
         ''' <summary>
         ''' Items of one filter type are alternatives (OR); different types must all hold (AND).
+        ''' A take of 0 or more is bound as @take and skip as @skip (the tail's LIMIT).
         ''' </summary>
-        Private Function Query(selectSql As String, filterItems As IEnumerable(Of PatchingFilterItem), tail As String) As DataTable
+        Private Function Query(selectSql As String, filterItems As IEnumerable(Of PatchingFilterItem), tail As String, Optional take As Integer = -1, Optional skip As Integer = 0) As DataTable
             Dim connection As DbConnection = _context.Database.Connection
             Using command As DbCommand = connection.CreateCommand()
+                If take >= 0 Then
+                    For Each limit In {Tuple.Create("@take", take), Tuple.Create("@skip", skip)}
+                        Dim parameter As DbParameter = command.CreateParameter()
+                        parameter.ParameterName = limit.Item1
+                        parameter.Value = limit.Item2
+                        command.Parameters.Add(parameter)
+                    Next
+                End If
                 Dim groups As New List(Of String)
                 If filterItems IsNot Nothing Then
                     For Each byType In filterItems.Where(Function(f) f IsNot Nothing).GroupBy(Function(f) f.FilterType)
