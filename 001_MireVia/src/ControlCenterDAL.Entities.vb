@@ -47,11 +47,19 @@ Partial Public Class ControlCenterDAL
     End Function
 
     ''' <summary>
-    ''' "1,2,3" for an IN list of ids; every id is an Integer, so the list holds only digits.
+    ''' "@id0,@id1,..." for an IN list of ids, each id added to parameters as a name/value pair;
+    ''' "-1" (no id) when there are none.
     ''' </summary>
-    Private Shared Function IdList(ids As IEnumerable(Of Integer)) As String
+    Private Shared Function IdList(ids As IEnumerable(Of Integer), parameters As List(Of Object)) As String
         If ids Is Nothing OrElse Not ids.Any() Then Return "-1"
-        Return String.Join(",", ids)
+        Dim names As New List(Of String)
+        For Each id As Integer In ids
+            Dim name As String = "@id" & names.Count
+            names.Add(name)
+            parameters.Add(name)
+            parameters.Add(id)
+        Next
+        Return String.Join(",", names)
     End Function
 
     Private Shared Function IdOf(id As String) As Integer
@@ -152,7 +160,9 @@ Partial Public Class ControlCenterDAL
     End Function
 
     Public Function GetSearchFolders(folderIds As IEnumerable(Of Integer)) As IEnumerable(Of SearchFolder) Implements IControlCenterDAL.GetSearchFolders
-        Return ReadSearchFolders($"`FolderID` IN ({IdList(folderIds)})")
+        Dim parameters As New List(Of Object)
+        Dim condition As String = $"`FolderID` IN ({IdList(folderIds, parameters)})"
+        Return ReadSearchFolders(condition, parameters.ToArray())
     End Function
 
     Public Async Function GetAllSearchFoldersAsync() As Task(Of IEnumerable(Of SearchFolder)) Implements IControlCenterDAL.GetAllSearchFoldersAsync
@@ -275,13 +285,14 @@ Partial Public Class ControlCenterDAL
     ''' Reads the contacts that meet the condition (a group lookup joins the group members), each
     ''' with the computers assigned to it.
     ''' </summary>
-    Private Function GetContactsBase(condition As String, requestType As ContactRequestType) As IEnumerable(Of ContactModel)
+    Private Function GetContactsBase(condition As String, requestType As ContactRequestType, ParamArray parameters() As Object) As IEnumerable(Of ContactModel)
         Dim sql As String = _getContactsBase & If(requestType = ContactRequestType.Group, _contactsJoinForGroups, "") & String.Format(_getContactsBaseWhereFormat, condition)
-        Dim rows As DataRowCollection = QueryRows(sql)
+        Dim rows As DataRowCollection = QueryRows(sql, parameters)
         Dim computers As New Dictionary(Of String, List(Of Computer))
         If rows.Count > 0 Then
-            Dim ids As String = IdList(rows.Cast(Of DataRow).Select(Function(r) Convert.ToInt32(r("ContactID"))).Distinct())
-            For Each r As DataRow In QueryRows(String.Format(_getComputersForContactsFormat, ids))
+            Dim idParameters As New List(Of Object)
+            Dim ids As String = IdList(rows.Cast(Of DataRow).Select(Function(r) Convert.ToInt32(r("ContactID"))).Distinct(), idParameters)
+            For Each r As DataRow In QueryRows(String.Format(_getComputersForContactsFormat, ids), idParameters.ToArray())
                 Dim key As String = r("ContactID").ToString()
                 If Not computers.ContainsKey(key) Then computers(key) = New List(Of Computer)
                 computers(key).Add(New Computer With {.Id = r("ComputerID").ToString(), .ComputerName = r("Name").ToString()})
@@ -310,15 +321,15 @@ Partial Public Class ControlCenterDAL
     End Function
 
     Public Function GetContactsForClient(clientId As Integer) As IEnumerable(Of ContactModel) Implements IControlCenterDAL.GetContactsForClient
-        Return GetContactsBase(String.Format("`contacts`.`ClientID` = {0}", clientId), ContactRequestType.Default)
+        Return GetContactsBase("`contacts`.`ClientID` = @ClientID", ContactRequestType.Default, "@ClientID", clientId)
     End Function
 
     Public Function GetContactsForLocation(locationId As Integer) As IEnumerable(Of ContactModel) Implements IControlCenterDAL.GetContactsForLocation
-        Return GetContactsBase(String.Format("`contacts`.`LocationID` = {0}", locationId), ContactRequestType.Default)
+        Return GetContactsBase("`contacts`.`LocationID` = @LocationID", ContactRequestType.Default, "@LocationID", locationId)
     End Function
 
     Public Function GetContactsForGroup(groupId As Integer) As IEnumerable(Of ContactModel) Implements IControlCenterDAL.GetContactsForGroup
-        Return GetContactsBase(String.Format("`subgroupscontacts`.`GroupID` = {0}", groupId), ContactRequestType.Group)
+        Return GetContactsBase("`subgroupscontacts`.`GroupID` = @GroupID", ContactRequestType.Group, "@GroupID", groupId)
     End Function
 
     Public Function GetSystemContacts() As IEnumerable(Of ContactModel) Implements IControlCenterDAL.GetSystemContacts

@@ -113,25 +113,46 @@ Public Class PermissionsManager
         Return result
     End Function
 
-    Private ReadOnly Property ClassList As String
-        Get
-            If User.UserClasses.Count = 0 Then Return "0"
-            Return String.Join(",", User.UserClasses)
-        End Get
-    End Property
+    ''' <summary>
+    ''' A query whose {0}, {1}... stand for the id lists given, each written as one parameter per
+    ''' id (@l0_0,@l0_1,...; a single 0 for an empty list, which matches no row); @uid is the user.
+    ''' </summary>
+    Private Function IdListQuery(sql As String, ParamArray lists As IEnumerable(Of Integer)()) As ParameterizedQuery
+        Dim q As New ParameterizedQuery
+        Dim names As New List(Of Object)
+        For l As Integer = 0 To lists.Length - 1
+            Dim ids As List(Of Integer) = lists(l).ToList()
+            If ids.Count = 0 Then ids.Add(0)
+            Dim listNames As New List(Of String)
+            For i As Integer = 0 To ids.Count - 1
+                listNames.Add("@l" & l & "_" & i)
+                q.Parameters.Add(New QueryParameter("@l" & l & "_" & i, ids(i).ToString()))
+            Next
+            names.Add(String.Join(",", listNames))
+        Next
+        q.Query = String.Format(sql, names.ToArray())
+        q.Parameters.Add(New QueryParameter("@uid", User.UserID.ToString()))
+        Return q
+    End Function
+
+    Private Function QueryRows(q As ParameterizedQuery) As DataRowCollection
+        Dim ds As DataSet = m_db.ParameterizedQuery(q)
+        If ds Is Nothing OrElse ds.Tables.Count = 0 Then Return Nothing
+        Return ds.Tables(0).Rows
+    End Function
 
     ''' <summary>
     ''' Reads the rights again (after a change of classes, clients or computers).
     ''' </summary>
     Public Sub Refresh()
-        Dim masks As Hashtable = m_db.GetValuesTable("SELECT CAST(IFNULL(BIT_OR(Permissions),0) AS SIGNED) AS Low, CAST(IFNULL(BIT_OR(PermissionsHigh),0) AS SIGNED) AS High FROM userclasses WHERE ClassID IN (" & ClassList & ")", True)
-        UserPermissionLow = If(masks.ContainsKey("Low"), Convert.ToInt64(masks("Low")), 0L)
-        UserPermissionHigh = If(masks.ContainsKey("High"), Convert.ToInt64(masks("High")), 0L)
+        Dim masks As DataRowCollection = QueryRows(IdListQuery("SELECT CAST(IFNULL(BIT_OR(Permissions),0) AS SIGNED) AS Low, CAST(IFNULL(BIT_OR(PermissionsHigh),0) AS SIGNED) AS High FROM userclasses WHERE ClassID IN ({0})", User.UserClasses))
+        UserPermissionLow = If(masks IsNot Nothing AndAlso masks.Count > 0, Convert.ToInt64(masks(0)("Low")), 0L)
+        UserPermissionHigh = If(masks IsNot Nothing AndAlso masks.Count > 0, Convert.ToInt64(masks(0)("High")), 0L)
         SuperAdmin = BitSet(UserPermissionLow, UserPermissionHigh, CInt(UserPermissions.SuperAdmin))
 
         ClientPerm.Clear()
         ClientIDList.Clear()
-        Using ds As DataSet = m_db.ExecuteDataTable("SELECT c.ClientID, CAST(IFNULL((SELECT BIT_OR(p.Permission) FROM permissions p WHERE p.PermID=c.Permissions AND p.ClassID IN (" & ClassList & ")),0) AS SIGNED) FROM clients c WHERE c.ClientID IN (SELECT DISTINCT ClientID FROM usersec WHERE UserID=" & User.UserID & ")")
+        Using ds As DataSet = m_db.ParameterizedQuery(IdListQuery("SELECT c.ClientID, CAST(IFNULL((SELECT BIT_OR(p.Permission) FROM permissions p WHERE p.PermID=c.Permissions AND p.ClassID IN ({0})),0) AS SIGNED) FROM clients c WHERE c.ClientID IN (SELECT DISTINCT ClientID FROM usersec WHERE UserID=@uid)", User.UserClasses))
             If ds IsNot Nothing Then
                 For Each dr As DataRow In ds.Tables(0).Rows
                     ClientPerm(ToInt(dr(0))) = Convert.ToInt64(dr(1))
@@ -142,7 +163,7 @@ Public Class PermissionsManager
 
         ComputerPerm.Clear()
         ComputerIDList.Clear()
-        Using ds As DataSet = m_db.ExecuteDataTable("SELECT ComputerID, ClientID, CAST(Permission AS SIGNED) FROM usersec WHERE UserID=" & User.UserID & " AND ComputerID>0")
+        Using ds As DataSet = m_db.ParameterizedQuery(IdListQuery("SELECT ComputerID, ClientID, CAST(Permission AS SIGNED) FROM usersec WHERE UserID=@uid AND ComputerID>0"))
             If ds IsNot Nothing Then
                 For Each dr As DataRow In ds.Tables(0).Rows
                     Dim clientMask As Long = If(ClientPerm.ContainsKey(ToInt(dr(1))), CLng(ClientPerm(ToInt(dr(1)))), 0L)
@@ -153,13 +174,16 @@ Public Class PermissionsManager
         End Using
 
         LocationIDList.Clear()
-        For Each v As String In m_db.GetValues("SELECT LocationID FROM locations WHERE ClientID IN (" & ClientList & ")")
-            LocationIDList.Add(CInt(v))
-        Next
+        Dim locations As DataRowCollection = QueryRows(IdListQuery("SELECT LocationID FROM locations WHERE ClientID IN ({0})", ClientIDList))
+        If locations IsNot Nothing Then
+            For Each dr As DataRow In locations
+                LocationIDList.Add(ToInt(dr(0)))
+            Next
+        End If
 
         GroupPerm.Clear()
         AccessGroupIDList.Clear()
-        Using ds As DataSet = m_db.ExecuteDataTable("SELECT GroupID, CAST(IFNULL((SELECT BIT_OR(p.Permission) FROM permissions p WHERE p.PermID=mastergroups.Permissions AND p.ClassID IN (" & ClassList & ")),0) AS SIGNED) FROM mastergroups")
+        Using ds As DataSet = m_db.ParameterizedQuery(IdListQuery("SELECT GroupID, CAST(IFNULL((SELECT BIT_OR(p.Permission) FROM permissions p WHERE p.PermID=mastergroups.Permissions AND p.ClassID IN ({0})),0) AS SIGNED) FROM mastergroups", User.UserClasses))
             If ds IsNot Nothing Then
                 For Each dr As DataRow In ds.Tables(0).Rows
                     Dim mask As Long = Convert.ToInt64(dr(1))
@@ -172,11 +196,15 @@ Public Class PermissionsManager
         End Using
 
         Dim parentIds As New List(Of String)
-        For Each p As String In m_db.GetValues("SELECT Parents FROM mastergroups WHERE GroupID IN (" & AccessGroups & ")")
-            For Each id As String In p.Split({","c}, StringSplitOptions.RemoveEmptyEntries)
-                If Not parentIds.Contains(id) Then parentIds.Add(id)
+        Dim parentRows As DataRowCollection = QueryRows(IdListQuery("SELECT Parents FROM mastergroups WHERE GroupID IN ({0})", AccessGroupIDList))
+        If parentRows IsNot Nothing Then
+            For Each dr As DataRow In parentRows
+                Dim p As String = If(IsDBNull(dr(0)), "", dr(0).ToString())
+                For Each id As String In p.Split({","c}, StringSplitOptions.RemoveEmptyEntries)
+                    If Not parentIds.Contains(id) Then parentIds.Add(id)
+                Next
             Next
-        Next
+        End If
         _Parents = String.Concat(parentIds.Select(Function(id) id & ","))
 
         PluginPerm.Clear()

@@ -298,12 +298,15 @@ Public Class clsConfig
         End Try
 
         If g_Permissions IsNot Nothing AndAlso g_Permissions.User IsNot Nothing Then
-            Dim ux As Hashtable = objdb.getRowSet("Select NavigationMenu,Messages,StatusMSG from users_extend where UserID=" & g_Permissions.User.UserID)
-            If ux IsNot Nothing Then
-                For Each k As String In ux.Keys
-                    Windows("users_extend." & k) = ux(k)
-                Next
-            End If
+            Dim q As New ParameterizedQuery With {.Query = "Select NavigationMenu,Messages,StatusMSG from users_extend where UserID=@userid"}
+            q.Parameters.Add(New QueryParameter("@userid", g_Permissions.User.UserID.ToString()))
+            Using ds As DataSet = objdb.ParameterizedQuery(q)
+                If ds IsNot Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
+                    For Each col As DataColumn In ds.Tables(0).Columns
+                        Windows("users_extend." & col.ColumnName) = ds.Tables(0).Rows(0)(col)
+                    Next
+                End If
+            End Using
         End If
     End Sub
 

@@ -20,7 +20,9 @@ Friend Class clsTimers
         Do While m_Menu.MenuItems.Count > m_FixedItems
             m_Menu.MenuItems.RemoveAt(m_Menu.MenuItems.Count - 1)
         Loop
-        Using ds As DataSet = objdb.ExecuteDataTable("Select Timers.TimerID,Timers.TicketID,Tickets.Subject,Timers.Running,Timers.Minutes from Timers left join Tickets on Timers.TicketID=Tickets.TicketID Where Timers.UserID=" & g_Permissions.User.UserID & " Order by Timers.TimerID")
+        Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "Select Timers.TimerID,Timers.TicketID,Tickets.Subject,Timers.Running,Timers.Minutes from Timers left join Tickets on Timers.TicketID=Tickets.TicketID Where Timers.UserID=@uid Order by Timers.TimerID"}
+        query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@uid", g_Permissions.User.UserID.ToString()))
+        Using ds As DataSet = objdb.ParameterizedQuery(query)
             If modDBaseHelper.IsDataSetEmpty(ds) Then Return
             For Each dr As DataRow In ds.Tables(0).Rows
                 Dim text As String = String.Format("#{0} {1} ({2} min){3}", dr("TicketID"), dr("Subject"), dr("Minutes"), If(CInt(dr("Running")) = 1, " *", ""))
@@ -53,7 +55,9 @@ Friend Class clsTimers
     ''' Stops a running timer, adding the minutes since it was started.
     ''' </summary>
     Public Sub FinishTimer(timerId As Integer, objdb As db, owner As Form)
-        objdb.Execute("Update Timers Set Minutes=Minutes+(TIME_TO_SEC(TIMEDIFF(Now(),TimerStart))/60),Running=0 where Running=1 and TimerID=" & timerId)
+        Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "Update Timers Set Minutes=Minutes+(TIME_TO_SEC(TIMEDIFF(Now(),TimerStart))/60),Running=0 where Running=1 and TimerID=@tid"}
+        query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@tid", timerId.ToString()))
+        objdb.ParameterizedNonQuery(query)
         RefreshMenus(objdb)
     End Sub
 End Class

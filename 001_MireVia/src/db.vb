@@ -174,7 +174,7 @@ Public Class db
         m_Busy = True
         Try
             LogSql(sql)
-            Dim result As String = Connection.ExecuteScalarQuery(sql & If(sql.TrimEnd().EndsWith(";"), "", ";") & " SELECT LAST_INSERT_ID();")
+            Dim result As String = Connection.ExecuteScalarQuery(sql & If(sql.TrimEnd().EndsWith(";"), "", ";") & " SELECT IF(ROW_COUNT() > 0, LAST_INSERT_ID(), 0);")
             Dim id As Integer
             If Integer.TryParse(result, id) Then Return id
             Return 0

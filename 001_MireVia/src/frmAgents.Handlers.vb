@@ -120,7 +120,9 @@ Partial Public Class frmAgents
             Exit Sub
         End If
         If m_AgentID <= 0 Then
-            m_AgentID = CInt(Val(objDB.GetValue("SELECT MAX(AgentID) FROM agents WHERE Name='" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(txtName.Text.Trim) & "'", "0")))
+            Dim newId As New ParameterizedQuery With {.Query = "SELECT MAX(AgentID) FROM agents WHERE Name=@name"}
+            newId.Parameters.Add(New QueryParameter("@name", txtName.Text.Trim))
+            m_AgentID = CInt(Val(objDB.ParameterizedScalar(newId, "0")))
             g_Audit.AuditAction(txtName.Text, 20, m_AgentID, objDB, "")
         End If
         SaveDataCollector()

@@ -62,7 +62,7 @@ Partial Public Class frmDAgents
                 FillList(lstResults, txtSQL.Text & " LIMIT 1000")
             End If
             If TabControl1.TabPages.Contains(TabPage4) AndAlso (force OrElse lstHistory.Items.Count = 0) Then
-                FillList(lstHistory, "SELECT * FROM databasealerts WHERE AgentID=" & m_AgentID & " LIMIT 1000")
+                FillList(lstHistory, "SELECT * FROM databasealerts WHERE AgentID=@agent LIMIT 1000", New QueryParameter("@agent", m_AgentID.ToString()))
             End If
             If TabControl1.TabPages.Contains(TabPage3) AndAlso (force OrElse Not exclusionsViewed) Then
                 LoadDisableList("agentignore", lstAgentsDisable, tempAgentDisableIDList)
@@ -77,13 +77,17 @@ Partial Public Class frmDAgents
     End Sub
 
     ''' <summary>
-    ''' Shows the rows of a query in a list view, one column per result column.
+    ''' Shows the rows of a query (with its parameters) in a list view, one column per result column.
     ''' </summary>
-    Private Sub FillList(ByVal list As ListView, ByVal sql As String)
+    Private Sub FillList(ByVal list As ListView, ByVal sql As String, ByVal ParamArray parameters() As QueryParameter)
         list.BeginUpdate()
         list.Items.Clear()
         list.Columns.Clear()
-        Dim ds As DataSet = objDB.ExecuteDataTable(sql, False)
+        Dim query As New ParameterizedQuery With {.Query = sql}
+        For Each p As QueryParameter In parameters
+            query.Parameters.Add(p)
+        Next
+        Dim ds As DataSet = objDB.ParameterizedQuery(query, False)
         If ds IsNot Nothing AndAlso ds.Tables.Count > 0 Then
             For Each col As DataColumn In ds.Tables(0).Columns
                 list.Columns.Add(col.ColumnName, 100, HorizontalAlignment.Left)

@@ -73,7 +73,9 @@ Partial Public Class frmDataMine
         btnDel.Enabled = searchID > 0
         btnExportSearch.Enabled = searchID > 0
         If searchID > 0 Then
-            table.Tag = objDB.GetValue("SELECT `SQL` FROM sensorchecks WHERE SensID=" & searchID, "")
+            Dim query As New ParameterizedQuery With {.Query = "SELECT `SQL` FROM sensorchecks WHERE SensID=@id"}
+            query.Parameters.Add(New QueryParameter("@id", searchID.ToString()))
+            table.Tag = objDB.ParameterizedScalar(query, "")
             table.Enabled = False
         Else
             table.Tag = Nothing

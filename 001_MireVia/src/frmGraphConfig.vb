@@ -173,7 +173,9 @@ Public Class frmGraphConfig
     Private Sub cbxDevice_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbxDevice.SelectedIndexChanged
         If Loading Then Exit Sub
         cbxInterface.Items.Clear()
-        Dim count As Integer = CInt(Val(objdbfrm.GetValue("SELECT Interfaces FROM networkdevices WHERE DeviceID=" & GetIDFromCombo(cbxDevice), "0")))
+        Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "SELECT Interfaces FROM networkdevices WHERE DeviceID=@id"}
+        query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", GetIDFromCombo(cbxDevice).ToString()))
+        Dim count As Integer = CInt(Val(objdbfrm.ParameterizedScalar(query, "0")))
         For i As Integer = 1 To count
             cbxInterface.Items.Add("Interface " & i)
         Next

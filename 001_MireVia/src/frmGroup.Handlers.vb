@@ -192,8 +192,11 @@ Partial Public Class frmGroup
             names = values.Keys.ToList()
             query.Query = "INSERT INTO groupagents (" & String.Join(",", names.Select(Function(n) "`" & n & "`")) & ",`GUID`) VALUES (" & String.Join(",", names.Select(Function(n, i) "@p" & i)) & ",UUID())"
         Else
-            query.Query = "UPDATE groupagents SET " & String.Join(",", names.Select(Function(n, i) "`" & n & "`=@p" & i)) & " WHERE GroupID=@group AND AgentID IN (" & String.Join(",", ids) & ")"
+            query.Query = "UPDATE groupagents SET " & String.Join(",", names.Select(Function(n, i) "`" & n & "`=@p" & i)) & " WHERE GroupID=@group AND AgentID IN (" & String.Join(",", ids.Select(Function(id, i) "@a" & i)) & ")"
             query.Parameters.Add(New QueryParameter("@group", m_GroupID.ToString()))
+            For i As Integer = 0 To ids.Count - 1
+                query.Parameters.Add(New QueryParameter("@a" & i, ids(i).ToString()))
+            Next
         End If
         For i As Integer = 0 To names.Count - 1
             query.Parameters.Add(New QueryParameter("@p" & i, values(names(i))))
@@ -220,9 +223,19 @@ Partial Public Class frmGroup
     ''' </summary>
     Private Function RemoteMonitorListFilter() As String
         Dim filter As String = ""
-        If cbxRMCheckType.SelectedIndex > 0 Then filter &= " AND groupagents.CheckAction=" & cbxRMCheckType.SelectedIndex
-        If GetIDFromCombo(cbxRMAlertTemplate) > 0 Then filter &= " AND groupagents.AlertAction=" & GetIDFromCombo(cbxRMAlertTemplate)
+        If cbxRMCheckType.SelectedIndex > 0 Then filter &= " AND groupagents.CheckAction=@checktype"
+        If GetIDFromCombo(cbxRMAlertTemplate) > 0 Then filter &= " AND groupagents.AlertAction=@alerttemplate"
         Return filter
+    End Function
+
+    ''' <summary>
+    ''' The values of the list filters' parameters (as RemoteMonitorListFilter names them).
+    ''' </summary>
+    Private Function RemoteMonitorListFilterParameters() As List(Of QueryParameter)
+        Dim result As New List(Of QueryParameter)
+        If cbxRMCheckType.SelectedIndex > 0 Then result.Add(New QueryParameter("@checktype", cbxRMCheckType.SelectedIndex.ToString()))
+        If GetIDFromCombo(cbxRMAlertTemplate) > 0 Then result.Add(New QueryParameter("@alerttemplate", GetIDFromCombo(cbxRMAlertTemplate).ToString()))
+        Return result
     End Function
 
 #End Region

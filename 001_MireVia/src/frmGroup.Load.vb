@@ -217,10 +217,15 @@ Partial Public Class frmGroup
             Exit Sub
         End If
         If m_GroupID = 0 Then
-            m_GroupID = CInt(Val(objDB.GetValue("SELECT MAX(GroupID) FROM mastergroups WHERE Name='" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(txtName.Text.Trim) & "'", "0")))
+            Dim newId As New ParameterizedQuery With {.Query = "SELECT MAX(GroupID) FROM mastergroups WHERE Name=@name"}
+            newId.Parameters.Add(New QueryParameter("@name", txtName.Text.Trim))
+            m_GroupID = CInt(Val(objDB.ParameterizedScalar(newId, "0")))
             ' The new group joins the Children list of each of its parents.
             For Each parentID As Integer In m_ParentGroupIDs
-                objDB.Execute("UPDATE mastergroups SET Children=CONCAT(IF(Children='', ',', Children), " & m_GroupID & ", ',') WHERE GroupID=" & parentID)
+                Dim child As New ParameterizedQuery With {.Query = "UPDATE mastergroups SET Children=CONCAT(IF(Children='', ',', Children), @child, ',') WHERE GroupID=@parent"}
+                child.Parameters.Add(New QueryParameter("@child", m_GroupID.ToString()))
+                child.Parameters.Add(New QueryParameter("@parent", parentID.ToString()))
+                objDB.ParameterizedNonQuery(child)
             Next
             g_Audit.AuditAction("Group " & txtName.Text, 17, m_GroupID, objDB, "")
         Else
@@ -281,7 +286,22 @@ Partial Public Class frmGroup
     Private Function GetRemoteMonitorFilterString() As String
         Dim ids As New List(Of Integer)(m_ParentGroupIDs)
         ids.Add(m_GroupID)
-        Return "groupagents.GroupID IN (" & String.Join(",", ids) & ")" & RemoteMonitorListFilter()
+        Return "groupagents.GroupID IN (" & String.Join(",", ids.Select(Function(id, i) "@g" & i)) & ")" & RemoteMonitorListFilter()
+    End Function
+
+    ''' <summary>
+    ''' The values of the parameters GetRemoteMonitorFilterString names (@g0.. the group ids,
+    ''' then those of the list filters).
+    ''' </summary>
+    Private Function RemoteMonitorFilterParameters() As List(Of QueryParameter)
+        Dim ids As New List(Of Integer)(m_ParentGroupIDs)
+        ids.Add(m_GroupID)
+        Dim result As New List(Of QueryParameter)
+        For i As Integer = 0 To ids.Count - 1
+            result.Add(New QueryParameter("@g" & i, ids(i).ToString()))
+        Next
+        result.AddRange(RemoteMonitorListFilterParameters())
+        Return result
     End Function
 
     ''' <summary>
@@ -295,7 +315,12 @@ Partial Public Class frmGroup
         RemoteMonitorsListView.BeginUpdate()
         RemoteMonitorsListView.Items.Clear()
         Try
-            Dim ds As DataSet = objDB.ExecuteDataTable("SELECT groupagents.AgentID, groupagents.GroupID, groupagents.Name, groupagents.CheckAction, groupagents.`Where`, groupagents.`What`, groupagents.`interval`, IFNULL(sensorchecks.Name, 'All') AS SearchName, IFNULL(alerttemplate.Name, '') AS TemplateName, IFNULL(lt_scripts.ScriptName, '') AS ScriptName, (SELECT COUNT(*) FROM groupagentscontrol WHERE groupagentscontrol.GroupAgentID=groupagents.AgentID) AS Installed, IFNULL(infocategory.CategoryName, '') AS TicketCategory, IFNULL(reportcategory.Name, '') AS ReportCategory FROM groupagents LEFT JOIN sensorchecks ON sensorchecks.SensID=groupagents.SearchID LEFT JOIN alerttemplate ON alerttemplate.AlertActionID=groupagents.AlertAction LEFT JOIN lt_scripts ON lt_scripts.ScriptID=groupagents.ScriptID LEFT JOIN infocategory ON infocategory.ID=groupagents.TicketCategory LEFT JOIN reportcategory ON reportcategory.ID=groupagents.Category WHERE " & filter & " ORDER BY groupagents.GroupID<>" & m_GroupID & ", groupagents.Name")
+            Dim query As New ParameterizedQuery With {.Query = "SELECT groupagents.AgentID, groupagents.GroupID, groupagents.Name, groupagents.CheckAction, groupagents.`Where`, groupagents.`What`, groupagents.`interval`, IFNULL(sensorchecks.Name, 'All') AS SearchName, IFNULL(alerttemplate.Name, '') AS TemplateName, IFNULL(lt_scripts.ScriptName, '') AS ScriptName, (SELECT COUNT(*) FROM groupagentscontrol WHERE groupagentscontrol.GroupAgentID=groupagents.AgentID) AS Installed, IFNULL(infocategory.CategoryName, '') AS TicketCategory, IFNULL(reportcategory.Name, '') AS ReportCategory FROM groupagents LEFT JOIN sensorchecks ON sensorchecks.SensID=groupagents.SearchID LEFT JOIN alerttemplate ON alerttemplate.AlertActionID=groupagents.AlertAction LEFT JOIN lt_scripts ON lt_scripts.ScriptID=groupagents.ScriptID LEFT JOIN infocategory ON infocategory.ID=groupagents.TicketCategory LEFT JOIN reportcategory ON reportcategory.ID=groupagents.Category WHERE " & filter & " ORDER BY groupagents.GroupID<>@group, groupagents.Name"}
+            query.Parameters.Add(New QueryParameter("@group", m_GroupID.ToString()))
+            For Each p As QueryParameter In RemoteMonitorFilterParameters()
+                query.Parameters.Add(p)
+            Next
+            Dim ds As DataSet = objDB.ParameterizedQuery(query)
             If ds IsNot Nothing AndAlso ds.Tables.Count > 0 Then
                 For Each row As DataRow In ds.Tables(0).Rows
                     Dim inherited As Boolean = CInt(row("GroupID")) <> m_GroupID

@@ -16,12 +16,18 @@ Partial Public Class frmGroup
     End Function
 
     ''' <summary>
+    ''' The same condition with the group id as the parameter @group (for the statements this
+    ''' file runs itself; the patch list's SQLWhere is text).
+    ''' </summary>
+    Private Const GroupComputersParameterCondition As String = "hotfix.ComputerID IN (SELECT ComputerID FROM subgroupwchildren WHERE GroupID=@group)"
+
+    ''' <summary>
     ''' Fills the filter lists from the patches of the group's computers and lists the patches.
     ''' </summary>
     Private Sub LoadPatchesTab()
         Dim wasLoading As Boolean = m_Loading
         m_Loading = True
-        Dim from As String = " FROM hotfix JOIN hotfixdata ON hotfixdata.HotFixID=hotfix.HotFixID AND hotfixdata.OS=hotfix.os WHERE " & GroupComputersCondition()
+        Dim from As String = " FROM hotfix JOIN hotfixdata ON hotfixdata.HotFixID=hotfix.HotFixID AND hotfixdata.OS=hotfix.os WHERE " & GroupComputersParameterCondition
         FillFilter(cbxHFOS, "SELECT DISTINCT hotfix.os" & from & " ORDER BY 1")
         FillFilter(cbxHFCat, "SELECT DISTINCT hotfixdata.CategoryName" & from & " ORDER BY 1")
         FillFilter(cbxHFSev, "SELECT DISTINCT hotfixdata.Severity" & from & " ORDER BY 1")
@@ -46,12 +52,16 @@ Partial Public Class frmGroup
     Private Sub FillFilter(ByVal combo As ComboBox, ByVal sql As String)
         combo.Items.Clear()
         combo.Items.Add("All")
-        Dim values As ArrayList = objDB.GetValues(sql)
-        If values IsNot Nothing Then
-            For Each value As Object In values
-                If value IsNot Nothing AndAlso value.ToString().Length > 0 Then combo.Items.Add(value.ToString())
-            Next
-        End If
+        Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = sql}
+        query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@group", m_GroupID.ToString()))
+        Using ds As DataSet = objDB.ParameterizedQuery(query)
+            If ds IsNot Nothing AndAlso ds.Tables.Count > 0 Then
+                For Each row As DataRow In ds.Tables(0).Rows
+                    Dim value As String = If(IsDBNull(row(0)), "", If(TypeOf row(0) Is Byte(), System.Text.Encoding.UTF8.GetString(DirectCast(row(0), Byte())), row(0).ToString()))
+                    If value.Length > 0 Then combo.Items.Add(value)
+                Next
+            End If
+        End Using
         combo.SelectedIndex = 0
     End Sub
 
@@ -82,8 +92,9 @@ Partial Public Class frmGroup
         lstHActions.Items.Clear()
         Dim hotfixID As String = lstHotFixes.SelectedID
         If hotfixID.Length > 0 Then
-            Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "SELECT hotfix.QueuedDate, computers.Name, IF(hotfix.Installed=1, 'Installed', IF(hotfix.Failed>0, 'Failed', IF(hotfix.Pushed>0, 'Pushed', 'Missing'))) AS Status, hotfix.HotFixID, hotfix.FinishedDate, hotfix.InstallType, IF(hotfix.Success>0, 'Success', '') AS Result, hotfix.ComputerID, hotfix.CmdID FROM hotfix JOIN computers ON computers.ComputerID=hotfix.ComputerID WHERE hotfix.HotFixID=@patch AND " & GroupComputersCondition() & " ORDER BY hotfix.QueuedDate DESC"}
+            Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "SELECT hotfix.QueuedDate, computers.Name, IF(hotfix.Installed=1, 'Installed', IF(hotfix.Failed>0, 'Failed', IF(hotfix.Pushed>0, 'Pushed', 'Missing'))) AS Status, hotfix.HotFixID, hotfix.FinishedDate, hotfix.InstallType, IF(hotfix.Success>0, 'Success', '') AS Result, hotfix.ComputerID, hotfix.CmdID FROM hotfix JOIN computers ON computers.ComputerID=hotfix.ComputerID WHERE hotfix.HotFixID=@patch AND " & GroupComputersParameterCondition & " ORDER BY hotfix.QueuedDate DESC"}
             query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@patch", hotfixID))
+            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@group", m_GroupID.ToString()))
             Dim ds As DataSet = objDB.ParameterizedQuery(query)
             If ds IsNot Nothing AndAlso ds.Tables.Count > 0 Then
                 For Each row As DataRow In ds.Tables(0).Rows

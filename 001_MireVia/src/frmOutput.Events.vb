@@ -146,8 +146,10 @@ Partial Public Class frmOutput
             Next
             values("Subnets") = String.Join("|", subnets)
 
-            Dim exists As Boolean = CInt(Val(objDB.GetValue("SELECT COUNT(*) FROM probeconfig WHERE ProbeID=" & m_intComputerID, "0"))) > 0
-            Dim query As New ParameterizedQuery
+            Dim query As New ParameterizedQuery With {.Query = "SELECT COUNT(*) FROM probeconfig WHERE ProbeID=@probe"}
+            query.Parameters.Add(New QueryParameter("@probe", m_intComputerID.ToString()))
+            Dim exists As Boolean = CInt(Val(objDB.ParameterizedScalar(query, "0"))) > 0
+            query = New ParameterizedQuery
             If exists Then
                 query.Query = "UPDATE probeconfig SET " & String.Join(", ", values.Keys.Select(Function(k) "`" & k & "`=@" & k)) & " WHERE ProbeID=@probe"
             Else

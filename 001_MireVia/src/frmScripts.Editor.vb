@@ -117,11 +117,15 @@ Partial Public Class frmScripts
         Dim script As New clsPackedScript With {.FolderId = m_FolderID, .ComputerScript = 1}
         If scriptId <= 0 Then Return script
         If g_UsingPackedScripts Then
-            Dim ds As DataSet = objDB.ExecuteDataSet("SELECT * FROM lt_scripts WHERE ScriptID=" & scriptId)
+            Dim packed As New ParameterizedQuery With {.Query = "SELECT * FROM lt_scripts WHERE ScriptID=@id"}
+            packed.Parameters.Add(New QueryParameter("@id", scriptId.ToString()))
+            Dim ds As DataSet = objDB.ParameterizedQuery(packed)
             If ds IsNot Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then script.LoadFromDataRow(ds.Tables(0).Rows(0))
             Return script
         End If
-        Dim header As DataSet = objDB.ExecuteDataSet("SELECT * FROM scripts WHERE ScriptID=" & scriptId)
+        Dim headerQuery As New ParameterizedQuery With {.Query = "SELECT * FROM scripts WHERE ScriptID=@id"}
+        headerQuery.Parameters.Add(New QueryParameter("@id", scriptId.ToString()))
+        Dim header As DataSet = objDB.ParameterizedQuery(headerQuery)
         If header Is Nothing OrElse header.Tables.Count = 0 OrElse header.Tables(0).Rows.Count = 0 Then Return script
         Dim row As DataRow = header.Tables(0).Rows(0)
         script.ScriptId = scriptId
@@ -133,7 +137,9 @@ Partial Public Class frmScripts
         script.ComputerScript = CInt(Val(row("ComputerScript").ToString()))
         script.ScriptGuid = row("GUID").ToString()
         script.Parameters = row("Parameters").ToString()
-        Dim steps As DataSet = objDB.ExecuteDataSet("SELECT * FROM scriptsteps WHERE ScriptID=" & scriptId & " ORDER BY Action, Sort")
+        Dim stepsQuery As New ParameterizedQuery With {.Query = "SELECT * FROM scriptsteps WHERE ScriptID=@id ORDER BY Action, Sort"}
+        stepsQuery.Parameters.Add(New QueryParameter("@id", scriptId.ToString()))
+        Dim steps As DataSet = objDB.ParameterizedQuery(stepsQuery)
         If steps IsNot Nothing AndAlso steps.Tables.Count > 0 Then
             Dim table As DataTable = script.GetScriptStepTable()
             For Each stepRow As DataRow In steps.Tables(0).Rows
@@ -192,7 +198,17 @@ Partial Public Class frmScripts
             If IsNumeric(id) AndAlso CInt(id) > 0 Then ids.Add(CInt(id).ToString())
         Next
         If ids.Count = 0 Then Exit Sub
-        list.Items.AddRange(objDB.GetValues("SELECT DISTINCT CONVERT(CONCAT(Name,CHAR(0),ClassID) USING utf8) FROM UserClasses WHERE ClassID IN (" & String.Join(",", ids) & ") ORDER BY Name").ToArray())
+        Dim query As New ParameterizedQuery With {.Query = "SELECT DISTINCT CONVERT(CONCAT(Name,CHAR(0),ClassID) USING utf8) FROM UserClasses WHERE ClassID IN (" &
+            String.Join(",", ids.Select(Function(id, i) "@c" & i)) & ") ORDER BY Name"}
+        For i As Integer = 0 To ids.Count - 1
+            query.Parameters.Add(New QueryParameter("@c" & i, ids(i)))
+        Next
+        Using ds As DataSet = objDB.ParameterizedQuery(query)
+            If ds Is Nothing OrElse ds.Tables.Count = 0 Then Exit Sub
+            For Each dr As DataRow In ds.Tables(0).Rows
+                list.Items.Add(If(IsDBNull(dr(0)), "", dr(0).ToString()))
+            Next
+        End Using
     End Sub
 
     ''' <summary>
@@ -204,7 +220,9 @@ Partial Public Class frmScripts
         If Not IsNumeric(scriptId) Then Return scriptId
         scriptId = CInt(scriptId).ToString()
         If objCache.Scripts.ContainsKey(scriptId) Then Return scriptId
-        Dim name As String = objDB.GetValue(If(g_UsingPackedScripts, "SELECT ScriptName FROM lt_scripts WHERE ScriptID=", "SELECT Name FROM scripts WHERE ScriptID=") & scriptId, "-9999")
+        Dim query As New ParameterizedQuery With {.Query = If(g_UsingPackedScripts, "SELECT ScriptName FROM lt_scripts WHERE ScriptID=@id", "SELECT Name FROM scripts WHERE ScriptID=@id")}
+        query.Parameters.Add(New QueryParameter("@id", scriptId))
+        Dim name As String = objDB.ParameterizedScalar(query, "-9999")
         If name <> "-9999" Then objCache.Scripts(scriptId) = name
         Return scriptId
     End Function

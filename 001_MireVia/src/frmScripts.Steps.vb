@@ -483,7 +483,9 @@ Partial Public Class frmScripts
         End With
         Dim scriptId As Integer = CInt(Val(objDB.ParameterizedScalar(query, "0")))
         If scriptId <= 0 Then Return 0
-        objDB.Execute("DELETE FROM scriptsteps WHERE ScriptID=" & scriptId)
+        Dim remove As New ParameterizedQuery With {.Query = "DELETE FROM scriptsteps WHERE ScriptID=@script"}
+        remove.Parameters.Add(New QueryParameter("@script", scriptId.ToString()))
+        objDB.ParameterizedNonQuery(remove)
         For Each r As DataRow In mPackedScript.GetScriptStepTable().Rows
             Dim insert As New ParameterizedQuery With {.Query = "INSERT INTO scriptsteps (ScriptID, Action, FunctionID, Param1, Param2, Param3, Param4, Param5, `Sort`, `Continue`, OSLimit) " &
                 "VALUES (@script, @action, @function, @p1, @p2, @p3, @p4, @p5, @sort, @continue, @os)"}

@@ -25,7 +25,12 @@ Partial Public Class frmTimeSheet
                 Case e.Button Is ToolBarMonthButton
                     ShowRange(ToolBarMonthButton, New Date(Now.Year, Now.Month, 1), Now.Date)
                 Case e.Button Is ToolBarAllButton
-                    Dim first As String = objDB.GetValue("Select MIN(Date) From TimeSlips Where UserID=" & m_userid, "")
+                    Dim query As New ParameterizedQuery With {.Query = "Select MIN(Date) From TimeSlips Where UserID=@user"}
+                    query.Parameters.Add(New QueryParameter("@user", m_userid.ToString()))
+                    Dim first As String = ""
+                    Using ds As DataSet = objDB.ParameterizedQuery(query)
+                        If ds IsNot Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 AndAlso Not IsDBNull(ds.Tables(0).Rows(0)(0)) Then first = ds.Tables(0).Rows(0)(0).ToString()
+                    End Using
                     ShowRange(ToolBarAllButton, If(IsDate(first), CDate(first).Date, Now.Date), Now.Date)
                 Case e.Button Is ToolBarBilledButton
                     m_billed = If(ToolBarBilledButton.Pushed, 1, 0)

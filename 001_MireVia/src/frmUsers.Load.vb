@@ -50,7 +50,12 @@ Partial Public Class frmUsers
     ''' </summary>
     Private Sub NewUserAdded()
         If m_UserID <= 0 Then Exit Sub
-        If m_FolderID > 0 Then objDB.Execute("Update users Set FolderID=" & m_FolderID & " Where UserID=" & m_UserID)
+        If m_FolderID > 0 Then
+            Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "Update users Set FolderID=@folder Where UserID=@user"}
+            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@folder", m_FolderID.ToString()))
+            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@user", m_UserID.ToString()))
+            objDB.ParameterizedNonQuery(query)
+        End If
         btnOK.Tag = "SAVE"
     End Sub
 

@@ -28,48 +28,60 @@ Module modDBaseHelper
         Return dt Is Nothing OrElse dt.Rows.Count = 0
     End Function
 
-    Private Function Lookup(sql As String, defaultValue As String, objdb As db) As String
+    ''' <summary>
+    ''' First column of the first row of sql, whose @id is id, as text (defaultValue when there is
+    ''' no row, the value is NULL or the query failed; failures are not logged).
+    ''' </summary>
+    Private Function Lookup(sql As String, id As Integer, defaultValue As String, objdb As db) As String
         Dim target As db = If(objdb, objdbfrm)
         If target Is Nothing Then Return defaultValue
-        Return target.GetValue(sql, defaultValue, False)
+        Dim q As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = sql}
+        q.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", id.ToString()))
+        Using ds As DataSet = target.ParameterizedQuery(q, False)
+            If IsDataSetEmpty(ds) OrElse ds.Tables(0).Columns.Count = 0 Then Return defaultValue
+            Dim v As Object = ds.Tables(0).Rows(0)(0)
+            If v Is Nothing OrElse IsDBNull(v) Then Return defaultValue
+            If TypeOf v Is Byte() Then Return System.Text.Encoding.UTF8.GetString(DirectCast(v, Byte()))
+            Return v.ToString()
+        End Using
     End Function
 
     Public Function getClientName(clientId As Integer, Optional defaultValue As String = "", Optional objdb As db = Nothing) As String
-        Return Lookup("SELECT Name FROM clients WHERE ClientID=" & clientId, defaultValue, objdb)
+        Return Lookup("SELECT Name FROM clients WHERE ClientID=@id", clientId, defaultValue, objdb)
     End Function
 
     Public Function getLocationName(locationId As Integer, Optional defaultValue As String = "", Optional objdb As db = Nothing) As String
-        Return Lookup("SELECT Name FROM locations WHERE LocationID=" & locationId, defaultValue, objdb)
+        Return Lookup("SELECT Name FROM locations WHERE LocationID=@id", locationId, defaultValue, objdb)
     End Function
 
     Public Function getComputerName(computerId As Integer, Optional objdb As db = Nothing) As String
-        Return Lookup("SELECT Name FROM computers WHERE ComputerID=" & computerId, "", objdb)
+        Return Lookup("SELECT Name FROM computers WHERE ComputerID=@id", computerId, "", objdb)
     End Function
 
     Public Function getGroupName(groupId As Integer, Optional objdb As db = Nothing) As String
-        Return Lookup("SELECT Name FROM mastergroups WHERE GroupID=" & groupId, "", objdb)
+        Return Lookup("SELECT Name FROM mastergroups WHERE GroupID=@id", groupId, "", objdb)
     End Function
 
     Public Function getContactName(contactId As Integer, Optional objdb As db = Nothing) As String
-        Return Lookup("SELECT TRIM(CONCAT(FirstName, ' ', LastName)) FROM contacts WHERE ContactID=" & contactId, "", objdb)
+        Return Lookup("SELECT TRIM(CONCAT(FirstName, ' ', LastName)) FROM contacts WHERE ContactID=@id", contactId, "", objdb)
     End Function
 
     Public Function getUserName(userId As Integer, Optional objdb As db = Nothing) As String
-        Return Lookup("SELECT Name FROM users WHERE UserID=" & userId, "", objdb)
+        Return Lookup("SELECT Name FROM users WHERE UserID=@id", userId, "", objdb)
     End Function
 
     ''' <summary>
     ''' The client of a computer (0 when unknown).
     ''' </summary>
     Public Function getClientID(computerId As Integer, Optional objdb As db = Nothing) As Integer
-        Return CInt(Val(Lookup("SELECT ClientID FROM computers WHERE ComputerID=" & computerId, "0", objdb)))
+        Return CInt(Val(Lookup("SELECT ClientID FROM computers WHERE ComputerID=@id", computerId, "0", objdb)))
     End Function
 
     ''' <summary>
     ''' The location of a computer (0 when unknown).
     ''' </summary>
     Public Function getLocationID(computerId As Integer, Optional objdb As db = Nothing) As Integer
-        Return CInt(Val(Lookup("SELECT LocationID FROM computers WHERE ComputerID=" & computerId, "0", objdb)))
+        Return CInt(Val(Lookup("SELECT LocationID FROM computers WHERE ComputerID=@id", computerId, "0", objdb)))
     End Function
 
     ''' <summary>
@@ -116,18 +128,18 @@ Module modDBaseHelper
     Public Function GetMasterComputer(locationId As Integer, objdb As db, Optional computerId As Integer = 0) As Integer
         Dim target As db = If(objdb, objdbfrm)
         If locationId = 0 Then locationId = getLocationID(computerId, target)
-        Return CInt(Val(target.GetValue("SELECT computers.ComputerID FROM computers JOIN agentcomputerdata USING (ComputerID) WHERE computers.LocationID=" & locationId & " AND agentcomputerdata.Master=1 ORDER BY computers.LastContact DESC LIMIT 1", "0", False)))
+        Return CInt(Val(Lookup("SELECT computers.ComputerID FROM computers JOIN agentcomputerdata USING (ComputerID) WHERE computers.LocationID=@id AND agentcomputerdata.Master=1 ORDER BY computers.LastContact DESC LIMIT 1", locationId, "0", target)))
     End Function
 
     ''' <summary>
     ''' The navigation tree key of a computer: "Clients\client\location\computer".
     ''' </summary>
     Public Function getnodekey(computerId As Integer, Optional objdb As db = Nothing) As String
-        Return Lookup("SELECT CONCAT('Clients\\',clients.Name,'\\',locations.Name,'\\',computers.Name) FROM computers JOIN clients ON clients.ClientID=computers.ClientID JOIN locations ON locations.LocationID=computers.LocationID WHERE computers.ComputerID=" & computerId, "", objdb)
+        Return Lookup("SELECT CONCAT('Clients\\',clients.Name,'\\',locations.Name,'\\',computers.Name) FROM computers JOIN clients ON clients.ClientID=computers.ClientID JOIN locations ON locations.LocationID=computers.LocationID WHERE computers.ComputerID=@id", computerId, "", objdb)
     End Function
 
     Public Function getNetworkDeviceName(deviceId As Integer, Optional objdb As db = Nothing) As String
-        Return Lookup("SELECT Name FROM networkdevices WHERE DeviceID=" & deviceId, "", objdb)
+        Return Lookup("SELECT Name FROM networkdevices WHERE DeviceID=@id", deviceId, "", objdb)
     End Function
 
     ''' <summary>
@@ -159,7 +171,7 @@ Module modDBaseHelper
     ''' </summary>
     Public Function GetClientIDFromNetworkDevice(deviceId As Integer, Optional objdb As db = Nothing) As Integer
         Dim clientId As Integer
-        If Integer.TryParse(Lookup("SELECT l.ClientID FROM networkdevices n JOIN locations l ON l.LocationID = n.LocationID WHERE n.DeviceID=" & deviceId, "0", objdb), clientId) Then Return clientId
+        If Integer.TryParse(Lookup("SELECT l.ClientID FROM networkdevices n JOIN locations l ON l.LocationID = n.LocationID WHERE n.DeviceID=@id", deviceId, "0", objdb), clientId) Then Return clientId
         Return 0
     End Function
 

@@ -30,7 +30,10 @@ Module modMainHelper
     ''' </summary>
     Public Sub SendDBAgentCommand(command As Integer, Optional parameters As String = "")
         Dim target As db = If(objdbCMD, objdbfrm)
-        target.Execute("INSERT IGNORE INTO `dbaseagentcontrol` (`Command`, `Parameters`) VALUES (" & command & "," & CheckString(parameters, ");", True))
+        Dim q As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "INSERT IGNORE INTO `dbaseagentcontrol` (`Command`, `Parameters`) VALUES (@command,@parameters);"}
+        q.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@command", command.ToString()))
+        q.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@parameters", If(parameters, "")))
+        target.ParameterizedNonQuery(q)
     End Sub
 
     ''' <summary>
@@ -133,12 +136,21 @@ Module modMainHelper
     ''' <summary>
     ''' Deletes the contact of a tree node (Tag = ContactID) after asking, and removes the node.
     ''' </summary>
+    ''' <summary>
+    ''' Runs a statement whose @id is id on objdbfrm; the rows it changed, -1 when it failed.
+    ''' </summary>
+    Private Function ExecuteById(sql As String, id As Integer) As Integer
+        Dim q As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = sql & "; SELECT ROW_COUNT();"}
+        q.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", id.ToString()))
+        Return CInt(Val(objdbfrm.ParameterizedScalar(q, "-1")))
+    End Function
+
     Public Sub DeleteContact(node As TreeNode)
         Dim contactId As Integer = CInt(node.Tag)
         If MsgBox("Delete the contact " & node.Text & "?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Delete Contact") <> MsgBoxResult.Yes Then Return
         Dim backup As String = modUtil.GenerateUpdateBackup("contacts", contactId, "ContactID", objdbfrm)
-        objdbfrm.Execute("DELETE FROM contactcomputers WHERE ContactID=" & contactId)
-        If objdbfrm.Execute("DELETE FROM contacts WHERE ContactID=" & contactId) > 0 Then
+        ExecuteById("DELETE FROM contactcomputers WHERE ContactID=@id", contactId)
+        If ExecuteById("DELETE FROM contacts WHERE ContactID=@id", contactId) > 0 Then
             If g_Audit IsNot Nothing Then g_Audit.AuditAction("Deleted contact " & node.Text, 16, contactId, objdbfrm, backup)
             If node.TreeView IsNot Nothing Then node.Remove()
         End If
@@ -150,15 +162,17 @@ Module modMainHelper
     ''' </summary>
     Public Sub DeleteClient(node As TreeNode)
         Dim clientId As Integer = CInt(node.Tag)
-        If CInt(objdbfrm.GetValue("SELECT COUNT(*) FROM computers WHERE ClientID=" & clientId, "0")) > 0 Then
+        Dim computers As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "SELECT COUNT(*) FROM computers WHERE ClientID=@id"}
+        computers.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", clientId.ToString()))
+        If CInt(objdbfrm.ParameterizedScalar(computers, "0")) > 0 Then
             MsgBox("The client " & node.Text & " still has computers; move or retire them first.", MsgBoxStyle.Exclamation, "Delete Client")
             Return
         End If
         If MsgBox("Delete the client " & node.Text & " and its locations?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Delete Client") <> MsgBoxResult.Yes Then Return
         Dim backup As String = modUtil.GenerateUpdateBackup("clients", clientId, "ClientID", objdbfrm)
-        objdbfrm.Execute("DELETE FROM locations WHERE ClientID=" & clientId)
-        objdbfrm.Execute("DELETE FROM usersec WHERE ClientID=" & clientId & " AND ComputerID=0")
-        If objdbfrm.Execute("DELETE FROM clients WHERE ClientID=" & clientId) > 0 Then
+        ExecuteById("DELETE FROM locations WHERE ClientID=@id", clientId)
+        ExecuteById("DELETE FROM usersec WHERE ClientID=@id AND ComputerID=0", clientId)
+        If ExecuteById("DELETE FROM clients WHERE ClientID=@id", clientId) > 0 Then
             If g_Audit IsNot Nothing Then g_Audit.AuditAction("Deleted client " & node.Text, 16, clientId, objdbfrm, backup)
             If node.TreeView IsNot Nothing Then node.Remove()
         End If

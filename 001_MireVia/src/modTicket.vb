@@ -28,10 +28,17 @@ Module modTicket
         q.Parameters.Add(New QueryParameter("@user", userId.ToString()))
         If Not objdb.ParameterizedNonQuery(q) Then Return 0
         Dim itemId As Integer = CInt(q.LastInsertedId)
-        If itemId = 0 Then itemId = CInt(Val(objdb.GetValue("SELECT MAX(TicketDataID) FROM ticketdata WHERE TicketID=" & ticketId, "0")))
+        If itemId = 0 Then
+            Dim last As New ParameterizedQuery With {.Query = "SELECT MAX(TicketDataID) FROM ticketdata WHERE TicketID=@ticket"}
+            last.Parameters.Add(New QueryParameter("@ticket", ticketId.ToString()))
+            itemId = CInt(Val(objdb.ParameterizedScalar(last, "0")))
+        End If
 
         If attachment IsNot Nothing AndAlso itemId > 0 Then
-            objdb.CommandExecute("UPDATE ticketdata SET Attachment=?attachment WHERE TicketDataID=" & itemId, "?attachment", attachment)
+            Dim attach As New ParameterizedQuery With {.Query = "UPDATE ticketdata SET Attachment=@attachment WHERE TicketDataID=@item"}
+            attach.Parameters.Add(New QueryParameter("@attachment", Nothing) With {.Value = attachment})
+            attach.Parameters.Add(New QueryParameter("@item", itemId.ToString()))
+            objdb.ParameterizedNonQuery(attach)
         End If
 
         If minutes > 0 Then
@@ -50,7 +57,9 @@ Module modTicket
             objdb.ParameterizedNonQuery(slip)
         End If
 
-        objdb.Execute("UPDATE tickets SET UpdateDate=NOW() WHERE TicketID=" & ticketId)
+        Dim touch As New ParameterizedQuery With {.Query = "UPDATE tickets SET UpdateDate=NOW() WHERE TicketID=@ticket"}
+        touch.Parameters.Add(New QueryParameter("@ticket", ticketId.ToString()))
+        objdb.ParameterizedNonQuery(touch)
         Return itemId
     End Function
 
@@ -97,7 +106,10 @@ Module modTicket
     ''' Stores an edited attachment file back into its ticket item.
     ''' </summary>
     Public Sub UpdateAttachment(fileName As String, ticketDataId As Integer, conn As MySqlConnection)
-        db.FromConnection(conn).CommandExecute("UPDATE ticketdata SET Attachment=?attachment WHERE TicketDataID=" & ticketDataId, "?attachment", GetFileasByte(fileName))
+        Dim q As New ParameterizedQuery With {.Query = "UPDATE ticketdata SET Attachment=@attachment WHERE TicketDataID=@item"}
+        q.Parameters.Add(New QueryParameter("@attachment", Nothing) With {.Value = GetFileasByte(fileName)})
+        q.Parameters.Add(New QueryParameter("@item", ticketDataId.ToString()))
+        db.FromConnection(conn).ParameterizedNonQuery(q)
     End Sub
 
     Public Function GetFileasByte(fileName As String) As Byte()

@@ -28,7 +28,9 @@ Partial Module modUtil
     ''' An INSERT statement that puts a row back as it is now (the undo text of deletions).
     ''' </summary>
     Public Function GenerateBackup(table As String, id As Integer, idField As String, objdb As db) As String
-        Using ds As DataSet = objdb.ExecuteDataTable("SELECT * FROM `" & table.Replace("`", "") & "` WHERE `" & idField.Replace("`", "") & "`=" & id, False)
+        Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "SELECT * FROM `" & table.Replace("`", "") & "` WHERE `" & idField.Replace("`", "") & "`=@id"}
+        query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", id.ToString()))
+        Using ds As DataSet = objdb.ParameterizedQuery(query, False)
             If modDBaseHelper.IsDataSetEmpty(ds) Then Return ""
             Dim columns As String = String.Join(",", ds.Tables(0).Columns.Cast(Of DataColumn).Select(Function(c) "`" & c.ColumnName & "`"))
             Dim rows As New List(Of String)

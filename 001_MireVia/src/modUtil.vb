@@ -241,7 +241,9 @@ Partial Module modUtil
     ''' An UPDATE statement that puts a row back as it is now (the undo text of audit entries).
     ''' </summary>
     Public Function GenerateUpdateBackup(table As String, id As Integer, idField As String, objdb As db) As String
-        Using ds As DataSet = objdb.ExecuteDataTable("SELECT * FROM `" & table.Replace("`", "") & "` WHERE `" & idField.Replace("`", "") & "`=" & id & " LIMIT 1", False)
+        Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "SELECT * FROM `" & table.Replace("`", "") & "` WHERE `" & idField.Replace("`", "") & "`=@id LIMIT 1"}
+        query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", id.ToString()))
+        Using ds As DataSet = objdb.ParameterizedQuery(query, False)
             If modDBaseHelper.IsDataSetEmpty(ds) Then Return ""
             Dim dr As DataRow = ds.Tables(0).Rows(0)
             Dim sets As New List(Of String)

@@ -346,7 +346,9 @@ Public Class ucProbeCollectionTemplate
                 MessageBox.Show("The collection template could not be saved.", "Save Template", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return False
             End If
-            db.Execute("DELETE FROM probecollectionrules WHERE TemplateId = " & savedId)
+            Dim remove As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "DELETE FROM probecollectionrules WHERE TemplateId = @template"}
+            remove.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@template", savedId.ToString()))
+            db.ParameterizedNonQuery(remove)
             Dim number As Integer = 0
             For Each rule As collectionRule In m_Rules
                 number += 1

@@ -369,7 +369,9 @@ Public Class ucProbeDetectionTemplate
                 MessageBox.Show("The detection template could not be saved.", "Save Template", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return False
             End If
-            db.Execute("DELETE FROM probedetectionrules WHERE Id = " & savedId)
+            Dim remove As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "DELETE FROM probedetectionrules WHERE Id = @id"}
+            remove.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", savedId.ToString()))
+            db.ParameterizedNonQuery(remove)
             For Each rule As DataRow In m_Rules.Rows
                 Dim insert As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "INSERT INTO probedetectionrules (Id, RuleName, RuleCode, Arg1, Arg2) VALUES (@id, @name, @code, @arg1, @arg2)"}
                 insert.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", savedId.ToString()))

@@ -265,7 +265,9 @@ Public Class ucProbeDeviceInformation
         If devices Is Nothing Then Exit Sub
         Dim old As DataRow = DeviceRow(deviceId)
         If old IsNot Nothing Then devices.Rows.Remove(old)
-        Dim ds As DataSet = frmProbeControlCenter.currentDBObject.ExecuteDataTable("SELECT * FROM devicelibrary WHERE Id=" & CInt(Val(deviceId)))
+        Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "SELECT * FROM devicelibrary WHERE Id=@id"}
+        query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", CInt(Val(deviceId)).ToString()))
+        Dim ds As DataSet = frmProbeControlCenter.currentDBObject.ParameterizedQuery(query)
         If ds Is Nothing OrElse ds.Tables.Count = 0 Then Exit Sub
         For Each stored As DataRow In ds.Tables(0).Rows
             Dim cached As DataRow = devices.NewRow()

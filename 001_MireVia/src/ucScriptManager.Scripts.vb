@@ -64,7 +64,9 @@ Partial Public Class ucScriptManager
         Dim newId As Integer
         Try
             If g_UsingPackedScripts Then
-                Dim copyDs As DataSet = objdbfrm.ExecuteDataSet("SELECT * FROM LT_Scripts WHERE ScriptID = " & scriptId, False)
+                Dim copyQuery As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "SELECT * FROM LT_Scripts WHERE ScriptID = @script"}
+                copyQuery.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@script", scriptId.ToString()))
+                Dim copyDs As DataSet = objdbfrm.ParameterizedQuery(copyQuery, False)
                 If copyDs Is Nothing OrElse copyDs.Tables.Count = 0 OrElse copyDs.Tables(0).Rows.Count = 0 Then Return -1
                 Dim packedScript As New clsPackedScript
                 packedScript.LoadFromDataRow(copyDs.Tables(0).Rows(0))
@@ -80,9 +82,15 @@ Partial Public Class ucScriptManager
                 packedScript.ModifyScriptGuid(objdbfrm.GetValue("SELECT UUID()", Guid.NewGuid.ToString, False))
                 newId = objdbfrm.ExecuteSQLL(packedScript.BuildLtScriptsInsertStatement())
             Else
-                newId = objdbfrm.ExecuteSQLL("Insert into Scripts (FolderID,Name,Permission,EditPermission,Notes,ComputerScript,ExtraDataFields,Parameters,Globals,GUID) (Select " & folderId & ",CONVERT(CONCAT('Copy of ',Name) using latin1),Permission,EditPermission,Notes,ComputerScript,ExtraDataFields,Parameters,Globals,UUID() From Scripts Where ScriptID=" & scriptId & ");")
+                Dim copy As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "Insert into Scripts (FolderID,Name,Permission,EditPermission,Notes,ComputerScript,ExtraDataFields,Parameters,Globals,GUID) (Select @folder,CONVERT(CONCAT('Copy of ',Name) using latin1),Permission,EditPermission,Notes,ComputerScript,ExtraDataFields,Parameters,Globals,UUID() From Scripts Where ScriptID=@script); SELECT IF(ROW_COUNT() > 0, LAST_INSERT_ID(), 0);"}
+                copy.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@folder", folderId.ToString()))
+                copy.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@script", scriptId.ToString()))
+                newId = CInt(Val(objdbfrm.ParameterizedScalar(copy, "0")))
                 If newId > 0 Then
-                    objdbfrm.Execute("Insert Into ScriptSteps (ScriptID,Action,FunctionID,Param1,Param2,Param3,Param4,Param5,`Sort`,`Continue`,OSLimit) (Select " & newId & ",Action,FunctionID,Param1,Param2,Param3,Param4,Param5,`Sort`,`Continue`,OSLimit From ScriptSteps Where ScriptID=" & scriptId & ");")
+                    Dim copySteps As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "Insert Into ScriptSteps (ScriptID,Action,FunctionID,Param1,Param2,Param3,Param4,Param5,`Sort`,`Continue`,OSLimit) (Select @newscript,Action,FunctionID,Param1,Param2,Param3,Param4,Param5,`Sort`,`Continue`,OSLimit From ScriptSteps Where ScriptID=@script);"}
+                    copySteps.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@newscript", newId.ToString()))
+                    copySteps.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@script", scriptId.ToString()))
+                    objdbfrm.ParameterizedNonQuery(copySteps)
                 End If
             End If
         Catch ex As Exception

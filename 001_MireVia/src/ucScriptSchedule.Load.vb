@@ -123,8 +123,10 @@ Partial Public Class ucScriptSchedule
     ' Scripts the list offers: computer scripts exclude the contact (128) and network device (64) ones.
     Private Shared Function ScriptListSql(ByVal scriptsFilter As Integer) As String
         Select Case scriptsFilter
-            Case 128, 64
-                Return "SELECT ScriptName, ScriptID FROM lt_scripts WHERE (ScriptFlags & " & scriptsFilter & ") = " & scriptsFilter & " ORDER BY ScriptName"
+            Case 128
+                Return "SELECT ScriptName, ScriptID FROM lt_scripts WHERE (ScriptFlags & 128) = 128 ORDER BY ScriptName"
+            Case 64
+                Return "SELECT ScriptName, ScriptID FROM lt_scripts WHERE (ScriptFlags & 64) = 64 ORDER BY ScriptName"
             Case -1
                 Return "SELECT ScriptName, ScriptID FROM lt_scripts ORDER BY ScriptName"
             Case Else

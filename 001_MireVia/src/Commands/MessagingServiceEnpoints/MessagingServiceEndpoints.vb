@@ -151,7 +151,9 @@ Namespace Commands.MessagingServiceEnpoints
         ''' </summary>
         Public Sub SetMaintenanceMode(computerId As Integer, mode As Integer, start As Date, duration As Integer, userId As Integer, comments As String, queueId As Integer)
             Dim objdb As db = If(objdbCMD, objdbfrm)
-            objdb.Execute("DELETE FROM maintenancemode WHERE ComputerID=" & computerId)
+            Dim clear As New ParameterizedQuery With {.Query = "DELETE FROM maintenancemode WHERE ComputerID=@computer"}
+            clear.Parameters.Add(New QueryParameter("@computer", computerId.ToString()))
+            objdb.ParameterizedNonQuery(clear)
             Dim q As New ParameterizedQuery With {
                 .Query = "INSERT INTO maintenancemode (ComputerID,TimeStart,`Durration`,`Mode`,UserID) VALUES (@computer,@start,@duration,@mode,@user);"
             }
@@ -167,7 +169,10 @@ Namespace Commands.MessagingServiceEnpoints
 
         Public Sub ClearMaintenanceMode(computerId As Integer, Optional queueId As Integer = 0, Optional mode As Integer = 0, Optional timeStart As Date = Nothing, Optional duration As Integer = 0)
             Dim objdb As db = If(objdbCMD, objdbfrm)
-            If objdb.Execute("DELETE FROM maintenancemode WHERE ComputerID=" & computerId) > 0 AndAlso g_Audit IsNot Nothing Then
+            ' The statement reports the rows it removed (ROW_COUNT), as Execute did.
+            Dim clear As New ParameterizedQuery With {.Query = "DELETE FROM maintenancemode WHERE ComputerID=@computer; SELECT ROW_COUNT();"}
+            clear.Parameters.Add(New QueryParameter("@computer", computerId.ToString()))
+            If CInt(Val(objdb.ParameterizedScalar(clear, "-1"))) > 0 AndAlso g_Audit IsNot Nothing Then
                 g_Audit.AuditAction("Maintenance mode cleared", AuditActions.ClearMaintenance, computerId, objdb, "")
             End If
         End Sub

@@ -19,13 +19,25 @@ Namespace MessagingService.RemoteCommands
         ''' </summary>
         Public Shared Function CreateCustomCommandMessageSet(targetId As Integer, targetType As Constants.TargetTypes, commandId As Integer) As IEnumerable(Of IRemoteCommandMessage)
             Dim messages As New List(Of IRemoteCommandMessage)
-            Dim commandInfo As Hashtable = objdbCMD.GetValuesTable("select Command,Parameters,AppID,Local,OutPutFile,DataToSend From CustomCommands Where ID=" & commandId, False)
+            Dim commandQuery As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "select Command,Parameters,AppID,Local,OutPutFile,DataToSend From CustomCommands Where ID=@id"}
+            commandQuery.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", commandId.ToString()))
+            ' The first row as column name -> text (as GetValuesTable gives it).
+            Dim commandInfo As New Hashtable(StringComparer.OrdinalIgnoreCase)
+            Using ds As DataSet = objdbCMD.ParameterizedQuery(commandQuery, False)
+                If ds IsNot Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
+                    For Each column As DataColumn In ds.Tables(0).Columns
+                        commandInfo(column.ColumnName) = If(IsDBNull(ds.Tables(0).Rows(0)(column)), "", ds.Tables(0).Rows(0)(column).ToString())
+                    Next
+                End If
+            End Using
             If commandInfo Is Nothing OrElse Not commandInfo.ContainsKey("Command") Then Return messages
 
             Dim appId As Integer = 0
             Integer.TryParse(Convert.ToString(commandInfo("AppID")), appId)
+            Dim appsQuery As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "Select DistributedApps From Computers where computerid=@id"}
+            appsQuery.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", targetId.ToString()))
             If appId > 0 AndAlso targetType = Constants.TargetTypes.Computer AndAlso
-                objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & targetId, "-9999").IndexOf(appId & ",") = -1 Then
+                objdbCMD.ParameterizedScalar(appsQuery, "-9999").IndexOf(appId & ",") = -1 Then
                 Dim appInfo As Hashtable = CType(objCache.AvailableApps(objCache.AppNames(appId).ToString), Hashtable)
                 Dim appLine As String = appInfo("AppID").ToString & "|" & appInfo("Filename").ToString & "|" & appInfo("Arguments").ToString & "|" & appInfo("postinstall").ToString & "|" & appInfo("AddReg").ToString
                 messages.Add(CreateSimpleRemoteCommandMessage(targetId, targetType, 3, appLine))

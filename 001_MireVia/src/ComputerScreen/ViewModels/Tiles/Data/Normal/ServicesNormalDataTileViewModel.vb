@@ -9,7 +9,9 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
 
     ''' <summary>
     ''' Normal view of the services tile: how many services the agent reported for the computer and
-    ''' how many of them are running. Counts are cached per computer ID, as the other tiles do.
+    ''' how many of them are running. Counts are cached per computer ID, as the other tiles do. The
+    ''' tile adds no query to the screen's first batch: SetProperties reads the counts (the id a
+    ''' parameter).
     ''' </summary>
     Public Class ServicesNormalDataTileViewModel
         Inherits ComputerScreenNormalDataTileViewModelBase
@@ -26,16 +28,6 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
             MyBase.New(generalComputerInfo, unitOfWorkFactory, dialogService)
         End Sub
 
-        Public Overrides ReadOnly Property QueryAppensions As IEnumerable(Of String)
-            Get
-                Dim tileGuid = IxbeDor.Classes.Constants.ServicesTileGUID
-                Return {
-                    $"SELECT COUNT(`ServiceID`) AS `{UtilityMethods.GetPropertyName(Function() ServicesCount)}.{tileGuid}` FROM `services` WHERE `ComputerID` = {ObjectId};",
-                    $"SELECT COUNT(`ServiceID`) AS `{UtilityMethods.GetPropertyName(Function() RunningServicesCount)}.{tileGuid}` FROM `services` WHERE `ComputerID` = {ObjectId} AND `State` = 'Running';"
-                }
-            End Get
-        End Property
-
         <DataboundViewProperty()>
         Public ReadOnly Property ServicesCount As Integer
             Get
@@ -49,18 +41,6 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                 Return If(_runningServicesCounts.ContainsKey(ObjectId), _runningServicesCounts(ObjectId), 0)
             End Get
         End Property
-
-        Public Overrides Sub SetPropertyValueByName(propertyName As String, dataTable As DataTable)
-            Try
-                If propertyName = UtilityMethods.GetPropertyName(Function() ServicesCount) AndAlso Not _servicesCounts.ContainsKey(ObjectId) Then
-                    _servicesCounts.Add(ObjectId, Convert.ToInt32(dataTable.Rows(0)(0)))
-                ElseIf propertyName = UtilityMethods.GetPropertyName(Function() RunningServicesCount) AndAlso Not _runningServicesCounts.ContainsKey(ObjectId) Then
-                    _runningServicesCounts.Add(ObjectId, Convert.ToInt32(dataTable.Rows(0)(0)))
-                End If
-            Catch ex As Exception
-                LogEvent(String.Format("Computer Screen: Services: Normal: Couldn't get {0} ({1})", propertyName, ex.Message))
-            End Try
-        End Sub
 
         Protected Overrides Async Function SetProperties(Optional getNewData As Boolean = False, Optional ignoreThrottle As Boolean = False) As Task
             DataAccessDate = DateTime.Now

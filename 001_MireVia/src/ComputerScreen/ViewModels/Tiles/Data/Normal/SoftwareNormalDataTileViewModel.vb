@@ -9,7 +9,8 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
 
     ''' <summary>
     ''' Normal view of the software tile: how many applications the agent reported installed on
-    ''' the computer. Counts are cached per computer ID, as the other tiles do.
+    ''' the computer. Counts are cached per computer ID, as the other tiles do. The tile adds no
+    ''' query to the screen's first batch: SetProperties reads the count (the id a parameter).
     ''' </summary>
     Public Class SoftwareNormalDataTileViewModel
         Inherits ComputerScreenNormalDataTileViewModelBase
@@ -23,30 +24,12 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
             MyBase.New(generalComputerInfo, unitOfWorkFactory, dialogService)
         End Sub
 
-        Public Overrides ReadOnly Property QueryAppensions As IEnumerable(Of String)
-            Get
-                Return {
-                    $"SELECT COUNT(`AppId`) AS `{UtilityMethods.GetPropertyName(Function() SoftwareCount)}.{IxbeDor.Classes.Constants.SoftwareTileGUID}` FROM `software` WHERE `ComputerID` = {ObjectId};"
-                }
-            End Get
-        End Property
-
         <DataboundViewProperty()>
         Public ReadOnly Property SoftwareCount As Integer
             Get
                 Return If(_softwareCounts.ContainsKey(ObjectId), _softwareCounts(ObjectId), 0)
             End Get
         End Property
-
-        Public Overrides Sub SetPropertyValueByName(propertyName As String, dataTable As DataTable)
-            If propertyName = UtilityMethods.GetPropertyName(Function() SoftwareCount) AndAlso Not _softwareCounts.ContainsKey(ObjectId) Then
-                Try
-                    _softwareCounts.Add(ObjectId, Convert.ToInt32(dataTable.Rows(0)(0)))
-                Catch ex As Exception
-                    LogEvent(String.Format("Computer Screen: Software: Normal: Couldn't get SoftwareCount ({0})", ex.Message))
-                End Try
-            End If
-        End Sub
 
         Protected Overrides Async Function SetProperties(Optional getNewData As Boolean = False, Optional ignoreThrottle As Boolean = False) As Task
             DataAccessDate = DateTime.Now
