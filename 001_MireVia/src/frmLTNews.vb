@@ -1,5 +1,3 @@
-Imports System.Xml.Linq
-
 ''' <summary>
 ''' The news feed window: the items of the news feed (an RSS feed whose address is the
 ''' "LTNewsFeedURL" setting) within the "LTNewsRetention" months, newest first, each an

@@ -1,4 +1,3 @@
-Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Media
 

@@ -1,5 +1,4 @@
 Imports System.Globalization
-Imports System.Windows
 Imports System.Windows.Data
 Imports System.Windows.Markup
 

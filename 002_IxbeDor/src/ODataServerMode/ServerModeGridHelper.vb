@@ -1,4 +1,3 @@
-Imports System.Windows
 Imports DevExpress.Xpf.Grid
 
 Namespace ODataServerMode

@@ -1,4 +1,3 @@
-Imports System.Windows
 Imports DevExpress.Mvvm
 Imports IxbeDor.Services.Interfaces
 Imports IxbeDor.Services.ViewFinder

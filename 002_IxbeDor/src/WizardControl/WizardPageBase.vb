@@ -1,4 +1,3 @@
-Imports System.Collections.Generic
 
 Namespace WizardControl
     ''' <summary>

@@ -1,5 +1,4 @@
 Imports System.Data.Common
-Imports System.Data.Entity
 Imports EvvaLin.Data.Access.Models
 
 Namespace Access

@@ -1,4 +1,3 @@
-Imports System.Data.Entity
 Imports EvvaLin.Data.Access.Models
 
 Namespace Access

@@ -5,7 +5,6 @@
 ' criteria text the code passes.
 ' Written from the callers in MireVia; only what they use.
 
-Imports System.ComponentModel
 Imports System.Globalization
 Imports System.Text
 

@@ -4,7 +4,6 @@
 ' thread (no worker thread) but goes through the same get/free, type-info and row handlers.
 ' Written from the callers in MireVia (EvvaLinListServerBaseClass, EvvaLinListSource).
 
-Imports System.ComponentModel
 Imports System.Threading
 Imports DevExpress.Data.Filtering
 

@@ -4,7 +4,6 @@
 ' Written from the callers in MireVia; only what they use.
 
 Imports System.Collections.ObjectModel
-Imports System.ComponentModel
 
 Namespace DevExpress.XtraBars.Docking2010.Views
 

@@ -7,7 +7,6 @@
 ' Written from the callers in MireVia (ucGraph, ucTrends); only what they use.
 
 Imports System.Collections.ObjectModel
-Imports System.ComponentModel
 Imports System.Drawing.Drawing2D
 Imports System.Globalization
 Imports DevExpress.Data.Filtering.Helpers

@@ -5,7 +5,6 @@
 ' they show, hold and return their values (Text, EditValue) and raise the events the forms handle.
 ' Written from the callers in MireVia; only what they use.
 
-Imports System.ComponentModel
 Imports DevExpress.LookAndFeel
 Imports DevExpress.Utils
 Imports DevExpress.XtraEditors.Controls

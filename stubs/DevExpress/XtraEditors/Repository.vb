@@ -4,7 +4,6 @@
 ' enums the designers set. Written from the callers in MireVia; only what they use.
 
 Imports System.Collections.ObjectModel
-Imports System.ComponentModel
 Imports DevExpress.Utils
 Imports DevExpress.XtraEditors.Controls
 

@@ -3,7 +3,6 @@
 ' marks a failing editor with a WinForms ErrorProvider showing the rule's ErrorText.
 ' Written from the callers in MireVia; only what they use.
 
-Imports System.ComponentModel
 Imports DevExpress.Data.Filtering.Helpers
 
 Namespace DevExpress.XtraEditors.DXErrorProvider

@@ -6,7 +6,6 @@
 ' units scaled into the gauge's bounds. Written from the callers in MireVia (ucStatusItem).
 
 Imports System.Collections.ObjectModel
-Imports System.ComponentModel
 Imports System.Drawing.Drawing2D
 Imports DevExpress.LookAndFeel
 Imports DevExpress.XtraGauges.Base

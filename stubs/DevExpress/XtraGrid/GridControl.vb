@@ -5,7 +5,6 @@
 ' Written from the callers in MireVia; only what they use.
 
 Imports System.Collections.ObjectModel
-Imports System.ComponentModel
 Imports DevExpress.LookAndFeel
 Imports DevExpress.XtraEditors.Repository
 Imports DevExpress.XtraGrid.Views.Base

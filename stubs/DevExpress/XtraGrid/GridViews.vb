@@ -6,7 +6,6 @@
 ' MasterRowExpanding). Written from the callers in MireVia; only what they use.
 
 Imports System.Collections.Specialized
-Imports System.ComponentModel
 Imports DevExpress.Data
 Imports DevExpress.Data.Filtering
 Imports DevExpress.Data.Filtering.Helpers

@@ -5,7 +5,6 @@
 ' difference; a SplitterItem can be dragged to move the edges at its two sides.
 ' Written from the callers in MireVia; only what they use.
 
-Imports System.ComponentModel
 Imports DevExpress.Utils
 
 Namespace DevExpress.XtraLayout

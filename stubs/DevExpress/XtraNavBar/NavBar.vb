@@ -6,7 +6,6 @@
 ' Paint styles and skins are kept as settings only. Written from the callers in MireVia.
 
 Imports System.Collections.ObjectModel
-Imports System.ComponentModel
 Imports System.Drawing.Drawing2D
 Imports DevExpress.LookAndFeel
 Imports DevExpress.Utils

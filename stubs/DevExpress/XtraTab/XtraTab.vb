@@ -3,7 +3,6 @@
 ' (ShowTabHeader), and a page can be hidden (PageVisible) and shown again at its place.
 ' Written from the callers in MireVia; only what they use.
 
-Imports System.ComponentModel
 Imports DevExpress.LookAndFeel
 Imports DevExpress.Utils
 

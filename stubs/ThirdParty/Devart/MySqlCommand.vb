@@ -1,7 +1,6 @@
 ' Stand-in for Devart dotConnect for MySQL (Devart.Data.MySql.MySqlCommand): a command that hands
 ' its work on to MySql.Data's MySqlCommand. InsertId is the id that the last INSERT generated;
 ' FetchAll = True reads a whole result into memory before the reader is returned.
-Imports System.Data
 
 Namespace Devart.Data.MySql
     Public Class MySqlCommand

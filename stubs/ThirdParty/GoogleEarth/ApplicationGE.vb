@@ -2,7 +2,6 @@
 ' (late bound): a plain stand-in for the host program. OpenKmlFile reads the KML file and lists its
 ' placemarks (name, description, coordinates) in a plain window; no map is drawn.
 Imports System.Runtime.InteropServices
-Imports System.Xml.Linq
 
 Namespace GoogleEarth
 

@@ -4,7 +4,6 @@
 ' shows the first sheet in a plain window when Visible, and prints sheets on the active printer.
 Imports System.IO
 Imports System.Runtime.InteropServices
-Imports System.Xml.Linq
 
 Namespace Excel
 

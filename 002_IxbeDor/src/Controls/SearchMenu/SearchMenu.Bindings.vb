@@ -1,4 +1,3 @@
-Imports System.Windows
 Imports IxbeDor.Controls.SearchMenu.Interfaces
 
 Namespace Controls.SearchMenu

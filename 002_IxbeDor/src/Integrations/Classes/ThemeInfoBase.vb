@@ -1,5 +1,3 @@
-Imports System.Windows
-
 Namespace Integrations.Classes
     ''' <summary>
     ''' The resources (brushes, styles) a client of this library themes its controls with. A

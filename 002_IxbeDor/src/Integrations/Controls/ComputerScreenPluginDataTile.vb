@@ -1,4 +1,3 @@
-Imports System.Windows
 Imports IxbeDor.Integrations.Interfaces
 
 Namespace Integrations.Controls

@@ -1,5 +1,4 @@
 Imports System.ComponentModel
-Imports System.Windows
 Imports System.Windows.Input
 Imports IxbeDor.Classes.Constants
 

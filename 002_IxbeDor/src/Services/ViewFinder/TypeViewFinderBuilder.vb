@@ -1,4 +1,3 @@
-Imports System.Windows
 Imports IxbeDor.Integrations.ViewProvider.Interfaces
 Imports IxbeDor.Services.ViewFinder.Classes
 Imports IxbeDor.Services.ViewFinder.Interfaces

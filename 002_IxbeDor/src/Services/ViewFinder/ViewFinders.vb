@@ -1,5 +1,3 @@
-Imports System.Windows
-
 Namespace Services.ViewFinder.Interfaces
     ''' <summary>
     ''' Finds the view that shows an item: views are registered under a key (the view model's

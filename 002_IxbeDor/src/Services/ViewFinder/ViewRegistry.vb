@@ -1,4 +1,3 @@
-Imports System.Windows
 Imports System.Windows.Controls
 
 Namespace Services.ViewFinder

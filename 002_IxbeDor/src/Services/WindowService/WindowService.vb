@@ -1,4 +1,3 @@
-Imports System.Windows
 Imports IxbeDor.Services.ViewFinder
 Imports IxbeDor.Services.WindowService.Classes
 Imports IxbeDor.Services.WindowService.Enums

@@ -1,6 +1,5 @@
 Imports System.Text
 Imports System.Windows.Forms
-Imports System.Xml.Linq
 Imports MySql.Data.MySqlClient
 
 Namespace EvvaLinCommon.EvvaLinXpress.Control

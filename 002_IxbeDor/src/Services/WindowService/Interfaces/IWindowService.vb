@@ -1,4 +1,3 @@
-Imports System.Windows
 Imports IxbeDor.Services.WindowService.Enums
 
 Namespace Services.WindowService.Interfaces
