@@ -21,16 +21,6 @@ Public Class RoleDefinitionControlViewModel
         Return If(IsDBNull(dr(column)), "", dr(column).ToString())
     End Function
 
-    ''' <summary>
-    ''' A statement with its values as parameters: names and values in turn ("@id", 5, ...).
-    ''' </summary>
-    Private Shared Function Query(sql As String, ParamArray nameValues() As Object) As ParameterizedQuery
-        Dim q As New ParameterizedQuery With {.Query = sql}
-        For i As Integer = 0 To nameValues.Length - 2 Step 2
-            q.Parameters.Add(New QueryParameter(CStr(nameValues(i)), nameValues(i + 1).ToString()))
-        Next
-        Return q
-    End Function
 
     ''' <summary>
     ''' Reads the definitions and the computer searches again.
@@ -62,7 +52,7 @@ Public Class RoleDefinitionControlViewModel
         RoleDefinitions = roles.ToArray()
 
         Dim searchList As New List(Of clsGenericDataHolder) From {New clsGenericDataHolder With {.Id = 0, .Name = "--Remote Definition--"}}
-        Using ds As DataSet = _db.ParameterizedQuery(Query("SELECT SensID, Name FROM sensorchecks WHERE QueryType=@type ORDER BY Name", "@type", CInt(modSearch.QueryType.Computers)))
+        Using ds As DataSet = _db.ParameterizedQuery(ComputerScreen.AsyncHelpers.FormattedStringToParameterizedQuery("SELECT SensID, Name FROM sensorchecks WHERE QueryType={0} ORDER BY Name", CInt(modSearch.QueryType.Computers)))
             If Not modDBaseHelper.IsDataSetEmpty(ds) Then
                 For Each dr As DataRow In ds.Tables(0).Rows
                     searchList.Add(New clsGenericDataHolder With {.Id = CInt(dr("SensID")), .Name = Text(dr, "Name")})
@@ -111,8 +101,8 @@ Public Class RoleDefinitionControlViewModel
 
     Public Sub DeleteRole(role As clsRoleDefinition)
         If role Is Nothing OrElse role.Id = 0 Then Return
-        _db.ParameterizedNonQuery(Query("DELETE FROM computerroledefinitions WHERE RoleDefinitionId=@id", "@id", role.Id))
-        _db.ParameterizedNonQuery(Query("DELETE FROM roledefinitions WHERE RoleDefinitionId=@id", "@id", role.Id))
+        _db.ParameterizedNonQuery(ComputerScreen.AsyncHelpers.FormattedStringToParameterizedQuery("DELETE FROM computerroledefinitions WHERE RoleDefinitionId={0}", role.Id))
+        _db.ParameterizedNonQuery(ComputerScreen.AsyncHelpers.FormattedStringToParameterizedQuery("DELETE FROM roledefinitions WHERE RoleDefinitionId={0}", role.Id))
     End Sub
 
     ''' <summary>
@@ -134,7 +124,7 @@ Public Class RoleDefinitionControlViewModel
 
         Private Function Read(computerId As Integer, extraWhere As String) As List(Of DetectedRole)
             Dim result As New List(Of DetectedRole)
-            Using ds As DataSet = _db.ParameterizedQuery(Query("SELECT c.RoleDefinitionId, r.RoleName, c.SerialKey, c.ProductKey, c.Type, c.CurrentlyDetected FROM computerroledefinitions c JOIN roledefinitions r ON r.RoleDefinitionId=c.RoleDefinitionId WHERE c.ComputerID=@computer" & extraWhere & " ORDER BY r.RoleName", "@computer", computerId))
+            Using ds As DataSet = _db.ParameterizedQuery(ComputerScreen.AsyncHelpers.FormattedStringToParameterizedQuery("SELECT c.RoleDefinitionId, r.RoleName, c.SerialKey, c.ProductKey, c.Type, c.CurrentlyDetected FROM computerroledefinitions c JOIN roledefinitions r ON r.RoleDefinitionId=c.RoleDefinitionId WHERE c.ComputerID={0}" & extraWhere & " ORDER BY r.RoleName", computerId))
                 If Not modDBaseHelper.IsDataSetEmpty(ds) Then
                     For Each dr As DataRow In ds.Tables(0).Rows
                         result.Add(New DetectedRole With {
@@ -159,16 +149,16 @@ Public Class RoleDefinitionControlViewModel
         End Function
 
         Public Sub DeleteDetectedRole(role As Global.MireVia.DetectedRole, computerId As Integer)
-            _db.ParameterizedNonQuery(Query("DELETE FROM computerroledefinitions WHERE ComputerID=@computer AND RoleDefinitionId=@role AND Type=@type", "@computer", computerId, "@role", role.RoleDefinitionId, "@type", role.Type))
+            _db.ParameterizedNonQuery(ComputerScreen.AsyncHelpers.FormattedStringToParameterizedQuery("DELETE FROM computerroledefinitions WHERE ComputerID={0} AND RoleDefinitionId={1} AND Type={2}", computerId, role.RoleDefinitionId, role.Type))
         End Sub
 
         Public Sub AddRoleOverride(computerId As Integer, role As DetectedRole)
             role.Type = 1
-            _db.ParameterizedNonQuery(Query("INSERT INTO computerroledefinitions (ComputerID, RoleDefinitionId, Type, CurrentlyDetected) VALUES (@computer,@role,1,0)", "@computer", computerId, "@role", role.RoleDefinitionId))
+            _db.ParameterizedNonQuery(ComputerScreen.AsyncHelpers.FormattedStringToParameterizedQuery("INSERT INTO computerroledefinitions (ComputerID, RoleDefinitionId, Type, CurrentlyDetected) VALUES ({0},{1},1,0)", computerId, role.RoleDefinitionId))
         End Sub
 
         Public Sub RemoveRoleOverride(computerId As Integer, role As DetectedRole)
-            _db.ParameterizedNonQuery(Query("DELETE FROM computerroledefinitions WHERE ComputerID=@computer AND RoleDefinitionId=@role AND Type=1", "@computer", computerId, "@role", role.RoleDefinitionId))
+            _db.ParameterizedNonQuery(ComputerScreen.AsyncHelpers.FormattedStringToParameterizedQuery("DELETE FROM computerroledefinitions WHERE ComputerID={0} AND RoleDefinitionId={1} AND Type=1", computerId, role.RoleDefinitionId))
         End Sub
     End Class
 End Class

@@ -130,8 +130,8 @@ Partial Public Class frmDataMine
                 If g_OpenWindows.List.ContainsKey(key) Then
                     BringFormToFront(CType(g_OpenWindows.List(key), Form))
                 Else
-                    Dim email As String = db.ParameterizedScalar(TicketQuery("Select RequestorEmail from Tickets where TicketID=@ticket", ticketID), "-9999")
-                    Dim quoted As String = db.ParameterizedScalar(TicketQuery("Select if(instr(data,'<-Message')>0,SUBSTRING(data,1,instr(data,'<-Message')-1),data) from TicketData where (DataType=1 or DataType=2) and TicketID=@ticket ORDER BY TicketDataDate DESC Limit 1;", ticketID), "-9999")
+                    Dim email As String = db.ParameterizedScalar(ComputerScreen.AsyncHelpers.FormattedStringToParameterizedQuery("Select RequestorEmail from Tickets where TicketID={0}", ticketID), "-9999")
+                    Dim quoted As String = db.ParameterizedScalar(ComputerScreen.AsyncHelpers.FormattedStringToParameterizedQuery("Select if(instr(data,'<-Message')>0,SUBSTRING(data,1,instr(data,'<-Message')-1),data) from TicketData where (DataType=1 or DataType=2) and TicketID={0} ORDER BY TicketDataDate DESC Limit 1;", ticketID), "-9999")
                     Dim reply As New frmTicketData(vbNewLine & vbNewLine & "->" & quoted.Replace(vbNewLine, vbNewLine & "->") & vbNewLine, "Ticket #" & ticketID & " - Reply to " & email, ticketID, 2, userID, True, email, "", False)
                     g_OpenWindows.List.Add(key, reply)
                     reply.Show()
@@ -142,7 +142,7 @@ Partial Public Class frmDataMine
                 If g_OpenWindows.List.ContainsKey(key) Then
                     BringFormToFront(CType(g_OpenWindows.List(key), Form))
                 Else
-                    Dim comment As New frmTicketData("", "Add Comment For #" & ticketID & " - " & db.ParameterizedScalar(TicketQuery("Select Subject from Tickets where TicketID=@ticket", ticketID), "-9999"), ticketID, 3, userID, True, "", "", False)
+                    Dim comment As New frmTicketData("", "Add Comment For #" & ticketID & " - " & db.ParameterizedScalar(ComputerScreen.AsyncHelpers.FormattedStringToParameterizedQuery("Select Subject from Tickets where TicketID={0}", ticketID), "-9999"), ticketID, 3, userID, True, "", "", False)
                     g_OpenWindows.List.Add(key, comment)
                     comment.Show()
                     SetupWindow(comment, key)
@@ -158,15 +158,6 @@ Partial Public Class frmDataMine
                 printer.DocumentText = ReadingView(ticketID, db.Conn)
         End Select
     End Sub
-
-    ''' <summary>
-    ''' A query of one ticket, its id bound to @ticket.
-    ''' </summary>
-    Private Shared Function TicketQuery(ByVal sql As String, ByVal ticketID As Integer) As EvvaLin.Interfaces.ParameterizedQuery
-        Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = sql}
-        query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@ticket", ticketID.ToString()))
-        Return query
-    End Function
 
     ''' <summary>
     ''' With the reading pane on, the selected ticket's messages show in it.
