@@ -12,4 +12,15 @@ Public Class TaggedMenuItem
         MyBase.New(text, onClick)
         Me.Tag = tag
     End Sub
+
+    ''' <summary>
+    ''' A copy that keeps the Tag (MenuItem.CloneMenu leaves it out), so the entries of a cloned
+    ''' menu still know what they stand for.
+    ''' </summary>
+    Public Overrides Function CloneMenu() As MenuItem
+        Dim item As New TaggedMenuItem
+        item.CloneMenu(Me)
+        item.Tag = Tag
+        Return item
+    End Function
 End Class

@@ -550,6 +550,7 @@ Partial Public Class frmMain
             End If
         Catch ex As Exception
         End Try
+        If objFrmConsole Is Nothing OrElse objFrmConsole.IsDisposed Then Exit Sub
         If objFrmConsole.Visible Then
             objFrmConsole.Hide()
             If objFrmLTNewsFeed IsNot Nothing AndAlso Not objFrmLTNewsFeed.IsDisposed Then

@@ -83,7 +83,7 @@ Partial Public Class frmMain
                         Case 1, 2
                             OpenWindow_Agent(sender, e)
                         Case 3
-                            sendCommand(sender, e)
+                            DeleteMonitor(CInt(getSelectedNode(sender, e).Tag))
 
                         Case Else
 
@@ -93,7 +93,7 @@ Partial Public Class frmMain
                         Case 0, 1
                             OpenWindow_DistributedApps(sender, e)
                         Case 2
-                            sendCommand(sender, e)
+                            DeleteTool(getSelectedNode(sender, e))
 
                         Case Else
                     End Select
@@ -102,7 +102,7 @@ Partial Public Class frmMain
                         Case 0, 1
                             OpenWindow_CustomCommands(sender, e)
                         Case 2
-                            sendCommand(sender, e)
+                            DeleteCommand(getSelectedNode(sender, e))
 
                         Case Else
                     End Select
@@ -111,7 +111,7 @@ Partial Public Class frmMain
                         Case 0, 1
                             OpenWindow_Templates(sender, e)
                         Case 2
-                            sendCommand(sender, e)
+                            DeleteTemplate(getSelectedNode(sender, e))
 
                         Case Else
                     End Select
@@ -120,7 +120,7 @@ Partial Public Class frmMain
                         Case 0, 1
                             OpenWindow_Script(sender, e)
                         Case 2
-                            sendCommand(sender, e)
+                            If DeleteScript(getSelectedNode(sender, e)) Then getSelectedNode(sender, e).Remove()
 
                         Case Else
                     End Select
@@ -129,7 +129,7 @@ Partial Public Class frmMain
                         Case 0, 1
                             OpenWindow_Contacts(sender, e)
                         Case 2
-                            sendCommand(sender, e)
+                            DeleteContact(getSelectedNode(sender, e))
                         Case 3
                             Dim commandargs As EvvaLinCommandArgs() = GetCommandLocation(sender, e)
                             If commandargs.Length > 0 Then
@@ -167,7 +167,7 @@ Partial Public Class frmMain
                         Case 0, 1
                             OpenWindow_Schedule(sender, e, 0)
                         Case 2
-                            sendCommand(sender, e)
+                            DeleteSchedule(getSelectedNode(sender, e))
 
                         Case Else
                     End Select
@@ -198,7 +198,7 @@ Partial Public Class frmMain
                     If (mnuText = "add new client") OrElse (mnuText = "modify client") Then
                         OpenWindow_Clients(sender, e)
                     ElseIf mnuText = "delete client" Then
-                        sendCommand(sender, e)
+                        DeleteClient(getSelectedNode(sender, e))
                     ElseIf mnuText = "network map" Then
                         PlotEntireNetwork()
                     ElseIf mnuText = "link to groups" Then
@@ -217,7 +217,7 @@ Partial Public Class frmMain
                         Case 0, 1
                             OpenWindow_Location(sender, e)
                         Case 2
-                            sendCommand(sender, e)
+                            Call New Commands.Location.LocationDeleteCommand(objDB, Nothing, g_WindowService).Execute(CInt(getSelectedNode(sender, e).Tag))
                     End Select
 
                     ' This runs after the Index switch for every Locations item, so "link to

@@ -4,10 +4,13 @@ Partial Module modCommands
 
     ''' <summary>
     ''' Queues an agent command. For one computer it becomes a row of the commands table (or is
-    ''' sent through the open tunnel of the console's session); with allClients / allLocations /
-    ''' allComputers, groupId or searchId, the id names a client, location, group or search and the
-    ''' server's sp_RunCommand* procedure queues it for each computer there. cmdId gets the id of
-    ''' the queued row. False when the user's command level is too low or nothing was queued.
+    ''' sent through the open tunnel of the console's session, console 0 and up). The tree's scopes
+    ''' (EvvaLinCommandArgs) fan it out: allClients to every computer, allLocations to the
+    ''' computers of the client computerId, allComputers to those of the location computerId; groupId
+    ''' and searchId to a group's or a search's, through the server's sp_RunCommand* procedures. The
+    ''' console targets of frmConsole (ConsoleCmdTypes) stand for the same three scopes. cmdId gets
+    ''' the id of the queued row, which the console window then follows (ConsoleTrackCommand). False
+    ''' when the user's command level is too low, there is no command or nothing was queued.
     ''' </summary>
     Friend Function sendCommand(computerId As Integer, command As Integer, parameters As String, Optional console As Integer = -1,
                                 Optional fastTalk As Boolean = False, Optional status As Integer = 0, Optional nodeKey As String = "",
@@ -15,15 +18,19 @@ Partial Module modCommands
                                 Optional groupId As Integer = 0, Optional searchId As Integer = 0, Optional redirectorInfo As String = "",
                                 Optional reason As String = "", Optional ByRef cmdId As Integer = 0) As Boolean
         cmdId = -9999
+        If command <= 0 Then
+            LogEvent(String.Format("No command to queue for {0} ({1}).", computerId, parameters))
+            Return False
+        End If
         If g_CommandSec IsNot Nothing AndAlso Not g_CommandSec.CheckCommand(command) Then
             MessageBox.Show(String.Format("Command Level too low to execute this command. Needed level is {0}.", g_CommandSec.GetCommandLevel(command)), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return False
         End If
 
         Select Case console
-            Case modConsole.ConsoleCmdTypes.AllComputers : allComputers = True
-            Case modConsole.ConsoleCmdTypes.ClientComputers : allClients = True
-            Case modConsole.ConsoleCmdTypes.LocationComputers : allLocations = True
+            Case modConsole.ConsoleCmdTypes.AllComputers : allClients = True
+            Case modConsole.ConsoleCmdTypes.ClientComputers : allLocations = True
+            Case modConsole.ConsoleCmdTypes.LocationComputers : allComputers = True
         End Select
 
         Dim procedure As String = Nothing
@@ -34,9 +41,9 @@ Partial Module modCommands
         ElseIf searchId > 0 Then
             procedure = "sp_RunCommandSearch"
             targetId = searchId
-        ElseIf allClients Then
-            procedure = "sp_RunCommandClient"
         ElseIf allLocations Then
+            procedure = "sp_RunCommandClient"
+        ElseIf allComputers Then
             procedure = "sp_RunCommandLocation"
         End If
 
@@ -50,7 +57,7 @@ Partial Module modCommands
             q.Parameters.Add(New QueryParameter("@userId", g_Permissions.User.UserID.ToString()))
             If Not objdb.ParameterizedNonQuery(q) Then Return False
             cmdId = 0
-        ElseIf allComputers Then
+        ElseIf allClients Then
             q.Query = "INSERT INTO commands (ComputerID, Command, Parameters, FastTalk, Status) SELECT ComputerID, @command, @args, 0, @status FROM computers;"
             q.Parameters.Add(New QueryParameter("@status", status.ToString()))
             If Not objdb.ParameterizedNonQuery(q) Then Return False
@@ -69,6 +76,8 @@ Partial Module modCommands
             Dim id As Integer
             If Not Integer.TryParse(objdb.ParameterizedScalar(q, ""), id) OrElse id <= 0 Then Return False
             cmdId = id
+            modConsole.ConsoleTrackCommand(cmdId, nodeKey, redirectorInfo)
+            MessagingService.RemoteCommands.RemoteCommandMessageManager.Follow(cmdId)
         End If
 
         If Not String.IsNullOrEmpty(redirectorInfo) OrElse Not String.IsNullOrEmpty(reason) Then
@@ -77,25 +86,71 @@ Partial Module modCommands
         Return True
     End Function
     ''' <summary>
-    ''' Runs one command of a menu: ProcessCommandArgs asks for its arguments (or does the work
-    ''' itself); when it lets the command go on, a shift-click puts it into the script being
-    ''' collected (SavedScript), otherwise it is sent to the target (sendCommand).
+    ''' The commands of the computer window's list menus (frmOutput.buildMenus), by the item's text:
+    ''' the command id and its parameters, where {0} is the text and {1} the Tag of a selected row
+    ''' (one command per row); parameters without either are sent once.
+    ''' </summary>
+    Private ReadOnly ComputerMenuCommands As New Dictionary(Of String, Tuple(Of Integer, String)) From {
+        {"Resend Software", Tuple.Create(CInt(RemoteCommandIDs.getSoftware), "")},
+        {"Resend Disk Info", Tuple.Create(CInt(RemoteCommandIDs.getDiskInfo), "")},
+        {"Resend Services", Tuple.Create(CInt(RemoteCommandIDs.getServices), "")},
+        {"Start Service", Tuple.Create(CInt(RemoteCommandIDs.Service_Start), "{0}")},
+        {"Restart Service", Tuple.Create(CInt(RemoteCommandIDs.Service_Start), "{0}|1")},
+        {"Stop Service", Tuple.Create(CInt(RemoteCommandIDs.Service_Stop), "{0}")},
+        {"AutoStart Service", Tuple.Create(CInt(RemoteCommandIDs.Service_Stop), "{0}|2")},
+        {"Manual Service", Tuple.Create(CInt(RemoteCommandIDs.Service_Stop), "{0}|3")},
+        {"Disable Service", Tuple.Create(CInt(RemoteCommandIDs.Service_Stop), "{0}|4")},
+        {"End Process", Tuple.Create(CInt(RemoteCommandIDs.KillProcess), "{1}")},
+        {"End Process by Name", Tuple.Create(CInt(RemoteCommandIDs.KillProcess), "{0}")},
+        {"End Process on All Agents", Tuple.Create(CInt(RemoteCommandIDs.KillProcess), "{0}")},
+        {"LockDown", Tuple.Create(CInt(RemoteCommandIDs.LockDown), "{0}")},
+        {"Resend List", Tuple.Create(CInt(RemoteCommandIDs.getProcesses), "")},
+        {"Request Screenshot", Tuple.Create(CInt(RemoteCommandIDs.GET_ScreenShot), "")},
+        {"Resend Printers", Tuple.Create(CInt(RemoteCommandIDs.getPrinters), "")},
+        {"Cancel All Jobs", Tuple.Create(CInt(RemoteCommandIDs.printCancelAll), "{0}")},
+        {"Resume", Tuple.Create(CInt(RemoteCommandIDs.printResume), "{0}")},
+        {"Set as Default", Tuple.Create(CInt(RemoteCommandIDs.printDefault), "{0}")},
+        {"Print Test Page", Tuple.Create(CInt(RemoteCommandIDs.printTest), "{0}")}}
+
+    ''' <summary>
+    ''' Runs one command of a menu whose arguments GetCommandLocation has had ProcessCommandArgs
+    ''' ask for (a menu item or a button; a tree clicked without a menu is asked here); an item of
+    ''' the computer window's lists takes its command from ComputerMenuCommands. A shift-click
+    ''' puts it into the script being collected (SavedScript), otherwise it is sent to the target
+    ''' (sendCommand).
     ''' </summary>
     Friend Function ProcessCommand(ByRef LTA As EvvaLinCommandArgs, Optional commandNameOverride As String = Nothing) As Boolean
-        If Not ProcessCommandArgs(LTA, commandNameOverride) Then Return False
-        Dim args As String = If(LTA.CommandArguments Is Nothing, "", String.Join("|", LTA.CommandArguments))
-        If LTA.ShiftClicked Then
-            If SavedScript Is Nothing Then SavedScript = New Queue
-            SavedScript.Enqueue(New LTScriptStep(LTA.CommandID, args))
-            Return True
+        If LTA.TargetForm Is Nothing AndAlso TypeOf LTA.Sender Is TreeView AndAlso Not ProcessCommandArgs(LTA, commandNameOverride) Then Return False
+        Dim argsList As New List(Of String)
+        Dim menuCommand As Tuple(Of Integer, String) = Nothing
+        If LTA.CommandID = 0 AndAlso TypeOf LTA.TargetForm Is frmOutput AndAlso ComputerMenuCommands.TryGetValue(LTA.CommandName, menuCommand) Then
+            LTA.CommandID = menuCommand.Item1
+            If LTA.CommandName = "End Process on All Agents" Then LTA.bAllClients = True
+            If menuCommand.Item2.Contains("{") Then
+                If LTA.ListItems Is Nothing Then Return False
+                For Each row As ListViewItem In LTA.ListItems
+                    argsList.Add(String.Format(menuCommand.Item2, row.Text, row.Tag))
+                Next
+            End If
         End If
+        If argsList.Count = 0 Then argsList.Add(If(LTA.CommandArguments Is Nothing, "", String.Join("|", LTA.CommandArguments)))
         Dim targetId As Integer = LTA.computerID
-        If LTA.bAllClients Then
+        If LTA.bAllLocations AndAlso LTA.ClientID > 0 Then
             targetId = LTA.ClientID
-        ElseIf LTA.bAllLocations Then
+        ElseIf LTA.bAllComputers AndAlso LTA.LocationID > 0 Then
             targetId = LTA.LocationID
         End If
-        Return sendCommand(targetId, LTA.CommandID, args, -1, False, 0, LTA.Nodekey, LTA.bAllClients, LTA.bAllLocations, LTA.bAllComputers, LTA.GroupID, LTA.SearchID, "", "", 0)
+        Dim sent As Boolean = False
+        For Each args As String In argsList
+            If LTA.ShiftClicked Then
+                If SavedScript Is Nothing Then SavedScript = New Queue
+                SavedScript.Enqueue(New LTScriptStep(LTA.CommandID, args))
+                sent = True
+            ElseIf sendCommand(targetId, LTA.CommandID, args, -1, False, 0, LTA.Nodekey, LTA.bAllClients, LTA.bAllLocations, LTA.bAllComputers, LTA.GroupID, LTA.SearchID, "", "", 0) Then
+                sent = True
+            End If
+        Next
+        Return sent
     End Function
     ''' <summary>
     ''' Queues a command for a network probe (a row of probecommands that the probe reads) and

@@ -20,7 +20,7 @@ Module modRedirectorMenus
             If ds IsNot Nothing AndAlso ds.Tables.Count > 0 Then
                 For Each dr As DataRow In ds.Tables(0).Rows
                     If dr("Computer").ToString() = "1" Then agent.Rows.Add(CInt(dr("RedirectorID")), dr("name").ToString())
-                    If dr("Device").ToString() = "1" Then device.MenuItems.Add(New MenuItem(dr("name").ToString(), AddressOf startRedirector) With {.Tag = CInt(dr("RedirectorID"))})
+                    If dr("Device").ToString() = "1" Then device.MenuItems.Add(New TaggedMenuItem(dr("name").ToString(), AddressOf startRedirector, CInt(dr("RedirectorID"))))
                 Next
             End If
             RedirectorAgent = agent
@@ -36,9 +36,7 @@ Module modRedirectorMenus
         If RedirectorAgent Is Nothing Then InitRedirectors()
         Dim menu As New MenuItem("Redirectors")
         For Each dr As DataRow In RedirectorAgent.Rows
-            Dim item As New MenuItem(dr("Name").ToString(), AddressOf startRedirector)
-            item.Tag = CInt(dr("RedirectorID")) & "|" & computerId
-            menu.MenuItems.Add(item)
+            menu.MenuItems.Add(New TaggedMenuItem(dr("Name").ToString(), AddressOf startRedirector, CInt(dr("RedirectorID")) & "|" & computerId))
         Next
         menu.Enabled = menu.MenuItems.Count > 0
         Return menu

@@ -6,7 +6,8 @@ Namespace MessagingService.RemoteCommands
     ''' Sends the remote command messages published on the bus to the agents: a computer's command
     ''' becomes a row of the commands table (the agent collects it); a client's, location's, group's
     ''' or search's command is handed to the server's sp_RunCommand* procedure, which queues it for
-    ''' each computer the user may reach there.
+    ''' each computer the user may reach there. The answers of the computers' commands are published
+    ''' back on the bus as RemoteCommand.ModifiedMessage (Follow, CheckFinished).
     ''' </summary>
     Public Class RemoteCommandMessageManager
         Private ReadOnly m_Settings As Func(Of EvvaLinCommon.IEvvaLinConnectionSettings)
@@ -42,6 +43,63 @@ Namespace MessagingService.RemoteCommands
             Return name
         End Function
 
+        Private Shared ReadOnly s_Followed As New List(Of Integer)
+        Private Shared s_Timer As Timers.Timer
+
+        ''' <summary>
+        ''' Follows a queued command (its CmdID) until its agent answers: every two seconds
+        ''' CheckFinished publishes what came back.
+        ''' </summary>
+        Public Shared Sub Follow(cmdId As Integer)
+            If cmdId <= 0 Then Return
+            SyncLock s_Followed
+                If Not s_Followed.Contains(cmdId) Then s_Followed.Add(cmdId)
+                If s_Timer Is Nothing Then
+                    s_Timer = New Timers.Timer(2000)
+                    AddHandler s_Timer.Elapsed, Sub() CheckFinished()
+                    s_Timer.Start()
+                End If
+            End SyncLock
+        End Sub
+
+        ''' <summary>
+        ''' Publishes a RemoteCommand.ModifiedMessage, with the status and output of the commands row,
+        ''' for each followed command its agent has answered (status above 2: 3 done, 4 failed), and
+        ''' stops following it. Returns how many were published.
+        ''' </summary>
+        Public Shared Function CheckFinished() As Integer
+            Dim ids As Integer()
+            SyncLock s_Followed
+                ids = s_Followed.ToArray()
+            End SyncLock
+            If ids.Length = 0 OrElse objConfig Is Nothing Then Return 0
+            Dim q As New ParameterizedQuery3 With {.Query = "SELECT CmdID, ComputerID, Command, Status, Parameters, Output FROM commands WHERE Status > 2 AND CmdID IN (" &
+                String.Join(",", ids.Select(Function(id, i) "@id" & i)) & ");"}
+            For i As Integer = 0 To ids.Length - 1
+                q.Parameters.Add(New QueryParameter("@id" & i, ids(i).ToString()))
+            Next
+            Dim published As Integer = 0
+            Try
+                Using cn As EvvaLinCommon.IEvvaLinConnection = New EvvaLinConnection.EvvaLinConnectionFactory().CreateConnection(objConfig)
+                    Dim ds As DataSet = cn.ExecuteQuery(q)
+                    If ds Is Nothing OrElse ds.Tables.Count = 0 Then Return 0
+                    For Each row As DataRow In ds.Tables(0).Rows
+                        Dim message As New InternalCommands.RemoteCommand.ModifiedMessage(CInt(row("CmdID")), CInt(row("ComputerID")), Constants.TargetTypes.Computer,
+                            CType(CInt(row("Command")), EvvaLinCommon.ManagedEnums.RemoteCommandIDs), CType(CInt(row("Status")), EvvaLinCommon.ManagedEnums.RemoteCommandStatus),
+                            Convert.ToString(row("Parameters")), InternalCommands.RemoteCommand.ModifiedMessage.ModifiedAttribute.RemoteCommandStatus) With {.Output = Convert.ToString(row("Output"))}
+                        SyncLock s_Followed
+                            s_Followed.Remove(message.CommandId)
+                        End SyncLock
+                        MessagingService.Instance.Publish(message)
+                        published += 1
+                    Next
+                End Using
+            Catch ex As Exception
+                LogEvent("Unable to read the answers of the queued commands: " & ex.Message)
+            End Try
+            Return published
+        End Function
+
         Public Sub Send(message As IRemoteCommandMessage)
             Dim settings As EvvaLinCommon.IEvvaLinConnectionSettings = m_Settings()
             If settings Is Nothing Then Return
@@ -73,7 +131,10 @@ Namespace MessagingService.RemoteCommands
                     If message.TargetType = Constants.TargetTypes.Computer Then
                         q.Query &= " SELECT LAST_INSERT_ID();"
                         Dim id As Long
-                        If Long.TryParse(cn.ExecuteScalarQuery(q), id) Then message.CommandId = id
+                        If Long.TryParse(cn.ExecuteScalarQuery(q), id) Then
+                            message.CommandId = id
+                            Follow(CInt(id))
+                        End If
                     Else
                         cn.ExecuteNonQuery(q)
                     End If
