@@ -48,11 +48,13 @@ Friend Module FormsSession
         Private ReadOnly m_Timer As New Timer With {.Interval = 100}
         Public Closed As Integer
 
-        Public Sub New()
+        ''' <summary>answer, when given, is the button the message boxes are closed with.</summary>
+        Public Sub New(Optional answer As DialogResult = DialogResult.None)
             AddHandler m_Timer.Tick, Sub()
                                          For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                              If f.Modal AndAlso f.GetType().Name.Contains("MessageBox") Then
                                                  Closed += 1
+                                                 If answer <> DialogResult.None Then f.DialogResult = answer
                                                  f.Close()
                                              End If
                                          Next

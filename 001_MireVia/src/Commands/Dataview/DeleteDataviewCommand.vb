@@ -33,7 +33,7 @@ Partial Public Class DeleteDataviewCommand
 
     Public Overrides ReadOnly Property CommandKey As Guid
         Get
-            Return IxbeDor.Classes.Constants.DeleteClientCommandGuid
+            Return IxbeDor.Classes.Constants.DeleteDataviewCommandGuid
         End Get
     End Property
 

@@ -4,8 +4,8 @@ Imports IxbeDor.Services.WindowService.Interfaces
 
 Namespace Commands.Computer.SystemTools
     ''' <summary>
-    ''' This class only supplies the constructor and metadata, so dispatch and per-target behaviour
-    ''' come entirely from RemoteCommandBase.
+    ''' Dispatch comes from RemoteCommandBase; for its one computer the command opens the Schedule
+    ''' Task window (frmTask), which sends the task it is given to that computer.
     ''' </summary>
     Public Class ScheduleTaskCommand
         Inherits RemoteCommandBase
@@ -69,6 +69,14 @@ Namespace Commands.Computer.SystemTools
                 Return True
             End Get
         End Property
+
+        ''' <summary>
+        ''' Opens the Schedule Task window for the computer; its OK sends command 89 with the task
+        ''' (frmTask.TaskArguments).
+        ''' </summary>
+        Protected Overrides Sub ComputerPerformCommand(targetId As Integer)
+            objFrmMain.OpenWindow_Task(targetId)
+        End Sub
 
     End Class
 End Namespace

@@ -1,0 +1,155 @@
+Imports MireVia
+Imports MireVia.MessagingService.InternalCommands.RemoteCommand
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' Remote commands reach exactly their targets (two computers at two locations of two clients):
+''' one computer's command, a location's and a client's, the computer window's list menus, the
+''' network commands of the computer menus, the tree's Delete items, the redirector menus, and the
+''' agent's answer coming back.
+''' </summary>
+<Collection("Forms")>
+Public Class RemoteCommandTargetTests
+    Implements IDisposable
+
+    Private Const PcA As Integer = 990901, PcB As Integer = 990902
+
+    Public Sub New()
+        SignInForForms()
+        CleanUp()
+        Run("INSERT INTO clients (ClientID, Name) VALUES (990801, 'rtest acme'), (990802, 'rtest beta')")
+        Run("INSERT INTO locations (LocationID, Name, ClientID) VALUES (990701, 'rtest hq', 990801), (990702, 'rtest depot', 990802)")
+        Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID) VALUES (@p0, 'rtest pc a', 990801, 990701), (@p1, 'rtest pc b', 990802, 990702)", PcA, PcB)
+        Run("INSERT INTO usersec (UserID, ClientID, ComputerID, Permission) SELECT UserID, 990801, @p0, 1 FROM users WHERE Name='ftestadmin' UNION ALL SELECT UserID, 990802, @p1, 1 FROM users WHERE Name='ftestadmin'", PcA, PcB)
+    End Sub
+
+    Private Shared Sub CleanUp()
+        Run("DELETE FROM commands WHERE ComputerID IN (@p0, @p1)", PcA, PcB)
+        Run("DELETE FROM usersec WHERE ComputerID IN (@p0, @p1)", PcA, PcB)
+        Run("DELETE FROM computers WHERE ComputerID IN (@p0, @p1)", PcA, PcB)
+        Run("DELETE FROM locations WHERE LocationID IN (990701, 990702)")
+        Run("DELETE FROM clients WHERE ClientID IN (990801, 990802)")
+        Run("DELETE FROM templates WHERE Name='rtest template'")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CleanUp()
+    End Sub
+
+    Private Shared Function Queued(computerId As Integer) As String
+        Return Convert.ToString(Run("SELECT IFNULL(GROUP_CONCAT(CONCAT(Command, ':', Parameters) ORDER BY CmdID SEPARATOR ','), '') FROM commands WHERE ComputerID=@p0", computerId))
+    End Function
+
+    <Fact>
+    Public Sub CommandForOneComputer_IsQueuedForItAlone_AndItsAnswerIsPublished()
+        Dim cmdId As Integer
+        Assert.True(modCommands.sendCommand(PcA, 15, "all", -1, False, 0, "", False, False, False, 0, 0, "", "", cmdId))
+        Assert.Equal("15:all", Queued(PcA))
+        Assert.Equal("", Queued(PcB))
+        ' no command id: nothing is queued
+        Assert.False(modCommands.sendCommand(PcA, 0, "", -1))
+
+        Dim received As ModifiedMessage = Nothing
+        Dim listener As New Object
+        MessagingService.MessagingService.Instance.Register(Of ModifiedMessage)(listener, Nothing, Sub(m) If m.CommandId = cmdId Then received = m)
+        Run("UPDATE commands SET Status=3, Output='Windows IP Configuration' WHERE CmdID=@p0", cmdId)
+        MessagingService.RemoteCommands.RemoteCommandMessageManager.CheckFinished()
+        Assert.NotNull(received)
+        Assert.Equal(PcA, received.TargetId)
+        Assert.Equal("Windows IP Configuration", received.Output)
+        Assert.Equal(3, CInt(received.RemoteCommandStatus))
+    End Sub
+
+    <Fact>
+    Public Sub CommandForALocationOrAClient_IsQueuedForTheirComputersOnly()
+        modCommands.sendCommand(Nothing, New modCommands.EvvaLinCommandArgs With {.CommandID = 15, .bAllComputers = True, .LocationID = 990701})
+        Assert.Equal("15:", Queued(PcA))
+        Assert.Equal("", Queued(PcB))
+        modCommands.sendCommand(Nothing, New modCommands.EvvaLinCommandArgs With {.CommandID = 14, .bAllLocations = True, .ClientID = 990802})
+        Assert.Equal("15:", Queued(PcA))
+        Assert.Equal("14:", Queued(PcB))
+    End Sub
+
+    <Fact>
+    Public Sub ComputerWindowListMenu_SendsItsCommandForEachSelectedRow()
+        Using frm As New frmOutput(PcA), closer As New DialogCloser()
+            Dim args As New modCommands.EvvaLinCommandArgs With {.CommandName = "Stop Service", .TargetForm = frm, .computerID = PcA,
+                .ListItems = {New ListViewItem("Spooler") With {.Tag = "Spooler"}, New ListViewItem("W32Time") With {.Tag = "W32Time"}}}
+            Assert.True(modCommands.ProcessCommand(args))
+            args = New modCommands.EvvaLinCommandArgs With {.CommandName = "Cancel All Jobs", .TargetForm = frm, .computerID = PcA,
+                .ListItems = {New ListViewItem("HP LaserJet") With {.Tag = "7"}}}
+            Assert.True(modCommands.ProcessCommand(args))
+        End Using
+        Assert.Equal("59:Spooler,59:W32Time,44:HP LaserJet", Queued(PcA))
+        Assert.Equal("", Queued(PcB))
+    End Sub
+
+    <Fact>
+    Public Sub NetworkMenuCommand_AsksForItsAddressAndQueuesItForEachComputer()
+        Dim answer As New Timer With {.Interval = 100}
+        AddHandler answer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                        If f.Modal Then
+                                            For Each t As TextBox In f.Controls.OfType(Of TextBox)()
+                                                t.Text = "10.0.0.1"
+                                            Next
+                                            f.DialogResult = DialogResult.OK
+                                        End If
+                                    Next
+                                End Sub
+        answer.Start()
+        Try
+            Dim ping As New Commands.Computer.Network.QuickPingCommand(New ControlCenterDAL(modMain.objdbfrm))
+            Assert.Equal(Global.IxbeDor.Classes.Constants.ComputerQuickPingCommandCommandGuid, ping.CommandKey)
+            ping.Execute(New List(Of Integer) From {PcA, PcB})
+        Finally
+            answer.Dispose()
+        End Try
+        Assert.Equal("81:10.0.0.1", Queued(PcA))
+        Assert.Equal("81:10.0.0.1", Queued(PcB))
+    End Sub
+
+    <Fact>
+    Public Sub TreeDeleteTemplate_DeletesTheTemplate()
+        Dim templateId As Integer = CInt(Run("INSERT INTO templates (Name) VALUES ('rtest template'); SELECT LAST_INSERT_ID();"))
+        Dim main As frmMain = modMain.objFrmMain
+        Dim node As New TreeNode("rtest template") With {.Tag = templateId}
+        main.treeMain.Nodes.Add(node)
+        main.treeMain.SelectedNode = node
+        modMain.m_SaVedNode = node
+        ' the main window's connection, as its Load sets it
+        GetType(frmMain).GetField("objDB", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).SetValue(main, modMain.objdbMain)
+        Dim templates As MenuItem = CType(GetType(frmMain).GetField("_mnuTemplates", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(main), MenuItem)
+        Dim item As MenuItem = templates.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Delete Template")
+        ' the tree's menu holds the item, shown on the tree (a right-click)
+        Dim treeMenu As ContextMenu = item.GetContextMenu()
+        If treeMenu IsNot Nothing Then
+            For Each f In {"src_control", "sourceControl"}
+                Dim fi = GetType(ContextMenu).GetField(f, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                If fi IsNot Nothing Then fi.SetValue(treeMenu, main.treeMain)
+            Next
+        End If
+        Using answerer As New DialogCloser(DialogResult.Yes)
+            item.PerformClick()
+            Assert.Equal(1, answerer.Closed)
+        End Using
+        Assert.Equal(0L, CLng(Run("SELECT COUNT(*) FROM templates WHERE TemplateID=@p0", templateId)))
+        Assert.Equal(0L, CLng(Run("SELECT COUNT(*) FROM commands WHERE Command=0")))
+    End Sub
+
+    <Fact>
+    Public Sub ComputerWindowRedirectorMenu_KeepsWhatEachEntryStarts()
+        Run("DELETE FROM redirectors WHERE Name='rtest vnc'")
+        Dim redirectorId As Integer = CInt(Run("INSERT INTO redirectors (Name, Computer, Device) VALUES ('rtest vnc', 1, 0); SELECT LAST_INSERT_ID();"))
+        Try
+            modRedirectorMenus.InitRedirectors()
+            ' the computer window puts a clone of the menu on its Redirectors button
+            Dim clone As MenuItem = modRedirectorMenus.GetAgentRedirectorMenus(PcA).CloneMenu()
+            Dim entry As MenuItem = clone.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "rtest vnc")
+            Assert.Equal(redirectorId & "|" & PcA, entry.Tag)
+        Finally
+            Run("DELETE FROM redirectors WHERE Name='rtest vnc'")
+        End Try
+    End Sub
+End Class
