@@ -17,7 +17,8 @@ Public NotInheritable Class StringUtilities
     End Function
 
     ''' <summary>
-    ''' A value escaped for SQL text (not quoted), followed by separator.
+    ''' A value escaped for SQL text, followed by separator (with an empty separator, as every caller
+    ''' gives it, not quoted: the callers write the quotes around it).
     ''' </summary>
     Public Shared Function CheckString(value As Object, separator As String) As String
         Return modDBaseHelper.CheckString(value, separator, False)

@@ -40,10 +40,10 @@ Partial Public Class frmDAgents
             Case Comparors.NotEquals : Return field & " <> " & value
             Case Comparors.GreaterThan : Return field & " > " & value
             Case Comparors.LessThan : Return field & " < " & value
-            Case Comparors.Contains : Return field & " LIKE " & CheckString("%" & value.Trim("'"c) & "%", "", True)
-            Case Comparors.NotContains : Return field & " NOT LIKE " & CheckString("%" & value.Trim("'"c) & "%", "", True)
+            Case Comparors.Contains : Return field & " LIKE " & CheckString("%" & value.Trim("'"c) & "%")
+            Case Comparors.NotContains : Return field & " NOT LIKE " & CheckString("%" & value.Trim("'"c) & "%")
             Case Comparors.InSet : Return field & " IN (" & value & ")"
-            Case Comparors.RegexLike : Return field & " REGEXP " & CheckString(value.Trim("'"c), "", True)
+            Case Comparors.RegexLike : Return field & " REGEXP " & CheckString(value.Trim("'"c))
             Case Else : Return ""
         End Select
     End Function

@@ -7,13 +7,17 @@ Imports MySql.Data.MySqlClient
 Module modDBaseHelper
 
     ''' <summary>
-    ''' A value made safe for SQL text: escaped, in single quotes unless quote is False, followed
-    ''' by separator. CheckString("O'Neil", ",", True) gives 'O\'Neil',
+    ''' A value made safe for SQL text (escaped), followed by separator. With a separator, or with
+    ''' none given, it is one quoted string: CheckString("O'Neil", ",", True) gives 'O\'Neil', and
+    ''' CheckString(x) gives 'x'. An empty separator gives the escaped text alone, for the callers
+    ''' that write the quotes around it: "Name='" & CheckString(x, "", True) & "'". The third
+    ''' argument (True at nearly every caller, False where a monitor's DataOut is written) changes
+    ''' neither: both callers place the value as one string.
     ''' </summary>
-    Public Function CheckString(value As Object, Optional separator As String = "", Optional quote As Boolean = True) As String
+    Public Function CheckString(value As Object, Optional separator As String = Nothing, Optional asText As Boolean = True) As String
         Dim s As String = If(value Is Nothing OrElse IsDBNull(value), "", value.ToString())
         s = MySqlHelper.EscapeString(s)
-        If quote Then s = "'" & s & "'"
+        If separator Is Nothing OrElse separator.Length > 0 Then s = "'" & s & "'"
         Return s & separator
     End Function
 
