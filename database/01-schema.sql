@@ -38,13 +38,13 @@ CREATE TABLE IF NOT EXISTS `agentdefaults` (
   `Changed` INT NOT NULL DEFAULT 0,
   `CheckAction` INT NOT NULL DEFAULT 0,
   `Comparor` INT NOT NULL DEFAULT 0,
-  `DataIn` INT NOT NULL DEFAULT 0,
-  `DataOut` INT NOT NULL DEFAULT 0,
+  `DataIn` TEXT NULL,
+  `DataOut` TEXT NULL,
   `Description` TEXT NULL,
   `IDField` VARCHAR(255) NOT NULL DEFAULT '',
   `Interval` INT NOT NULL DEFAULT 0,
   `Name` VARCHAR(255) NOT NULL DEFAULT '',
-  `What` INT NOT NULL DEFAULT 0,
+  `What` TEXT NULL,
   `Where` VARCHAR(255) NOT NULL DEFAULT '',
   PRIMARY KEY (`AgentDefaultID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
@@ -440,49 +440,49 @@ CREATE TABLE IF NOT EXISTS `availableapps` (
 -- cachecontrol: 001_MireVia/src/clsCache.vb (R/W, 8 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `cachecontrol` (
   `ID` INT NOT NULL DEFAULT 0,
-  `Apps` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `AuditActions` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `CCommands` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `CMenus` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Clients` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Computers` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Config` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `ConfigOutlook` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Contacts` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `ControlCenterConfig` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `DataViewFolders` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Dataviews` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Functions` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Groups` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Huds` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Links` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Locations` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Permissions` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Properties` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Redirectors` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `RemoteCommands` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `ReportFolders` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Reports` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Schedules` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Scriptfolders` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Scripts` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `SensorChecks` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Templates` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `TicketCategory` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `TicketData` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `TimeCategory` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Userfolders` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Users` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `VirusScanners` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Spare1` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Spare2` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Spare3` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Spare4` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Spare5` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Apps` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `AuditActions` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `CCommands` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `CMenus` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Clients` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Computers` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Config` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ConfigOutlook` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Contacts` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ControlCenterConfig` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `DataViewFolders` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Dataviews` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Functions` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Groups` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Huds` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Links` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Locations` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Permissions` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Properties` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Redirectors` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `RemoteCommands` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `ReportFolders` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Reports` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Schedules` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Scriptfolders` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Scripts` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `SensorChecks` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Templates` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `TicketCategory` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `TicketData` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `TimeCategory` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Userfolders` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Users` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `VirusScanners` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Regions` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Agents` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Spare3` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Spare4` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `Spare5` DATETIME(6) NOT NULL DEFAULT '0000-00-00 00:00:00',
   PRIMARY KEY (`ID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 -- clsCache.vb inserts VALUES (1, Now() x39) without a column list: keep exactly 40 columns.
--- The 34 names are the ones clsCache reads; Spare1-5 stand for 5 names the code never reads.
+-- The 36 names are the ones clsCache reads; Spare3-5 stand for 3 names the code never reads.
 
 -- cim_formfactor: 001_MireVia/src/frmOutput.16.vb (R, 2 SQL refs in 2 files)
 CREATE TABLE IF NOT EXISTS `cim_formfactor` (
@@ -532,7 +532,7 @@ CREATE TABLE IF NOT EXISTS `clients` (
   `Phone` VARCHAR(255) NOT NULL DEFAULT '',
   `saddr` VARCHAR(255) NOT NULL DEFAULT '',
   `Score` INT NOT NULL DEFAULT 0,
-  `State` INT NOT NULL DEFAULT 0,
+  `State` VARCHAR(255) NOT NULL DEFAULT '',
   `SupportMins` INT NOT NULL DEFAULT 0,
   `TrayTicketCategory` INT NOT NULL DEFAULT 0,
   `Zip` VARCHAR(255) NOT NULL DEFAULT '',
@@ -772,7 +772,7 @@ CREATE TABLE IF NOT EXISTS `computers` (
 -- config: 001_MireVia/src/Commands/Computer/RemoteAgent/ForceRemoteAgentUpdateCommand.vb (R/W, 35 SQL refs in 13 files, EF Config)
 CREATE TABLE IF NOT EXISTS `config` (
   `AgentIP` VARCHAR(255) NOT NULL DEFAULT '',
-  `ClientVersion` INT NOT NULL DEFAULT 0,
+  `ClientVersion` VARCHAR(255) NOT NULL DEFAULT '',
   `DownloadURL` VARCHAR(255) NOT NULL DEFAULT '',
   `DynamicClients` INT NOT NULL DEFAULT 0,
   `DynamicPhones` INT NOT NULL DEFAULT 0,
@@ -927,15 +927,15 @@ CREATE TABLE IF NOT EXISTS `controlcenterconfig` (
 CREATE TABLE IF NOT EXISTS `customcommands` (
   `ID` INT NOT NULL AUTO_INCREMENT,
   `AppID` INT NOT NULL DEFAULT 0,
-  `Command` INT NOT NULL DEFAULT 0,
+  `Command` TEXT NULL,
   `DataToSend` VARCHAR(255) NOT NULL DEFAULT '',
   `ExtraField` VARCHAR(255) NOT NULL DEFAULT '',
   `Local` INT NOT NULL DEFAULT 0,
   `Name` VARCHAR(255) NOT NULL DEFAULT '',
   `OutPutFile` LONGTEXT NULL,
-  `Parameters` INT NOT NULL DEFAULT 0,
+  `Parameters` TEXT NULL,
   PRIMARY KEY (`ID`)
-) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+) ENGINE=InnoDB AUTO_INCREMENT=501 DEFAULT CHARSET=utf8;
 
 -- custommenus: 001_MireVia/src/modExpansion.vb (R, 7 SQL refs in 4 files)
 CREATE TABLE IF NOT EXISTS `custommenus` (
@@ -1005,7 +1005,7 @@ CREATE TABLE IF NOT EXISTS `dataviews` (
   `ClientLink` VARCHAR(255) NOT NULL DEFAULT '',
   `ColumnList` TEXT NULL,
   `ComputerLink` VARCHAR(255) NOT NULL DEFAULT '',
-  `DataViewID` INT NOT NULL DEFAULT 0,
+  `DataViewID` INT NOT NULL AUTO_INCREMENT,
   `FieldList` TEXT NULL,
   `FilterControl` VARCHAR(255) NOT NULL DEFAULT '',
   `FolderID` INT NOT NULL DEFAULT 0,
@@ -1024,8 +1024,9 @@ CREATE TABLE IF NOT EXISTS `dataviews` (
   `SQLWhere` VARCHAR(255) NOT NULL DEFAULT '',
   `SystemPermission` BIGINT NOT NULL DEFAULT 0,
   `SystemPermissionHigh` BIGINT NOT NULL DEFAULT 0,
-  `UserClassName` VARCHAR(255) NOT NULL DEFAULT ''
-) ENGINE=InnoDB DEFAULT CHARSET=utf8;
+  `UserClassName` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`DataViewID`)
+) ENGINE=InnoDB AUTO_INCREMENT=500 DEFAULT CHARSET=utf8;
 
 -- dbaseagentcontrol: 001_MireVia/src/frmMain.24.vb (R/W, 32 SQL refs in 20 files)
 CREATE TABLE IF NOT EXISTS `dbaseagentcontrol` (
@@ -1292,17 +1293,17 @@ CREATE TABLE IF NOT EXISTS `groupscripts` (
   `DistributionWindowAmount` VARCHAR(255) NOT NULL DEFAULT '',
   `DistributionWindowType` INT NOT NULL DEFAULT 0,
   `EffectiveStartDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `ExcludeTimeEnd` VARCHAR(255) NOT NULL DEFAULT '',
-  `ExcludeTimeStart` VARCHAR(255) NOT NULL DEFAULT '',
+  `ExcludeTimeEnd` DATETIME NULL,
+  `ExcludeTimeStart` DATETIME NULL,
   `GroupID` INT NOT NULL DEFAULT 0,
   `GroupScriptGuid` VARCHAR(64) NOT NULL DEFAULT '',
-  `GScriptID` INT NOT NULL DEFAULT 0,
+  `GScriptID` INT NOT NULL AUTO_INCREMENT,
   `IncludeSubGroups` VARCHAR(255) NOT NULL DEFAULT '',
   `Interval` INT NOT NULL DEFAULT 0,
   `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
   `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
   `OfflineOnly` INT NOT NULL DEFAULT 0,
-  `Parameters` INT NOT NULL DEFAULT 0,
+  `Parameters` VARCHAR(255) NOT NULL DEFAULT '',
   `Priority` INT NOT NULL DEFAULT 0,
   `Repeat` INT NOT NULL DEFAULT 0,
   `RepeatAmount` INT NOT NULL DEFAULT 0,
@@ -1319,7 +1320,8 @@ CREATE TABLE IF NOT EXISTS `groupscripts` (
   `SearchID` INT NOT NULL DEFAULT 0,
   `SkipOffline` INT NOT NULL DEFAULT 0,
   `WakeOffline` INT NOT NULL DEFAULT 0,
-  `WakeScript` TEXT NULL
+  `WakeScript` TEXT NULL,
+  PRIMARY KEY (`GScriptID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- h_agentdata: 001_MireVia/src/ucGraph.vb (R, 1 SQL refs in 1 files)
@@ -1524,7 +1526,11 @@ CREATE TABLE IF NOT EXISTS `h_probeinternal_datainterfaces` (
 
 -- h_probeinternal_hcsampledinterface: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `h_probeinternal_hcsampledinterface` (
-  `DeviceId` INT NOT NULL DEFAULT 0
+  `DeviceId` INT NOT NULL DEFAULT 0,
+  `InterfaceIndex` INT NOT NULL DEFAULT 0,
+  `ifInOctects` BIGINT NOT NULL DEFAULT 0,
+  `ifOutOctects` BIGINT NOT NULL DEFAULT 0,
+  `LastUpdate` DATETIME NULL
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- h_probeinternal_hostedresources: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
@@ -2053,7 +2059,7 @@ CREATE TABLE IF NOT EXISTS `licensemanagement` (
 -- links: 001_MireVia/src/frmMain.14.vb (R/W, 7 SQL refs in 5 files)
 CREATE TABLE IF NOT EXISTS `links` (
   `LinkID` INT NOT NULL AUTO_INCREMENT,
-  `Category` INT NOT NULL DEFAULT 0,
+  `Category` VARCHAR(255) NOT NULL DEFAULT '',
   `Name` VARCHAR(255) NOT NULL DEFAULT '',
   `URL` VARCHAR(255) NOT NULL DEFAULT '',
   PRIMARY KEY (`LinkID`)
@@ -2766,13 +2772,13 @@ CREATE TABLE IF NOT EXISTS `probecommands` (
 CREATE TABLE IF NOT EXISTS `probeconfig` (
   `AlertAction` INT NOT NULL DEFAULT 0,
   `CheckInFrequency` INT NOT NULL DEFAULT 0,
-  `CollectionOn` VARCHAR(255) NOT NULL DEFAULT '',
+  `CollectionOn` INT NOT NULL DEFAULT 0,
   `CollectionPorts` VARCHAR(255) NOT NULL DEFAULT '',
   `CollectPortData` LONGTEXT NULL,
   `CommunityStrings` VARCHAR(255) NOT NULL DEFAULT '',
   `Comment` TEXT NULL,
   `DisabledFeatures` TINYINT NOT NULL DEFAULT 0,
-  `EvvalinPush` VARCHAR(255) NOT NULL DEFAULT '',
+  `EvvalinPush` INT NOT NULL DEFAULT 0,
   `IpPorts` VARCHAR(255) NOT NULL DEFAULT '',
   `IpScanWaitTime` INT NOT NULL DEFAULT 0,
   `MaxIpScans` INT NOT NULL DEFAULT 0,
@@ -2782,7 +2788,7 @@ CREATE TABLE IF NOT EXISTS `probeconfig` (
   `ScanFrequency` INT NOT NULL DEFAULT 0,
   `StatusFlags` INT NOT NULL DEFAULT 0,
   `Subnets` TEXT NULL,
-  `Usernames` TINYINT NOT NULL DEFAULT 0,
+  `Usernames` VARCHAR(255) NOT NULL DEFAULT '',
   `SyslogFilter` TEXT NULL,
   `TFTPFilter` TEXT NULL,
   `AlertActions` VARCHAR(255) NOT NULL DEFAULT '',
@@ -2823,7 +2829,11 @@ CREATE TABLE IF NOT EXISTS `probeinternal_datainterfaces` (
 
 -- probeinternal_hcsampledinterface: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `probeinternal_hcsampledinterface` (
-  `DeviceId` INT NOT NULL DEFAULT 0
+  `DeviceId` INT NOT NULL DEFAULT 0,
+  `InterfaceIndex` INT NOT NULL DEFAULT 0,
+  `HcInOctects` BIGINT NOT NULL DEFAULT 0,
+  `HcOutOctects` BIGINT NOT NULL DEFAULT 0,
+  `LastUpdate` DATETIME NULL
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- probeinternal_hostedresources: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
@@ -2875,7 +2885,11 @@ CREATE TABLE IF NOT EXISTS `probeinternal_printermarkersupplies` (
 
 -- probeinternal_sampledinterface: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
 CREATE TABLE IF NOT EXISTS `probeinternal_sampledinterface` (
-  `DeviceId` INT NOT NULL DEFAULT 0
+  `DeviceId` INT NOT NULL DEFAULT 0,
+  `InterfaceIndex` INT NOT NULL DEFAULT 0,
+  `ifInOctects` BIGINT NOT NULL DEFAULT 0,
+  `ifOutOctects` BIGINT NOT NULL DEFAULT 0,
+  `LastUpdate` DATETIME NULL
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- probeinternal_storageareas: 001_MireVia/src/frmMain.32.vb (R/W, 1 SQL refs in 1 files)
@@ -3011,7 +3025,7 @@ CREATE TABLE IF NOT EXISTS `properties` (
 CREATE TABLE IF NOT EXISTS `quickconnect` (
   `QuickID` INT NOT NULL AUTO_INCREMENT,
   `Control` INT NOT NULL DEFAULT 0,
-  `FromID` INT NOT NULL DEFAULT 0,
+  `FromID` VARCHAR(255) NOT NULL DEFAULT '',
   `requestdate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
   `Status` INT NOT NULL DEFAULT 0,
   `userid` INT NOT NULL DEFAULT 0,
@@ -3020,6 +3034,7 @@ CREATE TABLE IF NOT EXISTS `quickconnect` (
   `IP` VARCHAR(255) NOT NULL DEFAULT '',
   `Port` INT NOT NULL DEFAULT 0,
   `SecurityCode` VARCHAR(255) NOT NULL DEFAULT '',
+  `Pass` VARCHAR(255) NOT NULL DEFAULT '',
   PRIMARY KEY (`QuickID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
@@ -3057,7 +3072,7 @@ CREATE TABLE IF NOT EXISTS `redirectors` (
   `Mobile` VARCHAR(255) NOT NULL DEFAULT '',
   `name` VARCHAR(255) NOT NULL DEFAULT '',
   `Probe` VARCHAR(255) NOT NULL DEFAULT '',
-  `Program` INT NOT NULL DEFAULT 0,
+  `Program` VARCHAR(255) NOT NULL DEFAULT '',
   `ProgramArgs` VARCHAR(255) NOT NULL DEFAULT '',
   `RunAfter` VARCHAR(255) NOT NULL DEFAULT '',
   `RunBefore` VARCHAR(255) NOT NULL DEFAULT '',
@@ -3136,10 +3151,11 @@ CREATE TABLE IF NOT EXISTS `reportscheduler` (
   `ContactID` INT NOT NULL DEFAULT 0,
   `Interval` INT NOT NULL DEFAULT 0,
   `ReportID` INT NOT NULL DEFAULT 0,
-  `ScheduleID` INT NOT NULL DEFAULT 0,
+  `ScheduleID` INT NOT NULL AUTO_INCREMENT,
   `Selection` VARCHAR(255) NOT NULL DEFAULT '',
   `Subject` VARCHAR(255) NOT NULL DEFAULT '',
-  `TimeToSend` VARCHAR(255) NOT NULL DEFAULT ''
+  `TimeToSend` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`ScheduleID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- retiredassets: 001_MireVia/src/ControlCenterDAL.2.vb (R/W, 8 SQL refs in 4 files)
@@ -3203,10 +3219,11 @@ CREATE TABLE IF NOT EXISTS `routers` (
   `MFG` VARCHAR(255) NOT NULL DEFAULT '',
   `Model` VARCHAR(255) NOT NULL DEFAULT '',
   `Pass` VARCHAR(255) NOT NULL DEFAULT '',
-  `Port` INT NOT NULL DEFAULT 0,
-  `RouterID` INT NOT NULL DEFAULT 0,
-  `UserID` INT NOT NULL DEFAULT 0,
-  `Version` VARCHAR(255) NOT NULL DEFAULT ''
+  `Port` VARCHAR(255) NOT NULL DEFAULT '',
+  `RouterID` INT NOT NULL AUTO_INCREMENT,
+  `UserID` VARCHAR(255) NOT NULL DEFAULT '',
+  `Version` VARCHAR(255) NOT NULL DEFAULT '',
+  PRIMARY KEY (`RouterID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- runningscripts: 001_MireVia/src/ucScriptManager.2.vb (R, 12 SQL refs in 7 files, EF RunningScript)
@@ -3252,11 +3269,11 @@ CREATE TABLE IF NOT EXISTS `scheduledscripts` (
   `DisableTimezone` TINYINT(1) NOT NULL DEFAULT 0,
   `DistributionWindowAmount` INT NOT NULL DEFAULT 0,
   `DistributionWindowType` INT NOT NULL DEFAULT 0,
-  `EffectiveEndDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `EffectiveEndDate` DATETIME NULL,
   `EffectiveOccurrences` INT NOT NULL DEFAULT 0,
   `EffectiveStartDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `ExcludeTimeEnd` VARCHAR(255) NOT NULL DEFAULT '',
-  `ExcludeTimeStart` VARCHAR(255) NOT NULL DEFAULT '',
+  `ExcludeTimeEnd` DATETIME NULL,
+  `ExcludeTimeStart` DATETIME NULL,
   `Exclusions` VARCHAR(255) NOT NULL DEFAULT '',
   `GroupID` VARCHAR(255) NOT NULL DEFAULT '',
   `Groupscriptid` INT NOT NULL DEFAULT 0,
@@ -3267,7 +3284,7 @@ CREATE TABLE IF NOT EXISTS `scheduledscripts` (
   `LastSchedule` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
   `LocationID` INT NOT NULL DEFAULT 0,
   `NextRun` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `NextSchedule` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
+  `NextSchedule` DATETIME NULL,
   `Occurrences` INT NOT NULL DEFAULT 0,
   `OfflineOnly` TINYINT(1) NOT NULL DEFAULT 0,
   `Parameters` VARCHAR(255) NOT NULL DEFAULT '',
@@ -3510,13 +3527,13 @@ CREATE TABLE IF NOT EXISTS `snmptraps` (
   `Comparor` INT NOT NULL DEFAULT 0,
   `ComputerID` INT NOT NULL DEFAULT 0,
   `EvaluationOrder` INT NOT NULL DEFAULT 0,
-  `GenericCompare` VARCHAR(255) NOT NULL DEFAULT '',
+  `GenericCompare` INT NOT NULL DEFAULT 0,
   `GenericResult` TEXT NULL,
   `IPAddress` VARCHAR(255) NOT NULL DEFAULT '',
   `Name` VARCHAR(255) NOT NULL DEFAULT '',
-  `OID` INT NOT NULL DEFAULT 0,
+  `OID` VARCHAR(255) NOT NULL DEFAULT '',
   `Result` TEXT NULL,
-  `SpecificCompare` VARCHAR(255) NOT NULL DEFAULT '',
+  `SpecificCompare` INT NOT NULL DEFAULT 0,
   `SpecificResult` TEXT NULL,
   PRIMARY KEY (`TrapID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
@@ -3638,51 +3655,81 @@ CREATE TABLE IF NOT EXISTS `templateproperties` (
 -- templates: 001_MireVia/src/modExpansion.vb (R/W, 25 SQL refs in 17 files)
 CREATE TABLE IF NOT EXISTS `templates` (
   `TemplateID` INT NOT NULL AUTO_INCREMENT,
-  `AddRemDesc` VARCHAR(255) NOT NULL DEFAULT '',
-  `AllowVNCDisable` INT NOT NULL DEFAULT 0,
+  `AddRemDesc` VARCHAR(255) NULL,
+  `AllowVNCDisable` INT NULL,
   `AvPolicyTemplateId` INT NOT NULL DEFAULT 0,
-  `AvTemplatePolicyId` INT NOT NULL DEFAULT 0,
-  `BackupTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `BackupUser` VARCHAR(255) NOT NULL DEFAULT '',
+  `AvTemplatePolicyId` INT NULL,
+  `BackupTime` DATETIME NULL,
+  `BackupUser` VARCHAR(255) NULL,
   `BalloonTipTitleText` TEXT NULL,
-  `CacheSoftware` INT NOT NULL DEFAULT 0,
-  `CacheUsername` VARCHAR(255) NOT NULL DEFAULT '',
-  `ChatTitle` VARCHAR(255) NOT NULL DEFAULT '',
-  `Debuging` INT NOT NULL DEFAULT 0,
-  `DefaultCultureCode` VARCHAR(255) NOT NULL DEFAULT '',
-  `DisablePoweredBy` INT NOT NULL DEFAULT 0,
-  `EnableRSS` INT NOT NULL DEFAULT 0,
+  `CacheSoftware` INT NULL,
+  `CacheUsername` VARCHAR(255) NULL,
+  `ChatTitle` VARCHAR(255) NULL,
+  `Debuging` INT NULL,
+  `DefaultCultureCode` VARCHAR(255) NULL,
+  `DisablePoweredBy` INT NULL,
+  `EnableRSS` INT NULL,
   `FileExpMessage` TEXT NULL,
   `GUID` VARCHAR(64) NOT NULL DEFAULT '',
-  `HeartbeatEnable` TINYINT NOT NULL DEFAULT 0,
-  `HelpURL` VARCHAR(255) NOT NULL DEFAULT '',
-  `InterruptUserWithChat` INT NOT NULL DEFAULT 0,
+  `HeartbeatEnable` TINYINT NULL,
+  `HelpURL` VARCHAR(255) NULL,
+  `InterruptUserWithChat` INT NULL,
   `Name` VARCHAR(255) NOT NULL DEFAULT '',
   `NewMessageText` TEXT NULL,
-  `PatchTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `ProxyUsername` VARCHAR(255) NOT NULL DEFAULT '',
-  `RebootMode` INT NOT NULL DEFAULT 0,
-  `RegEditMode` INT NOT NULL DEFAULT 0,
-  `ReportFreq` INT NOT NULL DEFAULT 0,
+  `PatchTime` DATETIME NULL,
+  `ProxyUsername` VARCHAR(255) NULL,
+  `RebootMode` INT NULL,
+  `RegEditMode` INT NULL,
+  `ReportFreq` INT NULL,
   `RestartLogoffMessage` TEXT NULL,
-  `RSSFeedAddress2` VARCHAR(255) NOT NULL DEFAULT '',
-  `RSSFeedAddress4` VARCHAR(255) NOT NULL DEFAULT '',
+  `RSSFeedAddress2` VARCHAR(255) NULL,
+  `RSSFeedAddress4` VARCHAR(255) NULL,
   `ScheduleID` INT NOT NULL DEFAULT 0,
   `ScreenShotMessage` TEXT NULL,
-  `ScreenShotMode` INT NOT NULL DEFAULT 0,
-  `ServerAddress` VARCHAR(255) NOT NULL DEFAULT '',
-  `ShowCustom` INT NOT NULL DEFAULT 0,
-  `ShowHelp` TINYINT NOT NULL DEFAULT 0,
-  `ShowTicket` INT NOT NULL DEFAULT 0,
-  `SoftwareTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `SSLPolicy` INT NOT NULL DEFAULT 0,
-  `SystemMessageTitle` VARCHAR(255) NOT NULL DEFAULT '',
-  `TempDir` VARCHAR(255) NOT NULL DEFAULT '',
-  `TicketSubjectName` VARCHAR(255) NOT NULL DEFAULT '',
+  `ScreenShotMode` INT NULL,
+  `ServerAddress` VARCHAR(255) NULL,
+  `ShowCustom` INT NULL,
+  `ShowHelp` TINYINT NULL,
+  `ShowTicket` INT NULL,
+  `SoftwareTime` DATETIME NULL,
+  `SSLPolicy` INT NULL,
+  `SystemMessageTitle` VARCHAR(255) NULL,
+  `TempDir` VARCHAR(255) NULL,
+  `TicketSubjectName` VARCHAR(255) NULL,
   `TrayIcon` LONGBLOB NULL,
   `TrayText` TEXT NULL,
-  `UpdateTime` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `VerifyLookupEmail` VARCHAR(255) NOT NULL DEFAULT '',
+  `UpdateTime` DATETIME NULL,
+  `VerifyLookupEmail` INT NULL,
+  `BackupPass` VARCHAR(255) NULL,
+  `BackupServer` VARCHAR(255) NULL,
+  `CacheDir` VARCHAR(255) NULL,
+  `CachePassword` VARCHAR(255) NULL,
+  `CachePatch` INT NULL,
+  `CacheUpdate` INT NULL,
+  `CustomURL` VARCHAR(255) NULL,
+  `EventLogMode` INT NULL,
+  `FileExMode` INT NULL,
+  `HeartbeatFrequency` INT NULL,
+  `Menus` TEXT NULL,
+  `NASDrive` VARCHAR(255) NULL,
+  `NewRSSFeedText` TEXT NULL,
+  `NewTechChatMessage` TEXT NULL,
+  `NoExit` INT NULL,
+  `ProxyPassword` VARCHAR(255) NULL,
+  `ProxyServer` VARCHAR(255) NULL,
+  `RegExpMessage` TEXT NULL,
+  `RSSFeedAddress1` VARCHAR(255) NULL,
+  `RSSFeedAddress3` VARCHAR(255) NULL,
+  `ServiceTicketTitle` VARCHAR(255) NULL,
+  `ShowTicketStatus` INT NULL,
+  `ShowTray` INT NULL,
+  `ShutdownMessage` TEXT NULL,
+  `SupportURL` VARCHAR(255) NULL,
+  `TechConnectedTitle` VARCHAR(255) NULL,
+  `TicketFromName` VARCHAR(255) NULL,
+  `VNCConnectMessage` TEXT NULL,
+  `VNCMode` INT NULL,
+  `WindowsUpdateMode` INT NULL,
   PRIMARY KEY (`TemplateID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
@@ -3708,7 +3755,7 @@ CREATE TABLE IF NOT EXISTS `ticketdatatypes` (
 
 -- ticketpriority: 001_MireVia/src/frmUserDash.vb (R, 10 SQL refs in 9 files, EF TicketPriority)
 CREATE TABLE IF NOT EXISTS `ticketpriority` (
-  `Priority` INT NOT NULL AUTO_INCREMENT,
+  `Priority` INT NOT NULL DEFAULT 0,
   `name` VARCHAR(255) NOT NULL DEFAULT '',
   PRIMARY KEY (`Priority`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
@@ -3734,7 +3781,7 @@ CREATE TABLE IF NOT EXISTS `tickets` (
   `ProjectID` INT NOT NULL DEFAULT 0,
   `RequestorEmail` VARCHAR(255) NOT NULL DEFAULT '',
   `StartedDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
-  `Status` INT NOT NULL DEFAULT 0,
+  `Status` INT NOT NULL DEFAULT 1,
   `Subject` VARCHAR(255) NOT NULL DEFAULT '',
   `time` INT NOT NULL DEFAULT 0,
   `UpdateDate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
@@ -3752,7 +3799,7 @@ CREATE TABLE IF NOT EXISTS `ticketstatus` (
 -- timecategory: 001_MireVia/src/frmTimeSheet.vb (R, 14 SQL refs in 9 files, EF TimeCategory)
 CREATE TABLE IF NOT EXISTS `timecategory` (
   `ID` INT NOT NULL AUTO_INCREMENT,
-  `Extra1` VARCHAR(255) NOT NULL DEFAULT '',
+  `Extra1` VARCHAR(255) NULL,
   `Extra2` INT NOT NULL DEFAULT 0,
   `Name` VARCHAR(255) NOT NULL DEFAULT '',
   PRIMARY KEY (`ID`)

@@ -97,7 +97,7 @@ Public Class frmProbeSNMPTrapDialog
             For Each field As KeyValuePair(Of String, TextBox) In m_Fields
                 names.Add(field.Key)
                 Dim value As String = field.Value.Text
-                If field.Key = "OID" OrElse field.Key = "Comparor" OrElse field.Key = "EvaluationOrder" Then value = CInt(Val(value)).ToString()
+                If field.Key = "Comparor" OrElse field.Key = "GenericCompare" OrElse field.Key = "SpecificCompare" OrElse field.Key = "EvaluationOrder" Then value = CInt(Val(value)).ToString()
                 query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@" & field.Key, value))
             Next
             query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@AlertActionID", GetIDFromCombo(cbxAlertTemplate).ToString()))
