@@ -5,11 +5,12 @@
 -- ---------------------------------------------------------------------------------------------
 
 -- The one config row StartMe and clsCache read (objConfig.Main: versions, ElnoLin, redirector,
--- mail). ClientVersion 0 asks for no client update. License stays empty: the licence check
--- keeps telling so.
+-- mail). ClientVersion is the console version the server wants, "MMMmmm" (modMain.vb makes
+-- "MMM.mmm.0.0" of it): 001000 is 1.0, the console's own, so no client update is asked for.
+-- License stays empty: the licence check keeps telling so.
 INSERT INTO `config` (`MajorVersion`, `MinorVersion`, `ClientVersion`, `LinuxClientVersion`, `MacClientVersion`,
                       `License`, `ElnoLin`, `LocalElnoLin`, `SiteName`, `RedirHostName`, `RedirPort`, `RedirPasscode`)
-VALUES (1, 0, 0, '', '', '', '', '', 'EvvaLin', '', 0, 0);
+VALUES (1, 0, '001000', '', '', '', '', '', 'EvvaLin', '', 0, 0);
 
 -- The first user, made as frmGetStarted.3.vb makes one: the class list in ClientID, the primary
 -- client list in Permissions, and the password AES_ENCRYPT(password, UserID), which
@@ -41,3 +42,22 @@ INSERT INTO `controlcenterconfig` (`AgentFail`, `AgentOK`, `AgentWarning`, `Aler
 VALUES (-65536, -16744448, -23296, -256, -23296, -65536, -7667712,
         -65536, -8355712, -65536, -16744448, -16744448,
         -16744448, -16776961, '-8355712', '-65536', '-7667712', '-16776961', 1);
+
+-- The ticket priorities: a ticket's Priority is the index in this list (frmNTicket.2.vb,
+-- frmTicketWizard.vb: 10, Normal, is the default; above 15 counts as high), named as the ticket
+-- windows' designers list them.
+INSERT INTO `ticketpriority` (`Priority`, `name`) VALUES (0, 'Lowest'), (1, '1'), (2, '2'), (3, 'Very Low'), (4, 'Low'),
+  (5, '5'), (6, '6'), (7, '7'), (8, '8'), (9, 'Below Normal'), (10, 'Normal'), (11, 'Above Normal'), (12, 'Important'),
+  (13, 'Very Important'), (14, 'High'), (15, 'Very High'), (16, 'Urgent'), (17, 'Critical'), (18, 'Super Critical'), (19, 'Emergency');
+
+-- The ticket statuses as the ticket windows treat them (frmNTicket.2.vb, frmNTicket.4/5.vb):
+-- 1 a new ticket, 2 taken, 3 stalled, 4 closed, 5 resolved, 6 combined into another ticket.
+INSERT INTO `ticketstatus` (`TicketStatusID`, `TicketStatus`) VALUES (1, 'New'), (2, 'Open'), (3, 'Stalled'), (4, 'Closed'),
+  (5, 'Resolved'), (6, 'Combined');
+
+-- The time category of a time entry (clsPluginHost.CreateTicketDataItem takes 1 when none is given).
+INSERT INTO `timecategory` (`ID`, `Name`) VALUES (1, 'Standard');
+
+-- A location's router model (frmLocation.5.vb selects the first one for a new location); Port is
+-- how its page is opened (ConfigureRouterCommand.vb: http or https).
+INSERT INTO `routers` (`RouterID`, `MFG`, `Model`, `Version`, `Port`, `UserID`, `Pass`) VALUES (1, 'Generic', 'Router', '', 'http', '', '');
