@@ -138,11 +138,19 @@ DROP PROCEDURE IF EXISTS `sp_UpdateUserSec`//
 -- client's PermID), with each of its computers, the permission being the BIT_OR over the classes
 -- (clsCache.vb reads client permissions the same way). The user's classes are the comma list in
 -- users.ClientID (frmUsers.3.vb saves GetUserGroups() there and lists UserClasses from it).
+-- The user's rows of clients that none of the classes grant stay, with the computers of those
+-- clients: the no-client row that lets the first user sign in (modMain.StartMe stops a user
+-- without usersec rows) and the row frmClients.6.vb gives the maker of a new client.
 CREATE PROCEDURE `sp_UpdateUserSec`(IN p_userId INT)
 BEGIN
   DECLARE classes VARCHAR(255);
   SELECT REPLACE(TRIM(BOTH ',' FROM `ClientID`), ' ', '') INTO classes FROM `users` WHERE `UserID` = p_userId LIMIT 1;
-  DELETE FROM `usersec` WHERE `UserID` = p_userId;
+  DELETE FROM `usersec` WHERE `UserID` = p_userId AND (`ComputerID` > 0 OR `ClientID` IN
+    (SELECT cl.`ClientID` FROM `clients` cl JOIN `permissions` p ON p.`PermID` = cl.`Permissions` WHERE FIND_IN_SET(p.`ClassID`, classes)));
+  INSERT INTO `usersec` (`UserID`, `ClientID`, `ComputerID`, `Permission`)
+    SELECT p_userId, co.`ClientID`, co.`ComputerID`, us.`Permission`
+      FROM `usersec` us JOIN `computers` co ON co.`ClientID` = us.`ClientID`
+     WHERE us.`UserID` = p_userId AND us.`ComputerID` = 0 AND us.`ClientID` > 0;
   IF classes IS NOT NULL AND classes <> '' THEN
     INSERT INTO `usersec` (`UserID`, `ClientID`, `ComputerID`, `Permission`)
       SELECT p_userId, cl.`ClientID`, IFNULL(co.`ComputerID`, 0), p.`perm`
@@ -396,5 +404,136 @@ BEGIN
    ORDER BY nd.`Name`, nd.`DeviceID`
    LIMIT skipRows, takeRows;
 END//
+
+
+-- The dates of cachecontrol (clsCache.ReloadCache reloads a part of the cache when its date in the
+-- database is newer than the one it loaded): the database moves a table's date when its rows
+-- change, as the product's server does, so that what a console saves reaches every console's
+-- cache. Computers count for the permissions (clsCache rebuilds them) when they come, go or move.
+CREATE TRIGGER `customcommands_ai_cache` AFTER INSERT ON `customcommands` FOR EACH ROW UPDATE `cachecontrol` SET `CCommands` = NOW(6)//
+CREATE TRIGGER `customcommands_au_cache` AFTER UPDATE ON `customcommands` FOR EACH ROW UPDATE `cachecontrol` SET `CCommands` = NOW(6)//
+CREATE TRIGGER `customcommands_ad_cache` AFTER DELETE ON `customcommands` FOR EACH ROW UPDATE `cachecontrol` SET `CCommands` = NOW(6)//
+CREATE TRIGGER `remotecommands_ai_cache` AFTER INSERT ON `remotecommands` FOR EACH ROW UPDATE `cachecontrol` SET `RemoteCommands` = NOW(6)//
+CREATE TRIGGER `remotecommands_au_cache` AFTER UPDATE ON `remotecommands` FOR EACH ROW UPDATE `cachecontrol` SET `RemoteCommands` = NOW(6)//
+CREATE TRIGGER `remotecommands_ad_cache` AFTER DELETE ON `remotecommands` FOR EACH ROW UPDATE `cachecontrol` SET `RemoteCommands` = NOW(6)//
+CREATE TRIGGER `auditactions_ai_cache` AFTER INSERT ON `auditactions` FOR EACH ROW UPDATE `cachecontrol` SET `AuditActions` = NOW(6)//
+CREATE TRIGGER `auditactions_au_cache` AFTER UPDATE ON `auditactions` FOR EACH ROW UPDATE `cachecontrol` SET `AuditActions` = NOW(6)//
+CREATE TRIGGER `auditactions_ad_cache` AFTER DELETE ON `auditactions` FOR EACH ROW UPDATE `cachecontrol` SET `AuditActions` = NOW(6)//
+CREATE TRIGGER `permissions_ai_cache` AFTER INSERT ON `permissions` FOR EACH ROW UPDATE `cachecontrol` SET `Permissions` = NOW(6)//
+CREATE TRIGGER `permissions_au_cache` AFTER UPDATE ON `permissions` FOR EACH ROW UPDATE `cachecontrol` SET `Permissions` = NOW(6)//
+CREATE TRIGGER `permissions_ad_cache` AFTER DELETE ON `permissions` FOR EACH ROW UPDATE `cachecontrol` SET `Permissions` = NOW(6)//
+CREATE TRIGGER `usersec_ai_cache` AFTER INSERT ON `usersec` FOR EACH ROW UPDATE `cachecontrol` SET `Permissions` = NOW(6)//
+CREATE TRIGGER `usersec_au_cache` AFTER UPDATE ON `usersec` FOR EACH ROW UPDATE `cachecontrol` SET `Permissions` = NOW(6)//
+CREATE TRIGGER `usersec_ad_cache` AFTER DELETE ON `usersec` FOR EACH ROW UPDATE `cachecontrol` SET `Permissions` = NOW(6)//
+CREATE TRIGGER `userclasses_ai_cache` AFTER INSERT ON `userclasses` FOR EACH ROW UPDATE `cachecontrol` SET `Permissions` = NOW(6)//
+CREATE TRIGGER `userclasses_au_cache` AFTER UPDATE ON `userclasses` FOR EACH ROW UPDATE `cachecontrol` SET `Permissions` = NOW(6)//
+CREATE TRIGGER `userclasses_ad_cache` AFTER DELETE ON `userclasses` FOR EACH ROW UPDATE `cachecontrol` SET `Permissions` = NOW(6)//
+CREATE TRIGGER `userfolders_ai_cache` AFTER INSERT ON `userfolders` FOR EACH ROW UPDATE `cachecontrol` SET `Userfolders` = NOW(6)//
+CREATE TRIGGER `userfolders_au_cache` AFTER UPDATE ON `userfolders` FOR EACH ROW UPDATE `cachecontrol` SET `Userfolders` = NOW(6)//
+CREATE TRIGGER `userfolders_ad_cache` AFTER DELETE ON `userfolders` FOR EACH ROW UPDATE `cachecontrol` SET `Userfolders` = NOW(6)//
+CREATE TRIGGER `dataviews_ai_cache` AFTER INSERT ON `dataviews` FOR EACH ROW UPDATE `cachecontrol` SET `Dataviews` = NOW(6)//
+CREATE TRIGGER `dataviews_au_cache` AFTER UPDATE ON `dataviews` FOR EACH ROW UPDATE `cachecontrol` SET `Dataviews` = NOW(6)//
+CREATE TRIGGER `dataviews_ad_cache` AFTER DELETE ON `dataviews` FOR EACH ROW UPDATE `cachecontrol` SET `Dataviews` = NOW(6)//
+CREATE TRIGGER `dataviewfolders_ai_cache` AFTER INSERT ON `dataviewfolders` FOR EACH ROW UPDATE `cachecontrol` SET `DataViewFolders` = NOW(6)//
+CREATE TRIGGER `dataviewfolders_au_cache` AFTER UPDATE ON `dataviewfolders` FOR EACH ROW UPDATE `cachecontrol` SET `DataViewFolders` = NOW(6)//
+CREATE TRIGGER `dataviewfolders_ad_cache` AFTER DELETE ON `dataviewfolders` FOR EACH ROW UPDATE `cachecontrol` SET `DataViewFolders` = NOW(6)//
+CREATE TRIGGER `reports_ai_cache` AFTER INSERT ON `reports` FOR EACH ROW UPDATE `cachecontrol` SET `Reports` = NOW(6)//
+CREATE TRIGGER `reports_au_cache` AFTER UPDATE ON `reports` FOR EACH ROW UPDATE `cachecontrol` SET `Reports` = NOW(6)//
+CREATE TRIGGER `reports_ad_cache` AFTER DELETE ON `reports` FOR EACH ROW UPDATE `cachecontrol` SET `Reports` = NOW(6)//
+CREATE TRIGGER `reportfolders_ai_cache` AFTER INSERT ON `reportfolders` FOR EACH ROW UPDATE `cachecontrol` SET `ReportFolders` = NOW(6)//
+CREATE TRIGGER `reportfolders_au_cache` AFTER UPDATE ON `reportfolders` FOR EACH ROW UPDATE `cachecontrol` SET `ReportFolders` = NOW(6)//
+CREATE TRIGGER `reportfolders_ad_cache` AFTER DELETE ON `reportfolders` FOR EACH ROW UPDATE `cachecontrol` SET `ReportFolders` = NOW(6)//
+CREATE TRIGGER `custommenus_ai_cache` AFTER INSERT ON `custommenus` FOR EACH ROW UPDATE `cachecontrol` SET `CMenus` = NOW(6)//
+CREATE TRIGGER `custommenus_au_cache` AFTER UPDATE ON `custommenus` FOR EACH ROW UPDATE `cachecontrol` SET `CMenus` = NOW(6)//
+CREATE TRIGGER `custommenus_ad_cache` AFTER DELETE ON `custommenus` FOR EACH ROW UPDATE `cachecontrol` SET `CMenus` = NOW(6)//
+CREATE TRIGGER `sensorchecks_ai_cache` AFTER INSERT ON `sensorchecks` FOR EACH ROW UPDATE `cachecontrol` SET `SensorChecks` = NOW(6)//
+CREATE TRIGGER `sensorchecks_au_cache` AFTER UPDATE ON `sensorchecks` FOR EACH ROW UPDATE `cachecontrol` SET `SensorChecks` = NOW(6)//
+CREATE TRIGGER `sensorchecks_ad_cache` AFTER DELETE ON `sensorchecks` FOR EACH ROW UPDATE `cachecontrol` SET `SensorChecks` = NOW(6)//
+CREATE TRIGGER `links_ai_cache` AFTER INSERT ON `links` FOR EACH ROW UPDATE `cachecontrol` SET `Links` = NOW(6)//
+CREATE TRIGGER `links_au_cache` AFTER UPDATE ON `links` FOR EACH ROW UPDATE `cachecontrol` SET `Links` = NOW(6)//
+CREATE TRIGGER `links_ad_cache` AFTER DELETE ON `links` FOR EACH ROW UPDATE `cachecontrol` SET `Links` = NOW(6)//
+CREATE TRIGGER `schedules_ai_cache` AFTER INSERT ON `schedules` FOR EACH ROW UPDATE `cachecontrol` SET `Schedules` = NOW(6)//
+CREATE TRIGGER `schedules_au_cache` AFTER UPDATE ON `schedules` FOR EACH ROW UPDATE `cachecontrol` SET `Schedules` = NOW(6)//
+CREATE TRIGGER `schedules_ad_cache` AFTER DELETE ON `schedules` FOR EACH ROW UPDATE `cachecontrol` SET `Schedules` = NOW(6)//
+CREATE TRIGGER `alerttemplate_ai_cache` AFTER INSERT ON `alerttemplate` FOR EACH ROW UPDATE `cachecontrol` SET `Schedules` = NOW(6)//
+CREATE TRIGGER `alerttemplate_au_cache` AFTER UPDATE ON `alerttemplate` FOR EACH ROW UPDATE `cachecontrol` SET `Schedules` = NOW(6)//
+CREATE TRIGGER `alerttemplate_ad_cache` AFTER DELETE ON `alerttemplate` FOR EACH ROW UPDATE `cachecontrol` SET `Schedules` = NOW(6)//
+CREATE TRIGGER `maintenancewindow_ai_cache` AFTER INSERT ON `maintenancewindow` FOR EACH ROW UPDATE `cachecontrol` SET `Schedules` = NOW(6)//
+CREATE TRIGGER `maintenancewindow_au_cache` AFTER UPDATE ON `maintenancewindow` FOR EACH ROW UPDATE `cachecontrol` SET `Schedules` = NOW(6)//
+CREATE TRIGGER `maintenancewindow_ad_cache` AFTER DELETE ON `maintenancewindow` FOR EACH ROW UPDATE `cachecontrol` SET `Schedules` = NOW(6)//
+CREATE TRIGGER `templates_ai_cache` AFTER INSERT ON `templates` FOR EACH ROW UPDATE `cachecontrol` SET `Templates` = NOW(6)//
+CREATE TRIGGER `templates_au_cache` AFTER UPDATE ON `templates` FOR EACH ROW UPDATE `cachecontrol` SET `Templates` = NOW(6)//
+CREATE TRIGGER `templates_ad_cache` AFTER DELETE ON `templates` FOR EACH ROW UPDATE `cachecontrol` SET `Templates` = NOW(6)//
+CREATE TRIGGER `extrafield_ai_cache` AFTER INSERT ON `extrafield` FOR EACH ROW UPDATE `cachecontrol` SET `Properties` = NOW(6)//
+CREATE TRIGGER `extrafield_au_cache` AFTER UPDATE ON `extrafield` FOR EACH ROW UPDATE `cachecontrol` SET `Properties` = NOW(6)//
+CREATE TRIGGER `extrafield_ad_cache` AFTER DELETE ON `extrafield` FOR EACH ROW UPDATE `cachecontrol` SET `Properties` = NOW(6)//
+CREATE TRIGGER `users_ai_cache` AFTER INSERT ON `users` FOR EACH ROW UPDATE `cachecontrol` SET `Users` = NOW(6)//
+CREATE TRIGGER `users_au_cache` AFTER UPDATE ON `users` FOR EACH ROW UPDATE `cachecontrol` SET `Users` = NOW(6)//
+CREATE TRIGGER `users_ad_cache` AFTER DELETE ON `users` FOR EACH ROW UPDATE `cachecontrol` SET `Users` = NOW(6)//
+CREATE TRIGGER `config_ai_cache` AFTER INSERT ON `config` FOR EACH ROW UPDATE `cachecontrol` SET `Config` = NOW(6)//
+CREATE TRIGGER `config_au_cache` AFTER UPDATE ON `config` FOR EACH ROW UPDATE `cachecontrol` SET `Config` = NOW(6)//
+CREATE TRIGGER `config_ad_cache` AFTER DELETE ON `config` FOR EACH ROW UPDATE `cachecontrol` SET `Config` = NOW(6)//
+CREATE TRIGGER `configoutlook_ai_cache` AFTER INSERT ON `configoutlook` FOR EACH ROW UPDATE `cachecontrol` SET `ConfigOutlook` = NOW(6)//
+CREATE TRIGGER `configoutlook_au_cache` AFTER UPDATE ON `configoutlook` FOR EACH ROW UPDATE `cachecontrol` SET `ConfigOutlook` = NOW(6)//
+CREATE TRIGGER `configoutlook_ad_cache` AFTER DELETE ON `configoutlook` FOR EACH ROW UPDATE `cachecontrol` SET `ConfigOutlook` = NOW(6)//
+CREATE TRIGGER `controlcenterconfig_ai_cache` AFTER INSERT ON `controlcenterconfig` FOR EACH ROW UPDATE `cachecontrol` SET `ControlCenterConfig` = NOW(6)//
+CREATE TRIGGER `controlcenterconfig_au_cache` AFTER UPDATE ON `controlcenterconfig` FOR EACH ROW UPDATE `cachecontrol` SET `ControlCenterConfig` = NOW(6)//
+CREATE TRIGGER `controlcenterconfig_ad_cache` AFTER DELETE ON `controlcenterconfig` FOR EACH ROW UPDATE `cachecontrol` SET `ControlCenterConfig` = NOW(6)//
+CREATE TRIGGER `ticketpriority_ai_cache` AFTER INSERT ON `ticketpriority` FOR EACH ROW UPDATE `cachecontrol` SET `TicketData` = NOW(6)//
+CREATE TRIGGER `ticketpriority_au_cache` AFTER UPDATE ON `ticketpriority` FOR EACH ROW UPDATE `cachecontrol` SET `TicketData` = NOW(6)//
+CREATE TRIGGER `ticketpriority_ad_cache` AFTER DELETE ON `ticketpriority` FOR EACH ROW UPDATE `cachecontrol` SET `TicketData` = NOW(6)//
+CREATE TRIGGER `ticketdatatypes_ai_cache` AFTER INSERT ON `ticketdatatypes` FOR EACH ROW UPDATE `cachecontrol` SET `TicketData` = NOW(6)//
+CREATE TRIGGER `ticketdatatypes_au_cache` AFTER UPDATE ON `ticketdatatypes` FOR EACH ROW UPDATE `cachecontrol` SET `TicketData` = NOW(6)//
+CREATE TRIGGER `ticketdatatypes_ad_cache` AFTER DELETE ON `ticketdatatypes` FOR EACH ROW UPDATE `cachecontrol` SET `TicketData` = NOW(6)//
+CREATE TRIGGER `infocategory_ai_cache` AFTER INSERT ON `infocategory` FOR EACH ROW UPDATE `cachecontrol` SET `TicketCategory` = NOW(6)//
+CREATE TRIGGER `infocategory_au_cache` AFTER UPDATE ON `infocategory` FOR EACH ROW UPDATE `cachecontrol` SET `TicketCategory` = NOW(6)//
+CREATE TRIGGER `infocategory_ad_cache` AFTER DELETE ON `infocategory` FOR EACH ROW UPDATE `cachecontrol` SET `TicketCategory` = NOW(6)//
+CREATE TRIGGER `timecategory_ai_cache` AFTER INSERT ON `timecategory` FOR EACH ROW UPDATE `cachecontrol` SET `TimeCategory` = NOW(6)//
+CREATE TRIGGER `timecategory_au_cache` AFTER UPDATE ON `timecategory` FOR EACH ROW UPDATE `cachecontrol` SET `TimeCategory` = NOW(6)//
+CREATE TRIGGER `timecategory_ad_cache` AFTER DELETE ON `timecategory` FOR EACH ROW UPDATE `cachecontrol` SET `TimeCategory` = NOW(6)//
+CREATE TRIGGER `functions_ai_cache` AFTER INSERT ON `functions` FOR EACH ROW UPDATE `cachecontrol` SET `Functions` = NOW(6)//
+CREATE TRIGGER `functions_au_cache` AFTER UPDATE ON `functions` FOR EACH ROW UPDATE `cachecontrol` SET `Functions` = NOW(6)//
+CREATE TRIGGER `functions_ad_cache` AFTER DELETE ON `functions` FOR EACH ROW UPDATE `cachecontrol` SET `Functions` = NOW(6)//
+CREATE TRIGGER `redirectors_ai_cache` AFTER INSERT ON `redirectors` FOR EACH ROW UPDATE `cachecontrol` SET `Redirectors` = NOW(6)//
+CREATE TRIGGER `redirectors_au_cache` AFTER UPDATE ON `redirectors` FOR EACH ROW UPDATE `cachecontrol` SET `Redirectors` = NOW(6)//
+CREATE TRIGGER `redirectors_ad_cache` AFTER DELETE ON `redirectors` FOR EACH ROW UPDATE `cachecontrol` SET `Redirectors` = NOW(6)//
+CREATE TRIGGER `availableapps_ai_cache` AFTER INSERT ON `availableapps` FOR EACH ROW UPDATE `cachecontrol` SET `Apps` = NOW(6)//
+CREATE TRIGGER `availableapps_au_cache` AFTER UPDATE ON `availableapps` FOR EACH ROW UPDATE `cachecontrol` SET `Apps` = NOW(6)//
+CREATE TRIGGER `availableapps_ad_cache` AFTER DELETE ON `availableapps` FOR EACH ROW UPDATE `cachecontrol` SET `Apps` = NOW(6)//
+CREATE TRIGGER `virusscanners_ai_cache` AFTER INSERT ON `virusscanners` FOR EACH ROW UPDATE `cachecontrol` SET `VirusScanners` = NOW(6)//
+CREATE TRIGGER `virusscanners_au_cache` AFTER UPDATE ON `virusscanners` FOR EACH ROW UPDATE `cachecontrol` SET `VirusScanners` = NOW(6)//
+CREATE TRIGGER `virusscanners_ad_cache` AFTER DELETE ON `virusscanners` FOR EACH ROW UPDATE `cachecontrol` SET `VirusScanners` = NOW(6)//
+CREATE TRIGGER `contacts_ai_cache` AFTER INSERT ON `contacts` FOR EACH ROW UPDATE `cachecontrol` SET `Contacts` = NOW(6)//
+CREATE TRIGGER `contacts_au_cache` AFTER UPDATE ON `contacts` FOR EACH ROW UPDATE `cachecontrol` SET `Contacts` = NOW(6)//
+CREATE TRIGGER `contacts_ad_cache` AFTER DELETE ON `contacts` FOR EACH ROW UPDATE `cachecontrol` SET `Contacts` = NOW(6)//
+CREATE TRIGGER `scriptfolders_ai_cache` AFTER INSERT ON `scriptfolders` FOR EACH ROW UPDATE `cachecontrol` SET `Scriptfolders` = NOW(6)//
+CREATE TRIGGER `scriptfolders_au_cache` AFTER UPDATE ON `scriptfolders` FOR EACH ROW UPDATE `cachecontrol` SET `Scriptfolders` = NOW(6)//
+CREATE TRIGGER `scriptfolders_ad_cache` AFTER DELETE ON `scriptfolders` FOR EACH ROW UPDATE `cachecontrol` SET `Scriptfolders` = NOW(6)//
+CREATE TRIGGER `lt_scripts_ai_cache` AFTER INSERT ON `lt_scripts` FOR EACH ROW UPDATE `cachecontrol` SET `Scripts` = NOW(6)//
+CREATE TRIGGER `lt_scripts_au_cache` AFTER UPDATE ON `lt_scripts` FOR EACH ROW UPDATE `cachecontrol` SET `Scripts` = NOW(6)//
+CREATE TRIGGER `lt_scripts_ad_cache` AFTER DELETE ON `lt_scripts` FOR EACH ROW UPDATE `cachecontrol` SET `Scripts` = NOW(6)//
+CREATE TRIGGER `hudmain_ai_cache` AFTER INSERT ON `hudmain` FOR EACH ROW UPDATE `cachecontrol` SET `Huds` = NOW(6)//
+CREATE TRIGGER `hudmain_au_cache` AFTER UPDATE ON `hudmain` FOR EACH ROW UPDATE `cachecontrol` SET `Huds` = NOW(6)//
+CREATE TRIGGER `hudmain_ad_cache` AFTER DELETE ON `hudmain` FOR EACH ROW UPDATE `cachecontrol` SET `Huds` = NOW(6)//
+CREATE TRIGGER `clients_ai_cache` AFTER INSERT ON `clients` FOR EACH ROW UPDATE `cachecontrol` SET `Clients` = NOW(6)//
+CREATE TRIGGER `clients_au_cache` AFTER UPDATE ON `clients` FOR EACH ROW UPDATE `cachecontrol` SET `Clients` = NOW(6)//
+CREATE TRIGGER `clients_ad_cache` AFTER DELETE ON `clients` FOR EACH ROW UPDATE `cachecontrol` SET `Clients` = NOW(6)//
+CREATE TRIGGER `locations_ai_cache` AFTER INSERT ON `locations` FOR EACH ROW UPDATE `cachecontrol` SET `Locations` = NOW(6)//
+CREATE TRIGGER `locations_au_cache` AFTER UPDATE ON `locations` FOR EACH ROW UPDATE `cachecontrol` SET `Locations` = NOW(6)//
+CREATE TRIGGER `locations_ad_cache` AFTER DELETE ON `locations` FOR EACH ROW UPDATE `cachecontrol` SET `Locations` = NOW(6)//
+CREATE TRIGGER `mastergroups_ai_cache` AFTER INSERT ON `mastergroups` FOR EACH ROW UPDATE `cachecontrol` SET `Groups` = NOW(6)//
+CREATE TRIGGER `mastergroups_au_cache` AFTER UPDATE ON `mastergroups` FOR EACH ROW UPDATE `cachecontrol` SET `Groups` = NOW(6)//
+CREATE TRIGGER `mastergroups_ad_cache` AFTER DELETE ON `mastergroups` FOR EACH ROW UPDATE `cachecontrol` SET `Groups` = NOW(6)//
+CREATE TRIGGER `computers_ai_cache` AFTER INSERT ON `computers` FOR EACH ROW UPDATE `cachecontrol` SET `Computers` = NOW(6)//
+CREATE TRIGGER `computers_ad_cache` AFTER DELETE ON `computers` FOR EACH ROW UPDATE `cachecontrol` SET `Computers` = NOW(6)//
+CREATE TRIGGER `computers_au_cache` AFTER UPDATE ON `computers` FOR EACH ROW
+  IF NEW.`ClientID` <> OLD.`ClientID` OR NEW.`LocationID` <> OLD.`LocationID` THEN UPDATE `cachecontrol` SET `Computers` = NOW(6); END IF//
+
+-- frmClients.6.vb and frmLocation.7.vb compare Last_Date with the date they loaded before a save,
+-- and show Last_User up to its "@" (USER() gives user@host): the database keeps both.
+CREATE TRIGGER `clients_bi_last` BEFORE INSERT ON `clients` FOR EACH ROW SET NEW.`Last_Date` = NOW(), NEW.`Last_User` = USER()//
+CREATE TRIGGER `clients_bu_last` BEFORE UPDATE ON `clients` FOR EACH ROW SET NEW.`Last_Date` = NOW(), NEW.`Last_User` = USER()//
+CREATE TRIGGER `locations_bi_last` BEFORE INSERT ON `locations` FOR EACH ROW SET NEW.`Last_Date` = NOW(), NEW.`Last_User` = USER()//
+CREATE TRIGGER `locations_bu_last` BEFORE UPDATE ON `locations` FOR EACH ROW SET NEW.`Last_Date` = NOW(), NEW.`Last_User` = USER()//
 
 DELIMITER ;

@@ -101,6 +101,8 @@ Partial Public Class frmMain
     Private Sub menuTools_ReloadSystemCache_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolsMenu_ReloadSystemCache.Click
         Try
             setStatus("Reloading System Cache")
+            ' As FullReloadSystemCacheCommand does: without the loaded dates every part reloads.
+            objCache.CurrentCacheDates = Nothing
             objCache.ReloadCache(objDB)
             refreshNodes(True, True)
             setStatus()
