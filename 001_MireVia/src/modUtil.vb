@@ -144,13 +144,14 @@ Partial Module modUtil
     End Function
 
     ''' <summary>
-    ''' Measures the difference between the server's clock and this one (gTZOffset, seconds).
+    ''' Measures the difference between the server's time zone and this one (gTZOffset, seconds):
+    ''' the server's offset from UTC less the local one, so that the same clock gives 0.
     ''' </summary>
     Public Sub CalcTimeOffset(objdb As db)
-        Dim serverNow As String = objdb.GetValue("SELECT DATE_FORMAT(NOW(),'%Y-%m-%d %H:%i:%s')", "", False)
-        Dim d As Date
-        If Date.TryParse(serverNow, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then
-            gTZOffset = CInt(Math.Round((d - Date.Now).TotalSeconds))
+        Dim serverOffset As String = objdb.GetValue("SELECT TIMESTAMPDIFF(SECOND, UTC_TIMESTAMP(), NOW())", "", False)
+        Dim seconds As Integer
+        If Integer.TryParse(serverOffset, seconds) Then
+            gTZOffset = seconds - CInt(TimeZone.CurrentTimeZone.GetUtcOffset(Date.Now).TotalSeconds)
         End If
     End Sub
 #End Region
