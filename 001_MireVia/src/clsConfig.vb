@@ -250,6 +250,8 @@ Public Class clsConfig
                 Main(k) = ht(k)
             Next
         End If
+        ' A database that has lt_scripts keeps each script packed there (clsCache reads the tree from it).
+        g_UsingPackedScripts = objdb.GetValue("SHOW TABLES LIKE 'lt_scripts'", "") <> ""
 
         Dim props As Hashtable = objdb.GetRowsTable("SELECT LOWER(NAME),VALUE FROM Properties UNION Select Convert(Concat('ltuser_',LOWER(Name)) using utf8),VALUE From UserProperties")
         If props IsNot Nothing Then

@@ -78,7 +78,8 @@ Partial Public Class db
 
     ''' <summary>
     ''' Writes an expansion package of a row (the EvvaLin_Expansion XML that getExpansion reads back)
-    ''' to fileName: a custom command (customcommands) or a tool (availableapps) with the rows it
+    ''' to fileName: a custom command (customcommands), a tool (availableapps) or a packed script
+    ''' (lt_scripts, with the scripts it calls) with the rows it
     ''' relies on (its tool and extra data field) and the tool's program file, appFile (the file of
     ''' the tool in the share's Transfer\Apps folder, which the package carries). includeExtra False
     ''' leaves the program file out.
@@ -91,11 +92,13 @@ Partial Public Class db
                     type = _ExpansionType.CustomCommand
                 Case "availableapps"
                     type = _ExpansionType.Tool
+                Case "lt_scripts"
+                    type = _ExpansionType.PackedScript
                 Case Else
                     type = findExpansionType(table)
             End Select
             Dim expansion As _Expansion = newExpansion(fileName, type)
-            Dim nameQuery As New ParameterizedQuery With {.Query = "SELECT `Name` FROM `" & table & "` WHERE `" & idField & "` = @id"}
+            Dim nameQuery As New ParameterizedQuery With {.Query = "SELECT `" & If(type = _ExpansionType.PackedScript, "ScriptName", "Name") & "` FROM `" & table & "` WHERE `" & idField & "` = @id"}
             nameQuery.Parameters.Add(New QueryParameter("@id", id))
             expansion.Name = ParameterizedScalar(nameQuery, id)
             buildExpansion(expansion, id)
