@@ -65,6 +65,8 @@ Partial Public Class frmSchedule
                 m_ScheduleID = CInt(Val(objdb.ParameterizedScalar(query, "0")))
                 g_Audit.AuditAction("Schedule " & txtName.Text & " Added", 2, m_ScheduleID, objdb)
                 btnSave.Text = "Save"
+                ' Kept under the saved schedule's key, so that the next Add Schedule opens a new window.
+                g_OpenWindows.RekeyForm(Me, "frmSchedule\Schedule - " & m_ScheduleID)
             End If
             ' The schedules of the plugins go next to the schedule (RemotePluginSchedule).
             For Each psc As PluginScheduleControl In PluginPanel.Controls.OfType(Of PluginScheduleControl)()
