@@ -1,8 +1,7 @@
-Imports DetectedRole = MireVia.RoleDefinitionControlViewModel.DetectedRole
-
 ''' <summary>
 ''' Picks a role definition to apply to a computer by hand. On OK, Tag holds the chosen role as a
-''' DetectedRole (frmRoleDetectionOverrides writes it to the override table).
+''' RoleDefinitionControlViewModel.DetectedRole, the role the override table's repository takes
+''' (frmRoleDetectionOverrides writes it there).
 ''' </summary>
 Public Class frmAddRoleOverride
     Inherits System.Windows.Forms.Form
@@ -44,7 +43,7 @@ Public Class frmAddRoleOverride
             Dim ds As DataSet = objdbfrm.ParameterizedQuery(query)
             If ds IsNot Nothing AndAlso ds.Tables.Count > 0 Then
                 For Each dr As DataRow In ds.Tables(0).Rows
-                    lstRoles.Items.Add(New DetectedRole With {.RoleDefinitionId = CInt(dr("RoleDefinitionId")), .RoleName = dr("RoleName").ToString(), .Type = 1})
+                    lstRoles.Items.Add(New RoleDefinitionControlViewModel.DetectedRole With {.RoleDefinitionId = CInt(dr("RoleDefinitionId")), .RoleName = dr("RoleName").ToString(), .Type = 1})
                 Next
             End If
         Catch ex As Exception
