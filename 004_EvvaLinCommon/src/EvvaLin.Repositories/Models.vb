@@ -227,7 +227,11 @@ Namespace EvvaLin.Models
         Public Property IsMaintenanceScript As Boolean?
         Public Property IsPublicSharable As Boolean?
         Public Property IsOffline As Boolean?
-        ''' <summary>The user classes that may edit the script (empty: everyone).</summary>
+        ''' <summary>
+        ''' The user classes that may run the script (lt_scripts.Permission, a list such as "1,5,";
+        ''' empty: everyone).
+        ''' </summary>
+        <Newtonsoft.Json.JsonConverter(GetType(IntegerListConverter))>
         Public Property Permission As New List(Of Integer)
         Public Property Name As String
         ''' <summary>
