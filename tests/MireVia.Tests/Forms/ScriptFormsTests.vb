@@ -1,0 +1,134 @@
+Imports System.Windows.Forms
+Imports MireVia
+Imports Xunit
+
+''' <summary>
+''' Scripts, schedules, templates and role overrides as the user makes them: a script saved in the
+''' editor is the one the tree renames, two Add Schedule and two Add Template windows save two
+''' rows that reopen, and a role picked in Add Role Override is applied to the computer.
+''' </summary>
+<Collection("Forms")>
+Public Class ScriptFormsTests
+    Private Const ComputerID As Integer = 990424
+
+    Public Sub New()
+        SignInForForms()
+        Run("DELETE FROM lt_scripts WHERE ScriptName LIKE 'ftest script%'")
+        Run("DELETE FROM schedules WHERE Name LIKE 'ftest schedule%'")
+        Run("DELETE FROM templates WHERE Name LIKE 'ftest template%'")
+        Run("DELETE FROM computerroledefinitions WHERE ComputerID=@p0", ComputerID)
+        Run("DELETE FROM roledefinitions WHERE RoleName='ftest override role'")
+    End Sub
+
+    ''' <summary>The first item of a tree menu such as Schedules > Add Schedule.</summary>
+    Private Shared Function AddMenuItem(parent As String, item As String) As MenuItem
+        Return New MenuItem(parent, {New MenuItem(item)}).MenuItems(0)
+    End Function
+
+    <Fact>
+    Public Sub ScriptEditor_SavedScriptIsTheOneTheTreeRenames()
+        Using frm As New frmScripts(0, 0), closer As New DialogCloser()
+            ShowWindow(frm)
+            frm.txtName.Text = "ftest script"
+            frm.btnSave.PerformClick()
+            Assert.Equal(0, closer.Closed)
+        End Using
+        Dim id As Integer = CInt(Run("SELECT ScriptID FROM lt_scripts WHERE ScriptName='ftest script'"))
+        Assert.True(RenameScript(id, "ftest script renamed"))
+        Using frm As New frmScripts(id, 0), closer As New DialogCloser()
+            ShowWindow(frm)
+            Assert.Equal("ftest script renamed", frm.txtName.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AddSchedule_TwiceSavesTwoSchedulesThatReopen()
+        ' The add-ons' schedules (none: their loader, clsPlugin, needs WPF, which Mono lacks).
+        Dim noAddOns = DirectCast(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(clsPlugin)), clsPlugin)
+        noAddOns.SchedulePlugin = New Hashtable
+        modMain.objPlugin = noAddOns
+        Using closer As New DialogCloser()
+            For Each name In {"ftest schedule 1", "ftest schedule 2"}
+                modMain.objFrmMain.OpenWindow_Schedule(AddMenuItem("Schedules", "Add Schedule"), EventArgs.Empty, 0)
+                Dim frm = DirectCast(modMain.g_OpenWindows.List("New Schedule\New Schedule"), frmSchedule)
+                frm.txtName.Text = name
+                frm.btnSave.PerformClick()
+            Next
+            Dim ids = Run("SELECT GROUP_CONCAT(ScheduleID ORDER BY Name) FROM schedules WHERE Name LIKE 'ftest schedule%'").ToString().Split(","c)
+            Assert.Equal(2, ids.Length)
+            For Each frm In modMain.g_OpenWindows.List.Values.OfType(Of frmSchedule)().ToList()
+                frm.Close()
+            Next
+            modMain.objFrmMain.OpenWindow_Schedule(Nothing, EventArgs.Empty, CInt(ids(1)))
+            Dim reopened = DirectCast(modMain.g_OpenWindows.List("frmSchedule\Schedule - " & ids(1)), frmSchedule)
+            Assert.Equal("ftest schedule 2", reopened.txtName.Text)
+            reopened.Close()
+            Assert.Equal(0, closer.Closed)
+        End Using
+        modMain.objPlugin = Nothing
+    End Sub
+
+    <Fact>
+    Public Sub AddTemplate_TwiceSavesTwoTemplatesThatReopenWithTheirSettings()
+        ' Mono's data binding refuses the language pack combo's SelectedValue in Load; the rest of the
+        ' window is unaffected.
+        Dim loadErrors As New List(Of Exception)
+        Dim onError As Threading.ThreadExceptionEventHandler = Sub(s, e) loadErrors.Add(e.Exception)
+        AddHandler Application.ThreadException, onError
+        Try
+            Using closer As New DialogCloser()
+                For Each name In {"ftest template 1", "ftest template 2"}
+                    modMain.objFrmMain.OpenWindow_Templates(AddMenuItem("Templates", "Add Template"), EventArgs.Empty)
+                    Application.DoEvents()
+                    Dim frm = DirectCast(modMain.g_OpenWindows.List("New Template\New Template"), frmTemplate)
+                    frm.txtName.Text = name
+                    frm.chkBackupPass.Checked = True
+                    frm.txtBackupPass.Text = "pw " & name
+                    frm.chkU.Checked = True
+                    frm.cbxUDay.SelectedIndex = 3
+                    frm.btnSave.PerformClick()
+                Next
+                Dim id As Integer = CInt(Run("SELECT TemplateID FROM templates WHERE Name='ftest template 2'"))
+                Assert.Equal(2L, Convert.ToInt64(Run("SELECT COUNT(*) FROM templates WHERE Name LIKE 'ftest template%'")))
+                Assert.Equal(id, DirectCast(modMain.g_OpenWindows.List("Templates\Template - " & id), frmTemplate).m_TemplateID)
+                Using frm As New frmTemplate(id, 0)
+                    ShowWindow(frm)
+                    frm.LoadData()
+                    Assert.Equal("ftest template 2", frm.txtName.Text)
+                    Assert.Equal("pw ftest template 2", frm.txtBackupPass.Text)
+                    Assert.True(frm.chkBackupPass.Checked)
+                    Assert.Equal(3, frm.cbxUDay.SelectedIndex)
+                    Assert.False(frm.chkTrayText.Checked)
+                End Using
+                Assert.Equal(0, closer.Closed)
+            End Using
+        Finally
+            RemoveHandler Application.ThreadException, onError
+            For Each frm In modMain.g_OpenWindows.List.Values.OfType(Of frmTemplate)().ToList()
+                frm.Close()
+            Next
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AddRoleOverride_AppliesThePickedRoleToTheComputer()
+        Run("INSERT INTO roledefinitions (RoleName) VALUES ('ftest override role')")
+        Using frm As New frmRoleDetectionOverrides(ComputerID), closer As New DialogCloser()
+            ShowWindow(frm)
+            Dim picker As New Timer With {.Interval = 100}
+            AddHandler picker.Tick, Sub()
+                                        Dim dlg = Application.OpenForms.OfType(Of frmAddRoleOverride)().FirstOrDefault()
+                                        If dlg Is Nothing OrElse dlg.lstRoles.Items.Count = 0 Then Return
+                                        picker.Stop()
+                                        dlg.lstRoles.SelectedIndex = dlg.lstRoles.FindStringExact("ftest override role")
+                                        dlg.btnOK.PerformClick()
+                                    End Sub
+            picker.Start()
+            RaiseClick(frm.AddButton)
+            picker.Dispose()
+            Assert.Equal("ftest override role", frm.OverrideGridView.GetRow(0).ToString())
+        End Using
+        Assert.Equal(1L, Convert.ToInt64(Run("SELECT COUNT(*) FROM computerroledefinitions c JOIN roledefinitions r USING (RoleDefinitionId) WHERE c.ComputerID=@p0 AND c.Type=1 AND r.RoleName='ftest override role'", ComputerID)))
+        Run("DELETE FROM computerroledefinitions WHERE ComputerID=@p0", ComputerID)
+    End Sub
+End Class
