@@ -46,6 +46,13 @@ Public Class clsTunnel
     Public mFinished As Boolean
     Public mReason As String = ""
 
+    ' What the tunnel manager follows (ITunnelManager's handlers): the local end started, the
+    ' tunnel ended (once), a redirector began or ended on it.
+    Public Event TunnelStarted(sender As clsTunnel)
+    Public Event TunnelFinished(sender As clsTunnel, errorCode As Integer, errorText As String)
+    Public Event RedirectorStarted(sender As clsTunnel, redirector As RemoteConnections.Redirectors.Classes.Redirector)
+    Public Event RedirectorStopped(sender As clsTunnel, redirector As RemoteConnections.Redirectors.Classes.Redirector)
+
     ''' <summary>False: without the P2P engine the tunnel never connects.</summary>
     Public ReadOnly Property Connected As Boolean
         Get
@@ -91,6 +98,7 @@ Public Class clsTunnel
     Public Sub Start()
         TimeStarted = Date.Now
         LastTunnelActivity = Date.Now
+        RaiseEvent TunnelStarted(Me)
     End Sub
 
     ''' <summary>
@@ -116,20 +124,26 @@ Public Class clsTunnel
     End Sub
 
     Public Sub AddRedirector(redirector As Object)
-        Dim key As String = If(TryCast(redirector, RemoteConnections.Redirectors.Classes.Redirector)?.mName, redirector.ToString())
+        Dim redir As RemoteConnections.Redirectors.Classes.Redirector = TryCast(redirector, RemoteConnections.Redirectors.Classes.Redirector)
+        Dim key As String = If(redir?.mName, redirector.ToString())
         Redirectors(key) = redirector
         LastTunnelActivity = Date.Now
+        If redir IsNot Nothing Then RaiseEvent RedirectorStarted(Me, redir)
     End Sub
 
     Public Sub RemoveRedirector(name As String)
+        Dim redir As RemoteConnections.Redirectors.Classes.Redirector = TryCast(Redirectors(name), RemoteConnections.Redirectors.Classes.Redirector)
         Redirectors.Remove(name)
         LastTunnelActivity = Date.Now
+        If redir IsNot Nothing Then RaiseEvent RedirectorStopped(Me, redir)
     End Sub
 
     Public Sub [Stop]()
+        If mFinished Then Return
         mFinished = True
         If mReason = "" Then mReason = "Stopped"
         Redirectors.Clear()
+        RaiseEvent TunnelFinished(Me, 0, "Stopped")
     End Sub
 
     Public Sub Close(state As Object)

@@ -433,7 +433,7 @@ Partial Public Class frmMain
                 End Select
                 If ClientID + LocationID + ComputerID > 0 Then nKey = Child.Text & " (" & CInt(Child.Tag) & ") Monitors"
             End If
-            ShowWindow(nKey, Function() New frmAgentsList(ComputerID, LocationID, ClientID), WindowSetting("Monitors"), ComputerID)
+            ShowWindow(nKey, Function() New frmAgentsList(ClientID, LocationID, ComputerID), WindowSetting("Monitors"), ComputerID)
         Catch ex As Exception
             LogEvent("Error at 'frmMain -> OpenWindow_ViewAgents'.  Message: " & ex.Message)
         End Try

@@ -281,7 +281,7 @@ Partial Public Class frmOutput
     ' Startup entries of the computer with the name of their definition.
     Friend Sub fillStartup()
         Try
-            Dim rows As DataTable = ComputerRows("SELECT autostartup.*, autostartupdefs.Name AS DefName FROM autostartup LEFT JOIN autostartupdefs ON autostartupdefs.AUTODEFID=autostartup.AutoStartID WHERE autostartup.ComputerID=@cid")
+            Dim rows As DataTable = ComputerRows("SELECT autostartup.*, autostartupdefs.Name AS DefName FROM autostartup LEFT JOIN autostartupdefs ON autostartupdefs.AUTODEFID=autostartup.AutoDefID WHERE autostartup.ComputerID=@cid")
             Dim state As ListViewState = PrepareListView(lstStartup)
             startupHash.Clear()
             For Each dr As DataRow In rows.Rows

@@ -14,9 +14,31 @@ Public Partial Module modTunnels
         Dim password As String = Guid.NewGuid().ToString("N").Substring(0, 16)
         Dim relay As String = CStr(objConfig.Prop("TunnelRelay", ""))
         modCommands.sendCommand(computerId, 127, TunnelID & "|" & mediator & "|" & port & "|" & password & "|" & relay)
-        FireTunnel(TunnelID.ToString(), computerId.ToString(), mediator, port, password, name, computerId, redir AndAlso Not keepOpen, If(reason, ""), relay)
+        If CBool(objConfig.Prop("NewTunnels", "False")) Then
+            StartNewTunnel(name, computerId, redir AndAlso Not keepOpen, If(reason, ""))
+        Else
+            FireTunnel(TunnelID.ToString(), computerId.ToString(), mediator, port, password, name, computerId, redir AndAlso Not keepOpen, If(reason, ""), relay)
+        End If
         Return name
     End Function
+
+    ''' <summary>
+    ''' The local end of a new (peer-to-peer) tunnel: a clsTunnel under the tunnel's name, whose
+    ''' start, end and redirectors the tunnel manager follows; the tunnel panel is told it opens.
+    ''' </summary>
+    Private Sub StartNewTunnel(name As String, computerId As Integer, closeWithRedirector As Boolean, reason As String)
+        Dim tunnel As New clsTunnel With {.Name = name, .ComputerID = computerId, .ComputerName = getComputerName(computerId), .KeepRunning = Not closeWithRedirector, .mReason = reason}
+        Dim manager As RemoteConnections.Tunnels.Interfaces.ITunnelManager = objConfig.TunnelManager
+        If manager IsNot Nothing Then
+            AddHandler tunnel.TunnelStarted, AddressOf manager.TunnelStartedHandler
+            AddHandler tunnel.TunnelFinished, AddressOf manager.TunnelFinishedHandler
+            AddHandler tunnel.RedirectorStarted, AddressOf manager.RedirectorStartedHandler
+            AddHandler tunnel.RedirectorStopped, AddressOf manager.RedirectorStoppedHandler
+        End If
+        Tunnels(name) = tunnel
+        MessagingService.MessagingService.Instance.Publish(New MessagingService.InternalCommands.Tunnel.OpeningTunnelMessage(computerId, tunnel.ComputerName))
+        tunnel.Start()
+    End Sub
 
     ''' <summary>
     ''' Opens a "probe://computer|address" link: the HTTP Connect redirector (-2) runs through the

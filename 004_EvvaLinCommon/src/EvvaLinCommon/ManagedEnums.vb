@@ -207,8 +207,9 @@ Namespace EvvaLinCommon.ManagedEnums
         OpeningTunnel = 36
         PrintWorkOrder = 37
         PurgeDevicesAndDisableCollection = 38
-        RedirectorStarted = 39
-        RedirectorStopped = 40
+        ' The tunnel manager's names for the ids its tunnel messages carry (CloseTunnelMessage.vb).
+        RedirectorStarted = StartRedirector
+        RedirectorStopped = StopRedirector
         ReorderWorkspaceTiles = 41
         ReplyDialog = 42
         ResetExtraFieldData = 43
@@ -218,9 +219,10 @@ Namespace EvvaLinCommon.ManagedEnums
         StartRedirector = 47
         StopRedirector = 48
         ToggleTimer = 49
-        TunnelClosed = 50
-        TunnelOpened = 51
-        TunnelOpening = 52
+        ' As RedirectorStarted: the ids of the tunnel messages under the tunnel manager's names.
+        TunnelClosed = CloseTunnel
+        TunnelOpened = OpenedTunnel
+        TunnelOpening = OpeningTunnel
         UpdateComputerRemoteBackup = 53
         UpdateExtraFieldData = 54
         UpdateInformation = 55

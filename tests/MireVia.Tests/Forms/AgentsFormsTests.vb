@@ -7,8 +7,15 @@ Imports Xunit
 ''' </summary>
 <Collection("Forms")>
 Public Class AgentsFormsTests
+    Implements IDisposable
+
     Public Sub New()
         SignInForForms()
+        modMain.objPlugin = LoaderWithoutAddOns()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        modMain.objPlugin = Nothing
     End Sub
 
     <Fact>

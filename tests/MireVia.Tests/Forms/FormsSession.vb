@@ -41,6 +41,18 @@ Friend Module FormsSession
     End Sub
 
     ''' <summary>
+    ''' An add-on loader without add-ons (empty lists), for the windows that list the add-ons:
+    ''' clsPlugin's own start needs WPF, which Mono lacks.
+    ''' </summary>
+    Friend Function LoaderWithoutAddOns() As clsPlugin
+        Dim loader = DirectCast(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(clsPlugin)), clsPlugin)
+        For Each f In GetType(clsPlugin).GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic)
+            If f.FieldType Is GetType(ArrayList) OrElse f.FieldType Is GetType(Hashtable) Then f.SetValue(loader, Activator.CreateInstance(f.FieldType))
+        Next
+        Return loader
+    End Function
+
+    ''' <summary>
     ''' Closes every message box the code under test opens (they are modal) and keeps their count.
     ''' </summary>
     Friend Class DialogCloser

@@ -595,13 +595,18 @@ Namespace ComputerScreen.ViewModels
 
         ''' <summary>
         ''' Rereads the account the agent service runs under (the services inventory of the
-        ''' computer) and shows it.
+        ''' computer) and asks the agent to change it (ChangeServiceLogin): "1" runs the service
+        ''' under the local account when it runs as LocalSystem, "0" runs it as LocalSystem again.
+        ''' The inventory shows the new account once the agent sends it.
         ''' </summary>
         Private Async Sub ToggleRunAgentAsLocalAccountAction(ByVal param As Object)
             Try
+                If Not g_Permissions.ComputerAccess(ComputerPermissions.Client_Modify, _computerId) Then Return
                 Dim account = Await AsyncHelpers.GetValueAsync(Of Object)("SELECT LOWER(`UserName`) FROM `services` WHERE `ComputerID` = {0} AND `Name` = 'ltservice';", GeneralComputerInfo.ComputerId)
                 GeneralComputerInfo.AgentRunningAsSystemAccount = account IsNot Nothing AndAlso Not IsDBNull(account) AndAlso CStr(account) = "localsystem"
-                DialogService.ShowDialog(String.Format("The agent service runs as {0}.", If(account Is Nothing OrElse IsDBNull(account), "an unknown account", CStr(account))), String.Empty)
+                If sendCommand(GeneralComputerInfo.ComputerId, CInt(modEnums.RemoteCommandIDs.ChangeServiceLogin), If(GeneralComputerInfo.AgentRunningAsSystemAccount, "1", "0")) Then
+                    DialogService.ShowDialog(String.Format("The agent service runs as {0}; the agent was asked to run it as {1}.", If(account Is Nothing OrElse IsDBNull(account), "an unknown account", CStr(account)), If(GeneralComputerInfo.AgentRunningAsSystemAccount, "the local account", "LocalSystem")), String.Empty)
+                End If
             Catch ex As Exception
                 Log("ToggleRunAgentAsLocalAccountAction: {0}", ex.Message)
             End Try
