@@ -409,7 +409,8 @@ END//
 -- The dates of cachecontrol (clsCache.ReloadCache reloads a part of the cache when its date in the
 -- database is newer than the one it loaded): the database moves a table's date when its rows
 -- change, as the product's server does, so that what a console saves reaches every console's
--- cache. Computers count for the permissions (clsCache rebuilds them) when they come, go or move.
+-- cache. Computers and locations count for the permissions too (clsCache rebuilds them, and
+-- with them the locations a user may reach) when they come, go or move.
 CREATE TRIGGER `customcommands_ai_cache` AFTER INSERT ON `customcommands` FOR EACH ROW UPDATE `cachecontrol` SET `CCommands` = NOW(6)//
 CREATE TRIGGER `customcommands_au_cache` AFTER UPDATE ON `customcommands` FOR EACH ROW UPDATE `cachecontrol` SET `CCommands` = NOW(6)//
 CREATE TRIGGER `customcommands_ad_cache` AFTER DELETE ON `customcommands` FOR EACH ROW UPDATE `cachecontrol` SET `CCommands` = NOW(6)//
@@ -518,9 +519,9 @@ CREATE TRIGGER `hudmain_ad_cache` AFTER DELETE ON `hudmain` FOR EACH ROW UPDATE 
 CREATE TRIGGER `clients_ai_cache` AFTER INSERT ON `clients` FOR EACH ROW UPDATE `cachecontrol` SET `Clients` = NOW(6)//
 CREATE TRIGGER `clients_au_cache` AFTER UPDATE ON `clients` FOR EACH ROW UPDATE `cachecontrol` SET `Clients` = NOW(6)//
 CREATE TRIGGER `clients_ad_cache` AFTER DELETE ON `clients` FOR EACH ROW UPDATE `cachecontrol` SET `Clients` = NOW(6)//
-CREATE TRIGGER `locations_ai_cache` AFTER INSERT ON `locations` FOR EACH ROW UPDATE `cachecontrol` SET `Locations` = NOW(6)//
-CREATE TRIGGER `locations_au_cache` AFTER UPDATE ON `locations` FOR EACH ROW UPDATE `cachecontrol` SET `Locations` = NOW(6)//
-CREATE TRIGGER `locations_ad_cache` AFTER DELETE ON `locations` FOR EACH ROW UPDATE `cachecontrol` SET `Locations` = NOW(6)//
+CREATE TRIGGER `locations_ai_cache` AFTER INSERT ON `locations` FOR EACH ROW UPDATE `cachecontrol` SET `Locations` = NOW(6), `Permissions` = NOW(6)//
+CREATE TRIGGER `locations_au_cache` AFTER UPDATE ON `locations` FOR EACH ROW UPDATE `cachecontrol` SET `Locations` = NOW(6), `Permissions` = NOW(6)//
+CREATE TRIGGER `locations_ad_cache` AFTER DELETE ON `locations` FOR EACH ROW UPDATE `cachecontrol` SET `Locations` = NOW(6), `Permissions` = NOW(6)//
 CREATE TRIGGER `mastergroups_ai_cache` AFTER INSERT ON `mastergroups` FOR EACH ROW UPDATE `cachecontrol` SET `Groups` = NOW(6)//
 CREATE TRIGGER `mastergroups_au_cache` AFTER UPDATE ON `mastergroups` FOR EACH ROW UPDATE `cachecontrol` SET `Groups` = NOW(6)//
 CREATE TRIGGER `mastergroups_ad_cache` AFTER DELETE ON `mastergroups` FOR EACH ROW UPDATE `cachecontrol` SET `Groups` = NOW(6)//
