@@ -61,3 +61,31 @@ INSERT INTO `timecategory` (`ID`, `Name`) VALUES (1, 'Standard');
 -- A location's router model (frmLocation.5.vb selects the first one for a new location); Port is
 -- how its page is opened (ConfigureRouterCommand.vb: http or https).
 INSERT INTO `routers` (`RouterID`, `MFG`, `Model`, `Version`, `Port`, `UserID`, `Pass`) VALUES (1, 'Generic', 'Router', '', 'http', '', '');
+
+-- The script steps the script editor offers (clsCache.BuildFunctionLists; frmScripts.2.vb builds a
+-- row per parameter from ParamNames, "caption~choice~..." giving a list; Description is the title
+-- then one help text per parameter; FunctionType 1 is a condition, 2 a step; FunctionFlag says for
+-- which scripts: 1 every script, 2 computer, 4 network device, 8 mobile, 16 contact scripts). The ids and the
+-- parameters are the ones frmScripts.3.vb describes a step by; the comparisons are modEnums.Comparors.
+INSERT INTO `functions` (`FunctionID`, `Name`, `Parameters`, `FunctionType`, `ParamNames`, `Description`, `FunctionFlag`) VALUES
+  (12, 'Process Terminate', 1, 2, 'Process', 'Ends a process|Name of the process', 2),
+  (13, 'File Delete', 1, 2, 'File', 'Deletes a file|Full path of the file', 2),
+  (15, 'Execute Shell Command', 3, 2, 'Program|Arguments|Mode~Wait until finished~Return immediately', 'Runs a program|Full path of the program|Its arguments|Waiting stores the result in %executeresult%', 2),
+  (16, 'Shell', 1, 2, 'Command', 'Runs a command in the shell|The command, its output goes to %shellresult%', 2),
+  (21, 'Script Sleep', 1, 2, 'Seconds', 'Waits|Seconds to wait', 1),
+  (22, 'Reboot', 0, 2, '', 'Restarts the computer', 2),
+  (24, 'Email Send', 2, 2, 'To|Subject', 'Sends an e-mail|Address to send to|Subject', 1),
+  (27, 'Variable Set', 2, 2, 'Variable|Value', 'Sets a variable|Name of the variable|Its value', 1),
+  (29, 'Log Message', 1, 2, 'Message', 'Writes to the script log|The text', 1),
+  (34, 'File Copy', 2, 2, 'Source|Destination', 'Copies a file|File to copy|Where to', 2),
+  (35, 'Service Start', 1, 2, 'Service', 'Starts a service|Name of the service', 2),
+  (36, 'Service Stop', 1, 2, 'Service', 'Stops a service|Name of the service', 2),
+  (67, 'SQL Execute', 1, 2, 'SQL', 'Runs SQL on the database|The statement', 1),
+  (70, 'If Statement', 4, 1, 'Value|Comparison~Equals~Not Equals~Greater Than~Less Than~Contains~Anything~In Set~Between~Not Contains~Regex Like~Not Regex Like|Value|Jump to', 'Compares two values|First value|How to compare|Second value|Line or label to jump to, empty to exit', 1),
+  (87, 'Ping', 1, 2, 'Host', 'Pings a host|Name or address, the result goes to %pingresult%', 2),
+  (90, 'Registry Set Value', 2, 2, 'Key|Value', 'Writes to the registry|Key and value name|Data to write', 2),
+  (110, 'If Process Exists', 2, 1, 'Process|Jump to', 'Checks for a running process|Name of the process (! for not)|Line or label to jump to, empty to exit', 2),
+  (113, 'If Service Running', 2, 1, 'Service|Jump to', 'Checks a service|Name of the service (! for not)|Line or label to jump to, empty to exit', 2),
+  (115, 'If User Logged In', 2, 1, 'User|Jump to', 'Checks for a logged-in user|User name (! for not)|Line or label to jump to, empty to exit', 2),
+  (129, 'Script Goto', 1, 2, 'Jump to', 'Jumps in the script|Line or label, 0 to exit', 1),
+  (139, 'Script Note', 1, 2, 'Note', 'A note in the script|The text', 1);
