@@ -19,6 +19,7 @@ Partial Public Class frmAgents
         m_ComputerID = ComputerID
         m_AgentID = AgentID
         _RemoteDeviceType = type
+        If type = RemoteDeviceType.NetDeivceMonitor Then _NetDeviceID = Math.Abs(ComputerID)
     End Sub
 
     Private Sub frmAgents_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -76,14 +77,14 @@ Partial Public Class frmAgents
         cbxClients.Items.AddRange(objCache.ClientList.ToArray)
         If _RemoteDeviceType = RemoteDeviceType.NetDeivceMonitor Then
             Dim devices As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "SELECT d.DeviceID, d.Name FROM networkdevices d JOIN networkdevices t ON t.LocationID=d.LocationID WHERE t.DeviceID=@id ORDER BY d.Name"}
-            devices.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", Math.Abs(m_ComputerID).ToString()))
+            devices.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", _NetDeviceID.ToString()))
             Dim ds As DataSet = objDB.ParameterizedQuery(devices)
             If ds IsNot Nothing Then
                 For Each row As DataRow In ds.Tables(0).Rows
                     NetworkDeviceCombo.Items.Add(New SimpleDataHolder(CInt(row("DeviceID")), row("Name").ToString()))
                 Next
             End If
-            SimpleComboBoxEnsureIdSelected(NetworkDeviceCombo, Math.Abs(m_ComputerID))
+            SimpleComboBoxEnsureIdSelected(NetworkDeviceCombo, _NetDeviceID)
         ElseIf m_ComputerID > 0 Then
             cbxClients.SelectedIndex = FindInCombo(cbxClients, getClientID(m_ComputerID, objDB), -1)
             cbxLocations.SelectedIndex = FindInCombo(cbxLocations, getLocationID(m_ComputerID, objDB), -1)

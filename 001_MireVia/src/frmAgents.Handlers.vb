@@ -97,7 +97,12 @@ Partial Public Class frmAgents
             {"AlertStyle", Math.Max(cbxAlertStyle.SelectedIndex, 0).ToString()}, {"interval", interval.ToString()},
             {"ReportCategory", GetIDFromCombo(cbxReportCategory).ToString()}, {"TicketCategory", GetIDFromCombo(ComboBoxTicketCategory).ToString()}}
         If _RemoteDeviceType = RemoteDeviceType.NetDeivceMonitor Then
-            values("DeviceId") = Math.Abs(m_ComputerID).ToString()
+            ' A device's monitor runs on the device's probe computer (the computer's monitor lists
+            ' and LoadData read it there).
+            values("DeviceId") = _NetDeviceID.ToString()
+            Dim probe As New ParameterizedQuery With {.Query = "SELECT ComputerID FROM networkdevices WHERE DeviceID=@id"}
+            probe.Parameters.Add(New QueryParameter("@id", _NetDeviceID.ToString()))
+            values("ComputerID") = CInt(Val(objDB.ParameterizedScalar(probe, "0"))).ToString()
         Else
             values("ComputerID") = If(cbxComputers.Items.Count > 0 AndAlso GetIDFromCombo(cbxComputers) > 0, GetIDFromCombo(cbxComputers), m_ComputerID).ToString()
             If cbxClients.Items.Count > 0 Then values("ClientID") = GetIDFromCombo(cbxClients).ToString()

@@ -4,9 +4,10 @@ Imports Xunit
 
 ''' <summary>
 ''' Computers, monitors and the probe: the computer window's startup list names each entry's
-''' definition, a remote monitor is added in its window and opened and saved again, an internal
-''' monitor is added from "Start Fresh", a saved SNMP trap is listed in the probe's traps, a
-''' device as the probe finds it opens and saves, and a new tunnel starts its local end.
+''' definition, a remote monitor (of a computer, and of a device, on the device's probe) is added
+''' in its window and opened and saved again, an internal monitor is added from "Start Fresh", a
+''' saved SNMP trap is listed in the probe's traps, a device as the probe finds it opens and saves,
+''' and a new tunnel starts its local end.
 ''' </summary>
 <Collection("Forms")>
 Public Class MonitorsProbeFormsTests
@@ -70,6 +71,25 @@ Public Class MonitorsProbeFormsTests
             RaiseClick(frm.btnAddSaveClose)
         End Using
         Assert.Equal(600, CInt(Run("SELECT `interval` FROM agents WHERE AgentID=@p0", id)))
+    End Sub
+
+    <Fact>
+    Public Sub Monitor_OfADeviceRunsOnItsProbeAndOpensAgain()
+        Run("INSERT INTO networkdevices (DeviceID, Name, IPAddress, ComputerID) VALUES (@p0, 'ftest-switch', '10.9.0.2', @p0)", DeviceID)
+        Using frm As New frmAgents(-DeviceID, 0, frmAgents.RemoteDeviceType.NetDeivceMonitor), closer As New DialogCloser()
+            ShowWindow(frm)
+            frm.txtName.Text = "ftest switch ping"
+            frm.txtInterval.Text = "120"
+            RaiseClick(frm.btnAddSaveClose)
+        End Using
+        Dim id As Integer = CInt(Run("SELECT AgentID FROM agents WHERE Name='ftest switch ping' AND ComputerID=@p0 AND DeviceId=@p0 AND CheckAction=9", DeviceID))
+        Using frm As New frmAgents(-DeviceID, id, frmAgents.RemoteDeviceType.NetDeivceMonitor), closer As New DialogCloser()
+            ShowWindow(frm)
+            Assert.Equal("120", frm.txtInterval.Text)
+            frm.txtInterval.Text = "180"
+            RaiseClick(frm.btnAddSaveClose)
+        End Using
+        Assert.Equal(DeviceID, CInt(Run("SELECT DeviceId FROM agents WHERE AgentID=@p0 AND `interval`=180", id)))
     End Sub
 
     <Fact>
