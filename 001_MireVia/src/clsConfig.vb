@@ -107,7 +107,7 @@ Public Class clsConfig
 
     Public ReadOnly Property ConnectionString As String
         Get
-            Return String.Format("Data Source={0};Port={1};Database={2};User Id={3};Password={4};", ServerName, Port, Database, Username, Password)
+            Return String.Format("Data Source={0};Port={1};Database={2};User Id={3};Password={4};Convert Zero Datetime=True;", ServerName, Port, Database, Username, Password)
         End Get
     End Property
 
@@ -168,8 +168,8 @@ Public Class clsConfig
         Windows("VNCCompression") = 6
         Windows("VNCOptions") = ""
         Windows("TVNCOptions") = ""
-        Windows("EPanelSizes") = ""
-        Windows("EPanelHeaders") = ""
+        Windows("EPanelSizes") = False
+        Windows("EPanelHeaders") = False
         For Each name As String In {"Users", "Search", "Alerts", "Ticket", "Tickets", "RouterList", "Monitors", "Links", "Timesheet", "ScheduledScripts", "Quotes", "ProbeTemplates", "Parts", "HUD", "Computers", "TicketWizard", "Reports", "Locations", "History", "Contacts", "Agents", "AgentWizard"}
             Windows(name) = 0
         Next
