@@ -100,6 +100,7 @@ Partial Public Class frmGetStarted
             Dim answers = MailServerDialog(txtMailServer.Text.Trim(), CInt(If(Val(txtSMTPPort.Text) > 0, Val(txtSMTPPort.Text), 25)), {"EHLO " & Net.Dns.GetHostName(), "QUIT"})
             If answers(0) IsNot Nothing AndAlso answers(0).StartsWith("220") Then
                 MessageBox.Show("The mail server answered: " & answers(0), "SMTP Test", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                btnNext.Enabled = True
             Else
                 MessageBox.Show("The server did not answer as a mail server: " & answers(0), "SMTP Test", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
