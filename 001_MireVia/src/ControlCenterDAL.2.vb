@@ -263,7 +263,14 @@ Partial Public Class ControlCenterDAL
             computerName = Convert.ToString(row("Name"))
         End If
 
-        Return Nothing
+        Return New ControlCenter.ViewModels.Dataviews.ComputerModel(New Computer With {
+            .Id = Convert.ToString(row("AgentId")), .ComputerName = Convert.ToString(row("Name")), .FriendlyName = computerName,
+            .Client = New Client With {.Name = Convert.ToString(row("Client"))}, .Location = New Location With {.Name = Convert.ToString(row("Location"))},
+            .OS = Convert.ToString(row("OS")), .OperatingSystemName = Convert.ToString(row("OS")), .LocalAddress = Convert.ToString(row("IpAddress")),
+            .MAC = Convert.ToString(row("MacAddress")), .ServiceVersion = Convert.ToString(row("ServiceVersion")), .Version = Convert.ToString(row("Version")),
+            .VirusScanner = Convert.ToString(row("VirusScanner")), .Flags = If(row.IsNull("Flags"), 0, Convert.ToInt32(row("Flags"))),
+            .LastContact = If(row.IsNull("LastContact"), CType(Nothing, Date?), Convert.ToDateTime(row("LastContact"))),
+            .IsMaintenanceModeEnabled = Convert.ToInt32(row("InMaintenance")) <> 0})
     End Function
 
     ''' <summary>
@@ -303,7 +310,12 @@ Partial Public Class ControlCenterDAL
 #Region "Retired Assets APIs"
 
     Private Function ConvertRowToRetiredAssetModel(row As DataRow) As ControlCenter.ViewModels.Dataviews.RetiredAssetsModel
-        Return Nothing
+        Return New ControlCenter.ViewModels.Dataviews.RetiredAssetsModel(New RetiredAsset With {
+            .Id = Convert.ToString(row("AssetId")), .ComputerName = Convert.ToString(row("Name")), .Comment = Convert.ToString(row("Comment")),
+            .Client = New Client With {.Name = Convert.ToString(row("Client"))}, .Location = New Location With {.Name = Convert.ToString(row("Location"))},
+            .OperatingSystemName = Convert.ToString(row("OS")), .OperatingSystemVersion = Convert.ToString(row("Version")), .AssetTag = Convert.ToString(row("AssetTag")),
+            .AssetDate = If(row.IsNull("AssetDate"), CType(Nothing, Date?), Convert.ToDateTime(row("AssetDate"))),
+            .RetiredDate = If(row.IsNull("RetiredDate"), CType(Nothing, Date?), Convert.ToDateTime(row("RetiredDate")))})
     End Function
 
     ''' <summary>
@@ -403,7 +415,11 @@ Partial Public Class ControlCenterDAL
 #Region "Network Device APIs"
 
     Private Function ConvertRowToNetworkDeviceModel(row As DataRow) As ControlCenter.ViewModels.Dataviews.NetworkDeviceModel
-        Return Nothing
+        Return New ControlCenter.ViewModels.Dataviews.NetworkDeviceModel(New NetworkDevice With {
+            .Id = Convert.ToString(row("DeviceId")), .Name = Convert.ToString(row("Name")), .MACAddress = Convert.ToString(row("MAC")),
+            .LocalIPAddress = Convert.ToString(row("IPAddress")),
+            .Client = New Client With {.Id = Convert.ToString(row("ClientId")), .Name = Convert.ToString(row("Client"))},
+            .Location = New Location With {.Id = Convert.ToString(row("LocationId")), .Name = Convert.ToString(row("Location"))}})
     End Function
 
     Public Sub DeleteNetworkDevices(ids As IEnumerable(Of Integer)) Implements IControlCenterDAL.DeleteNetworkDevices

@@ -392,28 +392,39 @@ Public Class db
 #End Region
 
 #Region "Async"
+    ''' <summary>
+    ''' Runs work on the calling thread and hands back its finished task: a caller that waits on
+    ''' the task's Result on the UI thread then never waits for the UI thread (and the connection
+    ''' serves one statement at a time anyway).
+    ''' </summary>
+    Private Shared Function RunHere(Of T)(work As Func(Of T)) As Task(Of T)
+        Dim task As New Task(Of T)(work)
+        task.RunSynchronously()
+        Return task
+    End Function
+
     Public Function ExecuteDataTableAsync(sql As String, Optional logErrors As Boolean = True) As Task(Of DataSet)
-        Return Task.Run(Function() ExecuteDataTable(sql, logErrors))
+        Return RunHere(Function() ExecuteDataTable(sql, logErrors))
     End Function
 
     Public Function ExecuteDataTableWithNoTimeChangeAsync(sql As String, Optional logErrors As Boolean = True) As Task(Of DataSet)
-        Return Task.Run(Function() ExecuteDataTable(sql, logErrors))
+        Return RunHere(Function() ExecuteDataTable(sql, logErrors))
     End Function
 
     Public Function GetValueAsync(sql As String, Optional defaultValue As String = "", Optional logErrors As Boolean = True) As Task(Of String)
-        Return Task.Run(Function() GetValue(sql, defaultValue, logErrors))
+        Return RunHere(Function() GetValue(sql, defaultValue, logErrors))
     End Function
 
     Public Function ExecuteAsync(sql As String, Optional logErrors As Boolean = True) As Task(Of Integer)
-        Return Task.Run(Function() Execute(sql, logErrors))
+        Return RunHere(Function() Execute(sql, logErrors))
     End Function
 
     Public Function ExecuteAsync(query As IParameterizedQuery, Optional logErrors As Boolean = True) As Task(Of Boolean)
-        Return Task.Run(Function() ParameterizedNonQuery(query, logErrors))
+        Return RunHere(Function() ParameterizedNonQuery(query, logErrors))
     End Function
 
     Public Function ExecuteSQLLAsync(sql As String, Optional logErrors As Boolean = True) As Task(Of Integer)
-        Return Task.Run(Function() ExecuteSQLL(sql, logErrors))
+        Return RunHere(Function() ExecuteSQLL(sql, logErrors))
     End Function
 #End Region
 
