@@ -393,28 +393,57 @@ Friend Class clsPluginHost
         objdbtmr.Execute(strSQL)
         For Each objTicketChange As ITicket In modMain.objPlugin.TicketPlugin
         Next
-        Return False
+        Return True
     End Function
 
     Public Function SetLocation(Location As LocationInfo) As Boolean Implements IControlCenter6.SetLocation
+        Dim done As Boolean = UpdateGiven("locations", "LocationID", Location.LocationID, {"ClientID", Location.ClientID, "Name", Location.Name, "Address", Location.Address,
+            "Address2", Location.Address2, "City", Location.City, "State", Location.State, "Zip", Location.Zipcode, "Country", Location.Country, "Phone", Location.Phone,
+            "Fax", Location.Fax, "ContactID", Location.ContactID, "PasswordID", Location.PasswordID, "Comments", Location.Comments, "Router", Location.Router, "RouterPort", Location.RouterPort})
         Try
             For Each objClientChange As IClient In objPlugin.ClientPlugin
             Next
         Catch ex As Exception
         End Try
-        Return False
+        Return done
     End Function
 
     Public Function SetComputer(Computer As ComputerInfo) As Boolean Implements IControlCenter6.SetComputer
-        Return False
+        Return UpdateGiven("computers", "ComputerID", Computer.ComputerID, {"ClientID", Computer.ClientID, "LocationID", Computer.LocationID, "ContactID", Computer.ContactID,
+            "Name", Computer.Name, "AssetDate", Computer.AssetDate, "AssetTag", Computer.AssetTag, "Comment", Computer.Comment, "LastContact", Computer.LastContact, "MAC", Computer.MAC,
+            "OS", Computer.OS, "Domain", Computer.Domain, "Username", Computer.Username, "WinDir", Computer.Windir, "BiosFlash", Computer.BiosFlash,
+            "DistributedApps", Computer.Tools, "VirusScanner", Computer.VirusScanner, "Flags", Computer.Flags})
     End Function
 
     Public Function SetGroup(Group As GroupInfo) As Boolean Implements IControlCenter6.SetGroup
-        Return False
+        Return UpdateGiven("mastergroups", "GroupID", Group.ID, {"Master", Group.Master, "Name", Group.Name, "Notes", Group.Notes, "AutoJoinScript", Group.SearchID, "Template", Group.TemplateID})
     End Function
 
     Public Function SetDevice(ByVal Device As DeviceInfo) As Boolean Implements IControlCenter6.SetDevice
-        Return False
+        Return UpdateGiven("networkdevices", "DeviceID", Device.ID, {"Name", Device.Name, "IPAddress", Device.IP, "MAC", Device.MAC, "OS", Device.OS, "SNMPComm", Device.Community,
+            "DeviceType", Device.DeviceType, "SNMP", If(Device.SNMP.HasValue, CObj(If(Device.SNMP.Value, 1, 0)), Nothing), "AssetDate", Device.AssetDate})
+    End Function
+
+    ''' <summary>
+    ''' Updates the row keyed id of table with the columns a plug-in gave (pairs of column name and
+    ''' value); Nothing text, -9999 numbers and empty dates are not given and stay as they are, as
+    ''' SetClient reads them. False for a key below 1, nothing given or a failed update.
+    ''' </summary>
+    Private Function UpdateGiven(table As String, keyColumn As String, id As Integer, pairs As Object()) As Boolean
+        If id < 1 Then Return False
+        Dim q As New ParameterizedQuery
+        Dim columns As New List(Of String)
+        For i As Integer = 0 To pairs.Length - 1 Step 2
+            Dim value As Object = pairs(i + 1)
+            If value Is Nothing OrElse (TypeOf value Is Integer AndAlso CInt(value) = -9999) OrElse (TypeOf value Is Date AndAlso CDate(value) = Date.MinValue) Then Continue For
+            If TypeOf value Is Date Then value = CDate(value).ToString("yyyy-MM-dd HH:mm:ss")
+            columns.Add(String.Format("`{0}`=@p{1}", pairs(i), i))
+            q.Parameters.Add(New QueryParameter("@p" & i, value.ToString()))
+        Next
+        If columns.Count = 0 Then Return False
+        q.Query = String.Format("UPDATE `{0}` SET {1} WHERE `{2}`=@id;", table, String.Join(",", columns), keyColumn)
+        q.Parameters.Add(New QueryParameter("@id", id.ToString()))
+        Return objdbtmr.ParameterizedNonQuery(q)
     End Function
 
     Public Function GetID(Name As String, DataType As IDDataTypes, StrictMode As Boolean) As Integer Implements IControlCenter6.GetID

@@ -115,51 +115,51 @@ Namespace EvvaLin.Interfaces
 
     Public Class ClientInfo
         Public Property ClientID As Integer
-        Public Property Name As String = ""
-        Public Property FirstName As String = ""
-        Public Property LastName As String = ""
-        Public Property Company As String = ""
-        Public Property Address1 As String = ""
-        Public Property Address2 As String = ""
-        Public Property City As String = ""
-        Public Property State As String = ""
-        Public Property Zipcode As String = ""
-        Public Property Country As String = ""
-        Public Property Phone As String = ""
-        Public Property Fax As String = ""
-        Public Property Comment As String = ""
-        Public Property SupportMins As Integer
-        Public Property ExternalID As Integer
-        Public Property Flags As Integer
-        Public Property GUID As String = ""
-        Public Property Last_User As String = ""
+        Public Property Name As String
+        Public Property FirstName As String
+        Public Property LastName As String
+        Public Property Company As String
+        Public Property Address1 As String
+        Public Property Address2 As String
+        Public Property City As String
+        Public Property State As String
+        Public Property Zipcode As String
+        Public Property Country As String
+        Public Property Phone As String
+        Public Property Fax As String
+        Public Property Comment As String
+        Public Property SupportMins As Integer = -9999
+        Public Property ExternalID As Integer = -9999
+        Public Property Flags As Integer = -9999
+        Public Property GUID As String
+        Public Property Last_User As String
         Public Property Last_Date As Date
     End Class
 
     Public Class ContactInfo
         Public Property ContactID As Integer
-        Public Property ClientID As Integer
-        Public Property LocationID As Integer
-        Public Property ClientName As String = ""
-        Public Property FirstName As String = ""
-        Public Property LastName As String = ""
-        Public Property Address1 As String = ""
-        Public Property Address2 As String = ""
-        Public Property City As String = ""
-        Public Property State As String = ""
-        Public Property Zipcode As String = ""
-        Public Property Phone As String = ""
-        Public Property Cell As String = ""
-        Public Property Fax As String = ""
-        Public Property Pager As String = ""
-        Public Property Email As String = ""
-        Public Property MSN As String = ""
-        Public Property AIM As String = ""
-        Public Property ICQ As String = ""
-        Public Property NetBiosName As String = ""
-        Public Property ExternalID As String = ""
-        Public Property GUID As String = ""
-        Public Property Last_User As String = ""
+        Public Property ClientID As Integer = -9999
+        Public Property LocationID As Integer = -9999
+        Public Property ClientName As String
+        Public Property FirstName As String
+        Public Property LastName As String
+        Public Property Address1 As String
+        Public Property Address2 As String
+        Public Property City As String
+        Public Property State As String
+        Public Property Zipcode As String
+        Public Property Phone As String
+        Public Property Cell As String
+        Public Property Fax As String
+        Public Property Pager As String
+        Public Property Email As String
+        Public Property MSN As String
+        Public Property AIM As String
+        Public Property ICQ As String
+        Public Property NetBiosName As String
+        Public Property ExternalID As Integer = -9999
+        Public Property GUID As String
+        Public Property Last_User As String
         Public Property Last_Date As Date
     End Class
 
@@ -173,22 +173,22 @@ Namespace EvvaLin.Interfaces
 
     Public Class TicketInfo
         Public Property TicketID As Integer
-        Public Property ClientID As Integer
-        Public Property LocationID As Integer
-        Public Property ComputerID As Integer
+        Public Property ClientID As Integer = -9999
+        Public Property LocationID As Integer = -9999
+        Public Property ComputerID As Integer = -9999
         Public Property UserID As Integer
-        Public Property ProjectID As Integer
-        Public Property Status As Integer
-        Public Property Statusname As String = ""
-        Public Property Level As Integer
-        Public Property Priority As Integer
-        Public Property Category As Integer
-        Public Property Subject As String = ""
-        Public Property RequestorEmail As String = ""
-        Public Property CCEmail As String = ""
-        Public Property TicketRequest As String = ""
-        Public Property GUID As String = ""
-        Public Property ExternalID As String = ""
+        Public Property ProjectID As Integer = -9999
+        Public Property Status As Integer = -9999
+        Public Property Statusname As String
+        Public Property Level As Integer = -9999
+        Public Property Priority As Integer = -9999
+        Public Property Category As Integer = -9999
+        Public Property Subject As String
+        Public Property RequestorEmail As String
+        Public Property CCEmail As String
+        Public Property TicketRequest As String
+        Public Property GUID As String
+        Public Property ExternalID As Integer = -9999
         Public Property DueDate As Date
         Public Property StartedDate As Date
         Public Property ContactDate As Date
@@ -197,22 +197,22 @@ Namespace EvvaLin.Interfaces
 
     Public Class LocationInfo
         Public Property LocationID As Integer
-        Public Property ClientID As Integer
-        Public Property Name As String = ""
-        Public Property Address As String = ""
-        Public Property Address2 As String = ""
-        Public Property City As String = ""
-        Public Property State As String = ""
-        Public Property Zipcode As String = ""
-        Public Property Country As String = ""
-        Public Property Phone As String = ""
-        Public Property Fax As String = ""
-        Public Property ContactID As Integer
-        Public Property PasswordID As Integer
-        Public Property Comments As String = ""
-        Public Property Router As String = ""
-        Public Property RouterPort As Integer
-        Public Property Last_User As String = ""
+        Public Property ClientID As Integer = -9999
+        Public Property Name As String
+        Public Property Address As String
+        Public Property Address2 As String
+        Public Property City As String
+        Public Property State As String
+        Public Property Zipcode As String
+        Public Property Country As String
+        Public Property Phone As String
+        Public Property Fax As String
+        Public Property ContactID As Integer = -9999
+        Public Property PasswordID As Integer = -9999
+        Public Property Comments As String
+        Public Property Router As String
+        Public Property RouterPort As Integer = -9999
+        Public Property Last_User As String
         Public Property Last_Date As Date
     End Class
 
@@ -227,43 +227,43 @@ Namespace EvvaLin.Interfaces
 
     Public Class ComputerInfo
         Public Property ComputerID As Integer
-        Public Property ClientID As Integer
-        Public Property LocationID As Integer
-        Public Property ContactID As Integer
-        Public Property Name As String = ""
+        Public Property ClientID As Integer = -9999
+        Public Property LocationID As Integer = -9999
+        Public Property ContactID As Integer = -9999
+        Public Property Name As String
         Public Property AssetDate As Date
-        Public Property AssetTag As String = ""
-        Public Property Comment As String = ""
+        Public Property AssetTag As String
+        Public Property Comment As String
         Public Property LastContact As Date
-        Public Property MAC As String = ""
-        Public Property OS As String = ""
-        Public Property Domain As String = ""
-        Public Property Username As String = ""
-        Public Property Windir As String = ""
-        Public Property BiosFlash As String = ""
-        Public Property Tools As String = ""
-        Public Property VirusScanner As String = ""
-        Public Property Flags As Integer
+        Public Property MAC As String
+        Public Property OS As String
+        Public Property Domain As String
+        Public Property Username As String
+        Public Property Windir As String
+        Public Property BiosFlash As String
+        Public Property Tools As String
+        Public Property VirusScanner As String
+        Public Property Flags As Integer = -9999
     End Class
 
     Public Class GroupInfo
         Public Property ID As Integer
-        Public Property Master As Integer
-        Public Property Name As String = ""
-        Public Property Notes As String = ""
-        Public Property SearchID As Integer
-        Public Property TemplateID As Integer
+        Public Property Master As Integer = -9999
+        Public Property Name As String
+        Public Property Notes As String
+        Public Property SearchID As Integer = -9999
+        Public Property TemplateID As Integer = -9999
     End Class
 
     Public Class DeviceInfo
         Public Property ID As Integer
-        Public Property Name As String = ""
-        Public Property IP As String = ""
-        Public Property MAC As String = ""
-        Public Property OS As String = ""
-        Public Property Community As String = ""
-        Public Property DeviceType As Integer
-        Public Property SNMP As Boolean
+        Public Property Name As String
+        Public Property IP As String
+        Public Property MAC As String
+        Public Property OS As String
+        Public Property Community As String
+        Public Property DeviceType As Integer = -9999
+        Public Property SNMP As Boolean?
         Public Property AssetDate As Date
     End Class
 
