@@ -1,0 +1,114 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Windows.Forms
+Imports MireVia
+Imports Xunit
+
+''' <summary>
+''' The configuration windows: an option changed in Options is there when Options opens again, the
+''' Dashboard's grids fill and it holds the pages its openers name, and the getting-started
+''' wizard's mail step saves once the mail server answered its test.
+''' </summary>
+<Collection("Forms")>
+Public Class ConfigurationFormsTests
+    Public Sub New()
+        SignInForForms()
+    End Sub
+
+    <Fact>
+    Public Sub Options_ChangedOptionIsKeptWhenOptionsOpensAgain()
+        modMain.objConfig.Windows("HUD") = False
+        Using frm As New frmOptions(modMain.objFrmMain), closer As New DialogCloser()
+            ShowWindow(frm)
+            RaiseClick(frm.chkHUD)
+        End Using
+        Using frm As New frmOptions(modMain.objFrmMain), closer As New DialogCloser()
+            ShowWindow(frm)
+            Assert.True(frm.chkHUD.Checked)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Dashboard_GridsFillAndTheAlertTemplatesPageOpens()
+        Using closer As New DialogCloser()
+            modMain.objFrmMain.OpenWindow_DashBoard(Nothing, Nothing)
+            Dim config = DirectCast(modMain.g_OpenWindows.List("Dashboard"), frmMainDash)
+            Try
+                Assert.Equal(1, DirectCast(config.grdGeneral.DataSource, DataTable).Rows.Count)
+                Assert.True(DirectCast(config.grdProperties.DataSource, DataTable).Rows.Count > 0)
+                ' As IOpenWindow.AlertTemplates opens it (ControlCenter/OpenWindow.vb).
+                config.SetTabs(config.tcMain.TabPages("tpMgmt"), config.TabControl2.TabPages("tpgAlertTemplates"))
+                Application.DoEvents()
+                Assert.Same(config.tpMgmt, config.tcMain.SelectedTab)
+                Assert.Same(config.tpgAlertTemplates, config.TabControl2.SelectedTab)
+                Assert.IsType(Of ucAlert_Templates)(config.TabControl2.SelectedTab.Controls(0))
+            Finally
+                config.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GetStarted_MailStepSavesAfterTheMailServerAnswered()
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
+        Dim server As New Threading.Thread(Sub()
+                                              Using client = listener.AcceptTcpClient(), stream = client.GetStream(),
+                                                  reader As New IO.StreamReader(stream), writer As New IO.StreamWriter(stream) With {.NewLine = vbCrLf, .AutoFlush = True}
+                                                  writer.WriteLine("220 mail.example.test ESMTP")
+                                                  writer.WriteLine("250 " & reader.ReadLine())
+                                                  writer.WriteLine("221 " & reader.ReadLine())
+                                              End Using
+                                          End Sub) With {.IsBackground = True}
+        server.Start()
+        Dim mailServer As Object = Run("SELECT MailServer FROM config LIMIT 1")
+        Try
+            Using frm As New frmGetStarted(), boxes As New BoxAnswerer()
+                ShowWindow(frm)
+                RaiseClick(frm.btnNext)
+                Do Until frm.TabControl1.SelectedIndex = 7
+                    Dim before As Integer = frm.TabControl1.SelectedIndex
+                    RaiseClick(frm.btnSkip)
+                    Assert.NotEqual(before, frm.TabControl1.SelectedIndex)
+                Loop
+                Assert.False(frm.btnNext.Enabled)
+                frm.txtMailServer.Text = "127.0.0.1"
+                frm.txtSMTPPort.Text = port.ToString()
+                RaiseClick(frm.btnSMTPTest)
+                Assert.True(frm.btnNext.Enabled)
+                boxes.Answer = DialogResult.Yes
+                RaiseClick(frm.btnNext)
+                Assert.Equal(8, frm.TabControl1.SelectedIndex)
+            End Using
+            Assert.Equal("127.0.0.1:" & port, Run("SELECT MailServer FROM config LIMIT 1").ToString())
+        Finally
+            listener.Stop()
+            Run("UPDATE config SET MailServer=@p0", mailServer)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Answers each message box the code under test opens with Answer (OK until set).
+    ''' </summary>
+    Private Class BoxAnswerer
+        Implements IDisposable
+        Private ReadOnly m_Timer As New Timer With {.Interval = 100}
+        Public Answer As DialogResult = DialogResult.OK
+
+        Public Sub New()
+            AddHandler m_Timer.Tick, Sub()
+                                         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                             If f.Modal AndAlso f.GetType().Name.Contains("MessageBox") Then
+                                                 f.DialogResult = Answer
+                                             End If
+                                         Next
+                                     End Sub
+            m_Timer.Start()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            m_Timer.Dispose()
+        End Sub
+    End Class
+End Class

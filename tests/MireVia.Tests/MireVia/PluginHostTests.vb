@@ -1,0 +1,51 @@
+Imports EvvaLin.Interfaces
+Imports MireVia
+Imports Xunit
+
+''' <summary>
+''' The add-on host's Set* calls as an add-on makes them: a new Info object with the id and the
+''' fields it changes; the other columns stay as they are.
+''' </summary>
+<Collection("Forms")>
+Public Class PluginHostTests
+    Implements IDisposable
+
+    Public Sub New()
+        SignInForForms()
+        Dispose()
+        Run("INSERT INTO clients (ClientID, Name, City, Phone) VALUES (992611, 'ftest host client', 'Springfield', '555-0100')")
+        Run("INSERT INTO locations (LocationID, ClientID, Name, City) VALUES (992612, 992611, 'ftest host office', 'Springfield')")
+        Run("INSERT INTO computers (ComputerID, ClientID, LocationID, Name, Comment) VALUES (992613, 992611, 992612, 'ftest-host-pc', 'front desk')")
+        Run("INSERT INTO mastergroups (GroupID, Name, Notes, Parents, Children) VALUES (992614, 'ftest host group', 'old notes', ',', ',')")
+        Run("INSERT INTO networkdevices (DeviceID, LocationID, Name, IPAddress) VALUES (992615, 992612, 'ftest-switch', '10.0.0.9')")
+    End Sub
+
+    <Fact>
+    Public Sub SetClient_ChangesOnlyTheGivenField()
+        Dim host As IControlCenter6 = New clsPluginHost()
+        Assert.True(host.SetClient(New ClientInfo With {.ClientID = 992611, .Phone = "555-0199"}))
+        Assert.Equal("ftest host client|Springfield|555-0199", Run("SELECT CONCAT_WS('|', Name, City, Phone) FROM clients WHERE ClientID=992611").ToString())
+    End Sub
+
+    <Fact>
+    Public Sub SetLocationComputerGroupDevice_ChangeTheGivenFieldAndSayTrue()
+        Dim host As IControlCenter6 = New clsPluginHost()
+        Assert.True(host.SetLocation(New LocationInfo With {.LocationID = 992612, .City = "Shelbyville"}))
+        Assert.True(host.SetComputer(New ComputerInfo With {.ComputerID = 992613, .Comment = "back office"}))
+        Assert.True(host.SetGroup(New GroupInfo With {.ID = 992614, .Notes = "new notes"}))
+        Assert.True(host.SetDevice(New DeviceInfo With {.ID = 992615, .IP = "10.0.0.10"}))
+        Assert.False(host.SetLocation(New LocationInfo With {.City = "Nowhere"}))
+        Assert.Equal("ftest host office|Shelbyville|992611", Run("SELECT CONCAT_WS('|', Name, City, ClientID) FROM locations WHERE LocationID=992612").ToString())
+        Assert.Equal("ftest-host-pc|back office|992612", Run("SELECT CONCAT_WS('|', Name, Comment, LocationID) FROM computers WHERE ComputerID=992613").ToString())
+        Assert.Equal("ftest host group|new notes", Run("SELECT CONCAT_WS('|', Name, Notes) FROM mastergroups WHERE GroupID=992614").ToString())
+        Assert.Equal("ftest-switch|10.0.0.10", Run("SELECT CONCAT_WS('|', Name, IPAddress) FROM networkdevices WHERE DeviceID=992615").ToString())
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Run("DELETE FROM networkdevices WHERE DeviceID=992615")
+        Run("DELETE FROM mastergroups WHERE GroupID=992614")
+        Run("DELETE FROM computers WHERE ComputerID=992613")
+        Run("DELETE FROM locations WHERE LocationID=992612")
+        Run("DELETE FROM clients WHERE ClientID=992611")
+    End Sub
+End Class
