@@ -233,12 +233,14 @@ END//
 -- (the list item's tag), column 1 the item text, the next ones its sub items; Clients is checked
 -- against objCache.Clients on column 0, Tickets and Passwords on column 6, Product keys on
 -- column 7, Locations on column 9. Only rows of clients/computers in the user's usersec are
--- returned; page 1 is the first pageSize rows.
+-- returned; page 1 is the first pageSize rows. A page below 1 is an error: the caller steps back
+-- a page from an empty one and stops at the failed call (no rows, no result).
 DROP PROCEDURE IF EXISTS `sp_ComputerSimpleSearch`//
 CREATE PROCEDURE `sp_ComputerSimpleSearch`(IN p_s VARCHAR(255), IN p_pg INT, IN p_sz INT, IN p_uid INT)
 BEGIN
   DECLARE skipRows INT DEFAULT (GREATEST(IFNULL(p_pg, 1), 1) - 1) * GREATEST(IFNULL(p_sz, 0), 0);
   DECLARE takeRows INT DEFAULT GREATEST(IFNULL(p_sz, 0), 0);
+  IF p_pg < 1 THEN SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'There is no page before page 1'; END IF;
   SELECT co.`ComputerID`, co.`Name`, cl.`Name` AS `Client`, lo.`Name` AS `Location`, co.`Domain`, co.`Username`,
          co.`LastUserName`, co.`OS`, co.`Version`, co.`LocalAddress`, co.`RouterAddress`, co.`MAC`,
          co.`LastContact`, co.`UpTime`, co.`Serial`, co.`AssetTag`, co.`BiosMFG`, co.`BiosName`,
@@ -262,6 +264,7 @@ CREATE PROCEDURE `sp_ComputerFastSimpleSearch`(IN p_s VARCHAR(255), IN p_pg INT,
 BEGIN
   DECLARE skipRows INT DEFAULT (GREATEST(IFNULL(p_pg, 1), 1) - 1) * GREATEST(IFNULL(p_sz, 0), 0);
   DECLARE takeRows INT DEFAULT GREATEST(IFNULL(p_sz, 0), 0);
+  IF p_pg < 1 THEN SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'There is no page before page 1'; END IF;
   SELECT co.`ComputerID`, co.`Name`, cl.`Name` AS `Client`, lo.`Name` AS `Location`, co.`Domain`, co.`Username`,
          co.`LastUserName`, co.`OS`, co.`Version`, co.`LocalAddress`, co.`RouterAddress`, co.`MAC`,
          co.`LastContact`, co.`UpTime`, co.`Serial`, co.`AssetTag`, co.`BiosMFG`, co.`BiosName`,
@@ -280,6 +283,7 @@ CREATE PROCEDURE `sp_ClientSimpleSearch`(IN p_s VARCHAR(255), IN p_pg INT, IN p_
 BEGIN
   DECLARE skipRows INT DEFAULT (GREATEST(IFNULL(p_pg, 1), 1) - 1) * GREATEST(IFNULL(p_sz, 0), 0);
   DECLARE takeRows INT DEFAULT GREATEST(IFNULL(p_sz, 0), 0);
+  IF p_pg < 1 THEN SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'There is no page before page 1'; END IF;
   SELECT cl.`ClientID`, cl.`Name`, cl.`Company`, cl.`FirstName`, cl.`LastName`, cl.`Phone`, cl.`Fax`,
          cl.`Address1`, cl.`Address2`, cl.`City`, cl.`State`, cl.`Zip`
     FROM `clients` cl
@@ -296,6 +300,7 @@ CREATE PROCEDURE `sp_ContactSimpleSearch`(IN p_s VARCHAR(255), IN p_pg INT, IN p
 BEGIN
   DECLARE skipRows INT DEFAULT (GREATEST(IFNULL(p_pg, 1), 1) - 1) * GREATEST(IFNULL(p_sz, 0), 0);
   DECLARE takeRows INT DEFAULT GREATEST(IFNULL(p_sz, 0), 0);
+  IF p_pg < 1 THEN SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'There is no page before page 1'; END IF;
   SELECT ct.`ContactID`, CONCAT(ct.`FirstName`, ' ', ct.`LastName`) AS `Name`, cl.`Name` AS `Client`,
          lo.`Name` AS `Location`, ct.`Email`, ct.`Phone`, ct.`cell`, ct.`Pager`, ct.`Fax`, ct.`Address1`,
          ct.`address2`, ct.`City`, ct.`State`, ct.`Zip`, ct.`msn`, ct.`aim`, ct.`icq`, ct.`NetBiosName`
@@ -315,6 +320,7 @@ CREATE PROCEDURE `sp_LocationSimpleSearch`(IN p_s VARCHAR(255), IN p_pg INT, IN 
 BEGIN
   DECLARE skipRows INT DEFAULT (GREATEST(IFNULL(p_pg, 1), 1) - 1) * GREATEST(IFNULL(p_sz, 0), 0);
   DECLARE takeRows INT DEFAULT GREATEST(IFNULL(p_sz, 0), 0);
+  IF p_pg < 1 THEN SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'There is no page before page 1'; END IF;
   SELECT lo.`LocationID`, lo.`Name`, cl.`Name` AS `Client`, lo.`Address`, lo.`City`, lo.`State`, lo.`Zip`,
          lo.`Phone`, lo.`Fax`, lo.`ClientID`
     FROM `locations` lo
@@ -332,6 +338,7 @@ CREATE PROCEDURE `sp_TicketSimpleSearch`(IN p_s VARCHAR(255), IN p_pg INT, IN p_
 BEGIN
   DECLARE skipRows INT DEFAULT (GREATEST(IFNULL(p_pg, 1), 1) - 1) * GREATEST(IFNULL(p_sz, 0), 0);
   DECLARE takeRows INT DEFAULT GREATEST(IFNULL(p_sz, 0), 0);
+  IF p_pg < 1 THEN SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'There is no page before page 1'; END IF;
   SELECT DISTINCT tk.`TicketID`, tk.`Subject`, cl.`Name` AS `Client`, co.`Name` AS `Computer`, tk.`Status`,
          tk.`StartedDate`, tk.`ClientID`
     FROM `tickets` tk
@@ -349,6 +356,7 @@ CREATE PROCEDURE `sp_ProductKeySimpleSearch`(IN p_s VARCHAR(255), IN p_pg INT, I
 BEGIN
   DECLARE skipRows INT DEFAULT (GREATEST(IFNULL(p_pg, 1), 1) - 1) * GREATEST(IFNULL(p_sz, 0), 0);
   DECLARE takeRows INT DEFAULT GREATEST(IFNULL(p_sz, 0), 0);
+  IF p_pg < 1 THEN SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'There is no page before page 1'; END IF;
   SELECT DISTINCT pk.`ID`, pk.`ProductName`, pk.`License`, pk.`Serial`, cl.`Name` AS `Client`,
          co.`Name` AS `Computer`, pk.`ExpireDate`, pk.`ClientID`
     FROM `productkeys` pk
@@ -367,6 +375,7 @@ CREATE PROCEDURE `sp_PasswordSimpleSearch`(IN p_s VARCHAR(255), IN p_pg INT, IN 
 BEGIN
   DECLARE skipRows INT DEFAULT (GREATEST(IFNULL(p_pg, 1), 1) - 1) * GREATEST(IFNULL(p_sz, 0), 0);
   DECLARE takeRows INT DEFAULT GREATEST(IFNULL(p_sz, 0), 0);
+  IF p_pg < 1 THEN SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'There is no page before page 1'; END IF;
   SELECT DISTINCT pw.`PasswordID`, pw.`Title`, pw.`Username`, pw.`URL`, cl.`Name` AS `Client`,
          lo.`Name` AS `Location`, pw.`ClientID`
     FROM `passwords` pw
@@ -384,6 +393,7 @@ CREATE PROCEDURE `sp_NetworkDeviceSimpleSearch`(IN p_s VARCHAR(255), IN p_pg INT
 BEGIN
   DECLARE skipRows INT DEFAULT (GREATEST(IFNULL(p_pg, 1), 1) - 1) * GREATEST(IFNULL(p_sz, 0), 0);
   DECLARE takeRows INT DEFAULT GREATEST(IFNULL(p_sz, 0), 0);
+  IF p_pg < 1 THEN SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'There is no page before page 1'; END IF;
   SELECT DISTINCT nd.`DeviceID`, nd.`Name`, nd.`IPAddress`, nd.`MAC`, nd.`ManufacturerName`, nd.`ModelName`,
          lo.`Name` AS `Location`, cl.`Name` AS `Client`, nd.`LastContact`
     FROM `networkdevices` nd

@@ -360,7 +360,7 @@ Partial Public Class frmDataMine
 #Region "Refresh Handlers"
 #Region "Advanced Search"
 
-    Private Sub btnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnISearch.Click
+    Private Sub btnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHardSearch.Click
         Try
             Cursor = Cursors.WaitCursor
 

@@ -22,6 +22,8 @@ Partial Public Class frmDataMine
     Private Sub frmDataMine_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         objDB = objdbfrm
         refreshToolTips()
+        ' The window opens on the Keyword tab: its result list shows, the Advanced tab has the table.
+        SwitchToLegacyControl(Me, EventArgs.Empty)
         If Not String.IsNullOrEmpty(m_StartSearch) Then DoSearch(m_StartSearch, m_StartCategory)
     End Sub
 
@@ -34,6 +36,8 @@ Partial Public Class frmDataMine
         If searchString.StartsWith("*") AndAlso IsNumeric(searchString.Substring(1)) Then
             Dim searchID As Integer = CInt(searchString.Substring(1))
             TabControl1.SelectedTab = TabAdvancedSearch
+            ' From the window's Load the saved searches are not listed yet.
+            LoadSavedSearches(Me, EventArgs.Empty)
             For i As Integer = 0 To SavedSearchesComboBox.Items.Count - 1
                 Dim entry As Object = SavedSearchesComboBox.Items(i)
                 Dim id As Object = If(TypeOf entry Is DataRowView, CType(entry, DataRowView).Row(0), entry.GetType().GetProperty("Value")?.GetValue(entry))
@@ -44,10 +48,11 @@ Partial Public Class frmDataMine
             Next
             btnSearch_Click(Me, EventArgs.Empty)
         Else
-            If CInt(category) >= 0 AndAlso CInt(category) < cboCategory.Items.Count Then cboCategory.SelectedIndex = CInt(category)
+            ' The category's item in cboCategory by its name ("Computers_Fast" is "Computers Fast").
+            Dim index As Integer = cboCategory.FindStringExact(category.ToString().Replace("_", " "))
+            If index >= 0 Then cboCategory.SelectedIndex = index
             txtKeyword.Text = searchString
-            psResetPages()
-            psSearch()
+            txtKeyword_KeyUp(txtKeyword, New KeyEventArgs(Keys.Enter))
         End If
     End Sub
 

@@ -38,7 +38,7 @@ Partial Public Class frmDataMine
     ''' The saved searches of the kind chosen (sensorchecks of its QueryType), Name shown, SensID
     ''' as value.
     ''' </summary>
-    Private Sub LoadSavedSearches(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load, TypeOfSearchComboBox.SelectedIndexChanged
+    Private Sub LoadSavedSearches(ByVal sender As Object, ByVal e As EventArgs) Handles TypeOfSearchComboBox.SelectedIndexChanged
         If objDB Is Nothing Then objDB = objdbfrm
         Dim query As New ParameterizedQuery With {.Query = "SELECT SensID, Name FROM sensorchecks WHERE QueryType=@type ORDER BY Name"}
         query.Parameters.Add(New QueryParameter("@type", CInt(If(advancedSearchType = 0, SearchTypes.AdvancedComputers, advancedSearchType)).ToString()))
@@ -67,7 +67,7 @@ Partial Public Class frmDataMine
     ''' Choosing a saved search runs its stored SQL instead of the table's (the table is
     ''' disabled); a new name gives the table back.
     ''' </summary>
-    Private Sub SavedSearchesComboBox_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles SavedSearchesComboBox.TextChanged
+    Private Sub SavedSearchesComboBox_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles SavedSearchesComboBox.TextChanged, SavedSearchesComboBox.SelectedIndexChanged
         Dim searchID As Integer = SelectedSavedSearchID()
         btnSave.Enabled = SavedSearchesComboBox.Text.Trim.Length > 0
         btnDel.Enabled = searchID > 0

@@ -3,7 +3,7 @@
 Partial Public Class frmDataMine
 
     ' The categories in the order their headings are listed.
-    Private Shared ReadOnly psCategories As String() = {"Clients", "Contacts", "Computers", "Network Devices", "Passwords", "Product Keys", "Tickets", "Locations"}
+    Private Shared ReadOnly psCategories As String() = {"Clients", "Contacts", "Computers", "Computers Fast", "Network Devices", "Passwords", "Product Keys", "Tickets", "Locations"}
 
     ' Heading rows carry this Tag prefix and the category in upper case; result rows carry "ID-...".
     Private Const psHeaderTag As String = "HEADER|"
@@ -26,8 +26,10 @@ Partial Public Class frmDataMine
     ''' The index of the heading row of a category (upper-case name), or -1.
     ''' </summary>
     Function psGetHeaderIndex(ByVal category As String) As Integer
-        For Each item As ListViewItem In lvMain.Items
-            If item.Tag IsNot Nothing AndAlso item.Tag.ToString = psHeaderTag & category.ToUpper Then Return item.Index
+        ' By position: under Mono an item's Index is not moved on by rows inserted above it.
+        For n As Integer = 0 To lvMain.Items.Count - 1
+            Dim item As ListViewItem = lvMain.Items(n)
+            If item.Tag IsNot Nothing AndAlso item.Tag.ToString = psHeaderTag & category.ToUpper Then Return n
         Next
         Return -1
     End Function

@@ -1,5 +1,6 @@
 ''' <summary>
-''' Searches (sensorchecks rows): what kind of objects a search returns (QueryType).
+''' Searches (sensorchecks rows): what kind of objects a search returns (QueryType), the values
+''' of modEnums.SearchTypes and of the Searches tree (frmMain.FillSearches).
 ''' </summary>
 Module modSearch
     Public Enum QueryType
@@ -7,8 +8,9 @@ Module modSearch
         Trend = 3
         Computers = 4
         NetworkDevices = 20
-        MobileDevices = 21
-        Locations = 22
-        Contacts = 23
+        Contacts = 21
+        MobileDevices = 22
+        ''' <summary>The name under which clsCache loads the computer searches.</summary>
+        Locations = 4
     End Enum
 End Module

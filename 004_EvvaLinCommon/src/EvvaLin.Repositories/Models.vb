@@ -457,6 +457,6 @@ Namespace EvvaLin.Models.Common.ManagedEnums
         All = 0
         Computers = 4
         NetDevices = 20
-        Contacts = 23
+        Contacts = 21
     End Enum
 End Namespace
