@@ -32,6 +32,8 @@ Partial Public Class frmDataviewCreator
         ' integer value. The map is keyed by that value and returns the position.
         Dim nValue = 0
         For Each pm In [Enum].GetValues(GetType(PermissionsManager.UserPermissions))
+            ' A right that the enum names in more than one way is listed once.
+            If _indexEnumDictionary.ContainsKey(CType(pm, Integer)) Then Continue For
             Dim nvp = New PermissionNameValue([Enum].GetName(GetType(PermissionsManager.UserPermissions), pm), CType(pm, Integer))
             PermissionsCheckedListBox.Items.Add(nvp)
             _indexEnumDictionary.Add(nvp.Value, nValue)
