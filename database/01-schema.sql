@@ -816,8 +816,21 @@ CREATE TABLE IF NOT EXISTS `configbackup` (
   `ProxyUsername` VARCHAR(255) NOT NULL DEFAULT ''
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
--- configoutlook: 001_MireVia/src/clsCache.vb (R, 1 SQL refs in 1 files)
+-- configoutlook: 001_MireVia/src/clsCache.vb (R, 1 SQL refs in 1 files); clsConfig.Outlook reads its
+-- row by column position (modEnums.ConfigOutlookItems: the ticket windows' Outlook tasks 3-8, the
+-- CRM link 10), so the columns stand in that order.
 CREATE TABLE IF NOT EXISTS `configoutlook` (
+  `SystemBox` VARCHAR(255) NOT NULL DEFAULT '',
+  `AppSystem` TINYINT NOT NULL DEFAULT 0,
+  `AppInterface` TINYINT NOT NULL DEFAULT 0,
+  `TaskOpen` TINYINT NOT NULL DEFAULT 0,
+  `TaskOpenHigh` TINYINT NOT NULL DEFAULT 0,
+  `TaskOpenDue` TINYINT NOT NULL DEFAULT 0,
+  `TaskFinish` TINYINT NOT NULL DEFAULT 0,
+  `TaskFinishHigh` TINYINT NOT NULL DEFAULT 0,
+  `TaskFinishDue` TINYINT NOT NULL DEFAULT 0,
+  `TaskSystem` TINYINT NOT NULL DEFAULT 0,
+  `CRMURL` VARCHAR(255) NOT NULL DEFAULT '',
   `ID` INT NOT NULL AUTO_INCREMENT,
   PRIMARY KEY (`ID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
@@ -3733,12 +3746,14 @@ CREATE TABLE IF NOT EXISTS `templates` (
   PRIMARY KEY (`TemplateID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
--- ticketdata: 001_MireVia/src/frmQuoteParts.vb (R/W, 72 SQL refs in 25 files, EF TicketData)
+-- ticketdata: 001_MireVia/src/frmQuoteParts.vb (R/W, 72 SQL refs in 25 files, EF TicketData); an item
+-- without attachment has an empty one (frmNTicket.3.vb reads LENGTH(Attachment) as a number), Data
+-- holds whole messages.
 CREATE TABLE IF NOT EXISTS `ticketdata` (
   `TicketDataID` INT NOT NULL AUTO_INCREMENT,
   `Address` VARCHAR(255) NOT NULL DEFAULT '',
-  `Attachment` LONGBLOB NULL,
-  `Data` VARCHAR(255) NOT NULL DEFAULT '',
+  `Attachment` LONGBLOB NOT NULL DEFAULT '',
+  `Data` TEXT NULL,
   `DataType` INT NOT NULL DEFAULT 0,
   `ticketdatadate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
   `TicketID` INT NOT NULL DEFAULT 0,

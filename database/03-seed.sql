@@ -61,3 +61,14 @@ INSERT INTO `timecategory` (`ID`, `Name`) VALUES (1, 'Standard');
 -- A location's router model (frmLocation.5.vb selects the first one for a new location); Port is
 -- how its page is opened (ConfigureRouterCommand.vb: http or https).
 INSERT INTO `routers` (`RouterID`, `MFG`, `Model`, `Version`, `Port`, `UserID`, `Pass`) VALUES (1, 'Generic', 'Router', '', 'http', '', '');
+
+-- The Outlook settings row (clsConfig.Outlook, by position): no shared mailbox, no Outlook tasks
+-- or appointments made for tickets, no CRM link, until the options set them.
+INSERT INTO `configoutlook` (`SystemBox`, `CRMURL`) VALUES ('', '');
+
+-- The kinds of ticket item (ticketdata.DataType) as the ticket windows make them: the request,
+-- a reply, a comment, an assignment, a take, a finish (frmTicketData, frmNTicket.4.vb), and the
+-- items of the ticket window's New menu.
+INSERT INTO `ticketdatatypes` (`TicketDataID`, `TicketDataType`) VALUES (1, 'Request'), (2, 'Reply'), (3, 'Comment'),
+  (4, 'Assign'), (5, 'Take'), (6, 'Finish'), (7, 'Appointment'), (9, 'Work Item'), (12, 'Equipment Taken'),
+  (13, 'Equipment Returned'), (15, 'Parts Order Request'), (17, 'Quote Request');

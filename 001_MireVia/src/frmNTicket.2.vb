@@ -271,7 +271,8 @@ Partial Public Class frmNTicket
         tsbRefresh.Enabled = True
         tsbStall.Enabled = False
         tsbStall.Text = "Stall"
-        tsbTake.DropDown = Nothing
+        ' An empty drop-down, as the button makes itself after Nothing (Mono's setter takes no Nothing).
+        tsbTake.DropDown = New ToolStripDropDownMenu
         Select Case m_Status
             Case 1  'open
                 tsbComment.Enabled = True

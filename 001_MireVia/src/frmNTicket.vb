@@ -162,11 +162,11 @@ Partial Public Class frmNTicket
     ''' </summary>
     Dim TimeTips As ArrayList
     ''' <summary>
-    ''' Both asset lists are Nothing until assigned a New List. Calling Add or Count first throws a
-    ''' NullReferenceException.
+    ''' Both asset lists start empty: the designer's computer radio button reads them while the
+    ''' window is made, before the ticket's client fills them.
     ''' </summary>
-    Private assetListComputers As List(Of String)
-    Private assetListNetworkDevices As List(Of String)
+    Private assetListComputers As New List(Of String)
+    Private assetListNetworkDevices As New List(Of String)
     ''' <summary>
     ''' Components constructed with this container are disposed when the container is disposed.
     ''' </summary>

@@ -9,8 +9,9 @@ Module modTicket
 
     ''' <summary>
     ''' Adds an item to a ticket and returns its TicketDataID (0 when it failed). With minutes,
-    ''' a time slip of the user is written too. The ticket's update date is set; the server
-    ''' mails the requestor about the new item from the ticketdata row when sendEmail is set.
+    ''' a time slip of the user is written too. The ticket's update date is set, and its owner and
+    ''' status as the item's kind says; the server mails the requestor about the new item from the
+    ''' ticketdata row when sendEmail is set.
     ''' </summary>
     Public Function CreateTicketItem(ticketId As Integer, dataType As Integer, data As String, Optional fileName As String = "", Optional userId As Integer = 0,
                                      Optional clientId As Integer = 0, Optional minutes As Integer = 0, Optional conn As MySqlConnection = Nothing,
@@ -57,8 +58,16 @@ Module modTicket
             objdb.ParameterizedNonQuery(slip)
         End If
 
-        Dim touch As New ParameterizedQuery With {.Query = "UPDATE tickets SET UpdateDate=NOW() WHERE TicketID=@ticket"}
+        ' The item applies to the ticket: an assignment (4) or a take (5) gives it to the item's
+        ' user and opens it (status 2), a finish (6) closes it (status 4).
+        Dim applied As String = ""
+        Select Case dataType
+            Case 4, 5 : applied = "UserID=@user,Status=2,"
+            Case 6 : applied = "Status=4,"
+        End Select
+        Dim touch As New ParameterizedQuery With {.Query = "UPDATE tickets SET " & applied & "UpdateDate=NOW() WHERE TicketID=@ticket"}
         touch.Parameters.Add(New QueryParameter("@ticket", ticketId.ToString()))
+        If applied.Contains("@user") Then touch.Parameters.Add(New QueryParameter("@user", userId.ToString()))
         objdb.ParameterizedNonQuery(touch)
         Return itemId
     End Function
