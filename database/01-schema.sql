@@ -1730,9 +1730,17 @@ CREATE TABLE IF NOT EXISTS `hudmain` (
   PRIMARY KEY (`HudID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
--- huduser: 001_MireVia/src/ControlCenterDAL.vb (R/W, 2 SQL refs in 2 files)
+-- huduser: 001_MireVia/src/ControlCenterDAL.vb (R/W, 2 SQL refs in 2 files): the items of a HUD
+-- (deleted with it), each a query whose rows frmHUD shows in the HUD's section 1 or 2, in Position order.
 CREATE TABLE IF NOT EXISTS `huduser` (
-  `HUDID` INT NOT NULL DEFAULT 0
+  `HUDUserID` INT NOT NULL AUTO_INCREMENT,
+  `HUDID` INT NOT NULL DEFAULT 0,
+  `Section` INT NOT NULL DEFAULT 1,
+  `Position` INT NOT NULL DEFAULT 0,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `SQL` TEXT NULL,
+  PRIMARY KEY (`HUDUserID`),
+  KEY `HUDID` (`HUDID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- igniteguids: 001_MireVia/src/ucExtraDataFields.vb (R, 1 SQL refs in 1 files, EF IgniteGuid)

@@ -50,9 +50,43 @@ Public Class frmHUD
                 Case Else : splitSections.Panel2Collapsed = True
             End Select
             ApplyShare()
+            LoadItems()
         Catch ex As Exception
             LogEvent("Error at 'frmHUD -> Load'.  Message: " & ex.Message)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' The HUD's items (huduser rows) in their sections, one under the other in Position order,
+    ''' each started; an item of section 2 goes to section 1 when the HUD has one section.
+    ''' </summary>
+    Private Sub LoadItems()
+        Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "SELECT Section, Name, `SQL` FROM huduser WHERE HUDID=@id ORDER BY Section, Position, HUDUserID"}
+        query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@id", m_HudID.ToString()))
+        Dim ds As DataSet = objdbfrm.ParameterizedQuery(query)
+        If ds Is Nothing OrElse ds.Tables.Count = 0 Then Exit Sub
+        For Each row As DataRow In ds.Tables(0).Rows
+            Dim panel As SplitterPanel = If(CInt(row("Section")) = 2 AndAlso Not splitSections.Panel2Collapsed, splitSections.Panel2, splitSections.Panel1)
+            Dim item As New ucHUDItem With {.SQL = row("SQL").ToString(), .Dock = DockStyle.Top}
+            item.lblTitle.Text = row("Name").ToString()
+            panel.Controls.Add(item)
+            ' Docked items stack from the top in reverse order of adding, so each new one goes last.
+            item.BringToFront()
+            item.StartControl()
+        Next
+        LayoutItems(splitSections.Panel1, EventArgs.Empty)
+        LayoutItems(splitSections.Panel2, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>
+    ''' The items of a section share its height.
+    ''' </summary>
+    Private Sub LayoutItems(ByVal sender As Object, ByVal e As EventArgs) Handles splitSections.Panel1.Resize, splitSections.Panel2.Resize
+        Dim panel As Control = CType(sender, Control)
+        Dim items As List(Of ucHUDItem) = panel.Controls.OfType(Of ucHUDItem)().ToList()
+        For Each item As ucHUDItem In items
+            item.Height = Math.Max(40, panel.ClientSize.Height \ items.Count)
+        Next
     End Sub
 
     Private Sub ApplyShare()
@@ -79,12 +113,14 @@ Public Class frmHUD
 End Class
 
 ''' <summary>
-''' An item of a Heads Up Display: a list of what its query returns; StartControl (re)loads it.
+''' An item of a Heads Up Display: its name over a list of what its query returns; StartControl
+''' (re)loads it.
 ''' </summary>
 Public Class ucHUDItem
     Inherits System.Windows.Forms.UserControl
 
     Friend WithEvents grdItem As System.Windows.Forms.DataGridView
+    Friend WithEvents lblTitle As System.Windows.Forms.Label
 
     ''' <summary>
     ''' The query whose rows the item shows.
@@ -94,7 +130,9 @@ Public Class ucHUDItem
     Public Sub New()
         MyBase.New()
         Me.grdItem = New System.Windows.Forms.DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .RowHeadersVisible = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
+        Me.lblTitle = New System.Windows.Forms.Label With {.Dock = DockStyle.Top, .Height = 18, .Font = New Font(Me.Font, FontStyle.Bold)}
         Me.Controls.Add(Me.grdItem)
+        Me.Controls.Add(Me.lblTitle)
     End Sub
 
     Public Sub StartControl()

@@ -8,25 +8,29 @@ Imports EvvaLin.Interfaces
 ''' </summary>
 Module modMessage
 
-    Public Class _Message
+    ''' <summary>
+    ''' A value, as the message windows hold it (ucMessageEditor, ucResponses and ucMessage keep
+    ''' one in a field that nothing creates).
+    ''' </summary>
+    Public Structure _Message
         Public MessageID As Integer
-        Public Name As String = ""
-        Public Subject As String = ""
-        Public From As String = ""
-        Public Body As String = ""
-        Public ImageUrl As String = ""
+        Public Name As String
+        Public Subject As String
+        Public From As String
+        Public Body As String
+        Public ImageUrl As String
         Public ScriptID As Integer
-        Public Parameters As String = ""
+        Public Parameters As String
         Public Urgent As Integer
         Public RootOnly As Integer
-        Public StartTime As Date = Date.Now
-        Public EndTime As Date = Date.Now.AddDays(1)
+        Public StartTime As Date
+        Public EndTime As Date
         Public Questions As ArrayList
 
         Public Overrides Function ToString() As String
             Return Name & vbNullChar & MessageID
         End Function
-    End Class
+    End Structure
 
     Public Class _Question
         Public QuestionID As Integer
