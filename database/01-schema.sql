@@ -3755,12 +3755,12 @@ CREATE TABLE IF NOT EXISTS `templates` (
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- ticketdata: 001_MireVia/src/frmQuoteParts.vb (R/W, 72 SQL refs in 25 files, EF TicketData); an item
--- without attachment has an empty one (frmNTicket.3.vb reads LENGTH(Attachment) as a number), Data
--- holds whole messages.
+-- added without attachment has an empty one (frmNTicket.3.vb reads LENGTH(Attachment) as a number),
+-- Data holds whole messages.
 CREATE TABLE IF NOT EXISTS `ticketdata` (
   `TicketDataID` INT NOT NULL AUTO_INCREMENT,
   `Address` VARCHAR(255) NOT NULL DEFAULT '',
-  `Attachment` LONGBLOB NOT NULL DEFAULT '',
+  `Attachment` LONGBLOB NULL DEFAULT '',
   `Data` TEXT NULL,
   `DataType` INT NOT NULL DEFAULT 0,
   `ticketdatadate` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',

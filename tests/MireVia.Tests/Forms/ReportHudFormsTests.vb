@@ -1,0 +1,55 @@
+Imports System.Windows.Forms
+Imports MireVia
+Imports Xunit
+
+''' <summary>
+''' Reports and heads-up displays: the report viewer's icon is where the viewer reads it (the
+''' entry assembly, MireVia.exe) and the report list window opens; a HUD opens with its items in
+''' their sections, each showing its query's rows.
+''' </summary>
+<Collection("Forms")>
+Public Class ReportHudFormsTests
+    Public Sub New()
+        SignInForForms()
+        RemoveRows()
+    End Sub
+
+    Private Shared Sub RemoveRows()
+        Run("DELETE u FROM huduser u JOIN hudmain h ON h.HudID = u.HUDID WHERE h.Name = 'htest hud'")
+        Run("DELETE FROM hudmain WHERE Name = 'htest hud'")
+    End Sub
+
+    <Fact>
+    Public Sub Reports_ViewerIconIsInMireViaAndTheReportListOpens()
+        ' modReports.ViewReport reads "<entry assembly name>.EvvaLin.ico"; the program's entry
+        ' assembly is MireVia.exe (the test host has none).
+        Dim exe = GetType(frmMain).Assembly
+        Using stream = exe.GetManifestResourceStream(exe.GetName().Name & ".EvvaLin.ico"), icon As New Drawing.Icon(stream)
+            Assert.True(icon.Width > 0)
+        End Using
+        Using closer As New DialogCloser()
+            modMain.objFrmMain.OpenWindow_Reports(Nothing, Nothing)
+            Using frm = CType(modMain.g_OpenWindows.List("Reports\Reports"), frmViewReports)
+                Assert.Equal("Reports", frm.Text)
+                frm.Close()
+            End Using
+            Assert.Equal(0, closer.Closed)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Hud_ShowsItsItemsInTheirSections()
+        Dim hudId As Integer = CInt(Run("INSERT INTO hudmain (Name, WindowTitle, SectionType, Section1HW, Section2HW, Enabled) VALUES ('htest hud', 'htest hud', 1, '.5', '.5', 1); SELECT LAST_INSERT_ID()"))
+        Run("INSERT INTO huduser (HUDID, Section, Position, Name, `SQL`) VALUES (@p0, 1, 2, 'two', 'SELECT 2 AS n UNION SELECT 3'), (@p0, 1, 1, 'one', 'SELECT 1 AS n'), (@p0, 2, 1, 'three', 'SELECT ''x'' AS s')", hudId)
+        Using closer As New DialogCloser()
+            modMain.objFrmMain.OpenWindow_HUD(Nothing, Nothing, hudId)
+            Using frm = CType(modMain.g_OpenWindows.List("Heads Up Display\HUD - " & hudId), frmHUD)
+                Application.DoEvents()
+                Dim shown = Function(panel As Control) panel.Controls.OfType(Of ucHUDItem)().OrderBy(Function(i) i.Top).Select(Function(i) i.lblTitle.Text & "=" & i.grdItem.Rows.Count).ToArray()
+                Assert.Equal({"one=1", "two=2"}, shown(frm.splitSections.Panel1))
+                Assert.Equal({"three=1"}, shown(frm.splitSections.Panel2))
+                frm.Close()
+            End Using
+        End Using
+    End Sub
+End Class

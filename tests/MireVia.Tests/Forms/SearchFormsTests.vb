@@ -1,0 +1,100 @@
+Imports System.Windows.Forms
+Imports MireVia
+Imports Xunit
+
+''' <summary>
+''' The search window and the dataview creator: a keyword search lists a hit under its category's
+''' heading (Computers Fast, the quick search's) and a keyword without hits ends; the Advanced tab's
+''' Search runs the search table and a computer search saved there is loaded for the Searches tree;
+''' the dataview creator lists each right once.
+''' </summary>
+<Collection("Forms")>
+Public Class SearchFormsTests
+    Private Const ComputerId As Integer = 99521
+
+    Public Sub New()
+        SignInForForms()
+        ' StartMe's InitTunnels makes the list the computer results are checked against.
+        If modTunnels.TunnelComputers Is Nothing Then modTunnels.TunnelComputers = New ArrayList
+        RemoveRows()
+        Dim clientId As Integer = CInt(Run("INSERT INTO clients (Name) VALUES ('stest search client'); SELECT LAST_INSERT_ID()"))
+        Run("INSERT INTO computers (ComputerID, ClientID, Name, LocalAddress, OS, Username, LastContact) VALUES (@p0, @p1, 'STEST-PC1', '10.9.9.9', 'Windows 10', 'ann', NOW())", ComputerId, clientId)
+        Run("INSERT INTO usersec (UserID, ClientID, ComputerID, Permission) VALUES (@p0, @p1, @p2, 0)", modMain.g_Permissions.User.UserID, clientId, ComputerId)
+    End Sub
+
+    Private Shared Sub RemoveRows()
+        Run("DELETE FROM sensorchecks WHERE Name = 'stest saved search'")
+        Run("DELETE FROM usersec WHERE ComputerID = @p0", ComputerId)
+        Run("DELETE FROM computers WHERE ComputerID = @p0", ComputerId)
+        Run("DELETE FROM clients WHERE Name = 'stest search client'")
+    End Sub
+
+    ''' <summary>
+    ''' Runs a part of the search window with its log on Debug: the window logs what it steps over
+    ''' (an empty page's result), and the log file is named after the entry assembly, which the
+    ''' test host has not.
+    ''' </summary>
+    Private Shared Sub LogOnDebug(action As Action)
+        Dim logger = modMain.g_Logger
+        modMain.g_Logger = Nothing
+        Try
+            action()
+        Finally
+            modMain.g_Logger = logger
+        End Try
+    End Sub
+
+    Private Shared Function Rows(frm As frmDataMine) As List(Of String)
+        Return frm.lvMain.Items.Cast(Of ListViewItem)().Select(Function(i) CStr(i.Tag)).ToList()
+    End Function
+
+    <Fact>
+    Public Sub KeywordSearch_ListsAHitUnderItsHeadingAndEndsWithoutHits()
+        Using frm As New frmDataMine("STEST-PC", modEnums.SearchCategory.Computers_Fast), closer As New DialogCloser()
+            LogOnDebug(Sub() ShowWindow(frm))
+            Dim tags = Rows(frm)
+            Assert.Equal("Computers Fast", frm.cboCategory.Text)
+            Assert.Equal("ID-" & ComputerId, tags(tags.IndexOf("HEADER|COMPUTERS FAST") + 1))
+
+            frm.cboCategory.Text = "ALL"
+            frm.txtKeyword.Text = "stest no such thing"
+            LogOnDebug(Sub() RaiseClick(frm.cmdGlobalSearch))
+            Assert.All(Rows(frm), Sub(t) Assert.StartsWith("HEADER|", t))
+            Assert.Equal(0, closer.Closed)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AdvancedSearch_SearchRunsTheTableAndTheSavedSearchIsLoadedForTheTree()
+        Using frm As New frmDataMine("", modEnums.SearchCategory.Computers_Fast), closer As New DialogCloser()
+            ShowWindow(frm)
+            frm.TabControl1.SelectedTab = frm.TabAdvancedSearch
+            frm.AddRowToSearchTableMenuItem.PerformClick()
+            Dim row = frm.table.TableModel.Rows(0)
+            row.Cells(0).Text = "Computer Name" : row.Cells(2).Text = "Contains" : row.Cells(3).Text = "STEST-PC"
+            LogOnDebug(Sub() RaiseClick(frm.btnHardSearch))
+            Assert.Equal(New Object() {ComputerId}, frm.lvMain.Items.Cast(Of ListViewItem)().Select(Function(i) i.Tag).ToArray())
+
+            frm.SavedSearchesComboBox.Text = "stest saved search"
+            RaiseClick(frm.btnSave)
+        End Using
+        Dim sensId As Integer = CInt(Run("SELECT SensID FROM sensorchecks WHERE Name = 'stest saved search'"))
+        ' The cache loads the searches the Searches tree shows (frmMain.FillSearches).
+        Dim cache As New clsCache
+        cache.LoadCache(modMain.objdbfrm)
+        cache.ReloadCache(modMain.objdbfrm)
+        Dim saved = cache.RSSearches.Tables(0).Select("SensID = " & sensId)
+        Assert.Single(saved)
+        Assert.Equal(4, CInt(saved(0)("queryType")))
+    End Sub
+
+    <Fact>
+    Public Sub DataviewCreator_ListsEachRightOnceAndTheTables()
+        Using frm As New frmDataviewCreator(), closer As New DialogCloser()
+            ShowWindow(frm)
+            Dim rights = [Enum].GetValues(GetType(Global.EvvaLinCommon.PermissionsManager.UserPermissions)).Cast(Of Integer)().Distinct().Count()
+            Assert.Equal(rights, frm.PermissionsCheckedListBox.Items.Count)
+            Assert.Contains(frm.treeViewAvailableTables.Nodes.Cast(Of TreeNode)(), Function(n) n.Text = "computers")
+        End Using
+    End Sub
+End Class
