@@ -89,3 +89,14 @@ INSERT INTO `functions` (`FunctionID`, `Name`, `Parameters`, `FunctionType`, `Pa
   (115, 'If User Logged In', 2, 1, 'User|Jump to', 'Checks for a logged-in user|User name (! for not)|Line or label to jump to, empty to exit', 2),
   (129, 'Script Goto', 1, 2, 'Jump to', 'Jumps in the script|Line or label, 0 to exit', 1),
   (139, 'Script Note', 1, 2, 'Note', 'A note in the script|The text', 1);
+
+-- The Outlook settings row (clsConfig.Outlook, by position): no shared mailbox, no Outlook tasks
+-- or appointments made for tickets, no CRM link, until the options set them.
+INSERT INTO `configoutlook` (`SystemBox`, `CRMURL`) VALUES ('', '');
+
+-- The kinds of ticket item (ticketdata.DataType) as the ticket windows make them: the request,
+-- a reply, a comment, an assignment, a take, a finish (frmTicketData, frmNTicket.4.vb), and the
+-- items of the ticket window's New menu.
+INSERT INTO `ticketdatatypes` (`TicketDataID`, `TicketDataType`) VALUES (1, 'Request'), (2, 'Reply'), (3, 'Comment'),
+  (4, 'Assign'), (5, 'Take'), (6, 'Finish'), (7, 'Appointment'), (9, 'Work Item'), (12, 'Equipment Taken'),
+  (13, 'Equipment Returned'), (15, 'Parts Order Request'), (17, 'Quote Request');
