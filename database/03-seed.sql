@@ -6,11 +6,12 @@
 
 -- The one config row StartMe and clsCache read (objConfig.Main: versions, ElnoLin, redirector,
 -- mail). ClientVersion is the console version the server wants, "MMMmmm" (modMain.vb makes
--- "MMM.mmm.0.0" of it): 001000 is 1.0, the console's own, so no client update is asked for.
+-- "MMM.mmm.0.0" of it): 000000 is 0.0, the version the console is built with (no assembly
+-- version), so no client update is asked for.
 -- License stays empty: the licence check keeps telling so.
 INSERT INTO `config` (`MajorVersion`, `MinorVersion`, `ClientVersion`, `LinuxClientVersion`, `MacClientVersion`,
                       `License`, `ElnoLin`, `LocalElnoLin`, `SiteName`, `RedirHostName`, `RedirPort`, `RedirPasscode`)
-VALUES (1, 0, '001000', '', '', '', '', '', 'EvvaLin', '', 0, 0);
+VALUES (1, 0, '000000', '', '', '', '', '', 'EvvaLin', '', 0, 0);
 
 -- The first user, made as frmGetStarted.3.vb makes one: the class list in ClientID, the primary
 -- client list in Permissions, and the password AES_ENCRYPT(password, UserID), which
