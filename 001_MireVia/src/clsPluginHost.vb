@@ -283,7 +283,7 @@ Friend Class clsPluginHost
                 objdbtmr.SQLString &= CheckString(ScriptID.ToString, ",", True)
                 objdbtmr.SQLString &= CheckString(ToServerDate(RunTime).ToString("yyyy-MM-dd HH:mm:ss"), ",", True)
                 objdbtmr.SQLString &= "0,false"
-                objdbtmr.SQLString &= "," & If(runNow, "10", "8") & "," & CheckString(Parameters, "", True)
+                objdbtmr.SQLString &= "," & If(runNow, "10", "8") & "," & CheckString(Parameters)
                 objdbtmr.SQLString &= SensSQL
                 objdbtmr.SQLString &= ");"
                 LogEvent("QueueScript Information - search constructed SQL:" & objdbtmr.SQLString)

@@ -1470,7 +1470,7 @@ Module modExpansion
                         Dim strScriptGUID As String = packedscriptChildNode.ChildNodes(0).ChildNodes(0).ChildNodes(0).InnerText
 
                         If Not IsNumeric(strScriptGUID) Then
-                            strScriptGUID = objdbfrm.GetValue("Select ScriptID From Scripts Where GUID=" & CheckString(strScriptGUID, "", True), "-9999")
+                            strScriptGUID = objdbfrm.GetValue("Select ScriptID From Scripts Where GUID=" & CheckString(strScriptGUID), "-9999")
                         End If
 
                         Dim sqls As String = "Insert Into pendingscripts (ClientID,ScriptID,NextRun,Parameters)"
@@ -1492,7 +1492,7 @@ Module modExpansion
                         If MsgBox("Run the script [ " & packedscriptChildNode("NewDataSet")("Table")("ScriptName").InnerText & " ] now?", MsgBoxStyle.YesNo, "Run Now?") = MsgBoxResult.Yes Then
                             Dim strScriptGUID As String = packedscriptChildNode("NewDataSet")("Table")("ScriptGuid").InnerText
 
-                            strScriptGUID = objdbfrm.GetValue("Select ScriptID From LT_Scripts Where ScriptGUID=" & CheckString(strScriptGUID, "", True), "-9999")
+                            strScriptGUID = objdbfrm.GetValue("Select ScriptID From LT_Scripts Where ScriptGUID=" & CheckString(strScriptGUID), "-9999")
 
                             Dim sqls As String = "Insert Into pendingscripts (ClientID,ScriptID,NextRun,Parameters)"
                             sqls &= " VALUES(0," & strScriptGUID & "," & CheckString(Now.ToString("yyyy-MM-dd HH:mm:ss"), ",", True) & "'')"
@@ -1575,7 +1575,7 @@ Module modExpansion
 
                                 If xmlElement("Table")("ParentID").InnerText <> "0" Then
                                     'grab the parent id's list of parent ids, update this one from the parent first
-                                    Dim exsquls As String = objdbfrm.GetValue("Select Parents from MasterGroups Where GroupID=" & CheckString(xmlElement("Table")("ParentID").InnerText, "", True), "-9999")
+                                    Dim exsquls As String = objdbfrm.GetValue("Select Parents from MasterGroups Where GroupID=" & CheckString(xmlElement("Table")("ParentID").InnerText), "-9999")
                                     updatesql = "Update MasterGroups Set Parents=CONCAT('," & xmlElement("Table")("ParentID").InnerText & "', '" & exsquls & "')  Where GroupID='" & NewID & "'"
 
 
@@ -1600,7 +1600,7 @@ Module modExpansion
                                     CInt(
                                         objdbfrm.GetValue(
                                             "Select GroupID From MasterGroups Where GUID=" &
-                                            CheckString(xmlElement("Table")("GUID").InnerText, "", True), "-9999"))
+                                            CheckString(xmlElement("Table")("GUID").InnerText), "-9999"))
                             End If
 
                             If dbID > 0 Then
@@ -1649,7 +1649,7 @@ Module modExpansion
                                     CInt(
                                         objdbfrm.GetValue(
                                             "select ScriptID from scripts where GUID=" &
-                                            CheckString(xmlElement("Table")("GUID").InnerText, "", True), "0"))
+                                            CheckString(xmlElement("Table")("GUID").InnerText), "0"))
 
                                 If updateScript > 0 Then
                                     If CInt(objdbfrm.GetValue("select Version from scripts where ScriptID='" & CStr(updateScript) & "'", "0")) > CInt(xmlElement("Table")("Version").InnerText) Then
@@ -1724,7 +1724,7 @@ Module modExpansion
                     Case _ExpansionType.PackedScript
 
                         'update the scriptId row
-                        Dim ltscriptsId As Integer = CInt(objdbfrm.GetValue("Select ScriptID From LT_Scripts Where ScriptGUID=" & CheckString(xmlElement("Table")("ScriptGuid").InnerText, "", True), "-9999"))
+                        Dim ltscriptsId As Integer = CInt(objdbfrm.GetValue("Select ScriptID From LT_Scripts Where ScriptGUID=" & CheckString(xmlElement("Table")("ScriptGuid").InnerText), "-9999"))
 
                         If ltscriptsId > 0 Then
                             xmlElement("Table")("ScriptId").InnerText = ltscriptsId.ToString
@@ -1911,7 +1911,7 @@ Module modExpansion
                 importExpansionItems(xmlElement("NewDataSet"), _ExpansionType.Contact, createNewItems, NewID, OriginalID, replacements)
             Case "template"
                 'look for an existing template with the same GUID
-                Dim strTemplateGUID = objdbfrm.GetValue("SELECT TemplateID FROM templates WHERE GUID=" & CheckString(xmlElement("NewDataSet")("Table")("GUID").InnerText, "", True), "-9999")
+                Dim strTemplateGUID = objdbfrm.GetValue("SELECT TemplateID FROM templates WHERE GUID=" & CheckString(xmlElement("NewDataSet")("Table")("GUID").InnerText), "-9999")
 
                 If strTemplateGUID <> "-9999" Then
                     'the template already exists, just point the group at it
@@ -2042,7 +2042,7 @@ Module modExpansion
                 End If
                 replacementItem = Nothing
             Case "extradatafield"
-                Dim strExtrafieldid = CInt(objdbfrm.GetValue("Select ID From Extrafield Where LtGuid=" & CheckString(xmlElement("NewDataSet")("Table")("LtGuid").InnerText, "", True), "-9999"))
+                Dim strExtrafieldid = CInt(objdbfrm.GetValue("Select ID From Extrafield Where LtGuid=" & CheckString(xmlElement("NewDataSet")("Table")("LtGuid").InnerText), "-9999"))
 
                 ' if already existing then update instead of insert the id
                 If strExtrafieldid > 0 Then
@@ -2059,7 +2059,7 @@ Module modExpansion
                 'if like tool exists, use the key for the exisiting tool, if not create one
 
                 Dim repItem As New _ReplacementItem
-                Dim strToolID As String = objdbfrm.GetValue("select AppID from availableapps where Name=" & CheckString(xmlElement("NewDataSet")("Table")("Name").InnerText, " and Filename=", True) & CheckString(xmlElement("NewDataSet")("Table")("Filename").InnerText, "", True), "0")
+                Dim strToolID As String = objdbfrm.GetValue("select AppID from availableapps where Name=" & CheckString(xmlElement("NewDataSet")("Table")("Name").InnerText, " and Filename=", True) & CheckString(xmlElement("NewDataSet")("Table")("Filename").InnerText), "0")
                 If CInt(strToolID) > 0 Then
                     Dim sw As New IO.MemoryStream
                     objdbfrm.ExecuteDataTable("select * from availableapps where AppID='" & CStr(NewID) & "'").WriteXml(sw)

@@ -41,6 +41,11 @@ Public Class ScriptExpansionTests
         End Using
         Dim rows = Run("SELECT GROUP_CONCAT(ScriptName ORDER BY ScriptName) FROM lt_scripts WHERE ScriptName LIKE 'ftest exp%'")
         Assert.Equal("ftest exp called,ftest exp caller", rows.ToString())
+        ' A second import finds the scripts by their GUIDs and adds none.
+        Using closer As New DialogCloser()
+            modExpansion.importExpansion(expansion, True)
+        End Using
+        Assert.Equal(rows, Run("SELECT GROUP_CONCAT(ScriptName ORDER BY ScriptName) FROM lt_scripts WHERE ScriptName LIKE 'ftest exp%'"))
     End Sub
 
     <Fact>
