@@ -16,7 +16,9 @@ Namespace DependencyInjection
         ''' <summary>
         ''' Classes that take a dal but call members only ControlCenterREST implements.
         ''' </summary>
-        Public Shared ReadOnly RestOnly As Type() = {GetType(Commands.User.UserFolderDeleteCommand)}
+        Public Shared ReadOnly RestOnly As Type() = {GetType(Commands.User.UserFolderDeleteCommand), GetType(Commands.ScriptFolder.DeleteScriptFolderCommand),
+            GetType(Commands.Searches.RenameSearchCommand), GetType(Commands.Searches.DeleteSearchFolderCommand), GetType(Commands.Searches.OpenSearchWindowCommand),
+            GetType(Commands.SendTo.SendToLocation), GetType(Commands.MaintenanceMode.SetMaintenanceModeCommand)}
 
         Protected Overrides Sub apply(pluginType As Type, instance As IConfiguredInstance)
             If instance.Constructor Is Nothing Then Return

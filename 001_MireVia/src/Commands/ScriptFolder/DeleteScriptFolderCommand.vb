@@ -13,9 +13,9 @@ Namespace Commands.ScriptFolder
     Partial Public Class DeleteScriptFolderCommand
         Inherits CommandBase
 
-        Public Sub New(restDal As IControlCenterDAL, windowService As IWindowService)
+        Public Sub New(dal As IControlCenterDAL, windowService As IWindowService)
             _localizationService = Global.MireVia.Localization.LocalizationService.Instance
-            _dal = restDal
+            _dal = dal
             _windowService = windowService
         End Sub
 
