@@ -57,6 +57,7 @@ Partial Public Class frmGroup
             {tpgComputersPatches, AddressOf LoadPatchesTab},
             {tpgComputersMembers, AddressOf LoadComputerMembers},
             {tpgNetworkDevicesMembers, AddressOf LoadNetworkDeviceMembers},
+            {tpgNetworkDevicesMonitors, AddressOf LoadDeviceMonitorsTab},
             {tpgContactsMembers, AddressOf LoadContactMembers},
             {tpgStatus, AddressOf LoadGroupStatus}}
         Try
@@ -273,6 +274,16 @@ Partial Public Class frmGroup
 
     Private Sub LoadRemoteMonitorsTab()
         LoadMonitors(GetRemoteMonitorFilterString())
+    End Sub
+
+    ''' <summary>
+    ''' The network device monitors of this group and, listed in grey, of its parent groups.
+    ''' </summary>
+    Private Sub LoadDeviceMonitorsTab()
+        GroupDeviceMonitors.GroupMonitorData = New GroupMonitorData(New EvvaLinConnection.EvvaLinConnectionFactory().CreateConnection(objConfig))
+        GroupDeviceMonitors.GroupID = m_GroupID
+        GroupDeviceMonitors.ParentGroupIDs = m_ParentGroupIDs
+        GroupDeviceMonitors.Initialize()
     End Sub
 
     Private Sub btnMonRefresh_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnMonRefresh.Click

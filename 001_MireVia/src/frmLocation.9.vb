@@ -75,7 +75,7 @@ Partial Public Class frmLocation
 
 #Region " Properties "
 
-    Private Sub txtCompany_TextChanged(sender As Control, e As EventArgs) Handles txtAddress.TextChanged, txtCity.TextChanged, txtState.TextChanged, txtZip.TextChanged, txtCountry.TextChanged, txtPhone.TextChanged, txtFax.TextChanged, txtComment.TextChanged, cbxContact.SelectedIndexChanged, cbxGroup.SelectedIndexChanged, cbxTemplate.SelectedIndexChanged, cbxPasswords.SelectedIndexChanged, cbxRouters.SelectedIndexChanged, txtRouterPort.TextChanged, txtSCDrive.TextChanged, txtSCUser.TextChanged, txtSCPass.TextChanged, txtSCRouterIP.TextChanged, txtSCExtra1.TextChanged, txtSCExtra2.TextChanged, MaintenanceWindowSelector.MaintenanceWindowChanged, AlertTemplateSelector.AlertTemplateChanged, TicketCategoryComboBox.SelectedIndexChanged
+    Private Sub txtCompany_TextChanged(sender As Control, e As EventArgs) Handles txtAddress.TextChanged, txtCity.TextChanged, txtState.TextChanged, txtZip.TextChanged, txtCountry.TextChanged, txtPhone.TextChanged, txtFax.TextChanged, txtComment.TextChanged, cbxContact.SelectedIndexChanged, cbxGroup.SelectedIndexChanged, cbxTemplate.SelectedIndexChanged, cbxPasswords.SelectedIndexChanged, cbxRouters.SelectedIndexChanged, txtRouterPort.TextChanged, txtSCDrive.TextChanged, txtSCUser.TextChanged, txtSCPass.TextChanged, txtSCRouterIP.TextChanged, txtSCExtra1.TextChanged, txtSCExtra2.TextChanged, AlertTemplateSelector.AlertTemplateChanged, TicketCategoryComboBox.SelectedIndexChanged
 
     End Sub
 

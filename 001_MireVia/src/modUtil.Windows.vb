@@ -5,15 +5,14 @@
 Partial Module modUtil
 
     ''' <summary>
-    ''' Registers a window under its key in g_OpenWindows (the key goes into Tag and is removed
-    ''' again when the window closes), gives it the branded icon, puts it inside the main window
-    ''' when inMultiView and shows it.
+    ''' Sets up a window that its caller lists in g_OpenWindows under key (the key goes into Tag,
+    ''' and the entry is removed when the window closes), gives it the branded icon, puts it
+    ''' inside the main window when inMultiView and shows it.
     ''' </summary>
     Public Sub SetupWindow(frm As Form, key As String, Optional inMultiView As Boolean = False, Optional show As Boolean = True, Optional modal As Boolean = False)
         If frm Is Nothing Then Return
         Try
             frm.Tag = key
-            If key IsNot Nothing AndAlso g_OpenWindows IsNot Nothing AndAlso Not g_OpenWindows.List.ContainsKey(key) Then g_OpenWindows.List.Add(key, frm)
             AddHandler frm.FormClosed, AddressOf WindowClosed
             If objConfig IsNot Nothing AndAlso objConfig.Branding.ContainsKey(BrandingKeys.Icon) AndAlso TypeOf objConfig.Branding(BrandingKeys.Icon) Is Icon Then
                 frm.Icon = DirectCast(objConfig.Branding(BrandingKeys.Icon), Icon)

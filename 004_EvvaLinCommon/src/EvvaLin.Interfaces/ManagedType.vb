@@ -17,7 +17,8 @@ Namespace EvvaLin.Interfaces
         Report = 11
         Site = 12
         Root = 13
-        TreeGroup = 14
+        ' A client as the client tree's menus name it (the client commands take it as Client).
+        TreeGroup = Client
         tGroup = 15
         SubGroup = 16
         ComputerGroup = 17
