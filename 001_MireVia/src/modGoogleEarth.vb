@@ -104,7 +104,7 @@ Module modGoogleEarth
 
                             ' Computers are limited to those with a UserSec row for the current
                             ' user.
-                            Dim pData As DataSet = objdbfrm.ExecuteDataTable("select ComputerID,Name,Username,OS From Computers Join UserSec ON UserSec.ComputerID=Computers.ComputerID AND UserSec.UserID=" & CStr(g_Permissions.User.UserID) & " Where LocationID=" & mData("LocationID").ToString)
+                            Dim pData As DataSet = objdbfrm.ExecuteDataTable("select Computers.ComputerID,Name,Username,OS From Computers Join UserSec ON UserSec.ComputerID=Computers.ComputerID AND UserSec.UserID=" & CStr(g_Permissions.User.UserID) & " Where LocationID=" & mData("LocationID").ToString)
                             If Not pData Is Nothing Then
                                 If pData.Tables(0).Rows.Count > 0 Then
                                     For Each pDat As DataRow In pData.Tables(0).Rows

@@ -381,8 +381,26 @@ Public Class RestApi
         If sets.Count > 0 Then
             Execute(connection, String.Format("UPDATE `{0}` t SET {1} WHERE {2} = @id", resource.Table, String.Join(", ", sets), keySql), parameters.ToArray())
         End If
+        If resource.Table = "mastergroups" AndAlso values.Keys.Any(Function(k) k.Equals("ParentId", StringComparison.OrdinalIgnoreCase)) Then RebuildGroupTree(connection)
         Dim total As Integer
         Dim items As JArray = List(connection, resource, New Specialized.NameValueCollection, keySql & " = @id", New MySqlParameter("@id", id), total)
         Return If(items.Count = 0, Nothing, Tuple.Create(200, items(0)))
     End Function
+
+    ''' <summary>
+    ''' A group given another parent (Send To Group): the server derives the Parents, Depth and
+    ''' FullName of every group from the ParentID chain and the Children lists from the Parents,
+    ''' in the forms the console writes (",1,5,", "Top.Sub"), and queues the rebuild of the group
+    ''' memberships (database agent command 16).
+    ''' </summary>
+    Private Shared Sub RebuildGroupTree(connection As MySqlConnection)
+        Execute(connection, "UPDATE `mastergroups` g JOIN (WITH RECURSIVE tree (`GroupID`, `Parents`, `Depth`, `FullName`) AS (" &
+            "SELECT `GroupID`, CAST(',' AS CHAR(255)), 0, CAST(`Name` AS CHAR(255)) FROM `mastergroups` WHERE `ParentID` = 0 UNION ALL " &
+            "SELECT c.`GroupID`, CONCAT(t.`Parents`, c.`ParentID`, ','), t.`Depth` + 1, CONCAT(t.`FullName`, '.', c.`Name`) FROM `mastergroups` c JOIN tree t ON c.`ParentID` = t.`GroupID`) " &
+            "SELECT * FROM tree) t USING (`GroupID`) SET g.`Parents` = t.`Parents`, g.`Depth` = t.`Depth`, g.`FullName` = t.`FullName`")
+        Execute(connection, "UPDATE `mastergroups` g JOIN (SELECT p.`GroupID`, IFNULL(CONCAT(',', GROUP_CONCAT(c.`GroupID` ORDER BY c.`Depth`, c.`GroupID` SEPARATOR ','), ','), ',') AS `Children` " &
+            "FROM `mastergroups` p LEFT JOIN `mastergroups` c ON FIND_IN_SET(p.`GroupID`, TRIM(BOTH ',' FROM c.`Parents`)) GROUP BY p.`GroupID`) t USING (`GroupID`) " &
+            "SET g.`Children` = t.`Children` WHERE g.`Children` <> t.`Children` AND NOT (g.`Children` = '' AND t.`Children` = ',')")
+        Execute(connection, "INSERT IGNORE INTO `dbaseagentcontrol` (`Command`, `Parameters`) VALUES (16, '')")
+    End Sub
 End Class

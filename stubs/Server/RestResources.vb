@@ -82,7 +82,7 @@ Public Class RestResource
             Define("systemcontacts", "contacts", clientJoin & locationJoin, "ContactID", "Id=t.ContactID;" & clientAndLocation & "-password;-emailpassword"),
             Define("retiredassets", "retiredassets", clientJoin & locationJoin, "ID",
                    "Id=t.ID;ComputerId=t.ComputerID:ComputerID;ComputerName=t.Name:Name;OperatingSystemName=t.OS:OS;OperatingSystemVersion=t.Version:Version;LocalIPAddress=t.LocalAddress:LocalAddress;GatewayIPAddress=t.RouterAddress:RouterAddress;RetireComment=t.Comment:Comment;" & clientAndLocation & "-Password"),
-            Define("groups", "mastergroups", "", "GroupID", "Id=t.GroupID;ParentId=t.ParentID:ParentID;TypeId=IF(t.Master <> 0, 8, t.GroupType)"),
+            Define("groups", "mastergroups", "", "GroupID", "Id=t.GroupID;ParentId=t.ParentID:ParentID;TypeId=IF(t.Master <> 0, 8, t.GroupType);-Parents"),
             Define("groupcomputers", "subgroups", "", Nothing, "GroupId=t.GroupID:GroupID;ComputerId=t.ComputerID:ComputerID"),
             Define("groupcontacts", "subgroupscontacts", "", Nothing, "GroupId=t.groupID:groupID;ContactId=t.contactID:contactID"),
             Define("groupnetworkdevices", "subgroupsnetworkdevices", "", Nothing, "GroupId=t.groupID:groupID;DeviceId=t.deviceID:deviceID"),

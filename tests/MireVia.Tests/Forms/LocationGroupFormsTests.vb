@@ -1,0 +1,74 @@
+Imports System.Windows.Forms
+Imports MireVia
+Imports Xunit
+
+''' <summary>
+''' The location window keeps a maintenance window picked from its selector; the group window's
+''' network-device monitor tab is set up when shown and starts the new monitor wizard.
+''' </summary>
+<Collection("Forms")>
+Public Class LocationGroupFormsTests
+    Implements IDisposable
+
+    Private Const WindowId As Integer = 990221
+    Private m_ClientId, m_LocationId As Integer
+
+    Public Sub New()
+        SignInForForms()
+        Dispose()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        modMain.objCache.Clients.Remove(m_ClientId)
+        modMain.objCache.Locations.Remove(m_LocationId)
+        Run("DELETE FROM locations WHERE Name LIKE 'v22test%'")
+        Run("DELETE FROM clients WHERE Name LIKE 'v22test%'")
+        Run("DELETE FROM maintenancewindow WHERE MaintenanceID=@p0", WindowId)
+        Run("DELETE FROM mastergroups WHERE Name LIKE 'v22test%'")
+    End Sub
+
+    <Fact>
+    Public Sub Location_MaintenanceWindowPickedIsSaved()
+        Dim clientId As Integer = CInt(Run("INSERT INTO clients (Name) VALUES ('v22test client'); SELECT LAST_INSERT_ID();"))
+        Dim locationId As Integer = CInt(Run("INSERT INTO locations (ClientID, Name) VALUES (@p0, 'v22test site'); SELECT LAST_INSERT_ID();", clientId))
+        Run("INSERT INTO maintenancewindow (MaintenanceID, Name, Permission) VALUES (@p0, 'v22test nights', '')", WindowId)
+        ' The session's cache as sign-in loads it with these rows.
+        m_ClientId = clientId : m_LocationId = locationId
+        modMain.objCache.Clients(clientId) = "v22test client"
+        modMain.objCache.Locations(locationId) = "v22test site"
+        Dim item As String = "v22test nights" & vbNullChar & WindowId
+        If Not modMain.objCache.MaintWindowslist.Contains(item) Then modMain.objCache.MaintWindowslist.Add(item)
+
+        Using frm As New frmLocation(modMain.objFrmMain, clientId, locationId), closer As New DialogCloser()
+            ' The key of the window's opener (OpenWindow_Location) is its Tag.
+            frm.Tag = "Locations\Location - " & locationId
+            ShowWindow(frm)
+            Dim windows As ComboBox = frm.MaintenanceWindowSelector.cbxMaintenanceWindow
+            windows.SelectedIndex = windows.Items.IndexOf(item)
+            Assert.Equal(WindowId, frm.MaintenanceWindowSelector.WindowID)
+            Assert.True(frm.btnAddNew.Enabled)
+            frm.btnAddNew.PerformClick()
+            Assert.Equal(0, closer.Closed)
+        End Using
+
+        Assert.Equal(WindowId, CInt(Run("SELECT MaintenanceID FROM locations WHERE LocationID=@p0", locationId)))
+    End Sub
+
+    <Fact>
+    Public Sub Group_DeviceMonitorTabStartsTheNewMonitorWizard()
+        Dim groupId As Integer = CInt(Run("INSERT INTO mastergroups (Name, FullName, Parents, Children, GUID) VALUES ('v22test group', 'v22test group', ',', ',', UUID()); SELECT LAST_INSERT_ID();"))
+
+        Using frm As New frmGroup(groupId), closer As New DialogCloser()
+            ShowWindow(frm)
+            frm.TopTabControl.SelectedTab = frm.tpgNetworkDevices
+            frm.tcNetworkDevices.SelectedTab = frm.tpgNetworkDevicesMonitors
+            Application.DoEvents()
+            Assert.Equal(groupId, frm.GroupDeviceMonitors.GroupID)
+
+            frm.GroupDeviceMonitors.AddUpdateButton.PerformClick()
+            Dim wizard As NewDeviceMonitorWizard = Application.OpenForms.OfType(Of NewDeviceMonitorWizard)().SingleOrDefault()
+            Assert.NotNull(wizard)
+            wizard.Close()
+        End Using
+    End Sub
+End Class

@@ -1,0 +1,49 @@
+Imports MySql.Data.MySqlClient
+Imports Xunit
+
+Namespace Server
+    ''' <summary>
+    ''' Send To Group of a group (SendToGroup.SendGroupToGroup over the REST group repository): the
+    ''' server puts the group, with the groups below it, under its new parent.
+    ''' </summary>
+    <Collection(ServerCollection.Name)>
+    Public Class SendGroupToGroupTests
+        Implements IDisposable
+
+        Private ReadOnly _server As ServerStandIn
+
+        Public Sub New(server As ServerStandIn)
+            _server = server
+            Dispose()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            ServerStandIn.Execute("DELETE FROM mastergroups WHERE Name LIKE 'v22test%'")
+        End Sub
+
+        Private Shared Function AddGroup(name As String, parentId As Integer, parents As String) As Integer
+            Return CInt(ServerStandIn.Execute("INSERT INTO mastergroups (Name, FullName, ParentID, Parents, Children, Depth, GUID) VALUES (@name, @name, @parent, @parents, ',', 0, UUID()); SELECT LAST_INSERT_ID();",
+                                              New MySqlParameter("@name", name), New MySqlParameter("@parent", parentId), New MySqlParameter("@parents", parents)))
+        End Function
+
+        Private Shared Function Row(groupId As Integer) As String
+            Return CStr(ServerStandIn.Execute("SELECT CONCAT_WS('|', ParentID, Parents, Depth, FullName, Children) FROM mastergroups WHERE GroupID=@id", New MySqlParameter("@id", groupId)))
+        End Function
+
+        <Fact>
+        Public Sub GroupSentToAnotherGroup_GoesBelowItWithItsSubgroups()
+            Dim top As Integer = AddGroup("v22test top", 0, ",")
+            Dim moved As Integer = AddGroup("v22test moved", 0, ",")
+            Dim below As Integer = AddGroup("v22test below", moved, "," & moved & ",")
+            ServerStandIn.Execute("UPDATE mastergroups SET Children=@c WHERE GroupID=@id", New MySqlParameter("@c", "," & below & ","), New MySqlParameter("@id", moved))
+            Dim http As New HttpClients.AutomateHttpClient(_server.Address, _server.Address & "/token", "admin", "admin")
+            Dim sendTo As New MireVia.Commands.SendTo.SendToGroup(Nothing, Nothing, Nothing, New EvvaLin.Repositories.REST.GroupRepository(http))
+
+            Assert.True(sendTo.SendGroupToGroup(moved, top).Result)
+
+            Assert.Equal("0|,|0|v22test top|," & moved & "," & below & ",", Row(top))
+            Assert.Equal(top & "|," & top & ",|1|v22test top.v22test moved|," & below & ",", Row(moved))
+            Assert.Equal(moved & "|," & top & "," & moved & ",|2|v22test top.v22test moved.v22test below|,", Row(below))
+        End Sub
+    End Class
+End Namespace
