@@ -6,8 +6,10 @@ Imports MireVia.SystemWrappers
 ''' <summary>
 ''' The sign-in that LoginWindow binds and StartMe reads: server, user name, password, database,
 ''' language pack, remember password and slow link, prefilled from the last sign-in of this
-''' machine. Log in opens a connection with these settings through the connection factory; the
-''' window closes (DialogResult True) only when the server accepted them.
+''' machine and from what StartMe put into objConfig (the `login ...` command line). Log in opens
+''' a connection with these settings through the connection factory; the window closes
+''' (DialogResult True) only when the server accepted them. The command line's auto login signs
+''' in as soon as the window is shown (Loaded).
 ''' </summary>
 Public Class LoginViewModel
     Inherits ViewModelBase
@@ -32,6 +34,10 @@ Public Class LoginViewModel
     Private m_ErrorMessage As String = ""
     Private m_AvailableDatabases As New List(Of String)
     Private m_LanguagePacks As New List(Of CultureInfo)
+    Private m_DatabasesView As System.ComponentModel.ICollectionView
+    Private m_LanguagePacksView As System.ComponentModel.ICollectionView
+    Private m_AutoLogin As Boolean
+    Private m_Loaded As Boolean
 
     Public Sub New(registry As IRegistryWrap, connectionFactory As IEvvaLinConnectionFactory)
         m_Registry = registry
@@ -41,6 +47,7 @@ Public Class LoginViewModel
         UpdateLanguagePacksCommand = New RelayCommand(Sub(p) UpdateLanguagePacks(), Function(p) Not String.IsNullOrWhiteSpace(Server) AndAlso Not String.IsNullOrEmpty(Username))
         m_LanguagePacks.Add(m_LanguagePack)
         LoadLastSignIn()
+        LoadStartSettings()
     End Sub
 
 #Region "Properties"
@@ -138,17 +145,37 @@ Public Class LoginViewModel
         End Set
     End Property
 
+    ''' <summary>
+    ''' Set by LoginWindow when it is shown; with the command line's auto login it signs in.
+    ''' </summary>
     Public Property Loaded As Boolean
-
-    Public ReadOnly Property AvailableDatabases As List(Of String)
         Get
-            Return m_AvailableDatabases
+            Return m_Loaded
+        End Get
+        Set(value As Boolean)
+            m_Loaded = value
+            If value AndAlso m_AutoLogin Then Login()
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The databases for the Database box: a selector follows the current item of an
+    ''' ICollectionView, so the current item is the chosen database.
+    ''' </summary>
+    Public ReadOnly Property AvailableDatabases As System.ComponentModel.ICollectionView
+        Get
+            If m_DatabasesView Is Nothing Then m_DatabasesView = ChoiceView(m_AvailableDatabases, Database, Sub(item) Database = CStr(item))
+            Return m_DatabasesView
         End Get
     End Property
 
-    Public ReadOnly Property LanguagePacks As List(Of CultureInfo)
+    ''' <summary>
+    ''' The language packs for the Language box; the current item is the chosen one.
+    ''' </summary>
+    Public ReadOnly Property LanguagePacks As System.ComponentModel.ICollectionView
         Get
-            Return m_LanguagePacks
+            If m_LanguagePacksView Is Nothing Then m_LanguagePacksView = ChoiceView(m_LanguagePacks, LanguagePack, Sub(item) LanguagePack = CType(item, CultureInfo))
+            Return m_LanguagePacksView
         End Get
     End Property
 
@@ -202,6 +229,35 @@ Public Class LoginViewModel
     End Sub
 
     ''' <summary>
+    ''' What StartMe set in objConfig before the window: the last sign-in and over it the
+    ''' `login` command line (user, password, server, port, database ...), whose auto login
+    ''' StartMe keeps in g_bLoggedIn.
+    ''' </summary>
+    Private Sub LoadStartSettings()
+        If objConfig Is Nothing Then Return
+        m_Server = objConfig.ServerName
+        m_Port = objConfig.Port
+        m_Username = objConfig.Username
+        m_Password = objConfig.Password
+        m_Database = objConfig.Database
+        m_UseSlowLink = objConfig.SlowLink
+        m_AutoLogin = g_bLoggedIn
+    End Sub
+
+    ''' <summary>
+    ''' A view of a choice list whose current item starts at the present choice; moving the
+    ''' current item (the combo box's selection) makes the item the choice.
+    ''' </summary>
+    Private Shared Function ChoiceView(items As IList, current As Object, choose As Action(Of Object)) As System.ComponentModel.ICollectionView
+        Dim view As System.ComponentModel.ICollectionView = New System.Windows.Data.ListCollectionView(items)
+        view.MoveCurrentTo(current)
+        AddHandler view.CurrentChanged, Sub(s, e)
+                                            If view.CurrentItem IsNot Nothing Then choose(view.CurrentItem)
+                                        End Sub
+        Return view
+    End Function
+
+    ''' <summary>
     ''' Signs in: opens a connection with the entered settings and runs a query on it. On success
     ''' DialogResult becomes True and the window is asked to close; otherwise ErrorMessage tells
     ''' why and the window stays open.
@@ -231,6 +287,7 @@ Public Class LoginViewModel
             Using connection As IEvvaLinConnection = m_ConnectionFactory.CreateConnection(CurrentSettings())
                 m_AvailableDatabases = connection.GetDatabases().ToList()
             End Using
+            m_DatabasesView = Nothing
             NotifyPropertyChanged("AvailableDatabases")
         Catch ex As Exception
             ErrorMessage = "Unable to list the databases: " & ex.Message
@@ -240,6 +297,7 @@ Public Class LoginViewModel
     Private Sub UpdateLanguagePacks()
         m_LanguagePacks = Localization.LocalizationService.Instance.GetAvailableLanguagePacks(CurrentSettings()).ToList()
         If LanguagePack IsNot Nothing AndAlso Not m_LanguagePacks.Contains(LanguagePack) Then m_LanguagePacks.Add(LanguagePack)
+        m_LanguagePacksView = Nothing
         NotifyPropertyChanged("LanguagePacks")
     End Sub
 End Class
