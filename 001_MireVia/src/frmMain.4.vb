@@ -201,8 +201,8 @@ Partial Public Class frmMain
 		End Try
 
 		' This stays outside the Try, so the WPF application is shut down even when any save or
-		' cleanup step above throws.
-		System.Windows.Application.Current.Shutdown()
+		' cleanup step above throws; after Log off it stays for the sign-in that follows.
+		If Not g_bLogOut Then System.Windows.Application.Current.Shutdown()
 	End Sub
 
 	Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)

@@ -540,6 +540,10 @@ Module modMain
         modEmbeddedDLLs.IntiEmbeddedDllHandler()
 
         StartMe(args)
+        ' File > Log off (g_bLogOut) shows the sign-in again, without the command line's auto login.
+        Do While g_bLogOut
+            StartMe(New String() {})
+        Loop
     End Sub
     Friend Class MyPolicy
         Implements System.Net.ICertificatePolicy
