@@ -626,7 +626,7 @@ Partial Public Class frmMain
         'Timers
         '
         Me.tmrTreeClick.Interval = 500
-        Me.tmMail.Interval = 60000
+        Me.tmMail.Interval = 1000
         Me.tmMail.SynchronizingObject = Me
         Me.tmRefresh.Interval = 300000
         Me.tmRefresh.SynchronizingObject = Me

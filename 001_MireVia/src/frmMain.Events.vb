@@ -171,24 +171,17 @@ Partial Public Class frmMain
 #Region "Timers"
 
     ''' <summary>
-    ''' Reads the evvalin: requests that another instance posted to this one's mail slot and
-    ''' carries them out (ProcessMessages). Where there are no mail slots the timer stops.
+    ''' Reads the evvalin: requests that another instance sent to this one (SendMail: "0420" and
+    ''' the request, to the UDP socket sSock) and carries them out (ProcessMessages).
     ''' </summary>
     Private Sub tmMail_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles tmMail.Elapsed
         Try
-            If mSlot = 0 Then mSlot = MailSlot.Create("\\.\mailslot\MireVia")
-            If mSlot <= 0 Then
-                tmMail.Enabled = False
-                Exit Sub
-            End If
-            Dim Mail As String = MailSlot.Read(mSlot)
-            Do While Not String.IsNullOrEmpty(Mail)
-                Mail = Mail.Trim(Chr(0), " "c)
-                If Mail.Length > 0 Then ProcessMessages(Mail)
-                Mail = MailSlot.Read(mSlot)
+            Do While sSock IsNot Nothing AndAlso sSock.Available <> 0
+                Dim endpoint As New System.Net.IPEndPoint(System.Net.IPAddress.Any, 0)
+                Dim Mail As String = System.Text.Encoding.GetEncoding(1252).GetString(sSock.Receive(endpoint))
+                If Mail.StartsWith("0420") Then ProcessMessages(Mail.Substring(4))
             Loop
         Catch ex As Exception
-            tmMail.Enabled = False
             LogEvent("Error at 'frmMain -> tmMail_Elapsed'.  Message: " & ex.Message)
         End Try
     End Sub
