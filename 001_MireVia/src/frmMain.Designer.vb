@@ -474,14 +474,19 @@ Partial Public Class frmMain
         Me.mnuRouterConfig.Text = "Router Config"
         Me.mnuCCommands.Text = "Custom Commands"
         Me.mnuCMenus.Text = "Custom Menus"
-        ' Custom commands of MenuLocation 6 to 11 go into these six sections by position.
+        ' The agent commands, in sections whose items the tree's menus enable by position
+        ' (frmMain.19.vb, frmMain.20.vb, frmOutput.7.vb): (1)(1) FasTalk, (1)(9) a divider, (5) the
+        ' shutdown commands; custom commands of Local 6 to 11 join sections 0 to 5, add-ons join
+        ' Patching (6) and Remote Control (7).
         Me.mnuCommands.Text = "Commands"
-        Me.mnuCommands.MenuItems.Add("Drives")
-        Me.mnuCommands.MenuItems.Add("Shares")
-        Me.mnuCommands.MenuItems.Add("Printers")
-        Me.mnuCommands.MenuItems.Add("Processes")
-        Me.mnuCommands.MenuItems.Add("Software")
-        Me.mnuCommands.MenuItems.Add("Services")
+        Me.mnuCommands.MenuItems.Add(CommandSection("Inventory", "Resend Events", modEnums.RemoteCommandIDs.getEvents, "Resend Hardware", modEnums.RemoteCommandIDs.getHardware, "Resend Printers", modEnums.RemoteCommandIDs.getPrinters, "Resend Processes", modEnums.RemoteCommandIDs.getProcesses, "Resend Services", modEnums.RemoteCommandIDs.getServices, "Resend Disk Info", modEnums.RemoteCommandIDs.getDiskInfo, "Resend Software", modEnums.RemoteCommandIDs.getSoftware, "Resend System Info", modEnums.RemoteCommandIDs.SendSystemInfo, "Resend Network Info", modEnums.RemoteCommandIDs.SendNetworkInventory))
+        Me.mnuCommands.MenuItems.Add(CommandSection("Remote Agent", "Request Screenshot", modEnums.RemoteCommandIDs.GET_ScreenShot, "FasTalk", modEnums.RemoteCommandIDs.FastTalk, "Send Message", modEnums.RemoteCommandIDs.Message, "Run a Program", modEnums.RemoteCommandIDs.RunProgram, "Open Internet Explorer", modEnums.RemoteCommandIDs.IEOpenPage, "Identify OS", modEnums.RemoteCommandIDs.Identify_OS, "Update Config", modEnums.RemoteCommandIDs.Update, "Update Plugins", modEnums.RemoteCommandIDs.UpdatePlugins, "Test Connection Speed", modEnums.RemoteCommandIDs.TestCPS, "-", 0, "Update Remote Evvalin", modEnums.RemoteCommandIDs.LocalEvvaLin, "Load Monitors", modEnums.RemoteCommandIDs.LocalAgentMon, "Remove Monitors", modEnums.RemoteCommandIDs.LocalAgentMonRemove))
+        Me.mnuCommands.MenuItems.Add(CommandSection("System Tools", "Schedule Task", modEnums.RemoteCommandIDs.ScheduleTask, "Defrag", modEnums.RemoteCommandIDs.Defrag, "Scan Disk", modEnums.RemoteCommandIDs.ScanDisk, "Run EXE", modEnums.RemoteCommandIDs.Execute, "Find a File", modEnums.RemoteCommandIDs.FindFile, "Download File From Address", modEnums.RemoteCommandIDs.DownLoad, "Eject CD", modEnums.RemoteCommandIDs.EjectCD))
+        Me.mnuCommands.MenuItems.Add(CommandSection("Backup", "Backup System", modEnums.RemoteCommandIDs.BackupSystem, "Get Backup Jobs", modEnums.RemoteCommandIDs.GetBackupJobs, "Create Backup", modEnums.RemoteCommandIDs.ShadowProtectCreate, "Edit Backup", modEnums.RemoteCommandIDs.ShadowProtectEdit))
+        Me.mnuCommands.MenuItems.Add(CommandSection("Network", "Quick Ping", modEnums.RemoteCommandIDs.qPing, "Resolve Hostname (DNS)", modEnums.RemoteCommandIDs.DnsLookup, "Scan for Hosts", modEnums.RemoteCommandIDs.Scan4Hosts, "Port Scan", modEnums.RemoteCommandIDs.PortScan, "IP Config", modEnums.RemoteCommandIDs.ipConfig, "IP Renew", modEnums.RemoteCommandIDs.ipRenew, "Start Sniffer", modEnums.RemoteCommandIDs.Sniff, "Map Network Drive", modEnums.RemoteCommandIDs.MapDrive, "Ping Server", modEnums.RemoteCommandIDs.PingLTS))
+        Me.mnuCommands.MenuItems.Add(CommandSection("Shutdown", "Hibernate", modEnums.RemoteCommandIDs.Hibernate, "Logoff", modEnums.RemoteCommandIDs.Logoff, "Reboot", modEnums.RemoteCommandIDs.Reboot, "Suspend", modEnums.RemoteCommandIDs.Suspend, "Shutdown", modEnums.RemoteCommandIDs.Shutdown, "Wake on LAN", modEnums.RemoteCommandIDs.WakeOnLan))
+        Me.mnuCommands.MenuItems.Add(CommandSection("Patching", "Scan for Patches", modEnums.RemoteCommandIDs.ScanForHotFixes, "Deploy Approved Patches", modEnums.RemoteCommandIDs.InstallHotFix, "Force Windows Update", modEnums.RemoteCommandIDs.WindowsUpdate))
+        Me.mnuCommands.MenuItems.Add(CommandSection("Remote Control", "LabVNC", modEnums.RemoteCommandIDs.LabVNC))
         Me.mnuInstallApp.Text = "Install Tool"
         Me.mnuProbeCommands.Text = "Probe Commands"
         Me.mnuReportGen.Text = "View Report"

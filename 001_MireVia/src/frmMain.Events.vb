@@ -250,11 +250,27 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Disables a tree menu and each of its items; buildMenu enables what the node allows.
+    ''' A section of the tree's Commands menu from pairs of text and agent command: sendCommand
+    ''' queues the command number the item's Tag holds ("-" is a divider).
+    ''' </summary>
+    Private Function CommandSection(ByVal text As String, ByVal ParamArray commands() As Object) As MenuItem
+        Dim section As New MenuItem(text)
+        For i As Integer = 0 To commands.Length - 2 Step 2
+            If CStr(commands(i)) = "-" Then
+                section.MenuItems.Add("-")
+            Else
+                section.MenuItems.Add(New MenuItem(CStr(commands(i)), AddressOf modCommands.sendCommand) With {.Tag = CInt(commands(i + 1))})
+            End If
+        Next
+        Return section
+    End Function
+
+    ''' <summary>
+    ''' Disables each item of a tree menu; buildMenu enables what the node allows (the menu
+    ''' itself stays open to them).
     ''' </summary>
     Private Sub disableMenu(ByVal menu As MenuItem)
         If menu Is Nothing Then Exit Sub
-        menu.Enabled = False
         For Each mi As MenuItem In menu.MenuItems
             mi.Enabled = False
         Next
