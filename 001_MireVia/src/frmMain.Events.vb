@@ -224,12 +224,13 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Turns the display of object IDs in the tree on or off, stores it and reloads the tree.
+    ''' Turns the display of object IDs in the tree on or off, stores it and rebuilds every node
+    ''' (SuperRefresh: a refresh rebuilds only the sections whose cache dates changed).
     ''' </summary>
     Private Sub toggleIDs()
         bShowIDs = Not bShowIDs
         modMain.RegTech.SetValue("ShowIDs", bShowIDs)
-        refreshNodes(True, False)
+        SuperRefresh()
     End Sub
 
     ''' <summary>
