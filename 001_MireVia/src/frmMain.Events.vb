@@ -131,6 +131,29 @@ Partial Public Class frmMain
         End If
     End Sub
 
+    ''' <summary>
+    ''' The main window's navigation holds every pane (navMain_ToolStrip_ItemClicked fills each),
+    ''' so the pane buttons ucNavigation_Load takes off for the kind of navigation come back.
+    ''' </summary>
+    Private Sub navMain_Load(ByVal sender As Object, ByVal e As EventArgs) Handles navMain.Load
+        With navMain.navButtons
+            .tsMain.Items.AddRange(New ToolStripItem() {.btnDataViews, .btnTickets, .btnClients, .btnClientSummary, .btnAlerts, .btnGroups, .btnSensors, .btnShortcuts})
+            .RedrawButtons()
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Opens the NOC dashboard, the "NOC" item fillHUDS puts into the Dashboards menu.
+    ''' </summary>
+    Private Sub btnNOC_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnNOC.Click
+        For Each mi As MenuItem In DashboardsMenu.MenuItems
+            If mi.Text = EvvaLin.Interfaces.Localization.FormLocalizer.GetString("DashboardsMenu_NOC.Text") Then
+                mi.PerformClick()
+                Exit For
+            End If
+        Next
+    End Sub
+
     Private Sub btnLTNews_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnLTNews.Click
         OpenWindow_LTNewsFeed()
     End Sub
