@@ -96,16 +96,22 @@ Namespace Localization
 
         ''' <summary>
         ''' The string of category/key in the session's culture. With fallBackToDefaultLanguage a
-        ''' string missing in that culture is taken from the default language (en-US). A string
-        ''' found nowhere is returned as its key.
+        ''' string missing in that culture is taken from the default language (en-US): its rows on
+        ''' the server, else the program's own texts (LocalizationResources, "Category.Key"). A
+        ''' string found nowhere is returned as its key.
         ''' </summary>
         Public Function GetString(category As String, key As String, Optional fallBackToDefaultLanguage As Boolean = False) As String Implements ILocalizationService.GetString
             Dim k As String = MakeKey(category, key)
             Dim value As String = Nothing
             Dim code As String = CurrentCultureCode
             If GetCulture(code).TryGetValue(k, value) AndAlso Not String.IsNullOrEmpty(value) Then Return value
-            If fallBackToDefaultLanguage AndAlso Not String.Equals(code, DefaultCultureCode, StringComparison.OrdinalIgnoreCase) Then
+            Dim isDefault As Boolean = String.Equals(code, DefaultCultureCode, StringComparison.OrdinalIgnoreCase)
+            If fallBackToDefaultLanguage AndAlso Not isDefault Then
                 If GetCulture(DefaultCultureCode).TryGetValue(k, value) AndAlso Not String.IsNullOrEmpty(value) Then Return value
+            End If
+            If fallBackToDefaultLanguage OrElse isDefault Then
+                value = LocalizationResources.ResourceManager.GetString(category & "." & key, CultureInfo.InvariantCulture)
+                If Not String.IsNullOrEmpty(value) Then Return value
             End If
             Return key
         End Function
