@@ -34,7 +34,9 @@ Friend Class clsTimers
     End Sub
 
     ''' <summary>
-    ''' Opens the timer of a timers menu item (or of any control whose Tag is the timer id).
+    ''' Opens the timer of a timers menu item (or of any control whose Tag is the timer id; none,
+    ''' as Add Timer, is a new timer) and keeps what the dialog asks: Start runs the timer, Save
+    ''' stores its ticket, start, minutes and notes and stops it.
     ''' </summary>
     Public Sub TimersClick(sender As Object, e As EventArgs)
         Dim timerId As Integer = 0
@@ -48,7 +50,30 @@ Friend Class clsTimers
         End If
         If tag IsNot Nothing Then Integer.TryParse(tag.ToString(), timerId)
         Dim dlg As New frmTimerDialog(timerId)
-        dlg.Show()
+        Dim result As DialogResult = dlg.ShowDialog()
+        If result = DialogResult.OK OrElse result = DialogResult.Yes Then
+            Dim query As New EvvaLin.Interfaces.ParameterizedQuery
+            If result = DialogResult.OK AndAlso timerId > 0 Then
+                query.Query = "Update Timers Set TimerStart=Now(),Running=1 where Running=0 and TimerID=@tid"
+            ElseIf result = DialogResult.OK Then
+                query.Query = "Insert Into Timers (UserID,TicketID,StartTime,Running,TimerStart,Minutes,Notes) Values(@uid,@ticket,NOW(),1,NOW(),@minutes,@notes)"
+            ElseIf timerId > 0 Then
+                query.Query = "Update Timers Set TicketID=@ticket,StartTime=@start,Running=0,Minutes=@minutes,Notes=@notes where TimerID=@tid"
+            Else
+                query.Query = "Insert Into Timers (UserID,TicketID,StartTime,Running,TimerStart,Minutes,Notes) Values(@uid,@ticket,@start,0,@start,@minutes,@notes)"
+            End If
+            ' A ticket item is its text, a NUL char and the TicketID.
+            Dim ticket As String = CStr(dlg.cbxTicket.SelectedItem)
+            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@tid", timerId.ToString()))
+            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@uid", g_Permissions.User.UserID.ToString()))
+            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@ticket", ticket.Substring(ticket.IndexOf(vbNullChar) + 1)))
+            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@start", dlg.dtpStartTime.Value.ToString("yyyy-MM-dd HH:mm:ss")))
+            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@minutes", CInt(Val(dlg.txtMinutes.Text)).ToString()))
+            query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@notes", dlg.txtNotes.Text))
+            objdbfrm.ParameterizedNonQuery(query)
+            RefreshMenus(objdbfrm)
+        End If
+        dlg.Dispose()
     End Sub
 
     ''' <summary>

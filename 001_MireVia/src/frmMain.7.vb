@@ -579,7 +579,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub HelpMenuShare(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HelpMenuShare(ByVal sender As Object, ByVal e As EventArgs) Handles HelpMenu_HelpDocs.Click
         Try
             Dim tsmi As MenuItem = CType(sender, MenuItem)
             ' The help file name is the menu item's text, so each item must match a .doc file

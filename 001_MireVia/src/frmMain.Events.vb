@@ -109,6 +109,14 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A new timer (the timer dialog with no timer), kept as the dialog asks; the timers menus follow.
+    ''' </summary>
+    Private Sub menuTimers_AddTimer_Click(ByVal sender As Object, ByVal e As EventArgs) Handles TimersMenu_AddTimer.Click
+        g_Timers.TimersClick(sender, e)
+        refreshTimers()
+    End Sub
+
     Private Sub menuTools_Reporting_ReportManager_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolsMenu_Reporting_ReportManager.Click
         OpenWindow_ReportManager(sender, e)
     End Sub
