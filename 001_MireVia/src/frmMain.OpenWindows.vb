@@ -275,7 +275,7 @@ Partial Public Class frmMain
                     If screen.WindowState = System.Windows.WindowState.Minimized Then screen.WindowState = System.Windows.WindowState.Normal
                     screen.Activate()
                 Else
-                    screen = New ComputerScreen.Views.ComputerScreenView(id, UnitOfWorkFactory)
+                    screen = New ComputerScreen.Views.ComputerScreenView(id, New EvvaLin.Data.Access.UnitOfWorkFactory(objConfig.WebServerAddress, objConfig.Username, objConfig.Password))
                     If g_OpenWindows.List.ContainsKey(key) Then key &= "\" & Guid.NewGuid().ToString("N")
                     g_OpenWindows.List.Add(key, screen)
                     screen.Tag = key
@@ -433,7 +433,7 @@ Partial Public Class frmMain
                 End Select
                 If ClientID + LocationID + ComputerID > 0 Then nKey = Child.Text & " (" & CInt(Child.Tag) & ") Monitors"
             End If
-            ShowWindow(nKey, Function() New frmAgentsList(ComputerID, LocationID, ClientID), WindowSetting("Monitors"), ComputerID)
+            ShowWindow(nKey, Function() New frmAgentsList(ClientID, LocationID, ComputerID), WindowSetting("Monitors"), ComputerID)
         Catch ex As Exception
             LogEvent("Error at 'frmMain -> OpenWindow_ViewAgents'.  Message: " & ex.Message)
         End Try
