@@ -111,6 +111,14 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A new timer (the timer dialog with no timer), kept as the dialog asks; the timers menus follow.
+    ''' </summary>
+    Private Sub menuTimers_AddTimer_Click(ByVal sender As Object, ByVal e As EventArgs) Handles TimersMenu_AddTimer.Click
+        g_Timers.TimersClick(sender, e)
+        refreshTimers()
+    End Sub
+
     Private Sub menuTools_Reporting_ReportManager_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolsMenu_Reporting_ReportManager.Click
         OpenWindow_ReportManager(sender, e)
     End Sub
@@ -131,6 +139,29 @@ Partial Public Class frmMain
         Else
             refreshNodes()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The main window's navigation holds every pane (navMain_ToolStrip_ItemClicked fills each),
+    ''' so the pane buttons ucNavigation_Load takes off for the kind of navigation come back.
+    ''' </summary>
+    Private Sub navMain_Load(ByVal sender As Object, ByVal e As EventArgs) Handles navMain.Load
+        With navMain.navButtons
+            .tsMain.Items.AddRange(New ToolStripItem() {.btnDataViews, .btnTickets, .btnClients, .btnClientSummary, .btnAlerts, .btnGroups, .btnSensors, .btnShortcuts})
+            .RedrawButtons()
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Opens the NOC dashboard, the "NOC" item fillHUDS puts into the Dashboards menu.
+    ''' </summary>
+    Private Sub btnNOC_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnNOC.Click
+        For Each mi As MenuItem In DashboardsMenu.MenuItems
+            If mi.Text = EvvaLin.Interfaces.Localization.FormLocalizer.GetString("DashboardsMenu_NOC.Text") Then
+                mi.PerformClick()
+                Exit For
+            End If
+        Next
     End Sub
 
     Private Sub btnLTNews_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnLTNews.Click
@@ -173,24 +204,17 @@ Partial Public Class frmMain
 #Region "Timers"
 
     ''' <summary>
-    ''' Reads the evvalin: requests that another instance posted to this one's mail slot and
-    ''' carries them out (ProcessMessages). Where there are no mail slots the timer stops.
+    ''' Reads the evvalin: requests that another instance sent to this one (SendMail: "0420" and
+    ''' the request, to the UDP socket sSock) and carries them out (ProcessMessages).
     ''' </summary>
     Private Sub tmMail_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles tmMail.Elapsed
         Try
-            If mSlot = 0 Then mSlot = MailSlot.Create("\\.\mailslot\MireVia")
-            If mSlot <= 0 Then
-                tmMail.Enabled = False
-                Exit Sub
-            End If
-            Dim Mail As String = MailSlot.Read(mSlot)
-            Do While Not String.IsNullOrEmpty(Mail)
-                Mail = Mail.Trim(Chr(0), " "c)
-                If Mail.Length > 0 Then ProcessMessages(Mail)
-                Mail = MailSlot.Read(mSlot)
+            Do While sSock IsNot Nothing AndAlso sSock.Available <> 0
+                Dim endpoint As New System.Net.IPEndPoint(System.Net.IPAddress.Any, 0)
+                Dim Mail As String = System.Text.Encoding.GetEncoding(1252).GetString(sSock.Receive(endpoint))
+                If Mail.StartsWith("0420") Then ProcessMessages(Mail.Substring(4))
             Loop
         Catch ex As Exception
-            tmMail.Enabled = False
             LogEvent("Error at 'frmMain -> tmMail_Elapsed'.  Message: " & ex.Message)
         End Try
     End Sub
@@ -233,12 +257,13 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Turns the display of object IDs in the tree on or off, stores it and reloads the tree.
+    ''' Turns the display of object IDs in the tree on or off, stores it and rebuilds every node
+    ''' (SuperRefresh: a refresh rebuilds only the sections whose cache dates changed).
     ''' </summary>
     Private Sub toggleIDs()
         bShowIDs = Not bShowIDs
         modMain.RegTech.SetValue("ShowIDs", bShowIDs)
-        refreshNodes(True, False)
+        SuperRefresh()
     End Sub
 
     ''' <summary>
@@ -259,11 +284,27 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Disables a tree menu and each of its items; buildMenu enables what the node allows.
+    ''' A section of the tree's Commands menu from pairs of text and agent command: sendCommand
+    ''' queues the command number the item's Tag holds ("-" is a divider).
+    ''' </summary>
+    Private Function CommandSection(ByVal text As String, ByVal ParamArray commands() As Object) As MenuItem
+        Dim section As New MenuItem(text)
+        For i As Integer = 0 To commands.Length - 2 Step 2
+            If CStr(commands(i)) = "-" Then
+                section.MenuItems.Add("-")
+            Else
+                section.MenuItems.Add(New MenuItem(CStr(commands(i)), AddressOf modCommands.sendCommand) With {.Tag = CInt(commands(i + 1))})
+            End If
+        Next
+        Return section
+    End Function
+
+    ''' <summary>
+    ''' Disables each item of a tree menu; buildMenu enables what the node allows (the menu
+    ''' itself stays open to them).
     ''' </summary>
     Private Sub disableMenu(ByVal menu As MenuItem)
         If menu Is Nothing Then Exit Sub
-        menu.Enabled = False
         For Each mi As MenuItem In menu.MenuItems
             mi.Enabled = False
         Next

@@ -275,7 +275,7 @@ Partial Public Class frmMain
                     If screen.WindowState = System.Windows.WindowState.Minimized Then screen.WindowState = System.Windows.WindowState.Normal
                     screen.Activate()
                 Else
-                    screen = New ComputerScreen.Views.ComputerScreenView(id, UnitOfWorkFactory)
+                    screen = New ComputerScreen.Views.ComputerScreenView(id, New EvvaLin.Data.Access.UnitOfWorkFactory(objConfig.WebServerAddress, objConfig.Username, objConfig.Password))
                     If g_OpenWindows.List.ContainsKey(key) Then key &= "\" & Guid.NewGuid().ToString("N")
                     g_OpenWindows.List.Add(key, screen)
                     screen.Tag = key
