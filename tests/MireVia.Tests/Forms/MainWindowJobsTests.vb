@@ -27,7 +27,7 @@ Public Class MainWindowJobsTests
         Run("INSERT INTO computers (ComputerID, ClientID, LocationID, Name, OS, LastContact) VALUES (@p0, @p1, @p2, 'mwj-pc', 'Microsoft Windows 10', NOW()), (@p3, @p1, @p2, 'mwj-other', 'Microsoft Windows 10', NOW())", ComputerId, ClientId, LocationId, OtherComputerId)
         Run("DELETE FROM usersec WHERE UserID=@p0 AND ClientID=@p1", modMain.g_Permissions.User.UserID, ClientId)
         Run("INSERT INTO usersec (UserID, ClientID, ComputerID, Permission) VALUES (@p0, @p1, 0, 0), (@p0, @p1, @p2, 0), (@p0, @p1, @p3, 0)", modMain.g_Permissions.User.UserID, ClientId, ComputerId, OtherComputerId)
-        Run("UPDATE cachecontrol SET Clients=DATE_ADD(NOW(), INTERVAL 1 SECOND), Locations=DATE_ADD(NOW(), INTERVAL 1 SECOND), Computers=DATE_ADD(NOW(), INTERVAL 1 SECOND)")
+        Run("UPDATE cachecontrol SET Clients=DATE_ADD(NOW(6), INTERVAL 1 SECOND), Locations=DATE_ADD(NOW(6), INTERVAL 1 SECOND), Computers=DATE_ADD(NOW(6), INTERVAL 1 SECOND)")
         Run("INSERT INTO agents (ComputerID, ClientID, Name, CheckAction, `Where`, `interval`) VALUES (@p0, @p1, 'mwj ping', 1, '127.0.0.1', 300), (@p2, @p1, 'mwj other ping', 1, '127.0.0.1', 300)", ComputerId, ClientId, OtherComputerId)
     End Sub
 
@@ -143,7 +143,7 @@ Public Class MainWindowJobsTests
     Public Sub NocButton_OpensTheNocDashboard()
         Run("DELETE FROM hudmain WHERE Name='NOC'")
         Dim hudId As Integer = CInt(Run("INSERT INTO hudmain (Name, WindowTitle, SectionType, Section1HW, Section2HW, Enabled, GUID) VALUES ('NOC', 'NOC', 1, '.5', '.5', 1, UUID()); SELECT LAST_INSERT_ID()"))
-        Run("UPDATE cachecontrol SET Huds=DATE_ADD(NOW(), INTERVAL 1 SECOND)")
+        Run("UPDATE cachecontrol SET Huds=DATE_ADD(NOW(6), INTERVAL 1 SECOND)")
         modMain.objCache.ReloadCache(modMain.objdbfrm)
         Using main As frmMain = NewMain()
             Invoke(main, "fillHUDS", modMain.objdbMain)
