@@ -85,7 +85,7 @@ Partial Public Class frmDataMine
 
     ''' <summary>
     ''' Saves the current search under the name in the box (a new row, or the saved one of that
-    ''' name).
+    ''' name); the main window's tree then shows it under Searches.
     ''' </summary>
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSave.Click
         Dim name As String = SavedSearchesComboBox.Text.Trim
@@ -120,6 +120,7 @@ Partial Public Class frmDataMine
             g_Audit.AuditAction("Saved Search " & name, 29, searchID, objDB, "")
             LoadSavedSearches(Me, EventArgs.Empty)
             SavedSearchesComboBox.Text = name
+            FullTreeRefresh()
         End If
     End Sub
 
@@ -129,7 +130,10 @@ Partial Public Class frmDataMine
         If MsgBox("Delete the saved search '" & SavedSearchesComboBox.Text & "'?", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
         Dim query As New ParameterizedQuery With {.Query = "DELETE FROM sensorchecks WHERE SensID=@id"}
         query.Parameters.Add(New QueryParameter("@id", searchID.ToString()))
-        If objDB.ParameterizedNonQuery(query) Then LoadSavedSearches(Me, EventArgs.Empty)
+        If objDB.ParameterizedNonQuery(query) Then
+            LoadSavedSearches(Me, EventArgs.Empty)
+            FullTreeRefresh()
+        End If
     End Sub
 
     ''' <summary>
