@@ -75,10 +75,10 @@ Public NotInheritable Class StringUtilities
     ''' <summary>
     ''' Replaces each {name} of the text with its value from the dictionary.
     ''' </summary>
-    Public Shared Function DictFormat(text As String, values As IDictionary(Of String, String)) As String
+    Public Shared Function DictFormat(text As String, values As IDictionary(Of String, Object)) As String
         Dim sb As New StringBuilder(If(text, ""))
-        For Each kv As KeyValuePair(Of String, String) In values
-            sb.Replace("{" & kv.Key & "}", kv.Value)
+        For Each kv As KeyValuePair(Of String, Object) In values
+            sb.Replace("{" & kv.Key & "}", Convert.ToString(kv.Value))
         Next
         Return sb.ToString()
     End Function

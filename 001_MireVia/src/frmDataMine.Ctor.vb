@@ -17,6 +17,8 @@ Partial Public Class frmDataMine
         InitializeComponent()
         m_StartSearch = searchString
         m_StartCategory = category
+        ' The line breaks of the network device and contact search SQL.
+        NewLine = Environment.NewLine
     End Sub
 
     Private Sub frmDataMine_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load

@@ -178,15 +178,21 @@ Partial Public Class frmDataMine
 
     ''' <summary>
     ''' The fields the network device and contact searches offer: each column of the main table
-    ''' (networkdevices, contacts) by its name, and the columns of the tables related to network
-    ''' devices as "column (table)"; each maps to its SQL column.
+    ''' (networkdevices, contacts) by its name, "Related Field" (a row whose related cell names one),
+    ''' and the columns of the tables related to network devices as "column (table)"; each maps to
+    ''' its SQL column. searchTableRelations holds the ON clause that joins each related table
+    ''' BuildNetDevicesSql does not join itself (locations and the probe computer it always joins).
     ''' </summary>
     Private Sub GenerateNetDeviceFields()
         If netDeviceFieldItems IsNot Nothing AndAlso netDeviceFieldItems.Count > 0 Then Exit Sub
         netDeviceFieldItems = TableFields("networkdevices")
+        netDeviceFieldItems("Related Field") = ""
         contactFieldItems = TableFields("contacts")
+        searchTableRelations = New Dictionary(Of String, String) From {
+            {"clients", "clients.clientid = locations.clientid"},
+            {"probeconfig", "probeconfig.probeid = locations.probeid"}}
         netDeviceRelatedFieldItems = New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
-        For Each related As String In {"locations", "clients", "probeconfig", "networkdevicetypes"}
+        For Each related As String In {"locations", "clients", "probeconfig"}
             For Each pair As KeyValuePair(Of String, String) In TableFields(related)
                 Dim key As String = pair.Key & " (" & related & ")"
                 If Not netDeviceRelatedFieldItems.ContainsKey(key) Then netDeviceRelatedFieldItems.Add(key, pair.Value)

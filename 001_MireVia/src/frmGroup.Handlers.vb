@@ -15,9 +15,10 @@ Partial Public Class frmGroup
     Private Shared ReadOnly RemoteCheckTypes As String() = {"Ping", "TCP", "UDP", "SNMP", "Performance Counter", "System"}
 
     ''' <summary>
-    ''' The kinds of system check (What = index + 1), as the monitor window stores them.
+    ''' The kinds of system check (What = index + 1), as the monitor window stores them and the
+    ''' monitor lists read them (1 File, 2 Service, 3 Disk, 4 Registry, 5 Process ...).
     ''' </summary>
-    Private Shared ReadOnly SystemCheckKinds As String() = {"File", "Service", "Process", "Registry", "Disk", "Event Log", "Program", "WMI"}
+    Private Shared ReadOnly SystemCheckKinds As String() = {"File", "Service", "Disk", "Registry", "Process", "Event Log", "Program", "WMI"}
 
     Private m_Ports As Object()
 

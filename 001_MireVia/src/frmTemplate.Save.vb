@@ -9,6 +9,17 @@ Imports EvvaLin.Interfaces
 ''' </summary>
 Partial Public Class frmTemplate
 
+    ''' <summary>
+    ''' Mono's data binding cannot give the language pack combo a value it does not list: it hands
+    ''' DBNull back to SelectedLanguagePack and Load stops there, before LoadData. So the combo
+    ''' starts at the first pack offered until LoadData sets the stored one (saved only when
+    ''' LanguagePackEnabled).
+    ''' </summary>
+    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        If _selectedLanguagePack Is Nothing Then _selectedLanguagePack = AvailableLanguagePacks.Select(Function(c) c.Name).FirstOrDefault()
+        MyBase.OnLoad(e)
+    End Sub
+
     Private Function SettingValues() As Dictionary(Of String, Object)
         Dim v As New Dictionary(Of String, Object)
         Dim text = Function(chk As CheckBox, value As String) If(chk.Checked, CObj(value), Nothing)

@@ -121,6 +121,8 @@ Partial Module modCommands
     ''' </summary>
     Friend Function ProcessCommand(ByRef LTA As EvvaLinCommandArgs, Optional commandNameOverride As String = Nothing) As Boolean
         If LTA.TargetForm Is Nothing AndAlso TypeOf LTA.Sender Is TreeView AndAlso Not ProcessCommandArgs(LTA, commandNameOverride) Then Return False
+        ' The computer menu's Edit Config opens the computer's own settings (frmTemplate).
+        If LTA.CommandName = "Edit Config" Then Return objFrmMain.OpenWindow_TemplatesToSection(Nothing, Nothing, 0, LTA.computerID) IsNot Nothing
         Dim argsList As New List(Of String)
         Dim menuCommand As Tuple(Of Integer, String) = Nothing
         If LTA.CommandID = 0 AndAlso TypeOf LTA.TargetForm Is frmOutput AndAlso ComputerMenuCommands.TryGetValue(LTA.CommandName, menuCommand) Then
