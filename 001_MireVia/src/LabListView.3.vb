@@ -552,7 +552,7 @@ Partial Public Class LabListView
     ''' clicked column's Index in cmsColumnMenu.Tag. Elsewhere the column menu is cancelled and
     ''' the list menu is shown instead.
     ''' </summary>
-    Private Sub cmsListMenu_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub cmsListMenu_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles cmsColumnMenu.Opening
         Try
             If Me.lstMain.PointToClient(Control.MousePosition).Y < 19 Then
                 Dim xScroll As Integer = LibWrap.GetScrollPos(Me.lstMain.Handle, 0)

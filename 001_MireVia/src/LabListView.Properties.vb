@@ -400,6 +400,20 @@ Partial Public Class LabListView
         End Get
     End Property
 
+    ''' <summary>
+    ''' The rows' menu. A menu a window gives the list (the computer window's software menu) joins
+    ''' it at the top, as AddMenus puts them, so its items act on the selected rows.
+    ''' </summary>
+    Public Shadows Property ContextMenu As ContextMenu
+        Get
+            Return cmsListMenu
+        End Get
+        Set(value As ContextMenu)
+            If value Is Nothing OrElse value Is cmsListMenu Then Return
+            AddMenus(value.MenuItems.Cast(Of MenuItem)().ToArray())
+        End Set
+    End Property
+
     Public ReadOnly Property OptionsButton As ToolStripDropDownButton Implements ILabListView.OptionsButton
         Get
             Return btnOptions

@@ -252,8 +252,8 @@ Partial Public Class frmOutput
                 chkLocalSystem.Checked = ((CInt(computersHash("flags")) And 64) <> 0)
                 chkLocalSystem.Tag = chkLocalSystem.CheckState
 
-                ' The menus may be Nothing. When they exist, item 1 of mnuEventLogs and items 3
-                ' and 4 of mnuProcess must be present.
+                ' The menus may be Nothing. When they exist, item 1 of mnuEventLogs and items 4
+                ' (LockDown) and 5 (Disable LockDown) of mnuProcess must be present.
                 If mnuEventLogs IsNot Nothing Then
                     If ((CInt(computersHash("flags")) And 8) <> 0) Then
                         mnuEventLogs.MenuItems.Item(1).Checked = True
@@ -264,11 +264,11 @@ Partial Public Class frmOutput
                 If mnuProcess IsNot Nothing Then
                     ' Bit 4 is the same bit that drives chkLockedDown above.
                     If ((CInt(computersHash("flags")) And 4) <> 0) Then
-                        mnuProcess.MenuItems.Item(3).Text = "Update LockDown"
-                        mnuProcess.MenuItems.Item(4).Enabled = True
+                        mnuProcess.MenuItems.Item(4).Text = "Update LockDown"
+                        mnuProcess.MenuItems.Item(5).Enabled = True
                     Else
-                        mnuProcess.MenuItems.Item(3).Text = "LockDown"
-                        mnuProcess.MenuItems.Item(4).Enabled = True
+                        mnuProcess.MenuItems.Item(4).Text = "LockDown"
+                        mnuProcess.MenuItems.Item(5).Enabled = True
                     End If
                 End If
 

@@ -72,12 +72,7 @@ Partial Public Class frmOutput
         fillIPs()
         fillDNS()
         txtDomain.Text = HashText("Domain")
-        lstShares.BeginUpdate()
-        lstShares.Items.Clear()
-        For Each share As String In HashText("Shares").Split(":"c)
-            If share.Trim <> "" Then lstShares.Items.Add(share)
-        Next
-        lstShares.EndUpdate()
+        fillNicShares()
     End Sub
 
     ' Hardware section of the summary: IRQs, DMA channels, base addresses and the device lists.
@@ -305,8 +300,11 @@ Partial Public Class frmOutput
             If lstSoftware.m_objdb Is Nothing Then
                 Dim l As New ILabListView.LabListViewProperties
                 ' Arguments inside IF and functions are separated by ';;', as the field list is split on commas.
-                l.fieldlist = "software.Name as `Name`,software.Version as `Version`,software.DateInstalled as `Date Installed`,software.Size as `Size`,software.Location as `Location`,software.Uninstall as `Uninstall`,software.Last_date as `Last Seen`"
-                l.columnlist = "Name,Version,Date Installed,Size,Location,Last Seen"
+                ' App Name and App Listing (black- or whitelisted) are what the list's black/white
+                ' list items read (ProcessCommandArgs).
+                l.fieldlist = "software.Name as `App Name`,software.Version as `Version`,software.DateInstalled as `Date Installed`,software.Size as `Size`,software.Location as `Location`,software.Uninstall as `Uninstall`,software.Last_date as `Last Seen`," &
+                    "IF(EXISTS(SELECT 1 FROM applicationblacklist b WHERE b.Name=software.Name);;'Blacklisted';;IF(EXISTS(SELECT 1 FROM applicationwhitelist w WHERE w.Name=software.Name);;'Whitelisted';;'')) as `App Listing`"
+                l.columnlist = "App Name,Version,Date Installed,Size,Location,Last Seen,App Listing"
                 l.hiddenlist = "Uninstall"
                 l.body = "From software"
                 l.where = "software.ComputerID=" & m_intComputerID

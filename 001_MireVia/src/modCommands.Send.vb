@@ -10,7 +10,7 @@ Partial Module modCommands
     ''' and searchId to a group's or a search's, through the server's sp_RunCommand* procedures. The
     ''' console targets of frmConsole (ConsoleCmdTypes) stand for the same three scopes. cmdId gets
     ''' the id of the queued row, which the console window then follows (ConsoleTrackCommand). False
-    ''' when the user's command level is too low, there is no command or nothing was queued.
+    ''' when the user's command level is too low or nothing was queued.
     ''' </summary>
     Friend Function sendCommand(computerId As Integer, command As Integer, parameters As String, Optional console As Integer = -1,
                                 Optional fastTalk As Boolean = False, Optional status As Integer = 0, Optional nodeKey As String = "",
@@ -18,10 +18,6 @@ Partial Module modCommands
                                 Optional groupId As Integer = 0, Optional searchId As Integer = 0, Optional redirectorInfo As String = "",
                                 Optional reason As String = "", Optional ByRef cmdId As Integer = 0) As Boolean
         cmdId = -9999
-        If command <= 0 Then
-            LogEvent(String.Format("No command to queue for {0} ({1}).", computerId, parameters))
-            Return False
-        End If
         If g_CommandSec IsNot Nothing AndAlso Not g_CommandSec.CheckCommand(command) Then
             MessageBox.Show(String.Format("Command Level too low to execute this command. Needed level is {0}.", g_CommandSec.GetCommandLevel(command)), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return False
@@ -86,54 +82,27 @@ Partial Module modCommands
         Return True
     End Function
     ''' <summary>
-    ''' The commands of the computer window's list menus (frmOutput.buildMenus), by the item's text:
-    ''' the command id and its parameters, where {0} is the text and {1} the Tag of a selected row
-    ''' (one command per row); parameters without either are sent once.
-    ''' </summary>
-    Private ReadOnly ComputerMenuCommands As New Dictionary(Of String, Tuple(Of Integer, String)) From {
-        {"Resend Software", Tuple.Create(CInt(RemoteCommandIDs.getSoftware), "")},
-        {"Resend Disk Info", Tuple.Create(CInt(RemoteCommandIDs.getDiskInfo), "")},
-        {"Resend Services", Tuple.Create(CInt(RemoteCommandIDs.getServices), "")},
-        {"Start Service", Tuple.Create(CInt(RemoteCommandIDs.Service_Start), "{0}")},
-        {"Restart Service", Tuple.Create(CInt(RemoteCommandIDs.Service_Start), "{0}|1")},
-        {"Stop Service", Tuple.Create(CInt(RemoteCommandIDs.Service_Stop), "{0}")},
-        {"AutoStart Service", Tuple.Create(CInt(RemoteCommandIDs.Service_Stop), "{0}|2")},
-        {"Manual Service", Tuple.Create(CInt(RemoteCommandIDs.Service_Stop), "{0}|3")},
-        {"Disable Service", Tuple.Create(CInt(RemoteCommandIDs.Service_Stop), "{0}|4")},
-        {"End Process", Tuple.Create(CInt(RemoteCommandIDs.KillProcess), "{1}")},
-        {"End Process by Name", Tuple.Create(CInt(RemoteCommandIDs.KillProcess), "{0}")},
-        {"End Process on All Agents", Tuple.Create(CInt(RemoteCommandIDs.KillProcess), "{0}")},
-        {"LockDown", Tuple.Create(CInt(RemoteCommandIDs.LockDown), "{0}")},
-        {"Resend List", Tuple.Create(CInt(RemoteCommandIDs.getProcesses), "")},
-        {"Request Screenshot", Tuple.Create(CInt(RemoteCommandIDs.GET_ScreenShot), "")},
-        {"Resend Printers", Tuple.Create(CInt(RemoteCommandIDs.getPrinters), "")},
-        {"Cancel All Jobs", Tuple.Create(CInt(RemoteCommandIDs.printCancelAll), "{0}")},
-        {"Resume", Tuple.Create(CInt(RemoteCommandIDs.printResume), "{0}")},
-        {"Set as Default", Tuple.Create(CInt(RemoteCommandIDs.printDefault), "{0}")},
-        {"Print Test Page", Tuple.Create(CInt(RemoteCommandIDs.printTest), "{0}")}}
-
-    ''' <summary>
     ''' Runs one command of a menu whose arguments GetCommandLocation has had ProcessCommandArgs
-    ''' ask for (a menu item or a button; a tree clicked without a menu is asked here); an item of
-    ''' the computer window's lists takes its command from ComputerMenuCommands. A shift-click
-    ''' puts it into the script being collected (SavedScript), otherwise it is sent to the target
-    ''' (sendCommand).
+    ''' ask for (a menu item or a button; a tree clicked without a menu is asked here). The item's
+    ''' command is its command id (its Tag, or the one ProcessCommandArgs chose) with the arguments
+    ''' asked for; the items of the computer window's lists and the scheduled scripts window, which
+    ''' carry none, have theirs from MenuItemCommands. An item with neither has had its work done
+    ''' by ProcessCommandArgs (or by nothing yet) and queues nothing. A shift-click puts the
+    ''' commands into the script being collected (SavedScript), otherwise they are sent to the
+    ''' target (sendCommand).
     ''' </summary>
     Friend Function ProcessCommand(ByRef LTA As EvvaLinCommandArgs, Optional commandNameOverride As String = Nothing) As Boolean
         If LTA.TargetForm Is Nothing AndAlso TypeOf LTA.Sender Is TreeView AndAlso Not ProcessCommandArgs(LTA, commandNameOverride) Then Return False
-        Dim argsList As New List(Of String)
-        Dim menuCommand As Tuple(Of Integer, String) = Nothing
-        If LTA.CommandID = 0 AndAlso TypeOf LTA.TargetForm Is frmOutput AndAlso ComputerMenuCommands.TryGetValue(LTA.CommandName, menuCommand) Then
-            LTA.CommandID = menuCommand.Item1
-            If LTA.CommandName = "End Process on All Agents" Then LTA.bAllClients = True
-            If menuCommand.Item2.Contains("{") Then
-                If LTA.ListItems Is Nothing Then Return False
-                For Each row As ListViewItem In LTA.ListItems
-                    argsList.Add(String.Format(menuCommand.Item2, row.Text, row.Tag))
-                Next
+        Dim commands As List(Of MessagingService.RemoteCommands.IRemoteCommandMessage) = Nothing
+        If LTA.CommandID = 0 Then commands = MenuItemCommands(LTA)
+        If commands Is Nothing Then
+            If LTA.CommandID = 0 Then
+                LogEvent(String.Format("'{0}' has no command to queue.", LTA.CommandName))
+                Return False
             End If
+            commands = New List(Of MessagingService.RemoteCommands.IRemoteCommandMessage) From {
+                New MessagingService.RemoteCommands.RemoteCommandMessage(LTA.computerID, MessagingService.Constants.TargetTypes.Computer, CType(LTA.CommandID, ManagedEnums.RemoteCommandIDs), If(LTA.CommandArguments Is Nothing, "", String.Join("|", LTA.CommandArguments)))}
         End If
-        If argsList.Count = 0 Then argsList.Add(If(LTA.CommandArguments Is Nothing, "", String.Join("|", LTA.CommandArguments)))
         Dim targetId As Integer = LTA.computerID
         If LTA.bAllLocations AndAlso LTA.ClientID > 0 Then
             targetId = LTA.ClientID
@@ -141,12 +110,12 @@ Partial Module modCommands
             targetId = LTA.LocationID
         End If
         Dim sent As Boolean = False
-        For Each args As String In argsList
+        For Each command As MessagingService.RemoteCommands.IRemoteCommandMessage In commands
             If LTA.ShiftClicked Then
                 If SavedScript Is Nothing Then SavedScript = New Queue
-                SavedScript.Enqueue(New LTScriptStep(LTA.CommandID, args))
+                SavedScript.Enqueue(New LTScriptStep(CInt(command.RemoteCommandID), If(command.Parameters, "")))
                 sent = True
-            ElseIf sendCommand(targetId, LTA.CommandID, args, -1, False, 0, LTA.Nodekey, LTA.bAllClients, LTA.bAllLocations, LTA.bAllComputers, LTA.GroupID, LTA.SearchID, "", "", 0) Then
+            ElseIf sendCommand(targetId, CInt(command.RemoteCommandID), If(command.Parameters, ""), -1, False, 0, LTA.Nodekey, LTA.bAllClients, LTA.bAllLocations, LTA.bAllComputers, LTA.GroupID, LTA.SearchID, "", "", 0) Then
                 sent = True
             End If
         Next

@@ -123,6 +123,20 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Fact>
+    Public Sub RightClick_Computer_ItsFasTalkItemQueuesFastTalkForItAlone()
+        modMain.objConfig.Properties("ltuser_showtips") = "False"
+        Run("DELETE FROM commands WHERE ComputerID IN (@p0,@p1)", ComputerId, OtherComputerId)
+        Using main As frmMain = NewMain()
+            ' The tree sits in the navigation pane, as frmMain_Load puts it.
+            main.navMain.Panel_ViewAll.Controls.Add(main.treeMain)
+            RightClick(main, ComputerNode(main))
+            TreeMenu(main).MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "FasTalk").PerformClick()
+        End Using
+        Assert.Equal(CInt(modEnums.RemoteCommandIDs.FastTalk).ToString(), Convert.ToString(Run("SELECT GROUP_CONCAT(Command) FROM commands WHERE ComputerID IN (@p0,@p1)", ComputerId, OtherComputerId)))
+        Run("DELETE FROM commands WHERE ComputerID IN (@p0,@p1)", ComputerId, OtherComputerId)
+    End Sub
+
+    <Fact>
     Public Sub ShowIDs_AddsTheIdToTheTreeLabels()
         Using main As frmMain = NewMain()
             Invoke(main, "FillStaticNodes")

@@ -47,8 +47,6 @@ Public Class RemoteCommandTargetTests
         Assert.True(modCommands.sendCommand(PcA, 15, "all", -1, False, 0, "", False, False, False, 0, 0, "", "", cmdId))
         Assert.Equal("15:all", Queued(PcA))
         Assert.Equal("", Queued(PcB))
-        ' no command id: nothing is queued
-        Assert.False(modCommands.sendCommand(PcA, 0, "", -1))
 
         Dim received As ModifiedMessage = Nothing
         Dim listener As New Object
@@ -81,7 +79,7 @@ Public Class RemoteCommandTargetTests
                 .ListItems = {New ListViewItem("HP LaserJet") With {.Tag = "7"}}}
             Assert.True(modCommands.ProcessCommand(args))
         End Using
-        Assert.Equal("59:Spooler,59:W32Time,44:HP LaserJet", Queued(PcA))
+        Assert.Equal("58:Spooler,58:W32Time,44:HP LaserJet", Queued(PcA))
         Assert.Equal("", Queued(PcB))
     End Sub
 
@@ -150,6 +148,95 @@ Public Class RemoteCommandTargetTests
             Assert.Equal(redirectorId & "|" & PcA, entry.Tag)
         Finally
             Run("DELETE FROM redirectors WHERE Name='rtest vnc'")
+        End Try
+    End Sub
+    ''' <summary>Clicks the item of a window's menu as a right click on the control it belongs to shows it.</summary>
+    Private Shared Sub Click(menu As ContextMenu, source As Control, text As String)
+        For Each f In {"src_control", "sourceControl"}
+            Dim fi = GetType(ContextMenu).GetField(f, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            If fi IsNot Nothing Then fi.SetValue(menu, source)
+        Next
+        Dim all As Func(Of Menu.MenuItemCollection, IEnumerable(Of MenuItem)) = Nothing
+        all = Function(items) items.Cast(Of MenuItem)().SelectMany(Function(m) {m}.Concat(all(m.MenuItems)))
+        all(menu.MenuItems).First(Function(m) m.Text = text).PerformClick()
+    End Sub
+
+    Private Shared Function Internal(computerId As Integer) As String
+        Return Convert.ToString(Run("SELECT IFNULL(GROUP_CONCAT(CONCAT(InternalCommandID, ':', CommandName) ORDER BY ID SEPARATOR ','), '') FROM internalcommands WHERE Data LIKE CONCAT('%""ComputerId"":', @p0, '%')", computerId))
+    End Function
+
+    <Fact>
+    Public Sub ComputerWindowProcessAndShareMenus_ClassifyToggleLockDownAndUnshare()
+        Run("INSERT INTO processes (ComputerID, Name, ProcID) VALUES (@p0, 'notepad.exe', 4242), (@p0, 'calc.exe', 4343)", PcA)
+        Run("UPDATE computers SET Shares='Docs:Temp' WHERE ComputerID=@p0", PcA)
+        Run("DELETE FROM internalcommands")
+        Try
+            Using frm As New frmOutput(PcA) With {.Tag = "Computers\rtest pc a"}, closer As New DialogCloser()
+                ShowWindow(frm)
+                frm.tabClients.SelectedTab = frm.tabProcesses
+                frm.fillProcesses()
+                frm.lstProcesses.Items.Cast(Of ListViewItem)().First(Function(r) r.Text = "notepad.exe").Selected = True
+                Click(frm.lstProcesses.ContextMenu, frm.lstProcesses, "Virus or Spyware")
+                Click(frm.lstProcesses.ContextMenu, frm.lstProcesses, "Toggle All")
+                Assert.Equal(2, frm.lstProcesses.CheckedItems.Count)
+                Click(frm.lstProcesses.ContextMenu, frm.lstProcesses, "LockDown")
+                Click(frm.lstProcesses.ContextMenu, frm.lstProcesses, "Disable LockDown")
+                frm.tabClients.SelectedTab = frm.tabNetwork
+                frm.lstShares.SelectedItem = "Docs"
+                Click(frm.lstShares.ContextMenu, frm.lstShares, "UnShare Folder")
+            End Using
+            Assert.Equal("7:ClassifyMessage", Internal(PcA))
+            Assert.Equal("210:calc.exe|notepad.exe,210:,94:Docs", Queued(PcA))
+        Finally
+            Run("DELETE FROM processes WHERE ComputerID=@p0", PcA)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ComputerWindowSoftwareMenu_IsTheRowsMenu_AndBlacklistsTheApplication()
+        Run("DELETE FROM applicationblacklist WHERE Name='rtest zip'")
+        ' the list's columns as the window first shows them (none saved by an earlier run)
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Evvalin\Client\Lists\Agent Software", False)
+        Run("INSERT INTO software (computerid, name, Version) VALUES (@p0, 'rtest zip', '19')", PcA)
+        Try
+            Using frm As New frmOutput(PcA) With {.Tag = "Computers\rtest pc a"}, closer As New DialogCloser()
+                ShowWindow(frm)
+                frm.tabClients.SelectedTab = frm.tabSoftware
+                frm.fillSoftware()
+                Dim rows As ListView = frm.lstSoftware.MainList
+                Dim sw As Stopwatch = Stopwatch.StartNew()
+                Do Until rows.Items.Count > 0 OrElse sw.ElapsedMilliseconds > 8000
+                    Application.DoEvents()
+                Loop
+                rows.Items(0).Selected = True
+                Click(frm.lstSoftware.ContextMenu, rows, "Resend Software")
+                Click(frm.lstSoftware.ContextMenu, rows, "Add to Blacklist")
+            End Using
+            Assert.Equal("21:", Queued(PcA))
+            Assert.Equal(1L, CLng(Run("SELECT COUNT(*) FROM applicationblacklist WHERE Name='rtest zip'")))
+        Finally
+            Run("DELETE FROM software WHERE computerid=@p0", PcA)
+            Run("DELETE FROM applicationblacklist WHERE Name='rtest zip'")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ScheduledScriptsWindow_DeleteScriptSchedule_DeletesTheChosenSchedule()
+        Run("DELETE FROM lt_scripts WHERE ScriptID=990601")
+        Run("INSERT INTO lt_scripts (ScriptID, ScriptName) VALUES (990601, 'rtest nightly')")
+        Dim keep As Integer = CInt(Run("INSERT INTO scheduledscripts (ScriptID, ComputerID, NextRun, ScheduleType) VALUES (990601, @p0, NOW(), 1); SELECT LAST_INSERT_ID();", PcA))
+        Dim doomed As Integer = CInt(Run("INSERT INTO scheduledscripts (ScriptID, ComputerID, NextRun, ScheduleType) VALUES (990601, @p0, NOW(), 1); SELECT LAST_INSERT_ID();", PcB))
+        Try
+            Using frm As New frmScheduledCommands() With {.Tag = "Scheduled\All Scheduled Scripts"}, answerer As New DialogCloser(DialogResult.Yes)
+                ShowWindow(frm)
+                frm.lstScheduledCommands.Items.Cast(Of ListViewItem)().First(Function(r) CInt(r.Tag) = doomed).Selected = True
+                Click(frm.lstScheduledCommands.ContextMenu, frm.lstScheduledCommands, "Delete Script Schedule")
+                Assert.Equal(1, answerer.Closed)
+            End Using
+            Assert.Equal(CStr(keep), Convert.ToString(Run("SELECT GROUP_CONCAT(ScheduledID) FROM scheduledscripts WHERE ScriptID=990601")))
+        Finally
+            Run("DELETE FROM scheduledscripts WHERE ScriptID=990601")
+            Run("DELETE FROM lt_scripts WHERE ScriptID=990601")
         End Try
     End Sub
 End Class
