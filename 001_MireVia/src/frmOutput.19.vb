@@ -398,9 +398,9 @@ Partial Public Class frmOutput
                     If Not row.IsNull("DefaultCultureCode") Then
                         ReturnNode.Nodes.Add($"Default Culture Code: {row("DefaultCultureCode")}")
                     End If
-                    ' The tag keeps the sign of the ID, so a computer config gives a tag like
-                    ' "T-12" and a template gives "T12".
-                    ReturnNode.Tag = "T" & TemplateID
+                    ' A computer config is tagged "F" and the computer's ID (opened by a double
+                    ' click as that computer's settings), a template "T" and its ID, e.g. "F12", "T12".
+                    ReturnNode.Tag = If(TemplateID < 0, "F" & -TemplateID, "T" & TemplateID)
 
                     ' This sits inside the row loop, so each config row adds its own "Properties"
                     ' node. The Tables.Count check covers a DataSet that came back with no table.

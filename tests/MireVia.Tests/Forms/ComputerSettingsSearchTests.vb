@@ -88,6 +88,23 @@ Public Class ComputerSettingsSearchTests
     End Sub
 
     <Fact>
+    Public Sub ComputerWindow_EffectivePolicysCurrentConfigOpensTheComputersSettings()
+        Run("INSERT INTO computerconfig (ComputerID, TrayText) VALUES (@p0, 'css tray')", ComputerId)
+        Using frm As New frmOutput(ComputerId), closer As New DialogCloser()
+            ShowWindow(frm)
+            frm.tabClients.SelectedTab = frm.tabRSOP
+            Application.DoEvents()
+            frm.treeRSOP.SelectedNode = frm.treeRSOP.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).First(Function(n) n.Text = "Computers Current Config")
+            GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm.treeRSOP, {EventArgs.Empty})
+            Try
+                Assert.Equal("css tray", SettingsWindow().txtTrayText.Text)
+            Finally
+                SettingsWindow().Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NetworkDeviceSearch_OnAFieldOfARelatedTableListsItsDevices()
         Using frm As New frmDataMine("", modEnums.SearchCategory.Computers_Fast), closer As New DialogCloser()
             ShowWindow(frm)
