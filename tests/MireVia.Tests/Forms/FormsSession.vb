@@ -19,16 +19,10 @@ Friend Module FormsSession
         modMain.objdbfrm = New db : modMain.objdbMain = New db : modMain.objdbCMD = New db
         modMain.objdbtmr = New db : modMain.objdbConsole = New db : modMain.objdbTik = New db
         modMain.objdbfrmauto = modMain.objdbfrm
-        ' The windows' rights: a user of the tests whose class holds every right (super admin).
-        If CInt(Run("SELECT COUNT(*) FROM userclasses WHERE ClassID=990901")) = 0 Then
-            Run("INSERT INTO userclasses (ClassID, Name, Permissions, PermissionsHigh) VALUES (990901, 'ftest super admins', -1, -1)")
-        End If
-        If CInt(Run("SELECT COUNT(*) FROM users WHERE Name='ftestadmin'")) = 0 Then
-            Run("INSERT INTO users (Name, ClientID, Email) VALUES ('ftestadmin', '990901', '')")
-            Run("INSERT INTO usersec (UserID, ClientID, ComputerID, Permission) SELECT UserID, 0, 0, 0 FROM users WHERE Name='ftestadmin'")
-        End If
+        ' The windows' rights: those of the configuration's user (admin, a super admin), as StartMe
+        ' and every cache reload sign in with it.
         Dim context As New Global.EvvaLinCommon.ManagedSqlContext(New ManagedSQLConnection(modMain.objConfig))
-        modMain.g_Permissions = New PermissionsManager("ftestadmin", New Global.EvvaLinCommon.PermissionRepository(modMain.objConfig, New EvvaLinConnection.EvvaLinConnectionFactory, context))
+        modMain.g_Permissions = New PermissionsManager(modMain.objConfig.Username, New Global.EvvaLinCommon.PermissionRepository(modMain.objConfig, New EvvaLinConnection.EvvaLinConnectionFactory, context))
         modMain.objConfig.LoadConfig(modMain.objdbfrm, False)
         If Not m_CacheLoaded OrElse modMain.objCache Is Nothing Then
             modMain.objCache = New clsCache

@@ -21,7 +21,7 @@ Public Class RemoteCommandTargetTests
         Run("INSERT INTO clients (ClientID, Name) VALUES (990801, 'rtest acme'), (990802, 'rtest beta')")
         Run("INSERT INTO locations (LocationID, Name, ClientID) VALUES (990701, 'rtest hq', 990801), (990702, 'rtest depot', 990802)")
         Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID) VALUES (@p0, 'rtest pc a', 990801, 990701), (@p1, 'rtest pc b', 990802, 990702)", PcA, PcB)
-        Run("INSERT INTO usersec (UserID, ClientID, ComputerID, Permission) SELECT UserID, 990801, @p0, 1 FROM users WHERE Name='ftestadmin' UNION ALL SELECT UserID, 990802, @p1, 1 FROM users WHERE Name='ftestadmin'", PcA, PcB)
+        Run("INSERT INTO usersec (UserID, ClientID, ComputerID, Permission) VALUES (@p2, 990801, @p0, 1), (@p2, 990802, @p1, 1)", PcA, PcB, modMain.g_Permissions.User.UserID)
     End Sub
 
     Private Shared Sub CleanUp()
