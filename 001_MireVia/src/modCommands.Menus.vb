@@ -139,6 +139,34 @@ Partial Module modCommands
                 Return rows.Select(Function(r) Convert.ToString(ComputerValue("SELECT Uninstall FROM software WHERE ComputerID=@id AND AppId=@name", id, Convert.ToString(r.Tag)))).
                     Where(Function(path) path <> "").Select(Function(path) RemoteCommandMessageEncoder.CreateUninstallAppRemoteCommandMessage(id, pc, path, user)).ToList()
 
+            Case "Print Software"
+                ' As Print List prints a list (the rows chosen, else all).
+                Dim plv As New clsPrintListView With {.Printer = objConfig.Printer}
+                plv.pListView(DirectCast(LTA.Sender, ListView))
+                Return none
+
+            ' Distributed apps (Tag: the availableapps row; its Uninstall command as frmDistributedApps stores it)
+            Case "Uninstall"
+                Return rows.Select(Function(r) Convert.ToString(ComputerValue("SELECT REPLACE(REPLACE(Uninstall, '%%', '%'), '%1', '|') FROM availableapps WHERE AppID=@name", id, Convert.ToString(r.Tag)))).
+                    Where(Function(path) path <> "" AndAlso path <> "0").Select(Function(path) RemoteCommandMessageEncoder.CreateUninstallAppRemoteCommandMessage(id, pc, path)).ToList()
+
+            ' Monitors (sensors: Tag the inv_probefansensor row; monitors: Tag the agent, negative for a device's)
+            Case "Create Sensor Monitor"
+                For Each r In rows
+                    Dim sensor As String = Convert.ToString(r.Tag)
+                    bus.Publish(New MessagingService.InternalCommands.Monitor.CreateSensorMonitorMessage(id, CInt(r.Tag), r.Text, CType(CInt(ComputerValue("SELECT DeviceType FROM inv_probefansensor WHERE ComputerId=@id AND SensorID=@name", id, sensor)), ManagedEnums.AgentSensorCheckAction),
+                                                                                                      CDec(ComputerValue("SELECT `MaxValue` FROM inv_probefansensor WHERE ComputerId=@id AND SensorID=@name", id, sensor))))
+                Next
+                Return none
+            Case "Add New Monitor" : objFrmMain.OpenWindow_AgentToSection(id, Nothing, 0) : Return none
+            Case "Delete Monitor"
+                If rows.Count = 0 OrElse MsgBox("Delete these Monitors?", vbYesNo) <> MsgBoxResult.Yes Then Return none
+                For Each r In rows
+                    bus.Publish(New MessagingService.InternalCommands.Monitor.DeleteMessage(Math.Abs(CInt(r.Tag))))
+                    r.Remove()
+                Next
+                Return none
+
             ' Users (the account chosen in the list; ProcessCommandArgs asked for the rest)
             Case "Add User" : If args.Length > 1 Then Return one(RemoteCommandMessageEncoder.CreateAddUserRemoteCommandMessage(id, pc, args(0), args(1))) Else Return none
             Case "Change Password" : If args.Length > 0 AndAlso chosen <> "" Then Return one(RemoteCommandMessageEncoder.CreateChangePasswordRemoteCommandMessage(id, pc, chosen, args(0))) Else Return none
@@ -148,6 +176,16 @@ Partial Module modCommands
 
             ' Scheduled tasks (the first column: the task's name)
             Case "Delete Task" : Return perRow(Function(r) RemoteCommandMessageEncoder.CreateDeleteTaskRemoteCommandMessage(id, pc, r.Text))
+            Case "Edit Task"
+                ' As the tile edits each task chosen: it is deleted, and the task New Task asks for is added.
+                Dim edited As New List(Of IRemoteCommandMessage)
+                For Each r In rows
+                    LTA.CommandID = 0
+                    If Not ProcessCommandArgs(LTA, "New Task") OrElse LTA.CommandID = 0 Then Continue For
+                    edited.Add(RemoteCommandMessageEncoder.CreateDeleteTaskRemoteCommandMessage(id, pc, r.Text))
+                    edited.Add(New RemoteCommandMessage(id, pc, CType(LTA.CommandID, ManagedEnums.RemoteCommandIDs), LTA.CommandArguments(0)))
+                Next
+                Return edited
 
             ' Shares ("Name=Folder" as ProcessCommandArgs asked for it; the share chosen in the list)
             Case "New Share Folder"
