@@ -16,14 +16,10 @@ CREATE TABLE IF NOT EXISTS `advancedconfig` (
 
 -- agentcomputerdata: 001_MireVia/src/modMessageParser.vb (R/W, 6 SQL refs in 5 files)
 CREATE TABLE IF NOT EXISTS `agentcomputerdata` (
-  `BackupServer` VARCHAR(255) NOT NULL DEFAULT '',
   `ComputerID` INT NOT NULL DEFAULT 0,
-  `FTPUser` VARCHAR(255) NOT NULL DEFAULT '',
   `Indicator` VARCHAR(255) NOT NULL DEFAULT '',
   `Master` VARCHAR(255) NOT NULL DEFAULT '',
   `NoAlerts` VARCHAR(255) NOT NULL DEFAULT '',
-  `ProxyPassword` VARCHAR(255) NOT NULL DEFAULT '',
-  `ProxyServer` VARCHAR(255) NOT NULL DEFAULT '',
   `Reliablity` VARCHAR(255) NOT NULL DEFAULT '',
   `UpTimeEnd` VARCHAR(255) NOT NULL DEFAULT '',
   `UpTimeStart` VARCHAR(255) NOT NULL DEFAULT ''
@@ -833,15 +829,9 @@ CREATE TABLE IF NOT EXISTS `config` (
 
 -- configbackup: 001_MireVia/src/modMessageParser.vb (R, 2 SQL refs in 2 files)
 CREATE TABLE IF NOT EXISTS `configbackup` (
-  `BackupServer` VARCHAR(255) NOT NULL DEFAULT '',
-  `CacheDir` VARCHAR(255) NOT NULL DEFAULT '',
-  `CachePassword` VARCHAR(255) NOT NULL DEFAULT '',
-  `FTPPass` VARCHAR(255) NOT NULL DEFAULT '',
   `FTPServer` VARCHAR(255) NOT NULL DEFAULT '',
   `FTPUser` VARCHAR(255) NOT NULL DEFAULT '',
-  `ProxyPassword` VARCHAR(255) NOT NULL DEFAULT '',
-  `ProxyServer` VARCHAR(255) NOT NULL DEFAULT '',
-  `ProxyUsername` VARCHAR(255) NOT NULL DEFAULT ''
+  `FTPPass` VARCHAR(255) NOT NULL DEFAULT ''
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- configoutlook: 001_MireVia/src/clsCache.vb (R, 1 SQL refs in 1 files); clsConfig.Outlook reads its
@@ -2271,15 +2261,9 @@ CREATE TABLE IF NOT EXISTS `mactable` (
 -- maintenancemode: 001_MireVia/src/modMessageParser.vb (R/W, 9 SQL refs in 6 files)
 -- One row per computer: modCommands.6.vb merges a new mode ON DUPLICATE KEY (EF key ComputerID).
 CREATE TABLE IF NOT EXISTS `maintenancemode` (
-  `CacheDir` VARCHAR(255) NOT NULL DEFAULT '',
   `ComputerID` INT NOT NULL DEFAULT 0,
-  `ConfigBackup` VARCHAR(255) NOT NULL DEFAULT '',
   `Durration` INT NOT NULL DEFAULT 0,
-  `FTPPass` VARCHAR(255) NOT NULL DEFAULT '',
-  `FTPServer` VARCHAR(255) NOT NULL DEFAULT '',
   `Mode` INT NOT NULL DEFAULT 0,
-  `ProxyUsername` VARCHAR(255) NOT NULL DEFAULT '',
-  `TempDir` VARCHAR(255) NOT NULL DEFAULT '',
   `TimeStart` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
   `UserID` INT NOT NULL DEFAULT 0,
   PRIMARY KEY (`ComputerID`)
