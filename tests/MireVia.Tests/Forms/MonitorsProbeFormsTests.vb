@@ -7,7 +7,8 @@ Imports Xunit
 ''' definition, a remote monitor (of a computer, and of a device, on the device's probe) is added
 ''' in its window and opened and saved again, an internal monitor is added from "Start Fresh", a
 ''' saved SNMP trap is listed in the probe's traps, a device as the probe finds it opens and saves,
-''' and a new tunnel starts its local end.
+''' a new tunnel starts its local end, and a computer's variables (for its redirectors and
+''' scripts) load with its settings.
 ''' </summary>
 <Collection("Forms")>
 Public Class MonitorsProbeFormsTests
@@ -35,6 +36,11 @@ Public Class MonitorsProbeFormsTests
         Run("DELETE FROM snmptraps WHERE ComputerID=@p0", ComputerID)
         Run("DELETE FROM networkdevices WHERE DeviceID=@p0", DeviceID)
         Run("DELETE FROM commands WHERE ComputerID=@p0", ComputerID)
+        Run("DELETE FROM clients WHERE ClientID=@p0", ComputerID)
+        Run("DELETE FROM locations WHERE LocationID=@p0", ComputerID)
+        Run("DELETE FROM agentcomputerdata WHERE ComputerID=@p0", ComputerID)
+        Run("DELETE FROM computerconfig WHERE ComputerID=@p0", ComputerID)
+        Run("DELETE FROM configbackup WHERE FTPServer='ftest.ftp'")
     End Sub
 
     <Fact>
@@ -139,6 +145,20 @@ Public Class MonitorsProbeFormsTests
             RaiseClick(frm.btnOK)
         End Using
         Assert.Equal("ftest core router", Run("SELECT Description FROM networkdevices WHERE DeviceID=@p0", DeviceID))
+    End Sub
+
+    <Fact>
+    Public Sub Variables_OfAComputerLoadWithItsSettingsAndTheBackupServer()
+        Run("UPDATE computers SET ClientID=@p0, LocationID=@p0 WHERE ComputerID=@p0", ComputerID)
+        Run("INSERT INTO clients (ClientID, Name) VALUES (@p0, 'ftest client')", ComputerID)
+        Run("INSERT INTO locations (LocationID, ClientID, Name) VALUES (@p0, @p0, 'ftest site')", ComputerID)
+        Run("INSERT INTO agentcomputerdata (ComputerID) VALUES (@p0)", ComputerID)
+        Run("INSERT INTO computerconfig (ComputerID, CacheDir) VALUES (@p0, 'D:\\ftest')", ComputerID)
+        Run("INSERT INTO configbackup (FTPServer) VALUES ('ftest.ftp')")
+        Dim vars As New Hashtable
+        modMessageParser.LoadComputerClientVars(vars, ComputerID, modMain.objdbCMD.Conn)
+        Assert.Equal("D:\ftest", vars("%cachedir%"))
+        Assert.Equal("ftest.ftp", vars("%backupserver%"))
     End Sub
 
     <Fact>
