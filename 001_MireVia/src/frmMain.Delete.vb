@@ -44,7 +44,7 @@ Partial Class frmMain
     ''' <summary>
     ''' Deletes the network device of node (Tag = DeviceID).
     ''' </summary>
-    Private Sub DeleteDevice(ByVal n As TreeNode)
+    Friend Sub DeleteDevice(ByVal n As TreeNode)
         If n Is Nothing OrElse Not IsNumeric(n.Tag) Then Exit Sub
         If Not ConfirmDelete("the device " & n.Text) Then Exit Sub
         Dim deviceId As Integer = CInt(n.Tag)

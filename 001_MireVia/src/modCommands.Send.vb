@@ -87,7 +87,7 @@ Partial Module modCommands
     ''' command is its command id (its Tag, or the one ProcessCommandArgs chose) with the arguments
     ''' asked for; the items of the computer window's lists and the scheduled scripts window, which
     ''' carry none, have theirs from MenuItemCommands. An item with neither has had its work done
-    ''' by ProcessCommandArgs (or by nothing yet) and queues nothing. A shift-click puts the
+    ''' by ProcessCommandArgs or MenuItemRoutes (or by nothing yet) and queues nothing. A shift-click puts the
     ''' commands into the script being collected (SavedScript), otherwise they are sent to the
     ''' target (sendCommand).
     ''' </summary>
@@ -99,6 +99,7 @@ Partial Module modCommands
         If LTA.CommandID = 0 Then commands = MenuItemCommands(LTA)
         If commands Is Nothing Then
             If LTA.CommandID = 0 Then
+                If MenuItemRoutes(LTA) Then Return True
                 LogEvent(String.Format("'{0}' has no command to queue.", LTA.CommandName))
                 Return False
             End If

@@ -62,7 +62,7 @@ Namespace Commands.RetiredAssets
         ''' Copies the computer into retiredassets (the columns RestoreRetiredAsset copies back, PCDate
         ''' as AssetDate) and deletes it with its group memberships. False when no row was copied.
         ''' </summary>
-        Private Function RetireComputer(computerId As Integer, reason As String) As Boolean
+        Friend Function RetireComputer(computerId As Integer, reason As String) As Boolean
             If computerId < 1 Then Return False
             Dim name As String = getComputerName(computerId)
             Dim backup As String = _dal.GenerateBackupSql("computers", computerId, "ComputerID")
