@@ -8,7 +8,8 @@ Partial Module modCommands
     ''' the retired asset commands on the node's assets; Set / Clear Maintenance Mode set or clear
     ''' it for the computers of the node (computer, location, client or group) with the time frame
     ''' ProcessCommandArgs asked for; Delete Device, Ignore Device and Add New Monitor act on the
-    ''' network device of the node. False for any other item.
+    ''' network device of the node. In the scheduled scripts window, Edit Script opens the chosen
+    ''' schedule's script and Edit Script Schedule the schedule. False for any other item.
     ''' </summary>
     Private Function MenuItemRoutes(ByRef LTA As EvvaLinCommandArgs) As Boolean
         Dim dal As New ControlCenterDAL(objdbCMD)
@@ -53,6 +54,23 @@ Partial Module modCommands
                 Call New Commands.NetworkDevices.IgnoreNetworkDeviceCommandBase(dal).Execute(New EvvaLin.Models.NetworkDevice With {.Id = LTA.NetDeviceID.ToString(), .MACAddress = objdbCMD.ParameterizedScalar(q, "")})
             Case "Add New Monitor"
                 objFrmMain.OpenWindow_AgentToSection(-LTA.NetDeviceID, Nothing, 0)
+            Case "Edit Script", "Edit Script Schedule"
+                ' The schedule chosen in the scheduled scripts window: its script opens in the
+                ' script editor, or the schedule (not a group's script) in the scheduler, saved on OK.
+                Dim row As ListViewItem = If(LTA.ListItems, New ListViewItem() {}).FirstOrDefault()
+                If row Is Nothing OrElse Not TypeOf LTA.TargetForm Is frmScheduledCommands Then Return False
+                Dim dr As DataRow = TryCast(row.SubItems(2).Tag, DataRow)
+                If LTA.CommandName = "Edit Script" Then
+                    objFrmMain.OpenWindow_Script(Nothing, Nothing, CInt(row.SubItems(5).Tag))
+                ElseIf dr IsNot Nothing Then
+                    Dim targets As String() = {"ComputerID", "ClientID", "LocationID", "GroupID"}
+                    Dim kind As Integer = Array.FindIndex(targets, Function(c) CInt(dr(c)) > 0) + 1
+                    If kind = 0 Then Return True
+                    Dim scheduler As New frmScriptScheduler(CInt(dr("ScriptID")), CInt(dr("ComputerScript")) <> 1)
+                    scheduler.UcScriptSchedule1.Load(dr, CType(kind, ucScriptSchedule.ScheduleTypes), CInt(dr(targets(kind - 1))), True, CInt(dr("ScheduledID")), CInt(dr("ScriptID")), False, -1)
+                    If scheduler.ShowDialog(LTA.TargetForm) = DialogResult.OK Then objdbCMD.Execute(scheduler.UcScriptSchedule1.GetSQL(String.Concat(scheduler.EnteredParamaters.Select(Function(p) p.Key & "=" & Uri.EscapeDataString(p.Value) & "|"))))
+                    DirectCast(LTA.TargetForm, frmScheduledCommands).dspScheduledCommands()
+                End If
             Case Else
                 Return False
         End Select

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Items of the main tree's menus that carry no command id, clicked on the nodes of a client,
-''' its location, two computers, a retired asset and a network device (rows 993xxx): each does its
-''' job in the rows.
+''' its location, two computers, a retired asset and a network device, and in the scheduled scripts
+''' window on a schedule (rows 993xxx): each does its job in the rows.
 ''' </summary>
 <Xunit.Collection("Forms")>
 Public Class TreeMenuRouteTests
@@ -36,16 +36,24 @@ Public Class TreeMenuRouteTests
         main.treeMain.Nodes.Add(clients)
         ' the tree sits in the navigation pane, as the window's Load puts it
         If main.treeMain.FindForm() Is Nothing Then main.navMain.Panel_ViewAll.Controls.Add(main.treeMain)
-        ' the dialogs the items raise are answered Yes, or OK
+        ' the dialogs the items raise are answered Yes, or OK; the scheduler gets new parameters
         AddHandler m_Answer.Tick, Sub()
                                       For Each f As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form)().ToList()
-                                          If f.Modal Then f.DialogResult = If(f.Controls.OfType(Of System.Windows.Forms.Button)().Any(Function(b) b.Text.Replace("&", "") = "Yes"), System.Windows.Forms.DialogResult.Yes, System.Windows.Forms.DialogResult.OK)
+                                          Dim scheduler = TryCast(f, MireVia.frmScriptScheduler)
+                                          If scheduler IsNot Nothing AndAlso f.Modal Then
+                                              scheduler.UcScriptSchedule1.txtParameters.Text = "trt=1"
+                                              scheduler.btnOk.PerformClick()
+                                          ElseIf f.Modal Then
+                                              f.DialogResult = If(f.Controls.OfType(Of System.Windows.Forms.Button)().Any(Function(b) b.Text.Replace("&", "") = "Yes"), System.Windows.Forms.DialogResult.Yes, System.Windows.Forms.DialogResult.OK)
+                                          End If
                                       Next
                                   End Sub
         m_Answer.Start()
     End Sub
 
     Private Shared Sub CleanUp()
+        Run("DELETE FROM scheduledscripts WHERE ScriptID=993401")
+        Run("DELETE FROM lt_scripts WHERE ScriptID=993401")
         Run("DELETE FROM computers WHERE ComputerID IN (993901, 993902, 993903, 993904)")
         Run("DELETE FROM retiredassets WHERE LocationID=993701")
         Run("DELETE FROM maintenancemode WHERE ComputerID IN (993901, 993902)")
@@ -110,5 +118,24 @@ Public Class TreeMenuRouteTests
         Xunit.Assert.Equal("403:993601|00:11:22:33:44:55", Convert.ToString(Run("SELECT GROUP_CONCAT(Command, ':', Parameters) FROM commands WHERE ComputerID=993901")))
         Click(device, "Delete Device")
         Xunit.Assert.Equal(0L, CLng(Run("SELECT COUNT(*) FROM networkdevices WHERE DeviceID=993601")))
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub ScheduledScriptsWindow_EditScriptSchedule_SavesTheScheduleAsEdited()
+        Run("INSERT INTO lt_scripts (ScriptID, ScriptName, ComputerScript) VALUES (993401, 'trt nightly', 1)")
+        Run("INSERT INTO scheduledscripts (ScheduledID, ScriptID, ComputerID, NextRun, ScheduleType, `Interval`, Parameters, EffectiveStartDate) VALUES (993301, 993401, 993901, NOW(), 4, 1, '', NOW())")
+        ' the console's cache holds the scripts, as after a script is saved
+        MireVia.modMain.objCache.ReloadScripts = True
+        MireVia.modMain.objCache.ReloadCache(MireVia.modMain.objdbfrm)
+        Using frm As New MireVia.frmScheduledCommands() With {.Tag = "Scheduled\All Scheduled Scripts"}
+            ShowWindow(frm)
+            Dim list As System.Windows.Forms.ListView = frm.lstScheduledCommands
+            list.Items.Cast(Of System.Windows.Forms.ListViewItem)().First(Function(r) CInt(r.Tag) = 993301).Selected = True
+            For Each fi In GetType(System.Windows.Forms.ContextMenu).GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                If fi.FieldType Is GetType(System.Windows.Forms.Control) Then fi.SetValue(list.ContextMenu, list)
+            Next
+            list.ContextMenu.MenuItems.Cast(Of System.Windows.Forms.MenuItem)().First(Function(m) m.Text = "Edit Script Schedule").PerformClick()
+        End Using
+        Xunit.Assert.Equal("993901|993401|trt=1", Convert.ToString(Run("SELECT CONCAT(ComputerID, '|', ScriptID, '|', Parameters) FROM scheduledscripts WHERE ScheduledID=993301")))
     End Sub
 End Class
