@@ -30,30 +30,34 @@ Module modRedirectorMenus
     End Sub
 
     ''' <summary>
-    ''' "Redirectors" menu of a computer: one entry per computer redirector.
+    ''' "Redirectors" menu of a computer: one entry per computer redirector (Tag = RedirectorID, as
+    ''' the computer window's SetDefaultRemote and the context menus read it).
     ''' </summary>
     Public Function GetAgentRedirectorMenus(computerId As Integer) As MenuItem
         If RedirectorAgent Is Nothing Then InitRedirectors()
         Dim menu As New MenuItem("Redirectors")
         For Each dr As DataRow In RedirectorAgent.Rows
-            menu.MenuItems.Add(New TaggedMenuItem(dr("Name").ToString(), AddressOf startRedirector, CInt(dr("RedirectorID")) & "|" & computerId))
+            menu.MenuItems.Add(New TaggedMenuItem(dr("Name").ToString(), AddressOf startRedirector, CInt(dr("RedirectorID"))))
         Next
         menu.Enabled = menu.MenuItems.Count > 0
         Return menu
     End Function
 
     ''' <summary>
-    ''' Runs the redirector of a menu entry (Tag "redirectorId|computerId", or the redirector id
-    ''' alone for the computer selected in the main tree).
+    ''' Runs the redirector of a menu entry (Tag = RedirectorID) on the computer of the window that
+    ''' shows the menu (the computer window, or a tunnel panel's label tagged with the computer), else
+    ''' on the computer selected in the main tree.
     ''' </summary>
     Public Sub startRedirector(sender As Object, e As EventArgs)
         Dim item As MenuItem = TryCast(sender, MenuItem)
         If item Is Nothing OrElse item.Tag Is Nothing Then Return
-        Dim parts As String() = item.Tag.ToString().Split("|"c)
-        Dim redirectorId As Integer = CInt(Val(parts(0)))
+        Dim redirectorId As Integer = CInt(Val(item.Tag))
+        Dim source As Control = If(item.GetContextMenu() IsNot Nothing, item.GetContextMenu().SourceControl, Nothing)
         Dim computerId As Integer = 0
-        If parts.Length > 1 Then
-            computerId = CInt(Val(parts(1)))
+        If source IsNot Nothing AndAlso TypeOf source.FindForm() Is frmOutput Then
+            computerId = DirectCast(source.FindForm(), frmOutput).ComputerID
+        ElseIf source IsNot Nothing AndAlso IsNumeric(source.Tag) Then
+            computerId = CInt(source.Tag)
         ElseIf objFrmMain IsNot Nothing AndAlso objFrmMain.treeMain.SelectedNode IsNot Nothing Then
             computerId = CInt(Val(objFrmMain.treeMain.SelectedNode.Tag))
         End If

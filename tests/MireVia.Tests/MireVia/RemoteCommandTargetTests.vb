@@ -137,15 +137,28 @@ Public Class RemoteCommandTargetTests
     End Sub
 
     <Fact>
-    Public Sub ComputerWindowRedirectorMenu_KeepsWhatEachEntryStarts()
+    Public Sub RedirectorMenu_EntryKeepsItsRedirectorId_AndStartsOnTheComputerOfItsPanel()
         Run("DELETE FROM redirectors WHERE Name='rtest vnc'")
         Dim redirectorId As Integer = CInt(Run("INSERT INTO redirectors (Name, Computer, Device) VALUES ('rtest vnc', 1, 0); SELECT LAST_INSERT_ID();"))
         Try
             modRedirectorMenus.InitRedirectors()
-            ' the computer window puts a clone of the menu on its Redirectors button
-            Dim clone As MenuItem = modRedirectorMenus.GetAgentRedirectorMenus(PcA).CloneMenu()
-            Dim entry As MenuItem = clone.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "rtest vnc")
-            Assert.Equal(redirectorId & "|" & PcA, entry.Tag)
+            ' the computer window and the tunnel panel put a clone of the menu on their controls
+            Dim menu As New ContextMenu
+            menu.MenuItems.Add(modRedirectorMenus.GetAgentRedirectorMenus(PcA).CloneMenu())
+            ' SetDefaultRemote and the context menus read the entry's Tag as the redirector id
+            Assert.Equal(redirectorId, menu.MenuItems(0).MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "rtest vnc").Tag)
+            ' the user gives the session's reason in the dialog that asks for it
+            Using answer As New Timer With {.Interval = 100}
+                AddHandler answer.Tick, Sub()
+                                            For Each f In Application.OpenForms.OfType(Of frmInputBox)().ToList()
+                                                f.DialogResult = DialogResult.OK
+                                            Next
+                                        End Sub
+                answer.Start()
+                Click(menu, New Label With {.Tag = PcB}, "rtest vnc")
+            End Using
+            Assert.NotEqual("", Queued(PcB))
+            Assert.Equal("", Queued(PcA))
         Finally
             Run("DELETE FROM redirectors WHERE Name='rtest vnc'")
         End Try

@@ -528,12 +528,12 @@ Namespace ComputerScreen.ViewModels
         End Sub
 
         ''' <summary>
-        ''' Turns a redirector entry of the legacy (WinForms) agent menu into a WPF menu item that
-        ''' clicks the same entry; submenus keep their children.
+        ''' Turns a redirector entry of the legacy (WinForms) agent menu into a WPF menu item that runs
+        ''' its redirector (Tag) on this computer; submenus keep their children.
         ''' </summary>
         Private Function RedirectorItemToContextMenuItem(ByVal item As System.Windows.Forms.MenuItem) As IxbeDor.Classes.ContextMenuItem
             Dim command As RelayCommand = Nothing
-            If item.MenuItems.Count = 0 Then command = New RelayCommand(Sub(p) item.PerformClick())
+            If item.MenuItems.Count = 0 Then command = New RelayCommand(Sub(p) modTunnels.RunRedirector(CInt(item.Tag), _computerId, "", 0, _computerId))
             Dim result As New IxbeDor.Classes.ContextMenuItem(item.Text.Replace("&", String.Empty), command, Nothing, False, IxbeDor.Interfaces.IContextMenuItem.SubItemSelectionMode.None)
             For Each child As System.Windows.Forms.MenuItem In item.MenuItems
                 result.Children.Add(RedirectorItemToContextMenuItem(child), False)
