@@ -73,6 +73,7 @@ Partial Public Class frmSchedule
                 Dim schedule As PluginSchedule = psc.GetPluginSchedule()
                 If schedule IsNot Nothing Then SavePluginSchedule(psc.plugin.ScheduleGuid, schedule)
             Next
+            FullTreeRefresh()
             btnSave.Enabled = False
         Catch ex As Exception
             MessageBox.Show("The schedule could not be saved: " & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)

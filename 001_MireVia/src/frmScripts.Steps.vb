@@ -393,6 +393,7 @@ Partial Public Class frmScripts
             mPackedScript.ScriptId = savedId
             objCache.Scripts(savedId.ToString()) = txtName.Text.Trim()
             objCache.ReloadScripts = True
+            FullTreeRefresh()
             m_NeedSave = False
             btnSave.Enabled = False
             Return True

@@ -146,6 +146,7 @@ Partial Public Class frmTemplate
                 Next
                 If AvPolicyComboBox.SelectedItem IsNot Nothing Then SaveAVTemplate()
                 objCache.ReloadTemplate = True
+                FullTreeRefresh()
             End If
             btnSave.Enabled = False
         Catch ex As Exception
