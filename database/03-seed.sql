@@ -101,3 +101,7 @@ INSERT INTO `configoutlook` (`SystemBox`, `CRMURL`) VALUES ('', '');
 INSERT INTO `ticketdatatypes` (`TicketDataID`, `TicketDataType`) VALUES (1, 'Request'), (2, 'Reply'), (3, 'Comment'),
   (4, 'Assign'), (5, 'Take'), (6, 'Finish'), (7, 'Appointment'), (9, 'Work Item'), (12, 'Equipment Taken'),
   (13, 'Equipment Returned'), (15, 'Parts Order Request'), (17, 'Quote Request');
+
+-- The single sign-on service the Dashboard's Authentication page reads (SSO/Helpers/DatabaseAccess.vb,
+-- by its fixed ServiceGuid; the console never adds it): not yet enabled.
+INSERT INTO `authservices` (`ServiceGuid`) VALUES ('1AFB83DE-681E-11E8-85C3-54A0A4405701');

@@ -6,7 +6,8 @@ Imports Xunit
 
 ''' <summary>
 ''' The configuration windows: an option changed in Options is there when Options opens again, the
-''' Dashboard's grids fill and it holds the pages its openers name, and the getting-started
+''' Dashboard's grids fill and it holds the pages its openers name (the sign-on page offers the
+''' setup of a service not yet enabled), and the getting-started
 ''' wizard's mail step saves once the mail server answered its test.
 ''' </summary>
 <Collection("Forms")>
@@ -46,6 +47,27 @@ Public Class ConfigurationFormsTests
                 config.Close()
             End Try
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Dashboard_AuthenticationPageOffersTheSetupOfAServiceNotYetEnabled()
+        Dim host As Object = Run("SELECT RedirHostName FROM config LIMIT 1")
+        Run("UPDATE config SET RedirHostName='cc.example.test'")
+        Try
+            Using closer As New DialogCloser(), config As New frmMainDash()
+                ShowWindow(config)
+                config.SetTabs(Nothing, config.tpgAuthentication)
+                GetType(Control).GetMethod("OnEnter", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(config.tpgAuthentication, {EventArgs.Empty})
+                Dim sw As Stopwatch = Stopwatch.StartNew()
+                Do Until config.tpgAuthentication.Controls.Count > 0 OrElse sw.ElapsedMilliseconds > 8000
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                Loop
+                Assert.IsType(Of SSO.Controls.InitialConfig)(Assert.Single(config.tpgAuthentication.Controls.Cast(Of Control)()))
+            End Using
+        Finally
+            Run("UPDATE config SET RedirHostName=@p0", host)
+        End Try
     End Sub
 
     <Fact>
