@@ -7,7 +7,7 @@ Imports Xunit
 ''' <summary>
 ''' The configuration windows: an option changed in Options is there when Options opens again, the
 ''' Dashboard's grids fill and it holds the pages its openers name (the sign-on page offers the
-''' setup of a service not yet enabled), and the getting-started
+''' setup of a service not yet enabled), the router list deletes the router chosen, and the getting-started
 ''' wizard's mail step saves once the mail server answered its test.
 ''' </summary>
 <Collection("Forms")>
@@ -67,6 +67,22 @@ Public Class ConfigurationFormsTests
             End Using
         Finally
             Run("UPDATE config SET RedirHostName=@p0", host)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RouterList_DeleteRemovesOnlyTheChosenRouter()
+        Run("DELETE FROM routers WHERE RouterID IN (926101, 926102)")
+        Run("INSERT INTO routers (RouterID, MFG, Model) VALUES (926101, 'cft Cisco', 'RV340'), (926102, 'cft Netgear', 'R7000')")
+        Try
+            Using frm As New frmConfig(4), boxes As New BoxAnswerer With {.Answer = DialogResult.Yes}
+                ShowWindow(frm)
+                frm.lstTickets.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "cft Cisco").Selected = True
+                frm.MenuItem2.PerformClick()
+            End Using
+            Assert.Equal("cft Netgear", CStr(Run("SELECT GROUP_CONCAT(MFG) FROM routers WHERE RouterID IN (926101, 926102)")))
+        Finally
+            Run("DELETE FROM routers WHERE RouterID IN (926101, 926102)")
         End Try
     End Sub
 
