@@ -624,6 +624,8 @@ Partial Public Class frmMain
         g_bExit = False
         g_bLogOut = True
         Me.Close()
+        ' A close answered No keeps the window, and a later Exit then exits.
+        If Not Me.IsDisposed Then g_bLogOut = False
     End Sub
 
     Private Sub menuTools_Options_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolsMenu_Options.Click

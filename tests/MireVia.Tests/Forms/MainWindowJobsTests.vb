@@ -4,7 +4,7 @@ Imports MireVia
 Imports Xunit
 
 ''' <summary>
-''' The main window's jobs as the user reaches them: a second instance's link, the tree's
+''' The main window's jobs as the user reaches them: a second instance's link, Log off answered No, the tree's
 ''' right-click menus, Show IDs, the NOC button, the navigation panes, the captions, Add Timer and
 ''' a computer's monitors.
 ''' </summary>
@@ -98,6 +98,17 @@ Public Class MainWindowJobsTests
                 modMain.sSock.Close()
                 modMain.sSock = Nothing
             End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LogOff_AnsweredNo_KeepsTheWindowAndLeavesNoLogOffPending()
+        Using main As frmMain = NewMain(), closer As New DialogCloser(DialogResult.No)
+            Dim handle As IntPtr = main.Handle
+            main.MainMenu_LogOff.PerformClick()
+            Assert.Equal(1, closer.Closed)
+            Assert.False(main.IsDisposed)
+            Assert.False(modMain.g_bLogOut)
         End Using
     End Sub
 
