@@ -453,7 +453,8 @@ Public Class clsConfig
 #End Region
 
     ''' <summary>
-    ''' Viewer arguments from the user's VNC settings.
+    ''' Viewer arguments from the user's VNC settings, kept in Windows("VNCOptions"), which the
+    ''' VNC viewers are started with.
     ''' </summary>
     Public Function buildVNCargs() As String
         Dim args As New Text.StringBuilder
@@ -466,7 +467,7 @@ Public Class clsConfig
         If CBool(Windows("VNCNoStatus")) Then args.Append(" -nostatus")
         args.Append(" -quality=" & CInt(Windows("VNCQuality")).ToString())
         args.Append(" -compresslevel=" & CInt(Windows("VNCCompression")).ToString())
-        If CStr(Windows("VNCOptions")) <> "" Then args.Append(" " & CStr(Windows("VNCOptions")))
+        Windows("VNCOptions") = args.ToString().Trim()
         Return args.ToString()
     End Function
 End Class

@@ -5,10 +5,11 @@ Imports MireVia
 Imports Xunit
 
 ''' <summary>
-''' The configuration windows: an option changed in Options is there when Options opens again, the
-''' Dashboard's grids fill and it holds the pages its openers name (the sign-on page offers the
-''' setup of a service not yet enabled), the router list deletes the router chosen, and the getting-started
-''' wizard's mail step saves once the mail server answered its test.
+''' The configuration windows: an option changed in Options is there when Options opens again,
+''' VNC Save gives the viewer the chosen settings, the Dashboard's grids fill and it holds the pages
+''' its openers name (the sign-on page offers the setup of a service not yet enabled), the router
+''' list deletes the router chosen, and the getting-started wizard's mail step saves once the mail
+''' server answered its test.
 ''' </summary>
 <Collection("Forms")>
 Public Class ConfigurationFormsTests
@@ -27,6 +28,25 @@ Public Class ConfigurationFormsTests
             ShowWindow(frm)
             Assert.True(frm.chkHUD.Checked)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Options_VncSaveGivesTheViewerTheChosenSettings()
+        Dim saved As New Hashtable(modMain.objConfig.Windows)
+        Try
+            Using frm As New frmOptions(modMain.objFrmMain), closer As New DialogCloser()
+                ShowWindow(frm)
+                frm.VnC_Options1.rad8.Checked = True
+                frm.VnC_Options1.chkSwapMouse.Checked = True
+                RaiseClick(frm.VnC_Options1.btnSave)
+            End Using
+            Assert.Contains("-8bit", CStr(modMain.objConfig.Windows("VNCOptions")))
+            Assert.Contains("-swapmouse", CStr(modMain.objConfig.Windows("VNCOptions")))
+        Finally
+            For Each k As Object In saved.Keys
+                modMain.objConfig.Windows(k) = saved(k)
+            Next
+        End Try
     End Sub
 
     <Fact>
