@@ -5,9 +5,11 @@ Imports MireVia
 Imports Xunit
 
 ''' <summary>
-''' The configuration windows: an option changed in Options is there when Options opens again, the
-''' Dashboard's grids fill and it holds the pages its openers name, and the getting-started
-''' wizard's mail step saves once the mail server answered its test.
+''' The configuration windows: an option changed in Options is there when Options opens again,
+''' VNC Save gives the viewer the chosen settings, the Dashboard's grids fill and it holds the pages
+''' its openers name (the sign-on page offers the setup of a service not yet enabled), the router
+''' list deletes the router chosen, and the getting-started wizard's mail step saves once the mail
+''' server answered its test.
 ''' </summary>
 <Collection("Forms")>
 Public Class ConfigurationFormsTests
@@ -29,6 +31,25 @@ Public Class ConfigurationFormsTests
     End Sub
 
     <Fact>
+    Public Sub Options_VncSaveGivesTheViewerTheChosenSettings()
+        Dim saved As New Hashtable(modMain.objConfig.Windows)
+        Try
+            Using frm As New frmOptions(modMain.objFrmMain), closer As New DialogCloser()
+                ShowWindow(frm)
+                frm.VnC_Options1.rad8.Checked = True
+                frm.VnC_Options1.chkSwapMouse.Checked = True
+                RaiseClick(frm.VnC_Options1.btnSave)
+            End Using
+            Assert.Contains("-8bit", CStr(modMain.objConfig.Windows("VNCOptions")))
+            Assert.Contains("-swapmouse", CStr(modMain.objConfig.Windows("VNCOptions")))
+        Finally
+            For Each k As Object In saved.Keys
+                modMain.objConfig.Windows(k) = saved(k)
+            Next
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Dashboard_GridsFillAndTheAlertTemplatesPageOpens()
         Using closer As New DialogCloser()
             modMain.objFrmMain.OpenWindow_DashBoard(Nothing, Nothing)
@@ -46,6 +67,43 @@ Public Class ConfigurationFormsTests
                 config.Close()
             End Try
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Dashboard_AuthenticationPageOffersTheSetupOfAServiceNotYetEnabled()
+        Dim host As Object = Run("SELECT RedirHostName FROM config LIMIT 1")
+        Run("UPDATE config SET RedirHostName='cc.example.test'")
+        Try
+            Using closer As New DialogCloser(), config As New frmMainDash()
+                ShowWindow(config)
+                config.SetTabs(Nothing, config.tpgAuthentication)
+                GetType(Control).GetMethod("OnEnter", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(config.tpgAuthentication, {EventArgs.Empty})
+                Dim sw As Stopwatch = Stopwatch.StartNew()
+                Do Until config.tpgAuthentication.Controls.Count > 0 OrElse sw.ElapsedMilliseconds > 8000
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                Loop
+                Assert.IsType(Of SSO.Controls.InitialConfig)(Assert.Single(config.tpgAuthentication.Controls.Cast(Of Control)()))
+            End Using
+        Finally
+            Run("UPDATE config SET RedirHostName=@p0", host)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RouterList_DeleteRemovesOnlyTheChosenRouter()
+        Run("DELETE FROM routers WHERE RouterID IN (926101, 926102)")
+        Run("INSERT INTO routers (RouterID, MFG, Model) VALUES (926101, 'cft Cisco', 'RV340'), (926102, 'cft Netgear', 'R7000')")
+        Try
+            Using frm As New frmConfig(4), boxes As New BoxAnswerer With {.Answer = DialogResult.Yes}
+                ShowWindow(frm)
+                frm.lstTickets.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "cft Cisco").Selected = True
+                frm.MenuItem2.PerformClick()
+            End Using
+            Assert.Equal("cft Netgear", CStr(Run("SELECT GROUP_CONCAT(MFG) FROM routers WHERE RouterID IN (926101, 926102)")))
+        Finally
+            Run("DELETE FROM routers WHERE RouterID IN (926101, 926102)")
+        End Try
     End Sub
 
     <Fact>
