@@ -73,6 +73,7 @@ INSERT INTO `functions` (`FunctionID`, `Name`, `Parameters`, `FunctionType`, `Pa
   (13, 'File Delete', 1, 2, 'File', 'Deletes a file|Full path of the file', 2),
   (15, 'Execute Shell Command', 3, 2, 'Program|Arguments|Mode~Wait until finished~Return immediately', 'Runs a program|Full path of the program|Its arguments|Waiting stores the result in %executeresult%', 2),
   (16, 'Shell', 1, 2, 'Command', 'Runs a command in the shell|The command, its output goes to %shellresult%', 2),
+  (17, 'Script Run', 2, 2, 'Script ID~|Delay', 'Runs another script|The script to run|Minutes to wait, 0 to run it now', 1),
   (21, 'Script Sleep', 1, 2, 'Seconds', 'Waits|Seconds to wait', 1),
   (22, 'Reboot', 0, 2, '', 'Restarts the computer', 2),
   (24, 'Email Send', 2, 2, 'To|Subject', 'Sends an e-mail|Address to send to|Subject', 1),
