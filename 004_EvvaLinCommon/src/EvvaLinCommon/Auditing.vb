@@ -90,20 +90,21 @@ Namespace EvvaLin.Security
     End Enum
 
     ''' <summary>
-    ''' Kinds of ticket items (ticketdata.DataType): 1 the request, 5 a response, 6 the finish.
+    ''' Kinds of ticket items (ticketdata.DataType, the ids of ticketdatatypes): 1 the request, 2 a
+    ''' reply, 4 an assignment to a user (Forward), 5 a take (Assignment), 6 the finish.
     ''' </summary>
     Public Enum TicketItemTypes
+        Response = 2
         Comment = 3
-        WorkItem = 4
-        Response = 5
+        Forward = 4
+        Assignment = 5
         Finished = 6
-        Assignment = 7
-        Forward = 8
-        Appointment = 9
-        Quote = 10
-        PartsOrder = 11
+        Appointment = 7
+        WorkItem = 9
         EquipTake = 12
         EquipReturn = 13
+        PartsOrder = 15
+        Quote = 17
     End Enum
 End Namespace
 
