@@ -1,0 +1,47 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports MireVia
+Imports Xunit
+
+''' <summary>
+''' The ticket window (frmTicket) writes its items with the kinds of ticketdatatypes: Take gives
+''' the ticket to the user (a take, 5), Respond saves a reply (2).
+''' </summary>
+<Collection("Forms")>
+Public Class TicketItemTypeTests
+    Public Sub New()
+        SignInForForms()
+        Run("DELETE d FROM ticketdata d JOIN tickets t ON t.TicketID = d.TicketID WHERE t.Subject = 'p31a toner low'")
+        Run("DELETE FROM tickets WHERE Subject = 'p31a toner low'")
+        Run("DELETE FROM clients WHERE Name = 'p31a client t'")
+    End Sub
+
+    Private Shared Sub ToolBarClick(frm As frmTicket, caption As String)
+        Dim button = frm.ToolBar1.Buttons.Cast(Of ToolBarButton)().First(Function(b) b.Text = caption)
+        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm.ToolBar1, {New ToolBarButtonClickEventArgs(button)})
+    End Sub
+
+    <Fact>
+    Public Sub TicketWindow_TakeGivesTheTicketItsOwnerAndRespondSavesAReply()
+        Dim clientId As Integer = CInt(Run("INSERT INTO clients (Name) VALUES ('p31a client t'); SELECT LAST_INSERT_ID()"))
+        Dim ticketId As Integer = modTicket.CreateTicket(clientId, 0, 0, "bob@p31a.example", "", "p31a toner low", 10, modMain.objdbTik.Conn)
+        modTicket.CreateTicketItem(ticketId, 1, "The toner is low.", "", modMain.g_Permissions.User.UserID, clientId, 0, modMain.objdbTik.Conn)
+        Dim userId As Integer = modMain.g_Permissions.User.UserID
+        Dim clientEntry As String = "p31a client t" & Chr(0) & clientId
+        modMain.objCache.ClientList.Add(clientEntry)
+        Try
+            Using frm As New frmTicket(ticketId, userId), closer As New DialogCloser()
+                ShowWindow(frm)
+                ToolBarClick(frm, frm.tbbTake.Text)
+                Assert.Equal(New Object() {userId, 2, True}, New Object() {CInt(Run("SELECT UserID FROM tickets WHERE TicketID = @p0", ticketId)), CInt(Run("SELECT Status FROM tickets WHERE TicketID = @p0", ticketId)), frm.tbbTimer.Enabled})
+
+                ToolBarClick(frm, "Respond")
+                frm.txtData.Text = "p31a new cartridge ordered"
+                ToolBarClick(frm, "Save")
+            End Using
+        Finally
+            modMain.objCache.ClientList.Remove(clientEntry)
+        End Try
+        Assert.Equal("Request,Take,Reply", CStr(Run("SELECT GROUP_CONCAT(y.TicketDataType ORDER BY d.TicketDataID) FROM ticketdata d JOIN ticketdatatypes y ON y.TicketDataID = d.DataType WHERE d.TicketID = @p0", ticketId)))
+    End Sub
+End Class
