@@ -3,7 +3,7 @@ Imports EvvaLin.Interfaces
 ''' <summary>
 ''' Handlers of the search window that were missing: the rows of the search table, the saved
 ''' searches (save, delete, export, choose), the client / location / contact / computer search,
-''' opening a keyword result, the reading pane and the page size.
+''' the information base search, opening a keyword result, the reading pane and the page size.
 ''' </summary>
 Partial Public Class frmDataMine
 
@@ -204,6 +204,72 @@ Partial Public Class frmDataMine
         table.TableModel.Rows.Clear()
         lvMain.Items.Clear()
         lblResults.Visible = False
+    End Sub
+
+#End Region
+
+#Region "Information base"
+
+    ''' <summary>
+    ''' Finds the information base entries (published tickets: an entry's ID is its ticket's) that
+    ''' match the tab's fields: the keyword in the title, keywords or text, the ticket number, the
+    ''' author, the client, category and subcategory chosen, the update date within From and To;
+    ''' an entry limited to a client is found only by users who see that client's tickets.
+    ''' </summary>
+    Private Sub btnISearch_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnISearch.Click
+        Try
+            Cursor = Cursors.WaitCursor
+            Dim query As New ParameterizedQuery
+            Dim conditions As New List(Of String)
+            If txtIKeyword.Text.Trim.Length > 0 Then
+                conditions.Add("(Title LIKE @word OR Keywords LIKE @word OR Data LIKE @word)")
+                query.Parameters.Add(New QueryParameter("@word", "%" & txtIKeyword.Text.Trim & "%"))
+            End If
+            If txtITicketID.Text.Trim.Length > 0 Then
+                Dim ticketNumber As Integer
+                Integer.TryParse(txtITicketID.Text.Trim, ticketNumber)
+                conditions.Add("ID=@ticket")
+                query.Parameters.Add(New QueryParameter("@ticket", ticketNumber.ToString()))
+            End If
+            If cbxIAuthor.Text.Trim.Length > 0 Then
+                conditions.Add("Author=@author")
+                query.Parameters.Add(New QueryParameter("@author", cbxIAuthor.Text.Trim))
+            End If
+            Dim chosen As New Dictionary(Of String, ComboBox) From {{"ClientLimited", cbxIClient}, {"Category", cbxICat}, {"SubCategory", cbxISubCat}}
+            For Each column As String In chosen.Keys
+                If chosen(column).SelectedIndex > 0 Then
+                    conditions.Add(column & "=@" & column)
+                    query.Parameters.Add(New QueryParameter("@" & column, GetIDFromCombo(chosen(column)).ToString()))
+                End If
+            Next
+            If chkIDateLimit.Checked Then
+                conditions.Add("DateUpdated BETWEEN @from AND @to")
+                query.Parameters.Add(New QueryParameter("@from", dtpIFrom.Value.ToString("yyyy-MM-dd") & " 00:00:00"))
+                query.Parameters.Add(New QueryParameter("@to", dtpITo.Value.ToString("yyyy-MM-dd") & " 23:59:59"))
+            End If
+            If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Ticketing_view_All_tickets) Then
+                conditions.Add("(ClientLimited=0 OR FIND_IN_SET(ClientLimited, @clients))")
+                query.Parameters.Add(New QueryParameter("@clients", g_Permissions.ClientList))
+            End If
+            query.Query = "SELECT ID FROM informationbase" & If(conditions.Count > 0, " WHERE " & String.Join(" AND ", conditions), "") & " ORDER BY Title" & If(chkILimit.Checked, " LIMIT 250", "")
+            Dim ids As New List(Of String)
+            Dim ds As DataSet = objDB.ParameterizedQuery(query)
+            If ds IsNot Nothing AndAlso ds.Tables.Count > 0 Then
+                For Each row As DataRow In ds.Tables(0).Rows
+                    ids.Add(CInt(row(0)).ToString())
+                Next
+            End If
+            ' The entries found are listed with their category; the ticket menu acts on their ticket.
+            DisplayData("SELECT informationbase.ID, informationbase.Title, informationbase.Author, infocategory.CategoryName AS `Category`, informationbase.Keywords, informationbase.DateUpdated AS `Updated` " &
+                        "FROM informationbase LEFT JOIN infocategory ON infocategory.ID=informationbase.Category WHERE informationbase.ID IN (" & If(ids.Count > 0, String.Join(",", ids), "NULL") & ") ORDER BY informationbase.Title")
+            lvMain.ContextMenu = mnuTickets
+            lblResults.Text = "Search Totals: " & lvMain.Items.Count
+            lblResults.Visible = True
+        Catch ex As Exception
+            LogException(ex, "Error in btnISearch_Click: ")
+        Finally
+            Cursor = Cursors.Default
+        End Try
     End Sub
 
 #End Region
