@@ -30,10 +30,23 @@ INSERT INTO `userclasses` (`ClassID`, `Name`, `Permissions`, `PermissionsHigh`) 
 -- modMain.StartMe sets Online/Status/Login/HostName here after sign-in.
 INSERT INTO `users_extend` (`UserID`) VALUES (1);
 
--- StartMe stops a user with no usersec row ("no access to any computers"). On an empty
--- database there is no client yet: one row for no client and no computer lets the first user
--- in to add them; sp_UpdateUserSec rebuilds the rows once clients exist.
-INSERT INTO `usersec` (`UserID`, `ClientID`, `ComputerID`, `Permission`) VALUES (1, 0, 0, 0);
+-- The rows the getting-started wizard fills in (frmGetStarted.2/3.vb): client 1 is the company
+-- that runs the console (frmClients.6.vb and frmLocation.7.vb start map directions at its
+-- address), with locations 1 and 2 (the wizard names 2 "Main Office") and contact 2 its company
+-- contact; contact 1, of no client, is the administrator; template 1 takes the branding. Client 1's
+-- permissions are the ones a client made later copies (frmGetStarted.4.vb; frmClients.6.vb by
+-- ImportedClientPermissionID, 1 unless set): PermID 1 gives class 1 every box of the client
+-- window (bits 0-32).
+INSERT INTO `clients` (`ClientID`, `Name`, `Permissions`) VALUES (1, 'My Company', 1);
+INSERT INTO `permissions` (`PermID`, `ClassID`, `Permission`) VALUES (1, 1, 8589934591);
+INSERT INTO `locations` (`LocationID`, `ClientID`, `Name`) VALUES (1, 1, 'Default Location'), (2, 1, 'Main Office');
+INSERT INTO `contacts` (`ContactID`, `ClientID`, `LocationID`) VALUES (1, 0, 0), (2, 1, 0);
+INSERT INTO `templates` (`TemplateID`, `Name`) VALUES (1, 'Default');
+
+-- StartMe stops a user with no usersec row ("no access to any computers"): one row for no client
+-- and no computer lets the first user in; the user sees client 1 through the row
+-- sp_UpdateUserSec makes of its permissions, and the procedure rebuilds the rows as clients come.
+INSERT INTO `usersec` (`UserID`, `ClientID`, `ComputerID`, `Permission`) VALUES (1, 0, 0, 0), (1, 1, 0, 8589934591);
 
 -- The console's defaults (clsConfig.LoadConfig: the status colours as signed ARGB, tool tips):
 -- red for failures and old tickets, green for OK and work, orange for warnings.
