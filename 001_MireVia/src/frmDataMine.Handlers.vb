@@ -213,8 +213,7 @@ Partial Public Class frmDataMine
     ''' <summary>
     ''' Finds the information base entries (published tickets: an entry's ID is its ticket's) that
     ''' match the tab's fields: the keyword in the title, keywords or text, the ticket number, the
-    ''' author, the client, category and subcategory chosen, the update date within From and To;
-    ''' an entry limited to a client is found only by users who see that client's tickets.
+    ''' author, the client, category and subcategory chosen, the update date within From and To.
     ''' </summary>
     Private Sub btnISearch_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnISearch.Click
         Try
@@ -246,10 +245,6 @@ Partial Public Class frmDataMine
                 conditions.Add("DateUpdated BETWEEN @from AND @to")
                 query.Parameters.Add(New QueryParameter("@from", dtpIFrom.Value.ToString("yyyy-MM-dd") & " 00:00:00"))
                 query.Parameters.Add(New QueryParameter("@to", dtpITo.Value.ToString("yyyy-MM-dd") & " 23:59:59"))
-            End If
-            If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Ticketing_view_All_tickets) Then
-                conditions.Add("(ClientLimited=0 OR FIND_IN_SET(ClientLimited, @clients))")
-                query.Parameters.Add(New QueryParameter("@clients", g_Permissions.ClientList))
             End If
             query.Query = "SELECT ID FROM informationbase" & If(conditions.Count > 0, " WHERE " & String.Join(" AND ", conditions), "") & " ORDER BY Title" & If(chkILimit.Checked, " LIMIT 250", "")
             Dim ids As New List(Of String)
