@@ -507,31 +507,33 @@ CREATE TABLE IF NOT EXISTS `cim_sensortype` (
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- clients: 001_MireVia/src/frmClients.6.vb (R/W, 155 SQL refs in 71 files)
+-- The column order is read by position: frmGetStarted.2.vb's FillClient (clients.*) takes FirstName,
+-- LastName, Company, Address1, City, State, Zip, Phone, Fax from columns 2 to 11 and Country from 15.
 CREATE TABLE IF NOT EXISTS `clients` (
   `ClientID` INT NOT NULL AUTO_INCREMENT,
+  `Name` VARCHAR(255) NOT NULL DEFAULT '',
+  `FirstName` VARCHAR(255) NOT NULL DEFAULT '',
+  `LastName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Company` VARCHAR(255) NOT NULL DEFAULT '',
   `Address1` VARCHAR(255) NOT NULL DEFAULT '',
   `Address2` VARCHAR(255) NOT NULL DEFAULT '',
   `City` VARCHAR(255) NOT NULL DEFAULT '',
-  `Comment` TEXT NULL,
-  `Company` VARCHAR(255) NOT NULL DEFAULT '',
-  `Country` VARCHAR(255) NOT NULL DEFAULT '',
-  `ExternalID` INT NOT NULL DEFAULT 0,
+  `State` VARCHAR(255) NOT NULL DEFAULT '',
+  `Zip` VARCHAR(255) NOT NULL DEFAULT '',
+  `Phone` VARCHAR(255) NOT NULL DEFAULT '',
   `Fax` VARCHAR(255) NOT NULL DEFAULT '',
-  `FirstName` VARCHAR(255) NOT NULL DEFAULT '',
+  `Comment` TEXT NULL,
+  `ExternalID` INT NOT NULL DEFAULT 0,
   `Flags` INT NOT NULL DEFAULT 0,
+  `Country` VARCHAR(255) NOT NULL DEFAULT '',
   `GUID` VARCHAR(64) NOT NULL DEFAULT '',
   `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
   `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
-  `LastName` VARCHAR(255) NOT NULL DEFAULT '',
-  `Name` VARCHAR(255) NOT NULL DEFAULT '',
   `Permissions` INT NOT NULL DEFAULT 0,
-  `Phone` VARCHAR(255) NOT NULL DEFAULT '',
   `saddr` VARCHAR(255) NOT NULL DEFAULT '',
   `Score` INT NOT NULL DEFAULT 0,
-  `State` VARCHAR(255) NOT NULL DEFAULT '',
   `SupportMins` INT NOT NULL DEFAULT 0,
   `TrayTicketCategory` INT NOT NULL DEFAULT 0,
-  `Zip` VARCHAR(255) NOT NULL DEFAULT '',
   PRIMARY KEY (`ClientID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
@@ -877,34 +879,36 @@ CREATE TABLE IF NOT EXISTS `contactpwtoken` (
 
 -- contacts: 001_MireVia/src/clsPlugin.vb (R/W, 99 SQL refs in 56 files); frmContacts writes the state as
 -- typed and reads WebSecurity as the number of its permission bits
+-- The column order is read by position: frmGetStarted.3.vb's FillContact (select *) takes FirstName,
+-- LastName, Address1, City, State, Zip, Phone, Cell, Fax from columns 3 to 12 and Email from 14.
 CREATE TABLE IF NOT EXISTS `contacts` (
   `ContactID` INT NOT NULL AUTO_INCREMENT,
+  `ClientID` INT NOT NULL DEFAULT 0,
+  `LocationID` INT NOT NULL DEFAULT 0,
+  `FirstName` VARCHAR(255) NOT NULL DEFAULT '',
+  `LastName` VARCHAR(255) NOT NULL DEFAULT '',
   `Address1` VARCHAR(255) NOT NULL DEFAULT '',
   `address2` VARCHAR(255) NOT NULL DEFAULT '',
-  `aim` VARCHAR(255) NOT NULL DEFAULT '',
-  `cell` VARCHAR(255) NOT NULL DEFAULT '',
   `City` VARCHAR(255) NOT NULL DEFAULT '',
-  `ClientID` INT NOT NULL DEFAULT 0,
-  `ContactFlags` INT NOT NULL DEFAULT 0,
+  `State` VARCHAR(255) NOT NULL DEFAULT '',
+  `Zip` VARCHAR(255) NOT NULL DEFAULT '',
+  `Phone` VARCHAR(255) NOT NULL DEFAULT '',
+  `cell` VARCHAR(255) NOT NULL DEFAULT '',
+  `Fax` VARCHAR(255) NOT NULL DEFAULT '',
+  `Pager` VARCHAR(255) NOT NULL DEFAULT '',
   `Email` VARCHAR(255) NOT NULL DEFAULT '',
+  `aim` VARCHAR(255) NOT NULL DEFAULT '',
+  `ContactFlags` INT NOT NULL DEFAULT 0,
   `emailpassword` VARCHAR(255) NOT NULL DEFAULT '',
   `ExternalID` INT NOT NULL DEFAULT 0,
-  `Fax` VARCHAR(255) NOT NULL DEFAULT '',
-  `FirstName` VARCHAR(255) NOT NULL DEFAULT '',
   `GUID` VARCHAR(64) NOT NULL DEFAULT '',
   `icq` VARCHAR(255) NOT NULL DEFAULT '',
   `Last_Date` DATETIME NOT NULL DEFAULT '0000-00-00 00:00:00',
   `Last_User` VARCHAR(255) NOT NULL DEFAULT '',
-  `LastName` VARCHAR(255) NOT NULL DEFAULT '',
-  `LocationID` INT NOT NULL DEFAULT 0,
   `msn` VARCHAR(255) NOT NULL DEFAULT '',
   `NetBiosName` VARCHAR(255) NOT NULL DEFAULT '',
-  `Pager` VARCHAR(255) NOT NULL DEFAULT '',
   `password` VARCHAR(255) NOT NULL DEFAULT '',
-  `Phone` VARCHAR(255) NOT NULL DEFAULT '',
-  `State` VARCHAR(255) NOT NULL DEFAULT '',
   `WebSecurity` INT NOT NULL DEFAULT 0,
-  `Zip` VARCHAR(255) NOT NULL DEFAULT '',
   PRIMARY KEY (`ContactID`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 

@@ -51,6 +51,7 @@ Public Class InfoBaseGetStartedTests
                 Using frm As New frmGetStarted(), closer As New DialogCloser(DialogResult.Yes)
                     ShowWindow(frm)
                     RaiseClick(frm.btnNext)
+                    Assert.Equal(CStr(Run("SELECT Country FROM clients WHERE ClientID=1")), frm.txtCCountry.Text)
                     frm.txtCCompany.Text = "p31b company" : frm.txtCCity.Text = "p31b city" : frm.txtCEmail.Text = "office@p31b.example"
                     RaiseClick(frm.btnNext)
                     frm.txtAFirstName.Text = "p31b" : frm.txtALastName.Text = "admin" : frm.txtAEmail.Text = "admin@p31b.example"
