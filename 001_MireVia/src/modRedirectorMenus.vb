@@ -31,11 +31,12 @@ Module modRedirectorMenus
 
     ''' <summary>
     ''' "Redirectors" menu of a computer: one entry per computer redirector (Tag = RedirectorID, as
-    ''' the computer window's SetDefaultRemote and the context menus read it).
+    ''' the computer window's SetDefaultRemote and the context menus read it). The menu and its
+    ''' entries are TaggedMenuItems, as SetDefaultRemote reads them (also in the clone it checks).
     ''' </summary>
     Public Function GetAgentRedirectorMenus(computerId As Integer) As MenuItem
         If RedirectorAgent Is Nothing Then InitRedirectors()
-        Dim menu As New MenuItem("Redirectors")
+        Dim menu As New TaggedMenuItem("Redirectors", Nothing)
         For Each dr As DataRow In RedirectorAgent.Rows
             menu.MenuItems.Add(New TaggedMenuItem(dr("Name").ToString(), AddressOf startRedirector, CInt(dr("RedirectorID"))))
         Next
