@@ -351,12 +351,11 @@ Partial Public Class LabListView
                 .iconControl = m_IconControlText, .imageList = Me.ImageList}
         End Get
         Set(value As ILabListView.LabListViewProperties)
-            If value Is Nothing Then Exit Property
             FieldList = New ArrayList(value.fieldlist.Split(","c))
             HiddenList = New ArrayList(value.hiddenlist.Split(","c))
             ColumnList = New ArrayList(value.columnlist.Split(","c))
             SQLBody = value.body
-            SQLWhere = value.where
+            SQLWhere = If(value.where, "")
             GroupField = value.groupField
             SortField = value.sortField
             SortOrder = value.sortOrder

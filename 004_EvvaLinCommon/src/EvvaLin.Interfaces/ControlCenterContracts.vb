@@ -35,24 +35,25 @@ Namespace EvvaLin.Interfaces
 
         ''' <summary>
         ''' What a list shows: the SELECT parts (fields, body, where, grouping, sort), the columns
-        ''' shown or hidden, and how rows are formatted, filtered and given icons.
+        ''' shown or hidden, and how rows are formatted, filtered and given icons. A value: its users
+        ''' set the fields of their own copy (also of one declared = Nothing), which start as Nothing.
         ''' </summary>
-        Class LabListViewProperties
-            Public fieldlist As String = ""
-            Public hiddenlist As String = ""
-            Public columnlist As String = ""
-            Public body As String = ""
-            Public where As String = ""
-            Public groupField As String = ""
-            Public sortField As String = ""
+        Structure LabListViewProperties
+            Public fieldlist As String
+            Public hiddenlist As String
+            Public columnlist As String
+            Public body As String
+            Public where As String
+            Public groupField As String
+            Public sortField As String
             Public sortOrder As Integer
-            Public idColumn As String = ""
-            Public settingsName As String = ""
-            Public filterControl As String = ""
-            Public formatControl As String = ""
-            Public iconControl As String = ""
+            Public idColumn As String
+            Public settingsName As String
+            Public filterControl As String
+            Public formatControl As String
+            Public iconControl As String
             Public imageList As ImageList
-        End Class
+        End Structure
     End Interface
 
     ''' <summary>
