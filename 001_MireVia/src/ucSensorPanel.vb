@@ -139,6 +139,7 @@ Public Class ucSensorPanel
                             AddHandler NewSensor.MouseDown, AddressOf SensorMouseDown
                             AddHandler NewSensor.MouseUp, AddressOf SensorMouseUp
                             AddHandler NewSensor.MouseMove, AddressOf Form1_MouseMove
+                            AddHandler NewSensor.DoubleClick, AddressOf Sensor_DoubleClick
                             Me.Controls.Add(NewSensor)
                             Me.Sensors.Add(NewSensor)
                         Catch ex As Exception
@@ -184,6 +185,7 @@ Public Class ucSensorPanel
                     AddHandler NewSensor.MouseDown, AddressOf SensorMouseDown
                     AddHandler NewSensor.MouseUp, AddressOf SensorMouseUp
                     AddHandler NewSensor.MouseMove, AddressOf Form1_MouseMove
+                    AddHandler NewSensor.DoubleClick, AddressOf Sensor_DoubleClick
                     Me.Controls.Add(NewSensor)
                     Me.Sensors.Add(NewSensor)
                 Catch ex As Exception
@@ -280,6 +282,11 @@ Public Class ucSensorPanel
 
 #Region "Public Event"
     Public Event GaugeDoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+
+    ' A gauge's double-click is handed on to GaugeDoubleClick (the main window opens its data view).
+    Private Sub Sensor_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        RaiseEvent GaugeDoubleClick(sender, e)
+    End Sub
 #End Region
 
 #Region "Sensors / interface"
@@ -364,6 +371,7 @@ Public Class ucSensorPanel
             AddHandler TempSensor.MouseDown, AddressOf SensorMouseDown
             AddHandler TempSensor.MouseUp, AddressOf SensorMouseUp
             AddHandler TempSensor.MouseMove, AddressOf Form1_MouseMove
+            AddHandler TempSensor.DoubleClick, AddressOf Sensor_DoubleClick
             Me.Controls.Add(TempSensor)
             Me.Sensors.Add(TempSensor)
             PositionSensors()
