@@ -14,7 +14,8 @@ Partial Module modCommands
         Public Property Sender As Object
         Public Property Node As TreeNode
         Public Property Nodekey As String = ""
-        Public Property ListItems As ListViewItem()
+        ''' <summary>The list rows the command is run on; none for a tree node or a window.</summary>
+        Public Property ListItems As ListViewItem() = New ListViewItem() {}
         Public Property ListArgs As EvvaLinListArguments
         Public Property tagData As String = ""
         Public Property ShiftClicked As Boolean
