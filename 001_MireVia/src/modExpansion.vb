@@ -1742,6 +1742,14 @@ Module modExpansion
                             xmlElement("Table")("AppID").InnerText = ""
                         End If
                         NewID = ImportXMLDataSet(xmlElement, "availableapps", createNewItems)
+                    Case _ExpansionType.CustomCommand
+                        If createNewItems Then
+                            If OriginalID = 0 Then
+                                OriginalID = CInt(xmlElement("Table")("ID").InnerText)
+                            End If
+                            xmlElement("Table")("ID").InnerText = ""
+                        End If
+                        NewID = ImportXMLDataSet(xmlElement, "customcommands", createNewItems)
                     Case _ExpansionType.Client
                         If createNewItems Then
                             If OriginalID = 0 Then
