@@ -1,0 +1,105 @@
+Imports System.Windows.Forms
+Imports MireVia
+Imports Xunit
+
+''' <summary>
+''' A custom command run from a location node of the main tree, a disabled schedule edited in the
+''' scheduled scripts window, and a custom command exported as an expansion and imported back
+''' (rows 9305xx).
+''' </summary>
+<Collection("Forms")>
+Public Class CustomCommandScheduleTests
+    Implements IDisposable
+
+    Private ReadOnly m_Localizer As EvvaLin.Interfaces.Localization.ILocalizationService = EvvaLin.Interfaces.Localization.FormLocalizer.LocalizationService
+
+    Public Sub New()
+        SignInForForms()
+        ' The tree's texts come from the localization service StartMe sets.
+        EvvaLin.Interfaces.Localization.FormLocalizer.LocalizationService = MireVia.Localization.LocalizationService.Instance
+        CleanUp()
+        Run("INSERT INTO clients (ClientID, Name) VALUES (930511, 'p30 test client')")
+        Run("INSERT INTO locations (LocationID, Name, ClientID) VALUES (930521, 'p30 test location', 930511)")
+        Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID) VALUES (930531, 'p30 test pc a', 930511, 930521), (930532, 'p30 test pc b', 930511, 930521)")
+    End Sub
+
+    Private Shared Sub CleanUp()
+        Run("DELETE FROM commands WHERE ComputerID IN (930531, 930532)")
+        Run("DELETE FROM computers WHERE ComputerID IN (930531, 930532)")
+        Run("DELETE FROM locations WHERE LocationID=930521")
+        Run("DELETE FROM clients WHERE ClientID=930511")
+        Run("DELETE FROM customcommands WHERE Name LIKE 'p30 test%'")
+        Run("DELETE FROM scheduledscripts WHERE ScheduledID=930551")
+        Run("DELETE FROM lt_scripts WHERE ScriptID=930541")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        EvvaLin.Interfaces.Localization.FormLocalizer.LocalizationService = m_Localizer
+        CleanUp()
+    End Sub
+
+    <Fact>
+    Public Sub CustomCommand_RunFromALocationNode_QueuesItForEachComputerOfTheLocation()
+        Dim id As Integer = CInt(Run("INSERT INTO customcommands (Name, Command, Parameters, Local, ExtraField) VALUES ('p30 test cmd', 'cmd.exe', '/c echo', 10, '0'); SELECT LAST_INSERT_ID();"))
+        Dim main As frmMain = modMain.objFrmMain
+        Dim clients As New TreeNode(EvvaLin.Interfaces.Localization.FormLocalizer.GetString("Global.Clients"))
+        Dim location As TreeNode = clients.Nodes.Add("p30 test client").Nodes.Add("p30 test location")
+        clients.Nodes(0).Tag = 930511 : location.Tag = 930521
+        main.treeMain.Nodes.Add(clients)
+        If main.treeMain.FindForm() Is Nothing Then main.navMain.Panel_ViewAll.Controls.Add(main.treeMain)
+        Try
+            ' The right-click builds the node's menu; the command sits in Commands > Network, as
+            ' fillCCommands lists a command of Local 10 ("name" & Chr(0) & "id").
+            GetType(frmMain).GetMethod("treeMain_buildMenu", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main, {main.treeMain, location})
+            Dim menu As ContextMenu = main.treeMain.ContextMenu
+            For Each fi In GetType(ContextMenu).GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                If fi.FieldType Is GetType(Control) Then fi.SetValue(menu, main.treeMain)
+            Next
+            Dim network As MenuItem = menu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Commands").MenuItems(4)
+            Dim item As MenuItem = network.MenuItems.Add("p30 test cmd" & ChrW(0) & id, New EventHandler(AddressOf modCommands.SendCustomCommand))
+            item.PerformClick()
+            network.MenuItems.Remove(item)
+        Finally
+            clients.Remove()
+        End Try
+        Assert.Equal("930531,930532", Convert.ToString(Run("SELECT GROUP_CONCAT(ComputerID ORDER BY ComputerID) FROM commands WHERE Command=@p0", id)))
+    End Sub
+
+    <Fact>
+    Public Sub EditScriptSchedule_SavedUnchanged_KeepsDisabledAndSkipOffline()
+        Run("INSERT INTO lt_scripts (ScriptID, ScriptName, ComputerScript) VALUES (930541, 'p30 test script', 1)")
+        Run("INSERT INTO scheduledscripts (ScheduledID, ScriptID, ComputerID, NextRun, ScheduleType, `Interval`, Parameters, EffectiveStartDate, Disabled, SkipOffline) VALUES (930551, 930541, 930531, NOW(), 4, 1, '', NOW(), 1, 1)")
+        modMain.objCache.ReloadScripts = True
+        modMain.objCache.ReloadCache(modMain.objdbfrm)
+        ' the scheduler opened by Edit Script Schedule is saved with OK
+        Dim ok As New Timer With {.Interval = 100}
+        AddHandler ok.Tick, Sub()
+                                Dim scheduler = Application.OpenForms.OfType(Of frmScriptScheduler)().FirstOrDefault()
+                                If scheduler IsNot Nothing AndAlso scheduler.Modal Then scheduler.btnOk.PerformClick()
+                            End Sub
+        ok.Start()
+        Using frm As New frmScheduledCommands(930531) With {.Tag = "Scheduled\p30 test pc a Scheduled Scripts"}
+            ShowWindow(frm)
+            Dim list As ListView = frm.lstScheduledCommands
+            list.Items.Cast(Of ListViewItem)().First(Function(r) CInt(r.Tag) = 930551).Selected = True
+            For Each fi In GetType(ContextMenu).GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                If fi.FieldType Is GetType(Control) Then fi.SetValue(list.ContextMenu, list)
+            Next
+            list.ContextMenu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Edit Script Schedule").PerformClick()
+        End Using
+        ok.Dispose()
+        Assert.Equal("1|1", Convert.ToString(Run("SELECT CONCAT(Disabled, '|', SkipOffline) FROM scheduledscripts WHERE ScheduledID=930551")))
+    End Sub
+
+    <Fact>
+    Public Sub CustomCommandExpansion_Imported_ArrivesAsANewCommand()
+        Dim id As Integer = CInt(Run("INSERT INTO customcommands (Name, Command, Parameters, DataToSend, Local, ExtraField) VALUES ('p30 test exp', 'cmd.exe', '/c dir', 'y', 12, '0'); SELECT LAST_INSERT_ID();"))
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "p30-test-expansion.xml")
+        ' what the custom command window's Export writes
+        Assert.True(modMain.objdbfrm.MakeExpansion("customcommands", "ID", id.ToString(), True, file, ""))
+        Using closer As New DialogCloser()
+            modExpansion.importExpansion(modExpansion.getExpansion(file), True)
+        End Using
+        Assert.Equal("p30 test exp:cmd.exe:/c dir:y:12", Convert.ToString(Run("SELECT GROUP_CONCAT(Name, ':', Command, ':', Parameters, ':', DataToSend, ':', Local) FROM customcommands WHERE Name='p30 test exp' AND ID<>@p0", id)))
+    End Sub
+End Class
