@@ -489,6 +489,11 @@ Partial Public Class frmMain
         Me.mnuCommands.MenuItems.Add(CommandSection("Remote Control", "LabVNC", modEnums.RemoteCommandIDs.LabVNC))
         Me.mnuInstallApp.Text = "Install Tool"
         Me.mnuProbeCommands.Text = "Probe Commands"
+        ' The probe computer's commands: the last item of the Commands menu (after the sections the
+        ' tree enables by position), shown by buildMenu for a computer the cache lists as a probe.
+        Me.mnuProbeCommands.MenuItems.Add("Purge Network Devices", AddressOf mnuPurgeNetwork_Click)
+        Me.mnuProbeCommands.MenuItems.Add("Agent Tracing", AddressOf mnuAgentTracing)
+        Me.mnuCommands.MenuItems.Add(Me.mnuProbeCommands)
         Me.mnuReportGen.Text = "View Report"
         Me.mnuServerPass.Text = "Server Pass"
         Me.mnuPCDelete.Text = "Delete PC"
