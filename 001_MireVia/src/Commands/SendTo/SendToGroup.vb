@@ -466,7 +466,8 @@ Namespace Commands.SendTo
                 Throw New InvalidOperationException($"Command failed to Complete. No Location found in memory with LocationID: {locationId}")
             End If
 
-            ' Same steps as SendClientToGroup, but keyed on LocationID and the location's name.
+            ' Same steps as SendClientToGroup, but keyed on LocationID and the location's name, and
+            ' Control is 2 (a location's group), as the tree's drag and drop and frmGroupPicker read it.
             Dim result As Integer = _db.ExecuteSQLL(
                 $"INSERT INTO `MasterGroups`(`ParentID`,`Parents`,`Name`,`Depth`,`Fullname`,`GroupType`,`Master`,`guid`) " &
                 $"(SELECT `GroupID`,CONVERT(CONCAT(`Parents`,`GroupID`,',') USING latin1),'{CheckString(locationName, "", True)}',`Depth`+1,CONVERT(CONCAT(`Fullname`,'.{CheckString(locationName, "", True)}') USING latin1),`GroupType`,2,uuid() FROM `MasterGroups` WHERE `GroupID`={groupId});", False)
@@ -474,7 +475,7 @@ Namespace Commands.SendTo
             If result > 0 Then
                 objCache.AddNode(result, clsCache.NodeType.Groups, New TreeNode() With {.Tag = result})
                 objCache.Groups.Add(result, CheckString(locationName, "", True))
-                _db.Execute($"UPDATE `MasterGroups` SET `Control`=1,`ControlID`={locationId} WHERE `GroupID`={result};", False)
+                _db.Execute($"UPDATE `MasterGroups` SET `Control`=2,`ControlID`={locationId} WHERE `GroupID`={result};", False)
                 _db.Execute($"UPDATE `MasterGroups` SET `Children`=CONCAT(`Children`,'{result},') WHERE FIND_IN_SET(`GroupID`,'{_db.GetValue($"SELECT `Parents` FROM `MasterGroups` WHERE `GroupID`={result};".TrimStart(","c).TrimEnd(","c), "-9999", False)}');", False)
                 If _db.Execute($"INSERT IGNORE INTO `SubGroups`(`GroupID`,`ComputerID`) (SELECT {result},`Computers`.`ComputerID` FROM `Computers` WHERE `LocationID`={locationId});", False) > -1 Then
                     _db.Execute("INSERT IGNORE INTO `dbaseagentcontrol`(`Command`,`Parameters`) VALUES(16, '');", False)
