@@ -111,9 +111,9 @@ INSERT INTO `configoutlook` (`SystemBox`, `CRMURL`) VALUES ('', '');
 
 -- The kinds of ticket item (ticketdata.DataType) as the ticket windows make them: the request,
 -- a reply, a comment, an assignment, a take, a finish (frmTicketData, frmNTicket.4.vb), and the
--- items of the ticket window's New menu.
+-- items of the ticket window's New menu; 10 is the ticket inbox's Elevate (ucTicketInbox.vb).
 INSERT INTO `ticketdatatypes` (`TicketDataID`, `TicketDataType`) VALUES (1, 'Request'), (2, 'Reply'), (3, 'Comment'),
-  (4, 'Assign'), (5, 'Take'), (6, 'Finish'), (7, 'Appointment'), (9, 'Work Item'), (12, 'Equipment Taken'),
+  (4, 'Assign'), (5, 'Take'), (6, 'Finish'), (7, 'Appointment'), (9, 'Work Item'), (10, 'Elevate'), (12, 'Equipment Taken'),
   (13, 'Equipment Returned'), (15, 'Parts Order Request'), (17, 'Quote Request');
 
 -- The single sign-on service the Dashboard's Authentication page reads (SSO/Helpers/DatabaseAccess.vb,

@@ -121,7 +121,7 @@ Public Class MainWindowJobsTests
             Dim clientsMenu As MenuItem = TreeMenu(main).MenuItems(0)
             Assert.True(clientsMenu.Enabled)
             Assert.True(clientsMenu.MenuItems(0).Enabled)
-            Assert.Equal(8, main.mnuCommands.MenuItems.Count)
+            Assert.Equal(9, main.mnuCommands.MenuItems.Count) ' eight sections and Probe Commands
             Assert.False(main.mnuCommands.MenuItems(1).MenuItems(1).Enabled)
 
             RightClick(main, computer)
