@@ -164,7 +164,7 @@ Partial Public Class ucScriptSchedule
 
     Private Shared Function FieldInt(ByVal dr As DataRow, ByVal name As String) As Integer
         If dr Is Nothing OrElse Not dr.Table.Columns.Contains(name) OrElse dr.IsNull(name) Then Return 0
-        ' The TINYINT(1) flags (Disabled, SkipOffline ...) come back as Boolean: True is 1.
+        ' The TINYINT(1) flags (IncludeSubGroups, RunScriptOnProbe ...) come back as Boolean: True is 1.
         If TypeOf dr(name) Is Boolean Then Return If(CBool(dr(name)), 1, 0)
         Dim v As Integer
         Integer.TryParse(dr(name).ToString, v)
