@@ -7,6 +7,8 @@ Friend Class clsTimers
     Private ReadOnly m_Menu As MenuItem
     ''' <summary>Menu items before this index are the fixed ones (Add timer, divider).</summary>
     Private ReadOnly m_FixedItems As Integer
+    Private Const StartTimerSql As String = "Update Timers Set TimerStart=Now(),Running=1 where Running=0 and TimerID=@tid"
+    Private Const DeleteTimerSql As String = "Delete From Timers where TimerID=@tid"
 
     Public Sub New(menu As MenuItem)
         m_Menu = menu
@@ -71,11 +73,11 @@ Friend Class clsTimers
         ElseIf text = MenuText("TimersMenu_StartTimer.Text") OrElse text = MenuText("TimersMenu_StopTimer.Text") OrElse text = MenuText("TimersMenu_DeleteTimer.Text") Then
             Dim action As New EvvaLin.Interfaces.ParameterizedQuery
             If text = MenuText("TimersMenu_StartTimer.Text") Then
-                action.Query = "Update Timers Set TimerStart=Now(),Running=1 where Running=0 and TimerID=@tid"
+                action.Query = StartTimerSql
             ElseIf text = MenuText("TimersMenu_StopTimer.Text") Then
                 action.Query = "Update Timers Set Minutes=Minutes+(TIME_TO_SEC(TIMEDIFF(Now(),TimerStart))/60),Running=0 where Running=1 and TimerID=@tid"
             Else
-                action.Query = "Delete From Timers where TimerID=@tid"
+                action.Query = DeleteTimerSql
             End If
             action.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@tid", timerId.ToString()))
             objdbfrm.ParameterizedNonQuery(action)
@@ -87,7 +89,7 @@ Friend Class clsTimers
         If result = DialogResult.OK OrElse result = DialogResult.Yes Then
             Dim query As New EvvaLin.Interfaces.ParameterizedQuery
             If result = DialogResult.OK AndAlso timerId > 0 Then
-                query.Query = "Update Timers Set TimerStart=Now(),Running=1 where Running=0 and TimerID=@tid"
+                query.Query = StartTimerSql
             ElseIf result = DialogResult.OK Then
                 query.Query = "Insert Into Timers (UserID,TicketID,StartTime,Running,TimerStart,Minutes,Notes) Values(@uid,@ticket,NOW(),1,NOW(),@minutes,@notes)"
             ElseIf timerId > 0 Then
@@ -132,7 +134,7 @@ Friend Class clsTimers
                 modTicket.CreateTicketItem(ticketId, 6, objConfig.Username, "", g_Permissions.User.UserID, clientId, 0, objdb.Conn, Nothing, "", "", 1, "NOW()", dlg.chkSendResponse.Checked, 0)
             End If
             If dlg.chkLocation.Checked Then SetTechLocation(objdb, 1, 0)
-            Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "Delete From Timers where TimerID=@tid"}
+            Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = DeleteTimerSql}
             query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@tid", timerId.ToString()))
             objdb.ParameterizedNonQuery(query)
         End If
@@ -157,17 +159,11 @@ Friend Class clsTimers
     End Function
 
     Private Shared Function TicketClient(objdb As db, ticketId As String) As Integer
-        Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "Select ClientID From Tickets Where TicketID=@ticket"}
-        query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@ticket", ticketId))
-        Return CInt(Val(objdb.ParameterizedScalar(query, "0")))
+        Return CInt(Val(objdb.ParameterizedScalar(ComputerScreen.AsyncHelpers.FormattedStringToParameterizedQuery("Select ClientID From Tickets Where TicketID={0}", ticketId), "0")))
     End Function
 
     ''' <summary>The tech's location: 3 out at a client, 1 IN (as the Status menu sets it).</summary>
     Private Shared Sub SetTechLocation(objdb As db, status As Integer, clientId As Integer)
-        Dim query As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "Update users_extend Set Status=@status,ClientID=@client,StatusMSG='' where UserID=@uid"}
-        query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@status", status.ToString()))
-        query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@client", clientId.ToString()))
-        query.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@uid", g_Permissions.User.UserID.ToString()))
-        objdb.ParameterizedNonQuery(query)
+        objdb.ParameterizedNonQuery(ComputerScreen.AsyncHelpers.FormattedStringToParameterizedQuery("Update users_extend Set Status={0},ClientID={1},StatusMSG='' where UserID={2}", status, clientId, g_Permissions.User.UserID))
     End Sub
 End Class

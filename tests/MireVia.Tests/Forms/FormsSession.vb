@@ -81,6 +81,14 @@ Friend Module FormsSession
     End Sub
 
     ''' <summary>
+    ''' Clicks the tool bar's button with the caption, as a click of the user does.
+    ''' </summary>
+    Friend Sub ToolBarClick(tb As ToolBar, caption As String)
+        Dim button = tb.Buttons.Cast(Of ToolBarButton)().First(Function(b) b.Text = caption)
+        GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(tb, {New ToolBarButtonClickEventArgs(button)})
+    End Sub
+
+    ''' <summary>
     ''' Shows the window (its Load runs) and lets it process its pending messages.
     ''' </summary>
     Friend Sub ShowWindow(frm As Form)

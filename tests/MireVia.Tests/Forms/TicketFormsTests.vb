@@ -32,11 +32,6 @@ Public Class TicketFormsTests
         Return CInt(Run("INSERT INTO clients (Name) VALUES (@p0); SELECT LAST_INSERT_ID()", name))
     End Function
 
-    Private Shared Sub ToolBarClick(tb As ToolBar, caption As String)
-        Dim button = tb.Buttons.Cast(Of ToolBarButton)().First(Function(b) b.Text = caption)
-        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(tb, {New ToolBarButtonClickEventArgs(button)})
-    End Sub
-
     <Fact>
     Public Sub TicketWindow_TakeGivesTheTicketToTheUserAndFinishClosesIt()
         Dim clientId As Integer = NewClient("ttest client a")

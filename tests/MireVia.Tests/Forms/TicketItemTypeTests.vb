@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports MireVia
 Imports Xunit
@@ -16,11 +15,6 @@ Public Class TicketItemTypeTests
         Run("DELETE FROM clients WHERE Name = 'p31a client t'")
     End Sub
 
-    Private Shared Sub ToolBarClick(frm As frmTicket, caption As String)
-        Dim button = frm.ToolBar1.Buttons.Cast(Of ToolBarButton)().First(Function(b) b.Text = caption)
-        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm.ToolBar1, {New ToolBarButtonClickEventArgs(button)})
-    End Sub
-
     <Fact>
     Public Sub TicketWindow_TakeGivesTheTicketItsOwnerAndRespondSavesAReply()
         Dim clientId As Integer = CInt(Run("INSERT INTO clients (Name) VALUES ('p31a client t'); SELECT LAST_INSERT_ID()"))
@@ -32,12 +26,12 @@ Public Class TicketItemTypeTests
         Try
             Using frm As New frmTicket(ticketId, userId), closer As New DialogCloser()
                 ShowWindow(frm)
-                ToolBarClick(frm, frm.tbbTake.Text)
+                ToolBarClick(frm.ToolBar1, frm.tbbTake.Text)
                 Assert.Equal(New Object() {userId, 2, True}, New Object() {CInt(Run("SELECT UserID FROM tickets WHERE TicketID = @p0", ticketId)), CInt(Run("SELECT Status FROM tickets WHERE TicketID = @p0", ticketId)), frm.tbbTimer.Enabled})
 
-                ToolBarClick(frm, "Respond")
+                ToolBarClick(frm.ToolBar1, "Respond")
                 frm.txtData.Text = "p31a new cartridge ordered"
-                ToolBarClick(frm, "Save")
+                ToolBarClick(frm.ToolBar1, "Save")
             End Using
         Finally
             modMain.objCache.ClientList.Remove(clientEntry)
