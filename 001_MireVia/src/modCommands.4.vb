@@ -164,11 +164,12 @@ Partial Module modCommands
                                 End If
                                 Dim doScriptCommandReplacement As String = ""
                                 Dim lvsupdates As String = ""
-                                DoCommandReplacement(strParams, doScriptCommandReplacement, lvsupdates, p, theQuery)
-                                strParams = ReplaceVariables(strParams, theQuery)
+                                Dim strComputerParams As String = strParams
+                                DoCommandReplacement(strComputerParams, doScriptCommandReplacement, lvsupdates, p, theQuery)
+                                strComputerParams = ReplaceVariables(strComputerParams, theQuery)
                                 bCommandSent = sendCommand(p, _
                                                            CInt(commandID), _
-                                                           strParams, _
+                                                           strComputerParams, _
                                                            -1, _
                                                            c.ShiftClicked, _
                                                            0, _
@@ -187,11 +188,12 @@ Partial Module modCommands
                             If sAppLine <> "" AndAlso objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & p, "-9999").IndexOf(commandInfo("AppID").ToString & ",") = -1 Then sendCommand(p, 3, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
                             Dim doScriptCommandReplacement As String = ""
                             Dim lvsupdates As String = ""
-                            DoCommandReplacement(strParams, lvsupdates, doScriptCommandReplacement, p, theQuery)
-                            strParams = ReplaceVariables(strParams, theQuery)
+                            Dim strComputerParams As String = strParams
+                            DoCommandReplacement(strComputerParams, lvsupdates, doScriptCommandReplacement, p, theQuery)
+                            strComputerParams = ReplaceVariables(strComputerParams, theQuery)
                             bCommandSent = sendCommand(p, _
                                                             CInt(commandID), _
-                                                            strParams, _
+                                                            strComputerParams, _
                                                             -1,  _
                                                             c.ShiftClicked, _
                                                             0, _
@@ -205,11 +207,12 @@ Partial Module modCommands
                             If sAppLine <> "" AndAlso objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & p, "-9999").IndexOf(commandInfo("AppID").ToString & ",") = -1 Then sendCommand(p, 3, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
                             Dim doScriptCommandReplacement As String = ""
                             Dim lvsupdates As String = ""
-                            DoCommandReplacement(strParams, lvsupdates, doScriptCommandReplacement, p, theQuery)
-                            strParams = ReplaceVariables(strParams, theQuery)
+                            Dim strComputerParams As String = strParams
+                            DoCommandReplacement(strComputerParams, lvsupdates, doScriptCommandReplacement, p, theQuery)
+                            strComputerParams = ReplaceVariables(strComputerParams, theQuery)
                             bCommandSent = sendCommand(p, _
                                                             CInt(commandID), _
-                                                            strParams, _
+                                                            strComputerParams, _
                                                             -1, _
                                                             c.ShiftClicked, _
                                                             0, _
@@ -223,11 +226,12 @@ Partial Module modCommands
                             If sAppLine <> "" AndAlso objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & p, "-9999").IndexOf(commandInfo("AppID").ToString & ",") = -1 Then sendCommand(p, 3, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
                             Dim doScriptCommandReplacement As String = ""
                             Dim lvsupdates As String = ""
-                            DoCommandReplacement(strParams, lvsupdates, doScriptCommandReplacement, p, theQuery)
-                            strParams = ReplaceVariables(strParams, theQuery)
+                            Dim strComputerParams As String = strParams
+                            DoCommandReplacement(strComputerParams, lvsupdates, doScriptCommandReplacement, p, theQuery)
+                            strComputerParams = ReplaceVariables(strComputerParams, theQuery)
                             bCommandSent = sendCommand(p, _
                                                             CInt(commandID), _
-                                                            strParams, _
+                                                            strComputerParams, _
                                                             -1, _
                                                             c.ShiftClicked, _
                                                             0, _
@@ -239,10 +243,10 @@ Partial Module modCommands
                     If c.SearchID > 0 Then
                         For Each p As Integer In modGroups.getComputerIDsFromSearch(c.SearchID)
                             If sAppLine <> "" AndAlso objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & p, "-9999").IndexOf(commandInfo("AppID").ToString & ",") = -1 Then sendCommand(p, 3, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
-                            strParams = ReplaceVariables(strParams, theQuery)
+                            Dim strComputerParams As String = ReplaceVariables(strParams, theQuery)
                             bCommandSent = sendCommand(p, _
                                                             CInt(commandID), _
-                                                            strParams, _
+                                                            strComputerParams, _
                                                             -1, _
                                                             c.ShiftClicked, _
                                                             0, _
@@ -254,11 +258,12 @@ Partial Module modCommands
                     If sAppLine <> "" AndAlso objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & c.computerID, "-9999").IndexOf(commandInfo("AppID").ToString & ",") = -1 Then sendCommand(c.computerID, 3, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
                     Dim doScriptCommandReplacement2 As String = ""
                     Dim lvsupdates2 As String = ""
-                    DoCommandReplacement(strParams, lvsupdates2, doScriptCommandReplacement2, c.computerID, theQuery)
-                    strParams = ReplaceVariables(strParams, theQuery)
+                    Dim strComputerParams2 As String = strParams
+                    DoCommandReplacement(strComputerParams2, lvsupdates2, doScriptCommandReplacement2, c.computerID, theQuery)
+                    strComputerParams2 = ReplaceVariables(strComputerParams2, theQuery)
                     bCommandSent = sendCommand(c.computerID, _
                                                CInt(commandID), _
-                                               strParams, _
+                                               strComputerParams2, _
                                                -1, _
                                                c.ShiftClicked, _
                                                0, _

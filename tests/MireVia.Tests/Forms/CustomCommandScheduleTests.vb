@@ -21,11 +21,13 @@ Public Class CustomCommandScheduleTests
         Run("INSERT INTO clients (ClientID, Name) VALUES (930511, 'p30 test client')")
         Run("INSERT INTO locations (LocationID, Name, ClientID) VALUES (930521, 'p30 test location', 930511)")
         Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID) VALUES (930531, 'p30 test pc a', 930511, 930521), (930532, 'p30 test pc b', 930511, 930521)")
+        Run("INSERT INTO agentcomputerdata (ComputerID) VALUES (930531), (930532)")
     End Sub
 
     Private Shared Sub CleanUp()
         Run("DELETE FROM commands WHERE ComputerID IN (930531, 930532)")
         Run("DELETE FROM computers WHERE ComputerID IN (930531, 930532)")
+        Run("DELETE FROM agentcomputerdata WHERE ComputerID IN (930531, 930532)")
         Run("DELETE FROM locations WHERE LocationID=930521")
         Run("DELETE FROM clients WHERE ClientID=930511")
         Run("DELETE FROM customcommands WHERE Name LIKE 'p30 test%'")
@@ -40,7 +42,7 @@ Public Class CustomCommandScheduleTests
 
     <Fact>
     Public Sub CustomCommand_RunFromALocationNode_QueuesItForEachComputerOfTheLocation()
-        Dim id As Integer = CInt(Run("INSERT INTO customcommands (Name, Command, Parameters, Local, ExtraField) VALUES ('p30 test cmd', 'cmd.exe', '/c echo', 10, '0'); SELECT LAST_INSERT_ID();"))
+        Dim id As Integer = CInt(Run("INSERT INTO customcommands (Name, Command, Parameters, Local, ExtraField) VALUES ('p30 test cmd', 'cmd.exe', '/c echo %ComputerName%', 10, '0'); SELECT LAST_INSERT_ID();"))
         Dim main As frmMain = modMain.objFrmMain
         Dim clients As New TreeNode(EvvaLin.Interfaces.Localization.FormLocalizer.GetString("Global.Clients"))
         Dim location As TreeNode = clients.Nodes.Add("p30 test client").Nodes.Add("p30 test location")
@@ -62,7 +64,8 @@ Public Class CustomCommandScheduleTests
         Finally
             clients.Remove()
         End Try
-        Assert.Equal("930531,930532", Convert.ToString(Run("SELECT GROUP_CONCAT(ComputerID ORDER BY ComputerID) FROM commands WHERE Command=@p0", id)))
+        ' each computer gets its own %ComputerName%
+        Assert.Equal("930531 cmd.exe!!!/c echo p30 test pc a,930532 cmd.exe!!!/c echo p30 test pc b", Convert.ToString(Run("SELECT GROUP_CONCAT(ComputerID, ' ', Parameters ORDER BY ComputerID) FROM commands WHERE Command=@p0", id)))
     End Sub
 
     <Fact>
