@@ -188,7 +188,7 @@ Partial Public Class frmGetStarted
 
                         Dim LocID = objdb.ExecuteSQLL(sql)
                         '4. Create main contant for the location
-                        sql = "Insert into contacts (ClientID,LocationID,firstname,lastname,address1,address2,city,state,zip,phone,cell,fax,email) Values(" & drRow("ClientID").ToString() & "," & LocID & ","
+                        sql = "Insert into contacts (ClientID,LocationID,firstname,lastname,address1,address2,city,state,zip,phone,fax,email) Values(" & drRow("ClientID").ToString() & "," & LocID & ","
                         sql &= CheckString(drRow("FirstName").ToString(), ",", True)
                         sql &= CheckString(drRow("LastName").ToString(), ",", True)
                         sql &= CheckString(drRow("Address1").ToString(), ",", True)
@@ -196,7 +196,6 @@ Partial Public Class frmGetStarted
                         sql &= CheckString(drRow("City").ToString(), ",", True)
                         sql &= CheckString(drRow("State").ToString(), ",", True)
                         sql &= CheckString(drRow("Zip").ToString(), ",", True)
-                        sql &= CheckString(drRow("Country").ToString(), ",", True)
                         sql &= CheckString(drRow("Phone").ToString(), ",", True)
                         sql &= CheckString(drRow("Fax").ToString(), ",", True)
                         sql &= CheckString(drRow("Comment").ToString(), " ", True) ' coment instead email
