@@ -6,7 +6,8 @@ Imports Xunit
 ''' <summary>
 ''' The search window's Information Base tab finds an entry by a word of it and nothing for a word
 ''' in none; the getting-started wizard's company and contact steps change client 1, its locations
-''' and contacts 1 and 2 (rows the seed holds).
+''' and contacts 1 and 2 (rows the seed holds); its client import gives an imported client's contact
+''' the file's phone and fax.
 ''' </summary>
 <Collection("Forms")>
 Public Class InfoBaseGetStartedTests
@@ -64,6 +65,50 @@ Public Class InfoBaseGetStartedTests
             Finally
                 modMain.objPlugin = Nothing
                 sql("REPLACE INTO clients SELECT * FROM k1; REPLACE INTO locations SELECT * FROM k2; REPLACE INTO contacts SELECT * FROM k3")
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GetStarted_ClientImportPutsTheContactsPhoneInPhoneAndFaxInFax()
+        Dim csv = IO.Path.Combine(IO.Path.GetTempPath(), "p34d-import.csv")
+        IO.File.WriteAllText(csv, "Company,First,Last,Email,Phone,Fax,Country" & vbLf & "p34d test alpha,Ann,Alpha,ann@p34d.example,555-0101,555-0191,Norway" & vbLf)
+        ' The import gives every client without a location one, with a contact and permissions: the
+        ' clients that had none (other tests' rows) are put back afterwards.
+        Using keep As New MySqlConnection(ConnectionString)
+            keep.Open()
+            Dim sql = Sub(text As String)
+                          Using cmd As New MySqlCommand(text, keep)
+                              cmd.ExecuteNonQuery()
+                          End Using
+                      End Sub
+            sql("CREATE TEMPORARY TABLE k4 AS SELECT ClientID, Permissions FROM clients c WHERE (SELECT COUNT(*) FROM locations l WHERE l.ClientID=c.ClientID)=0")
+            modMain.objPlugin = LoaderWithoutAddOns()
+            Try
+                ' The file dialog is modal: a timer types the file's name into it and presses Open.
+                Using frm As New frmGetStarted(), picker As New Timer With {.Interval = 200}
+                    AddHandler picker.Tick, Sub()
+                                                Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
+                                                If dlg Is Nothing Then Return
+                                                picker.Stop()
+                                                dlg.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = csv
+                                                dlg.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                                            End Sub
+                    ShowWindow(frm)
+                    picker.Start()
+                    RaiseClick(frm.btnDatasource)
+                    Dim boxes = {frm.cbxCompany, frm.cbxFirstName, frm.cbxLastName, frm.cbxEmail, frm.cbxPhone, frm.cbxFax, frm.cbxCountry}
+                    For i = 0 To boxes.Length - 1 : boxes(i).SelectedIndex = i + 1 : Next
+                    RaiseClick(frm.btnImport)
+                End Using
+                Assert.Equal("Ann|555-0101||555-0191|ann@p34d.example", Run("SELECT CONCAT_WS('|', FirstName, Phone, cell, Fax, Email) FROM contacts WHERE ClientID=(SELECT ClientID FROM clients WHERE Name='p34d test alpha')"))
+            Finally
+                modMain.objPlugin = Nothing
+                sql("INSERT INTO k4 SELECT ClientID, 0 FROM clients WHERE Name LIKE 'p34d test%'")
+                sql("DELETE p FROM permissions p JOIN clients c ON p.PermID=c.Permissions JOIN k4 ON k4.ClientID=c.ClientID AND k4.Permissions<>c.Permissions")
+                sql("DELETE l, ct FROM locations l JOIN k4 ON k4.ClientID=l.ClientID LEFT JOIN contacts ct ON ct.LocationID=l.LocationID")
+                sql("UPDATE clients c JOIN k4 ON k4.ClientID=c.ClientID SET c.Permissions=k4.Permissions")
+                sql("DELETE FROM clients WHERE Name LIKE 'p34d test%'")
             End Try
         End Using
     End Sub
