@@ -187,12 +187,12 @@ Partial Public Class LabListView
     Private m_ListWidth As Integer
     Private m_ListHeight As Integer
     ''' <summary>
-    ''' These arrays are Nothing until assigned, so reading Length or looping over them before setup
-    ''' throws.
+    ''' The choices of a filter's condition box: the operator BuildSQLWhere puts between the field
+    ''' and the quoted value. Dates compare only by order; text may also match a LIKE pattern.
     ''' </summary>
-    Private m_ConditionList() As String
-    Private m_ConditionLikeList() As String
-    Private m_ConditionDateList() As String
+    Private m_ConditionList() As String = {"=", "<>", "<", ">", "<=", ">="}
+    Private m_ConditionLikeList() As String = {"=", "<>", "<", ">", "<=", ">=", "LIKE", "NOT LIKE"}
+    Private m_ConditionDateList() As String = {"=", "<", ">", "<=", ">="}
     ''' <summary>
     ''' The default Color is Color.Empty, which differs from any real colour, including Color.White.
     ''' </summary>

@@ -1,0 +1,52 @@
+Imports MireVia
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' The filter menu of a LabListView: the computer window's software list filtered on one column.
+''' </summary>
+<Collection("Forms")>
+Public Class LabListViewFilterTests
+    Implements IDisposable
+
+    Private Const Pc As Integer = 934301
+
+    Public Sub New()
+        SignInForForms()
+        CleanUp()
+        Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID, LastContact, OS) VALUES (@p0, 'p34c test filter pc', 0, 0, NOW(), 'Microsoft Windows 10')", Pc)
+        Run("INSERT INTO software (computerid, name, Version) VALUES (@p0, 'p34c test zip', '19'), (@p0, 'p34c test editor', '8')", Pc)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CleanUp()
+    End Sub
+
+    Private Shared Sub CleanUp()
+        Run("DELETE FROM software WHERE computerid=@p0", Pc)
+        Run("DELETE FROM computers WHERE ComputerID=@p0", Pc)
+    End Sub
+
+    Private Shared Function Rows(list As LabListView, count As Integer) As String()
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do Until list.MainList.Items.Count = count OrElse sw.ElapsedMilliseconds > 8000
+            Application.DoEvents()
+        Loop
+        Return list.MainList.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub SoftwareList_FilterAppNameEquals_ListsOnlyTheMatchingRow()
+        Using frm As New frmOutput(Pc) With {.Tag = "Computers\p34c test filter pc"}
+            ShowWindow(frm)
+            frm.fillSoftware()
+            Assert.Equal(2, Rows(frm.lstSoftware, 2).Length)
+            Dim appName As ToolStripMenuItem = frm.lstSoftware.btnFilter.DropDownItems.OfType(Of ToolStripMenuItem)().First(Function(m) m.Text = "App Name")
+            Assert.Equal("=", appName.DropDownItems(0).Text)
+            appName.DropDownItems(1).Text = "p34c test zip"
+            appName.PerformClick()
+            frm.lstSoftware.btnFilter.PerformButtonClick()
+            Assert.Equal({"p34c test zip"}, Rows(frm.lstSoftware, 1))
+        End Using
+    End Sub
+End Class
