@@ -30,13 +30,17 @@ Module modRedirectorMenus
     End Sub
 
     ''' <summary>
-    ''' "Redirectors" menu of a computer: one entry per computer redirector (Tag = RedirectorID, as
-    ''' the computer window's SetDefaultRemote and the context menus read it). The menu and its
-    ''' entries are TaggedMenuItems, as SetDefaultRemote reads them (also in the clone it checks).
+    ''' "Redirectors" menu of a computer: first the default (Tag 0, the global redirector) and Clear
+    ''' Failed (Tag -1), the two entries the computer window's SetDefaultRemote checks first, then
+    ''' one entry per computer redirector (Tag = RedirectorID, as SetDefaultRemote and the context
+    ''' menus read it). The menu and its entries are TaggedMenuItems, as SetDefaultRemote reads
+    ''' them (also in the clone it checks).
     ''' </summary>
     Public Function GetAgentRedirectorMenus(computerId As Integer) As MenuItem
         If RedirectorAgent Is Nothing Then InitRedirectors()
         Dim menu As New TaggedMenuItem("Redirectors", Nothing)
+        menu.MenuItems.Add(New TaggedMenuItem("Default", AddressOf startRedirector, 0))
+        menu.MenuItems.Add(New TaggedMenuItem("Clear Failed", AddressOf startRedirector, -1))
         For Each dr As DataRow In RedirectorAgent.Rows
             menu.MenuItems.Add(New TaggedMenuItem(dr("Name").ToString(), AddressOf startRedirector, CInt(dr("RedirectorID"))))
         Next
@@ -47,7 +51,8 @@ Module modRedirectorMenus
     ''' <summary>
     ''' Runs the redirector of a menu entry (Tag = RedirectorID) on the computer of the window that
     ''' shows the menu (the computer window, or a tunnel panel's label tagged with the computer), else
-    ''' on the computer selected in the main tree.
+    ''' on the computer selected in the main tree. Tag 0 and -1 are read as RunRedirectorCommand
+    ''' reads them: 0 the global redirector of the cached config, -1 Clear Failed.
     ''' </summary>
     Public Sub startRedirector(sender As Object, e As EventArgs)
         Dim item As MenuItem = TryCast(sender, MenuItem)
@@ -63,6 +68,27 @@ Module modRedirectorMenus
             computerId = CInt(Val(objFrmMain.treeMain.SelectedNode.Tag))
         End If
         If computerId = 0 Then Return
+        If redirectorId = -1 Then
+            ' A computer with a tunnel gets a new one; any other is told to clear its failed tunnel flags
+            If modTunnels.TunnelComputers.Contains(computerId) Then
+                modTunnels.StartTunnel(computerId, False)
+            Else
+                sendCommand(computerId, 128, "1|1", -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
+                MessageBox.Show("The agent has been told to clear its failed tunnel flags, when this command completes the Tunnel Only option will be available.", "Clear Failed Initiated", MessageBoxButtons.OK)
+            End If
+            Return
+        End If
+        If redirectorId = 0 AndAlso objCache.RSCCConfig IsNot Nothing AndAlso objCache.RSCCConfig.Tables(0).Rows.Count > 0 Then
+            redirectorId = CInt(objCache.RSCCConfig.Tables(0).Rows(0)("GlobalRedirector"))
+            If redirectorId <= 0 Then
+                ' No global redirector: LabVNC (8) when it is installed
+                If "0".Equals(objdbCMD.GetValue("SELECT COUNT(*) FROM redirectors WHERE `name` = 'LabVNC';", "0", False)) Then
+                    LogEvent("StartRedirector Error: No valid redirector found.")
+                    Return
+                End If
+                redirectorId = 8
+            End If
+        End If
         Dim result As String = modTunnels.RunRedirector(redirectorId, computerId, "", 0, computerId)
         If Not String.IsNullOrEmpty(result) Then LogEvent("Redirector " & redirectorId & " on computer " & computerId & ": " & result)
     End Sub

@@ -26,7 +26,7 @@ Public Class ComputerPasswordsSensorTests
         For Each table In {"passwords", "computers", "locations", "clients"}
             Run("DELETE FROM " & table & " WHERE ClientID=@p0", m_ClientId)
         Next
-        Run("DELETE FROM redirectors WHERE Name LIKE 'p29a test%'")
+        Run("DELETE FROM redirectors WHERE Name LIKE 'p34b test%'")
         Run("DELETE FROM dataviews WHERE Name='p29a test view'")
         modMain.objCache.Clients.Remove(m_ClientId)
         modMain.objCache.Locations.Remove(m_LocationId)
@@ -44,17 +44,19 @@ Public Class ComputerPasswordsSensorTests
 
     <Fact>
     Public Sub ComputerWindow_ChecksTheDefaultRedirector()
-        Run("INSERT INTO redirectors (Name, Computer, Device) VALUES ('p29a test rdp', 1, 0), ('p29a test vnc', 1, 0)")
-        ' DefaultRedirector 0: the global one, shown by the menu's first entry (SetDefaultRemote)
-        Const pc As Integer = 729190
-        Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID, LastContact, OS, DefaultRedirector) VALUES (@p0, 'p29a test pc', @p1, @p2, NOW(), 'Microsoft Windows 10', 0)", pc, m_ClientId, m_LocationId)
+        Run("INSERT INTO redirectors (Name, Computer, Device) VALUES ('p34b test rdp', 1, 0), ('p34b test vnc', 1, 0)")
+        ' DefaultRedirector: the second redirector (SetDefaultRemote reads the menu's first two
+        ' entries as the global one and Clear Failed)
+        Dim vnc As Integer = CInt(Run("SELECT RedirectorID FROM redirectors WHERE Name='p34b test vnc'"))
+        Const pc As Integer = 934200
+        Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID, LastContact, OS, DefaultRedirector) VALUES (@p0, 'p34b test pc', @p1, @p2, NOW(), 'Microsoft Windows 10', @p3)", pc, m_ClientId, m_LocationId, vnc)
         modRedirectorMenus.InitRedirectors()
-        Using frm As New frmOutput(pc) With {.Tag = "Computers\p29a test pc"}, closer As New DialogCloser()
+        Using frm As New frmOutput(pc) With {.Tag = "Computers\p34b test pc"}, closer As New DialogCloser()
             ShowWindow(frm)
             WaitFor(Function() frm.btnRedirectors.ContextMenu IsNot Nothing)
             Dim entries = frm.btnRedirectors.ContextMenu.MenuItems(0).MenuItems.Cast(Of MenuItem)().ToList()
-            Assert.True(entries(0).Checked)
-            Assert.DoesNotContain(entries.Skip(1), Function(m) m.Checked)
+            Assert.Equal({0, -1}, entries.Take(2).Select(Function(m) CInt(m.Tag)))
+            Assert.Equal({"p34b test vnc"}, entries.Where(Function(m) m.Checked).Select(Function(m) m.Text))
         End Using
     End Sub
 
