@@ -30,8 +30,8 @@ Module modRedirectorMenus
     End Sub
 
     ''' <summary>
-    ''' "Redirectors" menu of a computer: first the default (Tag 0, the global redirector) and Clear
-    ''' Failed (Tag -1), the two entries the computer window's SetDefaultRemote checks first, then
+    ''' "Redirectors" menu of a computer: first the default (Tag 0, the global redirector) and Tunnel
+    ''' Only (Tag -1, Clear Failed, as the WPF menu names it), the two entries the computer window's SetDefaultRemote checks first, then
     ''' one entry per computer redirector (Tag = RedirectorID, as SetDefaultRemote and the context
     ''' menus read it). The menu and its entries are TaggedMenuItems, as SetDefaultRemote reads
     ''' them (also in the clone it checks).
@@ -40,7 +40,7 @@ Module modRedirectorMenus
         If RedirectorAgent Is Nothing Then InitRedirectors()
         Dim menu As New TaggedMenuItem("Redirectors", Nothing)
         menu.MenuItems.Add(New TaggedMenuItem("Default", AddressOf startRedirector, 0))
-        menu.MenuItems.Add(New TaggedMenuItem("Clear Failed", AddressOf startRedirector, -1))
+        menu.MenuItems.Add(New TaggedMenuItem(EvvaLin.Interfaces.Localization.FormLocalizer.GetString("ContextMenu.TunnelOnly"), AddressOf startRedirector, -1))
         For Each dr As DataRow In RedirectorAgent.Rows
             menu.MenuItems.Add(New TaggedMenuItem(dr("Name").ToString(), AddressOf startRedirector, CInt(dr("RedirectorID"))))
         Next
@@ -51,8 +51,7 @@ Module modRedirectorMenus
     ''' <summary>
     ''' Runs the redirector of a menu entry (Tag = RedirectorID) on the computer of the window that
     ''' shows the menu (the computer window, or a tunnel panel's label tagged with the computer), else
-    ''' on the computer selected in the main tree. Tag 0 and -1 are read as RunRedirectorCommand
-    ''' reads them: 0 the global redirector of the cached config, -1 Clear Failed.
+    ''' on the computer selected in the main tree.
     ''' </summary>
     Public Sub startRedirector(sender As Object, e As EventArgs)
         Dim item As MenuItem = TryCast(sender, MenuItem)
@@ -68,6 +67,14 @@ Module modRedirectorMenus
             computerId = CInt(Val(objFrmMain.treeMain.SelectedNode.Tag))
         End If
         If computerId = 0 Then Return
+        RunAgentRedirector(redirectorId, computerId)
+    End Sub
+
+    ''' <summary>
+    ''' Runs a computer redirector entry on a computer. Tag 0 and -1 are read as RunRedirectorCommand
+    ''' reads them: 0 the global redirector of the cached config, -1 Clear Failed (Tunnel Only).
+    ''' </summary>
+    Public Sub RunAgentRedirector(redirectorId As Integer, computerId As Integer)
         If redirectorId = -1 Then
             ' A computer with a tunnel gets a new one; any other is told to clear its failed tunnel flags
             If modTunnels.TunnelComputers.Contains(computerId) Then

@@ -533,7 +533,7 @@ Namespace ComputerScreen.ViewModels
         ''' </summary>
         Private Function RedirectorItemToContextMenuItem(ByVal item As System.Windows.Forms.MenuItem) As IxbeDor.Classes.ContextMenuItem
             Dim command As RelayCommand = Nothing
-            If item.MenuItems.Count = 0 Then command = New RelayCommand(Sub(p) modTunnels.RunRedirector(CInt(item.Tag), _computerId, "", 0, _computerId))
+            If item.MenuItems.Count = 0 Then command = New RelayCommand(Sub(p) modRedirectorMenus.RunAgentRedirector(CInt(item.Tag), _computerId))
             Dim result As New IxbeDor.Classes.ContextMenuItem(item.Text.Replace("&", String.Empty), command, Nothing, False, IxbeDor.Interfaces.IContextMenuItem.SubItemSelectionMode.None)
             For Each child As System.Windows.Forms.MenuItem In item.MenuItems
                 result.Children.Add(RedirectorItemToContextMenuItem(child), False)
