@@ -17,6 +17,16 @@ Public Class InfoBaseGetStartedTests
         SignInForForms()
     End Sub
 
+    ''' <summary>Runs statements on one open connection, so its temporary tables stay.</summary>
+    Private Shared Function OnConnection(keep As MySqlConnection) As Action(Of String)
+        keep.Open()
+        Return Sub(text As String)
+                   Using cmd As New MySqlCommand(text, keep)
+                       cmd.ExecuteNonQuery()
+                   End Using
+               End Sub
+    End Function
+
     <Fact>
     Public Sub InformationBaseSearch_FindsAnEntryByAWordOfItAndNothingForAWordInNone()
         Run("INSERT INTO informationbase (ID, Title, Author, Keywords, Data, DateUpdated) VALUES (@p0, 'p31b printer jams', 'admin', 'printer tray', 'Open the tray.', NOW()), (@p1, 'p31b vpn drops', 'admin', 'vpn', 'Renew the key.', NOW())", FirstEntry, FirstEntry + 1)
@@ -40,12 +50,7 @@ Public Class InfoBaseGetStartedTests
     Public Sub GetStarted_CompanyAndContactStepsChangeClient1ItsLocationsAndContacts()
         ' The seed's rows are kept on one connection and put back afterwards.
         Using keep As New MySqlConnection(ConnectionString)
-            keep.Open()
-            Dim sql = Sub(text As String)
-                          Using cmd As New MySqlCommand(text, keep)
-                              cmd.ExecuteNonQuery()
-                          End Using
-                      End Sub
+            Dim sql = OnConnection(keep)
             sql("CREATE TEMPORARY TABLE k1 AS SELECT * FROM clients WHERE ClientID=1; CREATE TEMPORARY TABLE k2 AS SELECT * FROM locations WHERE LocationID IN (1, 2); CREATE TEMPORARY TABLE k3 AS SELECT * FROM contacts WHERE ContactID IN (1, 2)")
             modMain.objPlugin = LoaderWithoutAddOns()
             Try
@@ -76,12 +81,7 @@ Public Class InfoBaseGetStartedTests
         ' The import gives every client without a location one, with a contact and permissions: the
         ' clients that had none (other tests' rows) are put back afterwards.
         Using keep As New MySqlConnection(ConnectionString)
-            keep.Open()
-            Dim sql = Sub(text As String)
-                          Using cmd As New MySqlCommand(text, keep)
-                              cmd.ExecuteNonQuery()
-                          End Using
-                      End Sub
+            Dim sql = OnConnection(keep)
             sql("CREATE TEMPORARY TABLE k4 AS SELECT ClientID, Permissions FROM clients c WHERE (SELECT COUNT(*) FROM locations l WHERE l.ClientID=c.ClientID)=0")
             modMain.objPlugin = LoaderWithoutAddOns()
             Try
