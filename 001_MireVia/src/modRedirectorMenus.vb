@@ -31,10 +31,10 @@ Module modRedirectorMenus
 
     ''' <summary>
     ''' "Redirectors" menu of a computer: first the default (Tag 0, the global redirector) and Tunnel
-    ''' Only (Tag -1, Clear Failed, as the WPF menu names it), the two entries the computer window's SetDefaultRemote checks first, then
-    ''' one entry per computer redirector (Tag = RedirectorID, as SetDefaultRemote and the context
-    ''' menus read it). The menu and its entries are TaggedMenuItems, as SetDefaultRemote reads
-    ''' them (also in the clone it checks).
+    ''' Only (Tag -1, Clear Failed, as the WPF menu names it), the two entries the computer window's
+    ''' SetDefaultRemote checks first, then one entry per computer redirector (Tag = RedirectorID, as
+    ''' SetDefaultRemote and the context menus read it). The menu and its entries are
+    ''' TaggedMenuItems, as SetDefaultRemote reads them (also in the clone it checks).
     ''' </summary>
     Public Function GetAgentRedirectorMenus(computerId As Integer) As MenuItem
         If RedirectorAgent Is Nothing Then InitRedirectors()
@@ -44,7 +44,6 @@ Module modRedirectorMenus
         For Each dr As DataRow In RedirectorAgent.Rows
             menu.MenuItems.Add(New TaggedMenuItem(dr("Name").ToString(), AddressOf startRedirector, CInt(dr("RedirectorID"))))
         Next
-        menu.Enabled = menu.MenuItems.Count > 0
         Return menu
     End Function
 
