@@ -243,7 +243,11 @@ Partial Module modCommands
                     If c.SearchID > 0 Then
                         For Each p As Integer In modGroups.getComputerIDsFromSearch(c.SearchID)
                             If sAppLine <> "" AndAlso objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & p, "-9999").IndexOf(commandInfo("AppID").ToString & ",") = -1 Then sendCommand(p, 3, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
-                            Dim strComputerParams As String = ReplaceVariables(strParams, theQuery)
+                            Dim doScriptCommandReplacement As String = ""
+                            Dim lvsupdates As String = ""
+                            Dim strComputerParams As String = strParams
+                            DoCommandReplacement(strComputerParams, lvsupdates, doScriptCommandReplacement, p, theQuery)
+                            strComputerParams = ReplaceVariables(strComputerParams, theQuery)
                             bCommandSent = sendCommand(p, _
                                                             CInt(commandID), _
                                                             strComputerParams, _

@@ -3,9 +3,9 @@ Imports MireVia
 Imports Xunit
 
 ''' <summary>
-''' A custom command run from a location node of the main tree, a disabled schedule edited in the
-''' scheduled scripts window, and a custom command exported as an expansion and imported back
-''' (rows 9305xx).
+''' A custom command run from a location node and a search node of the main tree, a disabled
+''' schedule edited in the scheduled scripts window, and a custom command exported as an expansion
+''' and imported back (rows 9305xx).
 ''' </summary>
 <Collection("Forms")>
 Public Class CustomCommandScheduleTests
@@ -29,6 +29,7 @@ Public Class CustomCommandScheduleTests
         Run("DELETE FROM computers WHERE ComputerID IN (930531, 930532)")
         Run("DELETE FROM agentcomputerdata WHERE ComputerID IN (930531, 930532)")
         Run("DELETE FROM locations WHERE LocationID=930521")
+        Run("DELETE FROM searches WHERE SearchID=930561")
         Run("DELETE FROM clients WHERE ClientID=930511")
         Run("DELETE FROM customcommands WHERE Name LIKE 'p30 test%'")
         Run("DELETE FROM scheduledscripts WHERE ScheduledID=930551")
@@ -40,13 +41,18 @@ Public Class CustomCommandScheduleTests
         CleanUp()
     End Sub
 
-    <Fact>
-    Public Sub CustomCommand_RunFromALocationNode_QueuesItForEachComputerOfTheLocation()
+    <Theory>
+    <InlineData("Global.Clients")>
+    <InlineData("Global.Searches")>
+    Public Sub CustomCommand_RunFromALocationOrSearchNode_QueuesItForEachComputerOfTheNode(top As String)
+        Run("INSERT INTO searches (SearchID, ComputerID) VALUES (930561, 930531), (930561, 930532)")
         Dim id As Integer = CInt(Run("INSERT INTO customcommands (Name, Command, Parameters, Local, ExtraField) VALUES ('p30 test cmd', 'cmd.exe', '/c echo %ComputerName%', 10, '0'); SELECT LAST_INSERT_ID();"))
         Dim main As frmMain = modMain.objFrmMain
-        Dim clients As New TreeNode(EvvaLin.Interfaces.Localization.FormLocalizer.GetString("Global.Clients"))
+        Dim clients As New TreeNode(EvvaLin.Interfaces.Localization.FormLocalizer.GetString(top))
         Dim location As TreeNode = clients.Nodes.Add("p30 test client").Nodes.Add("p30 test location")
         clients.Nodes(0).Tag = 930511 : location.Tag = 930521
+        ' a computer search (image 191) of the two computers
+        If top = "Global.Searches" Then location = clients.Nodes(0) : location.Tag = "930561" : location.ImageIndex = 191
         main.treeMain.Nodes.Add(clients)
         If main.treeMain.FindForm() Is Nothing Then main.navMain.Panel_ViewAll.Controls.Add(main.treeMain)
         Try
