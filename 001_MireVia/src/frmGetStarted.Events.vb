@@ -32,6 +32,7 @@ Partial Public Class frmGetStarted
                     Dim header As String = reader.ReadLine()
                     If header IsNot Nothing Then columns.AddRange(header.Split({sep}, StringSplitOptions.None).Select(Function(c) c.Trim().Trim(""""c)))
                 End Using
+                lblRecords.Text = "Number of records: " & Math.Max(0, IO.File.ReadAllLines(source).Count(Function(l) l.Trim() <> "") - 1)
             ElseIf IO.Path.GetExtension(source).ToLower() = ".dsn" Then
                 source = "ODBC: FILEDSN=" & source
                 Using connection As New OdbcConnection(source.Substring(6))

@@ -6,8 +6,8 @@ Imports Xunit
 ''' <summary>
 ''' The search window's Information Base tab finds an entry by a word of it and nothing for a word
 ''' in none; the getting-started wizard's company and contact steps change client 1, its locations
-''' and contacts 1 and 2 (rows the seed holds); its client import gives an imported client's contact
-''' the file's phone and fax.
+''' and contacts 1 and 2 (rows the seed holds); its client import, with a column of the file left
+''' unmapped in the middle and one at the end, gives an imported client's contact the file's phone and fax.
 ''' </summary>
 <Collection("Forms")>
 Public Class InfoBaseGetStartedTests
@@ -75,9 +75,9 @@ Public Class InfoBaseGetStartedTests
     End Sub
 
     <Fact>
-    Public Sub GetStarted_ClientImportPutsTheContactsPhoneInPhoneAndFaxInFax()
+    Public Sub GetStarted_ClientImportWithUnmappedColumnsPutsTheContactsPhoneInPhoneAndFaxInFax()
         Dim csv = IO.Path.Combine(IO.Path.GetTempPath(), "p34d-import.csv")
-        IO.File.WriteAllText(csv, "Company,First,Last,Email,Phone,Fax,Country" & vbLf & "p34d test alpha,Ann,Alpha,ann@p34d.example,555-0101,555-0191,Norway" & vbLf)
+        IO.File.WriteAllText(csv, "Company,First,Last,Notes,Email,Phone,Fax,Country,Extra" & vbLf & "p34d test alpha,Ann,Alpha,no note,ann@p34d.example,555-0101,555-0191,Norway,spare" & vbLf)
         ' The import gives every client without a location one, with a contact and permissions: the
         ' clients that had none (other tests' rows) are put back afterwards.
         Using keep As New MySqlConnection(ConnectionString)
@@ -98,7 +98,8 @@ Public Class InfoBaseGetStartedTests
                     picker.Start()
                     RaiseClick(frm.btnDatasource)
                     Dim boxes = {frm.cbxCompany, frm.cbxFirstName, frm.cbxLastName, frm.cbxEmail, frm.cbxPhone, frm.cbxFax, frm.cbxCountry}
-                    For i = 0 To boxes.Length - 1 : boxes(i).SelectedIndex = i + 1 : Next
+                    ' The file's fourth column (Notes) and its last (Extra) are left unmapped.
+                    For i = 0 To boxes.Length - 1 : boxes(i).SelectedIndex = If(i < 3, i + 1, i + 2) : Next
                     RaiseClick(frm.btnImport)
                 End Using
                 Assert.Equal("Ann|555-0101||555-0191|ann@p34d.example", Run("SELECT CONCAT_WS('|', FirstName, Phone, cell, Fax, Email) FROM contacts WHERE ClientID=(SELECT ClientID FROM clients WHERE Name='p34d test alpha')"))
