@@ -46,7 +46,7 @@ Public Class ComputerSettingsSearchTests
         computer.Tag = ComputerId
         main.treeMain.SelectedNode = computer
         GetType(Control).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main.treeMain, {New MouseEventArgs(MouseButtons.Right, 1, -500, -500, 0)})
-        GetType(ContextMenu).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).First(Function(f) f.FieldType Is GetType(Control)).SetValue(main.treeMain.ContextMenu, main.treeMain)
+        ShownOn(main.treeMain.ContextMenu, main.treeMain)
         Return main.treeMain.ContextMenu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = text)
     End Function
 

@@ -58,11 +58,7 @@ Public Class CustomCommandScheduleTests
         Try
             ' The right-click builds the node's menu; the command sits in Commands > Network, as
             ' fillCCommands lists a command of Local 10 ("name" & Chr(0) & "id").
-            GetType(frmMain).GetMethod("treeMain_buildMenu", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main, {main.treeMain, location})
-            Dim menu As ContextMenu = main.treeMain.ContextMenu
-            For Each fi In GetType(ContextMenu).GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-                If fi.FieldType Is GetType(Control) Then fi.SetValue(menu, main.treeMain)
-            Next
+            Dim menu As ContextMenu = TreeMenuOf(location)
             Dim network As MenuItem = menu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Commands").MenuItems(4)
             Dim item As MenuItem = network.MenuItems.Add("p30 test cmd" & ChrW(0) & id, New EventHandler(AddressOf modCommands.SendCustomCommand))
             item.PerformClick()
@@ -91,9 +87,7 @@ Public Class CustomCommandScheduleTests
             ShowWindow(frm)
             Dim list As ListView = frm.lstScheduledCommands
             list.Items.Cast(Of ListViewItem)().First(Function(r) CInt(r.Tag) = 930551).Selected = True
-            For Each fi In GetType(ContextMenu).GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-                If fi.FieldType Is GetType(Control) Then fi.SetValue(list.ContextMenu, list)
-            Next
+            ShownOn(list.ContextMenu, list)
             list.ContextMenu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Edit Script Schedule").PerformClick()
         End Using
         ok.Dispose()

@@ -119,9 +119,7 @@ Public Class DatabaseJobsTests
         menu.MenuItems.Clear()
         Dim item As New MenuItem(text & ChrW(0) & CStr(node.Tag), CType([Delegate].CreateDelegate(GetType(EventHandler), main, "TreeEdit"), EventHandler))
         menu.MenuItems.Add(item)
-        For Each fi In GetType(ContextMenu).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic)
-            If fi.FieldType Is GetType(Control) Then fi.SetValue(menu, main.treeMain)
-        Next
+        ShownOn(menu, main.treeMain)
         Return item
     End Function
 
@@ -295,9 +293,7 @@ Public Class DatabaseJobsTests
                                                               d.btnOK.PerformClick()
                                                           End Sub)
             Dim menu = frm.lstSNMPTraps.ContextMenu
-            For Each fi In GetType(ContextMenu).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic)
-                If fi.FieldType Is GetType(Control) Then fi.SetValue(menu, frm.lstSNMPTraps)
-            Next
+            ShownOn(menu, frm.lstSNMPTraps)
             menu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Add Trap").PerformClick()
             Dim row = frm.lstSNMPTraps.Items.Cast(Of ListViewItem)().Single()
             Assert.Equal("1.3.6.1.6.3.1.1.5.3", row.SubItems(2).Text)

@@ -89,6 +89,26 @@ Friend Module FormsSession
     End Sub
 
     ''' <summary>
+    ''' Makes the control the menu's SourceControl, as showing the menu on it does (the handlers of
+    ''' its items read it).
+    ''' </summary>
+    Friend Sub ShownOn(menu As ContextMenu, ctl As Control)
+        For Each fi In GetType(ContextMenu).GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            If fi.FieldType Is GetType(Control) Then fi.SetValue(menu, ctl)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The menu a right click on the main tree's node shows (the tree builds it for the node).
+    ''' </summary>
+    Friend Function TreeMenuOf(node As TreeNode) As ContextMenu
+        Dim main As frmMain = modMain.objFrmMain
+        GetType(frmMain).GetMethod("treeMain_buildMenu", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main, {main.treeMain, node})
+        ShownOn(main.treeMain.ContextMenu, main.treeMain)
+        Return main.treeMain.ContextMenu
+    End Function
+
+    ''' <summary>
     ''' Shows the window (its Load runs) and lets it process its pending messages.
     ''' </summary>
     Friend Sub ShowWindow(frm As Form)

@@ -74,7 +74,7 @@ Public Class MainWindowJobsTests
     Private Shared Sub RightClick(main As frmMain, node As TreeNode)
         main.treeMain.SelectedNode = node
         GetType(Control).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(main.treeMain, {New MouseEventArgs(MouseButtons.Right, 1, -500, -500, 0)})
-        GetType(ContextMenu).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).First(Function(f) f.FieldType Is GetType(Control)).SetValue(TreeMenu(main), main.treeMain)
+        ShownOn(TreeMenu(main), main.treeMain)
     End Sub
 
     Private Shared Function TreeMenu(main As frmMain) As ContextMenu

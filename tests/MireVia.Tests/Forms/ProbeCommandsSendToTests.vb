@@ -64,11 +64,7 @@ Public Class ProbeCommandsSendToTests
         Try
             main.FillLocationNode(site, Location)
             Dim probeNode As TreeNode = site.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "p29b probe")
-            GetType(frmMain).GetMethod("treeMain_buildMenu", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main, {main.treeMain, probeNode})
-            Dim menu As ContextMenu = main.treeMain.ContextMenu
-            For Each fi In GetType(ContextMenu).GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-                If fi.FieldType Is GetType(Control) Then fi.SetValue(menu, main.treeMain)
-            Next
+            Dim menu As ContextMenu = TreeMenuOf(probeNode)
             Dim probeCommands As MenuItem = menu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Commands").MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Probe Commands")
             Assert.True(probeCommands.Visible)
             Using closer As New DialogCloser(DialogResult.Yes)

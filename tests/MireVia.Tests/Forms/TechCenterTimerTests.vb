@@ -67,7 +67,7 @@ Public Class TechCenterTimerTests
                     item.Selected = CStr(item.Tag) = CStr(click.Item1)
                 Next
                 ' a right click on the list shows its menu there (the menu's SourceControl)
-                GetType(ContextMenu).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).First(Function(f) f.FieldType Is GetType(Control)).SetValue(dash.lstTimers.ContextMenu, dash.lstTimers)
+                ShownOn(dash.lstTimers.ContextMenu, dash.lstTimers)
                 dash.lstTimers.ContextMenu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = click.Item2).PerformClick()
             Next
         End Using

@@ -74,13 +74,7 @@ Public Class TreeMenuRouteTests
 
     ''' <summary>Right-clicks node (the tree builds its menu for it) and clicks the item text.</summary>
     Private Shared Sub Click(node As System.Windows.Forms.TreeNode, text As String)
-        Dim main As MireVia.frmMain = MireVia.modMain.objFrmMain
-        GetType(MireVia.frmMain).GetMethod("treeMain_buildMenu", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main, {main.treeMain, node})
-        Dim menu As System.Windows.Forms.ContextMenu = main.treeMain.ContextMenu
-        For Each fi In GetType(System.Windows.Forms.ContextMenu).GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            If fi.FieldType Is GetType(System.Windows.Forms.Control) Then fi.SetValue(menu, main.treeMain)
-        Next
-        menu.MenuItems.Cast(Of System.Windows.Forms.MenuItem)().First(Function(m) m.Text = text).PerformClick()
+        TreeMenuOf(node).MenuItems.Cast(Of System.Windows.Forms.MenuItem)().First(Function(m) m.Text = text).PerformClick()
     End Sub
 
     <Xunit.Fact>
