@@ -291,7 +291,7 @@ Public Class AddManagedServiceControl
                 control = New AddEditServiceDefinitionControl(EvvaLinCommon.ManagedConstants.ManagedTypeFlags.ToBeDecidedService, Repository)
         End Select
 
-        Dim EditDilog As New ManagedServiceDialog()
+        Using EditDilog As New ManagedServiceDialog()
         EditDilog.Init("Managed Service Definition", control)
 
         EditDilog.SaveButton.Visible = False
@@ -307,6 +307,7 @@ Public Class AddManagedServiceControl
                 ShowAsyncWaitDialog("The new Service Definition could not be saved. Please wait for the current task to complete and try again.")
             End If
         End If
+        End Using
     End Sub
 
 #End Region
@@ -438,11 +439,11 @@ Public Class AddManagedServiceControl
             '--- Insert the new service definition into the database.
             Dim newId = Repository.SetManagedServiceDefinition(serviceDefinition)
 
-            '--- Track the event.
-            Repository.Audit_CreateManagedServiceDef(serviceDefinition.Name, newId)
-
             '--- Add the new definition to the catalog.
             If newId > 0 Then
+
+                '--- Track the event.
+                Repository.Audit_CreateManagedServiceDef(serviceDefinition.Name, newId)
 
                 RunInvokeOrNot(Sub()
 
@@ -457,8 +458,8 @@ Public Class AddManagedServiceControl
 
                                End Sub)
             Else
-                ' A returned ID of 0 or less counts as a failed insert. The audit call above runs
-                ' before this check.
+                ' A returned ID of 0 or less counts as a failed insert. The audit call runs only
+                ' after this check passes.
                 ShowThreadSafeDialog("There was an error saving the new Managed Service Definition to the database.", "Error")
             End If
         Catch ex As Exception

@@ -105,11 +105,11 @@ Public Class AddManagedServiceToClient
         Try
             Dim definition = DirectCast(definitionObject, ManagedServiceDefinition)
             Dim id = Repository.SetManagedServiceDefinition(definition)
-            Repository.Audit_CreateManagedServiceDef(definition.Name, id)
             If id <= 0 Then
                 ShowThreadSafeDialog("There was an error saving the new Managed Service Definition to the database.", "Error")
                 Return
             End If
+            Repository.Audit_CreateManagedServiceDef(definition.Name, id)
             AsyncLoadDefinitions(Nothing)
         Catch ex As Exception
             Dim message = "Error saving new Managed Service Definition to the Catalog. Message: " & ex.Message
