@@ -77,8 +77,11 @@ Public Class AdvancedMonitorOptionsDialog
         For Each pair In unsavedOverrideValues
             Dim arr() As String = Split(pair.Value, "|")
             Dim ubound As Integer = arr.GetUpperBound(0)
-            If ubound > 0 Then
-                ' With more than one "|" part, the cells take parts 1, 3 and 5, so such a value
+            If ubound = 2 Then
+                ' The three-part form "Normal|Warning|Error" written by Save fills the columns in order.
+                Me.LanguageValuesDV.Rows.Add(pair.Key, arr(0), arr(1), arr(2))
+            ElseIf ubound > 0 Then
+                ' Otherwise, with more than one "|" part, the cells take parts 1, 3 and 5, so such a value
                 ' needs at least six parts, e.g. "a|N|b|W|c|E" fills Normal=N, Warning=W, Error=E.
                 Me.LanguageValuesDV.Rows.Add(pair.Key, arr(1), arr(3), arr(5))
             Else
@@ -156,6 +159,7 @@ Public Class AdvancedMonitorOptionsDialog
             If Row.IsNewRow Then Continue For
             LanguageValuesDV.Rows.Remove(Row)
         Next
+        changes = True
         SaveBtn.Enabled = True
     End Sub
 
@@ -265,6 +269,7 @@ Public Class AdvancedMonitorOptionsDialog
             ' inserted because it cannot be in the grid twice.
             LanguageValuesDV.Rows.RemoveAt(fromIndex)
             LanguageValuesDV.Rows.Insert(dragIndex, moveRow)
+            changes = True
             SaveBtn.Enabled = True
         End If
     End Sub
@@ -319,6 +324,7 @@ Public Class AdvancedMonitorOptionsDialog
                 End With
                 LanguageValuesDV.ClearSelection()
                 LanguageValuesDV.Rows(rowToMove + 1).Selected = True
+                changes = True
                 SaveBtn.Enabled = True
             Else
                 MessageBox.Show("Please select a full row before attempting a move action.")
@@ -346,6 +352,7 @@ Public Class AdvancedMonitorOptionsDialog
                 End With
                 LanguageValuesDV.ClearSelection()
                 LanguageValuesDV.Rows(rowToMove - 1).Selected = True
+                changes = True
                 SaveBtn.Enabled = True
             Else
                 MessageBox.Show("Please select a full row before attempting a move action.")
