@@ -81,6 +81,7 @@ Public Class AdvancedSettingsForm
 
     Private Sub SaveAdvancedSettings()
         Dim sb As New StringBuilder("UPDATE advancedconfig SET ")
+        HbDbUpdateIntervalTextBox_Leave(HbDbUpdateIntervalTextBox, EventArgs.Empty)
         sb.AppendFormat("HeartbeatDbUpdateInterval={0},", CInt(HbDbUpdateIntervalTextBox.Text))
         ' CheckState converts to 0 when unchecked and 1 when checked.
         sb.AppendFormat("HeartbeatForceFasTalk={0},", CInt(HbForceFasTalkCheckBox.CheckState))

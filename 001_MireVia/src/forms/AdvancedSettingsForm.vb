@@ -150,6 +150,7 @@ Public Class AdvancedSettingsForm
     End Sub
     Private Sub SaveAdvancedSettings()
         Try
+            HbDbUpdateIntervalTextBox_Leave(HbDbUpdateIntervalTextBox, EventArgs.Empty)
             _advancedConfig.Heartbeat = GetHeartbeatSettings()
             _advancedConfig.Replication = GetReplicationSettings()
             _advancedConfigRepo.Set(_advancedConfig)
