@@ -66,14 +66,16 @@ Namespace Classes.ContextMenuHelper
             If Targets.Any(Function(t) Not g_Permissions.ComputerAccess(PermissionsManager.ComputerPermissions.RunScripts, t.TargetId) OrElse Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.EditScripts)) Then
                 result = menus
             Else
-                ' Rows are sorted by ParentID, then Name. A folder is placed only if its parent is
-                ' already in the tree when its row comes up. If the parent is not found, the
+                ' Rows are sorted by ParentID, then Name. A folder is placed under its parent once
+                ' all folders have been created. If the parent is not found, the
                 ' folder is dropped without any error.
                 Dim scriptFolders As IEnumerable(Of DataRow) = From r As DataRow In objCache.RSScriptFolders.Tables(0) _
                                                                Order By DirectCast(r("ParentID"), Integer), DirectCast(r("Name"), String)
                 ' This holds the ID of every script folder. A script goes to the top level only
                 ' when its FolderID is 0 or matches no folder at all.
                 Dim foldersWithScripts As IEnumerable(Of Integer) = From f As DataRow In scriptFolders Select DirectCast(f("FolderID"), Integer)
+                Dim folderMenus As New Dictionary(Of Integer, IContextSubMenu)
+                Dim childFolders As New List(Of KeyValuePair(Of Integer, ContextSubMenu))
                 For Each row As DataRow In scriptFolders
                     Dim folderID As Integer = DirectCast(row("FolderID"), Integer)
                     Dim parentID As Integer = DirectCast(row("ParentID"), Integer)
@@ -81,18 +83,17 @@ Namespace Classes.ContextMenuHelper
                         .DisplayText = DirectCast(row("Name"), String),
                         .Tag = folderID
                     }
+                    If Not folderMenus.ContainsKey(folderID) Then folderMenus.Add(folderID, folder)
                     If (parentID = 0) Then
                         menus.Add(folder)
 
                     Else
-                        For Each f As IContextSubMenu In menus.Where(Function(s) TypeOf s Is IContextSubMenu)
-                            Dim parentfolder = FindFolder(f, parentID)
-                            If parentfolder IsNot Nothing Then
-                                parentfolder.Children.Add(folder)
-                                Exit For
-                            End If
-                        Next
+                        childFolders.Add(New KeyValuePair(Of Integer, ContextSubMenu)(parentID, folder))
                     End If
+                Next
+                For Each child As KeyValuePair(Of Integer, ContextSubMenu) In childFolders
+                    Dim parentfolder As IContextSubMenu = Nothing
+                    If folderMenus.TryGetValue(child.Key, parentfolder) Then parentfolder.Children.Add(child.Value)
                 Next
                 ' Only computer scripts that are not function scripts are listed. Convert.ToSByte
                 ' throws if a flag value falls outside -128..127.
@@ -145,12 +146,21 @@ Namespace Classes.ContextMenuHelper
                                              Order By DirectCast(r("Name"), String)).ToList()
                 ' Several scripts can share a folder, so Distinct keeps one entry per FolderID.
                 Dim foldersWithScripts As IEnumerable(Of Integer) = From s As DataRow In foldersWithScriptsData Select DirectCast(s("FolderID"), Integer) Distinct
-                ' Only folders that directly hold a device script are kept. A folder that contains
-                ' only subfolders is not listed, so its subfolders find no parent.
+                ' Only folders that hold a device script, directly or in a subfolder, are kept.
+                Dim neededFolders As New HashSet(Of Integer)(foldersWithScripts)
+                Dim addedFolder As Boolean = True
+                While addedFolder
+                    addedFolder = False
+                    For Each r As DataRow In objCache.RSScriptFolders.Tables(0).Rows
+                        If neededFolders.Contains(DirectCast(r("FolderID"), Integer)) AndAlso neededFolders.Add(DirectCast(r("ParentID"), Integer)) Then addedFolder = True
+                    Next
+                End While
                 Dim scriptFolders As IEnumerable(Of DataRow) = From r As DataRow In objCache.RSScriptFolders.Tables(0) _
-                                                               Where foldersWithScripts.Contains(DirectCast(r("FolderID"), Integer)) _
+                                                               Where neededFolders.Contains(DirectCast(r("FolderID"), Integer)) _
                                                                Order By DirectCast(r("ParentID"), Integer), DirectCast(r("Name"), String)
                 Dim folderIDs As IEnumerable(Of Integer) = From f As DataRow In scriptFolders Select DirectCast(f("FolderID"), Integer)
+                Dim folderMenus As New Dictionary(Of Integer, IContextSubMenu)
+                Dim childFolders As New List(Of KeyValuePair(Of Integer, ContextSubMenu))
                 For Each row As DataRow In scriptFolders
                     Dim folderID As Integer = DirectCast(row("FolderID"), Integer)
                     Dim parentID As Integer = DirectCast(row("ParentID"), Integer)
@@ -158,18 +168,17 @@ Namespace Classes.ContextMenuHelper
                         .DisplayText = DirectCast(row("Name"), String),
                         .Tag = folderID
                     }
+                    If Not folderMenus.ContainsKey(folderID) Then folderMenus.Add(folderID, folder)
                     If (parentID = 0) Then
                         menus.Add(folder)
 
                     Else
-                        For Each f As IContextSubMenu In menus.Where(Function(s) TypeOf s Is IContextSubMenu)
-                            Dim parentfolder = FindFolder(f, parentID)
-                            If parentfolder IsNot Nothing Then
-                                parentfolder.Children.Add(folder)
-                                Exit For
-                            End If
-                        Next
+                        childFolders.Add(New KeyValuePair(Of Integer, ContextSubMenu)(parentID, folder))
                     End If
+                Next
+                For Each child As KeyValuePair(Of Integer, ContextSubMenu) In childFolders
+                    Dim parentfolder As IContextSubMenu = Nothing
+                    If folderMenus.TryGetValue(child.Key, parentfolder) Then parentfolder.Children.Add(child.Value)
                 Next
                 For Each row As DataRow In foldersWithScriptsData
                     Dim folderID As Integer = DirectCast(row("FolderID"), Integer)
