@@ -155,7 +155,7 @@ Namespace Classes.ContextMenuHelper
             ' The branches below and the Suspend check use the first target, whatever the
             ' selection size.
             If IsMac(Targets.First().TargetId) OrElse IsLinux(Targets.First().TargetId) Then
-                items.AddLocalizedMenuItem("ComputerScreen", "Reboot", LastKnownGoodCommand, Nothing)
+                items.AddLocalizedMenuItem("ComputerScreen", "Reboot", RebootCommand, Nothing)
             Else
                 items.AddLocalizedMenuItem("ComputerScreen", "LastKnownGood", LastKnownGoodCommand, Nothing)
             End If
