@@ -39,17 +39,17 @@ Namespace Classes.ContextMenuHelper
             For Each cbo As ITargetedObject In Targets
                 Dim consoleId = getLocationID(cbo.TargetId, objdbCMD)
                 Dim masterComputerId = GetMasterComputer(consoleId, objdbCMD, cbo.TargetId)
-                ' A master id of 0 means no online computer was found; Return ends the whole
-                ' action, so later targets are skipped as well.
+                ' A master id of 0 means no online computer was found; this target is skipped and
+                ' later targets are still processed.
                 If masterComputerId = 0 Then
                     ConsoleAddLine("Unable to find online computer at location.")
-                    Return
+                    Continue For
                 End If
-                ' The target cannot wake itself, so this also ends the action for every remaining
-                ' target.
+                ' The target cannot wake itself, so this target is skipped and later targets are
+                ' still processed.
                 If masterComputerId = cbo.TargetId Then
                     ConsoleAddLine("Unable to send WakeOnLan Packet for computer using that computer")
-                    Return
+                    Continue For
                 End If
 
                 Dim invnetcards = (From n In UnitOfWork.InventoryNetworkCards.GetAll() Where n.ComputerId = cbo.TargetId).ToList()
@@ -68,8 +68,8 @@ Namespace Classes.ContextMenuHelper
                 ' A second packet uses the computer record's MAC with no IP. First throws if no
                 ' computer row matches the target.
                 Dim mac = (From c In UnitOfWork.Computers.GetAll() Where c.ComputerID = cbo.TargetId).First.MAC
-                ' This Return also skips every later target, not just this one.
-                If String.IsNullOrEmpty(mac) OrElse mac.ToLower = "err" Then Return
+                ' This skips only the current target; later targets are still processed.
+                If String.IsNullOrEmpty(mac) OrElse mac.ToLower = "err" Then Continue For
                 _messagingService.Publish(
                     Of IRemoteCommandMessage)(
                     RemoteCommandMessageEncoder.CreateWakeOnLanRemoteCommandMessage(
