@@ -63,7 +63,7 @@ Namespace Classes.ContextMenuHelper
 			End If
 			Me.Children.Add(item)
 
-			Return Nothing
+			Return Me
 
 		End Function
 
@@ -78,7 +78,7 @@ Namespace Classes.ContextMenuHelper
 				item.Tag = item
 			End If
 			Me.Children.Add(item)
-			Return Nothing
+			Return Me
 		End Function
 
 		Public Sub AppendCollection(items As IEnumerable(Of IContextMenuBaseItem)) Implements IContextSubMenu.AppendCollection
