@@ -79,7 +79,7 @@ Namespace Classes
 
         Public Property CurrentValue As Object
             Set(value As Object)
-                SetProperty(_currentValue, value, NameOf(Me.Value))
+                SetProperty(_currentValue, value, NameOf(Me.CurrentValue))
             End Set
             Get
                 Return _currentValue
