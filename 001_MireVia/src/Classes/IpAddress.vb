@@ -30,7 +30,7 @@ Namespace Classes
                 Throw New ArgumentException($"IpAddress: ({String.Join(",", bytes)}) doesn't have 4 elements")
             End If
 
-            _octets = bytes.Select(Function(i) Convert.ToByte(i))
+            _octets = bytes.Select(Function(i) Convert.ToByte(i)).ToArray()
             _version = version
         End Sub
 
