@@ -381,6 +381,7 @@ Partial Public Class ClientManagedServicesControl : Inherits AsyncUIBaseControl 
 
     Private Sub OptionBar_RemoveItem(sender As Object, e As EventArgs) Handles OptionBar.RemoveItem
         If Me.SelectedClientServiceKey Is Nothing Then Return
+        If Not Me.ClientServiceDictionary.ContainsKey(Me.SelectedClientServiceKey) Then Return
         ' The confirmation uses the same key as the delete task and passes the MasterService
         ' itself to that task.
         If MessageBox.Show(String.Format("Would you like to remove '{0}' from this Client?", Me.ClientServiceDictionary(Me.SelectedClientServiceKey).Name), "Remove this Managed Service?", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
@@ -521,7 +522,7 @@ Partial Public Class ClientManagedServicesControl : Inherits AsyncUIBaseControl 
             Repository.DeleteManagedServiceXRef(ms.ServiceDefinitionID, ClientID, EvvaLinCommon.ManagedConstants.ManagedTypeFlags.ST_Script)
             Repository.Audit_RemoveManagedService(ms.Name, EvvaLinCommon.ManagedConstants.ManagedTypeFlags.ST_Script, Me.ClientID, ms.ServiceDefinitionID)
             RunInvokeOrNot(Sub()
-                               Me.ClientServiceDictionary.Remove(Me.SelectedClientServiceKey)
+                               Me.ClientServiceDictionary.Remove(ms.ServiceKey)
                                RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs("ClientServiceList"))
                            End Sub)
         Catch ex As Exception
