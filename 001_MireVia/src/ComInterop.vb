@@ -45,7 +45,7 @@ End Structure
 Friend Structure ACL
     Friend AclRevision As Byte
     Friend Sbz1 As Byte
-    Friend AclSize As Integer
-    Friend AceCount As Integer
-    Friend Sbz2 As Integer
+    Friend AclSize As Short
+    Friend AceCount As Short
+    Friend Sbz2 As Short
 End Structure
