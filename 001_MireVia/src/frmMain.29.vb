@@ -354,8 +354,9 @@ Partial Public Class frmMain
                         OldPerms = objDB.GetValue("Select GROUP_CONCAT(concat('(" & newPermID & ",',ClassID,',',Permission,')')) From Permissions Where PermID=" & PermID, "-9999")
                         If OldPerms <> "-9999" Then
                             objDB.Execute("Insert Into Permissions (PermID,ClassID,Permission) Values " & OldPerms)
+                            Dim backup As String = modUtil.GenerateUpdateBackup(FormLocalizer.GetString("Global.Clients"), CInt(CL("ClientID")), "ClientID", objDB)
                             Call objDB.Execute("Update Clients Set Permissions=" & newPermID & " Where ClientID=" & CL("ClientID").ToString)
-                            g_Audit.AuditAction("Set", 98, CType(CL("ClientID"), Integer), objDB, modUtil.GenerateUpdateBackup(FormLocalizer.GetString("Global.Clients"), CInt(CL("ClientID")), "ClientID", objDB))
+                            g_Audit.AuditAction("Set", 98, CType(CL("ClientID"), Integer), objDB, backup)
                         End If
                     Next
                 End If

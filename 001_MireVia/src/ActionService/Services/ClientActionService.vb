@@ -101,8 +101,9 @@ Namespace ActionService.Services
                         ' Permissions=0.
                         If permData <> "-9999" Then
                             _db.Execute("Insert Into Permissions (PermID,ClassID,Permission) Values " & permData, False)
+                            Dim backup As String = GenerateUpdateBackup(LocalizationService.GetString("Global", "Clients", True), CInt(row("ClientID")), "ClientID", _db)
                             _db.Execute("Update Clients Set Permissions=" & newPermID & " Where ClientID=" & row("ClientID").ToString, False)
-                            g_Audit.AuditAction("Set", 98, CInt(row("ClientID")), _db, GenerateUpdateBackup(LocalizationService.GetString("Global", "Clients", True), CInt(row("ClientID")), "ClientID", _db), "", "")
+                            g_Audit.AuditAction("Set", 98, CInt(row("ClientID")), _db, backup, "", "")
                         End If
                     Next
                 End Using

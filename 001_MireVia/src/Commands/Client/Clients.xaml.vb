@@ -387,12 +387,13 @@ Namespace Commands.Client
                         _db.Execute("Insert Into Permissions (PermID,ClassID,Permission) Values " & LL, False)
                         ' The client is repointed only after its rows have been inserted. Each
                         ' statement runs on its own, with no transaction around the loop.
+                        Dim backup As String = modUtil.GenerateUpdateBackup(LocalizationService.GetString("Global", "Clients", True), CInt(dr("ClientID")), "ClientID", CType(_db, db))
                         _db.Execute("Update Clients Set Permissions=" & newPermID & " Where ClientID=" & dr("ClientID").ToString(), False)
                         g_Audit.AuditAction("Set",
                                             98,
                                             CInt(dr("ClientID")),
                                             _db,
-                                            modUtil.GenerateUpdateBackup(LocalizationService.GetString("Global", "Clients", True), CInt(dr("ClientID")), "ClientID", CType(_db, db)),
+                                            backup,
                                             "",
                                             "")
                     End If
