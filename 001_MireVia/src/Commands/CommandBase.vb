@@ -16,11 +16,13 @@ Namespace Commands
         ''' </summary>
         Public Custom Event CanExecuteChanged As EventHandler Implements IPermissionCommand.CanExecuteChanged
             AddHandler(value As EventHandler)
+                AddHandler CommandManager.RequerySuggested, value
             End AddHandler
             RemoveHandler(value As EventHandler)
+                RemoveHandler CommandManager.RequerySuggested, value
             End RemoveHandler
             RaiseEvent(sender As Object, e As EventArgs)
-                ' Handlers are never stored, so subscribers are not called directly. Raising the
+                ' Handlers are forwarded to CommandManager.RequerySuggested, so subscribers are not called directly. Raising the
                 ' event only asks the WPF CommandManager to requery every command.
                 CommandManager.InvalidateRequerySuggested()
             End RaiseEvent
