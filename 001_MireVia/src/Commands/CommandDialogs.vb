@@ -100,8 +100,7 @@ Namespace Commands
             ByVal prompt As String, ByVal title As String, ByVal buttonProvider As IDialogButtonProvider) As Boolean
             Dim result As DialogResult = WindowService.ShowDialog(prompt, title, buttonProvider)
             If result = DialogResult.OK Or
-               result = DialogResult.Yes Or
-               result = DialogResult.Cancel Then
+               result = DialogResult.Yes Then
                 Return True
             End If
             Return False
