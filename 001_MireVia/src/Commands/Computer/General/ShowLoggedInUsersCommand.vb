@@ -101,8 +101,8 @@ Namespace Commands.Computer.General
                         _windowService.ShowDialog("There are currently no users with an idle time less than 10 minutes actively logged into this computer.", "Logged-In Users", DialogButtons.OK)
                     Else
                         Dim strUsersString As String
-                        ' Only the first parsed name is shown, even when several entries qualify.
-                        strUsersString = lst.FirstOrDefault
+                        ' Every parsed name is shown, one per line.
+                        strUsersString = String.Join(Environment.NewLine, lst)
                         _windowService.ShowDialog(strUsersString, "Logged-In Users", DialogButtons.OK)
                     End If
                 Else
