@@ -480,7 +480,7 @@ Module HelperMethods
                 ' error is logged as a command failure.
                 Try
                     cn.ExecuteNonQuery(q)
-                    PerformCommandAuditAfterAction(search, String.Format("'{0}' ({1})", System.Enum.GetName(GetType(RemoteCommandIDs), Convert.ToInt32(command)), command), dal)
+                    PerformCommandAuditAfterAction(New EvvaLin.Models.Search() {search}, String.Format("'{0}' ({1})", System.Enum.GetName(GetType(RemoteCommandIDs), command), Convert.ToInt32(command)), dal)
                 Catch ex As Exception
                     g_Logger.LogEvent(String.Format("Unable to perform command ({0}) on Search '{1}' ({2}). Message: {3}", command, search.Name, search.Id, ex.Message), EventLogEntryType.Information)
                 End Try
@@ -504,7 +504,7 @@ Module HelperMethods
                 q.Query = "call sp_RunCommandGroup(@groupId, @commandId, @args, @userId);"
                 Try
                     cn.ExecuteNonQuery(q)
-                    PerformCommandAuditAfterAction(group, String.Format("'{0}' ({1})", System.Enum.GetName(GetType(RemoteCommandIDs), Convert.ToInt32(command)), command), dal)
+                    PerformCommandAuditAfterAction(group, String.Format("'{0}' ({1})", System.Enum.GetName(GetType(RemoteCommandIDs), command), Convert.ToInt32(command)), dal)
                 Catch ex As Exception
                     g_Logger.LogEvent(String.Format("Unable to perform command ({0}) on Group '{1}' ({2}). Message: {3}", command, group.Name, group.Id, ex.Message), EventLogEntryType.Information)
                 End Try
