@@ -154,12 +154,12 @@ Namespace Commands.Computer.RemoteAgent
 						Else
 							Dim computerId As Integer = Convert.ToInt32(row(0).ToString())
 							' A computer already collected through an earlier item keeps its first
-							' version. It does not set dataAdded for this item.
+							' version. It still sets dataAdded for this item.
+							dataAdded = True
 							If listing.ContainsKey(computerId) Then
 								Continue For
 							End If
 							listing.Add(computerId, row(1).ToString())
-							dataAdded = True
 						End If
 					Next
 					If Not dataAdded Then
@@ -169,7 +169,8 @@ Namespace Commands.Computer.RemoteAgent
 			Catch ex As Exception
 				' Query errors are logged rather than rethrown, so the callers go on to the
 				' remaining items.
-				g_Logger.LogEvent($"Error getting values for AddValuesForItem in {CommandName} command. Message: {ex.Message}", EventLogEntryType.Information, 1, False)
+				g_Logger.LogEvent($"Error getting values for AddValuesForItem in {CommandName} command. Message: {ex.Message}", EventLogEntryType.Error, 1, False)
+				LegacyConsole.WriteLine($"{CommandName} command could not be accomplished for {[Enum].GetName(GetType(ManagedType), itemType)} '{modelName}' ({modelId}). Please see logs for more details.")
 			End Try
 		End Sub
 

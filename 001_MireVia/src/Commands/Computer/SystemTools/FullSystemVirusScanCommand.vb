@@ -212,8 +212,8 @@ Namespace Commands.Computer.SystemTools
                                 ' give CMD!!!/C "C:\AV\scan.exe" /scan %SystemDrive%\*.*.
                                 ' %SystemDrive% is left unexpanded on this console.
                                 listing.Add(computerId, String.Format("CMD!!!/C ""{0}"" {1}", lineItem.Item(2), lineItem.Item(3).ToString.Replace("%p", "%SystemDrive%\*.*")))
-                                inserted = True
                             End If
+                            inserted = True
                         End If
                     Next
                     If Not inserted Then
@@ -221,7 +221,8 @@ Namespace Commands.Computer.SystemTools
                     End If
                 End Using
             Catch ex As Exception
-                g_Logger.LogEvent(String.Format("Error getting values for AddValuesForItem in {0} command. Message: {1}", CommandName, ex.Message), EventLogEntryType.Information, 1, False)
+                g_Logger.LogEvent(String.Format("Error getting values for AddValuesForItem in {0} command. Message: {1}", CommandName, ex.Message), EventLogEntryType.Error, 1, False)
+                MireVia.ControlCenter.Classes.LegacyConsole.WriteLine(String.Format("{0} command could not be accomplished for {1} '{2}' ({3}). Please see logs for more details.", CommandName, System.Enum.GetName(GetType(EvvaLin.Interfaces.ManagedType), itemType), modelName, modelId))
             End Try
         End Sub
 

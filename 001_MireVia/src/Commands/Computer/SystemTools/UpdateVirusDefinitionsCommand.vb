@@ -257,21 +257,21 @@ Namespace Commands.Computer.SystemTools
 						' A non-integer id throws here and is caught below. Rows of this item that
 						' were already added stay in listing.
 						Dim computerId As Integer = Convert.ToInt32(row(0).ToString())
-						' The first item that lists a computer wins. addedNewComputer counts only
-						' computers not already added by an earlier item.
+						' The first item that lists a computer wins. addedNewComputer also counts
+						' computers already added by an earlier item.
 						If listing.ContainsKey(computerId) = False Then
 							listing.Add(computerId, $"CMD!!!/C {row(2)}")
-							addedNewComputer = True
 						End If
+						addedNewComputer = True
 					Next
 					If addedNewComputer = False Then
 						LegacyConsole.WriteLine($"{CommandName} command cannot be accomplished for {System.[Enum].GetName(GetType(ManagedType), itemType)} '{modelName}' ({modelId}), as no computers have virus scanners installed.")
 					End If
 				End Using
 			Catch ex As Exception
-				' Errors are logged at Information level and swallowed, so the remaining items are
-				' still processed.
-				g_Logger.LogEvent($"Error getting values for AddValuesForItem in {CommandName} command. Message: {ex.Message}", EventLogEntryType.Information)
+				' Errors are logged and swallowed, so the remaining items are still processed.
+				g_Logger.LogEvent($"Error getting values for AddValuesForItem in {CommandName} command. Message: {ex.Message}", EventLogEntryType.Error)
+				LegacyConsole.WriteLine($"{CommandName} command could not be accomplished for {System.[Enum].GetName(GetType(ManagedType), itemType)} '{modelName}' ({modelId}). Please see logs for more details.")
 			End Try
 		End Sub
 		Public Function InsertItemsIntoCommands(computersListing As Dictionary(Of Integer, String), connection As IEvvaLinConnection) As Boolean
