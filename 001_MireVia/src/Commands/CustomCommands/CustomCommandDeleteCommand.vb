@@ -49,14 +49,20 @@ Namespace Commands.CustomCommands
 
         Public Overrides Sub Execute(parameter As Object)
             Try
-                ' Only an IList is handled here. A single CustomCommand or any other sequence gets
-                ' the one-item-must-be-selected dialog.
-                If Not TypeOf parameter Is IList(Of CustomCommand) OrElse DirectCast(parameter, IList(Of CustomCommand)).Count = 0 Then
+                ' A single CustomCommand or any CustomCommand sequence is handled here. Anything else,
+                ' or an empty sequence, gets the one-item-must-be-selected dialog.
+                Dim selectedCustomCommands As IList(Of CustomCommand) = Nothing
+                If TypeOf parameter Is CustomCommand Then
+                    selectedCustomCommands = New List(Of CustomCommand) From {DirectCast(parameter, CustomCommand)}
+                ElseIf TypeOf parameter Is IEnumerable(Of CustomCommand) Then
+                    selectedCustomCommands = DirectCast(parameter, IEnumerable(Of CustomCommand)).ToList()
+                End If
+
+                If selectedCustomCommands Is Nothing OrElse selectedCustomCommands.Count = 0 Then
                     _windowOpener.ShowOneItemMustBeSelectedDialog()
                     Return
                 End If
 
-                Dim selectedCustomCommands As IList(Of CustomCommand) = DirectCast(parameter, IList(Of CustomCommand))
                 Dim objectsToString As String = String.Empty
 
                 'Determine if the object is open and record for report if close fails.
