@@ -86,14 +86,15 @@ Public Class AddClientToGroupCommand
     End Sub
 
     Private Sub AddClientToGroup(groupId As Int32)
+        Dim frm As frmNewGroups = Nothing
+        Dim frmSearch As frmNewGroups = Nothing
         Try
             If (groupId < 1) Then Return
-            Dim frm As New frmNewGroups(groupId, 1)
+            frm = New frmNewGroups(groupId, 1)
             If (frm.ShowDialog() <> System.Windows.Forms.DialogResult.OK) Then Exit Sub
             ' Group depth is read once. Client groups get depth-1, their location and search
             ' children get depth, and search groups under locations get depth+1.
             Dim DepthExclusion As Integer = Convert.ToInt32(_db.GetValue($"SELECT `depth` FROM `MasterGroups` WHERE `GroupId` = {groupId};", "-9999", False))
-            Dim frmSearch As frmNewGroups = Nothing
             ' If the search dialog is cancelled, chkSearch is unchecked. Every later use of
             ' frmSearch is guarded by chkSearch, so frmSearch is never Nothing when it is read.
             If (frm.chkSearch.Checked) Then
@@ -162,10 +163,10 @@ Public Class AddClientToGroupCommand
                         strpendingCtrl = "2"
                         If (Not frm.chkSync.Checked) Then strpendingCtrl = "-" & strpendingCtrl
                         Using dsLocation As System.Data.DataSet = _db.ExecuteDataTable($"Select LocationID,Name from Locations Where ClientID={masterClientId};", False)
-                            ' A client with no locations exits the method entirely. Remaining
-                            ' selections, the tree refresh and the publish are all skipped, and
-                            ' groups already created stay.
-                            If (IsDataSetEmpty(dsLocation)) Then Exit Sub
+                            ' A client with no locations is skipped. Remaining selections, the
+                            ' tree refresh and the publish still run, and the client group
+                            ' already created stays.
+                            If (IsDataSetEmpty(dsLocation)) Then Continue For
                             For Each cRow As System.Data.DataRow In dsLocation.Tables(0).Rows
                                 Dim newLocationGroupId As Int32 = CreateNewMasterGroup(cRow("Name").ToString, DepthExclusion, newgroupId, 2)
                                 If (newLocationGroupId > 0) Then
@@ -208,6 +209,9 @@ Public Class AddClientToGroupCommand
                     ModifyGroupEventMessage.PropertyName.Children}))
         Catch ex As Exception
             g_Logger.LogEvent($"Error adding client to group. Message: {ex.Message}", EventLogEntryType.Error, 1, False)
+        Finally
+            If (frmSearch IsNot Nothing) Then frmSearch.Dispose()
+            If (frm IsNot Nothing) Then frm.Dispose()
         End Try
     End Sub
 
