@@ -86,7 +86,7 @@ Public Class AddSearchToGroup
             Using frmNG As New frmNewGroups(groupId, 2)
                 If frmNG.ShowDialog() <> DialogResult.OK Then Return
 
-                ' The parent's depth is read once, and that same value is written as Depth on
+                ' The parent's depth is read once, and one more than it is written as Depth on
                 ' every new subgroup in the loop.
                 Dim groupDepth As Integer = Convert.ToInt32(_db.GetValue(String.Format("SELECT `depth` FROM `MasterGroups` WHERE `GroupId` = {0};", groupId), "-9999", False))
 
@@ -100,7 +100,7 @@ Public Class AddSearchToGroup
                     ' new Parents is ",1,12,". Fullname gets "." plus the name, Children starts as
                     ' ",", GroupType is inherited, and the Guid is fresh.
                     Dim pId As Integer = _db.ExecuteSQLL("Insert into MasterGroups (ParentID,Parents,Name,Depth,fullname,Children,GroupType,`Guid`) (select GroupID," &
-                        "CONVERT(CONCAT(Parents,GroupID,',') using latin1),'" & EscapeSql(sName) & "'," & CStr(groupDepth) & ",CONVERT(CONCAT(Fullname,'." & EscapeSql(sName) _
+                        "CONVERT(CONCAT(Parents,GroupID,',') using latin1),'" & EscapeSql(sName) & "'," & CStr(groupDepth + 1) & ",CONVERT(CONCAT(Fullname,'." & EscapeSql(sName) _
                         & "') using latin1),',',GroupType,uuid() from MasterGroups where GroupID=" & CStr(groupId) & ");", False)
 
                     ' A non-positive result skips all follow-up updates for this search, but the
