@@ -120,7 +120,7 @@ Public Class ConfigureRouterCommand
                 ' LastContact. LIMIT 1 keeps only that computer's router address.
                 Using ds As DataSet = db.ExecuteQuery(String.Format("SELECT DISTINCT `Computers`.`RouterAddress`, `Locations`.`Router`, `Locations`.`RouterPort`, `Routers`.`Port` AS `ConnectionType` " &
                                      "FROM `Computers`, `Locations`, `Routers` " &
-                                     "WHERE `Computers`.`LocationID` = {0} AND `Locations`.`Router` = `Routers`.`RouterID` " &
+                                     "WHERE `Computers`.`LocationID` = {0} AND `Locations`.`LocationID` = `Computers`.`LocationID` AND `Locations`.`Router` = `Routers`.`RouterID` " &
                                      "ORDER BY FLAGS&16 DESC,LastContact DESC LIMIT 1", locationId))
 
                     If IsDataSetEmpty(ds) Then
