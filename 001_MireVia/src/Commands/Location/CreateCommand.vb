@@ -28,10 +28,8 @@ Public Class CreateCommand
             With DirectCast(parameter, IxbeDor.Classes.TargetedObject)
                 Select Case .TargetType
                     Case EvvaLin.Interfaces.ManagedType.Client
-                        ' Both CreateLocation and NameChange are required for this client. "And"
-                        ' calls both checks even when the first is False.
-                        Return g_Permissions.ClientAccess(PermissionsManager.ClientPermissions.CreateLocation, DirectCast(.TargetId, Integer)) And
-                                g_Permissions.ClientAccess(PermissionsManager.ClientPermissions.NameChange, DirectCast(.TargetId, Integer))
+                        ' CreateLocation is required for this client.
+                        Return g_Permissions.ClientAccess(PermissionsManager.ClientPermissions.CreateLocation, DirectCast(.TargetId, Integer))
 
                 End Select
 
