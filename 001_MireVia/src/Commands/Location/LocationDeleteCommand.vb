@@ -172,6 +172,8 @@ Public Class LocationDeleteCommand
                                 Next
                             Else
                                 'there were no other locations, reassign to the root (0) contact, tickets, and passwords
+                                frm.Dispose()
+                                frm = Nothing
                                 If Not _windowService.ActionableResult($"This client has no other Locations to reassign ""{sn.Text}""'s Tickets, Passwords and Contacts to. Are you sure you would like to delete this Location?", "Delete Location?", "DELETE") Then
                                     Return (False)
                                 End If
@@ -180,15 +182,15 @@ Public Class LocationDeleteCommand
                                 _db.Execute($"UPDATE `contacts` SET LocationID=0 WHERE `LocationID`={lngLocationID}", False)
 
                                 'remove this from the tree
-                                Try
-                                    ' A failing plugin is logged and skipped, so its error never
-                                    ' stops the database deletion that follows.
-                                    For Each client As EvvaLin.Interfaces.IClient In objPlugin.ClientPlugin
+                                ' A failing plugin is logged and skipped, so its error never
+                                ' stops the database deletion that follows.
+                                For Each client As EvvaLin.Interfaces.IClient In objPlugin.ClientPlugin
+                                    Try
                                         client.DeleteLocation(objPlugin.GetLocationInfo(sn.Tag))
-                                    Next
-                                Catch ex As Exception
-                                    LogEvent("DeleteLocation Exception: " & ex.Message)
-                                End Try
+                                    Catch ex As Exception
+                                        LogEvent("DeleteLocation Exception: " & ex.Message)
+                                    End Try
+                                Next
                                 ' The audit and its backup of the locations row must run before
                                 ' the row is deleted, or GenerateBackup has nothing to copy.
                                 g_Audit.AuditAction(sn.Text, EvvaLin.Classes.AuditManager.AuditObjects.Location_Delete, sn.Tag.ToString(), _db, GenerateBackup("locations", sn.Tag, "LocationID", _db), "", "")
@@ -229,6 +231,8 @@ Public Class LocationDeleteCommand
                                 Next
                             Else
                                 If Not _windowService.ActionableResult("No Location was selected. Would you like to still delete this Location and dissociate its Tickets, Passwords and Contacts?", "Confirm Deletion and Dissociation", "DELETE") Then
+                                    frm.Dispose()
+                                    frm = Nothing
                                     Return (False)
                                 End If
                                 ' LocationID 0 leaves the tickets, passwords and contacts with no
@@ -243,13 +247,13 @@ Public Class LocationDeleteCommand
                         End If
 
                         'remove this from the tree
-                        Try
-                            For Each client As EvvaLin.Interfaces.IClient In objPlugin.ClientPlugin
+                        For Each client As EvvaLin.Interfaces.IClient In objPlugin.ClientPlugin
+                            Try
                                 client.DeleteLocation(objPlugin.GetLocationInfo(sn.Tag))
-                            Next
-                        Catch ex As Exception
-                            LogEvent("DeleteLocation Exception: " & ex.Message)
-                        End Try
+                            Catch ex As Exception
+                                LogEvent("DeleteLocation Exception: " & ex.Message)
+                            End Try
+                        Next
                         g_Audit.AuditAction(sn.Text, EvvaLin.Classes.AuditManager.AuditObjects.Location_Delete, sn.Tag.ToString(), _db, GenerateBackup("locations", sn.Tag, "LocationID", _db), "", "")
                         _db.Execute($"DELETE FROM `locations` WHERE `LocationID` = {lngLocationID}", False)
                         _db.Execute($"DELETE FROM `h_locationstats` where `LocationID` = {lngLocationID}", False)
