@@ -67,6 +67,7 @@ Public Class AddCustomMonitorCommand
         Dim compID = 0
         If TypeOf parameter Is TargetedObject Then
             compID = DirectCast(DirectCast(parameter, TargetedObject).TargetId, Int32)
+            If DirectCast(parameter, TargetedObject).TargetType = ManagedType.NetworkDevice Then compID = 0 - compID
         ElseIf TypeOf parameter Is EvvaLin.Models.Computer OrElse TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) Then
             compID = HelperMethods.GetComputerId(parameter, CommandName, _dal)
             ' A result below 1 is treated as no computer, and nothing opens.
