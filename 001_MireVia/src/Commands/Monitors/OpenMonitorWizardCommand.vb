@@ -166,6 +166,12 @@ Public Class OpenMonitorWizardCommand
             If id < 1 Then Return False
             Return g_Permissions.ComputerAccess(PermissionsManager.ComputerPermissions.AddMonitor, id)
         End If
+        If TypeOf parameter Is Group Then
+            Dim groupId = 0
+            Return Int32.TryParse(DirectCast(parameter, Group).Id, groupId) AndAlso groupId > 0 AndAlso
+                   g_Permissions.SystemAccess(PermissionsManager.UserPermissions.AgentDeployment_Add) AndAlso
+                   g_Permissions.SystemAccess(CType(68, PermissionsManager.UserPermissions))
+        End If
 
         Return False
     End Function
