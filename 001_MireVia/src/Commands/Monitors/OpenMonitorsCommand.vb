@@ -108,7 +108,7 @@ Public Class OpenMonitorsCommand
                 ' client or all monitors.
                 Int32.TryParse(computer.Id, intComputerId)
 
-                If computer.Location IsNot Nothing AndAlso computer.Location.Id < 1 Then
+                If computer.Location IsNot Nothing AndAlso computer.Location.Id > 0 Then
                     intLocationId = computer.Location.Id
                 End If
 
