@@ -359,10 +359,10 @@ Namespace Commands.Redirectors
                             End If
                         End If
 
-                        ' Settings are read from the entry for the id as requested, while the
-                        ' launch uses the resolved RedirectorID. First throws if the entry is
+                        ' Settings are read from the entry for the resolved RedirectorID, which
+                        ' the launch also uses. First throws if the entry is
                         ' missing, and the Catch below logs it.
-                        Dim redirector = _tunnelManager.Redirectors.Where(Function(match) match.RedirectorID = info.RedirectorId).First()
+                        Dim redirector = _tunnelManager.Redirectors.Where(Function(match) match.RedirectorID = RedirectorID).First()
 
                         ' Is running in legacy/console mode?
                         Dim consoleHidden = False
@@ -390,6 +390,8 @@ Namespace Commands.Redirectors
                                 ' computer.
                                 If ComputerID = ProbeId OrElse ProbeId < 1 Then
                                     SecondComputerID = GetMasterComputer(LocationId, objdbCMD, ComputerID)
+                                Else
+                                    SecondComputerID = ProbeId
                                 End If
                                 ' A value below 1, or the target itself, means no second computer
                                 ' is usable.
@@ -424,7 +426,7 @@ Namespace Commands.Redirectors
                         End If
 
                         ' ScreenConnect failboat
-                        If {7, 54, 25, 1}.Contains(info.RedirectorId) Then
+                        If {7, 54, 25, 1}.Contains(RedirectorID) Then
                             ' Run the Redirector tunnel command and keep it open
                             RunRedirector(RedirectorID, SecondComputerID, managedTargetAddress, PrintOut, ComputerID, True, consoleHidden, reason)
                         Else
