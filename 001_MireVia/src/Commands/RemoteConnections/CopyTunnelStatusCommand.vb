@@ -29,9 +29,9 @@ Public Class CopyTunnelStatusCommand
         End If
 
         If TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) Then
-            ' Only the first computer is used. An empty collection makes First throw here, outside
-            ' the Try.
-            CopyTunnelStatusAction(GetTunnelTagForModel(DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Computer)).First()))
+            ' Only the first computer is used. An empty collection does nothing.
+            Dim computers = DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Computer))
+            If computers.Any() Then CopyTunnelStatusAction(GetTunnelTagForModel(computers.First()))
             Return
         End If
 

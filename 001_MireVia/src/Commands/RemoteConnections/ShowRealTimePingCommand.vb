@@ -33,9 +33,9 @@ Public Class ShowRealTimePingCommand
         End If
 
         If TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) Then
-            ' Only the first computer is shown. An empty collection makes First throw here, with
-            ' no Try around it.
-            ShowTunnelStatusAction(DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Computer)).First())
+            ' Only the first computer is shown. An empty collection does nothing.
+            Dim computers = DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Computer))
+            If computers.Any() Then ShowTunnelStatusAction(computers.First())
             Return
         End If
 
