@@ -64,7 +64,6 @@ Public Class PingRequestCommand
                 While i <= 5
                     bTunnel.Ping()
                     i = (i + 1)
-                    i = (i + 1)
                 End While
             End If
         Catch exception As Exception
