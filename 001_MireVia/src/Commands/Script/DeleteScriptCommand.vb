@@ -136,18 +136,25 @@ Namespace Commands.Script
                         Else
                             ' When there is no other script to offer, the command ends and nothing
                             ' is reassigned or deleted.
+                            importer.Dispose()
                             Return
                         End If
                     End Using
                     FinishListView(lstState, True)
-                    If importer.ShowDialog(objFrmMain) <> System.Windows.Forms.DialogResult.OK Then Return
-                    ' Only the first checked item is used. Both group tables are pointed at it
-                    ' before the delete goes ahead.
+                    If importer.ShowDialog(objFrmMain) <> System.Windows.Forms.DialogResult.OK Then
+                        importer.Dispose()
+                        Return
+                    End If
+                    ' Only the first checked item is used. Both group tables and the agents are
+                    ' pointed at it before the delete goes ahead.
                     For Each itm As ListViewItem In importer.lst.CheckedItems
                         _db.Execute("Update groupdagents Set ScriptID=" & itm.Tag.ToString & " where ScriptID=" & scriptId & ";", False)
                         _db.Execute("Update groupagents Set ScriptID=" & itm.Tag.ToString & " where ScriptID=" & scriptId & ";", False)
+                        _db.Execute("Update agents Set Changed=SIGN(Changed)*" & itm.Tag.ToString & " where ABS(Changed)=" & scriptId & ";", False)
                         Exit For
                     Next
+                    _db.Execute($"delete from groupscripts where ScriptID={scriptId}", False)
+                    _db.Execute($"delete from scheduledscripts where ScriptID={scriptId}", False)
                     importer.Dispose()
                     importer = Nothing
                 Else
@@ -173,6 +180,7 @@ Namespace Commands.Script
                 Await _rest.DeleteScriptAsync(script.Id)
             Catch ex As Exception
                 _windowService.ShowDialog($"There was an error deleting script {script.Name}({script.Id}).", "Error", DialogButtons.Ok)
+                Return
             End Try
             LegacyConsole.WriteLine("Script ""{0}"" (ID: {1}) deleted.", script.Name, scriptId)
             FullTreeRefresh(Nothing)
