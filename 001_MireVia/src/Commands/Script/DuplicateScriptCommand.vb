@@ -128,6 +128,7 @@ Namespace Commands.Script
                     Try
                         Call packedScript.LoadFromDataRow(copyDs.Tables(0).Rows(0))
                     Catch ex As Exception
+                        LogEvent(String.Format("An error occurred while duplicating script {0}: {1}", scriptId, ex.Message))
                         _windowService.ShowDialog(String.Format("An error occurred while duplicating script {0}. Please see the logs for more details.", scriptId), "Error", DialogButtons.OK)
                         Exit Sub
                     End Try
