@@ -108,15 +108,18 @@ Namespace Commands.Script
       ElseIf TypeOf (parameter) Is IEnumerable(Of TargetedObject) Then
         Dim parameters = DirectCast(parameter, IEnumerable(Of TargetedObject))
 
-        ' Only the first target's type is checked. A batch runs only when that type is a computer
-        ' or network device; a batch of any other type does nothing. Exceptions are dropped
-        ' because the probe lookup has already shown the user a dialog before throwing.
-        If parameters.Count > 1 Then
+        ' A batch runs only when all targets share the first target's type and that type is a
+        ' computer or network device; a batch of any other type does nothing. A selection with
+        ' mixed types runs each target on its own. Exceptions are logged, as the probe lookup has
+        ' already shown the user a dialog before throwing.
+        If parameters.Count > 1 AndAlso parameters.All(Function(p) p.TargetType = parameters(0).TargetType) Then
           Select Case parameters(0).TargetType
             Case ManagedType.Computer, ManagedType.NetworkDevice
               Try
                 ProcessTargetedObjects(parameters)
               Catch ex As Exception
+                g_Logger.LogEvent(
+                                "Unable to execute Run Script batch. Message: " & ex.Message, EventLogEntryType.Error, 1, False)
               End Try
           End Select
         Else
@@ -214,8 +217,11 @@ Namespace Commands.Script
         Case ManagedType.NetworkDevice
 
           scriptInfo.NetworkDeviceId = idList.First
-          ' Only the first network device's probe is looked up and permission-checked for the
-          ' whole batch.
+          ' Every network device's probe is looked up and permission-checked; the first one's
+          ' probe is stored for the batch.
+          For Each deviceId In idList
+            GetProbeForNetworkDevice(deviceId)
+          Next
           scriptInfo.ComputerId = GetProbeForNetworkDevice(scriptInfo.NetworkDeviceId)
           scriptInfo.NetworkDeviceName = getNetworkDeviceName(scriptInfo.NetworkDeviceId)
           scriptInfo.Type = TargetTypes.NetworkDevice
