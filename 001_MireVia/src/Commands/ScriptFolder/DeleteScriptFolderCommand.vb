@@ -89,10 +89,10 @@ Namespace Commands.ScriptFolder
             Else
                 If TypeOf parameter Is Integer Then
                     folderId = CInt(parameter)
-                    ' An Integer parameter must match a folder in the cached list, or First()
-                    ' throws.
+                    ' An Integer parameter is looked up in the cached list; when it is not found,
+                    ' folder stays Nothing and the numeric id is used.
                     folder = _dal.GetAllScriptFoldersCache().Where(
-                        Function(selector) selector.Id = folderId.ToString()).First()
+                        Function(selector) selector.Id = folderId.ToString()).FirstOrDefault()
                 ElseIf TypeOf parameter Is EvvaLin.Models.ScriptFolder Then
                     folder = DirectCast(parameter, EvvaLin.Models.ScriptFolder)
                     If Not Integer.TryParse(folder.Id, folderId) Then
@@ -248,7 +248,12 @@ Namespace Commands.Searches
             If TypeOf parameter Is EvvaLin.Models.SearchFolder Then
                 OpenNewSearchWindow(CType(parameter, EvvaLin.Models.SearchFolder).Name)
             ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.SearchFolder) Then
-                OpenNewSearchWindow(CType(parameter, IEnumerable(Of EvvaLin.Models.SearchFolder)).First().Name)
+                Dim firstFolder As EvvaLin.Models.SearchFolder = CType(parameter, IEnumerable(Of EvvaLin.Models.SearchFolder)).FirstOrDefault()
+                If firstFolder Is Nothing Then
+                    OpenNewSearchWindow()
+                Else
+                    OpenNewSearchWindow(firstFolder.Name)
+                End If
             ElseIf TypeOf parameter Is EvvaLin.Models.Search Then
                 Dim search As EvvaLin.Models.Search = CType(parameter, EvvaLin.Models.Search)
                 If search.SearchFolder Is Nothing OrElse
