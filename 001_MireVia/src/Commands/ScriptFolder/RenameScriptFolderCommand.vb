@@ -42,18 +42,23 @@ Namespace Commands.ScriptFolder
       Return parameter IsNot Nothing AndAlso TypeOf parameter Is Integer AndAlso DirectCast(parameter, Integer) > 0
     End Function
 
-    Public Overrides Sub Execute(parameter As Object)
+    Public Overrides Async Sub Execute(parameter As Object)
       Dim target As Integer = Convert.ToInt32(parameter)
       Dim newName As String = String.Empty
 
-      ' The prompt repeats until the user enters text that is not empty or whitespace. The
-      ' accepted name is sent without trimming.
+      ' The prompt repeats until the user enters text that is not empty or whitespace; cancelling
+      ' it (Nothing) aborts the rename. The accepted name is sent without trimming.
       While String.IsNullOrWhiteSpace(newName)
         newName = WindowService.InputBox("What would you like to rename this to?", "Rename Script Folder",
                                          Nothing, "Change Name", Nothing)
+        If newName Is Nothing Then Return
       End While
 
-      _dal.RenameScriptFolderAsync(target, newName)
+      Try
+        Await _dal.RenameScriptFolderAsync(target, newName)
+      Catch ex As Exception
+        g_Logger.LogEvent($"Error in {CommandName} command. Unable to rename script folder {target}. Message: {ex.Message}", EventLogEntryType.Error, 1, False)
+      End Try
     End Sub
   End Class
 End Namespace
