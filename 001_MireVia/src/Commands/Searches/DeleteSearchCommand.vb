@@ -274,6 +274,12 @@ Namespace Commands.Searches
                 Throw New NullReferenceException(String.Format("An error occured in '{0}' performing method '{1}'. Could not find Search Id.",
                                                                CommandName, NameOf(ReplaceItemsUsingSearchWithNewSearch)))
             End Try
+            ' Folder nodes share the tree with searches, so their keys are not search ids.
+            If searchableTreeItemsForConsideration.Except(searchableTreeItemsForShowing).Any(Function(folderNode) ReferenceEquals(folderNode, replacementSearchDialog.SearchableTreeViewModel.SelectedItem)) Then
+
+                Throw New ArgumentException(String.Format("An error occured in '{0}' performing method '{1}'. Selected item is a folder, not a search.",
+                                                               CommandName, NameOf(ReplaceItemsUsingSearchWithNewSearch)))
+            End If
             ' Every search placed in the tree has an id of 1 or more, so a key below 1 cannot be
             ' used as a replacement.
             If selectedId < 1 Then
@@ -374,9 +380,11 @@ Namespace Commands.Searches
         Private Function IsParameterAcceptable(parameter As Object) As Boolean
             'Check parameter type...
             If TypeOf parameter Is Integer Then
-                'if it's in the cache, assume we can use it. 
+                'If it's in the cache, load it and check that it is not read only.
                 'If we cant see it, then we can't delete it, so dont bother checking
-                Return objCache.Searches.ContainsKey(CInt(parameter))
+                If Not objCache.Searches.ContainsKey(CInt(parameter)) Then Return False
+                Dim cachedSearch As Search = _dal.GetSearch(CInt(parameter))
+                Return cachedSearch IsNot Nothing AndAlso cachedSearch.IsReadOnly IsNot Nothing AndAlso Not cachedSearch.IsReadOnly.Value
             Else
                 'Get an Search model base on the parameter...
                 Dim SearchItem As Search

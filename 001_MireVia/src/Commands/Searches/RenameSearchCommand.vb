@@ -107,9 +107,13 @@ Partial Public Class RenameSearchCommand
     End Sub
 
     Private Function IsParameterAcceptable(parameter As Object) As Boolean
-        ' An integer id only has to exist in the cached searches; the read-only check below is not
-        ' applied to it.
-        If TypeOf parameter Is Integer Then Return objCache.Searches.ContainsKey(CType(parameter, Integer))
+        ' An integer id must exist in the cached searches, and the search it names must not be
+        ' read only, as below.
+        If TypeOf parameter Is Integer Then
+            If Not objCache.Searches.ContainsKey(CType(parameter, Integer)) Then Return False
+            Dim cachedSearch As Search = _dal.GetSearch(CType(parameter, Integer))
+            Return cachedSearch IsNot Nothing AndAlso cachedSearch.IsReadOnly.HasValue AndAlso Not cachedSearch.IsReadOnly.Value
+        End If
 
         Dim model As Search
         If TypeOf parameter Is Search Then
