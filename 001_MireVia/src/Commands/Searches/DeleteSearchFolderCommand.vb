@@ -102,6 +102,7 @@ Public Class DeleteSearchFolderCommand
             Return
         End If
 
+        If folder Is Nothing Then Return
         Await DeleteSearchFolderAsync(folder)
     End Sub
 
@@ -170,7 +171,7 @@ Public Class DeleteSearchFolderCommand
                 Dim folderSearches As New List(Of Search)
                 For Each search As Search In allSearches
                     If search.SearchFolder IsNot Nothing AndAlso Not String.IsNullOrEmpty(search.SearchFolder.Id) Then
-                        If search.SearchFolder.Id = folderToMoveFrom.Id Then foundQueries.Add(search)
+                        If search.SearchFolder.Id = folderToMoveFrom.Id AndAlso Not foundQueries.Contains(search) Then foundQueries.Add(search)
 
                         Dim searchedFolderId As Integer = -1
                         Dim searchId As Integer = -1
