@@ -60,8 +60,13 @@ Partial Public Class RenameSearchCommand
     ''' </summary>
     Public Overrides Async Sub [Execute](parameter As Object)
         If TypeOf parameter Is Integer Then
-            Dim model = Await _dal.GetSearchAsync(CType(parameter, Integer))
-            RenameSearchAsync(model)
+            Try
+                Dim model = Await _dal.GetSearchAsync(CType(parameter, Integer))
+                RenameSearchAsync(model)
+            Catch e As Exception
+                g_Logger.LogEvent($"Error in {CommandName} command. Unable to retrieve search using REST. Message: {e.Message}",
+                                          EventLogEntryType.[Error], 1, False)
+            End Try
             Return
         End If
 
