@@ -134,13 +134,15 @@ Namespace Commands.SendTo
                 resultList.Add(_dal.PatchUserAsync(userToMove.Id, patchOperations))
             Next
 
-            ' If any patch fails, the method returns False, and SSO maintenance, audits and
-            ' notifications are skipped even when other patches succeeded.
+            ' If any patch fails, only the accounts whose patch succeeded go on to SSO
+            ' maintenance, audits and notifications; the method returns False when none succeeded.
             Try
                 Await Task.WhenAll(resultList)
             Catch ex As Exception
                 g_Logger.LogEvent($"Error in {CommandName} command processing REST patch of User to new User Folder. Message: {ex.Message}", EventLogEntryType.Error, 1, False)
-                Return False
+                usersToMove = usersToMove.Where(Function(x, i) resultList(i).Status = TaskStatus.RanToCompletion).ToList()
+                users = usersToMove.Select(Function(x) New SSO.DomainModels.User(x))
+                If Not usersToMove.Any() Then Return False
             End Try
 
             If userSsoConfig.UseSso Then
