@@ -23,7 +23,7 @@ Namespace Commands.SystemWide
 
         ''' <summary>
         ''' The parameter is ignored; if the reload throws, the reload overlay is removed and the
-        ''' exception is swallowed.
+        ''' exception is logged and swallowed.
         ''' </summary>
         Public Overrides Sub Execute(parameter As Object)
             Try
@@ -32,6 +32,7 @@ Namespace Commands.SystemWide
                 _cache.ReloadCache(_database)
             Catch ex As Exception
                 _cache.RemoveReloadCacheOverlay()
+                g_Logger.LogEvent($"Error in {CommandName} command. Message: {ex.Message}", EventLogEntryType.Error, 1, False)
             End Try
         End Sub
 
