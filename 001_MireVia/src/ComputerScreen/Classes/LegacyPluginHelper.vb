@@ -33,6 +33,7 @@ Namespace ComputerScreen.Classes
                     Exit Sub
                 End If
 
+                Try
                 ' Each plugin's ComputerInit runs here once and those results are discarded; the
                 ' loop below calls it again on the UI thread and keeps that second result.
                 Await Task.WhenAll(_tabs.Select(Function(t) InitTabPage(t, _computerId)))
@@ -49,6 +50,11 @@ Namespace ComputerScreen.Classes
                         lst.Add(theTab)
                     End If
                 Next
+                Catch ex As Exception
+                    _taskSource.SetException(ex)
+                    Me.Close()
+                    Exit Sub
+                End Try
 
                 _taskSource.SetResult(lst)
 
