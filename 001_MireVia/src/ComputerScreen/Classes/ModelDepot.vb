@@ -285,8 +285,8 @@ Namespace ComputerScreen.Classes
         Public Function GetClientLocationPasswords(clientId As Integer, locationId As Integer) As IEnumerable(Of EvvaLin.Data.Models.Password)
             SyncLock _passwordsSyncObject
                 ' Location 0 holds a client's passwords that apply to every location. The result
-                ' is those plus the ones for the requested location. When locationId is 0, both
-                ' halves are the same list, so each of those passwords appears twice.
+                ' is those plus the ones for the requested location. When locationId is 0, only
+                ' the client-wide list is returned.
                 Dim allClients As Integer = 0
                 If Not _passwords.ContainsKey(clientId) Then
                     _passwords.Add(clientId, New Dictionary(Of Integer, IEnumerable(Of EvvaLin.Data.Models.Password)))
@@ -299,6 +299,9 @@ Namespace ComputerScreen.Classes
                 End If
                 ' Concat is lazy, but both parts are lists built by ToList, so enumerating after
                 ' the lock is released reads fixed lists.
+                If locationId = allClients Then
+                    Return _passwords(clientId)(allClients)
+                End If
                 Return _passwords(clientId)(allClients).Concat(_passwords(clientId)(locationId))
             End SyncLock
         End Function
@@ -592,11 +595,13 @@ Namespace ComputerScreen.Classes
                 ' SNMP trap port and community strings are filled in before the model is published
                 ' or cached.
                 Await GetGen2ProbeInformation(model, g_Permissions.User.UserID, g_Logger)
+                ' True only when the probe was found and this call added it. If another caller added
+                ' the id meanwhile, TryAdd fails, the other model stays, and this returns False.
+                Dim added As Boolean = ProbeConfigs.TryAdd(id, model)
                 MessagingService.Publish(New ModelModifiedEventMessage(Of ProbeConfig)(id, Nothing))
+                Return added
             End If
-            ' True only when the probe was found and this call added it. If another caller added
-            ' the id meanwhile, TryAdd fails, the other model stays, and this returns False.
-            Return model IsNot Nothing AndAlso ProbeConfigs.TryAdd(id, model)
+            Return False
         End Function
 
         Private Async Function GetGen2ProbeInformation(model As ProbeConfig, userId As Integer, logger As ILogger) As Task
