@@ -180,7 +180,7 @@ Namespace ComputerScreen.Controls
                                 If CurrentDirectory.TrimEnd("/").Contains("/") Then
                                     ' if we are in /var/log/ we are really in /var/log (no final slash)
                                     tmpCurrentDirectory = CurrentDirectory.TrimEnd("/")
-                                    tmpCurrentDirectory = tmpCurrentDirectory.Substring(0, tmpCurrentDirectory.LastIndexOf("/"))
+                                    tmpCurrentDirectory = tmpCurrentDirectory.Substring(0, Math.Max(1, tmpCurrentDirectory.LastIndexOf("/")))
                                 End If
                             ElseIf cdTargetDirectory.StartsWith("/") Then
                                 tmpCurrentDirectory = cdTargetDirectory.Trim()
@@ -190,7 +190,7 @@ Namespace ComputerScreen.Controls
                         Else
                             ' An environment-variable path (%temp%) or a drive path (D:\x, second
                             ' character a colon) replaces the current directory outright.
-                            If cdTargetDirectory.StartsWith("%") OrElse cdTargetDirectory.Substring(1).StartsWith(":") Then
+                            If cdTargetDirectory.StartsWith("%") OrElse (cdTargetDirectory.Length > 1 AndAlso cdTargetDirectory.Substring(1).StartsWith(":")) Then
                                 tmpCurrentDirectory = cdTargetDirectory
                             ElseIf cdTargetDirectory.StartsWith("..") Then
                                 If CurrentDirectory.TrimEnd("\").Contains("\") Then
@@ -211,7 +211,7 @@ Namespace ComputerScreen.Controls
                         ' The Windows form uses CD /D so a change of drive also takes effect. Each
                         ' command carries the tracked directory, since cd itself is never sent.
                         If IsUnixStyle Then
-                            command = "cd {0} && {1}"
+                            command = "cd ""{0}"" && {1}"
                         End If
                         Dim message As New RemoteCommandMessage(GeneralComputerInfo.ComputerId, TargetTypes.Computer, RemoteCommandIDs.KnownDosCommand, String.Format(command, CurrentDirectory, InputText))
                         PublishAndMonitor(message)
@@ -304,7 +304,7 @@ Namespace ComputerScreen.Controls
                 End If
                 ' extract the result information
                 USERNAME = DirectCast(ds.Tables(0).Rows(0)("UserName"), String)
-                PASSWORD = DirectCast(ds.Tables(0).Rows(0)("Password"), String)
+                PASSWORD = TryCast(ds.Tables(0).Rows(0)("Password"), String)
             End Using
 
             ' "." is used unless the stored user name carries a DOMAIN\ prefix.
