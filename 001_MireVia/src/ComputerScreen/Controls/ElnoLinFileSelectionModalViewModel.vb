@@ -31,6 +31,7 @@ Namespace ComputerScreen.Controls
 
         Public Sub New(items As System.Collections.IEnumerable, Optional selectionMode As MultiSelectMode = MultiSelectMode.Row)
             _items = items
+            _SelectionMode = selectionMode
         End Sub
 
         Private _selectedItems As New ObservableCollection(Of Classes.ElnoLinFileTargetObject)
