@@ -32,7 +32,15 @@ Public Class MaintenanceSettingsModalViewModel
     Dim _computerId As Integer = 0
     Private _windowService As IWindowService
 
-    Public Property EnableListBox As Boolean = True
+    Private _enableListBox As Boolean = True
+    Public Property EnableListBox As Boolean
+        Get
+            Return _enableListBox
+        End Get
+        Set
+            SetProperty(_enableListBox, Value)
+        End Set
+    End Property
 
     Private _isAlertSelected As Boolean
     Public Property IsAlertsSelected As Boolean
@@ -262,6 +270,12 @@ Public Class MaintenanceSettingsModalViewModel
         Return _unitOfWorkFactory.CreateUnitOfWork
     End Function
 
+    Private Sub ConvertStartTimes()
+        For Each m In _generalComputerInfo.ComputerMaintenanceWindows
+            m.TimeStart = FromServerDate(m.TimeStart.DateTime)
+        Next
+    End Sub
+
     ''' <summary>
     ''' A QueueID of 0 marks a record that has not been saved yet.
     ''' </summary>
@@ -339,6 +353,7 @@ Public Class MaintenanceSettingsModalViewModel
         ' Each GetUnitOfWork call creates a new unit of work. The selection and the edit fields
         ' are not touched here.
         _generalComputerInfo.ComputerMaintenanceWindows = (From c In GetUnitOfWork().ComputerMaintenanceQueue.GetAll Where c.ComputerID = _computerId).ToList
+        ConvertStartTimes()
         _generalComputerInfo.ComputerMaintenance = (From c In GetUnitOfWork().ComputerMaintenanceSettings.GetAll Where c.ComputerID = _computerId).FirstOrDefault
         Me.AllMaintenanceModes = _generalComputerInfo.ComputerMaintenanceWindows
         If AllMaintenanceModes.Count < 1 Then AreMaintenanceModes = False
@@ -392,7 +407,7 @@ Public Class MaintenanceSettingsModalViewModel
         If DisabledType = 0 Then
             _windowService.ShowDialog("You must select an Ignore Type.", "Warning", DialogButtons.Ok)
         Else
-            If AddingModes = True Then
+            If AddingModes = True OrElse SelectedMaintenanceMode Is Nothing Then
                 MessagingServiceEndpoints.SetMaintenanceMode(_computerId, Me.DisabledType, Me.NextDate, Me.Duration, Me.ModeUser, Me.Comments, 0)
             Else
                 ' The selected record's QueueID is sent so the existing window is updated.
@@ -401,6 +416,7 @@ Public Class MaintenanceSettingsModalViewModel
             ' The list is reloaded from the database after sending, so it shows whatever is stored
             ' at this point.
             _generalComputerInfo.ComputerMaintenanceWindows = (From c In GetUnitOfWork().ComputerMaintenanceQueue.GetAll Where c.ComputerID = _computerId).ToList
+            ConvertStartTimes()
             _generalComputerInfo.ComputerMaintenance = (From c In GetUnitOfWork().ComputerMaintenanceSettings.GetAll Where c.ComputerID = _computerId).FirstOrDefault
             AllMaintenanceModes = _generalComputerInfo.ComputerMaintenanceWindows
             If AddingModes = True Then
@@ -479,9 +495,11 @@ Public Class MaintenanceSettingsModalViewModel
                 ' in the edit fields.
                 MessagingServiceEndpoints.ClearMaintenanceMode(_computerId, SelectedMaintenanceMode.QueueID, SelectedMaintenanceMode.Mode, SelectedMaintenanceMode.TimeStart, SelectedMaintenanceMode.Duration)
                 _generalComputerInfo.ComputerMaintenanceWindows = (From c In GetUnitOfWork().ComputerMaintenanceQueue.GetAll Where c.ComputerID = _computerId).ToList
+                ConvertStartTimes()
                 _generalComputerInfo.ComputerMaintenance = (From c In GetUnitOfWork().ComputerMaintenanceSettings.GetAll Where c.ComputerID = _computerId).FirstOrDefault
                 AllMaintenanceModes = _generalComputerInfo.ComputerMaintenanceWindows
-                ' The selection is not reset, so it can still point at the deleted record.
+                ' The selection moves to the first remaining window, or to nothing.
+                SelectedMaintenanceMode = AllMaintenanceModes.FirstOrDefault
                 If AllMaintenanceModes.Count < 1 Then AreMaintenanceModes = False
             End If
         End If
