@@ -39,7 +39,10 @@ Namespace ComputerScreen.Controls
         End Property
         Private _Null As Object
         Public Function Convert(value As Object, targetType As Type, parameter As Object, culture As System.Globalization.CultureInfo) As Object Implements IValueConverter.Convert
-            ' Any value that fails this type test, Nothing included, returns Nothing.
+            ' Nothing stands for a null Boolean?; any other value that fails this type test returns Nothing.
+            If value Is Nothing Then
+                Return Me.Null
+            End If
             If TypeOf value Is Boolean? Then
                 Dim v = CType(value, Boolean?)
                 If Not v.HasValue Then
