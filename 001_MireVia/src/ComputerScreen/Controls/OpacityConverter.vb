@@ -5,9 +5,9 @@ Namespace ComputerScreen.Controls
         Implements IValueConverter
 
         ''' <summary>
-        ''' True maps to 100 and False to 35.
+        ''' True maps to 1.0 and False to 0.35.
         ''' </summary>
-        Private Shared ReadOnly Lookup As New Dictionary(Of Boolean, Double) From {{True, 100}, {False, 35}}
+        Private Shared ReadOnly Lookup As New Dictionary(Of Boolean, Double) From {{True, 1.0}, {False, 0.35}}
 
         Public Property Inverted() As Boolean
 
@@ -16,8 +16,8 @@ Namespace ComputerScreen.Controls
             ' A null Boolean? arrives as Nothing and takes the 0.0 branch, not this one.
             If TypeOf value Is Boolean? Then
                 Dim nbool = CType(value, Boolean?)
-                ' Inverted flips the result. Not inverted, True gives 100. Inverted, False gives
-                ' 100.
+                ' Inverted flips the result. Not inverted, True gives 1.0. Inverted, False gives
+                ' 1.0.
                 state = (nbool.HasValue AndAlso
                     nbool.Value).Equals(Not Me.Inverted)
             ElseIf value Is Nothing Then
