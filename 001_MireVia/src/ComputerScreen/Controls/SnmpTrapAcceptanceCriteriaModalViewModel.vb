@@ -68,13 +68,18 @@ Public Class SnmpTrapAcceptanceCriteriaModalViewModel : Inherits IxbeDor.ViewMod
             Exit Sub
         End If
 
-        getAlertTemplateItemsForm(SelectedAlertTemplate.AlertActionId, "").ShowDialog()
+        Using f = getAlertTemplateItemsForm(SelectedAlertTemplate.AlertActionId, "")
+            f.ShowDialog()
+        End Using
     End Sub
 
     Public ReadOnly Property CreateNewTemplateCommand As ICommand = New RelayCommand(AddressOf CreateNewTemplateAction)
 
     Private Sub CreateNewTemplateAction(sender As Object)
-        Dim result = getAlertTemplateForm(0).ShowDialog()
+        Dim result As Windows.Forms.DialogResult
+        Using f = getAlertTemplateForm(0)
+            result = f.ShowDialog()
+        End Using
 
         ' Templates are reloaded only when the new-template form returns OK.
         If (result = Windows.Forms.DialogResult.OK) Then

@@ -123,7 +123,9 @@ Namespace ComputerScreen.Controls
             ' edit for it.
             If SelectedAlertTemplate Is Nothing Then Return
             If SelectedAlertTemplate.AlertActionId = 0 Then Return
-            modAlerts.getAlertTemplateItemsForm(Me.SelectedAlertTemplate.AlertActionId, "").ShowDialog()
+            Using f = modAlerts.getAlertTemplateItemsForm(Me.SelectedAlertTemplate.AlertActionId, "")
+                f.ShowDialog()
+            End Using
         End Sub
 
         Public ReadOnly Property CreateNewTemplateCommand As ICommand = New RelayCommand(AddressOf CreateNewTemplateAction)
@@ -131,9 +133,11 @@ Namespace ComputerScreen.Controls
         Private Sub CreateNewTemplateAction(sender As Object)
             ' Passing 0 opens the form for a new template. The list is reloaded only when the form
             ' returns OK.
-            If modAlerts.getAlertTemplateForm(0).ShowDialog = DialogResult.OK Then
-                BuildAlertTemplates()
-            End If
+            Using f = modAlerts.getAlertTemplateForm(0)
+                If f.ShowDialog = DialogResult.OK Then
+                    BuildAlertTemplates()
+                End If
+            End Using
         End Sub
 
         ''' <summary>
