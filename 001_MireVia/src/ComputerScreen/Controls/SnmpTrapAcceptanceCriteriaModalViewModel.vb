@@ -168,6 +168,7 @@ Public Class SnmpTrapAcceptanceCriteriaModalViewModel : Inherits IxbeDor.ViewMod
         ' Restores the earlier selection by id; that id must still be in the rebuilt list, or
         ' First throws.
         SelectedAlertTemplate = AlertTemplates.First(Function(a) a.AlertActionId = selectedActionId)
+        NotifyPropertyChanged("SelectedAlertTemplate")
     End Sub
 
     Private Sub Init(factory As IUnitOfWorkFactory)

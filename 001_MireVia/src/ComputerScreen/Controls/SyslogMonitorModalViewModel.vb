@@ -185,6 +185,7 @@ Namespace ComputerScreen.Controls
             Me.NotifyPropertyChanged("AlertTemplates")
             ' First throws if the previously selected id is no longer returned by GetAll.
             Me.SelectedAlertTemplate = Me.AlertTemplates.First(Function(a) a.AlertActionId = _selectedActionID)
+            Me.NotifyPropertyChanged("SelectedAlertTemplate")
         End Sub
 
         ''' <summary>
