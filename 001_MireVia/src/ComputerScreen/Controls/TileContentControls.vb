@@ -44,14 +44,17 @@ Public MustInherit Class TileContentControl
             ' view model is not shown through the old template.
             Me.ContentTemplate = pluginDTVM.View.NormalContentTemplate
             Await AsyncHelpers.RenderAsync()
+            If ViewModel IsNot dataTileViewModel Then Return
             Me.Content = dataTileViewModel.NormalViewModel
           Case TileMode.Maximized
             Me.ContentTemplate = pluginDTVM.View.MaximizedContentTemplate
             Await AsyncHelpers.RenderAsync()
+            If ViewModel IsNot dataTileViewModel Then Return
             Me.Content = dataTileViewModel.MaximizedViewModel
           Case TileMode.Minimized
             Me.ContentTemplate = pluginDTVM.View.MinimizedContentTemplate
             Await AsyncHelpers.RenderAsync()
+            If ViewModel IsNot dataTileViewModel Then Return
             Me.Content = dataTileViewModel.MinimizedViewModel
         End Select
       Catch ex As Exception
@@ -77,14 +80,17 @@ Public MustInherit Class TileContentControl
             ' lookup goes to the Catch and collapses the tile.
             Me.ContentTemplate = Classes.TileWrapper.Mappings(dataTileViewModel.GetType()).NormalDataTemplate
             Await AsyncHelpers.RenderAsync()
+            If ViewModel IsNot dataTileViewModel Then Return
             Me.Content = If(isLegacyTile, Me.Content, dataTileViewModel.NormalViewModel)
           Case TileMode.Maximized
             Me.ContentTemplate = Classes.TileWrapper.Mappings(dataTileViewModel.GetType()).MaximizedDataTemplate
             Await AsyncHelpers.RenderAsync()
+            If ViewModel IsNot dataTileViewModel Then Return
             Me.Content = If(isLegacyTile, Me.Content, dataTileViewModel.MaximizedViewModel)
           Case TileMode.Minimized
             Me.ContentTemplate = Classes.TileWrapper.Mappings(dataTileViewModel.GetType()).MinimizedDataTemplate
             Await AsyncHelpers.RenderAsync()
+            If ViewModel IsNot dataTileViewModel Then Return
             Me.Content = If(isLegacyTile, Me.Content, dataTileViewModel.MinimizedViewModel)
         End Select
       Catch ex As Exception
