@@ -18,7 +18,7 @@ Public Class ProcessRowToColorConverter
     ''' three falls back to NotSelectedBrush.
     ''' </summary>
     Public Function Convert(values() As Object, targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IMultiValueConverter.Convert
-        If values.Count <> 3 OrElse values(1) Is DependencyProperty.UnsetValue OrElse values(2) Is DependencyProperty.UnsetValue Then
+        If values.Count <> 3 OrElse values(0) Is DependencyProperty.UnsetValue OrElse values(1) Is DependencyProperty.UnsetValue OrElse values(2) Is DependencyProperty.UnsetValue Then
             Return NotSelectedBrush
         End If
         Dim isSelected As Boolean = DirectCast(values(0), Boolean)
