@@ -54,6 +54,10 @@ Public Class IpService
         Return False
     End Function
 
+    Public Overrides Function GetHashCode() As Integer
+        Return System.Tuple.Create(Port, Protocol).GetHashCode()
+    End Function
+
     ''' <summary>
     ''' Two services are equal when both port and protocol match, e.g. port 80 with protocol 6 on
     ''' both sides, even if their names differ.
