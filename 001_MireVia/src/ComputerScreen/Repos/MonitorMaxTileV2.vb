@@ -481,11 +481,12 @@ Namespace ComputerScreen.Repos
                                                             ' boundary. Example: 726 s elapsed with a 300 s
                                                             ' interval gives 726 Mod 300 = 126, so nextScan is
                                                             ' now minus 126 s and lastClientScan is now plus 174
-                                                            ' s. An interval of 0 makes the Mod give NaN, and
-                                                            ' CInt then throws OverflowException, which the
-                                                            ' DatabaseAccessException catch does not handle.
-                                                            nextScan = Now.AddSeconds(0 - CInt(lastChanged.Value.TotalSeconds Mod stateChangeInterval))
-                                                            lastClientScan = nextScan.Value.AddSeconds(stateChangeInterval)
+                                                            ' s. An interval of 0 leaves both scan times as
+                                                            ' Nothing.
+                                                            If stateChangeInterval <> 0 Then
+                                                                nextScan = Now.AddSeconds(0 - CInt(lastChanged.Value.TotalSeconds Mod stateChangeInterval))
+                                                                lastClientScan = nextScan.Value.AddSeconds(stateChangeInterval)
+                                                            End If
                                                         End If
                                                     End If
                                                 End If
