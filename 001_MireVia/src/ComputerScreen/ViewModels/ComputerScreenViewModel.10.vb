@@ -108,6 +108,7 @@ Namespace ComputerScreen.ViewModels
             ' ShowDialog blocks until the window closes; completion is judged afterwards by
             ' NewProbeCheck, not by the dialog result.
             brwBrowser.ShowDialog()
+            brwBrowser.Dispose()
 
 
             Return Await Me.NewProbeCheck()
