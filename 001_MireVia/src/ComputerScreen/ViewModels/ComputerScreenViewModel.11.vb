@@ -63,15 +63,17 @@ Namespace ComputerScreen.ViewModels
                                              Nothing)
                 Else
 
-                    ' With several flagged computers, one of them must be the location's own probe
-                    ' (ComputerId equal to LocationProbeId); that row is the one excluded from the
-                    ' list below.
-                    itselfRow = probeRows.First(Function(r) r.Field(Of Integer)("ComputerId") = r.Field(Of Integer)(
+                    ' With several flagged computers, one of them is normally the location's own probe
+                    ' (ComputerId equal to LocationProbeId); when present, that row is the one excluded
+                    ' from the list below.
+                    itselfRow = probeRows.FirstOrDefault(Function(r) r.Field(Of Integer)("ComputerId") = r.Field(Of Integer)(
                         "LocationProbeId"))
 
                     ' Get the id of the location's probe.
-                    otherProbeId = itselfRow.Field(Of Integer)("ComputerId")
-                    otherProbeName = itselfRow.Field(Of String)("Name")
+                    If itselfRow IsNot Nothing Then
+                        otherProbeId = itselfRow.Field(Of Integer)("ComputerId")
+                        otherProbeName = itselfRow.Field(Of String)("Name")
+                    End If
 
                     ' Get the ids of the other probes at the location.
                     probeComputerNames = String.Join(",", probeRows.Where(Function(r) r.Field(Of Integer)("ComputerId") _
