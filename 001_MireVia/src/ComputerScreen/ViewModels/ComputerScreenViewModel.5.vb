@@ -58,14 +58,16 @@ Namespace ComputerScreen.ViewModels
                     Else
 
                         ' On failure this returns before _computerId is reassigned, so
-                        ' GeneralComputerInfo stays the previous computer even though it was
-                        ' already added to the shortcut list.
+                        ' GeneralComputerInfo stays the previous computer; it is taken back out
+                        ' of the shortcut list and its plugins are started again.
                         Try
                             ' If not, then retrieve the info on-demand
                             GeneralComputerInfo = Await GetGeneralComputerInfoAsync(id).ConfigureAwait(True)
                         Catch ex As Exception
                             DialogService.ShowDialog("Couldn't retrieve info for this computer. Please see the logs.", "Error", IDialogService.DialogButtons.Ok, Nothing)
                             Log("ChangeContextAsync: Error in GetGeneralComputerInfoAsync: {0}", ex.Message)
+                            ComputerShortcutList.Remove(GeneralComputerInfo)
+                            InitializePlugins(GeneralComputerInfo.ComputerId)
                             Return False
                         End Try
 
