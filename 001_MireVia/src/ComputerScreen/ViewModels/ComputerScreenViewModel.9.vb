@@ -61,7 +61,7 @@ Namespace ComputerScreen.ViewModels
       Dim httpClient As HttpClients.IHttpClient = IoC.Instance.GetInstance(Of HttpClients.IHttpClient)()
       Dim LocationUri As String = String.Format("{0}/locations/{1}/ProbeConfiguration", httpClient.BaseAddress, Me.GeneralComputerInfo.ComputerLocationId)
 
-      Dim response As Net.Http.HttpResponseMessage = Await httpClient.GetAsync(LocationUri, Nothing, Nothing)
+      Using response As Net.Http.HttpResponseMessage = Await httpClient.GetAsync(LocationUri, Nothing, Nothing)
       Dim content = response.Content
 
       ' A failed call returns False, so the disable path treats the probe as not gen 2 and skips
@@ -78,6 +78,7 @@ Namespace ComputerScreen.ViewModels
       success = probeConfigurationIdValue <> "null"
 
       Return success
+      End Using
 
     End Function
 
@@ -94,6 +95,7 @@ Namespace ComputerScreen.ViewModels
 
       If Not response.IsSuccessStatusCode Then
         LogEvent("GetProbeConfigurationId() : API call was not successful.")
+        response.EnsureSuccessStatusCode()
       End If
 
       probeConfigurationIdValue = Await content.ReadAsStringAsync()
