@@ -264,7 +264,7 @@ Namespace ComputerScreen.ViewModels
             End Get
         End Property
 
-        Private Property _memoryUsage As Long
+        Private _memoryUsage As Long
 
         ''' <summary>
         ''' Integer division by 1024 drops any remainder. For example, 2,560 gives 2 and 1,023 gives
