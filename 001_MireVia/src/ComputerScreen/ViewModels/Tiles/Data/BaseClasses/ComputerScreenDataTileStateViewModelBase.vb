@@ -37,11 +37,10 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.BaseClasses
         Private _currentComputerDataLoaded As Boolean
 
         ''' <summary>
-        ''' Shared by every instance of every derived tile. It is filled once, from the marked
-        ''' fields of whichever instance first handles a computer removal, and later calls reuse
-        ''' that list.
+        ''' Kept per instance. It is filled once, from this instance's marked fields, when it
+        ''' first handles a computer removal, and later calls reuse that list.
         ''' </summary>
-        Private Shared _backingFields As IList(Of System.Collections.IDictionary)
+        Private _backingFields As IList(Of System.Collections.IDictionary)
 
 #End Region
 
