@@ -105,6 +105,7 @@ Public MustInherit Class ComputerScreenNormalDataTileViewModelBase
         ' The lock is held across the awaited Load, so overlapping ticks queue up until the load
         ' finishes.
         Await _dataAccessDateLock.WaitAsync()
+        Try
         'Load new data only if the date delta is more than 5 minutes
         If (DateTime.Now.Subtract(DataAccessDate).TotalSeconds > 300) Then
             ' DataAccessDate is stamped before loading, so the next window counts from the start
@@ -117,7 +118,9 @@ Public MustInherit Class ComputerScreenNormalDataTileViewModelBase
         ' advancing.
         NotifyPropertyChanged(NameOf(DataAge))
 
+        Finally
         _dataAccessDateLock.Release()
+        End Try
     End Sub
 
     ''' <summary>
