@@ -147,9 +147,14 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             End Try
 
             Dim path = $"{Environment.ExpandEnvironmentVariables("%temp%")}\{System.IO.Path.GetFileName(filename)}"
-            If File.Exists(path) Then File.Delete(path)
+            Try
+                If File.Exists(path) Then File.Delete(path)
 
-            File.WriteAllBytes(path, data)
+                File.WriteAllBytes(path, data)
+            Catch ex As IOException
+                g_Logger.LogException(ex, Nothing)
+                Return
+            End Try
 
             Diagnostics.Process.Start(path)
         End Sub
