@@ -374,20 +374,21 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
 
             Await Load(False, False)
 
-            If Me.Alerts.Count > 0 Then
+            If Me.Alerts IsNot Nothing AndAlso Me.Alerts.Count > 0 Then
                 Me.Selection.Clear()
 
                 Try
                     ' DirectCast throws unless param is a boxed Integer. That exception is handled
                     ' by the Catch below.
-                    Me.Selection.Add(Me.Alerts.FirstOrDefault(Function(x) x.AlertId = DirectCast(param, Integer)))
+                    Dim recentAlert As AlertViewModel = Me.Alerts.FirstOrDefault(Function(x) x.AlertId = DirectCast(param, Integer))
+                    If recentAlert IsNot Nothing Then Me.Selection.Add(recentAlert)
                     Me.FocusedRow = Me.Selection.LastOrDefault()
 
                     ' Raised explicitly because changing Selection does not notify
                     ' SelectedAlertDetails.
                     Me.NotifyPropertyChanged("SelectedAlertDetails")
                 Catch ex As Exception
-                    g_Logger.LogException(ex, $"ALERT_ID={DirectCast(param, Integer)}")
+                    g_Logger.LogException(ex, $"ALERT_ID={param}")
                 End Try
             End If
 
@@ -585,6 +586,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 Return New ObservableCollection(Of AlertViewModel)(items)
             Catch ex As Exception
                 g_Logger.LogException(ex)
+                Throw
             End Try
         End Function
 
