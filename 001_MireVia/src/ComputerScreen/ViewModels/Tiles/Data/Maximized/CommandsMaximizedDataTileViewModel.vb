@@ -275,6 +275,10 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
 
         Private Sub AllCommandsAction(sender As Object)
             FilterCriteria = Nothing
+
+            IsRunningCommandsSelected = False
+            IsFailedCommandsSelected = False
+            IsAllCommandsSelected = True
         End Sub
 
         Private ReadOnly _filterFailedCommand As ICommand = New RelayCommand(AddressOf FilterFailedAction, Nothing, Nothing, False, Nothing)
@@ -366,13 +370,13 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
 
                 If Not _failedRemoteCommandsCounts.ContainsKey(ObjectId) Then
                     _failedRemoteCommandsCounts.Add(ObjectId, allCommandsSummaryInfo.FailedCount)
-                Else
+                ElseIf getNewData Then
                     _failedRemoteCommandsCounts(ObjectId) = allCommandsSummaryInfo.FailedCount
                 End If
 
                 If Not _runningRemoteCommandsCounts.ContainsKey(ObjectId) Then
                     _runningRemoteCommandsCounts.Add(ObjectId, allCommandsSummaryInfo.RunningCount)
-                Else
+                ElseIf getNewData Then
                     _runningRemoteCommandsCounts(ObjectId) = allCommandsSummaryInfo.RunningCount
                 End If
 
