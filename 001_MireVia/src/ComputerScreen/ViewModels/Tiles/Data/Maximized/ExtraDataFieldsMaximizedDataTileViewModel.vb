@@ -231,18 +231,20 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             MessagingService.Publish(New ResetExtraFieldDataMessage(edf.ExtraFieldDefinitionId,  ObjectId))
             ' When a row exists for id 0 and this definition, its value becomes both the stored
             ' and the current value; otherwise the type-based fallback below applies.
-            Dim efd = GetUnitOfWork().ExtraFieldData.GetByIdAndExtraFieldIdOrDefault(0, edf.ExtraFieldDefinitionId)
-            _resetting = True
-            If efd IsNot nothing Then
-                edf.Value = efd.Value
-                edf.CurrentValue = efd.Value
-            ElseIf edf.Type = ExtraFieldType.String OrElse edf.Type = ExtraFieldType.Date Then
-                edf.Value = String.Empty
-                edf.CurrentValue = String.Empty
-            ElseIf edf.Type = ExtraFieldType.Boolean
-                edf.Value = False
-                edf.CurrentValue = False
-            End If
+            Using uow = GetUnitOfWork()
+                Dim efd = uow.ExtraFieldData.GetByIdAndExtraFieldIdOrDefault(0, edf.ExtraFieldDefinitionId)
+                _resetting = True
+                If efd IsNot nothing Then
+                    edf.Value = efd.Value
+                    edf.CurrentValue = efd.Value
+                ElseIf edf.Type = ExtraFieldType.String OrElse edf.Type = ExtraFieldType.Date Then
+                    edf.Value = String.Empty
+                    edf.CurrentValue = String.Empty
+                ElseIf edf.Type = ExtraFieldType.Boolean
+                    edf.Value = False
+                    edf.CurrentValue = False
+                End If
+            End Using
             edf.IsDirty = False
             IsSaveEnabled = PendingChanges.Count > 0
             _resetting = False
