@@ -477,7 +477,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 Dim goToDriveId = If(param Is Nothing, 0, DirectCast(param, Integer))
 
                 If goToDriveId <> 0 Then
-                    Dim drive = HardDrives.FirstOrDefault(Function(h) h.DriveId = goToDriveId)
+                    Dim drive = HardDrives?.FirstOrDefault(Function(h) h.DriveId = goToDriveId)
                     If Not drive Is Nothing Then
                         Me.SelectedHardDrives.Clear()
                         Me.SelectedHardDrives.Add(drive)
@@ -488,11 +488,10 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             Finally
                 ' The Finally block guarantees that the storage page always opens with a selection
                 ' whenever at least one drive is listed.
-                If Me.SelectedHardDrives.Count = 0 AndAlso Me.HardDrives.Count > 0 Then
+                If Me.SelectedHardDrives.Count = 0 AndAlso Me.HardDrives IsNot Nothing AndAlso Me.HardDrives.Count > 0 Then
                     Me.SelectedHardDrives.Add(Me.HardDrives.First)
                 End If
 
-                Me._loadLock.Release()
                 ' The AutoResetEvent stays signaled when SetProperties sets it with no waiter.
                 ' Resetting it here clears that leftover signal, so a later wait cannot pass
                 ' before the next load finishes.
@@ -1123,6 +1122,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 Me.GetUnitOfWork()
 
                 Dim tasks = New List(Of Task)
+                Dim id As Integer = Me.ObjectId
 
                 ' Each dictionary caches results per ObjectId. Switching back to a computer
                 ' already seen reuses its data, unless getNewData forces every query to run again.
@@ -1131,54 +1131,54 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                     ' continuation then faults, Task.WhenAll throws, and the Catch block logs it.
                     ' The dictionary is not updated, so its bound property keeps its previous
                     ' value, or Nothing if it had none.
-                    tasks.Add(GetChassisAndBiosStats().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._chassisBiosStats, ObjectId, getTask.Result)))
+                    tasks.Add(GetChassisAndBiosStats().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._chassisBiosStats, id, getTask.Result)))
                 End If
 
                 If Not Me._processors.ContainsKey(Me.ObjectId) OrElse getNewData Then
-                    tasks.Add(GetProcessors().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._processors, ObjectId, getTask.Result)))
+                    tasks.Add(GetProcessors().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._processors, id, getTask.Result)))
                 End If
 
                 If Not Me._memorySlots.ContainsKey(Me.ObjectId) OrElse getNewData Then
-                    tasks.Add(GetMemorySlots().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._memorySlots, ObjectId, getTask.Result)))
+                    tasks.Add(GetMemorySlots().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._memorySlots, id, getTask.Result)))
                 End If
 
                 If Not Me._deviceDrivers.ContainsKey(Me.ObjectId) OrElse getNewData Then
-                    tasks.Add(GetDeviceDrivers().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._deviceDrivers, ObjectId, getTask.Result)))
+                    tasks.Add(GetDeviceDrivers().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._deviceDrivers, id, getTask.Result)))
                 End If
 
                 If Not Me._printers.ContainsKey(Me.ObjectId) OrElse getNewData Then
-                    tasks.Add(GetPrinters().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._printers, ObjectId, getTask.Result)))
+                    tasks.Add(GetPrinters().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._printers, id, getTask.Result)))
                 End If
 
                 If Not Me._sensors.ContainsKey(Me.ObjectId) OrElse getNewData Then
-                    tasks.Add(GetSensors().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._sensors, ObjectId, getTask.Result)))
+                    tasks.Add(GetSensors().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._sensors, id, getTask.Result)))
                 End If
 
                 If Not Me._systemSlots.ContainsKey(Me.ObjectId) OrElse getNewData Then
-                    tasks.Add(GetSystemSlots().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._systemSlots, ObjectId, getTask.Result)))
+                    tasks.Add(GetSystemSlots().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._systemSlots, id, getTask.Result)))
                 End If
 
                 If Not Me._upsBatteries.ContainsKey(Me.ObjectId) OrElse getNewData Then
-                    tasks.Add(GetUpsBatteries().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._upsBatteries, ObjectId, getTask.Result)))
+                    tasks.Add(GetUpsBatteries().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._upsBatteries, id, getTask.Result)))
                 End If
 
                 If Not Me._displayMonitors.ContainsKey(Me.ObjectId) OrElse getNewData Then
-                    tasks.Add(GetDisplayMonitors().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._displayMonitors, ObjectId, getTask.Result)))
+                    tasks.Add(GetDisplayMonitors().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._displayMonitors, id, getTask.Result)))
                 End If
 
                 If Not Me._displayAdapters.ContainsKey(Me.ObjectId) OrElse getNewData Then
-                    tasks.Add(GetDisplayAdapters().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._displayAdapters, ObjectId, getTask.Result)))
+                    tasks.Add(GetDisplayAdapters().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._displayAdapters, id, getTask.Result)))
                 End If
 
                 If Not Me._hardDrives.ContainsKey(Me.ObjectId) OrElse getNewData Then
-                    tasks.Add(GetHardDrives().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._hardDrives, ObjectId, getTask.Result)))
+                    tasks.Add(GetHardDrives().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._hardDrives, id, getTask.Result)))
                 End If
 
                 ' Fetch Last Inventory Dates
                 If Not Me._inventoryDates.ContainsKey(Me.ObjectId) OrElse getNewData Then
                     ' The inventory age shown on this tile comes from the last run of the
                     ' DriveInfo command only.
-                    tasks.Add(UtilityMethods.GetLastInventoryRunDate(Me.ObjectId, RemoteCommandIDs.DriveInfo).ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._inventoryDates, ObjectId, getTask.Result)))
+                    tasks.Add(UtilityMethods.GetLastInventoryRunDate(Me.ObjectId, RemoteCommandIDs.DriveInfo).ContinueWith(Sub(getTask) UtilityMethods.AddReplace(Me._inventoryDates, id, getTask.Result)))
                 End If
 
                 ' All queries start together and the method waits for every one of them. One
