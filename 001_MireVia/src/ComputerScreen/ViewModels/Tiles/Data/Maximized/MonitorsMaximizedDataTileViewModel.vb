@@ -48,9 +48,9 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
 		''' </summary>
 		Private ReadOnly _monitorTileFilterApiLookupTable As New Dictionary(Of String, IMaxMonitorTileDataContext.MonitorTileFilters) From {
 			{ALL, IMaxMonitorTileDataContext.MonitorTileFilters.All},
-			{FAILED, IMaxMonitorTileDataContext.MonitorTileFilters.Success},
+			{FAILED, IMaxMonitorTileDataContext.MonitorTileFilters.Failed},
 			{WARNING, IMaxMonitorTileDataContext.MonitorTileFilters.Warning},
-			{SUCCESS, IMaxMonitorTileDataContext.MonitorTileFilters.Failed},
+			{SUCCESS, IMaxMonitorTileDataContext.MonitorTileFilters.Success},
 			{INSTALLING, IMaxMonitorTileDataContext.MonitorTileFilters.Installing},
 			{DOONLY, IMaxMonitorTileDataContext.MonitorTileFilters.DataCollectionOnly}
 		}
@@ -62,7 +62,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
 		Private _viewModel As Object
 
 		Private Property _integrations As IDictionary(Of String, IMaxMonitorTileDataContext)
-		Private Property _initialized As Int32 = 0
+		Private _initialized As Int32 = 0
 		Private Property _initializeLock As Object = New Object
 
 		Private _stateFilters As ObservableCollection(Of LTTreeNavItem)
