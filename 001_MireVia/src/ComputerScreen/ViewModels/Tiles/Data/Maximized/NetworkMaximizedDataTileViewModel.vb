@@ -682,6 +682,9 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                         ' when another computer is shown, so that computer's list is rebuilt on
                         ' its next display.
                         UtilityMethods.TryRemove(_localShares, message.TargetId)
+                        UtilityMethods.TryRemove(_openPorts, message.TargetId)
+                        UtilityMethods.TryRemove(_dnsLists, message.TargetId)
+                        UtilityMethods.TryRemove(_networkNeighborhoods, message.TargetId)
                         If ObjectId = message.TargetId Then
                             Await Load(True, True)
                         End If
@@ -708,6 +711,10 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             Try
                 Dim uow = GetUnitOfWork()
                 Dim getTasks As New List(Of Task)
+                Dim id As Integer = ObjectId
+                Dim uiScheduler As TaskScheduler =
+                    If(System.Threading.SynchronizationContext.Current IsNot Nothing,
+                       TaskScheduler.FromCurrentSynchronizationContext(), TaskScheduler.Current)
                 ' Network cards are fetched only when they are not cached for this computer or
                 ' when new data is requested. The net mask and inventory date below follow the
                 ' same rule.
@@ -715,7 +722,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                     getTasks.Add(
                         GetNetworkCards(uow) _
                         .ContinueWith(Sub(getTask) _
-                            UtilityMethods.AddReplace(_networkCards, ObjectId, getTask.Result)))
+                            UtilityMethods.AddReplace(_networkCards, id, getTask.Result), uiScheduler))
                 End If
                 ' The computer refresh always runs. The throttle is bypassed only when both
                 ' getNewData and ignoreThrottle are True.
@@ -724,13 +731,13 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                     getTasks.Add(
                         GetNetMask(uow) _
                         .ContinueWith(Sub(getTask) _
-                            UtilityMethods.AddReplace(_netMasks, ObjectId, getTask.Result)))
+                            UtilityMethods.AddReplace(_netMasks, id, getTask.Result), uiScheduler))
                 End If
                 If Not _inventoryDates.ContainsKey(ObjectId) OrElse getNewData Then
                     getTasks.Add(
-                        UtilityMethods.GetLastInventoryRunDate(ObjectId, RemoteCommandIDs.ResendInventorySummary) _
+                        UtilityMethods.GetLastInventoryRunDate(id, RemoteCommandIDs.ResendInventorySummary) _
                         .ContinueWith(Sub(getTask) _
-                            UtilityMethods.AddReplace(_inventoryDates, ObjectId, getTask.Result)))
+                            UtilityMethods.AddReplace(_inventoryDates, id, getTask.Result), uiScheduler))
                 End If
 
                 Await Task.WhenAll(getTasks.ToArray)
