@@ -104,10 +104,10 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
 
                 'get the correct model by the filter for cmdid
                 Dim dbCommand As ProbeCommand = Me.GetUnitOfWork().ProbeCommands.GetAll() _
-                    .Where(Function(p) p.Command = CInt(item.Command)) _
+                    .Where(Function(p) p.CmdId = item.CommandId) _
                     .FirstOrDefault()
 
-                ' The lookup takes the first row whose Command matches the item's Command. When
+                ' The lookup takes the row whose CmdId matches the item's CommandId. When
                 ' there is no match, the item is skipped without a message.
                 If dbCommand Is Nothing Then
                     Continue For
