@@ -31,12 +31,13 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             Try
                 Using uow = GetUnitOfWork()
                     Dim tasksToWaitFor As New List(Of Task)
+                    Dim id As Integer = ObjectId
                     If Not _netMasks.ContainsKey(ObjectId) OrElse getNewData Then
-                        tasksToWaitFor.Add(GetNetMask(uow).ContinueWith(Sub(p) _netMasks(ObjectId) = p.Result))
+                        tasksToWaitFor.Add(GetNetMask(uow).ContinueWith(Sub(p) _netMasks(id) = p.Result))
                     End If
 
                     If Not _defaultGateway.ContainsKey(ObjectId) OrElse getNewData Then
-                        tasksToWaitFor.Add(GetDefaultGateway(uow).ContinueWith(Sub(p) _defaultGateway(ObjectId) = p.Result))
+                        tasksToWaitFor.Add(GetDefaultGateway(uow).ContinueWith(Sub(p) _defaultGateway(id) = p.Result))
                     End If
                     ' Only the data for the current page is fetched. The Comments page adds
                     ' nothing beyond the shared loads.
@@ -47,49 +48,49 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
 
                             If Not _networkDevices.ContainsKey(ObjectId) OrElse getNewData Then
                                 tasksToWaitFor.Add(GetNetworkDevices(uow).ContinueWith(
-                                    Sub(p) _networkDevices(ObjectId) = p.Result))
+                                    Sub(p) _networkDevices(id) = p.Result))
                             End If
 
                             If Not _foundDevices.ContainsKey(ObjectId) OrElse getNewData Then
                                 tasksToWaitFor.Add(GetFoundDevices(uow).ContinueWith(
-                                    Sub(p) _foundDevices(ObjectId) = p.Result))
+                                    Sub(p) _foundDevices(id) = p.Result))
                             End If
                         Case NetworkProbePage.Snmp
 
                             If Not _snmpTrapAcceptanceCriterias.ContainsKey(ObjectId) OrElse getNewData Then
                                 tasksToWaitFor.Add(GetSnmpTrapAcceptanceCrtierias(uow).ContinueWith(
-                                    Sub(p) _snmpTrapAcceptanceCriterias(ObjectId) = p.Result))
+                                    Sub(p) _snmpTrapAcceptanceCriterias(id) = p.Result))
                             End If
 
                             If Not _receivedSnmpTraps.ContainsKey(ObjectId) OrElse getNewData Then
                                 tasksToWaitFor.Add(GetReceivedSnmpTraps(uow).ContinueWith(
-                                    Sub(p) _receivedSnmpTraps(ObjectId) = p.Result))
+                                    Sub(p) _receivedSnmpTraps(id) = p.Result))
                             End If
                         Case NetworkProbePage.Syslogs
 
                             If Not _syslogMonitors.ContainsKey(ObjectId) OrElse getNewData Then
                                 tasksToWaitFor.Add(GetSyslogMonitors(uow).ContinueWith(
-                                    Sub(p) _syslogMonitors(ObjectId) = p.Result))
+                                    Sub(p) _syslogMonitors(id) = p.Result))
                             End If
 
                             If Not _receivedSyslogs.ContainsKey(ObjectId) OrElse getNewData Then
                                 tasksToWaitFor.Add(GetReceivedSyslogs(uow).ContinueWith(
-                                    Sub(p) _receivedSyslogs(ObjectId) = p.Result))
+                                    Sub(p) _receivedSyslogs(id) = p.Result))
                             End If
                         Case NetworkProbePage.ProbeCommands
                             If Not _probeCommands.ContainsKey(ObjectId) OrElse getNewData Then
                                 tasksToWaitFor.Add(GetProbeCommands().ContinueWith(
-                                    Sub(p) _probeCommands(ObjectId) = p.Result))
+                                    Sub(p) _probeCommands(id) = p.Result))
                             End If
                         Case NetworkProbePage.ProbeEvents
                             If Not _probeEvents.ContainsKey(ObjectId) OrElse getNewData Then
                                 tasksToWaitFor.Add(GetProbeEvents(uow).ContinueWith(
-                                    Sub(p) _probeEvents(ObjectId) = p.Result))
+                                    Sub(p) _probeEvents(id) = p.Result))
                             End If
                         Case NetworkProbePage.Edf
                             If Not _extraDataFields.ContainsKey(ObjectId) OrElse getNewData Then
                                 tasksToWaitFor.Add(GetExtraFields(uow).ContinueWith(
-                                    Sub(p) _extraDataFields(ObjectId) = p.Result))
+                                    Sub(p) _extraDataFields(id) = p.Result))
                             End If
 
                         Case NetworkProbePage.Comments
@@ -154,6 +155,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                     End If
                 End If
             Catch ex As Exception
+                UtilityMethods.LogException("NetworkProbeMaximizedTile.HandleRemoteCommandModifiedMessage", ex, False)
             End Try
 
         End Sub
