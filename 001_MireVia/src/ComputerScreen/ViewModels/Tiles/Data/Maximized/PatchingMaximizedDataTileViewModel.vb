@@ -190,7 +190,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 Return _WULPageChecked
             End Get
             Set(value As Boolean)
-                SetProperty(_WULPageChecked, value, "WULPageChecked ")
+                SetProperty(_WULPageChecked, value, "WULPageChecked")
                 If value Then
                     PatchesPageVisibility = Visibility.Collapsed
                     PJIVM.PatchJobsVisibility = Visibility.Collapsed
@@ -806,15 +806,16 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             Try
                 Dim unitOfWork As IUnitOfWork = GetUnitOfWork()
                 Dim setPropertyTasks As New List(Of Task)
+                Dim id As Integer = ObjectId
 
                 ' Each cache is keyed by ObjectId. A computer's data is fetched only when it has
                 ' no entry yet or when getNewData forces a reload.
                 If Not _newPatchVisibilities.ContainsKey(ObjectId) OrElse getNewData Then
                     setPropertyTasks.Add(GetDataBoundNewPatchVisibilities(unitOfWork).ContinueWith(
                         Async Function(getTask)
-                            AddReplace(_newPatchVisibilities, ObjectId, getTask.Result)
+                            AddReplace(_newPatchVisibilities, id, getTask.Result)
                             Await setPatchDetail(getNewData, getTask.Result, unitOfWork)
-                        End Function))
+                        End Function).Unwrap())
                 Else
                     setPropertyTasks.Add(setPatchDetail(getNewData, _newPatchVisibilities(ObjectId), unitOfWork))
                 End If
@@ -844,13 +845,13 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 If Not _h_Patching.ContainsKey(ObjectId) OrElse getNewData Then
                     setPropertyTasks.Add(GetH_Patching(unitOfWork).ContinueWith(
                         Sub(getHTask)
-                            AddReplace(_h_Patching, ObjectId, getHTask.Result)
+                            AddReplace(_h_Patching, id, getHTask.Result)
                         End Sub))
                     ' The job panel is built alongside the history. Its resulting collection is
                     ' cached per computer for later switches.
                     setPropertyTasks.Add(_patchJobInfoViewModel.BuildPatchJobCollection(GeneralComputerInfo.ComputerId, Nothing, Nothing, True, Nothing) _
                          .ContinueWith(Sub(buildTask)
-                                           AddReplace(_h_PatchingJobs, ObjectId, _patchJobInfoViewModel.PatchJobCollection)
+                                           AddReplace(_h_PatchingJobs, id, _patchJobInfoViewModel.PatchJobCollection)
                                        End Sub))
                 ElseIf _currentComputerId <> ObjectId Then
                     ' When switching back to a computer whose data is cached, the job panel is
@@ -865,7 +866,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                             Sub(getLogsTask)
                                 ' The cache must hold the logs before BuildWUL runs, since
                                 ' BuildWUL reads them through EventLogs for the current ObjectId.
-                                AddReplace(_eventLogs, ObjectId, getLogsTask.Result)
+                                AddReplace(_eventLogs, id, getLogsTask.Result)
                             End Sub) _
                          .ContinueWith(Function(addReplaceTask) _
                             GetUIThread.InvokeAsync(
@@ -877,10 +878,10 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 End If
 
                 If Not _detailOSes.ContainsKey(ObjectId) OrElse getNewData Then
-                    setPropertyTasks.Add(GetDetailOSes(unitOfWork).ContinueWith(Sub(getTask) AddReplace(_detailOSes, ObjectId, getTask.Result)))
+                    setPropertyTasks.Add(GetDetailOSes(unitOfWork).ContinueWith(Sub(getTask) AddReplace(_detailOSes, id, getTask.Result)))
                 End If
                 If Not _inventoryDates.ContainsKey(ObjectId) OrElse getNewData Then
-                    setPropertyTasks.Add(GetLastInventoryRunDate(ObjectId, RemoteCommandIDs.Inventory_Patches).ContinueWith(Sub(getTask) AddReplace(_inventoryDates, ObjectId, getTask.Result)))
+                    setPropertyTasks.Add(GetLastInventoryRunDate(ObjectId, RemoteCommandIDs.Inventory_Patches).ContinueWith(Sub(getTask) AddReplace(_inventoryDates, id, getTask.Result)))
                 End If
 
                 ' Counts have no cache and are queried on every call.
@@ -902,20 +903,21 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             ' Detail values are loaded only when the new-patch panel is visible.
             If patchVisibility = Visibility.Visible Then
                 Dim setPropertyTasks As New List(Of Task)
+                Dim id As Integer = ObjectId
                 If Not _detailWUAs.ContainsKey(ObjectId) OrElse getNewData Then
-                    setPropertyTasks.Add(GetDetailWUAs(uow).ContinueWith(Sub(getDetailTask) AddReplace(_detailWUAs, ObjectId, getDetailTask.Result)))
+                    setPropertyTasks.Add(GetDetailWUAs(uow).ContinueWith(Sub(getDetailTask) AddReplace(_detailWUAs, id, getDetailTask.Result)))
                 End If
                 If Not _deviceInstallPolicies.ContainsKey(ObjectId) OrElse getNewData Then
                     setPropertyTasks.Add(GetDetailInstallPolicies(uow).ContinueWith(
                         Sub(getDetailTask)
-                            AddReplace(_deviceInstallPolicies, ObjectId, getDetailTask.Result)
+                            AddReplace(_deviceInstallPolicies, id, getDetailTask.Result)
                             ' This runs after the policy is cached, because SetPatchWindowDetail
                             ' reads it back through DeviceInstallPolicy.
                             SetPatchWindowDetail()
                         End Sub))
                 End If
                 If Not _detailStages.ContainsKey(ObjectId) OrElse getNewData Then
-                    setPropertyTasks.Add(GetDetailStages(uow).ContinueWith(Sub(getDetailTask) AddReplace(_detailStages, ObjectId, getDetailTask.Result)))
+                    setPropertyTasks.Add(GetDetailStages(uow).ContinueWith(Sub(getDetailTask) AddReplace(_detailStages, id, getDetailTask.Result)))
                 End If
 
                 If setPropertyTasks.Count > 0 Then
