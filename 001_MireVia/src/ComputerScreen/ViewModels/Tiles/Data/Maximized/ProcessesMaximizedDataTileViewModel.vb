@@ -990,6 +990,13 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 Dim process As ProcessViewModel
 
                 If Not _processViewModels.ContainsKey(Me.ObjectId) Then
+                    ' GetProcesses reads Me.ProcessDefinitions, so they are loaded first.
+                    If Me.ProcessDefinitions Is Nothing Then
+                        Dim definitions As ObservableCollection(Of ProcessDefinition) = Await Me.GetProcessDefinitions(Me.GetUnitOfWork)
+                        Me._processDefinitions.AddOrUpdate(Me.ObjectId,
+                                                           definitions,
+                                                           Function() definitions)
+                    End If
                     _processViewModels.TryAdd(Me.ObjectId, Me.SortProcesses(Await Me.GetProcesses(Me.GetUnitOfWork)))
                 End If
 
