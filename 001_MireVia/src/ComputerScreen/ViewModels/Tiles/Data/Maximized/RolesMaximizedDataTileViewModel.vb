@@ -39,6 +39,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             ' changes nothing.
             _roleDefinitionDetectionTypes = [Enum].GetValues(GetType(RoleAdministerType)).Cast(Of Object).Where(Function(e) CType(e, RoleAdministerType) <> RoleAdministerType.DetectAndApply).Select(Function(e) e).ToArray()
             _selection = New ObservableCollection(Of DetectedRoleViewModel)
+            AddHandler _selection.CollectionChanged, AddressOf Selection_CollectionChanged
             _roleDefinitionsLists = New Dictionary(Of Integer, ObservableCollection(Of EvvaLin.Data.Models.RoleDefinition))
             _computerRoleDefinitionsLists = New Dictionary(Of Integer, ObservableCollection(Of EvvaLin.Data.Models.ComputerRoleDefinition))
             _detectedRolesLists = New Dictionary(Of Integer, ObservableCollection(Of DetectedRoleViewModel))
