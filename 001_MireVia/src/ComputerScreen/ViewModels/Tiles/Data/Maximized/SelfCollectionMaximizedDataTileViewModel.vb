@@ -474,6 +474,9 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
         Private Function AttemptSave() As Boolean
             ' The template is always sent. Id -1 disables collection and Id 0 uses the default
             ' templates.
+            If SelectedTemplate Is Nothing Then
+                Return False
+            End If
             Dim changeSelfCollectionMessage As New ChangeSelfCollectionMessage(ObjectId, SelectedTemplate.Id)
 
             ' If not overriding location settings, queue message and save
