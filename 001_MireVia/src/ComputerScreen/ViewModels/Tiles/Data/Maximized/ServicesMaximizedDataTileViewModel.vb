@@ -412,7 +412,7 @@ Partial Public Class ServicesMaximizedDataTileViewModel
     End Property
 
     Private Sub StopServiceAction(Param As Object)
-        If DialogService.ShowDialog(LocalizationService.Instance.GetString("ServicesTile", "StopServicesMessage"), LocalizationService.Instance.GetString("ServicesTile", "StartServicesTitle"), IDialogService.DialogButtons.YesNo) = IDialogService.DialogResult.Yes Then
+        If DialogService.ShowDialog(LocalizationService.Instance.GetString("ServicesTile", "StopServicesMessage"), LocalizationService.Instance.GetString("ServicesTile", "StopServicesTitle"), IDialogService.DialogButtons.YesNo) = IDialogService.DialogResult.Yes Then
             For Each service As ServiceViewModel In Selection
                 Dim command As IRemoteCommandMessage = RemoteCommandMessageEncoder.CreateStopServiceRemoteCommandMessage(ObjectId, TargetTypes.Computer, service.Name)
                 MessagingService.Publish(command)
