@@ -534,6 +534,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 End Using
             Catch e As DatabaseAccessException
                 LogEvent($"Unable to get {rowNameToSelect} from query for method {callingMethod}. Database returned an Access violation. Message: {e.Message}")
+                Throw
             End Try
 
             Return whiteListedApplicationIds
