@@ -88,17 +88,19 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
         End Property
 
         Private _powerProfiles As ObservableCollection(Of PowerProfileViewModel)
+        Private _powerProfilesObjectId As Integer
         Public ReadOnly Property PowerProfiles As ObservableCollection(Of PowerProfileViewModel)
             Get
-                ' The list is built once and then served from the field. When no computer data is
+                ' The list is built once per computer and then served from the field. When no computer data is
                 ' found, a fresh empty collection is returned and nothing is cached, so a later
                 ' read can still build the list.
-                If _powerProfiles IsNot Nothing Then Return _powerProfiles
+                If _powerProfiles IsNot Nothing AndAlso _powerProfilesObjectId = ObjectId Then Return _powerProfiles
 
                 Dim model As Computer = Nothing
                 If Not Depot.Computers.TryGetValue(ObjectId, model) Then Return New ObservableCollection(Of PowerProfileViewModel)
 
                 _powerProfiles = New ObservableCollection(Of PowerProfileViewModel)
+                _powerProfilesObjectId = ObjectId
                 ' The stored format is "guid,name" entries joined by "|". Empty segments, such as
                 ' one left by a trailing "|", are skipped.
                 For Each s As String In model.PowerProfiles.Split("|"c).Where(Function(item) Not String.IsNullOrEmpty(item))
@@ -258,6 +260,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                                 Dim profile = s.Split(","c)
                                 Dim v = New PowerProfileViewModel With {.Guid = profile(0), .Name = profile(1)}
                                 _currentPowerProfiles.Add(ObjectId, v)
+                                Exit For
                             End If
                         Next
                     Else
@@ -265,7 +268,9 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                         Return Nothing
                     End If
                 End If
-                Return _currentPowerProfiles(ObjectId)
+                Dim current As PowerProfileViewModel = Nothing
+                _currentPowerProfiles.TryGetValue(ObjectId, current)
+                Return current
             End Get
             Set(value As PowerProfileViewModel)
                 ' Adds or overwrites the entry for the current ObjectId, so a value set before the
@@ -485,7 +490,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 DialogService.ShowDialog(Localizer.GetString("SystemTile", "SelectUserMessage"), Localizer.GetString("SystemTile", "SelectUserTitle"), Services.IDialogService.DialogButtons.OK)
                 Exit Sub
             End If
-            If DialogService.ShowDialog(Localizer.GetString("SystemTile", "UnlockAccountMessage"), Localizer.GetString("SystemTile", "UnlockAccount"), Services.IDialogService.DialogButtons.YesNoCancel) = Services.IDialogService.DialogResult.No Then Return
+            If DialogService.ShowDialog(Localizer.GetString("SystemTile", "UnlockAccountMessage"), Localizer.GetString("SystemTile", "UnlockAccount"), Services.IDialogService.DialogButtons.YesNoCancel) <> Services.IDialogService.DialogResult.Yes Then Return
 
             ' The account is identified only by the UserViewModel name.
             MessagingService.Publish(RemoteCommandMessageEncoder.CreateUnlockAccountRemoteCommandMessage(ObjectId, MireVia.MessagingService.Constants.TargetTypes.Computer, DirectCast(sender, UserViewModel).Name))
@@ -503,7 +508,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 DialogService.ShowDialog(Localizer.GetString("SystemTile", "SelectUserMessage"), Localizer.GetString("SystemTile", "SelectUserTitle"), Services.IDialogService.DialogButtons.OK)
                 Exit Sub
             End If
-            If DialogService.ShowDialog(Localizer.GetString("SystemTile", "ResetPasswordMessage"), Localizer.GetString("SystemTile", "ResetPasswordTitle"), Services.IDialogService.DialogButtons.YesNoCancel) = Services.IDialogService.DialogResult.No Then Return
+            If DialogService.ShowDialog(Localizer.GetString("SystemTile", "ResetPasswordMessage"), Localizer.GetString("SystemTile", "ResetPasswordTitle"), Services.IDialogService.DialogButtons.YesNoCancel) <> Services.IDialogService.DialogResult.Yes Then Return
 
             MessagingService.Publish(RemoteCommandMessageEncoder.CreateResetPasswordRemoteCommandMessage(ObjectId, MireVia.MessagingService.Constants.TargetTypes.Computer, DirectCast(sender, UserViewModel).Name))
         End Sub
@@ -521,7 +526,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 Exit Sub
             End If
 
-            If DialogService.ShowDialog(Localizer.GetString("SystemTile", "MakeAdministratorMessage"), Localizer.GetString("SystemTile", "MakeAdministrator"), Services.IDialogService.DialogButtons.YesNoCancel) = Services.IDialogService.DialogResult.No Then Return
+            If DialogService.ShowDialog(Localizer.GetString("SystemTile", "MakeAdministratorMessage"), Localizer.GetString("SystemTile", "MakeAdministrator"), Services.IDialogService.DialogButtons.YesNoCancel) <> Services.IDialogService.DialogResult.Yes Then Return
 
             MessagingService.Publish(RemoteCommandMessageEncoder.CreateMakeAdminRemoteCommandMessage(ObjectId, MireVia.MessagingService.Constants.TargetTypes.Computer, DirectCast(sender, UserViewModel).Name))
         End Sub
@@ -620,7 +625,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                 Dim messageText As String = Localizer.GetString("SystemTile", "DeleteTaskMessage")
                 Dim messageTitle As String = Localizer.GetString("SystemTile", "DeleteTaskTitle")
 
-                If DialogService.ShowDialog(messageText, messageTitle, IDialogService.DialogButtons.YesNoCancel) = IDialogService.DialogResult.No Then
+                If DialogService.ShowDialog(messageText, messageTitle, IDialogService.DialogButtons.YesNoCancel) <> IDialogService.DialogResult.Yes Then
                     Return
                 Else
                     ' One delete command is published per selected task, each identified only by
@@ -662,7 +667,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             Dim profileSelected As String = CType(sender, String)
             ' sender is the profile name, not its guid. Picking the plan that is already current
             ' sends nothing.
-            If profileSelected = CurrentPowerProfile.Name Then
+            If CurrentPowerProfile IsNot Nothing AndAlso profileSelected = CurrentPowerProfile.Name Then
                 Return
             End If
 
@@ -884,7 +889,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                     profile.Label = Localizer.GetString("SystemTile", "PowerProfile")
                     ' Reading CurrentPowerProfile here may populate _currentPowerProfiles as a
                     ' side effect.
-                    profile.SelectedProfile = CurrentPowerProfile.Name
+                    profile.SelectedProfile = CurrentPowerProfile?.Name
                     profile.Profiles = New ObservableCollection(Of String)
                     For Each s As String In model.PowerProfiles.Split("|"c).Where(Function(item) Not String.IsNullOrEmpty(item))
                         Dim prof = s.Split(","c)
