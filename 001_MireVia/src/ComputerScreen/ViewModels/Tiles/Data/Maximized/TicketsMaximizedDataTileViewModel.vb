@@ -94,7 +94,7 @@ Public Class TicketsMaximizedDataTileViewModel
     ''' only the qualifying ones.
     ''' </summary>
     Private Function CanOpenTicket(param As Object) As Boolean
-        Return Selection.Any(Function(t) t.TicketStatusId <> 2 OrElse t.TicketOwnerId <> g_Permissions.User.UserID AndAlso UserHasTicketUpdatePermission(Nothing))
+        Return Selection.Any(Function(t) (t.TicketStatusId <> 2 OrElse t.TicketOwnerId <> g_Permissions.User.UserID) AndAlso UserHasTicketUpdatePermission(Nothing))
     End Function
 
     Private Function CanElevateTicket(param As Object) As Boolean
@@ -110,7 +110,7 @@ Public Class TicketsMaximizedDataTileViewModel
     End Function
 
     Private Function CanCombineTickets(param As Object) As Boolean
-        Return Selection.Count > 1 AndAlso Not Selection.Any(Function(t) t.ExternalId <> 0 And UserHasTicketUpdatePermission(Nothing))
+        Return Selection.Count > 1 AndAlso UserHasTicketUpdatePermission(Nothing) AndAlso Not Selection.Any(Function(t) t.ExternalId <> 0)
     End Function
 
     ''' <summary>
@@ -427,6 +427,7 @@ Public Class TicketsMaximizedDataTileViewModel
         End Get
     End Property
     Private Sub OpenClientAction(sender As Object)
+        If Selection.Count = 0 Then Exit Sub
         objFrmMain.OpenWindow_Clients(Nothing, Nothing, Selection.First().ClientId)
     End Sub
 
