@@ -124,6 +124,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                                                                        .RemoteCommandId = GetColumnValue(row, PropertyName, "Command", IxbeDor.Classes.Constants.CommandsTileGUID),
                                                                        .Status = GetColumnValue(row, PropertyName, "Status", IxbeDor.Classes.Constants.CommandsTileGUID)}
                             [rem].RemoteCommandName = GetRemoteCommandNameFromId([rem].RemoteCommandId)
+                            [rem].StatusText = GetRemoteCommandStatusFromId([rem].Status)
 
                             _recentRemoteCommandsLists(ObjectId).Add([rem])
                         Next
