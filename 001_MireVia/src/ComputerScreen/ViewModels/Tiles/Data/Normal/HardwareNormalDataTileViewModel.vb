@@ -35,8 +35,8 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
         ''' </summary>
         Private Const _memoryAmountFormat As String =
                           "SELECT SUM(`Size`) AS `MemoryAmount.Inv.{0}`, `TotalMemory` AS `MemoryAmount.TotalMemory.{0}` FROM `inv_memoryslots` " &
-                          "RIGHT JOIN `computers` ON (`inv_memoryslots`.`ComputerID` = `computers`.`ComputerID`) " &
-                          "WHERE `inv_memoryslots`.`ComputerID` = {1} AND `Bank` != 'VM';"
+                          "RIGHT JOIN `computers` ON (`inv_memoryslots`.`ComputerID` = `computers`.`ComputerID` AND `inv_memoryslots`.`Bank` != 'VM') " &
+                          "WHERE `computers`.`ComputerID` = {1};"
 
         ''' <summary>
         ''' Used banks are non-VM slots with a non-zero Size. TotalBanks counts all non-VM slots, so
