@@ -33,6 +33,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
         Public Sub New(ByVal generalComputerInfo As GeneralComputerInfo, unitOfWorkFactory As IUnitOfWorkFactory, dialogService As IDialogService)
             MyBase.New(generalComputerInfo, unitOfWorkFactory, dialogService)
             Repo = New MonitorNormalTileRepo(New EvvaLinConnectionFactory)
+            AddHandler _dataPointsViewModel.DataPointClicked, AddressOf HandleDataPointsViewModel_DataPointClicked
         End Sub
 
         Private Property Repo As IMonitorNormalTileRepo
