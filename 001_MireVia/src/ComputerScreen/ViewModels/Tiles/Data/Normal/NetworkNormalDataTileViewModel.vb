@@ -190,7 +190,7 @@ Public Class NetworkNormalDataTileViewModel
             UnitOfWork = GetUnitOfWork()
 
             If _netMasks.ContainsKey(ObjectId) = False Then
-                _netMasks.Add(ObjectId, Await GetNetMaskAsync())
+                _netMasks(ObjectId) = Await GetNetMaskAsync()
             ElseIf getNewData Then
                 _netMasks(ObjectId) = Await GetNetMaskAsync()
             End If
