@@ -51,7 +51,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
             Get
                 Return {$"SELECT COUNT({ObjectId}) AS `{FullColumnName(NameOf(FailedPatchesCount), Guid, "Count")}` FROM `hotfix` WHERE `ComputerID` = {ObjectId} AND `Installed` = 0 AND `Failed` != 0;",
                         $"SELECT COUNT(*) AS `{FullColumnName(NameOf(MissingPatchesCount), Guid, "Count")}` FROM `hotfix` WHERE `ComputerID` = {ObjectId} AND `Installed` = 0 AND `Approved` = {2};",
-                        $"SELECT `LastPatched` AS `{FullColumnName("DeviceLastPatched", Guid, "LastPatched")}` FROM `computerpatchcompliancestats` WHERE `ComputerID` = {ObjectId};",
+                        $"SELECT `LastPatched` AS `{FullColumnName(NameOf(DeviceLastInstallWindow), Guid, "LastInstallWindow")}` FROM `computerpatchcompliancestats` WHERE `ComputerID` = {ObjectId};",
                         $"SELECT COUNT(*) AS `{FullColumnName(NameOf(InstalledPatchesCount), Guid, "Count")}` FROM `hotfix` WHERE `ComputerID` = {ObjectId} AND `Installed` = 1 AND `FinishedDate` >= DATE_SUB(CURDATE(), INTERVAL 30 DAY);"
                        }
             End Get
@@ -209,6 +209,8 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                 ' throws in New Uri and no query runs.
                 If modMain.objConfig.ServerName.Trim.ToLowerInvariant.StartsWith("http") AndAlso (Not String.IsNullOrWhiteSpace(New Uri(modMain.objConfig.ServerName.Trim).Host)) Then
                     Dim tasks = New List(Of Task)
+                    Dim loadObjectId = ObjectId
+                    Dim scheduler = If(System.Threading.SynchronizationContext.Current IsNot Nothing, TaskScheduler.FromCurrentSynchronizationContext(), TaskScheduler.Current)
                     ' getNewData forces a reload; otherwise only values not yet cached for this
                     ' computer are fetched.
                     If Not _failedPatchesCounts.ContainsKey(ObjectId) OrElse getNewData Then
@@ -216,23 +218,23 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                                                                            ' The getter functions catch their own errors and
                                                                            ' return a default, so Result holds 0 or MinValue on
                                                                            ' failure.
-                                                                           UtilityMethods.AddReplace(_failedPatchesCounts, ObjectId, getTask.Result)
-                                                                       End Sub))
+                                                                           UtilityMethods.AddReplace(_failedPatchesCounts, loadObjectId, getTask.Result)
+                                                                       End Sub, scheduler))
                     End If
                     If Not _missingPatchesCounts.ContainsKey(ObjectId) OrElse getNewData Then
                         tasks.Add(GetMissingPatchesCount().ContinueWith(Sub(getTask)
-                                                                            UtilityMethods.AddReplace(_missingPatchesCounts, ObjectId, getTask.Result)
-                                                                        End Sub))
+                                                                            UtilityMethods.AddReplace(_missingPatchesCounts, loadObjectId, getTask.Result)
+                                                                        End Sub, scheduler))
                     End If
                     If Not _deviceLastInstallWindows.ContainsKey(ObjectId) OrElse getNewData Then
                         tasks.Add(GetDeviceLastInstallWindow().ContinueWith(Sub(getTask)
-                                                                                UtilityMethods.AddReplace(Of Int32, DateTime?)(_deviceLastInstallWindows, ObjectId, getTask.Result)
-                                                                            End Sub))
+                                                                                UtilityMethods.AddReplace(Of Int32, DateTime?)(_deviceLastInstallWindows, loadObjectId, getTask.Result)
+                                                                            End Sub, scheduler))
                     End If
                     If Not _installedPatchesCounts.ContainsKey(ObjectId) OrElse getNewData Then
                         tasks.Add(GetInstalledPatchesCount().ContinueWith(Sub(getTask)
-                                                                              UtilityMethods.AddReplace(_installedPatchesCounts, ObjectId, getTask.Result)
-                                                                          End Sub))
+                                                                              UtilityMethods.AddReplace(_installedPatchesCounts, loadObjectId, getTask.Result)
+                                                                          End Sub, scheduler))
                     End If
                     Await Task.WhenAll(tasks.ToArray)
                 Else
