@@ -29,15 +29,15 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
 
         ''' <summary>
         ''' Runs through String.Format, where only {1} (the computer ID) is used, so any literal
-        ''' brace added to this SQL must be doubled. A '*' in a list entry becomes '_', which
-        ''' matches exactly one character in LIKE: an ExeName of "app*" becomes the pattern
-        ''' '%app_%'.
+        ''' brace added to this SQL must be doubled. A '*' in a list entry becomes '%', which
+        ''' matches any run of characters in LIKE: an ExeName of "app*" becomes the pattern
+        ''' '%app%%'.
         ''' </summary>
         Private ReadOnly _blacklistedCountFormat As String = "
         -- create temp table with .exenames replaced
         CREATE TEMPORARY TABLE temp_wildcardProcesses 
-	        SELECT CONCAT('%', REPLACE(pl.ExeName,'*','_'), '%') AS ProcPath, 
-	        REPLACE(pl.ProcName, ""*"", ""_"") AS ProcName FROM PROCESSLIST pl 
+	        SELECT CONCAT('%', REPLACE(pl.ExeName,'*','%'), '%') AS ProcPath, 
+	        REPLACE(pl.ProcName, ""*"", ""%"") AS ProcName FROM PROCESSLIST pl 
 	        WHERE pl.Status = 1 AND (pl.ExeName LIKE ""%*%"" OR pl.ProcName LIKE ""%*%"");
 	        -- try again 
 	
@@ -201,25 +201,26 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
             Try
                 Dim uow As IUnitOfWork = GetUnitOfWork()
                 Dim tasks = New List(Of Task)()
+                Dim computerId = ObjectId
 
                 ' Each value is fetched only when nothing is cached for this computer or when
                 ' getNewData asks for a refresh.
                 If Not _topThreeByCpuLists.ContainsKey(ObjectId) OrElse getNewData Then
                     tasks.Add(GetTopThreeProcessesByCpu(uow) _
                         .ContinueWith(Sub(getTask) _
-                                          UtilityMethods.AddReplace(_topThreeByCpuLists, ObjectId, getTask.Result)))
+                                          UtilityMethods.AddReplace(_topThreeByCpuLists, computerId, getTask.Result)))
                 End If
 
                 If Not _topThreeByMemoryLists.ContainsKey(ObjectId) OrElse getNewData Then
                     tasks.Add(GetTopThreeProcessesByMemory(uow) _
                         .ContinueWith(Sub(getTask) _
-                                          UtilityMethods.AddReplace(_topThreeByMemoryLists, ObjectId, getTask.Result)))
+                                          UtilityMethods.AddReplace(_topThreeByMemoryLists, computerId, getTask.Result)))
                 End If
 
                 If Not _blacklistedProcessesCounts.ContainsKey(ObjectId) OrElse getNewData Then
                     tasks.Add(GetBlacklistedProcessCount() _
                         .ContinueWith(Sub(getTask) _
-                                        UtilityMethods.AddReplace(_blacklistedProcessesCounts, ObjectId, getTask.Result)))
+                                        UtilityMethods.AddReplace(_blacklistedProcessesCounts, computerId, getTask.Result)))
                 End If
 
                 Await Task.WhenAll(tasks.ToArray())
@@ -313,7 +314,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
             Dim processesCount As Integer = 0
             ' The whole script is sent in a single call and only its final value is parsed. If the
             ' text does not parse, TryParse leaves processesCount at 0.
-            Integer.TryParse(modMain.objdbfrm.GetValue(String.Format(_blacklistedCountFormat, Guid, ObjectId, 1), "-9999", False),
+            Integer.TryParse(modMain.objdbfrm.GetValue(String.Format(_blacklistedCountFormat, Guid, ObjectId, 1), String.Empty, False),
                              processesCount)
             ' No Await is used, so this runs synchronously on the caller's thread and hands back a
             ' task that is already complete.

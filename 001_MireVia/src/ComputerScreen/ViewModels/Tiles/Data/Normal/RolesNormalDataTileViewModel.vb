@@ -167,6 +167,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
             Try
                 Using context = GetUnitOfWork()
                     Dim queries As New List(Of Task)
+                    Dim computerId = Me.ObjectId
 
                     Dim activeRolesCountTask,
                         undetectedRolesCountTask,
@@ -177,17 +178,17 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                         activeRolesCountTask = GetActiveRolesCount(context)
                         ' If the query faults, getTask.Result throws here. That faults the WhenAll
                         ' below, the catch logs it, and any earlier cached value stays.
-                        queries.Add(activeRolesCountTask.ContinueWith(Sub(getTask) _activeRolesCounts.AddReplace(Me.ObjectId, getTask.Result)))
+                        queries.Add(activeRolesCountTask.ContinueWith(Sub(getTask) _activeRolesCounts.AddReplace(computerId, getTask.Result)))
                     End If
 
                     If Not _undetectedRolesCounts.ContainsKey(Me.ObjectId) OrElse getNewData Then
                         undetectedRolesCountTask = GetUndetectedRolesCount(context)
-                        queries.Add(undetectedRolesCountTask.ContinueWith(Sub(getTask) _undetectedRolesCounts.AddReplace(Me.ObjectId, getTask.Result)))
+                        queries.Add(undetectedRolesCountTask.ContinueWith(Sub(getTask) _undetectedRolesCounts.AddReplace(computerId, getTask.Result)))
                     End If
 
                     If Not _ignoredRolesCounts.ContainsKey(Me.ObjectId) OrElse getNewData Then
                         ignoredRolesCountTask = GetIgnoredRolesCount(context)
-                        queries.Add(ignoredRolesCountTask.ContinueWith(Sub(getTask) _ignoredRolesCounts.AddReplace(Me.ObjectId, getTask.Result)))
+                        queries.Add(ignoredRolesCountTask.ContinueWith(Sub(getTask) _ignoredRolesCounts.AddReplace(computerId, getTask.Result)))
                     End If
 
                     ' The await stays inside Using so the unit of work is not disposed while

@@ -128,21 +128,22 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
             Try
                 Dim unitOfWork As IUnitOfWork = GetUnitOfWork()
                 Dim loadingTasks = New List(Of Task)
+                Dim computerId = ObjectId
                 If Not _newTicketsCounts.ContainsKey(ObjectId) OrElse getNewData Then
                     ' All four fetches share one unit of work and run concurrently. If a fetch
                     ' failed, getTask.Result rethrows and faults the continuation, so WhenAll
                     ' passes the failure to the Catch.
-                    loadingTasks.Add(GetNewTicketsCount(unitOfWork).ContinueWith(Sub(getTask As Task(Of Integer)) UtilityMethods.AddReplace(_newTicketsCounts, ObjectId, getTask.Result)))
+                    loadingTasks.Add(GetNewTicketsCount(unitOfWork).ContinueWith(Sub(getTask As Task(Of Integer)) UtilityMethods.AddReplace(_newTicketsCounts, computerId, getTask.Result)))
                 End If
                 If Not _openTicketsCounts.ContainsKey(ObjectId) OrElse getNewData Then
-                    loadingTasks.Add(GetOpenTicketsCount(unitOfWork).ContinueWith(Sub(getTask As Task(Of Integer)) UtilityMethods.AddReplace(_openTicketsCounts, ObjectId, getTask.Result)))
+                    loadingTasks.Add(GetOpenTicketsCount(unitOfWork).ContinueWith(Sub(getTask As Task(Of Integer)) UtilityMethods.AddReplace(_openTicketsCounts, computerId, getTask.Result)))
                 End If
                 If Not _closedTicketsPastSevenDaysCounts.ContainsKey(ObjectId) OrElse getNewData Then
-                    loadingTasks.Add(GetClosedTicketsInPastSevenDaysCount(unitOfWork).ContinueWith(Sub(getTask As Task(Of Integer)) UtilityMethods.AddReplace(_closedTicketsPastSevenDaysCounts, ObjectId, getTask.Result)))
+                    loadingTasks.Add(GetClosedTicketsInPastSevenDaysCount(unitOfWork).ContinueWith(Sub(getTask As Task(Of Integer)) UtilityMethods.AddReplace(_closedTicketsPastSevenDaysCounts, computerId, getTask.Result)))
 
                 End If
                 If Not _createdTicketsPastSevenDaysCounts.ContainsKey(ObjectId) OrElse getNewData Then
-                    loadingTasks.Add(GetCreatedTicketsInPastSevenDaysCount(unitOfWork).ContinueWith(Sub(getTask As Task(Of Integer)) UtilityMethods.AddReplace(_createdTicketsPastSevenDaysCounts, ObjectId, getTask.Result)))
+                    loadingTasks.Add(GetCreatedTicketsInPastSevenDaysCount(unitOfWork).ContinueWith(Sub(getTask As Task(Of Integer)) UtilityMethods.AddReplace(_createdTicketsPastSevenDaysCounts, computerId, getTask.Result)))
 
                 End If
                 Await Task.WhenAll(loadingTasks.ToArray())
