@@ -101,16 +101,16 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
         ''' the current computer is stored.
         ''' </summary>
         <DataTileBackingField>
-        Private _topThreeByCpuLists As New Dictionary(Of Integer, ObservableCollection(Of ProcessViewModel))
+        Private _topThreeByCpuLists As IDictionary(Of Integer, ObservableCollection(Of ProcessViewModel)) = New System.Collections.Concurrent.ConcurrentDictionary(Of Integer, ObservableCollection(Of ProcessViewModel))
 
         <DataTileBackingField>
-        Private _topThreeByMemoryLists As New Dictionary(Of Integer, ObservableCollection(Of ProcessViewModel))
+        Private _topThreeByMemoryLists As IDictionary(Of Integer, ObservableCollection(Of ProcessViewModel)) = New System.Collections.Concurrent.ConcurrentDictionary(Of Integer, ObservableCollection(Of ProcessViewModel))
 
 #End Region
 #Region " Blacklisted Processes "
 
         <DataTileBackingField()>
-        Private _blacklistedProcessesCounts As IDictionary(Of Integer, Integer) = New Dictionary(Of Integer, Integer)
+        Private _blacklistedProcessesCounts As IDictionary(Of Integer, Integer) = New System.Collections.Concurrent.ConcurrentDictionary(Of Integer, Integer)
 
 #End Region
 

@@ -21,13 +21,13 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
         ''' already loaded.
         ''' </summary>
         <DataTileBackingField>
-        Private _activeRolesCounts As IDictionary(Of Integer, Integer) = New Dictionary(Of Integer, Integer)
+        Private _activeRolesCounts As IDictionary(Of Integer, Integer) = New System.Collections.Concurrent.ConcurrentDictionary(Of Integer, Integer)
 
         <DataTileBackingField>
-        Private _undetectedRolesCounts As IDictionary(Of Integer, Integer) = New Dictionary(Of Integer, Integer)
+        Private _undetectedRolesCounts As IDictionary(Of Integer, Integer) = New System.Collections.Concurrent.ConcurrentDictionary(Of Integer, Integer)
 
         <DataTileBackingField>
-        Private _ignoredRolesCounts As IDictionary(Of Integer, Integer) = New Dictionary(Of Integer, Integer)
+        Private _ignoredRolesCounts As IDictionary(Of Integer, Integer) = New System.Collections.Concurrent.ConcurrentDictionary(Of Integer, Integer)
 
         Private _refreshCommand As ICommand = New RelayCommand(AddressOf RefreshAction)
 

@@ -44,10 +44,10 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
         Private ReadOnly _lastFiveScriptsName As String = UtilityMethods.GetPropertyName(Function() LastFiveCompletedScripts)
 
         <DataTileBackingField>
-        Private _runningScriptsCounts As IDictionary(Of Integer, Integer) = New Dictionary(Of Integer, Integer)()
+        Private _runningScriptsCounts As IDictionary(Of Integer, Integer) = New ConcurrentDictionary(Of Integer, Integer)()
 
         <DataTileBackingField>
-        Private _failedScripts24HoursCounts As IDictionary(Of Integer, Integer) = New Dictionary(Of Integer, Integer)()
+        Private _failedScripts24HoursCounts As IDictionary(Of Integer, Integer) = New ConcurrentDictionary(Of Integer, Integer)()
 
         <DataTileBackingField>
         Private _lastFiveScriptsCollections As ConcurrentDictionary(Of Integer, ObservableCollection(Of ScriptStateViewModel)) = New ConcurrentDictionary(Of Integer, ObservableCollection(Of ScriptStateViewModel))()
@@ -173,13 +173,14 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
 
             Try
                 Dim getTasks As New List(Of Task)()
+                Dim currentObjectId As Integer = ObjectId
 
                 ' Queries only when uncached or on refresh. A faulted query makes getTask.Result
                 ' throw in the continuation, so WhenAll throws and the cached entry keeps its old
                 ' value.
-                If Not _runningScriptsCounts.ContainsKey(ObjectId) OrElse getNewData Then getTasks.Add(Me.GetRunningScriptsCount().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(_runningScriptsCounts, Me.ObjectId, getTask.Result)))
-                If Not _failedScripts24HoursCounts.ContainsKey(ObjectId) OrElse getNewData Then getTasks.Add(Me.GetFailedScripts24HoursCount().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(_failedScripts24HoursCounts, Me.ObjectId, getTask.Result)))
-                If getNewData OrElse Me.LastFiveCompletedScripts Is Nothing Then getTasks.Add(GetLastFiveCompletedScripts().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(_lastFiveScriptsCollections, Me.ObjectId, getTask.Result)))
+                If Not _runningScriptsCounts.ContainsKey(currentObjectId) OrElse getNewData Then getTasks.Add(Me.GetRunningScriptsCount().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(_runningScriptsCounts, currentObjectId, getTask.Result)))
+                If Not _failedScripts24HoursCounts.ContainsKey(currentObjectId) OrElse getNewData Then getTasks.Add(Me.GetFailedScripts24HoursCount().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(_failedScripts24HoursCounts, currentObjectId, getTask.Result)))
+                If getNewData OrElse Me.LastFiveCompletedScripts Is Nothing Then getTasks.Add(GetLastFiveCompletedScripts().ContinueWith(Sub(getTask) UtilityMethods.AddReplace(_lastFiveScriptsCollections, currentObjectId, getTask.Result)))
 
                 Await Task.WhenAll(getTasks.ToArray())
             Catch ex As Exception

@@ -12,13 +12,13 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
         Inherits ComputerScreenNormalDataTileViewModelBase
         ' ReSharper disable InconsistentNaming
         <DataTileBackingField()>
-        Private _newTicketsCounts As IDictionary(Of Integer, Integer) = New Dictionary(Of Integer, Integer)
+        Private _newTicketsCounts As IDictionary(Of Integer, Integer) = New System.Collections.Concurrent.ConcurrentDictionary(Of Integer, Integer)
         <DataTileBackingField()>
-        Private _openTicketsCounts As IDictionary(Of Integer, Integer) = New Dictionary(Of Integer, Integer)
+        Private _openTicketsCounts As IDictionary(Of Integer, Integer) = New System.Collections.Concurrent.ConcurrentDictionary(Of Integer, Integer)
         <DataTileBackingField()>
-        Private _closedTicketsPastSevenDaysCounts As IDictionary(Of Integer, Integer) = New Dictionary(Of Integer, Integer)
+        Private _closedTicketsPastSevenDaysCounts As IDictionary(Of Integer, Integer) = New System.Collections.Concurrent.ConcurrentDictionary(Of Integer, Integer)
         <DataTileBackingField()>
-        Private _createdTicketsPastSevenDaysCounts As IDictionary(Of Integer, Integer) = New Dictionary(Of Integer, Integer)
+        Private _createdTicketsPastSevenDaysCounts As IDictionary(Of Integer, Integer) = New System.Collections.Concurrent.ConcurrentDictionary(Of Integer, Integer)
         ' ReSharper restore InconsistentNaming
 
         Public Sub New(generalComputerInfo As GeneralComputerInfo, unitOfWorkFactory As IUnitOfWorkFactory, dialogService As IDialogService)
