@@ -225,8 +225,8 @@ Namespace ComputerScreen.Views
                         })
                 ElseIf sender Is PluginsButton Then
 
-                    m.ItemsSource = From s In ViewModel.PluginShortcuts
-                                    Select shortcutItemToContextMenuItem(s)
+                    m.ItemsSource = (From s In ViewModel.PluginShortcuts
+                                     Select shortcutItemToContextMenuItem(s)).ToList()
 
                 End If
                 m.IsOpen = True
@@ -251,8 +251,8 @@ Namespace ComputerScreen.Views
                 If avm.ShortcutItems IsNot Nothing Then
                     Dim cm = CreateEmptyButtonMenu(button)
                     AddHandler cm.Closed, AddressOf ActionItemContextMenu_Closed
-                    cm.ItemsSource = From s In avm.ShortcutItems
-                                     Select shortcutItemToContextMenuItem(s)
+                    cm.ItemsSource = (From s In avm.ShortcutItems
+                                      Select shortcutItemToContextMenuItem(s)).ToList()
 
                     cm.IsOpen = True
                 End If
@@ -403,8 +403,6 @@ Namespace ComputerScreen.Views
                 ' For example, construction at 0 s, first render at 1.5 s and load finished at 4.0
                 ' s give a render time of 1.5 s and a load time of 2.5 s.
                 Dim loadTime = (loadCompleteTime - contentRenderedTime).TotalSeconds
-                ' Lets any Activate or MaximizeTile calls queued during the load proceed.
-                Me._loadLock.Release()
 
                 g_Logger.LogInformational(String.Format("Computer screen #{0}: Render time {1}s. Load time {2}s.", _windowNumber, renderTime, loadTime))
 
@@ -413,6 +411,9 @@ Namespace ComputerScreen.Views
                 g_Logger.LogError("OData error")
             Catch ex As Exception
                 g_Logger.LogException(ex)
+            Finally
+                ' Lets any Activate or MaximizeTile calls queued during the load proceed.
+                Me._loadLock.Release()
             End Try
         End Sub
 
@@ -655,6 +656,7 @@ Namespace ComputerScreen.Views
         ''' amount.
         ''' </summary>
         Private Sub ScrollViewer_MouseWheel(sender As Object, e As MouseWheelEventArgs)
+            If _tileScroller Is Nothing Then _tileScroller = CType(VisualTreeHelper.GetChild(NormalTileCorral, 0), ScrollViewer)
             _tileScroller.ScrollToHorizontalOffset(_tileScroller.HorizontalOffset - e.Delta)
         End Sub
 
@@ -770,13 +772,14 @@ Namespace ComputerScreen.Views
         ''' </summary>
         Private Sub ReadWindowStateFromRegistry()
             Try
-                Dim key = My.Computer.Registry.CurrentUser.OpenSubKey("SOFTWARE\EvvaLin\Client\ComputerScreenState", True)
-                If key Is Nothing Then Exit Sub
+                Using key = My.Computer.Registry.CurrentUser.OpenSubKey("SOFTWARE\EvvaLin\Client\ComputerScreenState", True)
+                    If key Is Nothing Then Exit Sub
 
-                ' Get the window state
-                If Convert.ToInt32(key.GetValue("WindowState")) = 2 Then
-                    Me.WindowState = Windows.WindowState.Maximized
-                End If
+                    ' Get the window state
+                    If Convert.ToInt32(key.GetValue("WindowState")) = 2 Then
+                        Me.WindowState = Windows.WindowState.Maximized
+                    End If
+                End Using
             Catch ex As Exception
                 ' Don't raise an error if there is an issue reading the state in the registry. Just log the issue.
                 modUtil.LogEvent("Error reading the state of the computer management screen from registry.  Message: " & ex.Message)
@@ -792,9 +795,11 @@ Namespace ComputerScreen.Views
             Try
                 If Not Me.WindowState = Windows.WindowState.Minimized Then
                     ' Only save the state if we actually have a normalized window. Minimized windows should not be saved.
-                    Dim key = My.Computer.Registry.CurrentUser.OpenSubKey("SOFTWARE\EvvaLin\Client", True)
-                    key = key.CreateSubKey("ComputerScreenState")
-                    key.SetValue("WindowState", CType(Me.WindowState, Int32))
+                    Using parentKey = My.Computer.Registry.CurrentUser.OpenSubKey("SOFTWARE\EvvaLin\Client", True)
+                        Using key = parentKey.CreateSubKey("ComputerScreenState")
+                            key.SetValue("WindowState", CType(Me.WindowState, Int32))
+                        End Using
+                    End Using
                 End If
             Catch ex As Exception
                 ' Don't raise an error if there is an issue writing the state to the registry. Just log the issue.
