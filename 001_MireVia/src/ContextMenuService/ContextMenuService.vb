@@ -94,15 +94,15 @@ Namespace ContextMenuService
         Public Function BuildContextMenuTreeForTarget(Target As IContextMenuItem.Type, model As Object) As List(Of IxbeDor.Interfaces.IContextMenuItem)
             Select Case Target
                 Case IContextMenuItem.Type.Client
-                    Return _userFolderContextMenuService.BuildContextMenuItems(TryCast(model, Client))
+                    Return _clientContextMenuService.BuildContextMenuItems(TryCast(model, Client))
                 Case IContextMenuItem.Type.Computer
                     Return _computerContextMenuService.BuildContextMenuItems(model)
                 Case IContextMenuItem.Type.Dataview
                     Return _dataviewContextMenuService.BuildContextMenuItems(model)
                 Case IContextMenuItem.Type.Group
-                    Return _userFolderContextMenuService.BuildContextMenuItems(TryCast(model, EvvaLin.Models.Group))
+                    Return _groupContextMenuService.BuildContextMenuItems(TryCast(model, EvvaLin.Models.Group))
                 Case IContextMenuItem.Type.Location
-                    Return _userFolderContextMenuService.BuildContextMenuItems(TryCast(model, Location))
+                    Return _locationContextMenuService.BuildContextMenuItems(TryCast(model, Location))
                 Case IContextMenuItem.Type.NetworkDevice
                     Return _networkDeviceContextMenuService.BuildContextMenuItems(model)
                 Case IContextMenuItem.Type.Script
