@@ -234,7 +234,7 @@ Module ContextMenuServiceHelper
                                               AndAlso (networkDeviceScript Is Nothing OrElse scriptModel.IsNetworkDeviceScript.Equals(networkDeviceScript)) _
                                               AndAlso (g_Permissions.SuperAdmin OrElse scriptModel.Permission.Count < 1 OrElse scriptModel.Permission.Intersect(g_Permissions.User.UserClasses).Count > 0) _
                                         ).
-                                    OrderBy(Function(scriptModel) scriptModel.Folder.Id).
+                                    OrderBy(Function(scriptModel) If(scriptModel.Folder Is Nothing, Nothing, scriptModel.Folder.Id)).
                                     ThenBy(Function(scriptModel) scriptModel.Name)
 
             If scriptList Is Nothing OrElse scriptList.Count = 0 Then
@@ -277,7 +277,10 @@ Module ContextMenuServiceHelper
                 End If
                 Dim matchFound As IContextMenuItem = Nothing
                 Dim folder As IContextMenuItem = Nothing
-                If parentFolderIdVal > 0 AndAlso scriptList.Any(Function(scriptModel) If(scriptModel.Folder Is Nothing, False, Convert.ToInt32(scriptModel.Folder.Id) = folderIdVal)) _
+                If parentFolderIdVal > 0 AndAlso scriptList.Any(Function(scriptModel)
+                                                                    Dim scriptFolderIdVal As Integer = 0
+                                                                    Return scriptModel.Folder IsNot Nothing AndAlso Integer.TryParse(scriptModel.Folder.Id, scriptFolderIdVal) AndAlso scriptFolderIdVal = folderIdVal
+                                                                End Function) _
                     AndAlso folders.TryGetValue(parentFolderIdVal, matchFound) _
                     AndAlso folders.TryGetValue(folderIdVal, folder) Then
                     matchFound.Children.Add(folder, False)
