@@ -37,7 +37,7 @@ Namespace ContextMenuService
             Me._childContextMenuLock.EnterReadLock()
             Dim results As IEnumerable(Of IChildContextMenuItem)
             Try
-                results = Me._childContextMenus.SelectMany(Function(x) x.Value)
+                results = Me._childContextMenus.SelectMany(Function(x) x.Value).ToList()
             Catch exception As Exception
                 g_Logger.LogEvent(String.Format("An exception occurred while retrieving all child context menu items. Message: {0}", exception.Message), EventLogEntryType.Error, 1, False)
                 results = Nothing
@@ -121,10 +121,11 @@ Namespace ContextMenuService
         Private Sub LoadProviderUnsafe(ByVal provider As IChildContextMenuItemProvider)
             Dim providerItems As IEnumerable(Of IChildContextMenuItem) = Nothing
             Try
-                ' A throwing provider is logged and then handled as if it had returned no items.
+                ' A throwing provider is logged and the exception is then passed on to the caller.
                 providerItems = provider.CreateChildren(EvvaLin.Interfaces.ServiceLocator.Locator)
             Catch exception As Exception
                 g_Logger.LogEvent(String.Format("An exception occurred while loading plugin child context menu items for root provider with Guid {0}. Message: {1}", provider.ProviderGuid, exception.Message), EventLogEntryType.Error, 1, False)
+                Throw
             End Try
 
             ' A provider that returns nothing gets no entry in the provider map, so a later unload

@@ -213,8 +213,8 @@ Namespace ContextMenuService
         End Function
 
         ''' <summary>
-        ''' Caller holds the write lock. An exception from CreateRoots is logged and treated as an
-        ''' empty result.
+        ''' Caller holds the write lock. An exception from CreateRoots is logged and then passed on
+        ''' to the caller.
         ''' </summary>
         Private Sub LoadProviderUnsafe(provider As IRootContextMenuItemProvider)
             Dim roots As IEnumerable(Of IRootContextMenuItem) = Nothing
@@ -226,6 +226,7 @@ Namespace ContextMenuService
                                                     CType(provider, IContextMenuItemProvider).ProviderGuid,
                                                     ex.Message),
                                       EventLogEntryType.Error, 1, False)
+                Throw
             End Try
 
             ' A provider with no items gets no entry in _rootProviderGuidToRootMenuItems, so
