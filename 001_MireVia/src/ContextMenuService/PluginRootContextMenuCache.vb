@@ -53,7 +53,7 @@ Namespace ContextMenuService
             Try
                 ' Flattens every provider's list without removing duplicates. An item returned by
                 ' two providers shows up twice here but once in the per-key sets.
-                Return _rootProviderGuidToRootMenuItems.SelectMany(Function(x) x.Value)
+                Return _rootProviderGuidToRootMenuItems.SelectMany(Function(x) x.Value).ToList()
             Catch ex As Exception
                 g_Logger.LogEvent(String.Format("An exception occurred while retrieving all root context menu items. Message: {0}",
                                                 ex.Message),
