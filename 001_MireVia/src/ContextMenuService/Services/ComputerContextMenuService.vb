@@ -231,7 +231,7 @@ Public Class ComputerContextMenuService
             End If
         End If
 
-        If objConfig IsNot Nothing OrElse objConfig.TunnelManager Is Nothing AndAlso objConfig.TunnelManager.Redirectors IsNot Nothing Then
+        If objConfig IsNot Nothing AndAlso objConfig.TunnelManager IsNot Nothing AndAlso objConfig.TunnelManager.Redirectors IsNot Nothing Then
             objConfig.TunnelManager.SetTunnelEnabledCommputers()
             secondaryMenuList.Add(GetRedirectorsFolder(computers))
         End If
