@@ -45,9 +45,9 @@ Namespace ContextMenuService.Services
                 Return New List(Of IContextMenuItem)
             End If
 
-            ' Convert.ToInt32 converts the Client object itself through its IConvertible
-            ' conversion. A result of 0 leads to the root menu.
-            Return BuildContextMenuItems(Convert.ToInt32(CType(model, Client)))
+            ' Convert.ToInt32 converts the Client model's Id. A result of 0 leads to the root
+            ' menu.
+            Return BuildContextMenuItems(Convert.ToInt32(CType(model, Client).Id))
         End Function
 
         ''' <summary>

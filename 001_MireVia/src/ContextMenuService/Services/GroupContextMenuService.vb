@@ -48,7 +48,7 @@ Public Class GroupContextMenuService
         End If
         ' The group is converted to its numeric id and passed to the id-based overload, so both
         ' entry points build the same menu.
-        Return BuildContextMenuItems(Convert.ToInt32(DirectCast(model, EvvaLin.Models.Group)))
+        Return BuildContextMenuItems(Convert.ToInt32(DirectCast(model, EvvaLin.Models.Group).Id))
     End Function
 
     ''' <summary>
