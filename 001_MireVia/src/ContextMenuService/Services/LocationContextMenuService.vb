@@ -35,10 +35,9 @@ Namespace ContextMenuService.Services
         Public Function BuildContextMenuItems(model As Object) As List(Of IxbeDor.Interfaces.IContextMenuItem) Implements MireVia.ContextMenuService.Interfaces.IContextMenuService.BuildContextMenuItems
             If (TypeOf model IsNot Location) Then Return (New List(Of IxbeDor.Interfaces.IContextMenuItem))
             Dim myLoc As Location = model
-            ' The id comes from converting the Location model itself with Convert.ToInt32, so the
-            ' model has to support that conversion. This call is outside the Try of the other
-            ' overload, so a failed conversion reaches the caller.
-            Return (BuildContextMenuItems(Convert.ToInt32(myLoc)))
+            ' The id comes from converting the Location model's Id with Convert.ToInt32. This call
+            ' is outside the Try of the other overload, so a failed conversion reaches the caller.
+            Return (BuildContextMenuItems(Convert.ToInt32(myLoc.Id)))
         End Function
         ''' <summary>
         ''' With the default id 0, the add-in, History, Maintenance Mode and Delete entries are
