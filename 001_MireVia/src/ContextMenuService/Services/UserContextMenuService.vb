@@ -373,10 +373,12 @@ Namespace ContextMenuService.Services
             ElseIf TypeOf param Is System.Collections.Generic.IEnumerable(Of EvvaLin.Models.User) Then
                 ' An empty collection never enters the loop and falls through to False, so
                 ' selecting no users yields an empty menu.
+                Dim hasUsers As Boolean = False
                 For Each userModel As EvvaLin.Models.User In CType(param, System.Collections.Generic.IEnumerable(Of EvvaLin.Models.User))
                     If Not IsValidModel(userModel) Then Return False
-                    Return True
+                    hasUsers = True
                 Next
+                If hasUsers Then Return True
             End If
             ' Reached for unsupported types and for empty collections.
             Return False
