@@ -77,6 +77,7 @@ Namespace ControlCenter.DAL.InfiniteScrolling
                     ' sub-entity, and TargetId must be restored once the query returns.
                     Dim grpID = TargetId
                     TargetId = 0
+                    Try
 
                     ' PageSize -1 fetches every match in one call, and only the id field is
                     ' requested since just keys are returned.
@@ -99,9 +100,11 @@ Namespace ControlCenter.DAL.InfiniteScrolling
                     Dim infoOnly = _computerRepo.GetAll(ltc)
 
                     keys.AddRange(infoOnly.Select(Function(c) c.Id))
+                    Finally
                     ' Put the group id back so later calls, such as GetTotalCountAsync, see the
                     ' same target.
                     TargetId = grpID
+                    End Try
                 End If
 
             Else
