@@ -174,14 +174,13 @@ Namespace ControlCenter.DAL.InfiniteScrolling
 
             For Each contact In contactResults
                 ' Each contact is fetched in its own Try. A failure is logged and that contact is
-                ' left out, so the returned dictionary can hold fewer entries than the keys
-                ' requested.
+                ' returned without its computers.
                 Try
                     ' A separate connection is opened and disposed for every contact.
                     Using conn = EvvaLinConnectionFactory.CreateConnection(objConfig)
                         Dim compIDs As New List(Of Integer)
                         ' A non-numeric contact Id makes Integer.Parse throw; the Catch logs it
-                        ' and skips that contact.
+                        ' and returns that contact without its computers.
                         Dim contactId As Integer = Integer.Parse(contact.Id)
 
                         Dim strSQL As String = $"SELECT DISTINCT `ComputerId` FROM `ContactComputers` WHERE `ContactId` = {contactId}"
@@ -241,6 +240,7 @@ Namespace ControlCenter.DAL.InfiniteScrolling
                     End Using
                 Catch ex As Exception
                     g_Logger.LogEvent($"Error getting contact associated computers for contact id: {contact.Id}. Message: {ex.Message}", EventLogEntryType.Error, 1, False)
+                    If Not rv.ContainsKey(contact.Id) Then rv.Add(contact.Id, New ContactModel(contact))
                 End Try
             Next
 
