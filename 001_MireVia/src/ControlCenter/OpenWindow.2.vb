@@ -151,14 +151,13 @@ Partial Public Class OpenWindow
                 AddHandler window.Closed, AddressOf RemoveWindowFromWinControl
                 window.Tag = "GridControl\" & "HeadsUpDisplaysWindow"
                 g_OpenWindows.List.Add("GridControl\" & "HeadsUpDisplaysWindow", window)
+                g_Audit.AuditAction("Open HUDs Dataview", LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, LTAuditingLib.AUDIT_SECTIONS.NONE, Nothing, "", "", "Service Desk - HUD")
 
                 Exit Sub
             End If
         Catch ex As Exception
             g_Logger.LogEvent("Error in HeadsUpDisplayGridControl: " + ex.Message, EventLogEntryType.Error, 1, False)
             Exit Sub
-        Finally
-            g_Audit.AuditAction("Open HUDs Dataview", LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, LTAuditingLib.AUDIT_SECTIONS.NONE, Nothing, "", "", "Service Desk - HUD")
         End Try
     End Sub
 #End Region
@@ -466,7 +465,7 @@ Partial Public Class OpenWindow
                         sec = New EvvaLinSecurity(result)
                         sqlCode = "Select computerID,Password from Computers"
                         Using ds As DataSet = _db.ExecuteDataTable(sqlCode, False)
-                            If IsDataSetEmpty(ds) Then
+                            If Not IsDataSetEmpty(ds) Then
                                 For Each r As DataRow In ds.Tables(0).Rows
                                     sec.Encrypt(CStr(r(1).ToString))
                                     sqlCode = "Insert into Commands (Command,Parameters,ComputerID) Values(105,'4" & encPW & "'," & r(0).ToString() & ");"

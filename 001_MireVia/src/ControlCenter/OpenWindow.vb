@@ -464,16 +464,11 @@ Partial Public Class OpenWindow
                     bWin = CBool(objConfig.Windows("Tickets"))
                 End If
                 SetupWindow(frm, sTitle, bWin, False, False)
+                g_Audit.AuditAction("Open legacy Tickets window", 17, 0, Nothing, "", "",
+                                    "Service Desk - Tickets")
             End If
         Catch ex As Exception
             g_Logger.LogEvent(String.Format("Error opening the Tickets window.  Message: {0}", ex.Message), EventLogEntryType.Error, 1, False)
-        Finally
-
-            ' This sits in Finally, so the audit entry is written even when the permission check
-            ' returns early or opening the window throws.
-            g_Audit.AuditAction("Open legacy Tickets window", 17, 0, Nothing, "", "",
-                                "Service Desk - Tickets")
-
         End Try
 
     End Sub
@@ -587,16 +582,11 @@ Partial Public Class OpenWindow
                 Dim frm As New frmAlerts(ComputerId, LocationId, ClientId, "", sTitle)
                 g_OpenWindows.List.Add(sTitle, frm)
                 SetupWindow(frm, sTitle, CBool(objConfig.Windows("Alerts")), False, False)
+                g_Audit.AuditAction("Open Alerts Dataview", 17, 0, Nothing, "", "",
+                                    "Service Desk - Alerts")
             End If
         Catch ex As Exception
             g_Logger.LogEvent(String.Format("Error opening the Alerts window.  Message: {0}", ex.Message), EventLogEntryType.Error, 1, False)
-        Finally
-
-            ' This runs from Finally, so the audit entry is written on permission denial and on
-            ' failure as well as on success.
-            g_Audit.AuditAction("Open Alerts Dataview", 17, 0, Nothing, "", "",
-                                "Service Desk - Alerts")
-
         End Try
     End Sub
 
