@@ -165,6 +165,7 @@ Namespace ControlCenter
 
             Catch ex As Exception
                 g_Logger.LogEvent(String.Format("Error performing Import.  Message: {0}", ex.Message), EventLogEntryType.Error, 1, False)
+                _windowService.ShowDialog(String.Format("Error performing Import.  Message: {0}", ex.Message), "Import Failed", DialogButtons.OK)
             End Try
         End Sub
 
