@@ -225,7 +225,7 @@ Partial Public Class OpenWindow
                 End If
             End Using
 
-            Dim strAddress = String.Empty
+            Dim strAddress = objConfig.WebServerAddress
             If objConfig.WebServerAddress.IndexOf("/WCC2/API/") >= 0 Then
                 strAddress = objConfig.WebServerAddress.Substring(0, objConfig.WebServerAddress.IndexOf("/WCC2/API/"))
             End If
@@ -335,8 +335,8 @@ Partial Public Class OpenWindow
                     If sql <> "" Then frm_Win.SetSQL(sql)
 
                     BringFormToFront(frm_Win)
-                Catch
-
+                Catch ex As Exception
+                    g_Logger.LogEvent(String.Format("Error updating Config Window. Message: {0}", ex.Message), EventLogEntryType.Error, 1, False)
                 End Try
 
             Else
