@@ -23,7 +23,7 @@ Partial Public Class OpenWindow
                 Process.Start("iexplore.exe", startInfo.FileName)
             End Try
         Catch ex As Exception
-            g_Logger.LogEvent(String.Format("Error opening website: " & url & "  Message: {0}", ex.Message), EventLogEntryType.Error, 1, False)
+            g_Logger.LogEvent(String.Format("Error opening website: {0}  Message: {1}", url, ex.Message), EventLogEntryType.Error, 1, False)
         End Try
     End Sub
 #Region "Dataviews"
