@@ -53,10 +53,10 @@ Partial Public Class frmMain
                         If (strCmd.IndexOf("="c) > -1) Then
                             For Each Part As String In strCmd.Split(New Char() {"&"})
                                 Dim splitCommand As String() = Part.Split(New Char() {"="})
-                                splitCommand(0) = UrlDecode(splitCommand(0))
-                                splitCommand(1) = UrlDecode(splitCommand(1))
 
                                 If (Not splitCommand Is Nothing AndAlso splitCommand.Length > 1) Then
+                                    splitCommand(0) = UrlDecode(splitCommand(0))
+                                    splitCommand(1) = UrlDecode(splitCommand(1))
                                     Select Case splitCommand(0).ToLower
                                         Case "documentid"
                                             OpenDocument(CInt(splitCommand(1)), objDB)
@@ -115,15 +115,15 @@ Partial Public Class frmMain
                                             e = Nothing
 
                                         Case "client"
-                                            Dim i As Integer = objDB.GetValue("Select ClientID from Clients where Company Like '" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(UrlDecode(splitCommand(1))) & "' LIMIT 1;", "-9999")
-                                            If (i < 1) Then i = objDB.GetValue("Select ClientID from Contacts where Email Like '" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(UrlDecode(splitCommand(1))) & "' LIMIT 1;", "-9999")
+                                            Dim i As Integer = objDB.GetValue("Select ClientID from Clients where Company Like '" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(splitCommand(1)) & "' LIMIT 1;", "-9999")
+                                            If (i < 1) Then i = objDB.GetValue("Select ClientID from Contacts where Email Like '" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(splitCommand(1)) & "' LIMIT 1;", "-9999")
                                             If (i > 0) Then
                                                 objFrmMain.Invoke(New OpenWindow_Delegate(AddressOf OpenWindow_Clients), New Object() {Nothing, Nothing, i})
                                             End If
 
                                         Case "contact"
-                                            Dim i As Integer = objDB.GetValue("Select ContactID from Contacts where convert(CONCAT(FirstName,' ',LastName) using utf8) Like '" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(UrlDecode(splitCommand(1))) & "' LIMIT 1;", "-9999")
-                                            If (i < 1) Then i = objDB.GetValue("Select contactid from Contacts where Email Like '" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(UrlDecode(splitCommand(1))) & "' LIMIT 1;", "-9999")
+                                            Dim i As Integer = objDB.GetValue("Select ContactID from Contacts where convert(CONCAT(FirstName,' ',LastName) using utf8) Like '" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(splitCommand(1)) & "' LIMIT 1;", "-9999")
+                                            If (i < 1) Then i = objDB.GetValue("Select contactid from Contacts where Email Like '" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(splitCommand(1)) & "' LIMIT 1;", "-9999")
                                             If (i > 0) Then
                                                 objFrmMain.Invoke(New OpenWindow_Delegate(AddressOf OpenWindow_Contacts), New Object() {Nothing, Nothing, i})
                                             End If
@@ -144,7 +144,7 @@ Partial Public Class frmMain
                                                     End If
 
                                                 End If
-                                            ElseIf (splitCommand(1).Length > 0) Then
+                                            ElseIf (splitCommand(1).Length > 0) AndAlso (MsgBox("Going to import an XML file " & splitCommand(1) & ". Do you want to Allow this?", MsgBoxStyle.YesNo, "Import") = MsgBoxResult.Yes) Then
                                                 importExpansion(modExpansion.getExpansion(splitCommand(1)), True)
                                             End If
                                         Case "networkmap"
@@ -215,7 +215,7 @@ Partial Public Class frmMain
                                         Case "position"
                                             If (splitCommand(1).Contains(",") = True) Then
                                                 Dim Data As String() = splitCommand(1).Split(",")
-                                                If (g_OpenWindows.List.ContainsKey(Data(0)) = True) Then
+                                                If (Data.Length > 2 AndAlso g_OpenWindows.List.ContainsKey(Data(0)) = True) Then
                                                     If (TypeOf (g_OpenWindows.List(Data(0).ToString())) Is Form) Then
                                                         Dim F As Form
                                                         F = CType(g_OpenWindows.List(Data(0).ToString()), Form)
@@ -249,7 +249,7 @@ Partial Public Class frmMain
                     ElseIf (strCmd.ToLower.StartsWith("property?")) Then
                         'Saves a property
                         strCmd = strCmd.Substring(9)
-                        If (strCmd.IndexOf("="c) > -1) Then
+                        If (strCmd.IndexOf("="c) > -1) AndAlso (MsgBox("Going to set configuration properties " & strCmd & ". Do you want to Allow this?", MsgBoxStyle.YesNo, "Set Properties") = MsgBoxResult.Yes) Then
                             For Each Part In strCmd.Split(New Char() {"&"})
                                 Dim splitCommand As String() = Part.Split(New Char() {"="})
                                 objConfig.SaveProp(splitCommand(0), splitCommand(1), objDB)
@@ -274,7 +274,7 @@ Partial Public Class frmMain
                                 data.Add(UrlDecode(splitCommand(0)), UrlDecode(splitCommand(1)))
                             Next
 
-                            objFrmMain.OpenWindow_Ticket(data.Item("subject").ToString, data.Item("body").ToString, data.Item("from").ToString, data.Item("cc").ToString)
+                            objFrmMain.OpenWindow_Ticket(Convert.ToString(data.Item("subject")), Convert.ToString(data.Item("body")), Convert.ToString(data.Item("from")), Convert.ToString(data.Item("cc")))
 
                         End If
                     ElseIf (strCmd.ToLower.StartsWith("reloadcache?")) Then

@@ -54,9 +54,9 @@ Partial Public Class OpenWindow
                             Dim Parameters() As String = arg.Split("&")
                             For Each param As String In Parameters
                                 Dim kvp() As String = param.Split("=")
-                                kvp(0) = HttpUtility.UrlDecode(kvp(0))
-                                kvp(1) = HttpUtility.UrlDecode(kvp(1))
                                 If Not kvp Is Nothing AndAlso kvp.Length > 1 Then
+                                    kvp(0) = HttpUtility.UrlDecode(kvp(0))
+                                    kvp(1) = HttpUtility.UrlDecode(kvp(1))
                                     Select Case kvp(0).ToLower()
                                         Case "documentid"
                                             OpenDocument(CInt(kvp(1)), objdbCMD)
@@ -151,13 +151,13 @@ Partial Public Class OpenWindow
                                             objFrmMain.OpenWindow_Search("", modEnums.SearchCategory.Computers_Fast)
                                         Case "dashboard" : Configuration(Nothing, Nothing)
                                         Case "client"
-                                            Dim searchText As String = HttpUtility.UrlDecode(kvp(1)).Replace("\", "\\").Replace("'", "\'")
+                                            Dim searchText As String = kvp(1).Replace("\", "\\").Replace("'", "\'")
                                             Dim lngID As Integer = Convert.ToInt32(_db.GetValue("Select ClientID from Clients where Company Like '" + searchText + "' LIMIT 1;", "-9999", False))
                                             If lngID < 1 Then lngID = Convert.ToInt32(_db.GetValue("Select ClientID from Contacts where Email Like '" + searchText + "' LIMIT 1;", "-9999", False))
                                             If lngID > 0 Then ClientForm(lngID)
 
                                         Case "contact"
-                                            Dim searchText As String = HttpUtility.UrlDecode(kvp(1)).Replace("\", "\\").Replace("'", "\'")
+                                            Dim searchText As String = kvp(1).Replace("\", "\\").Replace("'", "\'")
                                             Dim lngID As Integer = Convert.ToInt32(_db.GetValue("Select ContactID from Contacts where convert(CONCAT(FirstName,' ',LastName) using utf8) Like '" + searchText + "' LIMIT 1;", "-9999", False))
                                             If lngID < 1 Then lngID = Convert.ToInt32(_db.GetValue("Select contactid from Contacts where Email Like '" + searchText + "' LIMIT 1;", "-9999", False))
                                             If lngID > 0 Then
@@ -184,7 +184,7 @@ Partial Public Class OpenWindow
                                                     End If
                                                 End If
                                             Else
-                                                If kvp(1).Length > 0 Then importExpansion(getExpansion(kvp(1)), True)
+                                                If kvp(1).Length > 0 AndAlso _windowService.ActionableResult("Request to import an XML file: " + kvp(1) + ". Do you want to allow this?", "Import XML", "IMPORT") Then importExpansion(getExpansion(kvp(1)), True)
                                             End If
 
                                         Case "networkmap" : PlotEntireNetwork()
@@ -254,7 +254,7 @@ Partial Public Class OpenWindow
                                         Case "position"
                                             If kvp(1).Contains(",") Then
                                                 Dim kvp2() As String = kvp(1).Split(",")
-                                                If g_OpenWindows.List.ContainsKey(kvp2(0)) OrElse Not kvp2(0).ToString() <> "MAIN" Then
+                                                If kvp2.Length > 2 AndAlso (g_OpenWindows.List.ContainsKey(kvp2(0)) OrElse Not kvp2(0).ToString() <> "MAIN") Then
                                                     If IsNumeric(kvp2(1)) AndAlso IsNumeric(kvp2(2)) Then
                                                         Dim x1 As Integer = Convert.ToInt32(kvp2(1))
                                                         Dim y1 As Integer = Convert.ToInt32(kvp2(2))
@@ -302,10 +302,12 @@ Partial Public Class OpenWindow
                         If arg.IndexOf("=") > -1 Then
                             Dim Parameters() As String = arg.Split("&")
                             Dim PropsToSet As New SortedList
-                            For Each param As String In Parameters
-                                Dim kvp() As String = param.Split("=")
-                                objConfig.SaveProp(kvp(0), kvp(1), objdbCMD)
-                            Next
+                            If _windowService.ActionableResult("Request to set configuration properties: " + arg + ". Do you want to allow this?", "Set Properties", "SAVE") Then
+                                For Each param As String In Parameters
+                                    Dim kvp() As String = param.Split("=")
+                                    objConfig.SaveProp(kvp(0), kvp(1), objdbCMD)
+                                Next
+                            End If
                         End If
                     ElseIf arg.ToLower().StartsWith("newcontact?") Then
                         arg = arg.Substring(11)
@@ -326,7 +328,7 @@ Partial Public Class OpenWindow
                                 Dim kvp() As String = param.Split("=")
                                 PropsToSet.Add(HttpUtility.UrlDecode(kvp(0)), HttpUtility.UrlDecode(kvp(1)))
                             Next
-                            objFrmMain.OpenWindow_Ticket(PropsToSet("subject").ToString(), PropsToSet("body").ToString(), PropsToSet("from").ToString(), PropsToSet("cc").ToString())
+                            objFrmMain.OpenWindow_Ticket(Convert.ToString(PropsToSet("subject")), Convert.ToString(PropsToSet("body")), Convert.ToString(PropsToSet("from")), Convert.ToString(PropsToSet("cc")))
                         End If
                     ElseIf arg.ToLower().StartsWith("reloadcache?") Then
                         arg = arg.Substring(12)
