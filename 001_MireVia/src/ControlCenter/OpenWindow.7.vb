@@ -62,6 +62,7 @@ Partial Public Class OpenWindow
                         Next
                     End If
                 Catch ex As Exception
+                    g_Logger.LogEvent($"Error in OpenWindow GetSelectedNode. Message: {ex.Message}", EventLogEntryType.Information, 1, False)
                 End Try
             Else
                 If TypeOf sender Is TreeView Then
