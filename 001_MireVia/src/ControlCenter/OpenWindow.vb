@@ -175,6 +175,7 @@ Partial Public Class OpenWindow
             End If
             objFrmMain.Cursor = Cursors.Default
         Catch ex As Exception
+            objFrmMain.Cursor = Cursors.Default
             ' Failures are only logged. The user sees no message.
             g_Logger.LogEvent(String.Format("Error at: {0} : {1}", ex.TargetSite, ex.Message), EventLogEntryType.Error, 1, False)
         End Try
@@ -506,7 +507,7 @@ Partial Public Class OpenWindow
                         UserId = -2
                         ticketId = CInt(node.Tag)
                     End If
-                    sTitle = String.Format("Tickets\Ticket - {0}", node.Tag.ToString)
+                    sTitle = String.Format("Tickets\Ticket - {0}", ticketId.ToString)
                 ElseIf node.FullPath.StartsWith(LocalizationService.GetString("Global", "Tickets", True)) Then
                     UserId = g_Permissions.User.UserID
                     ticketId = CInt(node.Tag)
@@ -514,6 +515,7 @@ Partial Public Class OpenWindow
                 Else
                     UserId = -1
                     ticketId = CInt(node.Tag)
+                    sTitle = String.Format("Tickets\Ticket - {0}", node.Tag.ToString)
                 End If
             ElseIf list IsNot Nothing Then
                 ' With no selection the method returns without opening, focusing or auditing
