@@ -342,13 +342,12 @@ Namespace ControlCenter.ViewModels.BrowserViewModels
 					' async queries. The tracker task registered here is completed after the try
 					' below.
 					If _firstRun Then
+						IndicatorService.ControlCenterOpeningCompletionTracker.RegisterTask(False)
 						locations = _dal.GetAllLocationsCache()
 						If locations Is Nothing Then locations = Await _dal.GetAllLocationsAsync
 
 						clients = _dal.GetAllClientsCache()
 						If clients Is Nothing Then clients = Await _dal.GetAllClientsAsync
-
-						IndicatorService.ControlCenterOpeningCompletionTracker.RegisterTask(False)
 					Else
 						' back up locations query so it can spend the longest time running while clients query runs too
 						Dim locationsQuery = _dal.GetAllLocationsAsync
