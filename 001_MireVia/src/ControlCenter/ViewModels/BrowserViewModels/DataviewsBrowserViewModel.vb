@@ -88,7 +88,7 @@ Namespace ControlCenter.ViewModels.BrowserViewModels
                     ' Sorting by Id after Name keeps folders with the same name in a stable order
                     ' across reloads.
                     For Each dataview In dataviews.OrderBy(Function(order) order.Name).ThenBy(Function(secondOrder) secondOrder.Id)
-                        dvParentItems.Add(New ManagedTreeItem(dataview.Name, Convert.ToInt32(dataview.Id), EvvaLin.Interfaces.ManagedType.Report, True) With {.ShowKey = objConfig.globallyShowIds, .Tag = dataview})
+                        dvParentItems.Add(New ManagedTreeItem(dataview.Name, Convert.ToInt32(dataview.Id), EvvaLin.Interfaces.ManagedType.Dataviews, True) With {.ShowKey = objConfig.globallyShowIds, .Tag = dataview})
                     Next
 
                     'Add children and set child properties
