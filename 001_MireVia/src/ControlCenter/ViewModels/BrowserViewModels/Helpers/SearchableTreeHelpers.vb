@@ -138,11 +138,12 @@ Friend Module SearchableTreeHelpers
     ''' Finds the parent in a (flat)list
     ''' </summary>
     Friend Function FindNextLiveParent(ByVal originalItem As ISearchableTreeItem, ByVal tree As List(Of ISearchableTreeItem)) As ISearchableTreeItem
+        If originalItem.Parent Is Nothing Then Return Nothing
         'if the keys are the same
         For Each thisItem As ISearchableTreeItem In tree
             If originalItem.Parent.Key = thisItem.Key Then
                 ' if the types are also the same
-                If Not (TypeOf thisItem Is IManagedSearchableTreeItem) OrElse Not (TypeOf originalItem.Parent Is IManagedSearchableTreeItem) OrElse DirectCast(thisItem, IManagedSearchableTreeItem).Type = DirectCast(originalItem, IManagedSearchableTreeItem).Type Then
+                If Not (TypeOf thisItem Is IManagedSearchableTreeItem) OrElse Not (TypeOf originalItem.Parent Is IManagedSearchableTreeItem) OrElse DirectCast(thisItem, IManagedSearchableTreeItem).Type = DirectCast(originalItem.Parent, IManagedSearchableTreeItem).Type Then
                     Return thisItem
                 End If
             End If
