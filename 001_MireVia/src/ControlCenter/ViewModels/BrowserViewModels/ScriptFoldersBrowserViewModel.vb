@@ -114,7 +114,9 @@ Public Class ScriptFoldersBrowserViewModel
 	''' </summary>
 	Private Sub Refresh()
 		' ReSharper disable once AsyncConverter.AsyncAwaitMayBeElidedHighlighting
-		System.Windows.Application.Current.Dispatcher.BeginInvoke(Sub() Me.RefreshCommand.Execute(Nothing))
+		System.Windows.Application.Current.Dispatcher.BeginInvoke(Sub()
+			If Not disposedValue Then Me.RefreshCommand.Execute(Nothing)
+		End Sub)
 	End Sub
 
 	''' <summary>
