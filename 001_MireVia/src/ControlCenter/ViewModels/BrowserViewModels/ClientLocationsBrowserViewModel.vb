@@ -280,7 +280,7 @@ Namespace ControlCenter.ViewModels.BrowserViewModels
 			With System.Windows.Application.Current.Dispatcher
 				.BeginInvoke(
 					Sub()
-						RefreshCommand.Execute(Nothing)
+						If Not Me.disposedValue Then RefreshCommand.Execute(Nothing)
 					End Sub)
 			End With
 

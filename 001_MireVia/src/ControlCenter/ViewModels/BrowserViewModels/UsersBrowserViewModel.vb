@@ -139,17 +139,8 @@ Public Class UsersBrowserViewModel
     End Sub
 
     Private Sub HandleIObjectModifiedEventMessage(message As IObjectModifiedEventMessage(Of UserFolder))
-        ' With an empty tree, any modification triggers a rebuild. Otherwise only a message whose
-        ' id is not a positive integer or whose name is empty does; a well-formed modification
-        ' leaves the tree unchanged.
-        If Me.Items Is Nothing OrElse Me.Items.Count() < 1 Then
-            _timedRefresh.Start()
-        Else
-            Dim key = -1
-            If Not Integer.TryParse(message.Item.Id, key) OrElse key < 1 OrElse String.IsNullOrEmpty(message.Item.Name) Then
-                _timedRefresh.Start()
-            End If
-        End If
+        ' Any modification triggers a rebuild, so a renamed folder shows its new name.
+        _timedRefresh.Start()
     End Sub
 
     Private Sub HandleCachedItemUpdatedEventMessage(message As CachedItemUpdatedEventMessage)
@@ -165,7 +156,7 @@ Public Class UsersBrowserViewModel
         ' Refresh is executed through the WPF dispatcher so Items is rebuilt on the UI thread.
         System.Windows.Application.Current.Dispatcher.BeginInvoke(
             Sub()
-                RefreshCommand.Execute(Nothing)
+                If Not Me.disposedValue Then RefreshCommand.Execute(Nothing)
             End Sub)
     End Sub
 
