@@ -224,12 +224,9 @@ Namespace ControlCenter.ViewModels
 
                             Dim add2Favors As String
 
-                            ' The label comes from the top-level item's IsFavorite and goes on
-                            ' every leaf under it. If that item is a favorite, each of its leaves
-                            ' shows "Remove From Favorites", whatever the leaf's own state.
-                            add2Favors = If(treeItem.IsFavorite, "Remove From Favorites", "Add To Favorites")
-
+                            ' The label comes from each leaf's own IsFavorite.
                             For Each lowChild In lowestChildren
+                                add2Favors = If(lowChild.IsFavorite, "Remove From Favorites", "Add To Favorites")
                                 ' Insert at 0 puts the favorites item at the top of the menu. Each
                                 ' call to this method inserts another one.
                                 lowChild.MenuItems.Insert(0, New CategoryExplorerMenuItem(FavorCommand, add2Favors, lowChild))
