@@ -241,8 +241,8 @@ Namespace ControlCenter.ViewModels
                     Dim pluginObj = ObjPlugin.ControlCenterPlugins(pluginToolCategoryItem)
 
                     ' Every installed plugin whose DatabaseGUID is not in _ltPluginGUIDs is added
-                    ' here. This loop does not check PluginAccess.
-                    If Not _ltPluginGUIDs.Contains(pluginObj.DatabaseGUID) Then
+                    ' here when the user has PluginAccess to it.
+                    If Not _ltPluginGUIDs.Contains(pluginObj.DatabaseGUID) AndAlso g_Permissions.PluginAccess(pluginToolCategoryItem) Then
                         ' This Try sits inside the loop, so one plugin that fails to build its
                         ' menu is logged and skipped while the remaining plugins are still added.
                         Try
