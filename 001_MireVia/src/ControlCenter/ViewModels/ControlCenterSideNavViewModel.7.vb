@@ -422,7 +422,7 @@ Namespace ControlCenter.ViewModels
             Try
                 windowOpener.ReportManager(0)
             Catch ex As Exception
-                g_Logger.LogEvent($"Error in LaunchLegacyReportManagerWindowAction: {ex.Message}", EventLogEntryType.Information, 1, False)
+                g_Logger.LogEvent($"Error in LaunchLegacyReportManagerWindowAction: {ex.Message}", EventLogEntryType.Error, 1, False)
             End Try
 
         End Sub
