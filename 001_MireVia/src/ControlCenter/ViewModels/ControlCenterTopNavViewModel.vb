@@ -110,7 +110,7 @@ Namespace ControlCenter.ViewModels
                 Try
                     If value IsNot Nothing Then
                         Using memoryStream As New IO.MemoryStream(value)
-                            Dim logoImage As New Drawing.Bitmap(memoryStream)
+                            Using logoImage As New Drawing.Bitmap(memoryStream)
                             ' The logo is kept only if it is at least 48 pixels high and 88 to 192
                             ' pixels wide. For example, 150x60 is accepted and sets the column to
                             ' 150, while 300x60 or 150x40 falls through to the default logo.
@@ -121,6 +121,7 @@ Namespace ControlCenter.ViewModels
                                 SetProperty(_controlCenterLogo, value, NameOf(ControlCenterLogo))
                                 Return
                             End If
+                            End Using
                         End Using
                     End If
                 Catch ex As Exception
@@ -749,6 +750,7 @@ Namespace ControlCenter.ViewModels
         Private Async Sub SearchAction(ByVal param As Object)
             'Here search functionality for TopNav Search can be added.
             Dim agentId As Integer = 0
+            Try
             ' Text that is not a whole number does nothing and writes no audit entry.
             If Integer.TryParse(SearchText, agentId) Then
                 Dim doesExist = Await _dal.DoesComputerExistAsync(agentId)
@@ -760,6 +762,9 @@ Namespace ControlCenter.ViewModels
                 ' The audit entry is written whether or not the agent was found.
                 g_Audit.AuditAction("Global Search (Agent ID)", 186, agentId, Nothing, "", "", $"Agent ID Search - ({agentId})")
             End If
+            Catch ex As Exception
+                LogEvent($"Error in SearchAction: {ex.Message}")
+            End Try
         End Sub
 #End Region
 
