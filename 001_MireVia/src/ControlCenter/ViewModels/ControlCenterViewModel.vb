@@ -290,7 +290,10 @@ Namespace ControlCenter.ViewModels
 #Region "Tasks Following Load Completion"
         Public Sub TasksFollowingLoadCompletion()
             Try
-                Dim hideNotifcationDialog As Boolean = Convert.ToBoolean(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\EvvaLin\Client\Config\Options").GetValue("HideNotificationDialog"))
+                Dim hideNotifcationDialog As Boolean = False
+                Using optionsKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\EvvaLin\Client\Config\Options")
+                    If optionsKey IsNot Nothing Then hideNotifcationDialog = Convert.ToBoolean(optionsKey.GetValue("HideNotificationDialog"))
+                End Using
 
                 If objConfig.Branding.ContainsKey(BrandedStrings_t.Login_StartupNote) AndAlso CStr(objConfig.Branding(BrandedStrings_t.Login_StartupNote)).Length > 1 Then
                     _windowService.ShowDialog(objConfig.Branding(BrandedStrings_t.Login_StartupNote).ToString, LocalizationService.GetString("frmMain", "StartupMessage", True), DialogButtons.Ok)
@@ -355,11 +358,13 @@ Namespace ControlCenter.ViewModels
                                     System.Windows.Forms.MessageBox.Show("Password was too short. Please try again.", "Password Too Short", MessageBoxButtons.OK,
                                                 MessageBoxIcon.Error)
                                 Else
+                                    Dim passwordRejected As Boolean = False
                                     Try
                                         If objPlugin IsNot Nothing Then
                                             For Each PolicyPlugin As EvvaLin.Interfaces.IPolicy In objPlugin.PolicyPlugin
                                                 If PolicyPlugin.CheckPassword(objPlugin.GetUserInfo(g_Permissions.User.UserID), NewPass) Then
                                                     ' if passwd isn't OK
+                                                    passwordRejected = True
                                                     System.Windows.Forms.MessageBox.Show("Password did not meet complexity requirements of the " & PolicyPlugin.Name & " plugin. Please try again.", "Password Too Simple", MessageBoxButtons.OK,
                                                         MessageBoxIcon.Error)
                                                 End If
@@ -368,7 +373,7 @@ Namespace ControlCenter.ViewModels
                                     Catch
                                     End Try
 
-                                    If NewPass.Length() > 5 Then
+                                    If Not passwordRejected AndAlso NewPass.Length() > 5 Then
                                         'QUERY ClientMon DB FROM HERE - Dbase DB task
                                         objdbCMD.Execute("INSERT IGNORE INTO `dbaseagentcontrol` (`Command`, `Parameters`) VALUES (11," & CheckString(NewPass & "|" & g_Permissions.User.UserID, ");", True), False)
                                         System.Windows.Forms.MessageBox.Show("You must close and restart the Control Center. Please allow up to two minutes for the changes to take effect.", "Relaunch Control Center", MessageBoxButtons.OK,
