@@ -201,6 +201,7 @@ Namespace ControlCenter.ViewModels.Dataviews
         ''' </summary>
         Private Async Sub DeleteTemplateAction(ByVal param As Object)
             Try
+                If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.cdt_templates_remove) Then Return
                 Dim templates As IList(Of AgentTemplate)
                 ' A null parameter, anything that is not an IList(Of AgentTemplate), or an empty
                 ' list shows the selection dialog and deletes nothing.
