@@ -656,9 +656,14 @@ Namespace ControlCenter.ViewModels.Dataviews
                     Dim failedToRemove = New List(Of EvvaLin.Models.Computer)
                     ' Each selected item is cast to EvvaLin.Models.Computer, so selected rows
                     ' must be of that type.
-                    For Each selectedComputer As EvvaLin.Models.Computer In Selection
-                        If Not Await _restDal.DeleteGroupComputerAsync(Target.Key.ToString(), selectedComputer.Id) Then _
-                                failedToRemove.Add(selectedComputer)
+                    For Each selectedComputer As EvvaLin.Models.Computer In Selection.ToList()
+                        Try
+                            If Not Await _restDal.DeleteGroupComputerAsync(Target.Key.ToString(), selectedComputer.Id) Then _
+                                    failedToRemove.Add(selectedComputer)
+                        Catch ex As Exception
+                            g_Logger.LogEvent("Unable to remove computer from group. Message: " + ex.Message, EventLogEntryType.Error, 1, False)
+                            failedToRemove.Add(selectedComputer)
+                        End Try
                     Next
                     If failedToRemove.Any Then
                         Dim failedObjectListString As String =
@@ -689,10 +694,10 @@ Namespace ControlCenter.ViewModels.Dataviews
             ' Group targets and deletions are ignored here. A restore always refreshes. A retire
             ' refreshes only when the retired id is among the current keys and no refresh has
             ' already started; keys that do not parse as integers are skipped.
-            If Target.Type <> EvvaLin.Interfaces.ManagedType.Group AndAlso Not message.Action = RetireAssetEventMessage.ActionType.Delete Then
+            If Target IsNot Nothing AndAlso Target.Type <> EvvaLin.Interfaces.ManagedType.Group AndAlso Not message.Action = RetireAssetEventMessage.ActionType.Delete Then
                 If message.Action = RetireAssetEventMessage.ActionType.Restore Then
                     _timedRefresh.Start()
-                ElseIf Not Me._timedRefresh.IsStarted AndAlso message.Action = RetireAssetEventMessage.ActionType.Retire Then
+                ElseIf Not Me._timedRefresh.IsStarted AndAlso message.Action = RetireAssetEventMessage.ActionType.Retire AndAlso _computersListSource IsNot Nothing AndAlso _computersListSource.CurrentKeys IsNot Nothing Then
                     For Each listKey In _computersListSource.CurrentKeys
                         Dim intAgentID As Integer = 0
                         If Integer.TryParse(listKey, intAgentID) AndAlso intAgentID = message.Id Then
@@ -793,12 +798,14 @@ Namespace ControlCenter.ViewModels.Dataviews
                 ' Reached when the client or location did not match. A computer that moved away
                 ' from the shown client or location still triggers a refresh while its key is
                 ' listed, and the Return after each Start stops at the first match.
-                For Each strKey As String In _computersListSource.CurrentKeys.Select(Function(converter) converter.ToString())
-                    If strKey = message.Item.Id Then
-                        _timedRefresh.Start()
-                        Return
-                    End If
-                Next
+                If _computersListSource IsNot Nothing AndAlso _computersListSource.CurrentKeys IsNot Nothing Then
+                    For Each strKey As String In _computersListSource.CurrentKeys.Select(Function(converter) converter.ToString())
+                        If strKey = message.Item.Id Then
+                            _timedRefresh.Start()
+                            Return
+                        End If
+                    Next
+                End If
             End If
         End Sub
 
