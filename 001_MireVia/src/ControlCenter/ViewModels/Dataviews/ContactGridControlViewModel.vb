@@ -594,7 +594,7 @@ Namespace ControlCenter.ViewModels.Dataviews
                     _timedRefresh.Start()
                     Return
                 End If
-                If Target.Type = ManagedType.Client Then
+                If Target IsNot Nothing AndAlso Target.Type = ManagedType.Client Then
                     If message.Item.Client Is Nothing OrElse String.IsNullOrEmpty(message.Item.Client.Id) Then
                         _timedRefresh.Start()
                         Return
@@ -606,7 +606,7 @@ Namespace ControlCenter.ViewModels.Dataviews
                         _timedRefresh.Start()
                         Return
                     End If
-                ElseIf Target.Type = ManagedType.Location Then
+                ElseIf Target IsNot Nothing AndAlso Target.Type = ManagedType.Location Then
                     If message.Item.Location Is Nothing OrElse message.Item.Location.Id < 1 Then
                         _timedRefresh.Start()
                         Return
