@@ -457,12 +457,14 @@ Public Class HeadsUpDisplayGridControlViewModel
                 _dal.AuditAction($"Delete HUD Id:{item.Id} Name:{item.Name}", AuditEntry.ActionType.DELETED_SCHEDULE, item.Id, _dal.GenerateBackupSql("hudmain", item.Id, "HudID"))
                 _dal.DeleteHeadsUpDisplay(item.Id)
             Next
-            ' The grid is refreshed only after every delete succeeds. If one item throws, the
-            ' items before it stay deleted, the rest are skipped, the grid is not refreshed, and
-            ' the failure is only logged as a warning.
+            ' The grid is refreshed after every delete succeeds. If one item throws, the items
+            ' before it stay deleted, the rest are skipped, the failure is logged and shown, and
+            ' the grid is refreshed.
             RefreshCommand.Execute(Nothing)
         Catch ex As Exception
             g_Logger.LogEvent($"Failure processing selected Heads Up Display(s) deletion in new Control Center. Message: {ex.Message}", EventLogEntryType.Warning, 1)
+            MessageBox.Show($"Failure deleting the selected Heads Up Display(s). {ex.Message}", "Heads Up Display", MessageBoxButton.OK, MessageBoxImage.Warning)
+            RefreshCommand.Execute(Nothing)
         End Try
     End Sub
 #End Region
