@@ -940,11 +940,10 @@ Namespace ControlCenter.ViewModels.Dataviews
 
             ' Inserts the command directly after the item whose children contain the send-to-group
             ' command; other items with children are searched recursively. The loop bound is
-            ' computed once before any insertion, and the last item of each list is never
-            ' searched.
+            ' computed once before any insertion.
             Dim insertCommandBeforeCommand As Action(Of IList(Of IContextMenuItem), IContextMenuItem) =
                 Sub(items As IList(Of IContextMenuItem), command As IContextMenuItem)
-                    For i As Integer = 0 To items.Count - 2
+                    For i As Integer = 0 To items.Count - 1
                         If items.ElementAt(i).Children IsNot Nothing Then
                             If items.ElementAt(i).Children.Any(
                                 Function(item As IContextMenuItem)

@@ -368,7 +368,7 @@ Namespace ControlCenter.ViewModels.Dataviews
                 ' levels are searched by recursion, so Children must be an IList for Insert to
                 ' work there.
                 insertAfterAddToGroup = Sub(menuItems As IList(Of IContextMenuItem), command As IContextMenuItem)
-                                            For index As Integer = 0 To menuItems.Count - 2
+                                            For index As Integer = 0 To menuItems.Count - 1
                                                 If menuItems.ElementAt(index).Children IsNot Nothing Then
                                                     If menuItems.ElementAt(index).Children.Any(Function(item) CType(item, ICommandHolder).Command Is addToGroupCommand) Then
                                                         menuItems.Insert(index + 1, command)
