@@ -319,9 +319,9 @@ Public Class ScriptsGridControlViewModel
         If message IsNot Nothing Then
             Select Case message.Type
                 Case Events.DataEvents.ModifyScriptEventMessage.ActionType.Add
-                    ' A new script refreshes the grid only when it lands in the shown folder. With
-                    ' no Target, adds never refresh.
-                    If Target IsNot Nothing AndAlso
+                    ' A new script refreshes the grid when it lands in the shown folder, or when
+                    ' all folders are shown (no Target, or a Target key of 0).
+                    If Target Is Nothing OrElse Target.Key = 0 OrElse
                        message.FolderId = Target.Key Then
                         RefreshCommand.Execute(Nothing)
                     End If
