@@ -229,10 +229,12 @@ Namespace ControlCenter.ViewModels.Dataviews
 
                 Dim headers As New Dictionary(Of Guid, IxbeDor.Integrations.Interfaces.IGridControlHeaderItem)
 
-                ' Keyed by Guid: a duplicate plugin Guid makes Add throw, the Catch logs it, and
-                ' the header items listed after that point are dropped.
+                ' Keyed by Guid: when a plugin Guid repeats, only the first item with that Guid is
+                ' kept.
                 For Each item In (From i In objPlugin.GridControlHeaderItems Where i.GridControlGuid = Guid)
-                    headers.Add(item.Guid, item)
+                    If Not headers.ContainsKey(item.Guid) Then
+                        headers.Add(item.Guid, item)
+                    End If
                 Next
                 Dim additionalEntries = From i In headers.Values Where i.GridControlGuid = Guid
                                         Order By i.Header
@@ -251,7 +253,7 @@ Namespace ControlCenter.ViewModels.Dataviews
 
         Private Sub HandleIObjectModifiedEventMessage(message As IObjectModifiedEventMessage(Of Search))
             'Check to see if we should refresh whenever an underlying aspect of the search selection is changed.
-            'This assumes that a parent search folder is always selected
+            'With no parent search folder selected, the all-searches view is always refreshed
             If If(Target?.Key, 0) > 0 Then
                 ' Folder Id is a string, so the numeric key is compared as text. For example, Key
                 ' 12 matches Id "12".
@@ -259,6 +261,8 @@ Namespace ControlCenter.ViewModels.Dataviews
                     'reloading the items will fetch the tree element on screen. Do not force a folder tree refresh.
                     RefreshCommand.Execute(Nothing)
                 End If
+            Else
+                RefreshCommand.Execute(Nothing)
             End If
         End Sub
 

@@ -261,10 +261,9 @@ Namespace ControlCenter.ViewModels.Dataviews
 
                 ' Build a dictionary from currently loaded plug-ins
                 Dim loadedButtons As New Dictionary(Of Guid, IxbeDor.Integrations.Interfaces.IGridControlHeaderItem)
-                ' Dictionary.Add throws on a duplicate plug-in Guid. The catch below logs it and
-                ' returns whatever was added before the failure.
+                ' When a plug-in Guid repeats, only the first item with that Guid is kept.
                 For Each item As IxbeDor.Integrations.Interfaces.IGridControlHeaderItem In modMain.objPlugin.GridControlHeaderItems
-                    If item.GridControlGuid = Guid Then
+                    If item.GridControlGuid = Guid AndAlso Not loadedButtons.ContainsKey(item.Guid) Then
                         loadedButtons.Add(item.Guid, item)
                     End If
                 Next
