@@ -1037,6 +1037,7 @@ Namespace ControlCenter.ViewModels.Dataviews
         End Function
 
         Private Async Sub ListSource_RelevantKeysObtained(value As Integer)
+            Dim source As ComputersListSource = _computersListSource
             Try
                 ' value is the filtered count reported by the source; the total is fetched
                 ' separately.
@@ -1049,8 +1050,8 @@ Namespace ControlCenter.ViewModels.Dataviews
                 g_Logger.LogEvent("An error occured trying to get the computers count from REST. Message: " + ex.Message, EventLogEntryType.Error, 1, False)
             Finally
                 ' Loading ends and the first-run task completes whether or not the count
-                ' succeeded.
-                IsLoading = False
+                ' succeeded. A source replaced meanwhile leaves IsLoading to the new one.
+                If source Is _computersListSource Then IsLoading = False
                 If _firstRun Then
                     IndicatorService.ControlCenterOpeningCompletionTracker.CompleteTask()
                     _firstRun = False

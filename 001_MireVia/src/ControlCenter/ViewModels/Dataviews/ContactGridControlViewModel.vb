@@ -965,10 +965,11 @@ Namespace ControlCenter.ViewModels.Dataviews
 
         ''' <summary>
         ''' value is the filtered key count. The total is fetched separately; if that call fails,
-        ''' the total is shown as 0 and logged. The Finally block always ends the loading state
-        ''' started in RefreshAction.
+        ''' the total is shown as 0 and logged. The Finally block ends the loading state started
+        ''' in RefreshAction, unless a later RefreshAction has replaced the source meanwhile.
         ''' </summary>
         Private Async Sub ListSource_RelevantKeysObtained(ByVal value As Integer)
+            Dim source As ContactsListSource = _contactsListSource
             FilteredItemCount = value
             Try
                 TotalItemCount = Await _contactsListSource.GetTotalCountAsync
@@ -977,7 +978,7 @@ Namespace ControlCenter.ViewModels.Dataviews
                 TotalItemCount = 0
                 g_Logger.LogEvent("An error occured trying to get the contacts count from REST. Message: " & ex.Message, EventLogEntryType.Error, 1, False)
             Finally
-                IsLoading = False
+                If source Is _contactsListSource Then IsLoading = False
             End Try
         End Sub
 

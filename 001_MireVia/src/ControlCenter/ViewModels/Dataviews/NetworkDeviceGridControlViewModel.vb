@@ -658,9 +658,11 @@ Namespace ControlCenter.ViewModels.Dataviews
 
         ''' <summary>
         ''' Async Sub, so exceptions are caught here rather than lost. The filtered count is set
-        ''' before the total is awaited. IsLoading is cleared in Finally even when the count fails.
+        ''' before the total is awaited. IsLoading is cleared in Finally even when the count fails,
+        ''' unless a later refresh has replaced the source meanwhile.
         ''' </summary>
         Private Async Sub ListSource_RelevantKeysObtained(value As Integer)
+            Dim source As DAL.InfiniteScrolling.NetworkDevicesListSource = _devicesListSource
             Try
                 FilteredItemCount = value
                 TotalItemCount = Await _devicesListSource.GetTotalCountAsync()
@@ -668,7 +670,7 @@ Namespace ControlCenter.ViewModels.Dataviews
             Catch ex As Exception
                 MireVia.modMain.g_Logger.LogEvent("An error occured trying to get the network devices count from REST. Message: " & ex.Message, Diagnostics.EventLogEntryType.Error, 1, False)
             Finally
-                IsLoading = False
+                If source Is _devicesListSource Then IsLoading = False
             End Try
         End Sub
 

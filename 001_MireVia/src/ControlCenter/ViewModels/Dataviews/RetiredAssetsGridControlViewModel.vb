@@ -612,6 +612,7 @@ Public Class RetiredAssetsGridControlViewModel
     ''' </summary>
     ''' <param name="value">The filtered count.</param>
     Private Async Sub ListSource_RelevantKeysObtained(value As Integer)
+        Dim source As RetiredAssetsListSource = _retiredAssetsListSource
         Try
             ' The filtered count is set before the await, so it shows even if fetching the total
             ' fails.
@@ -621,8 +622,9 @@ Public Class RetiredAssetsGridControlViewModel
         Catch ex As Exception
             g_Logger.LogEvent("An error occured trying to get the retired assets count from REST. Message: " & ex.Message, EventLogEntryType.Error, 1, False)
         Finally
-            ' Runs on success and failure alike, ending the loading state begun in RefreshAction.
-            IsLoading = False
+            ' Runs on success and failure alike, ending the loading state begun in RefreshAction,
+            ' unless a later RefreshAction has replaced the source meanwhile.
+            If source Is _retiredAssetsListSource Then IsLoading = False
         End Try
     End Sub
 End Class

@@ -350,7 +350,7 @@ Namespace ControlCenter.ViewModels.Dataviews
                         Selection.Add(_systemContactsListSource.Item(0))
                     Else
                         _itemsUpdating = True
-                        If Selection.Count = 1 AndAlso Selection.Item(0).Id <> DirectCast(_systemContactsListSource.Item(0), SystemContactModel).Id Then
+                        If Selection.Count = 1 AndAlso TypeOf _systemContactsListSource.Item(0) Is SystemContactModel AndAlso Selection.Item(0).Id <> DirectCast(_systemContactsListSource.Item(0), SystemContactModel).Id Then
                             Selection.Clear()
                             Selection.Add(_systemContactsListSource.Item(0))
                         End If
@@ -404,11 +404,12 @@ Namespace ControlCenter.ViewModels.Dataviews
 
         ' Handler of event triggered by ListSource after it finds the number of items in the datasource
         Private Async Sub ListSource_RelevantKeysObtained(value As Integer)
+            Dim source As SystemContactsListSource = _systemContactsListSource
             Try
                 ' The filtered count comes from the event, while the total count needs a separate
                 ' call.
                 FilteredItemCount = value
-                TotalItemCount = Await _systemContactsListSource.GetTotalCountAsync
+                TotalItemCount = Await source.GetTotalCountAsync
 
                 ' This is the last thing that happens... so force a grid refresh
                 NotifyPropertyChanged(NameOf(Items))
@@ -416,8 +417,8 @@ Namespace ControlCenter.ViewModels.Dataviews
                 g_Logger.LogEvent("An error occured trying to get the system contacts count from REST. Message: " & ex.Message, EventLogEntryType.Error, 1, False)
             Finally
                 ' IsLoading is cleared even when the count call fails, so the grid never stays in
-                ' its loading state.
-                IsLoading = False
+                ' its loading state. A source replaced meanwhile leaves IsLoading to the new one.
+                If source Is _systemContactsListSource Then IsLoading = False
             End Try
         End Sub
 
