@@ -57,11 +57,12 @@ Public Class ChangePasswordViewModel
                 Me.NewPasswordError = Nothing
             ElseIf String.Compare(value, objConfig.Password) = 0 Then
                 Me.NewPasswordError = "Old and New Passwords Are The Same"
-            ElseIf value.Length < 3 Then
+            ElseIf value.Length < 4 Then
                 Me.NewPasswordError = "Complexity Requirements Not Met"
             Else
                 Me.NewPasswordError = Nothing
             End If
+            Me.NewPasswordConfirm = _newPasswordConfirm
         End Set
     End Property
 
