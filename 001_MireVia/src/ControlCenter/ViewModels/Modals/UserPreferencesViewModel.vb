@@ -163,7 +163,9 @@ Public Class UserPreferencesViewModel
         Using stream As MemoryStream = New MemoryStream()
             ' Stored as BMP bytes so the constructor's SequenceEqual test recognises it as the
             ' default avatar. Change both encodings together.
-            My.Resources.Default_Avatar.Save(stream, System.Drawing.Imaging.ImageFormat.Bmp)
+            Using defaultAvatar As Image = My.Resources.Default_Avatar
+                defaultAvatar.Save(stream, System.Drawing.Imaging.ImageFormat.Bmp)
+            End Using
             Me.ProfilePicture = stream.ToArray()
         End Using
         _dal.SaveUserAvatar(_userId, Nothing, Nothing, Nothing)
@@ -204,6 +206,7 @@ Public Class UserPreferencesViewModel
                 ' Image.FromStream needs the stream open while the image is used, so all
                 ' processing stays inside the Using block.
                 Dim resizedCroppedImage = Me.ScaleAndCropImageToBitmap(originalImage)
+                originalImage.Dispose()
 
                 ' Handle invalid resizedCroppedImage
                 If resizedCroppedImage Is Nothing Then
@@ -268,13 +271,16 @@ Public Class UserPreferencesViewModel
                 Dim f As String
 
                 ' Create the actual bitmap object that uses the resized original and our crop rectangle
-                Using g As Graphics = Graphics.FromImage(retVal)
+                Using drawn As Bitmap = retVal, g As Graphics = Graphics.FromImage(drawn)
                     g.DrawImage(resized, New Rectangle(0, 0, _maxImageLength, _maxImageLength), cropRect, GraphicsUnit.Pixel)
+                    resized.Dispose()
                     f = Path.GetTempPath() + "ltprofileimage.bmp"
                     ' Saved as PNG despite the .bmp name, then read back into a fresh bitmap
                     ' before the temp file is deleted.
                     retVal.Save(f, System.Drawing.Imaging.ImageFormat.Png)
-                    retVal = New Bitmap(ImageFromBytes(GetFileAsByte(f)))
+                    Using readBack As Image = ImageFromBytes(GetFileAsByte(f))
+                        retVal = New Bitmap(readBack)
+                    End Using
 
                     If IO.File.Exists(f) Then
                         IO.File.Delete(f)
@@ -299,11 +305,14 @@ Public Class UserPreferencesViewModel
                 Dim f As String
 
                 ' Create the actual bitmap object that uses the resized original and our crop rectangle
-                Using g As Graphics = Graphics.FromImage(retVal)
+                Using drawn As Bitmap = retVal, g As Graphics = Graphics.FromImage(drawn)
                     g.DrawImage(resized, New Rectangle(0, 0, _maxImageLength, _maxImageLength), cropRect, GraphicsUnit.Pixel)
+                    resized.Dispose()
                     f = Path.GetTempPath() + "ltprofileimage.bmp"
                     retVal.Save(f, System.Drawing.Imaging.ImageFormat.Png)
-                    retVal = New Bitmap(ImageFromBytes(GetFileAsByte(f)))
+                    Using readBack As Image = ImageFromBytes(GetFileAsByte(f))
+                        retVal = New Bitmap(readBack)
+                    End Using
 
                     If IO.File.Exists(f) Then
                         IO.File.Delete(f)
@@ -362,7 +371,9 @@ Public Class UserPreferencesViewModel
         If g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.ManageConfiguration) Then
             If profilePicture IsNot Nothing Then
                 Using stream As MemoryStream = New MemoryStream()
-                    My.Resources.Default_Avatar.Save(stream, System.Drawing.Imaging.ImageFormat.Bmp)
+                    Using defaultAvatar As Image = My.Resources.Default_Avatar
+                        defaultAvatar.Save(stream, System.Drawing.Imaging.ImageFormat.Bmp)
+                    End Using
                     ' Byte-for-byte match against the resource's BMP encoding, the same encoding
                     ' ClearProfilePictureAction stores.
                     If profilePicture.SequenceEqual(stream.ToArray()) Then
