@@ -96,8 +96,7 @@ Public Class ContactDetails
 
     Protected Overrides Sub OnPropertyChanged(e As DependencyPropertyChangedEventArgs)
         MyBase.OnPropertyChanged(e)
-        ' No refresh runs here, so the values stay as they were until the new collection first
-        ' changes.
+        ' Refresh at once, so the values match the new collection before it first changes.
         If e.Property Is DataContextProperty Then
             If TypeOf e.NewValue Is INotifyCollectionChanged Then
                 AddHandler DirectCast(e.NewValue, INotifyCollectionChanged).CollectionChanged,
@@ -107,6 +106,7 @@ Public Class ContactDetails
                 RemoveHandler DirectCast(e.OldValue, INotifyCollectionChanged).CollectionChanged,
                     AddressOf CollectionChangedEventHandler
             End If
+            CollectionChangedDelegate()
         End If
     End Sub
 
