@@ -74,10 +74,13 @@ Public Class NotificationDialog
                 ' If the Config key does not exist, OpenSubKey returns Nothing, and the resulting
                 ' exception is only logged.
                 closeRegistry = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\EvvaLin\Client\Config", True)
-                Dim notifDialog = closeRegistry.CreateSubKey("Options")
-                notifDialog.SetValue("HideNotificationDialog", True)
+                Using notifDialog = closeRegistry.CreateSubKey("Options")
+                    notifDialog.SetValue("HideNotificationDialog", True)
+                End Using
             Catch ex As Exception
                 modMain.g_Logger.LogException(ex, "Unable to set registry key for dialog preferences")
+            Finally
+                If closeRegistry IsNot Nothing Then closeRegistry.Close()
             End Try
         End If
     End Sub
