@@ -327,7 +327,13 @@ Partial Public Class ControlCenterREST
         Dim returnVal As New List(Of UserFolder)
         Try
             Dim pageSize = 500
-            Dim iterations As Integer = Math.Ceiling(GetAllSearchesCount() / pageSize)
+            ' We only want the returned id properties so we can totally count them.
+            Dim allUserFolders As IEnumerable(Of UserFolder) = UserFolderRepo.GetAll(New RepositoryQueryOptions With {
+                .PageSize = -1,
+                .IncludedFields = New List(Of String) From {"id"}
+            })
+            Dim userFolderCount As Integer = If(allUserFolders Is Nothing, 0, allUserFolders.Count())
+            Dim iterations As Integer = Math.Ceiling(userFolderCount / pageSize)
             For i As Integer = 1 To iterations
                 Dim pagedUserFolders As IEnumerable(Of UserFolder) =
                         UserFolderRepo.GetAll(New RepositoryQueryOptions With {
