@@ -352,7 +352,7 @@ Partial Public Class ControlCenterREST
         newSetting.UserId = userId
 
         Dim addOptions As New RepositoryAddOptions
-        UserSettingsRepo.AddAsync(newSetting, addOptions)
+        Task.Run(Function() UserSettingsRepo.AddAsync(newSetting, addOptions)).GetAwaiter().GetResult()
     End Sub
 
     Private Sub DoUserSettingPatch(ByVal userId As String, settingName As String, value As Object, patchType As RepositoryPatchOperationType)
@@ -361,7 +361,7 @@ Partial Public Class ControlCenterREST
         patchOp.Path = "Value"
         patchOp.Value = value
 
-        UserSettingsRepo.PatchUserSettingAsync(userId, settingName, patchOp)
+        Task.Run(Function() UserSettingsRepo.PatchUserSettingAsync(userId, settingName, patchOp)).GetAwaiter().GetResult()
     End Sub
 
     Private Sub LogInnerException(ex As Exception)
@@ -379,7 +379,7 @@ Partial Public Class ControlCenterREST
     Public Sub DeleteSchedule(ByVal id As Integer) Implements IControlCenterDAL.DeleteSchedule
         Try
             ' Failures are logged only; the caller is not told the delete failed.
-            ScheduleRepo.DeleteAsync(id.ToString(), New RepositoryDeleteOptions())
+            Task.Run(Function() ScheduleRepo.DeleteAsync(id.ToString(), New RepositoryDeleteOptions())).GetAwaiter().GetResult()
         Catch ex As Exception
             g_Logger.LogEvent(String.Format("Error in '{0}' performing '{1}'. Message: {2}", Filename, "DeleteSchedule", ex.Message), EventLogEntryType.Error)
         End Try
