@@ -53,11 +53,12 @@ Partial Public Class ControlCenterREST
 
     Public Async Function GetAllLocationsCountAsync() As Task(Of Integer) Implements IControlCenterDAL.GetAllLocationsCountAsync
         Try
-            Dim result = Await GetAllLocationsAsync()
+            _repoCache.ClearCacheEntity(Of Location)()
+            Dim result = Await _repoCache.GetAllAsync(Of Location)(_genericQueryOptions)
             Return result.Count
         Catch ex As Exception
             g_Logger.LogEvent($"Unable to perform GetAllLocationsCountAsync with REST-API call. Reverting to cache. Message: {ex.Message}", EventLogEntryType.Error, 1, False)
-            If objCache.Clients Is Nothing Then Return 0
+            If objCache.Locations Is Nothing Then Return 0
             Return objCache.Locations.Count
         End Try
     End Function
