@@ -31,10 +31,10 @@ Partial Public Class ControlCenterREST
             Return groupContacts.Count()
 
         Catch ex As Exception
-            ' Any failure is logged and reported as 0, so callers cannot tell an error from an
+            ' Any failure is logged and then rethrown, so callers can tell an error from an
             ' empty group. The other count methods let exceptions propagate.
             g_Logger.LogEvent($"Unable to perform GetContactsForGroupCountAsync with REST-API call. Message: {ex.Message}", EventLogEntryType.Error, 1, False)
-            Return 0
+            Throw
         End Try
     End Function
 #End Region
