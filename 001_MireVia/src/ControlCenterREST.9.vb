@@ -23,10 +23,15 @@ Partial Public Class ControlCenterREST
 
             ' This is published only after the delete succeeds. The event carries a User with just
             ' Id set.
-            MessageService.Publish(New MessagingService.Events.DataEvents.ObjectDeletedEventMessage(Of User)(New User With {.Id = id.ToString()}, Nothing))
+            Try
+                MessageService.Publish(New MessagingService.Events.DataEvents.ObjectDeletedEventMessage(Of User)(New User With {.Id = id.ToString()}, Nothing))
+            Catch pubEx As Exception
+                g_Logger.LogEvent($"Error in '{Filename}' performing '{NameOf(DeleteUserAsync)}' publish. Message: {pubEx.Message}", EventLogEntryType.Error, 1, False)
+            End Try
             Return True
         Catch ex As Exception
-            ' Any failure, including in the backup or publish, returns False without logging.
+            ' A failure in the backup or delete is logged and returns False.
+            g_Logger.LogEvent($"Error in '{Filename}' performing '{NameOf(DeleteUserAsync)}'. Message: {ex.Message}", EventLogEntryType.Error, 1, False)
             Return False
         End Try
     End Function
