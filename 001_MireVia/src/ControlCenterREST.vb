@@ -309,15 +309,15 @@ Partial Public Class ControlCenterREST
 
     Public Function GetAllLocationsCount() As Integer Implements IControlCenterDAL.GetAllLocationsCount
         Try
-            ' GetAllLocations catches its own failures and returns an empty sequence, so a
-            ' failed request counts as 0 here. The Catch below runs only if Count() itself
-            ' throws.
-            Return GetAllLocations().Count()
+            ' The request is made here rather than through GetAllLocations, so a failed
+            ' request reaches the Catch below and the cache is used instead.
+            _repoCache.ClearCacheEntity(Of Location)()
+            Return _repoCache.GetAllAsync(Of Location)(_genericQueryOptions).Result.Count()
         Catch ex As Exception
             modMain.g_Logger.LogEvent("Unable to perform GetAllLocationsCount with REST-API call. Reverting to cache. Message: " & ex.Message, EventLogEntryType.Error, 1, False)
             ' When the cache has not been loaded, 0 is returned instead of throwing
             ' NullReferenceException.
-            If modMain.objCache.Clients Is Nothing Then
+            If modMain.objCache.Locations Is Nothing Then
                 Return 0
             End If
             Return modMain.objCache.Locations.Count
