@@ -68,6 +68,8 @@ Public Class DalteVo
                 End If
                 m_Editing = True
                 pnlCanvas.SuspendLayout()
+                Dim oldBuffer As Bitmap = m_Buffer
+                Dim oldGfx As Graphics = m_Gfx
                 m_Buffer = Nothing
                 m_Buffer = New Bitmap(pnlCanvas.Width, pnlCanvas.Height)
                 m_Gfx = Graphics.FromImage(m_Buffer)
@@ -84,6 +86,10 @@ Public Class DalteVo
 
                 pnlCanvas.BackgroundImageLayout = ImageLayout.Center
                 pnlCanvas.BackgroundImage = m_Buffer
+                oldGfx.Dispose()
+                If Not oldBuffer Is Nothing Then
+                    oldBuffer.Dispose()
+                End If
 
                 pnlCanvas.Invalidate()
                 pnlCanvas.ResumeLayout()
@@ -119,6 +125,10 @@ Public Class DalteVo
             total += item.Value
 
         Next
+
+        If total = 0 Then
+            Exit Sub
+        End If
 
         Dim s As Int32
         Dim v As GraphData
