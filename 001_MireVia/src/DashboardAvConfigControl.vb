@@ -65,7 +65,8 @@ Public Class DashboardAvConfigControl
 
             If result = DialogResult.Yes Then
                 Save()
-                _hasChangedValue = False
+                ' Save clears the flag only on success; otherwise the form stays open with the changes.
+                ea.Cancel = _hasChangedValue
                 Return
             End If
 
@@ -81,6 +82,14 @@ Public Class DashboardAvConfigControl
     Private Sub AvSolutionChanged(sender As Object, e As System.EventArgs) Handles AvSolutionComboBox.SelectedIndexChanged
         Dim selectedTemplate = DirectCast(DirectCast(Me.AvSolutionComboBox.SelectedItem, DevExpress.XtraEditors.Controls.ImageComboBoxItem).Value, EvvaLin.Interfaces.IAvTemplate)
 
+        For i As Integer = Me.SolutionSpecificGroupBox.Controls.Count - 1 To 0 Step -1
+            Dim oldSection = TryCast(Me.SolutionSpecificGroupBox.Controls(i), AvSectionControl)
+            If oldSection IsNot Nothing Then
+                RemoveHandler oldSection.OnControlTapped, AddressOf SectionChanged
+                RemoveHandler oldSection.ActiveChanged, AddressOf HandleActiveChanged
+                oldSection.Dispose()
+            End If
+        Next
         Me.SolutionSpecificGroupBox.Controls.Clear()
         Dim sectionControl As AvSectionControl
 
