@@ -48,7 +48,8 @@ Public Class DatabaseJobsTests
                                    "DELETE FROM contacts WHERE FirstName LIKE 'dbj%'", "DELETE FROM snmptraps WHERE Name LIKE 'dbj%'",
                                    "DELETE FROM scheduledscripts WHERE ComputerID=990881", "DELETE FROM computers WHERE ComputerID=990881",
                                    "DELETE FROM probeconfig WHERE ProbeID=990881", "DELETE FROM lt_scripts WHERE ScriptID=990882",
-                                   "DELETE FROM links WHERE Name LIKE 'dbj%'", "DELETE FROM templates WHERE Name LIKE 'dbj%'"}
+                                   "DELETE FROM links WHERE Name LIKE 'dbj%'", "DELETE FROM templates WHERE Name LIKE 'dbj%'",
+                                   "DELETE FROM mastergroups WHERE Name LIKE 'm40b%'"}
             Run(sql)
         Next
     End Sub
@@ -147,6 +148,25 @@ Public Class DatabaseJobsTests
             Application.DoEvents()
         End Using
         Assert.Equal(1L, CLng(Run("SELECT COUNT(*) FROM mastergroups WHERE ParentID=@p0 AND Name='dbj O''Neil''s' AND FullName='dbj parent.dbj O''Neil''s' AND Control=1 AND ControlID=@p1", parentId, clientId)))
+    End Sub
+
+    <Fact>
+    Public Sub AddSearchToGroup_SavesTheSearchGroupOneLevelBelowTheGroup()
+        Run("INSERT INTO mastergroups (GroupID, Name, FullName, Parents, Children, Depth, GUID) VALUES (942001, 'm40b parent', 'm40b parent', ',', ',', 3, UUID())")
+        Dim search As String = "m40b search" & ChrW(0) & "942002"
+        modMain.objCache.SearchList.Add(search)
+        Try
+            Using answerer As New Answerer()
+                answerer.WhenShown(Of frmNewGroups)(Sub(f)
+                                                         f.lstSelections.SelectedItem = search
+                                                         f.btnSave.PerformClick()
+                                                     End Sub)
+                Call New Commands.Groups.AddSearchToGroup(modMain.objdbfrm).Execute(942001)
+            End Using
+        Finally
+            modMain.objCache.SearchList.Remove(search)
+        End Try
+        Assert.Equal(4L, CLng(Run("SELECT Depth FROM mastergroups WHERE ParentID=942001 AND Name='m40b search' AND AutoJoinScript=942002")))
     End Sub
 
     <Fact>
