@@ -63,6 +63,16 @@ Public Class ControlCenterDalTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ComputerGroupKeys_WhenTheServerFails_KeepTheGroupAsTarget()
+        ' Nothing listens on port 1, so the repository query throws.
+        Dim source As New ControlCenter.DAL.InfiniteScrolling.ComputersListSource(New EvvaLin.Repositories.REST.ComputerRepository(New HttpClients.AutomateHttpClient("http://127.0.0.1:1/")), Nothing)
+        source.TargetType = EvvaLin.Interfaces.ManagedType.ComputerGroup
+        source.TargetId = 945001
+        Assert.ThrowsAny(Of Exception)(Function() source.GetAllKeys(Nothing, Nothing))
+        Assert.Equal(945001, source.TargetId)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Run("DELETE FROM retiredassets WHERE ClientID=992601")
         Run("DELETE FROM computers WHERE ComputerID IN (992603, 992604)")
