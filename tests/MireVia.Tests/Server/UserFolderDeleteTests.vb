@@ -6,7 +6,8 @@ Imports Xunit
 Namespace Server
     ''' <summary>
     ''' Deleting a user folder (the user folder menu's Delete): the container gives the command the
-    ''' data access that counts a folder's users and deletes it, and it does so on the server.
+    ''' data access that counts a folder's users and deletes it, and it does so on the server; the
+    ''' REST data access lists every user folder.
     ''' </summary>
     <Collection(ServerCollection.Name)>
     Public Class UserFolderDeleteTests
@@ -43,6 +44,17 @@ Namespace Server
             Assert.True(DirectCast(delete.Invoke(command, {"992622"}), Task(Of Boolean)).Result)
             Assert.Equal(0L, Convert.ToInt64(ServerStandIn.Execute("SELECT COUNT(*) FROM userfolders WHERE FolderID=992622")))
             Assert.Equal(1L, Convert.ToInt64(ServerStandIn.Execute("SELECT COUNT(*) FROM userfolders WHERE FolderID=992621")))
+        End Sub
+
+        <Fact>
+        Public Sub GetAllUserFolders_ReadsEveryFolder()
+            Dim http As New HttpClients.AutomateHttpClient(_server.Address, _server.Address & "/token", "admin", "admin")
+            Dim dal As New ControlCenterREST(New RepositoryAccessCached(http), http)
+
+            Dim ids = dal.GetAllUserFolders().Select(Function(f) f.Id).ToList()
+
+            Assert.Contains("992621", ids)
+            Assert.Contains("992622", ids)
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
