@@ -34,7 +34,16 @@ Public Class DbWrapperProviderFactory
             End If
         Next
 
-        providerTable.Rows.Add(name, name, invariantName, factoryType.AssemblyQualifiedName)
+        ' Other threads may be searching the live table: the row goes into a copy, which then
+        ' takes its place, so no search meets a half-updated index.
+        Dim tableField As Reflection.FieldInfo = GetType(DbProviderFactories).GetField("_providerTable", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
+        If tableField IsNot Nothing AndAlso tableField.GetValue(Nothing) Is providerTable Then
+            Dim copy As DataTable = providerTable.Copy()
+            copy.Rows.Add(name, name, invariantName, factoryType.AssemblyQualifiedName)
+            tableField.SetValue(Nothing, copy)
+        Else
+            providerTable.Rows.Add(name, name, invariantName, factoryType.AssemblyQualifiedName)
+        End If
     End Sub
 
     ''' <summary>
