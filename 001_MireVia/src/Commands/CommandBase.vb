@@ -22,8 +22,9 @@ Namespace Commands
                 RemoveHandler CommandManager.RequerySuggested, value
             End RemoveHandler
             RaiseEvent(sender As Object, e As EventArgs)
-                ' Handlers are forwarded to CommandManager.RequerySuggested, so subscribers are not called directly. Raising the
-                ' event only asks the WPF CommandManager to requery every command.
+                ' Handlers are forwarded to CommandManager.RequerySuggested, so subscribers are not
+                ' called directly. Raising the event only asks the WPF CommandManager to requery
+                ' every command.
                 CommandManager.InvalidateRequerySuggested()
             End RaiseEvent
         End Event

@@ -150,11 +150,17 @@ Namespace Commands.Script
                     For Each itm As ListViewItem In importer.lst.CheckedItems
                         _db.Execute("Update groupdagents Set ScriptID=" & itm.Tag.ToString & " where ScriptID=" & scriptId & ";", False)
                         _db.Execute("Update groupagents Set ScriptID=" & itm.Tag.ToString & " where ScriptID=" & scriptId & ";", False)
-                        _db.Execute("Update agents Set Changed=SIGN(Changed)*" & itm.Tag.ToString & " where ABS(Changed)=" & scriptId & ";", False)
+                        Dim reassignAgents As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = "Update agents Set Changed=SIGN(Changed)*@newScriptId where ABS(Changed)=@scriptId;"}
+                        reassignAgents.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@newScriptId", itm.Tag.ToString))
+                        reassignAgents.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@scriptId", scriptId.ToString()))
+                        _db.ParameterizedNonQuery(reassignAgents, False)
                         Exit For
                     Next
-                    _db.Execute($"delete from groupscripts where ScriptID={scriptId}", False)
-                    _db.Execute($"delete from scheduledscripts where ScriptID={scriptId}", False)
+                    For Each scheduleTable As String In {"groupscripts", "scheduledscripts"}
+                        Dim unschedule As New EvvaLin.Interfaces.ParameterizedQuery With {.Query = $"delete from {scheduleTable} where ScriptID=@scriptId"}
+                        unschedule.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@scriptId", scriptId.ToString()))
+                        _db.ParameterizedNonQuery(unschedule, False)
+                    Next
                     importer.Dispose()
                     importer = Nothing
                 Else

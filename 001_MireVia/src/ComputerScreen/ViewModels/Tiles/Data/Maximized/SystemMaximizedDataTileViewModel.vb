@@ -91,9 +91,9 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
         Private _powerProfilesObjectId As Integer
         Public ReadOnly Property PowerProfiles As ObservableCollection(Of PowerProfileViewModel)
             Get
-                ' The list is built once per computer and then served from the field. When no computer data is
-                ' found, a fresh empty collection is returned and nothing is cached, so a later
-                ' read can still build the list.
+                ' The list is built once per computer and then served from the field. When no
+                ' computer data is found, a fresh empty collection is returned and nothing is
+                ' cached, so a later read can still build the list.
                 If _powerProfiles IsNot Nothing AndAlso _powerProfilesObjectId = ObjectId Then Return _powerProfiles
 
                 Dim model As Computer = Nothing
