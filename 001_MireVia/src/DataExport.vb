@@ -62,7 +62,7 @@ Class DataExport
                         ' formatted as a number.
                         If column1.Tag IsNot Nothing Then formatColumnAsString = column1.Tag.ToString.ToUpper = "STRING"
                         If IsNumeric(item.SubItems(i - 1).Text) Then
-                            worksheet.Cells(rowIndex, i).Value = item.SubItems(i - 1).Text
+                            worksheet.Cells(rowIndex, i).Value = CDbl(item.SubItems(i - 1).Text)
                             ' With "." as the culture's currency decimal separator this gives
                             ' "0.###", showing up to three decimal places.
                             worksheet.Cells(rowIndex, i).Style.Numberformat.Format = $"0{CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator}###"
@@ -95,14 +95,15 @@ Class DataExport
                     If listItem.SubItems.Count > i - 1 Then
                         Try
                             If IsNumeric(listItem.SubItems(i - 1).Text) Then
-                                worksheet.Cells(rowIndex, i).Value = listItem.SubItems(i - 1).Text
+                                worksheet.Cells(rowIndex, i).Value = CDbl(listItem.SubItems(i - 1).Text)
+                                worksheet.Cells(rowIndex, i).Style.Numberformat.Format = $"0{CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator}###"
                             ElseIf IsDate(listItem.SubItems(i - 1).Text) Then
                                 worksheet.Cells(rowIndex, i).Value = Date.Parse(listItem.SubItems(i - 1).Text)
+                                worksheet.Cells(rowIndex, i).Style.Numberformat.Format = dateFormat
                             Else
                                 worksheet.Cells(rowIndex, i).Value = listItem.SubItems(i - 1).Text
+                                worksheet.Cells(rowIndex, i).Style.Numberformat.Format = "*@"
                             End If
-
-                            worksheet.Cells(rowIndex, i).Style.Numberformat.Format = worksheet.Cells(1, i + 1).Style.Numberformat.Format
                         Catch ex As Exception
                             Try
                                 worksheet.Cells(rowIndex, i).Value = $"Output Error: {ex.ToString}"
@@ -150,9 +151,9 @@ Class DataExport
                 For Each row As DataRow In table.Rows
                     For i As Integer = 1 To columnCount
                         Try
-                            Dim dataType As String = table.Columns(i - 1).DataType.ToString.ToUpperInvariant
-                            If dataType = "INT64" OrElse dataType = "UINT64" OrElse dataType = "LONG" OrElse dataType = "ULONG" OrElse dataType = "INT32" OrElse dataType = "UINT32" OrElse dataType = "INTEGER" OrElse dataType = "UINTEGER" OrElse dataType = "FLOAT" OrElse dataType = "DOUBLE" OrElse dataType = "INT16" OrElse dataType = "UINT16" OrElse dataType = "SHORT" OrElse dataType = "USHORT" OrElse dataType = "DECIMAL" OrElse dataType = "BYTE" OrElse dataType = "SBYTE" Then
-                                worksheet.Cells(rowIndex, i).Value = row.Item(i - 1).ToString()
+                            Dim dataType As String = If(row.IsNull(i - 1), String.Empty, table.Columns(i - 1).DataType.Name.ToUpperInvariant)
+                            If dataType = "INT64" OrElse dataType = "UINT64" OrElse dataType = "LONG" OrElse dataType = "ULONG" OrElse dataType = "INT32" OrElse dataType = "UINT32" OrElse dataType = "INTEGER" OrElse dataType = "UINTEGER" OrElse dataType = "FLOAT" OrElse dataType = "SINGLE" OrElse dataType = "DOUBLE" OrElse dataType = "INT16" OrElse dataType = "UINT16" OrElse dataType = "SHORT" OrElse dataType = "USHORT" OrElse dataType = "DECIMAL" OrElse dataType = "BYTE" OrElse dataType = "SBYTE" Then
+                                worksheet.Cells(rowIndex, i).Value = row.Item(i - 1)
                                 worksheet.Cells(rowIndex, i).Style.Numberformat.Format = $"0{CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator}###"
                             ElseIf dataType = "TIMESPAN" OrElse dataType = "DATETIME" Then
                                 worksheet.Cells(rowIndex, i).Value = Date.Parse(row.Item(i - 1).ToString())
@@ -235,7 +236,7 @@ Class DataExport
                 tableCount = tableCount + 1
                 Dim sheetName As String = $"Sheet{tableCount}"
                 If Not String.IsNullOrEmpty(table.TableName) Then sheetName = table.TableName
-                writer.WriteRaw($"<Worksheet ss:Name=""{sheetName}"">")
+                writer.WriteRaw($"<Worksheet ss:Name=""{System.Security.SecurityElement.Escape(sheetName)}"">")
                 writer.WriteRaw($"<Table ss:ExpandedColumnCount=""{table.Columns.Count}"" ss:ExpandedRowCount=""{table.Rows.Count}"">")
                 For Each row As DataRow In table.Rows
                     ' Only Row is opened through the writer, so the WriteEndElement below closes
@@ -243,8 +244,8 @@ Class DataExport
                     writer.WriteStartElement("Row")
                     Dim cellType As String
                     For Each itemValue As Object In row.ItemArray
-                        Select Case itemValue.GetType.ToString.ToUpperInvariant
-                            Case "INT64", "UINT64", "LONG", "ULONG", "INT32", "UINT32", "INTEGER", "UINTEGER", "FLOAT", "DOUBLE", "INT16", "UINT16", "SHORT", "USHORT", "DECIMAL", "BYTE", "SBYTE"
+                        Select Case itemValue.GetType.Name.ToUpperInvariant
+                            Case "INT64", "UINT64", "LONG", "ULONG", "INT32", "UINT32", "INTEGER", "UINTEGER", "FLOAT", "SINGLE", "DOUBLE", "INT16", "UINT16", "SHORT", "USHORT", "DECIMAL", "BYTE", "SBYTE"
                                 cellType = "Number"
                                 Exit Select
                             Case Else
