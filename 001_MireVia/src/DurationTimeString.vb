@@ -32,7 +32,7 @@ Public Class DurationTimeString
 
         For i As Integer = startAtIndex To 3 Step 1
             Dim arrTimePart() = durrString.Split(arrTimeChar(i))
-            Me._totalSeconds += (CInt(arrTimePart(0).Trim()) * TIME_SECOND_MULTIPLIERS(i))
+            Me._totalSeconds += (CLng(arrTimePart(0).Trim()) * TIME_SECOND_MULTIPLIERS(i))
             ' The text after the unit letter becomes the input for the next unit.
             durrString = arrTimePart(1).Trim()
         Next
@@ -46,10 +46,10 @@ Public Class DurationTimeString
     Private Shared Function IsDurationStringWithDay(durrString As String) As Boolean
         ' Units must be lower case, separated by exactly one space, and carry no sign or
         ' decimals.
-        Return Regex.IsMatch(durrString, "^[0-9]*d [0-9]*h [0-9]*m [0-9]*s$")
+        Return Regex.IsMatch(durrString, "^[0-9]+d [0-9]+h [0-9]+m [0-9]+s$")
     End Function
 
     Private Shared Function IsDurationStringWithoutDay(durrString As String) As Boolean
-        Return Regex.IsMatch(durrString, "^[0-9]*h [0-9]*m [0-9]*s$")
+        Return Regex.IsMatch(durrString, "^[0-9]+h [0-9]+m [0-9]+s$")
     End Function
 End Class
