@@ -402,10 +402,10 @@ Public Class EvvaLinComparer
                 Case STATE_NORMAL 'normal state, see if we are in warning or error only
                     If DoComparison(dataIn, normalComparor, normalCheckValue, noBlankExistsCheck, onlyPartialStringEquality) Then
                         Return STATE_NORMAL
-                    ElseIf DoComparison(dataIn, warningComparor, warningCheckValue, noBlankExistsCheck, onlyPartialStringEquality) Then
-                        Return STATE_WARNING
                     ElseIf DoComparison(dataIn, errorComparor, errorCheckValue, noBlankExistsCheck, onlyPartialStringEquality) Then
                         Return STATE_ERROR
+                    ElseIf DoComparison(dataIn, warningComparor, warningCheckValue, noBlankExistsCheck, onlyPartialStringEquality) Then
+                        Return STATE_WARNING
                     End If
                 Case STATE_WARNING 'we were in a warning state, see if we are now in an error, still in a warning state, or back to normal , in that order (most severe on down)
                     If DoComparison(dataIn, warningComparor, warningCheckValue, noBlankExistsCheck, onlyPartialStringEquality) Then
@@ -428,10 +428,10 @@ Public Class EvvaLinComparer
                 Case Else 'set to any other state, assume were in normal, and treat accordingly
                     If DoComparison(dataIn, normalComparor, normalCheckValue, noBlankExistsCheck, onlyPartialStringEquality) Then
                         Return STATE_NORMAL
-                    ElseIf DoComparison(dataIn, warningComparor, warningCheckValue, noBlankExistsCheck, onlyPartialStringEquality) Then
-                        Return STATE_WARNING
                     ElseIf DoComparison(dataIn, errorComparor, errorCheckValue, noBlankExistsCheck, onlyPartialStringEquality) Then
                         Return STATE_ERROR
+                    ElseIf DoComparison(dataIn, warningComparor, warningCheckValue, noBlankExistsCheck, onlyPartialStringEquality) Then
+                        Return STATE_WARNING
                     End If
             End Select
         Catch ex As Exception
