@@ -107,7 +107,10 @@ Public Class clsConfig
 
     Public ReadOnly Property ConnectionString As String
         Get
-            Return String.Format("Data Source={0};Port={1};Database={2};User Id={3};Password={4};Convert Zero Datetime=True;", ServerName, Port, Database, Username, Password)
+            Dim builder As New MySql.Data.MySqlClient.MySqlConnectionStringBuilder(String.Format("Data Source={0};Port={1};Database={2};Convert Zero Datetime=True;", ServerName, Port, Database))
+            builder.UserID = If(Username, String.Empty)
+            builder.Password = If(Password, String.Empty)
+            Return builder.ConnectionString
         End Get
     End Property
 

@@ -80,8 +80,11 @@ Public Class frmDatabaseRestore
         End If
 
         MysqlArgs = String.Format(" --user={0} --password={1} -h {2} -B ", objConfig.Username, objConfig.Password, objConfig.ServerName)
-        MysqlConn = String.Format("Database=evvalinrestore;Data Source={0};Allow User Variables=True;Convert Zero Datetime=True;character set=utf8;old guids = true;default command timeout=3600;Pooling=False;User Id={1};Password={2}",
-                                    objConfig.ServerName, objConfig.Username, objConfig.Password)
+        Dim restoreConn As New MySqlConnectionStringBuilder(String.Format("Database=evvalinrestore;Data Source={0};Allow User Variables=True;Convert Zero Datetime=True;character set=utf8;old guids = true;default command timeout=3600;Pooling=False",
+                                    objConfig.ServerName))
+        restoreConn.UserID = If(objConfig.Username, String.Empty)
+        restoreConn.Password = If(objConfig.Password, String.Empty)
+        MysqlConn = restoreConn.ConnectionString
         txtBackupFolder.Text = System.Environment.ExpandEnvironmentVariables("%programfiles%\Evvalin\Backup")
 
         If Not File.Exists(System.Environment.ExpandEnvironmentVariables("%programfiles%\Evvalin\Setup\DbaseProc.sql")) Then

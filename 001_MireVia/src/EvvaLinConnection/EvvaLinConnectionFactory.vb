@@ -82,7 +82,10 @@ Namespace EvvaLinConnection
         ''' </summary>
         Protected Overridable Function CreateConnectionString(connectionInformation As IEvvaLinConnectionSettings) As String
             Dim constr As String = "Data Source={0};max pool size=5;old guids = true;Convert Zero Datetime=True;Port={1};Database={2};User Id={3};Password={4};SslMode=None;Allow User Variables=True;character set=utf8;Pooling=True;"
-            Return String.Format(constr, connectionInformation.ServerName, connectionInformation.Port, connectionInformation.Database, connectionInformation.Username, connectionInformation.Password)
+            Dim builder As New MySqlConnectionStringBuilder(String.Format(constr, connectionInformation.ServerName, connectionInformation.Port, connectionInformation.Database, String.Empty, String.Empty))
+            builder.UserID = If(connectionInformation.Username, String.Empty)
+            builder.Password = If(connectionInformation.Password, String.Empty)
+            Return builder.ConnectionString
         End Function
 
         ''' <summary>
