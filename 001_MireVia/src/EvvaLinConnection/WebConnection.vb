@@ -17,9 +17,10 @@ Public Class WebConnection
     Dim Shared _database as String
     Dim Shared _username As String
     Dim Shared _password As String
+    Dim Shared _handlerOwner As WebConnection
     ''' <summary>
-    ''' Guards replacement of the shared client and credentials in the constructor; query calls read
-    ''' these fields without taking it.
+    ''' Guards replacement of the shared client and credentials in the constructor and their use by
+    ''' query calls.
     ''' </summary>
     Dim Shared _webConnectionSyncObject As New Object
     Dim Shared _webConnectionServer As String
@@ -106,17 +107,17 @@ Public Class WebConnection
 
                     ' Shared state is only written after a successful login. If TestLogin or
                     ' SetCulture throws, the previous connection and credentials stay in place.
-                    _database = db
                     ' Sends the culture of the thread running the constructor. Each later call
                     ' sends the current culture again.
                     newWebConnection.SetCulture(username, password, UriEscapedCultureName)
+                    _database = db
                     _username = username
                     _password = password
                     ' The old session is finished and its handlers removed before the client is
                     ' disposed, so no completion from it reaches the callbacks afterwards.
                     If _webConnection IsNot Nothing Then
                         _webConnection.FinishSession()
-                        removeWebDbHandlers()
+                        _handlerOwner.removeWebDbHandlers()
                         _webConnection.Dispose()
                         _webConnection = Nothing
                     End If
@@ -126,6 +127,7 @@ Public Class WebConnection
                     ' Only this instance's callbacks are attached. The callbacks work only from
                     ' the user state, so they complete tasks started through any instance.
                     addWebDbHandlers()
+                    _handlerOwner = Me
                     ServerName = server.ToLower().Replace("https://", "").Replace("http://", "").Replace("/", "").Replace(":", "")
                 End If
             End SyncLock
@@ -306,15 +308,21 @@ Public Class WebConnection
         Dim queryVersion As Integer = ConvertToNewestWebReferenceQuery(query, newWebQuery)
         If queryVersion = 1 Then
             Dim tcs As New System.Threading.Tasks.TaskCompletionSource(Of Integer)
-            _webConnection.ExecuteParameterizedQueryAsync(_username, _password, newWebQuery, UriEscapedCultureName, tcs)
+            SyncLock _webConnectionSyncObject
+                _webConnection.ExecuteParameterizedQueryAsync(_username, _password, newWebQuery, UriEscapedCultureName, tcs)
+            End SyncLock
             Await tcs.Task
         ElseIf queryVersion = 2 Then
             Dim tcs As New System.Threading.Tasks.TaskCompletionSource(Of Integer)
-            _webConnection.ExecuteParameterizedQuery2Async(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery2), UriEscapedCultureName, tcs)
+            SyncLock _webConnectionSyncObject
+                _webConnection.ExecuteParameterizedQuery2Async(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery2), UriEscapedCultureName, tcs)
+            End SyncLock
             Await tcs.Task
         ElseIf queryVersion = 3 Then
             Dim tcs As New System.Threading.Tasks.TaskCompletionSource(Of ParameterizedQueryResult)
-            _webConnection.ExecuteParameterizedQuery3Async(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery3), UriEscapedCultureName, tcs)
+            SyncLock _webConnectionSyncObject
+                _webConnection.ExecuteParameterizedQuery3Async(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery3), UriEscapedCultureName, tcs)
+            End SyncLock
             Dim result As ParameterizedQueryResult = Await tcs.Task
             ' Version 3 copies the server's LastInsertedId back onto the caller's query object.
             DirectCast(query, IParameterizedQuery3).LastInsertedId = result.Query.LastInsertedId
@@ -334,14 +342,16 @@ Public Class WebConnection
 
         Dim newWebQuery As WebControlCenter.ParameterizedQuery = Nothing
         Dim queryVersion As Integer = ConvertToNewestWebReferenceQuery(query, newWebQuery)
-        If queryVersion = 1 Then
-            _webConnection.ExecuteParameterizedQuery(_username, _password, newWebQuery, UriEscapedCultureName)
-        ElseIf queryVersion = 2 Then
-            _webConnection.ExecuteParameterizedQuery2(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery2), UriEscapedCultureName)
-        ElseIf queryVersion = 3 Then
-            Dim result As ParameterizedQueryResult = _webConnection.ExecuteParameterizedQuery3(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery3), UriEscapedCultureName)
-            DirectCast(query, IParameterizedQuery3).LastInsertedId = result.Query.LastInsertedId
-        End If
+        SyncLock _webConnectionSyncObject
+            If queryVersion = 1 Then
+                _webConnection.ExecuteParameterizedQuery(_username, _password, newWebQuery, UriEscapedCultureName)
+            ElseIf queryVersion = 2 Then
+                _webConnection.ExecuteParameterizedQuery2(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery2), UriEscapedCultureName)
+            ElseIf queryVersion = 3 Then
+                Dim result As ParameterizedQueryResult = _webConnection.ExecuteParameterizedQuery3(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery3), UriEscapedCultureName)
+                DirectCast(query, IParameterizedQuery3).LastInsertedId = result.Query.LastInsertedId
+            End If
+        End SyncLock
 
         sw.Stop()
         LogSQL(query, sw.Elapsed)
@@ -354,7 +364,9 @@ Public Class WebConnection
     Public Overrides Sub ExecuteNonQuery(sql As String, parameterName As String, data() As Byte)
         Dim sw As New Stopwatch()
         sw.Start()
-        _webConnection.CommandExecute(_username, _password, sql, parameterName, data, UriEscapedCultureName)
+        SyncLock _webConnectionSyncObject
+            _webConnection.CommandExecute(_username, _password, sql, parameterName, data, UriEscapedCultureName)
+        End SyncLock
         sw.Stop()
         ' Only the SQL text is logged, not the parameter or the data.
         LogSQL(New EvvaLin.Interfaces.ParameterizedQuery() With {.Query = sql}, sw.Elapsed)
@@ -378,15 +390,21 @@ Public Class WebConnection
         Dim resultDataSet As DataSet = Nothing
         If queryVersion = 1 Then
             Dim tcs As New System.Threading.Tasks.TaskCompletionSource(Of DataSet)
-            _webConnection.ExecuteParameterizedDataTableAsync(_username, _password, newWebQuery, UriEscapedCultureName, tcs)
+            SyncLock _webConnectionSyncObject
+                _webConnection.ExecuteParameterizedDataTableAsync(_username, _password, newWebQuery, UriEscapedCultureName, tcs)
+            End SyncLock
             resultDataSet = Await tcs.Task
         ElseIf queryVersion = 2 Then
             Dim tcs As New System.Threading.Tasks.TaskCompletionSource(Of DataSet)
-            _webConnection.ExecuteParameterizedDataTable2Async(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery2), UriEscapedCultureName, tcs)
+            SyncLock _webConnectionSyncObject
+                _webConnection.ExecuteParameterizedDataTable2Async(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery2), UriEscapedCultureName, tcs)
+            End SyncLock
             resultDataSet = Await tcs.Task
         ElseIf queryVersion = 3 Then
             Dim tcs As New System.Threading.Tasks.TaskCompletionSource(Of ParameterizedQueryResult)
-            _webConnection.ExecuteParameterizedDataTable3Async(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery3), UriEscapedCultureName, tcs)
+            SyncLock _webConnectionSyncObject
+                _webConnection.ExecuteParameterizedDataTable3Async(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery3), UriEscapedCultureName, tcs)
+            End SyncLock
             Dim result As ParameterizedQueryResult = Await tcs.Task
             ' Version 3 returns a wrapper, so the DataSet is taken from it.
             resultDataSet = result.DataSetResult
@@ -414,15 +432,17 @@ Public Class WebConnection
         Dim queryVersion As Integer = ConvertToNewestWebReferenceQuery(query, newWebQuery)
 
         Dim resultDataSet As DataSet = Nothing
-        If queryVersion = 1 Then
-            resultDataSet = _webConnection.ExecuteParameterizedDataTable(_username, _password, newWebQuery, UriEscapedCultureName)
-        ElseIf queryVersion = 2 Then
-            resultDataSet = _webConnection.ExecuteParameterizedDataTable2(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery2), UriEscapedCultureName)
-        ElseIf queryVersion = 3 Then
-            Dim result As ParameterizedQueryResult = _webConnection.ExecuteParameterizedDataTable3(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery3), UriEscapedCultureName)
-            resultDataSet = result.DataSetResult
-            DirectCast(query, IParameterizedQuery3).LastInsertedId = result.Query.LastInsertedId
-        End If
+        SyncLock _webConnectionSyncObject
+            If queryVersion = 1 Then
+                resultDataSet = _webConnection.ExecuteParameterizedDataTable(_username, _password, newWebQuery, UriEscapedCultureName)
+            ElseIf queryVersion = 2 Then
+                resultDataSet = _webConnection.ExecuteParameterizedDataTable2(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery2), UriEscapedCultureName)
+            ElseIf queryVersion = 3 Then
+                Dim result As ParameterizedQueryResult = _webConnection.ExecuteParameterizedDataTable3(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery3), UriEscapedCultureName)
+                resultDataSet = result.DataSetResult
+                DirectCast(query, IParameterizedQuery3).LastInsertedId = result.Query.LastInsertedId
+            End If
+        End SyncLock
 
         sw.Stop()
         LogSQL(query, sw.Elapsed)
@@ -443,15 +463,21 @@ Public Class WebConnection
         Dim resultString As String = Nothing
         If queryVersion = 1 Then
             Dim tcs As New System.Threading.Tasks.TaskCompletionSource(Of String)
-            _webConnection.ExecuteParameterizedScalarQueryAsync(_username, _password, newWebQuery, UriEscapedCultureName, tcs)
+            SyncLock _webConnectionSyncObject
+                _webConnection.ExecuteParameterizedScalarQueryAsync(_username, _password, newWebQuery, UriEscapedCultureName, tcs)
+            End SyncLock
             resultString = Await tcs.Task
         ElseIf queryVersion = 2 Then
             Dim tcs As New System.Threading.Tasks.TaskCompletionSource(Of String)
-            _webConnection.ExecuteParameterizedScalarQuery2Async(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery2), UriEscapedCultureName, tcs)
+            SyncLock _webConnectionSyncObject
+                _webConnection.ExecuteParameterizedScalarQuery2Async(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery2), UriEscapedCultureName, tcs)
+            End SyncLock
             resultString = Await tcs.Task
         ElseIf queryVersion = 3 Then
             Dim tcs As New System.Threading.Tasks.TaskCompletionSource(Of ParameterizedQueryResult)
-            _webConnection.ExecuteParameterizedScalarQuery3Async(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery3), UriEscapedCultureName, tcs)
+            SyncLock _webConnectionSyncObject
+                _webConnection.ExecuteParameterizedScalarQuery3Async(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery3), UriEscapedCultureName, tcs)
+            End SyncLock
             Dim result As ParameterizedQueryResult = Await tcs.Task
             resultString = result.StringResult
             DirectCast(query, IParameterizedQuery3).LastInsertedId = result.Query.LastInsertedId
@@ -474,15 +500,17 @@ Public Class WebConnection
         Dim queryVersion As Integer = ConvertToNewestWebReferenceQuery(query, newWebQuery)
 
         Dim resultString As String = Nothing
-        If queryVersion = 1 Then
-            resultString = _webConnection.ExecuteParameterizedScalarQuery(_username, _password, newWebQuery, UriEscapedCultureName)
-        ElseIf queryVersion = 2 Then
-            resultString = _webConnection.ExecuteParameterizedScalarQuery2(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery2), UriEscapedCultureName)
-        ElseIf queryVersion = 3 Then
-            Dim result As ParameterizedQueryResult = _webConnection.ExecuteParameterizedScalarQuery3(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery3), UriEscapedCultureName)
-            resultString = result.StringResult
-            DirectCast(query, IParameterizedQuery3).LastInsertedId = result.Query.LastInsertedId
-        End If
+        SyncLock _webConnectionSyncObject
+            If queryVersion = 1 Then
+                resultString = _webConnection.ExecuteParameterizedScalarQuery(_username, _password, newWebQuery, UriEscapedCultureName)
+            ElseIf queryVersion = 2 Then
+                resultString = _webConnection.ExecuteParameterizedScalarQuery2(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery2), UriEscapedCultureName)
+            ElseIf queryVersion = 3 Then
+                Dim result As ParameterizedQueryResult = _webConnection.ExecuteParameterizedScalarQuery3(_username, _password, DirectCast(newWebQuery, WebControlCenter.ParameterizedQuery3), UriEscapedCultureName)
+                resultString = result.StringResult
+                DirectCast(query, IParameterizedQuery3).LastInsertedId = result.Query.LastInsertedId
+            End If
+        End SyncLock
 
         sw.Stop()
         LogSQL(query, sw.Elapsed)
