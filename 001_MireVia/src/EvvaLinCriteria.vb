@@ -475,8 +475,8 @@ Public Class EvvaLinCriteria
 				End Select
 			Next
 			' Text after the last top-level comma becomes the final argument. When nothing remains
-			' after that comma, no argument is added.
-			If (sb.Length > 0) Then
+			' after that comma, the final argument is read as an Empty criteria.
+			If (sb.Length > 0 OrElse resultList.Count > 0) Then
 				resultList.Add(EvvaLinCriteria.RevertPartialExpression(sb.ToString))
 			End If
 
