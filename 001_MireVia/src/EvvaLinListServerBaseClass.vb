@@ -143,7 +143,8 @@ Public MustInherit Class EvvaLinListServerBaseClass(Of T)
 
                             ' A changed count under an unchanged filter means the source itself
                             ' changed between fetches. This is only signalled in AllAtOnce mode.
-                            If _currentOrder.Count > 0 AndAlso
+                            If Not criteriaOperatorHasChanged AndAlso
+                               _currentOrder.Count > 0 AndAlso
                                _itemList.Count > 0 AndAlso
                                Not _currentOrder.Count = _itemList.Count Then
                                 'There may be changes behind the scenes that would cause this!
@@ -268,6 +269,10 @@ Public MustInherit Class EvvaLinListServerBaseClass(Of T)
                     Return i
                 End If
             Next
+            Dim orderIndex As Integer = _currentOrder.IndexOf(key)
+            If orderIndex >= 0 AndAlso orderIndex < _itemList.Count Then
+                Return orderIndex
+            End If
         End SyncLock
 
         Return -1
@@ -370,7 +375,7 @@ Public MustInherit Class EvvaLinListServerBaseClass(Of T)
     Public Sub Refresh() Implements IListServer.Refresh
         ' The cached rows are dropped and every slot is blanked, but the key list and the length
         ' stay the same. Rows load again on their next access, and the keys are not fetched again.
-        SyncLock _allKnownItems
+        SyncLock _lockObject
             _allKnownItems.Clear()
             For i As Integer = 0 To _itemList.Count - 1
                 _itemList(i) = Nothing
