@@ -91,8 +91,11 @@ JOIN ExtraFieldData ON ExtraField.Id = ExtraFieldData.ExtraFieldId
             Else
                 ' Check Security of field
                 Try
-                    securedField = CBool(dbhost.GetValue(String.Format("SELECT `IsEncrypted` FROM `extrafield` WHERE `ID` = {0}", Data.ID), "-9999"))
+                    Dim encryptedFlag As String = dbhost.GetValue(String.Format("SELECT `IsEncrypted` FROM `extrafield` WHERE `ID` = {0}", Data.ID), "-9999")
+                    If encryptedFlag = "-9999" Then Return
+                    securedField = CBool(encryptedFlag)
                 Catch ex As Exception
+                    LogEvent(String.Format("Error in WriteExtraData - Field:{0}   Error Message:{1}", Data.ID, ex.Message))
                     Return
                 End Try
             End If
@@ -170,7 +173,9 @@ JOIN ExtraFieldData ON ExtraField.Id = ExtraFieldData.ExtraFieldId
             Next
             If selectFields = "" Then res.Tables(0).Columns.Remove("IsEncrypted")
         Catch ex As Exception
-
+            LogEvent(String.Format("Error in ReadEDFSet - Error Message:{0}", ex.Message))
+            res?.Dispose()
+            res = Nothing
         End Try
         Return res
     End Function
