@@ -210,7 +210,9 @@ Public Class frmWizRedirector
             Else
                 Me.Close()
             End If
-        Catch
+        Catch ex As Exception
+            Me.Cursor = Cursors.Default
+            MsgBox("The Redirector settings could not be saved and tested: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
