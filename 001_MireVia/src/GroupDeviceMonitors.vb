@@ -377,6 +377,7 @@ Public Class GroupDeviceMonitors
                 If Not gm.IsNew Then
                     Me.GroupMonitorData.DeleteMonitor(gm)
                 End If
+                _monitors.Remove(gm)
                 MonitorsListView.Items.Remove(lvi)
             Next
         End If
@@ -643,6 +644,8 @@ Public Class GroupDeviceMonitors
         End If
 
 
+        Dim wasLoading As Boolean = _loading
+        If monitors.Count > 1 Then _loading = True
         AgentNameTextBox.Text = gm.Name
         modUtil.SimpleComboBoxEnsureIdSelected(SearchCombo, gm.SearchID)
         modUtil.SimpleComboBoxEnsureIdSelected(AlertStyleCombo, gm.AlertStyle)
@@ -654,6 +657,7 @@ Public Class GroupDeviceMonitors
         DataOutTextBox.Text = gm.DataOut
         modUtil.SimpleComboBoxEnsureIdSelected(ComparorCombo, gm.Comparor)
         IntervalTextBox.Text = gm.Interval.ToString
+        ComparerData.SetComparor(gm.Comparor)
         ComparerData.Text = gm.DataIn
         ComparerData.SetCurrentStateAsOriginal()
 
@@ -666,6 +670,7 @@ Public Class GroupDeviceMonitors
         AlertMessageSuccessTextBox.Text = gm.AlertMessageSuccess
         AlertMessageSubjectFailureTextBox.Text = gm.AlertSubjectFail
         AlertMessageFailureTextBox.Text = gm.AlertMessageFail
+        _loading = wasLoading
 
         ' Check boxes are first reset to enabled and unchecked, so that setting a box to checked
         ' below raises CheckedChanged and enables its editor.
@@ -689,7 +694,7 @@ Public Class GroupDeviceMonitors
             DataOutCheck.Checked = Not dataOutSame
             IntervalCheck.Checked = Not intervalSame
             ComparorDataCheck.Checked = Not dataInSame
-            ComparorCheck.Checked = Not dataInSame
+            ComparorCheck.Checked = Not comparorSame
             AlertTemplateCheck.Checked = Not alertActionSame
             AlertValuesCheck.Checked = Not alertMessagesSame
         End If
@@ -822,11 +827,11 @@ Public Class GroupDeviceMonitors
                         IntervalTextBox.BackColor = System.Drawing.Color.Red
                     End If
                 ElseIf sender Is DataCollectorValueTextBox Then
-                    gm.DataCollectorValue = ""
+                    gm.DataCollectorValue = DataCollectorValueTextBox.Text
                 ElseIf sender Is DataCollectorUnitTextBox Then
-                    gm.DataCollectorUnit = ""
+                    gm.DataCollectorUnit = DataCollectorUnitTextBox.Text
                 ElseIf sender Is DataCollectorMaxValueTextBox Then
-                    gm.DataCollectorMaxValue = ""
+                    gm.DataCollectorMaxValue = DataCollectorMaxValueTextBox.Text
                 ElseIf sender Is ComparerData Then
                     gm.DataIn = ComparerData.GetControlData()
                 ElseIf sender Is AlertTemplateSelector Then
