@@ -342,18 +342,19 @@ Partial Public Class ClientManagedServicesControl : Inherits AsyncUIBaseControl 
     Private Sub OptionBar_AddItem(sender As Object, e As System.EventArgs) Handles OptionBar.AddItem
         Dim addDialogControl As IManagedServiceDialogControl = Nothing
         addDialogControl = New AddManagedServiceToClient(Me.ClientID, Me.Repository)
-        Dim msDiag As New ManagedServiceDialog
-        msDiag.Init("Managed Service", addDialogControl)
-        msDiag.SaveButton.Visible = False
-        msDiag.CreateNewButton.Visible = True
-        msDiag.RequiredFieldsLabel.Visible = False
-        ' Any result other than OK leaves everything unchanged.
-        If Not msDiag.ShowDialog = Windows.Forms.DialogResult.OK Then Return
-        If Me.AddTask(AddressOf AsyncSaveAppliedService, msDiag.Tag) Then
-            StartAsyncTasks()
-        Else
-            Me.ShowAsyncWaitDialog(String.Format("The added Service Definition for Client {0} could not be saved. Please wait for the current task to complete and try again.", Me.ClientID))
-        End If
+        Using msDiag As New ManagedServiceDialog
+            msDiag.Init("Managed Service", addDialogControl)
+            msDiag.SaveButton.Visible = False
+            msDiag.CreateNewButton.Visible = True
+            msDiag.RequiredFieldsLabel.Visible = False
+            ' Any result other than OK leaves everything unchanged.
+            If Not msDiag.ShowDialog = Windows.Forms.DialogResult.OK Then Return
+            If Me.AddTask(AddressOf AsyncSaveAppliedService, msDiag.Tag) Then
+                StartAsyncTasks()
+            Else
+                Me.ShowAsyncWaitDialog(String.Format("The added Service Definition for Client {0} could not be saved. Please wait for the current task to complete and try again.", Me.ClientID))
+            End If
+        End Using
     End Sub
 
     Private Sub OptionBar_EditItem(sender As Object, e As EventArgs) Handles OptionBar.EditItem
@@ -365,18 +366,19 @@ Partial Public Class ClientManagedServicesControl : Inherits AsyncUIBaseControl 
         editDialogControl = New EditManagedServiceOnClient(Me.ClientID, Me.ClientServiceDictionary(Me.SelectedClientServiceKey), Me.Repository)
 
 
-        Dim msDiag As New ManagedServiceDialog
-        msDiag.Init("Managed Service", editDialogControl)
-        msDiag.SaveButton.Visible = True
-        msDiag.AddButton.Visible = False
-        msDiag.CreateNewButton.Visible = False
-        msDiag.RequiredFieldsLabel.Visible = False
-        If Not msDiag.ShowDialog = Windows.Forms.DialogResult.OK Then Return
-        If Me.AddTask(AddressOf AsyncSaveAppliedService, msDiag.Tag) Then
-            StartAsyncTasks()
-        Else
-            Me.ShowAsyncWaitDialog(String.Format("The edited Service Definition for Client {0} could not be saved. Please wait for the current task to complete and try again.", Me.ClientID))
-        End If
+        Using msDiag As New ManagedServiceDialog
+            msDiag.Init("Managed Service", editDialogControl)
+            msDiag.SaveButton.Visible = True
+            msDiag.AddButton.Visible = False
+            msDiag.CreateNewButton.Visible = False
+            msDiag.RequiredFieldsLabel.Visible = False
+            If Not msDiag.ShowDialog = Windows.Forms.DialogResult.OK Then Return
+            If Me.AddTask(AddressOf AsyncSaveAppliedService, msDiag.Tag) Then
+                StartAsyncTasks()
+            Else
+                Me.ShowAsyncWaitDialog(String.Format("The edited Service Definition for Client {0} could not be saved. Please wait for the current task to complete and try again.", Me.ClientID))
+            End If
+        End Using
     End Sub
 
     Private Sub OptionBar_RemoveItem(sender As Object, e As EventArgs) Handles OptionBar.RemoveItem

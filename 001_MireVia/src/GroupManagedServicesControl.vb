@@ -120,12 +120,13 @@ Public Class GroupManagedServicesControl
                 ShowAsyncWaitDialog("The new Service Definition could not be saved. Please wait for the current task to complete and try again.")
             End If
         End If
+        adSvc.Dispose()
     End Sub
 
     Private Sub OptionBar_EditItem(sender As Object, e As EventArgs) Handles OptionBar.EditItem
         Dim focusedItem As MasterServiceDefinition = DirectCast(ManagedServicesGridView.GetFocusedRow(), MasterServiceDefinition)
         If focusedItem Is Nothing Then
-            System.Windows.Forms.MessageBox.Show("Invalid Selection", "Please select a row")
+            System.Windows.Forms.MessageBox.Show("Please select a row", "Invalid Selection")
             Return
         End If
 
@@ -142,13 +143,14 @@ Public Class GroupManagedServicesControl
                 ShowAsyncWaitDialog("The modified Service Definition could not be saved. Please wait for the current task to complete and try again.")
             End If
         End If
+        editManService.Dispose()
     End Sub
 
     Private Sub OptionBar_RemoveItem(sender As Object, e As EventArgs) Handles OptionBar.RemoveItem
 
         Dim removeSvc As MasterServiceDefinition = DirectCast(ManagedServicesGridView.GetFocusedRow(), MasterServiceDefinition)
         If removeSvc Is Nothing Then
-            System.Windows.Forms.MessageBox.Show("Invalid Selection", "Please select a row")
+            System.Windows.Forms.MessageBox.Show("Please select a row", "Invalid Selection")
             Return
         End If
         If MessageBox.Show($"Would you like remove {removeSvc.Name} from this Group?", "Remove this Managed Service?", MessageBoxButtons.YesNo) = DialogResult.Yes Then

@@ -53,16 +53,17 @@ Public Class LocationManagedServicesControl
     ''' Applies a catalog service with a quantity (AddManagedServiceControl in quantity mode).
     ''' </summary>
     Private Sub OptionBar_AddItem(sender As Object, e As EventArgs) Handles OptionBar.AddItem
-        Dim dialog As New ManagedServiceDialog
-        dialog.Init("Managed Service", New AddManagedServiceControl(Repository, ManagedTypeFlags.ToBeDecidedService))
-        dialog.SaveButton.Visible = False
-        dialog.CreateNewButton.Visible = True
-        dialog.CreateNewButton.Enabled = g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.Library_ManagedService_Create)
-        dialog.RequiredFieldsLabel.Visible = False
-        If dialog.ShowDialog() <> DialogResult.OK Then Return
-        Dim definition = TryCast(dialog.Tag, ManagedServiceDefinition)
-        If definition Is Nothing Then Return
-        QueueTask(AddressOf AsyncApplyService, New MasterService(definition))
+        Using dialog As New ManagedServiceDialog
+            dialog.Init("Managed Service", New AddManagedServiceControl(Repository, ManagedTypeFlags.ToBeDecidedService))
+            dialog.SaveButton.Visible = False
+            dialog.CreateNewButton.Visible = True
+            dialog.CreateNewButton.Enabled = g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.Library_ManagedService_Create)
+            dialog.RequiredFieldsLabel.Visible = False
+            If dialog.ShowDialog() <> DialogResult.OK Then Return
+            Dim definition = TryCast(dialog.Tag, ManagedServiceDefinition)
+            If definition Is Nothing Then Return
+            QueueTask(AddressOf AsyncApplyService, New MasterService(definition))
+        End Using
     End Sub
 
     ''' <summary>
@@ -77,12 +78,13 @@ Public Class LocationManagedServicesControl
         End If
         Dim service As New MasterService With {.ServiceDefinitionID = detail.ServiceDefinitionID, .ServiceDefinitionGuid = detail.ServiceDefinitionGUID,
                                                .Name = detail.ServiceName, .SKU = detail.SKU, .Description = detail.Description, .Count = detail.Count}
-        Dim dialog As New ManagedServiceDialog
-        dialog.Init("Managed Service", New AddEditServiceDefinitionControl(service))
-        dialog.AddButton.Visible = False
-        dialog.CreateNewButton.Visible = False
-        If dialog.ShowDialog() <> DialogResult.OK Then Return
-        QueueTask(AddressOf AsyncApplyService, dialog.Tag)
+        Using dialog As New ManagedServiceDialog
+            dialog.Init("Managed Service", New AddEditServiceDefinitionControl(service))
+            dialog.AddButton.Visible = False
+            dialog.CreateNewButton.Visible = False
+            If dialog.ShowDialog() <> DialogResult.OK Then Return
+            QueueTask(AddressOf AsyncApplyService, dialog.Tag)
+        End Using
     End Sub
 
     Private Sub OptionBar_RemoveItem(sender As Object, e As EventArgs) Handles OptionBar.RemoveItem
