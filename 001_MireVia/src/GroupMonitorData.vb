@@ -174,8 +174,8 @@ WHERE AgentID=@agentId;"
         Dim pq As New EvvaLin.Interfaces.ParameterizedQuery
         ' LAST_INSERT_ID is per connection in MySQL, so the INSERT and the SELECT are sent as one
         ' batch to read back this row's ID.
-        pq.Query = "INSERT INTO groupagents (groupId, searchId, name, checkAction, alertAction, alertMessage, contactID, `interval`, `where`, what, dataOut, comparor, dataIn, idField, alertStyle, dataCollector, category, ticketCategory, scriptTarget)
-VALUES (@groupId, @searchId, @name, @checkAction, @alertAction, @alertMessage, @contactID, @interval, @where, @what, @dataOut, @comparor, @dataIn, @idField, @alertStyle, @dataCollector, @category, @ticketCategory, @scriptTarget); SELECT LAST_INSERT_ID();"
+        pq.Query = "INSERT INTO groupagents (groupId, searchId, name, checkAction, alertAction, alertMessage, contactID, `interval`, `where`, what, dataOut, comparor, dataIn, idField, alertStyle, dataCollector, category, ticketCategory, scriptTarget, scriptId)
+VALUES (@groupId, @searchId, @name, @checkAction, @alertAction, @alertMessage, @contactID, @interval, @where, @what, @dataOut, @comparor, @dataIn, @idField, @alertStyle, @dataCollector, @category, @ticketCategory, @scriptTarget, @scriptId); SELECT LAST_INSERT_ID();"
         pq.Parameters = {New EvvaLin.Interfaces.QueryParameter("@groupId", CInt(m.GroupID).ToString),
                             New EvvaLin.Interfaces.QueryParameter("@searchId", CInt(m.SearchID).ToString),
                             New EvvaLin.Interfaces.QueryParameter("@name", m.Name),
@@ -194,7 +194,8 @@ VALUES (@groupId, @searchId, @name, @checkAction, @alertAction, @alertMessage, @
                             New EvvaLin.Interfaces.QueryParameter("@dataCollector", m.GetEncodedDataCollector),
                             New EvvaLin.Interfaces.QueryParameter("@category", CInt(m.Category).ToString),
                             New EvvaLin.Interfaces.QueryParameter("@ticketCategory", CInt(m.TicketCategory).ToString),
-                            New EvvaLin.Interfaces.QueryParameter("@scriptTarget", CInt(m.ScriptTarget).ToString)}
+                            New EvvaLin.Interfaces.QueryParameter("@scriptTarget", CInt(m.ScriptTarget).ToString),
+                            New EvvaLin.Interfaces.QueryParameter("@scriptId", m.ScriptID.ToString)}
         Dim newID As Integer = 0
         ' If the scalar is not a non-zero integer, the monitor stays new and nothing is audited,
         ' so a later UpdateMonitors call inserts it again.
