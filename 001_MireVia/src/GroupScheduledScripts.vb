@@ -182,7 +182,8 @@ ORDER BY TIME(gs.RunTime), ls.FolderID, ls.ScriptName", MySqlHelper.EscapeString
             ' caption.
             UcScriptSchedule1.Load(Nothing, ucScriptSchedule.ScheduleTypes.Group, _groupId, False, 0, 0, False, _scriptsFilter)
         Catch ex As Exception
-
+            lstSScripts.EndUpdate()
+            MsgBox("Unable to load scheduled scripts: " & ex.Message)
         End Try
     End Sub
 
@@ -279,7 +280,9 @@ ORDER BY TIME(gs.RunTime), ls.FolderID, ls.ScriptName", MySqlHelper.EscapeString
                 ' is enumerating.
                 LoadScripts() 'fills listview
             End If
-        Catch
+        Catch ex As Exception
+            MsgBox("Unable to delete scheduled script: " & ex.Message)
+            LoadScripts() 'fills listview
         End Try
     End Sub
 
@@ -296,7 +299,9 @@ ORDER BY TIME(gs.RunTime), ls.FolderID, ls.ScriptName", MySqlHelper.EscapeString
                 ' list being enumerated.
                 LoadScripts() 'fills listview
             End If
-        Catch
+        Catch ex As Exception
+            MsgBox("Unable to copy scheduled script: " & ex.Message)
+            LoadScripts() 'fills listview
         End Try
     End Sub
 End Class
