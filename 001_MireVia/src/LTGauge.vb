@@ -795,7 +795,11 @@ Partial Public Class LTGauge
 
 
     Private Shared Function ApplyUserFilter(ByVal sql As String, ByVal filter As String) As String
-        Dim orderPos As Integer = sql.ToLowerInvariant.LastIndexOf(" order by ")
+        Dim orderPos As Integer = -1
+        For Each clause As String In New String() {" group by ", " having ", " order by ", " limit "}
+            Dim p As Integer = sql.ToLowerInvariant.LastIndexOf(clause)
+            If p >= 0 AndAlso (orderPos < 0 OrElse p < orderPos) Then orderPos = p
+        Next
         Dim head As String = sql
         Dim tail As String = ""
         If orderPos >= 0 Then
@@ -806,6 +810,10 @@ Partial Public Class LTGauge
             Return head & " and " & filter & tail
         End If
         Return head & " where " & filter & tail
+    End Function
+
+    Private Shared Function HasTable(ByVal sql As String, ByVal table As String) As Boolean
+        Return System.Text.RegularExpressions.Regex.IsMatch(sql, "\b" & table & "\b", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
     End Function
 
     Private Sub CheckForData(ByVal state As Object)
@@ -833,25 +841,32 @@ Partial Public Class LTGauge
             st.Executing = True
             m_TimerStarted = True
 
-            If m_DataXSQL.Trim <> "" Then
+            If m_DataXSQL IsNot Nothing AndAlso m_DataXSQL.Trim <> "" Then
                 Try
                     Dim m_UserFilter As String = ""
-                    If m_DataXSQL.ToLower.Contains(" usersec ") Then
+                    If HasTable(m_DataXSQL, "usersec") Then
                         m_UserFilter += "UserSec.UserID=" & g_Permissions.User.UserID
-                    ElseIf m_DataXSQL.ToLower.Contains(" clients ") Then
-                        m_UserFilter += " clients.clientid in (" & g_Permissions.ClientList & ")"
-                    ElseIf m_DataXSQL.ToLower.Contains(" timeslips ") Then
-                        m_UserFilter += " timeslips.clientid in (" & g_Permissions.ClientList & ")"
-                    ElseIf m_DataXSQL.ToLower.Contains(" tickets ") Then
-                        m_UserFilter += " tickets.clientid in (" & g_Permissions.ClientList & ")"
-                    ElseIf m_DataXSQL.ToLower.Contains(" documents ") Then
-                        m_UserFilter += " documents.clientid in (" & g_Permissions.ClientList & ")"
-                    ElseIf m_DataXSQL.ToLower.Contains(" locations ") Then
-                        m_UserFilter += " locations.locationid in (" & g_Permissions.LocationList & ")"
-                    ElseIf m_DataXSQL.ToLower.Contains(" users ") OrElse m_DataXSQL.ToLower.Contains(" mastergroups ") OrElse m_DataXSQL.ToLower.Contains(" links ") Then
+                    End If
+                    If HasTable(m_DataXSQL, "clients") Then
+                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " clients.clientid in (" & g_Permissions.ClientList & ")"
+                    End If
+                    If HasTable(m_DataXSQL, "timeslips") Then
+                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " timeslips.clientid in (" & g_Permissions.ClientList & ")"
+                    End If
+                    If HasTable(m_DataXSQL, "tickets") Then
+                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " tickets.clientid in (" & g_Permissions.ClientList & ")"
+                    End If
+                    If HasTable(m_DataXSQL, "documents") Then
+                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " documents.clientid in (" & g_Permissions.ClientList & ")"
+                    End If
+                    If HasTable(m_DataXSQL, "locations") Then
+                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " locations.locationid in (" & g_Permissions.LocationList & ")"
+                    End If
+                    If HasTable(m_DataXSQL, "users") OrElse HasTable(m_DataXSQL, "mastergroups") OrElse HasTable(m_DataXSQL, "links") Then
                         m_UserFilter += " "
-                    ElseIf m_DataXSQL.ToLower.Contains(" computers ") Then
-                        m_UserFilter += " computers.computerid in (" & g_Permissions.ComputerList & ")"
+                    End If
+                    If HasTable(m_DataXSQL, "computers") Then
+                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " computers.computerid in (" & g_Permissions.ComputerList & ")"
                     End If
                     Dim xSql As String = m_DataXSQL & m_UserFilter
                     If m_UserFilter.Trim <> "" Then
@@ -882,7 +897,7 @@ Partial Public Class LTGauge
                                         m_ValuesX(1) = Math.Max(m_ValuesX(0), m_ValuesX(1))
                                     End If
                                     If row.Table.Columns.Count > 1 Then
-                                        m_MaxX = CType(row(m_XMaxFieldPos), Long) \ Math.Max(m_ScaleDivisor, 1)
+                                        If Not m_FixedMax Then m_MaxX = CType(row(m_XMaxFieldPos), Long) \ Math.Max(m_ScaleDivisor, 1)
                                     Else
                                         m_MaxX = Math.Max(m_MaxX, m_ValuesX(0))
                                     End If
@@ -913,22 +928,29 @@ Partial Public Class LTGauge
             If m_DataYSQL <> "" Then
                 Try
                     Dim m_UserFilter As String = ""
-                    If m_DataYSQL.ToLower.Contains(" usersec ") Then
+                    If HasTable(m_DataYSQL, "usersec") Then
                         m_UserFilter += "UserSec.UserID=" & g_Permissions.User.UserID
-                    ElseIf m_DataYSQL.ToLower.Contains(" clients ") Then
-                        m_UserFilter += " clients.clientid in (" & g_Permissions.ClientList & ")"
-                    ElseIf m_DataYSQL.ToLower.Contains(" timeslips ") Then
-                        m_UserFilter += " timeslips.clientid in (" & g_Permissions.ClientList & ")"
-                    ElseIf m_DataYSQL.ToLower.Contains(" tickets ") Then
-                        m_UserFilter += " tickets.clientid in (" & g_Permissions.ClientList & ")"
-                    ElseIf m_DataYSQL.ToLower.Contains(" documents ") Then
-                        m_UserFilter += " documents.clientid in (" & g_Permissions.ClientList & ")"
-                    ElseIf m_DataYSQL.ToLower.Contains(" locations ") Then
-                        m_UserFilter += " locations.locationid in (" & g_Permissions.LocationList & ")"
-                    ElseIf m_DataYSQL.ToLower.Contains(" users ") OrElse m_DataYSQL.ToLower.Contains(" mastergroups ") OrElse m_DataYSQL.ToLower.Contains(" links ") Then
+                    End If
+                    If HasTable(m_DataYSQL, "clients") Then
+                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " clients.clientid in (" & g_Permissions.ClientList & ")"
+                    End If
+                    If HasTable(m_DataYSQL, "timeslips") Then
+                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " timeslips.clientid in (" & g_Permissions.ClientList & ")"
+                    End If
+                    If HasTable(m_DataYSQL, "tickets") Then
+                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " tickets.clientid in (" & g_Permissions.ClientList & ")"
+                    End If
+                    If HasTable(m_DataYSQL, "documents") Then
+                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " documents.clientid in (" & g_Permissions.ClientList & ")"
+                    End If
+                    If HasTable(m_DataYSQL, "locations") Then
+                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " locations.locationid in (" & g_Permissions.LocationList & ")"
+                    End If
+                    If HasTable(m_DataYSQL, "users") OrElse HasTable(m_DataYSQL, "mastergroups") OrElse HasTable(m_DataYSQL, "links") Then
                         m_UserFilter += " "
-                    ElseIf m_DataYSQL.ToLower.Contains(" computers ") Then
-                        m_UserFilter += " computers.computerid in (" & g_Permissions.ComputerList & ")"
+                    End If
+                    If HasTable(m_DataYSQL, "computers") Then
+                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " computers.computerid in (" & g_Permissions.ComputerList & ")"
                     End If
                     Dim ySql As String = m_DataYSQL & m_UserFilter
                     If m_UserFilter.Trim <> "" Then
@@ -992,11 +1014,12 @@ Partial Public Class LTGauge
                     End Try
                     YDs = Nothing
 
-                Catch
+                Catch ex As Exception
+                    LogEvent(String.Format("CheckForData error. Ex: {0}", ex.Message))
                 End Try
             End If
-            SetSize()
-            DrawGauge()
+            Me.Invoke(New MethodInvoker(Sub() SetSize()))
+            Me.Invoke(New MethodInvoker(Sub() DrawGauge()))
             If st.Shutdown Then
                 m_TimerStarted = False
             Else
@@ -1007,6 +1030,19 @@ Partial Public Class LTGauge
             st.Executing = False
 
         Catch ex As Exception
+            LogEvent(String.Format("CheckForData error. Ex: {0}", ex.Message))
+            Dim est As TimerState = TryCast(state, TimerState)
+            If est IsNot Nothing Then
+                est.Executing = False
+                If est.Shutdown Then
+                    m_TimerStarted = False
+                ElseIf est.tmr IsNot Nothing Then
+                    Try
+                        est.tmr.Change(m_UpdateInterval, m_UpdateInterval)
+                    Catch
+                    End Try
+                End If
+            End If
         End Try
 
     End Sub
