@@ -9,9 +9,10 @@ Module LTSQL
         post.Add("v", crypt.Encrypt(verify))
         post.Add("d", cdata)
         Try
-            Dim wclient As New System.Net.WebClient
-            Dim response = wclient.UploadValues("http://" & Server & "/EvvaLin/ltsql.aspx", "POST", post)
-            wclient.Dispose()
+            Dim response As Byte()
+            Using wclient As New System.Net.WebClient
+                response = wclient.UploadValues("http://" & Server & "/EvvaLin/ltsql.aspx", "POST", post)
+            End Using
             If IsNothing(response) Then
                 Return Nothing
             End If
