@@ -160,6 +160,7 @@ Partial Public Class LT_Meter
             Brush.Dispose()
             Brush = Nothing
 
+            Format.Dispose()
             Format = Nothing
 
             Corner = Nothing
