@@ -164,7 +164,7 @@ Public Class LT_Slider
             }
             With gSettings
                 .ApplyBorder = m_ShowBorder
-                .ApplyFill = False
+                .ApplyFill = m_ApplyFill
                 .ApplyEffect = m_ApplyEffect
                 .CornerSize = _sCornerSize
                 .Width = pbxCanvas.Width
@@ -182,7 +182,9 @@ Public Class LT_Slider
                 .FillColorGradient = New Color() {m_BackColorGradient}
                 .GradientMode = m_GradientMode
             End With
+            Dim oldImage As Image = pbxCanvas.Image
             pbxCanvas.Image = getRoundedRectangle(gSettings)
+            If oldImage IsNot Nothing Then oldImage.Dispose()
             Dim gImage As Graphics = Nothing
             gImage = Graphics.FromImage(pbxCanvas.Image)
             ' Numbers and ticks need each step wider than 20 pixels, room for the font plus 4
@@ -212,7 +214,9 @@ Public Class LT_Slider
                 End With
                 ' The value pass uses a transparent backdrop, so the background shows around the
                 ' rounded bar.
-                gImage.DrawImage(getRoundedRectangle(gSettings), 0, 0)
+                Using valueImage As Image = getRoundedRectangle(gSettings)
+                    gImage.DrawImage(valueImage, 0, 0)
+                End Using
             End If
             ' The cursor pass reuses gSettings as the earlier passes left it. Margins and backdrop
             ' colours come from the value pass when that pass ran.
@@ -229,7 +233,9 @@ Public Class LT_Slider
                     .FillColor = m_CursorColorGradient
                     .FillColorGradient = New Color() {m_CursorColor}
                 End With
-                gImage.DrawImage(getRoundedRectangle(gSettings), 0, 0)
+                Using cursorImage As Image = getRoundedRectangle(gSettings)
+                    gImage.DrawImage(cursorImage, 0, 0)
+                End Using
             End If
             If m_ShowTicks Then
                 If showText Then
@@ -317,7 +323,7 @@ Public Class LT_Slider
                     Case 0, 1
                         getColor = Color.FromArgb(33, 255, 0)
                     Case 2, 3, 4
-                        getColor = Color.FromArgb(getColor.ToArgb + RGB(0, 0, 60))
+                        getColor = Color.FromArgb(Color.FromArgb(33, 255, 0).ToArgb + RGB(0, 0, 60))
                     Case 5
                         getColor = Color.Yellow
                     Case 6, 7, 8
@@ -453,7 +459,7 @@ Public Class LT_Slider
         Set(ByVal value As Integer)
             ' The stored value is kept within Minimum..Maximum.
             m_Value = Math.Min(Math.Max(value, m_MinValue), m_MaxValue)
-            getValue(value)
+            getValue(m_Value)
             ' Raised on every set, even when the value is unchanged. The sender is the clamped
             ' value and the event args are Nothing.
             RaiseEvent ValueChanged(m_Value, Nothing)
