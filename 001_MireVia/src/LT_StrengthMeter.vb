@@ -52,7 +52,7 @@ Partial Public Class LT_StrengthMeter
         m_BorderColor = Nothing
         If Not PEN_Border Is Nothing Then PEN_Border.Dispose()
         If Not m_ForeBrush Is Nothing Then m_ForeBrush.Dispose()
-        m_Buffer = Nothing
+        If Not m_Buffer Is Nothing Then m_Buffer.Dispose()
         If Not m_gfx Is Nothing Then m_gfx.Dispose()
         m_Caption = Nothing
         m_Editing = False
@@ -182,6 +182,7 @@ Partial Public Class LT_StrengthMeter
 
     Private Sub LT_StrengthMeter_ForeColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ForeColorChanged
         ' This brush is the fore colour used for the caption text.
+        If Not m_ForeBrush Is Nothing Then m_ForeBrush.Dispose()
         m_ForeBrush = New System.Drawing.SolidBrush(Me.ForeColor)
     End Sub
     Public Sub LT_StrengthMeter_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
@@ -194,9 +195,16 @@ Partial Public Class LT_StrengthMeter
                 Else
                     ' Both bitmaps and the Graphics are rebuilt at the new size before drawing.
                     ' The old Graphics would still target the old buffer.
+                    Dim oldBack As Image = m_BackIMG
+                    Dim oldBuffer As Image = m_Buffer
+                    Dim oldGfx As System.Drawing.Graphics = m_gfx
                     m_BackIMG = New Bitmap(pbxMeter.Width, pbxMeter.Height)
                     m_Buffer = New Bitmap(m_BackIMG)
                     m_gfx = System.Drawing.Graphics.FromImage(m_Buffer)
+                    pbxMeter.Image = m_Buffer
+                    If Not oldGfx Is Nothing Then oldGfx.Dispose()
+                    If Not oldBuffer Is Nothing Then oldBuffer.Dispose()
+                    If Not oldBack Is Nothing Then oldBack.Dispose()
                     Draw()
                 End If
             End If
@@ -215,7 +223,10 @@ Partial Public Class LT_StrengthMeter
 
         ' ColorChanged fires for both FillColor and BorderColor, so the pen takes whichever colour
         ' was set last.
-        If Not PEN_Border Is Nothing Then Me.PEN_Border = New Pen(CType(value, Color))
+        If Not PEN_Border Is Nothing Then
+            PEN_Border.Dispose()
+            Me.PEN_Border = New Pen(CType(value, Color))
+        End If
         Draw()
     End Sub
 
@@ -295,12 +306,12 @@ Partial Public Class LT_StrengthMeter
                     Case 0
                         getColor = Color.FromArgb(33, 255, 0)
                     Case 1, 2, 3
-                        getColor = Color.FromArgb(getColor.ToArgb + RGB(0, 0, 60))
+                        getColor = Color.FromArgb(Color.FromArgb(33, 255, 0).ToArgb + RGB(0, 0, 60))
                     Case 4
                         getColor = Color.Yellow
                     Case 5, 6, 7
-                        getColor = Color.FromArgb(getColor.ToArgb - RGB(0, 55, 0))
-                    Case Is > 8
+                        getColor = Color.FromArgb(Color.Yellow.ToArgb - RGB(0, 55, 0))
+                    Case Is >= 8
                         getColor = Color.Red
                 End Select
         End Select
@@ -415,17 +426,21 @@ Partial Public Class LT_StrengthMeter
         lft = CInt(g.MeasureString(m_Caption, Font).Width)
         'base the front drawing based upon size
         If lft < Me.Width - 4 Then
-            g.FillRectangle(New SolidBrush(caption_back), Me.Width - (lft), 0, lft, Me.Height)
+            Using caption_brush As New SolidBrush(caption_back)
+                g.FillRectangle(caption_brush, Me.Width - (lft), 0, lft, Me.Height)
+            End Using
             ' A black copy offset by one pixel right and down is drawn first as a shadow behind
             ' the fore-coloured text.
             g.DrawString(m_Caption, Font, Brushes.Black, Me.Width - (lft - 1), 1)
             g.DrawString(m_Caption, Font, m_ForeBrush, Me.Width - lft, 0)
         Else
             ' When the full caption does not fit, only its first four characters are drawn.
-            lft = CInt(g.MeasureString(m_Caption.Substring(0, 4), Font).Width)
-            g.FillRectangle(New SolidBrush(caption_back), Me.Width - lft, 0, lft, Me.Height)
-            g.DrawString(m_Caption.Substring(0, 4), Font, Brushes.Black, Me.Width - (lft - 1), 1)
-            g.DrawString(m_Caption.Substring(0, 4), Font, m_ForeBrush, Me.Width - lft, 0)
+            lft = CInt(g.MeasureString(m_Caption.Substring(0, Math.Min(4, m_Caption.Length)), Font).Width)
+            Using caption_brush As New SolidBrush(caption_back)
+                g.FillRectangle(caption_brush, Me.Width - lft, 0, lft, Me.Height)
+            End Using
+            g.DrawString(m_Caption.Substring(0, Math.Min(4, m_Caption.Length)), Font, Brushes.Black, Me.Width - (lft - 1), 1)
+            g.DrawString(m_Caption.Substring(0, Math.Min(4, m_Caption.Length)), Font, m_ForeBrush, Me.Width - lft, 0)
         End If
         lft = Nothing
     End Sub
