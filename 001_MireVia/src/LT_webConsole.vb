@@ -69,7 +69,7 @@ Partial Public Class LT_webConsole
         End If
     End Sub
     Public Overloads Sub WriteLine(ByVal value As String, ByVal color As String)
-        If value.StartsWith("<table") Then
+        If value.StartsWith("<table") OrElse value.StartsWith("<hr>") Then
             Write("<span style=color:" & color & ";>" & value & "</span>")
         Else
             Write("<span style=color:" & color & ";>" & value & "</span><br>")
@@ -100,7 +100,7 @@ Partial Public Class LT_webConsole
         If sLink.ToLower.Contains("ltc://") Then
             e.Cancel = True
             sLink = sLink.Substring(sLink.IndexOf("//") + 2)
-            sLink = sLink.Substring(0, sLink.IndexOf(">"))
+            sLink = sLink.Substring(0, sLink.IndexOfAny(New Char() {""""c, "'"c, " "c, ">"c}))
             RaiseEvent InternalLinkClick(sLink.Split("/"c))
         End If
     End Sub
