@@ -50,7 +50,7 @@ Partial Public Class LabListView
             ' Unnamed lists and "Generic1" keep no settings; any stored key is removed.
             If m_SettingsName = "" OrElse m_SettingsName = "Generic1" Then
                 Try
-                    Registry.CurrentUser.DeleteSubKeyTree("Software\Evvalin\Client\Lists\" & m_SettingsName)
+                    If m_SettingsName <> "" Then Registry.CurrentUser.DeleteSubKeyTree("Software\Evvalin\Client\Lists\" & m_SettingsName)
                 Catch
                 End Try
             Else
@@ -64,6 +64,7 @@ Partial Public Class LabListView
                 End If
                 If Not m_RestoreDefault Then
                     Dim key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Evvalin\Client\Lists\" & m_SettingsName)
+                    Try
                     key.SetValue("SaveSearch", m_SaveSearch)
                     If m_SaveSearch Then
                         key.SetValue("SortField", m_SortField)
@@ -115,8 +116,10 @@ Partial Public Class LabListView
                         Next
                         key.SetValue("Columns", Colums)
                     End If
-                    key.Close()
-                    key = Nothing
+                    Finally
+                        key.Close()
+                        key = Nothing
+                    End Try
                 Else
                     ' Restoring defaults removes the stored settings.
                     Try
