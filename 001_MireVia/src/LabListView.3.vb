@@ -24,6 +24,8 @@ Partial Public Class LabListView
     ''' </summary>
     Private Sub SetupListView(Optional ByVal reload As Boolean = False)
 
+        Dim key As Microsoft.Win32.RegistryKey = Nothing
+        Dim updating As Boolean = False
         Try
 
             If m_objdb Is Nothing Then
@@ -35,7 +37,7 @@ Partial Public Class LabListView
             m_Loading = True
             Me.Cursor = Cursors.WaitCursor
             ' Detached so that the widths set below do not change column tags. It is attached
-            ' again near the end of a successful run.
+            ' again near the end of the run.
             RemoveHandler lstMain.ColumnWidthChanged, AddressOf lstMain_ColumnWidthChanged
             If m_FormatControl Is Nothing Then
                 m_FormatControl = New Hashtable()
@@ -68,10 +70,11 @@ Partial Public Class LabListView
             lstMain.Columns.Clear()
             lstMain.Items.Clear()
             lstMain.BeginUpdate()
+            updating = True
 
             cbxRefreshTime.SelectedIndex = 1
 
-            Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Evvalin\Client\Lists\" & m_SettingsName)
+            key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Evvalin\Client\Lists\" & m_SettingsName)
 
             m_SortField = key.GetValue("SortField", m_SortField).ToString()
             m_GroupField = key.GetValue("GroupField", m_GroupField).ToString()
@@ -522,6 +525,7 @@ Partial Public Class LabListView
             key.Close()
             key = Nothing
             lstMain.EndUpdate()
+            updating = False
             Me.ResumeLayout()
 
             ' the column width was firing when we programatically set it, so add it at the end of this routine
@@ -535,7 +539,12 @@ Partial Public Class LabListView
             btnFilter.Enabled = btnFilter.HasDropDownItems
         Catch ex As Exception
             g_Logger.LogEvent("Setup List " & ex.Message, EventLogEntryType.Information, 1, False)
+            If updating Then lstMain.EndUpdate()
+            Me.ResumeLayout()
+            RemoveHandler lstMain.ColumnWidthChanged, AddressOf lstMain_ColumnWidthChanged
+            AddHandler lstMain.ColumnWidthChanged, AddressOf lstMain_ColumnWidthChanged
         Finally
+            If key IsNot Nothing Then key.Close()
             ' (0, 0) signals that progress has ended, whether or not setup succeeded.
             RaiseEvent ProgressChanged(0, 0)
             Me.Cursor = Cursors.Default
