@@ -125,9 +125,9 @@ Partial Public Class LabListView
             Try
                 Select Case m_SortOrder
                     Case 0, 2
-                        ch.ImageIndex = ch.ImageList.Images.IndexOfKey("view_sort_ascending.png")
-                    Case 1
                         ch.ImageIndex = ch.ImageList.Images.IndexOfKey("view_sort_descending.png")
+                    Case 1
+                        ch.ImageIndex = ch.ImageList.Images.IndexOfKey("view_sort_ascending.png")
                 End Select
             Catch ex As Exception
                 ch.ImageIndex = -1
@@ -150,9 +150,9 @@ Partial Public Class LabListView
             End If
         Next
         m_SortField = lstMain.Columns(CType(cmsColumnMenu.Tag, Integer)).Text
-        Me.AddSortIndicator(sender, e)
         m_OrderColumnID = CType(cmsColumnMenu.Tag, Integer)
         m_SortOrder = 1
+        Me.AddSortIndicator(sender, e)
         m_PageNo = 1
         RefreshList()
     End Sub
@@ -171,9 +171,9 @@ Partial Public Class LabListView
             End If
         Next
         m_SortField = lstMain.Columns(CType(cmsColumnMenu.Tag, Integer)).Text
-        Me.AddSortIndicator(sender, e)
         m_OrderColumnID = CType(cmsColumnMenu.Tag, Integer)
         m_SortOrder = 0
+        Me.AddSortIndicator(sender, e)
         m_PageNo = 1
         RefreshList()
     End Sub
@@ -320,7 +320,16 @@ Partial Public Class LabListView
             Console.WriteLine("BuildFilterBar")
             tsFilter.SuspendLayout() ''Do Not Draw Until Done
 
+            Dim oldItems(tsFilter.Items.Count - 1) As ToolStripItem
+            tsFilter.Items.CopyTo(oldItems, 0)
             tsFilter.Items.Clear()
+            For Each oldItem As ToolStripItem In oldItems
+                If TypeOf oldItem Is ToolStripComboBox Then
+                    Dim oldFont As Font = oldItem.Font
+                    oldItem.Dispose()
+                    oldFont.Dispose()
+                End If
+            Next
             m_FilterList = ColumnListing
 
             Dim tsc As ToolStripItem = Nothing
@@ -441,6 +450,7 @@ Partial Public Class LabListView
                         Exit For
                     End If
                 Next
+                m_PageNo = 1
                 RefreshList()
         End Select
     End Sub
@@ -487,6 +497,7 @@ Partial Public Class LabListView
                 FilterOFF(sender)
             End If
             displayClear = False
+            m_PageNo = 1
             RefreshList()
         End If
     End Sub
