@@ -69,7 +69,7 @@ Partial Public Class LabListView
             End If
             RefreshList()
         Else
-            txtPageNumber.Text = "1"
+            txtPageNumber.Text = m_PageNo.ToString
 
         End If
 
@@ -264,6 +264,7 @@ Partial Public Class LabListView
             End If
         Catch ex As Exception
             g_Logger.LogEvent(ex.Message, EventLogEntryType.Information, 1, False)
+            m_Where = " WHERE 1=0"
         End Try
         Return m_Where
     End Function
@@ -466,7 +467,9 @@ Partial Public Class LabListView
     Private Sub mnuExportAllExcel_Click(sender As Object, e As EventArgs) Handles mnuExportAllExcel.Click
         Try
             modDBaseHelper.SaveAsExcel(BuildSQL, "", m_objdb, False)
-        Catch
+        Catch ex As Exception
+            g_Logger.LogEvent("Export All Excel: " & ex.Message, EventLogEntryType.Information, 1, False)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub ExportToExcelToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExportToExcelToolStripMenuItem.Click
@@ -476,7 +479,8 @@ Partial Public Class LabListView
             printClass.psPrintListView(lstMain, True, Nothing, "")
 
         Catch ex As Exception
-
+            g_Logger.LogEvent("Export To Excel: " & ex.Message, EventLogEntryType.Information, 1, False)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -614,11 +618,19 @@ Partial Public Class LabListView
                             If m_Where.Length > 1 Then
                                 m_Where &= " AND "
                             End If
-                            ' This branch casts item 0 to a combo and compares by ID.
-                            m_Where = m_Where & _
-                                   " " & m_Fields(m_Item.Text).ToString & _
-                                   " =" & modUtil.GetIDFromCombo(CType(m_Item.DropDownItems(0), ToolStripComboBox)) & _
-                                   " "
+                            ' A combo selection is compared by its ID. Any other selection is
+                            ' compared as text.
+                            If (TypeOf (m_Item.DropDownItems(0)) Is ToolStripComboBox) Then
+                                m_Where = m_Where & _
+                                       " " & m_Fields(m_Item.Text).ToString & _
+                                       " =" & modUtil.GetIDFromCombo(CType(m_Item.DropDownItems(0), ToolStripComboBox)) & _
+                                       " "
+                            Else
+                                m_Where = m_Where & _
+                                       " " & m_Fields(m_Item.Text).ToString & _
+                                       " =" & modDBaseHelper.CheckString(m_Item.DropDownItems(0).Text, " ", True) & _
+                                       " "
+                            End If
                         End If
                     End If
                 End If
