@@ -21,7 +21,9 @@ Public Class Legend
             ' gives an offset of 15.
             Dim offsetY As Integer = Math.Max(0, Me.Height \ 2 - 6)
             With e.Graphics
-                .FillRectangle(New SolidBrush(Me.FillColor), 2, 2 + offsetY, 10, 10)
+                Using fillBrush As New SolidBrush(Me.FillColor)
+                    .FillRectangle(fillBrush, 2, 2 + offsetY, 10, 10)
+                End Using
                 ' The outer and inner lines draw a two-pixel frame around the 10x10 fill, darker
                 ' on the top and left edges and lighter on the bottom and right.
                 .DrawLine(Pens.Gray, 0, 0 + offsetY, 12, 0 + offsetY)
