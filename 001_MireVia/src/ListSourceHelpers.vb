@@ -69,8 +69,7 @@ Public Class ListSourceHelpers
             End If
 
 
-            ' Operator types not listed leave tempCriteria Nothing; that Nothing is returned, or
-            ' ORed in when a second property applies.
+            ' Operator types not listed throw.
             Select Case asBinaryOperator.OperatorType
                 Case BinaryOperatorType.Equal
                     tempCriteria = EvvaLinCriteria.CreateCriteriaEquals(leftOperand, rightOperand)
@@ -93,6 +92,8 @@ Public Class ListSourceHelpers
                 Case BinaryOperatorType.Like
                     tempCriteria = EvvaLinCriteria.CreateCriteriaIsLike(leftOperand, rightOperand)
                     If stringSearchProperty IsNot Nothing Then stringSearchProperty = EvvaLinCriteria.CreateCriteriaIsLike(stringSearchProperty, rightOperand)
+                Case Else
+                    Throw New Exception("Unable to convert filter condition")
             End Select
             If stringSearchProperty IsNot Nothing Then
                 tempCriteria = EvvaLinCriteria.CreateCriteriaCriteriaOr(stringSearchProperty, tempCriteria)
@@ -136,9 +137,9 @@ Public Class ListSourceHelpers
                 ' milliseconds and any time zone are dropped.
                 result = EvvaLinCriteria.CreateCriteriaConstant(DirectCast(asOpearndValue.Value, DateTime).ToString("yyyy-MM-dd HH:mm:ss"))
             Else
-                ' Numbers and other values use current-culture ToString, so decimal separators
-                ' follow the user's regional settings.
-                result = EvvaLinCriteria.CreateCriteriaConstant(asOpearndValue.Value.ToString)
+                ' Numbers and other values use invariant-culture formatting, so decimal separators
+                ' do not follow the user's regional settings.
+                result = EvvaLinCriteria.CreateCriteriaConstant(Convert.ToString(asOpearndValue.Value, System.Globalization.CultureInfo.InvariantCulture))
             End If
 
         ElseIf TypeOf fc Is BetweenOperator Then
