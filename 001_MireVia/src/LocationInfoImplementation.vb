@@ -69,9 +69,11 @@ Public Module LocationInfoImplementation
                         tmp.RouterPort = CType(DR.Item("RouterPort"), Integer)
                     End If
                     Try
-                        ' Without an '@', IndexOf returns -1 and Substring throws. The error is
-                        ' logged, and Last_Date, which is assigned after it, stays unset.
-                        tmp.Last_User = DR.Item("Last_User").ToString.Substring(0, DR.Item("Last_User").ToString.IndexOf("@"c))
+                        ' Without an '@', Last_User is left unset and Last_Date is still assigned.
+                        Dim atPos As Integer = DR.Item("Last_User").ToString.IndexOf("@"c)
+                        If atPos >= 0 Then
+                            tmp.Last_User = DR.Item("Last_User").ToString.Substring(0, atPos)
+                        End If
                         tmp.Last_Date = DR.Item("Last_Date")
                     Catch ex As Exception
                         LogEvent(String.Format("Error getting Last_User or Last_Date in GetLocationInfo: {0}", ex.Message))
