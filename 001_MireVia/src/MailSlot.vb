@@ -64,9 +64,9 @@ Module MailSlot
         X = WriteFileSimple(hslot, Text, NumberOfBytesToWrite, _
           NumberOfBytesWritten, 0)
         If X = 0 Then
-            Exit Sub
+            Throw New System.ComponentModel.Win32Exception()
         Else
-            If NumberOfBytesWritten <> NumberOfBytesToWrite Then Exit Sub
+            If NumberOfBytesWritten <> NumberOfBytesToWrite Then Throw New System.IO.IOException("Mailslot write incomplete.")
         End If
     End Sub
 End Module
