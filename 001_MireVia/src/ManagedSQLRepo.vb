@@ -12,13 +12,14 @@ Public Class ManagedSQLRepo : Implements EvvaLinCommon.IManagedSqlRepository
     End Function
 
     ''' <summary>
-    ''' A failed statement is only logged, so callers cannot tell it failed.
+    ''' A failed statement is logged and the error is passed on to the caller.
     ''' </summary>
     Public Sub ExecuteStatement(argSql As String) Implements EvvaLinCommon.IManagedSqlRepository.ExecuteStatement
         Try
             objdbtmr.Execute(argSql)
         Catch ex As Exception
             LogEvent("Error in ExecuteStatement: " & ex.Message)
+            Throw
         End Try
     End Sub
 
