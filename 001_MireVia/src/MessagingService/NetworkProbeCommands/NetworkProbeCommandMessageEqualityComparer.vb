@@ -8,7 +8,7 @@ Class NetworkProbeCommandMessageEqualityComparer
     End Function
 
     Public Shared Function GetHashCode(ByVal obj As INetworkProbeCommandMessage) As Integer
-        Return obj.Parameters.GetHashCode() Xor obj.ProbeId.GetHashCode() Xor obj.Parameters.GetHashCode()
+        Return obj.NetworkProbeCommand.GetHashCode() Xor obj.ProbeId.GetHashCode() Xor obj.Parameters.GetHashCode()
     End Function
 End Class
 End Namespace
