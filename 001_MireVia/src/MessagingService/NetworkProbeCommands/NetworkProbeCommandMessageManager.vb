@@ -333,6 +333,7 @@ Namespace MessagingService.NetworkProbeCommands
             ' remain. When it stays stopped, the next received message starts it again.
             _monitoringTimer.Stop()
 
+            SyncLock _monitoredNetworkProbeCommandMessages
             If _monitoredNetworkProbeCommandMessages.Count = 0 Then Return
 
             Dim first_cmd_rec_id As Integer = 0
@@ -396,6 +397,7 @@ Namespace MessagingService.NetworkProbeCommands
                 End If
 
             End Using
+            End SyncLock
 
         End Sub
 
@@ -421,9 +423,10 @@ Namespace MessagingService.NetworkProbeCommands
                 command.Output = NetworkProbeCommandMessage.Output
             End If
 
-            Dim uow = _unitOfWorkFactory.CreateUnitOfWork()
-            uow.ProbeCommands.Add(command)
-            uow.CommitChanges(False)
+            Using uow = _unitOfWorkFactory.CreateUnitOfWork()
+                uow.ProbeCommands.Add(command)
+                uow.CommitChanges(False)
+            End Using
 
             ' CmdId is read after the commit, so the id assigned by the store is what the manager
             ' uses as the monitoring key. It is also written back onto the message.
