@@ -120,6 +120,11 @@ Namespace MessagingService.Notifications
             Me.Message = message
             Me.Result = result
             Me.Subject = subject
+            Me.Action = Action
+            Me.Actions = Actions
+            Me.Type = Type
+            Me.Severity = Severity
+            Me.Grade = Grade
         End Sub
     End Class
 
