@@ -147,6 +147,8 @@ Namespace MessagingService.RemoteCommands
 
             rcMessage.Parameters = FilePath
 
+            DetermineTargetTypeMessageTags(TargetType, rcMessage)
+
             Return rcMessage
         End Function
 
@@ -513,7 +515,7 @@ Namespace MessagingService.RemoteCommands
                 For Each process As String In ProcessNames
                     rcMessage.Parameters &= process & "|"
                 Next
-                rcMessage.Parameters = rcMessage.Parameters.Substring(0, rcMessage.Parameters.Length - 1)
+                If Not String.IsNullOrEmpty(rcMessage.Parameters) Then rcMessage.Parameters = rcMessage.Parameters.Substring(0, rcMessage.Parameters.Length - 1)
             End If
 
 
@@ -573,6 +575,8 @@ Namespace MessagingService.RemoteCommands
 
             ' The four values are joined with "|", in the order path, section, key, value.
             rcMessage.Parameters = String.Format("{0}|{1}|{2}|{3}", Path, Section, Key, Value)
+
+            DetermineTargetTypeMessageTags(TargetType, rcMessage)
 
             Return rcMessage
         End Function
