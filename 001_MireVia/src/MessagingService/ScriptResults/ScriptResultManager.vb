@@ -93,6 +93,9 @@ Public Class ScriptResultManager
             End If
         Catch ex As Exception
             LogEvent($"An exception occurred while polling completed scripts: {ex.Message}")
+            If _timer IsNot Nothing Then
+                _timer.Start()
+            End If
         End Try
     End Sub
 #End Region
