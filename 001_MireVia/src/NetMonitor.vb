@@ -596,7 +596,7 @@ Module NetMonitor
                             ' arriving later is not collected.
                             If client.Available > 0 Then
 
-                                Dim bytesReceived(client.Available) As Byte
+                                Dim bytesReceived(client.Available - 1) As Byte
 
                                 client.Receive(bytesReceived)
                                 GetTCPString = StringParser.EncodeString(System.Text.Encoding.GetEncoding(1252).GetString(bytesReceived))
@@ -644,7 +644,7 @@ Module NetMonitor
     Public Function GetUDPString(ByVal port As Integer, ByVal IP As IPAddress, ByVal Data As String, ByVal l As Integer) As String
 
         Dim remoteEndPoint As EndPoint
-        Dim counter As Double = DateAndTime.Timer
+        Dim counter As Double = 0
         Try
             remoteEndPoint = New IPEndPoint(IP, port)
             Using udpClient As New Socket(remoteEndPoint.AddressFamily, SocketType.Dgram, ProtocolType.Udp)
@@ -675,7 +675,7 @@ Module NetMonitor
                     Thread.Sleep(5000)
 
                     If udpClient.Available > 0 Then
-                        Dim bytesReceived(udpClient.Available) As Byte
+                        Dim bytesReceived(udpClient.Available - 1) As Byte
                         udpClient.ReceiveFrom(bytesReceived, remoteEndPoint)
                         ' The reply is encoded with EncodeStringAll, while the TCP probe uses
                         ' EncodeString.
