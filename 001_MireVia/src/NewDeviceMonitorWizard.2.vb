@@ -35,14 +35,14 @@ Partial Public Class NewDeviceMonitorWizard
     Private Function GetSNMPChecks(ByVal group As String, ByVal manufacturer As String, ByVal model As String) As String()
         Try
             Dim q As New ParameterizedQuery() With {
-            .Query = "SELECT ID,`Group`,Manufacturer,Model,`Check`,OID,Comparor,Result FROM snmpChecks WHERE Group='@group' AND Manufacturer='@manufacturer' AND Model='@model'"
+            .Query = "SELECT ID,`Group`,Manufacturer,Model,`Check`,OID,Comparor,Result FROM snmpChecks WHERE `Group`=@group AND Manufacturer=@manufacturer AND Model=@model"
         }
             q.Parameters = {New QueryParameter("@group", group), New QueryParameter("@manufacturer", manufacturer), New QueryParameter("@model", model)}
             If _SNMPdata Is Nothing Then
                 Using [set] = _db.ExecuteQuery(q)
                     _SNMPdata = [set].Tables(0)
                 End Using
-            ElseIf _SNMPdata.Select($"Group='{group}' AND Manufacturer='{manufacturer}' AND Model='{model}'").Length = 0 Then
+            ElseIf _SNMPdata.Select($"Group='{group.Replace("'", "''")}' AND Manufacturer='{manufacturer.Replace("'", "''")}' AND Model='{model.Replace("'", "''")}'").Length = 0 Then
                 ' Merge runs only when the cache has no rows for this combination, so a
                 ' combination already loaded is never merged twice.
                 Using [set] = _db.ExecuteQuery(q)
@@ -52,7 +52,7 @@ Partial Public Class NewDeviceMonitorWizard
 
             ' Several rows with the same Check name collapse to one entry, e.g. two "Status" rows
             ' give one "Status".
-            Dim rows = _SNMPdata.Select($"Group='{group}' AND Manufacturer='{manufacturer}' AND Model='{model}'").Select(Function(r) r.Item("Check").ToString()).Distinct()
+            Dim rows = _SNMPdata.Select($"Group='{group.Replace("'", "''")}' AND Manufacturer='{manufacturer.Replace("'", "''")}' AND Model='{model.Replace("'", "''")}'").Select(Function(r) r.Item("Check").ToString()).Distinct()
             Return rows.ToArray()
         Catch
             Return {""}
@@ -74,8 +74,8 @@ Partial Public Class NewDeviceMonitorWizard
             Case modEnums.Actions.NetworkTcp, modEnums.Actions.NetworkUdp
                 If e.Direction = DevExpress.XtraWizard.Direction.Forward Then
                     Dim i As Integer
-                    ' Any text that parses as an Integer passes, including "0" and "-5".
-                    If Integer.TryParse(PortCombo.Text, i) Then
+                    ' Only an Integer from 1 to 65535 passes.
+                    If Integer.TryParse(PortCombo.Text, i) AndAlso i >= 1 AndAlso i <= 65535 Then
                         e.Valid = True
                     Else
                         e.Valid = False
