@@ -169,6 +169,9 @@ Public Class NewLocalizationResourceDialog
     Private Function IsValidNewEntry() As Boolean
         ' True only when no row has both this category and this key, so an existing pair disables
         ' OK.
+        If (catKeys Is Nothing) Then
+            Return True
+        End If
         Return Not (From r As DataRow In catKeys.Rows).Any(Function(r As DataRow) r("Category").ToString() = Category And r("Key").ToString() = Key)
     End Function
 
