@@ -41,7 +41,7 @@ Public Class PMWizardPatchManagerWizardBaseViewModel
             Return _pages
         End Get
         Set(value As ObservableCollection(Of IWizardPage))
-            SetProperty(_pages, value, "Page")
+            SetProperty(_pages, value, "Pages")
         End Set
     End Property
 
