@@ -152,9 +152,13 @@ Public Class PatchManagerDevicesListSource
 					' all groups, so parameter names never repeat.
 					filterParamNumber += 1
 				End If
-				tmpFilters.Add(filterWhere.Item1)
+				If (Not String.IsNullOrEmpty(filterWhere.Item1)) Then
+					tmpFilters.Add(filterWhere.Item1)
+				End If
 			Next
-			queryWhere.Add(String.Format("({0})", String.Join(" OR ", tmpFilters.ToArray())))
+			If (tmpFilters.Count > 0) Then
+				queryWhere.Add(String.Format("({0})", String.Join(" OR ", tmpFilters.ToArray())))
+			End If
 		Next
 
 		Dim whereClause As String = ""
