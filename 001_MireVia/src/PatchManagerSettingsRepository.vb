@@ -37,13 +37,13 @@ Public Class PatchManagerSettingsRepository
         settingName = settingName.ToUpperInvariant
         Await settingsLock.WaitAsync().ConfigureAwait(False)
         Try
-            ' The first call loads the cache. A failed load leaves an empty dictionary that
-            ' stays cached until ReloadSettingsAsync.
+            ' The first call loads the cache. A failed load leaves nothing cached, so the next
+            ' call loads again.
             If Settings Is Nothing Then
                 Settings = Await GetSettings()
             End If
 
-            If Settings.Keys.Contains(settingName) Then
+            If Settings IsNot Nothing AndAlso Settings.Keys.Contains(settingName) Then
                 Dim value = String.Empty
                 ' Falls back to the global value. If neither entry exists, TryGetValue leaves
                 ' value as Nothing.
@@ -106,9 +106,10 @@ Public Class PatchManagerSettingsRepository
                 End Using
             End Using
         Catch ex As Exception
-            ' Any failure, including a non-numeric user id, is logged, and only the rows read
-            ' before it are returned.
+            ' Any failure, including a non-numeric user id, is logged, and Nothing is
+            ' returned.
             g_Logger.LogException(ex, Nothing)
+            Return Nothing
         End Try
 
         Return dictionary
