@@ -135,7 +135,7 @@ Public Module PerformanceCounterLocalizationHelpers
                         ' Second item - value
                         Dim value As String = nameValueArray(i + 1)
                         ' Check if the dictionary already contains the value
-                        If Not currentLanguageHash.ContainsKey(name) Then
+                        If Not englishHash.ContainsKey(name) Then
                             ' Add to dictionary
                             englishHash.Add(name, value)
                         End If
