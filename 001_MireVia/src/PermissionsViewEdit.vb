@@ -42,7 +42,7 @@ Public Class PermissionsViewEdit
                      Select pr.Trim).ToArray
 
             ' If arrays are not equal set them to be equal
-            If Not value.Equals(_availablePermissions) Then
+            If Not value.OrderBy(Function(pr) pr).SequenceEqual(_availablePermissions) Then
                 _availablePermissions = value.ToList
 
                 ' sort the available permissions
@@ -155,12 +155,11 @@ Public Class PermissionsViewEdit
         ViewPermissionsListBox.Items.Clear()
         EditPermissionsListBox.Items.Clear()
 
+        ' No change events are raised by Clear.
+        If alsoClearAvailablePerms Then _availablePermissions.Clear()
+
         BuildMenu(viewContextMenu, ViewPermissionsListBox)
         BuildMenu(editContextMenu, EditPermissionsListBox)
-
-        ' The menus were rebuilt above from the old available list. No change events are raised by
-        ' Clear.
-        If alsoClearAvailablePerms Then _availablePermissions.Clear()
     End Sub
 
     ''' <summary>
