@@ -52,6 +52,7 @@ Class RateLimitingQueue(Of Item) : Inherits ConcurrentQueue(Of Item)
         If rtn Then
             SyncLock DequeueLock
                 ItemsDequeued += 1
+                If ItemsDequeued >= ItemsAllotted Then DequeueRateEvent.Reset()
             End SyncLock
             SyncLock EnqueueLock
                 If Me.Count = 0 Then EnqueueRestartEvent.Reset()
@@ -63,8 +64,8 @@ Class RateLimitingQueue(Of Item) : Inherits ConcurrentQueue(Of Item)
     Private Sub ResetCycle(o As Object)
         SyncLock DequeueLock
             ItemsDequeued = 0
+            DequeueRateEvent.Set()
         End SyncLock
-        DequeueRateEvent.Set()
     End Sub
 
     Private disposedValue As Boolean ' To detect redundant calls
