@@ -205,6 +205,8 @@ Namespace RemoteConnections.Tunnels.Controls.ViewModels
             If Not Me.disposedValue Then
                 If disposing Then
                     RemoveHandler _refreshTimer.Elapsed, AddressOf HandleRefreshTimerAction
+                    _refreshTimer.Stop()
+                    _refreshTimer.Dispose()
                     _tunnelManager = Nothing
                 End If
             End If
