@@ -13,10 +13,10 @@ Namespace RemoteConnections.Tunnels.Controls.ViewModels
 
 
         ''' <summary>
-        ''' Matches four dotted octets, each from 0 to 255. The pattern is bounded by \b rather than
-        ''' anchored, so the address may appear anywhere in the value.
+        ''' Matches four dotted octets, each from 0 to 255. The pattern is anchored, so the whole
+        ''' value must be the address.
         ''' </summary>
-        Private ReadOnly _iPRegex As New Regex("\b(([01]?\d?\d|2[0-4]\d|25[0-5])\.){3}([01]?\d?\d|2[0-4]\d|25[0-5])\b")
+        Private ReadOnly _iPRegex As New Regex("\A(([01]?\d?\d|2[0-4]\d|25[0-5])\.){3}([01]?\d?\d|2[0-4]\d|25[0-5])\z")
 
         Sub New()
             MyBase.New()
@@ -83,7 +83,16 @@ Namespace RemoteConnections.Tunnels.Controls.ViewModels
             End Get
         End Property
 
-        Public Shadows Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
+        Public Shadows Custom Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
+            AddHandler(value As PropertyChangedEventHandler)
+                AddHandler MyBase.PropertyChanged, value
+            End AddHandler
+            RemoveHandler(value As PropertyChangedEventHandler)
+                RemoveHandler MyBase.PropertyChanged, value
+            End RemoveHandler
+            RaiseEvent(sender As Object, e As PropertyChangedEventArgs)
+            End RaiseEvent
+        End Event
 
         Public Function CanUserSubmitEntry() As Boolean
             ' A null, empty or whitespace-only reason blocks submission.
