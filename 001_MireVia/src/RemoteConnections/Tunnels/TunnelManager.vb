@@ -577,6 +577,8 @@ Namespace RemoteConnections.Tunnels
                                 LogEvent("Tunnel Manager encountered an error while attempting to retrieve computerIds for computers that support tunnels. Ex.Message: " & ex.Message)
                             End Try
                         Next
+                    ElseIf _tunnelEnabledComputers IsNot Nothing Then
+                        _tunnelEnabledComputers.Clear()
                     End If
                 End Using
             End Using
