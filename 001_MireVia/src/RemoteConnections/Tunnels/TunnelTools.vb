@@ -33,7 +33,7 @@ Public Module TunnelTools
     End Function
 
     Public Function GenerateRemoteAgentTunnelId(security As EvvaLin.Security.EvvaLinSecurity, tunnelId As Integer, userName As String, computerId As Integer, tunnelCount As Integer) As String
-        Return String.Format("R{0}{1}{2}{3}", tunnelId, security.Encrypt(userName).Substring(2), tunnelId, tunnelCount)
+        Return String.Format("R{0}{1}{2}{3}", tunnelId, security.Encrypt(userName).Substring(2), computerId, tunnelCount)
     End Function
 
     Public Function GetTargetsLocalAddress(targetType As EvvaLinCommon.ManagedEnums.ManagedTargetType, targetId As Integer, connectionFactory As EvvaLinCommon.IEvvaLinConnectionFactory, connectionSettings As EvvaLinCommon.IEvvaLinConnectionSettings) As String
