@@ -234,6 +234,10 @@ Public Class RoleDefinitionControl
             'Refresh the grid control
             RoleGridControl.DataSource = model.RoleDefinitions
 
+            'Rebuild the parent list from the refreshed roles, keeping the current parent if it still exists
+            Dim currentParent As clsRoleDefinition = TryCast(ParentRoleDefinitionComboBox.SelectedItem, clsRoleDefinition)
+            LoadParentRoleComboBox(If(currentParent Is Nothing, "", currentParent.GUID))
+
             'Resize the grid
             Me.RoleDefinitionGridView.BestFitColumns()
 
