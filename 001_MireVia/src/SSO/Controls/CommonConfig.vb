@@ -43,6 +43,7 @@ Public Class CommonConfig
 
         DirectCast(ProviderPicker1, IDisposable).Dispose()
         DirectCast(FolderSelector1, IDisposable).Dispose()
+        MyBase.Dispose()
     End Sub
 
     Private Sub TunnelChanges(Of T)(propertyName As String, propertyValue As T) Implements ISsoControl.TunnelChanges
