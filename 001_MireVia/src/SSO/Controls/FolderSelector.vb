@@ -42,6 +42,7 @@ Public Class FolderSelector
 
     Private Sub IDisposable_Dispose() Implements IDisposable.Dispose
         RemoveHandler FolderListBox.ItemCheck, AddressOf FolderListBox_ItemCheck
+        MyBase.Dispose()
     End Sub
 
     Private Sub ISsoControl_TunnelChanges(Of T)(propertyName As String, propertyValue As T) Implements ISsoControl.TunnelChanges
@@ -50,7 +51,7 @@ Public Class FolderSelector
 
             ' propertyValue must be an IEnumerable(Of UserFolder), or the cast throws; folders are
             ' matched by Id.
-            Dim checkedFolders = DirectCast(CObj(propertyValue), IEnumerable(Of UserFolder)).Select(Function(f) f.Id)
+            Dim checkedFolders = DirectCast(CObj(propertyValue), IEnumerable(Of UserFolder)).Where(Function(f) f.IsEnabled).Select(Function(f) f.Id)
 
             For i = 0 To FolderListBox.Items.Count - 1
                 ' This raises ItemCheck, so StateChanged is reported back for items whose state
