@@ -82,6 +82,7 @@ Public Class InitialConfig : Implements IDisposable, ISsoConfigControl
         SaveButton.DataBindings.Clear()
         CancelButton.DataBindings.Clear()
         DirectCast(CommonConfig1, IDisposable).Dispose()
+        MyBase.Dispose()
     End Sub
 
     Private Sub TunnelChanges(Of T) _
@@ -137,6 +138,10 @@ Public Class InitialConfig : Implements IDisposable, ISsoConfigControl
     Private Async Sub Button_Click(sender As Object, e As EventArgs) Handles SaveButton.Click, CancelButton.Click
         If sender Is SaveButton Then
             If Await AttemptSave() Then
+                If Not _state.GetValue(Of Boolean)("UseSso") Then
+                    OnReloadRequested()
+                    Return
+                End If
                 ' The one, single time user data is saved
                 MessageBox.Show(
                     "Your server has been connected to VelriRen SSO for the users in the selected user folders.")
@@ -197,6 +202,7 @@ Public Class InitialConfig : Implements IDisposable, ISsoConfigControl
             Return True
         Catch ex As Exception
             LogEvent($"SSO.InitialConfig.AttemptSave: Unexpected exception: {ex.Message}")
+            ErrorLabel.Text = $"Unexpected save error: {ex.Message}"
             Return False
         End Try
 
@@ -213,12 +219,12 @@ Public Class InitialConfig : Implements IDisposable, ISsoConfigControl
             Return (False, 0)
         End If
 
-        Dim users = Await _access.GetUsersFromFoldersAsync(results)
-        Dim clientId = _state.GetValue(Of String)("ClientId")
-        Dim registrationToken = TokenTextBox.Text
-
         Dim inviteResult As Integer = 0
         Try
+            Dim users = Await _access.GetUsersFromFoldersAsync(results)
+            Dim clientId = _state.GetValue(Of String)("ClientId")
+            Dim registrationToken = TokenTextBox.Text
+
             ' The same registration token used for registration is sent again with the
             ' invitations.
             inviteResult = Await _httpHelper.SubmitUsersAsync(registrationToken, clientId, users)
