@@ -210,7 +210,7 @@ Public Class InitialConfig : Implements IDisposable, ISsoConfigControl
 
     Private Async Function AttemptInitialInvitations() As Task(Of (Boolean, Integer))
         Dim folders = _state.GetValue(Of IEnumerable(Of UserFolder))("UserFolders")
-        Dim dialog As New InitialInvitationDialog(folders)
+        Using dialog As New InitialInvitationDialog(folders)
         Dim results = dialog.ShowDialog()
 
         ' An empty selection sends no invitations and returns (False, 0), so no forwarding message
@@ -237,6 +237,7 @@ Public Class InitialConfig : Implements IDisposable, ISsoConfigControl
         End Try
 
         Return (True, inviteResult)
+        End Using
 
     End Function
 

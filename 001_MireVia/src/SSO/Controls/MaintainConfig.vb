@@ -98,6 +98,8 @@ Public Class MaintainConfig
         CancelButton.DataBindings.Clear()
 
         CType(CommonConfig1, IDisposable).Dispose()
+
+        MyBase.Dispose()
     End Sub
 
     Private Sub TunnelChanges(Of T)(propertyName As String, propertyValue As T) Implements ISsoControl.TunnelChanges
@@ -156,7 +158,7 @@ Public Class MaintainConfig
     Private Async Sub InviteButton_Click(sender As Object, e As EventArgs) Handles InviteButton.Click
         Dim userFolders = _state.GetValue(Of IEnumerable(Of UserFolder))("UserFolders")
 
-        Dim dialog As New NewInvitationDialog(userFolders)
+        Using dialog As New NewInvitationDialog(userFolders)
 
         Dim selectedFolders = dialog.ShowDialog
 
@@ -166,10 +168,11 @@ Public Class MaintainConfig
             Exit Sub
         End If
 
-        Dim users = Await _access.GetUsersFromFoldersAsync(selectedFolders)
+        Dim usersTask = _access.GetUsersFromFoldersAsync(selectedFolders)
         Dim usersSubmitted As Integer
 
         Try
+            Dim users = Await usersTask
             usersSubmitted = Await _httpHelper.SubmitUsersAsync(dialog.TokenTextBox.Text, _state.GetValue(Of String)("ClientId"), users)
         Catch ex As TokenResponseException
             MessageBox.Show(ex.Message)
@@ -184,7 +187,7 @@ Public Class MaintainConfig
 
         ' This point is reached only after the submission succeeded, so users are never marked as
         ' invited when the request failed.
-        Await _access.MarkUsersAsInvitedAsync(_state.GetValue(Of Integer)("ServiceId"), users)
+        Await _access.MarkUsersAsInvitedAsync(_state.GetValue(Of Integer)("ServiceId"), usersTask.Result)
 
         MessageBox.Show($"{usersSubmitted} users have been submitted for Invitations to create VelriRen SSO accounts. You will now be forwarded to your VelriRen account to manage those invitations.")
 
@@ -193,6 +196,7 @@ Public Class MaintainConfig
         ' The counts on the buttons are set only in Init, so the panel needs a reload to show them
         ' changed.
         OnReloadRequested()
+        End Using
     End Sub
 
     Private Function GetConfirmationText(folders As IEnumerable(Of UserFolder)) As String
@@ -228,7 +232,10 @@ Public Class MaintainConfig
                     .Confirmation = "I understand and want to disconnect these user folders from VelriRen SSO."
                 }
 
-                If confirmation.ShowDialog <> DialogResult.OK Then
+                Dim confirmationResult = confirmation.ShowDialog
+                confirmation.Dispose()
+
+                If confirmationResult <> DialogResult.OK Then
                     ' On decline, the union pushes the removed folders back into CommonConfig so
                     ' they show as enabled again. Returning False stops the reload, so the other
                     ' unsaved edits stay on screen.
