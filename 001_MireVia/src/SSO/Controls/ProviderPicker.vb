@@ -57,7 +57,7 @@ Public Class ProviderPicker
                 End If
             Else
                 ' There are SSO users - give one last confirmation
-                Dim confirmDialog As New ConfirmationDialog With {
+                Using confirmDialog As New ConfirmationDialog With {
                     .Text = "Disconnect VelriRen SSO",
                     .Prompt = SwitchToLocalPrompt,
                     .Confirmation = "I understand and want to disconnect these users from VelriRen SSO",
@@ -69,6 +69,7 @@ Public Class ProviderPicker
                 If confirmDialog.ShowDialog = DialogResult.OK Then
                     SetCheckStates(True)
                 End If
+                End Using
             End If
         End If
     End Sub
