@@ -17,7 +17,7 @@ SELECT `userfolders`.`FolderID` AS `FolderId`,
        `userfolders`.`Name` AS `FolderName`,
        IF(`authuserfolders`.`FolderId` IS NOT NULL AND `authuserfolders`.`ServiceId` = {0}, TRUE, FALSE) AS `IsEnabled`
 FROM `userfolders`
-LEFT JOIN `authuserfolders` ON `userfolders`.`FolderID` = `authuserfolders`.`FolderId`
+LEFT JOIN `authuserfolders` ON `userfolders`.`FolderID` = `authuserfolders`.`FolderId` AND `authuserfolders`.`ServiceId` = {0}
 ORDER BY `FolderName` ASC"
     Private Const GetAllFolderSql As String =
         "SELECT `FolderID` AS `FolderId`,
