@@ -110,9 +110,9 @@ Friend Class SqlHelper
             Case ColumnTypes.SqlInteger, ColumnTypes.SqlTinyInt, ColumnTypes.SqlDouble
                 result = String.Format("`{0}`={1}", argMap.ColumnName, FormatNumberForSql(targetProperty.GetValue(argTarget, Nothing), argMap.ColumnType))
             Case ColumnTypes.SqlText, ColumnTypes.SqlChar
-                result = String.Format("`{0}`=`{1}`", argMap.ColumnName, targetProperty.GetValue(argTarget, Nothing))
+                result = String.Format("`{0}`='{1}'", argMap.ColumnName, StringUtilities.CheckString(Convert.ToString(targetProperty.GetValue(argTarget, Nothing)), ""))
             Case Else
-                result = String.Format("`{0}`=`{1}`", argMap.ColumnName, targetProperty.GetValue(argTarget, Nothing))
+                result = String.Format("`{0}`='{1}'", argMap.ColumnName, StringUtilities.CheckString(Convert.ToString(targetProperty.GetValue(argTarget, Nothing)), ""))
         End Select
 
         Return result
@@ -121,7 +121,7 @@ Friend Class SqlHelper
     Public Sub AddColumnMap(ByVal argPropertyName As String, ByVal argColumnName As String, Optional ByVal argColumnType As ColumnTypes = ColumnTypes.SqlText, Optional ByVal argLength As Integer = 0)
         Dim newMap As PropertyColumnMap = New PropertyColumnMap
         newMap.PropertyName = argPropertyName
-        newMap.ColumnName = argPropertyName
+        newMap.ColumnName = argColumnName
         newMap.ColumnType = argColumnType
         newMap.ColumnLength = argLength
         _columnList.Add(newMap)
@@ -130,7 +130,7 @@ Friend Class SqlHelper
     Public Sub AddPrimaryKeyMap(ByVal argPropertyName As String, ByVal argColumnName As String, Optional ByVal argColumnType As ColumnTypes = ColumnTypes.SqlText, Optional ByVal argLength As Integer = 0)
         Dim newMap As PropertyColumnMap = New PropertyColumnMap
         newMap.PropertyName = argPropertyName
-        newMap.ColumnName = argPropertyName
+        newMap.ColumnName = argColumnName
         newMap.ColumnType = argColumnType
         newMap.ColumnLength = argLength
         _primaryKeyList.Add(newMap)
@@ -251,7 +251,7 @@ Friend Class SqlHelper
         Next
         result.Append(" FROM " + _tableName)
 
-        If _quickWhereData.Count > 0 Then
+        If _quickWhereData.Exists(Function(d) d.ValueObject IsNot Nothing) Then
             firstLoop = True
             result.Append(" WHERE ")
             For Each testData In _quickWhereData
@@ -414,7 +414,7 @@ Friend Class SqlHelper
     End Function
 
     Public Shared Function FormatDateForInsert(ByVal argDate As Date) As String
-        Return argDate.ToString("yyyy-MM-dd HH:mm:ss")
+        Return argDate.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
     End Function
 
     Public Sub ResetQuickInformation()
