@@ -140,7 +140,9 @@ Public Module TicketInfoImplementation
 		End If
 		' Each field adds a trailing comma, and the last one is trimmed here. For example, setting
 		' Priority 3 and Status 2 gives "UPDATE Tickets SET Priority=3,Status=2 where TicketID=…".
-		db.ExecuteNonQuery(String.Format("{0} where TicketID={1}", Query.ToString().TrimEnd(","c), Ticket.TicketID), False)
+		If Query.ToString() <> "UPDATE Tickets SET " Then
+			db.ExecuteNonQuery(String.Format("{0} where TicketID={1}", Query.ToString().TrimEnd(","c), Ticket.TicketID), False)
+		End If
 
 
 		Return False
