@@ -35,7 +35,7 @@ Public Module TicketsImplementation
                 Try
                     If clientid = 0 Then
                         Try
-                            clientid = db.ExecuteScalar("Select ClientID from mobiledevices where MobileID=" & ComputerID)
+                            clientid = db.ExecuteScalar("Select ClientID from mobiledevices where MobileID=" & mobileDeviceId)
                         Catch
                             clientid = 0
                         End Try
@@ -60,7 +60,7 @@ Public Module TicketsImplementation
                 Try
                     db.ParameterizedNonQuery(pq, False)
                 Catch ex As Exception
-                    LogEvent("Create Mobile Ticket Error with no error message")
+                    LogEvent(String.Format("Create Mobile Ticket Error: {0}{1}{2}", ex.Message, vbCrLf, ex.StackTrace))
                     Return 0
                 End Try
 
@@ -98,7 +98,7 @@ Public Module TicketsImplementation
                     Try
                         db.ParameterizedNonQuery(pq, False)
                     Catch ex As Exception
-                        LogEvent("Create Ticket Error with no error message")
+                        LogEvent(String.Format("Create Ticket Error: {0}{1}{2}", ex.Message, vbCrLf, ex.StackTrace))
                         Return 0
                     End Try
 
@@ -115,7 +115,7 @@ Public Module TicketsImplementation
                         I1 = clientid.ToString()
                     End If
                     If level = 0 Then
-                        l1 = String.Format("IF(IFNULL((Select CAST(Flags & 1 AS SIGNED) from Clients Where ClientID={0}),0)=1,0,1)", clientid)
+                        l1 = String.Format("IF(IFNULL((Select CAST(Flags & 1 AS SIGNED) from Clients Where ClientID={0}),0)=1,0,1)", I1)
                     Else
                         l1 = "1"
                     End If
@@ -126,7 +126,7 @@ Public Module TicketsImplementation
                     Try
                         db.ParameterizedNonQuery(query, False)
                     Catch ex As Exception
-                        LogEvent("Create Ticket Error with no error message")
+                        LogEvent(String.Format("Create Ticket Error: {0}{1}{2}", ex.Message, vbCrLf, ex.StackTrace))
                         Return 0
                     End Try
                     Return query.LastInsertedId
@@ -438,7 +438,7 @@ NoData2:
                                             Attachfilename = dr("TicketDataID").ToString & Attachfilename
                                             If Not File.Exists(Environment.ExpandEnvironmentVariables("%Temp%\") & Attachfilename) AndAlso saveFileFromSqlMethod IsNot Nothing Then saveFileFromSqlMethod(Environment.ExpandEnvironmentVariables("%Temp%\") & Attachfilename, "Select Attachment,LENGTH(Attachment) from TicketData where TicketDataID=" & dr("TicketDataID").ToString, db)
                                             If File.Exists(Environment.ExpandEnvironmentVariables("%Temp%\") & Attachfilename) Then
-                                                If Not Tempfiles.Contains(Environment.ExpandEnvironmentVariables("%Temp%\") & Attachfilename) Then Tempfiles.Add(Attachfilename)
+                                                If Not Tempfiles.Contains(Environment.ExpandEnvironmentVariables("%Temp%\") & Attachfilename) Then Tempfiles.Add(Environment.ExpandEnvironmentVariables("%Temp%\") & Attachfilename)
                                                 ViewMsg.AppendFormat("<tr><td><img src='{0}{1}'></td></tr>", HtmlText(Environment.ExpandEnvironmentVariables("%Temp%\")), HtmlText(Attachfilename))
                                             End If
                                         Else
@@ -498,7 +498,8 @@ NoData2:
                                         TEmpstr = Regex.Replace(TEmpstr, "<[^>]*>", "")
 
 
-                                        Dim repliedLabel As Match = Regex.Match(TEmpstr, "^ *(From\:|____|-----|\&gt\;|>|->)", System.Text.RegularExpressions.RegexOptions.Multiline)
+                                        TEmpstr = HtmlText(WebUtility.HtmlDecode(TEmpstr))
+                                        Dim repliedLabel As Match = Regex.Match(TEmpstr, "^ *(From\:|____|-----|\&gt\;|>|->|-\&gt\;)", System.Text.RegularExpressions.RegexOptions.Multiline)
 
                                         If repliedLabel.Success Then
                                             test &= TEmpstr.Substring(0, repliedLabel.Groups(1).Index)
@@ -591,6 +592,7 @@ NoData2:
             'End Ticket Data
 
         Catch ex As Exception
+            LogEvent(String.Format("Reading View Error: {0}{1}{2}", ex.Message, vbCrLf, ex.StackTrace))
             Return ""
         End Try
         Return ViewMsg.ToString

@@ -322,7 +322,8 @@ Namespace Repositories
                                         sj = Regex.Replace(sj, "<style[^>]*>.*?<\/style>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
                                         sj = Regex.Replace(sj, "<script[^>]*>.*?<\/script>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
                                         sj = Regex.Replace(sj, "<[^>]*>", "")
-                                        Dim sji = Regex.Match(sj, "^ *(From\:|____|-----|\&gt\;|>|->)", RegexOptions.Multiline)
+                                        sj = HtmlText(WebUtility.HtmlDecode(sj))
+                                        Dim sji = Regex.Match(sj, "^ *(From\:|____|-----|\&gt\;|>|->|-\&gt\;)", RegexOptions.Multiline)
                                         If sji.Success Then
                                             sj2 &= sj.Substring(0, sji.Groups(1).Index)
                                             If sj2.EndsWith(vbCrLf) Then sj2 = sj2.Substring(0, sj2.Length - 2)
