@@ -197,10 +197,10 @@ Public Class TrendingData
     End Sub
 
     Public Sub SetPeriod(newPeriod As Int32)
-        If newPeriod >= 0 And newPeriod <= 193 Then
+        If newPeriod >= 0 And newPeriod <= 192 Then
             SelectedPeriods = New Integer() {newPeriod}
         Else
-            Throw New ArgumentOutOfRangeException("newPeriod", "not in 0 thru " & CStr(193))
+            Throw New ArgumentOutOfRangeException("newPeriod", "not in 0 thru " & CStr(192))
         End If
     End Sub
 
@@ -275,6 +275,7 @@ Public Class TrendingData
             End If
         Catch ex As Exception
             LogEvent("Error TrendChart.vb TrendingData.GenList() " & ex.Message)
+            OnListChanged(New ListChangedEventArgs(ListChangedType.Reset, 0))
         End Try
     End Sub
 
