@@ -5,6 +5,7 @@ Imports System.Drawing
 Public Class UserPicturesControl
 	Private ObjDb As db
 	Private _userId As Integer = -1
+	Private _lastSavedGuid As String = Nothing
 	Public Sub New(argId As Integer)
 		InitializeComponent()
 		_userId = argId
@@ -37,6 +38,10 @@ Public Class UserPicturesControl
 		Dim dsImages2 As DataSet
 		' Detached so that clearing and refilling the list never writes an ImageId to users.
 		RemoveHandler UserImageComboBox.SelectedIndexChanged, AddressOf UserImageComboBox_SelectedIndexChanged
+		UserImagePictureBox.Image = Nothing
+		For Each oldItem As UserImage In UserImageComboBox.Items
+			If oldItem.Image IsNot Nothing Then oldItem.Image.Dispose()
+		Next
 		UserImageComboBox.Items.Clear()
 		' Placeholder with Id 0; picking it stores ImageId 0, and a stored 0 selects it.
 		UserImageComboBox.Items.Add(New UserImage() With {.Id = 0, .FileName = "--None Selected--", .Image = Nothing})
@@ -46,9 +51,13 @@ Public Class UserPicturesControl
 			Using dsImages2
 				If dsImages2 IsNot Nothing AndAlso dsImages2.Tables.Count > 0 Then
 					For Each dr As DataRow In dsImages2.Tables(0).Rows
-						' A FileData blob that is not a readable image throws, and the rows after
-						' it are not added.
-						UserImageComboBox.Items.Add(New UserImage() With {.Id = CInt(dr("FileId")), .FileName = Path.GetFileName(dr("FileName").ToString()), .Image = New Bitmap(New System.IO.MemoryStream(CType(dr("FileData"), Byte())))})
+						' A FileData blob that is not a readable image is skipped, and the rows after
+						' it are still added.
+						Try
+							UserImageComboBox.Items.Add(New UserImage() With {.Id = CInt(dr("FileId")), .FileName = Path.GetFileName(dr("FileName").ToString()), .Image = New Bitmap(New System.IO.MemoryStream(CType(dr("FileData"), Byte())))})
+						Catch imgEx As Exception
+							modUtil.LogEvent("Error loading user image")
+						End Try
 					Next
 				End If
 			End Using
@@ -86,7 +95,20 @@ Public Class UserPicturesControl
 				SaveImageToDb(ofd.SafeFileName, ofd.FileName)
 				MessageBox.Show("Image Saved")
 				LoadUserImageBox()
-				UserImageComboBox.SelectedIndex = UserImageComboBox.Items.Count - 1
+				SelectUploadedImage()
+			End If
+		End Using
+	End Sub
+	Private Sub SelectUploadedImage()
+		Using ds As DataSet = ObjDb.ParameterizedQuery(CreateParameterizedQuery("SELECT `FileId` FROM `filelibrary` WHERE `GUID`=@guid", New List(Of EvvaLin.Interfaces.IQueryParameter) From {New EvvaLin.Interfaces.QueryParameter("@guid", _lastSavedGuid)}))
+			If ds IsNot Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
+				Dim newId As Integer = CInt(ds.Tables(0).Rows(0)(0))
+				For Each item As UserImage In UserImageComboBox.Items
+					If item.Id = newId Then
+						UserImageComboBox.SelectedItem = item
+						Return
+					End If
+				Next
 			End If
 		End Using
 	End Sub
@@ -96,7 +118,8 @@ Public Class UserPicturesControl
 		UserImagePictureBox.Image = uiTmp.Image
 	End Sub
 	Private Sub SaveImageToDb(argFileName As String, argPath As String)
-		ObjDb.CommandExecute(String.Format("INSERT INTO `FileLibrary`(`FileName`,`FileType`,`FileData`, `GUID`) VALUES('{0}','UserProfileImage',?img, '{1}')", StringUtilities.CheckString(argFileName, ""), System.Guid.NewGuid().ToString()), "?img", modTicket.GetFileasByte(argPath))
+		_lastSavedGuid = System.Guid.NewGuid().ToString()
+		ObjDb.CommandExecute(String.Format("INSERT INTO `FileLibrary`(`FileName`,`FileType`,`FileData`, `GUID`) VALUES('{0}','UserProfileImage',?img, '{1}')", StringUtilities.CheckString(argFileName, ""), _lastSavedGuid), "?img", modTicket.GetFileasByte(argPath))
 	End Sub
 	Private Sub UpdateUserImage(argUserId As Integer, argFileId As Integer)
 		' Checked here as well because LoadUserImage selects an item before OnLoad disables the
