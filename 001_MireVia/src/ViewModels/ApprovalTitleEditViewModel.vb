@@ -18,6 +18,8 @@ Namespace ViewModels
         Private _selectedTitle As String
         ' will hold the index of the item selected in the ListBox
         Private _selectedIndex As Integer
+        ' will hold the index of the title loaded by TitleEditAction
+        Private _editIndex As Integer
         ' will hold the edited data before it is applied back to the titles collection
         Private _editTitle As String
         ' allows the action to cancel an edit by showing the cancel button
@@ -128,8 +130,8 @@ Namespace ViewModels
                 End If
             Else ' updating a title
                 If Not String.IsNullOrWhiteSpace(Me.EditTitle) Then ' protection for accidental blank titles
-                    ' SelectedIndex must still point at the title loaded by TitleEditAction.
-                    Me.TitlesCollection.Item(Me.SelectedIndex) = Me.EditTitle
+                    ' _editIndex points at the title loaded by TitleEditAction.
+                    Me.TitlesCollection.Item(_editIndex) = Me.EditTitle
                     Me.EditTitle = ""
                     Me.SelectedTitle = Nothing
                     ' Nothing assigned to an Integer is 0, so the index resets to 0, not to -1.
@@ -170,6 +172,7 @@ Namespace ViewModels
         Public Sub TitleEditAction(ByVal prop As Object)
             If Not Me.SelectedTitle Is Nothing Then
                 Me.EditTitle = Me.SelectedTitle
+                _editIndex = Me.SelectedIndex
                 Me.TitleButton = "SAVE"
                 Me.CancelTitleVisibility = Visibility.Visible
                 SetChanges.Invoke()
@@ -211,6 +214,7 @@ Namespace ViewModels
                 Next
             End If
             Me.EditTitle = ""
+            Me.TitleButton = "ADD"
             Me.CancelTitleVisibility = Visibility.Hidden
         End Sub
 
