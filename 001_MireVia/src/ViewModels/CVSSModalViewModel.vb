@@ -162,6 +162,9 @@ Public Class CVSSModalViewModel
     ''' ID. The dialog closes after the browser is started.
     ''' </summary>
     Private Sub OpenNVDAction(prop As Object)
+        If SelectedCVSSInfo Is Nothing Then
+            Return
+        End If
         System.Diagnostics.Process.Start("https://web.nvd.nist.gov/view/vuln/detail?vulnId=" + SelectedCVSSInfo.CVEID)
         _closeAction.Invoke()
     End Sub
@@ -191,6 +194,18 @@ Public Class CVSSModalViewModel
                 gridListItem.OS = pci.OS
                 gridListItem.PublishDate = pci.PublishDate
                 gridListItem.SeverityText = pci.SeverityText
+                CVSSInfoCollection.Add(gridListItem)
+            Next
+        Else
+            For Each tpci In GetUnitOfWork().ThirdPartyCvssInfos.GetAll().Where(Function(x) x.LTProductKey = _hotfixID)
+                Dim gridListItem As New CvssGridListItem()
+                gridListItem.StartVersion = tpci.StartVersion
+                gridListItem.EndVersion = tpci.EndVersion
+                gridListItem.CVEID = tpci.CVEID
+                gridListItem.CVSSScore = tpci.CVSSScore
+                gridListItem.Description = tpci.Description
+                gridListItem.LastUpdate = tpci.LastUpdate
+                gridListItem.PublishDate = tpci.PublishDate
                 CVSSInfoCollection.Add(gridListItem)
             Next
         End If
