@@ -146,11 +146,11 @@ Namespace ViewModels.ListSources.Sources.PatchManager
             items = _uow.UnitContainer.Hotfixes.GetDeviceSummariesByKeys(keyList, 0, 0).Execute()
 
             For Each item As PMDeviceSummaryViewModel In items
-                SetPMDeviceSummaryVisibleDeploymentAndComplianceScores(item)
                 ' In case the user is not visible to see 100%, we should round it down to 99% to not display 100%.
                 If item.OverallCompliance > 99 AndAlso item.OverallCompliance < 100 AndAlso compliance <> "1" AndAlso compliance <> "2" Then
                     item.OverallCompliance = 99
                 End If
+                SetPMDeviceSummaryVisibleDeploymentAndComplianceScores(item)
                 ' GetItemKey yields an Integer. Converting it to String keeps the dictionary keys
                 ' equal to the string keys from GetAllKeys. The first row for a repeated key wins.
                 Dim key As String = Convert.ToString(GetItemKey(item))
