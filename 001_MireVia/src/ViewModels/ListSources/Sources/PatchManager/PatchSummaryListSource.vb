@@ -172,14 +172,16 @@ Namespace ViewModels.ListSources.Sources.PatchManager
 
         ''' <summary>
         ''' The title is set before the key is parsed, so the message shows even when parsing fails.
-        ''' If the key text doesn't parse as a GUID, PatchGUID keeps its default.
+        ''' If the GUID part of the key doesn't parse, PatchGUID and OS keep their defaults.
         ''' </summary>
         Public Overrides Function GetNoDataRecord(ByVal objectKey As Object) As PMPatchSummaryViewModel
             Dim result As New PMPatchSummaryViewModel
             Try
-                Dim patchGuid As String = Convert.ToString(objectKey)
+                Dim keyParts As String() = Convert.ToString(objectKey).Split(New Char() {","c}, 2)
+                Dim patchGuid As String = keyParts(0)
                 result.Title = $"The patch summary with key ({objectKey}) is no longer available. Please hit refresh"
                 result.PatchGUID = New Guid(patchGuid)
+                If keyParts.Length > 1 Then result.OS = keyParts(1)
             Catch ex As Exception
 
             End Try
