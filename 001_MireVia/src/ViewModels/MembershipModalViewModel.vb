@@ -419,10 +419,10 @@ Public Class MembershipModalViewModel
 
                 Counter = 0
                 addSubQuery.Parameters.Add(New EvvaLin.Interfaces.QueryParameter("@groupid", _groupID.ToString))
-                ' Additions are measured against subgroups only. They are inserted into both
-                ' tables with INSERT IGNORE, so a computer already in subgroupwchildren does not
-                ' stop the statement.
-                For Each item As Integer In From t In CurrentComputersCollection Where Not currentComputerIDs.Contains(t.DeviceID) Select t.DeviceID
+                ' Additions are measured against subgroups and subgroupwchildren, so computers
+                ' inherited through child groups are not made direct members. They are inserted
+                ' into both tables with INSERT IGNORE.
+                For Each item As Integer In From t In CurrentComputersCollection Where Not currentComputerIDs.Contains(t.DeviceID) AndAlso Not currentSubGrpWChildren.Any(Function(w) w.ComputerID = t.DeviceID) Select t.DeviceID
                     addSubQuery.Parameters.Add(New EvvaLin.Interfaces.QueryParameter(String.Format("@computerid{0}", Counter), item.ToString))
                     addSGQuery.Add(String.Format("(@groupid, @computerid{0})", Counter))
                     Counter += 1
@@ -491,7 +491,7 @@ Public Class MembershipModalViewModel
             ' Local copy captured by the lambda instead of the field.
             Dim groupPollID = _groupID
             ' Fire-and-forget: the task is not awaited. The TimeoutException thrown when
-            ' GroupRefresh returns 0 ends up on the discarded Task and does not reach this dialog.
+            ' GroupRefresh returns 0 is shown to the user by a continuation on the UI thread.
             ' The patch resets and refresh still run before the check.
             Task.Run(Sub()
                          ' The background thread builds its own connection factory instead of
@@ -506,7 +506,7 @@ Public Class MembershipModalViewModel
                              Throw New TimeoutException("Group Auto join Command was not gathered by the automation server. The automation Server may need to be restarted.")
                          End If
 
-                     End Sub)
+                     End Sub).ContinueWith(Sub(t) DialogService.ShowDialog(t.Exception.GetBaseException().Message, "Error", 0), System.Threading.CancellationToken.None, TaskContinuationOptions.OnlyOnFaulted, TaskScheduler.FromCurrentSynchronizationContext())
 
             ' Asks about group evaluation only when membership rows actually changed. A result of
             ' 2 sends agent command 16.

@@ -952,8 +952,8 @@ Public Class PatchManagerGroupsViewModel
                     unitOfWork.CommitChanges(False)
                     ' Runs only when a row was added or deleted. selectedGroupId is captured first
                     ' so the task does not read SelectedGroup later. Task.Run returns at once, so
-                    ' an exception thrown inside the task is not caught by this Try; the Try
-                    ' covers only scheduling and the dialog.
+                    ' an exception thrown inside the task is not caught by this Try but shown by
+                    ' a continuation on the UI thread; the Try covers only scheduling and the dialog.
                     If changed Then
                         Try
                             Dim selectedGroupId As Integer = SelectedGroup.groupID
@@ -969,7 +969,7 @@ Public Class PatchManagerGroupsViewModel
                                          If commandResults = 0 Then
                                              Throw New TimeoutException("Group Auto join Command was not gathered by the automation server. The automation Server may need to be restarted.")
                                          End If
-                                     End Sub)
+                                     End Sub).ContinueWith(Sub(t) DialogService.ShowDialog(t.Exception.GetBaseException().Message, "Error"), System.Threading.CancellationToken.None, TaskContinuationOptions.OnlyOnFaulted, TaskScheduler.FromCurrentSynchronizationContext())
                             DialogService.ShowDialog("Issued command to Database Agent. Please wait 60 seconds for the command to execute.", "Sent Command")
                         Catch ex As Exception
                             LogEvent($"Unable to update Hotfix Auto Approvals: {ex.Message}")
