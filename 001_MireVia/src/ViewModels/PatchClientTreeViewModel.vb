@@ -15,6 +15,7 @@ Public Class PatchClientTreeViewModel
 
     Private _currentClientNameSortOrder As SortOrder = Forms.SortOrder.Ascending
     Private _currentGroupNameSortOrder As SortOrder = Forms.SortOrder.Ascending
+    Private _currentPatchingGroupNameSortOrder As SortOrder = Forms.SortOrder.Ascending
 
     Public Delegate Sub TreeSelectedItemChangedEventHandler(treeItem As LTTreeViewItem)
     Public Event TreeSelectedItemChanged As TreeSelectedItemChangedEventHandler
@@ -332,6 +333,21 @@ Public Class PatchClientTreeViewModel
                 Me.ClientTreeItems = clientTreeItemsReversed
                 _currentClientNameSortOrder = Forms.SortOrder.Ascending
             End If
+        ElseIf Me.PatchingGroupTreeViewVisibility = Windows.Visibility.Visible Then
+            For Each ti As LTTreeViewItem In Me.PatchingGroupTreeItems
+                ti.IsExpanded = False
+            Next
+            If _currentPatchingGroupNameSortOrder = Forms.SortOrder.Ascending Then
+                Dim patchingGroupTreeItemsReversed = PatchingGroupTreeItems.GetRange(1, PatchingGroupTreeItems.Count - 1).OrderByDescending(Function(cti) cti.Name).ToList()
+                patchingGroupTreeItemsReversed.Insert(0, PatchingGroupTreeItems.Item(0))
+                Me.PatchingGroupTreeItems = patchingGroupTreeItemsReversed
+                _currentPatchingGroupNameSortOrder = Forms.SortOrder.Descending
+            Else
+                Dim patchingGroupTreeItemsReversed = PatchingGroupTreeItems.GetRange(1, PatchingGroupTreeItems.Count - 1).OrderBy(Function(cti) cti.Name).ToList()
+                patchingGroupTreeItemsReversed.Insert(0, PatchingGroupTreeItems.Item(0))
+                Me.PatchingGroupTreeItems = patchingGroupTreeItemsReversed
+                _currentPatchingGroupNameSortOrder = Forms.SortOrder.Ascending
+            End If
         Else
             For Each ti As LTTreeViewItem In Me.GroupTreeItems
                 ti.IsExpanded = False
@@ -508,6 +524,7 @@ Public Class PatchClientTreeViewModel
         Next
 
         ClientTreeItems = trees
+        _currentClientNameSortOrder = Forms.SortOrder.Ascending
         If Not selectedTreeItem Is Nothing Then
             ClientTreeSelectedItem = selectedTreeItem
         Else
@@ -539,6 +556,12 @@ Public Class PatchClientTreeViewModel
         If Not (Me.GroupTreeSelectedItem Is Nothing) Then
             selectedGroupType = Me.GroupTreeSelectedItem.Type
             selectedGroupID = Me.GroupTreeSelectedItem.Id
+        End If
+        Dim selectedPatchingGroupType As Integer = -100
+        Dim selectedPatchingGroupID As Integer = -100
+        If Not (Me.PatchingGroupTreeSelectedItem Is Nothing) Then
+            selectedPatchingGroupType = Me.PatchingGroupTreeSelectedItem.Type
+            selectedPatchingGroupID = Me.PatchingGroupTreeSelectedItem.Id
         End If
 
         ' The group trees get their own Global entry keyed by Id -1. Groups whose ParentID is -1
@@ -572,6 +595,7 @@ Public Class PatchClientTreeViewModel
         ' list is cut down to roots. The Contains checks below then restore it only if it is a
         ' root.
         Dim selectedTreeViewItem As LTTreeViewItem = groupTreeTrees.Find(Function(s) s.Type = selectedGroupType AndAlso s.Id = selectedGroupID)
+        Dim selectedPatchingTreeViewItem As LTTreeViewItem = groupTreeTrees.Find(Function(s) s.Type = selectedPatchingGroupType AndAlso s.Id = selectedPatchingGroupID)
         'first group treeview
         groupTreeTrees.RemoveAll(Function(s) s.Depth <> 0)
 
@@ -580,6 +604,7 @@ Public Class PatchClientTreeViewModel
         Dim groupTreeTreesCopy(groupTreeTrees.Count - 1) As LTTreeViewItem
         groupTreeTrees.CopyTo(groupTreeTreesCopy)
         GroupTreeItems = groupTreeTreesCopy.ToList()
+        _currentGroupNameSortOrder = Forms.SortOrder.Ascending
 
         If selectedTreeViewItem IsNot Nothing AndAlso groupTreeTrees.Contains(selectedTreeViewItem) Then
             Me.GroupTreeSelectedItem = selectedTreeViewItem
@@ -596,8 +621,9 @@ Public Class PatchClientTreeViewModel
         groupTreeTrees.RemoveAll(Function(s) Not s.GroupType = LTTreeViewItem.TreeViewItemGroupType.Patching)
 
         PatchingGroupTreeItems = groupTreeTrees
-        If selectedTreeViewItem IsNot Nothing AndAlso groupTreeTrees.Contains(selectedTreeViewItem) Then
-            Me.PatchingGroupTreeSelectedItem = selectedTreeViewItem
+        _currentPatchingGroupNameSortOrder = Forms.SortOrder.Ascending
+        If selectedPatchingTreeViewItem IsNot Nothing AndAlso groupTreeTrees.Contains(selectedPatchingTreeViewItem) Then
+            Me.PatchingGroupTreeSelectedItem = selectedPatchingTreeViewItem
         Else
             If PatchingGroupTreeItems.Count > 1 Then
                 Me.PatchingGroupTreeSelectedItem = PatchingGroupTreeItems(1)
