@@ -247,17 +247,17 @@ Namespace ViewModels
                 ' The count covers every selected device, whichever of them the command will
                 ' actually reach.
                 If DialogService.ShowDialog("Sending 'Reboot' command to " & SelectedDevices.Count.ToString & " machine(s). Continue?", "Command Confirmation", IDialogService.DialogButtons.YesNo) = IDialogService.DialogResult.Yes Then
-                    Try
-                        For Each device As PMDeviceSummaryViewModel In SelectedDevices
+                    For Each device As PMDeviceSummaryViewModel In SelectedDevices
+                        Try
                             Dim remoteCommand As IRemoteCommandMessage = RemoteCommands.RemoteCommandMessageEncoder.CreateRebootRemoteCommandMessage(device.ComputerID, Constants.TargetTypes.Computer, 99)
                             _messagingService.Publish(remoteCommand)
                             ' One audit entry is written per device, right after its reboot
                             ' command is published.
                             g_Audit.AuditAction("Reboot command sent to " & device.ComputerName, AuditConstants.NonCAL.DeviceRebooted, device.ComputerID, objdbfrm, "", "", "")
-                        Next
-                    Catch
-                        DialogService.ShowDialog("Insufficient Permissions", "Command Error", IDialogService.DialogButtons.OK)
-                    End Try
+                        Catch ex As Exception
+                            LogExceptionAndShowMessage("Sending reboot command to " & device.ComputerName, ex, _showOverlayAction, _hideOverlayAction, DialogService)
+                        End Try
+                    Next
                 End If
                 _hideOverlayAction.Invoke()
             End If
@@ -320,20 +320,20 @@ Namespace ViewModels
                                 ' the packet.
                                 Dim ID As Integer = modDBaseHelper.GetMasterComputer(getLocationID(cwr.ComputerID, objdbCMD), objdbCMD, cwr.ComputerID)
                                 ' An ID of 0 means no online computer was found at the location.
-                                ' Return leaves the whole action, so devices later in the
-                                ' selection get no wake command.
+                                ' This device is skipped and the next one in the selection is
+                                ' handled.
                                 If ID = 0 Then
                                     'no online computer at location
                                     ConsoleAddLine("Unable to find online computer at location.")
-                                    Return
+                                    Continue For
                                 End If
-                                ' A device that is off cannot send its own wake packet, so the
-                                ' action stops here too. Devices later in the selection are
-                                ' skipped.
+                                ' A device that is off cannot send its own wake packet, so this
+                                ' device is skipped too. Devices later in the selection are
+                                ' still handled.
                                 If ID = cwr.ComputerID Then
                                     'Error
                                     ConsoleAddLine("Unable to send WakeOnLan Packet for computer using that computer")
-                                    Return
+                                    Continue For
                                 End If
                                 ' Every network card recorded for the device gets its own packet,
                                 ' with the card's IP, through the peer. All cards are loaded and

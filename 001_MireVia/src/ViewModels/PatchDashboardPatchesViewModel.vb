@@ -1053,22 +1053,18 @@ Public Class PatchDashboardPatchesViewModel
                         Else
 
                             Dim MasterComputerID As Integer = modDBaseHelper.GetMasterComputer(modDBaseHelper.getLocationID(Deployment.ComputerID, objdbCMD), objdbCMD, Deployment.ComputerID)
-                            ' A result of 0 means no master computer was found. The method then
-                            ' stops for all remaining devices, and packets already sent to earlier
-                            ' devices stay sent.
+                            ' A result of 0 means no master computer was found. This device is
+                            ' skipped and the next one in the selection is handled.
                             If MasterComputerID = 0 Then
                                 'uh oh... Can't find a computer to do the vPro magic
                                 ConsoleAddLine("Unable to find online computer at location.")
-                                _hideOverlayAction.Invoke()
-                                Exit Sub
+                                Continue For
                             End If
 
-                            ' A device cannot be used to wake itself. This also stops the whole
-                            ' loop.
+                            ' A device cannot be used to wake itself. This device is skipped too.
                             If MasterComputerID = Deployment.ComputerID Then
                                 ConsoleAddLine("Unable to send WakeOnLan Packet for computer using that computer")
-                                _hideOverlayAction.Invoke()
-                                Exit Sub
+                                Continue For
                             End If
 
                             Dim ComputersNics = From vComputer In GetUnitOfWork.InventoryNetworkCards.GetAll.ToList Where Not String.IsNullOrEmpty(vComputer.MAC) AndAlso Not String.IsNullOrEmpty(vComputer.IPAddress) AndAlso vComputer.IPAddress <> "0.0.0.0" AndAlso vComputer.ComputerId = Deployment.ComputerID
@@ -1081,8 +1077,8 @@ Public Class PatchDashboardPatchesViewModel
                             Next
 
                             ' A device whose own MAC is empty or "err" stops the loop after its
-                            ' per-card packets were sent. The early exits here and above also skip
-                            ' the summary dialog.
+                            ' per-card packets were sent. The early exit here also skips the
+                            ' summary dialog.
                             If String.IsNullOrEmpty(Deployment.MAC) OrElse Deployment.MAC.ToLower = "err" Then
                                 _hideOverlayAction.Invoke()
                                 Exit Sub
