@@ -70,9 +70,9 @@ Namespace ViewModels
                     ' been published.
                     g_Audit.AuditAction(auditStr.ToString, 183, _selectedDevice.ComputerID, objdbfrm, "", "", "")
                 End If
-            Catch
-                ' Any exception thrown in the block is shown as this message, whatever its cause.
-                DialogService.ShowDialog("Insufficient Permissions", "Command Error", IDialogService.DialogButtons.OK)
+            Catch ex As Exception
+                ' Any exception thrown in the block is shown with its own message.
+                DialogService.ShowDialog(ex.Message, "Command Error", IDialogService.DialogButtons.OK)
             Finally
                 _hideOverlayAction()
             End Try
@@ -123,6 +123,11 @@ Namespace ViewModels
                         End Try
                     Else
                         patchID = selPatch.PatchGUID.ToString
+                    End If
+
+                    If String.IsNullOrEmpty(patchID) Then
+                        DialogService.ShowDialog($"No patch data was found for '{selPatch.Title}'. Can not uninstall third-party patches.", "Error")
+                        Return
                     End If
 
                     patchIDs.Add(patchID)

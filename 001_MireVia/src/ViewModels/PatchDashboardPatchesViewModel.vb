@@ -1007,7 +1007,7 @@ Public Class PatchDashboardPatchesViewModel
                         g_Audit.AuditAction(auditString, 183, Deployment.ComputerID, objdbfrm, "", "", "")
                     Next
                 Catch ex As Exception
-                    DialogService.ShowDialog("Insufficient Permissions", "Command Error")
+                    DialogService.ShowDialog(ex.Message, "Command Error")
                 End Try
 
             Finally
