@@ -123,8 +123,10 @@ Namespace ViewModels
                     ' Hotfix rows are looked up only for the device in the detail panel, matching
                     ' HotFixID to the patch GUID as a string.
                     Dim hotfix As Models.Hotfix = unitOfWork.Hotfixes.GetAll().Where(Function(x) x.ComputerID = _selectedDevice.ComputerID And x.HotFixID = patch.PatchGUID.ToString()).FirstOrDefault()
-                    hotfix.Approved = viewModel.SelectedPatchSetting
-                    unitOfWork.Hotfixes.Update(hotfix)
+                    If Not hotfix Is Nothing Then
+                        hotfix.Approved = viewModel.SelectedPatchSetting
+                        unitOfWork.Hotfixes.Update(hotfix)
+                    End If
                 Next
                 ' One commit for all changed hotfix rows, so the approvals are saved together
                 ' after the loop.
@@ -137,7 +139,7 @@ Namespace ViewModels
                     SelectedPatches.Add(DevicePatchesCollection.FirstOrDefault(Function(x) x.PatchGUID.Equals(patch.PatchGUID)))
                     ' One audit entry per patch, with action code 171, logged against the detail
                     ' device's ComputerID.
-                    g_Audit.AuditAction("Patch " + patch.Title + " Approval was set to " + patch.ApprovalPolicyText, 171, _selectedDevice.ComputerID, objdbfrm, "", "", "")
+                    g_Audit.AuditAction("Patch " + patch.Title + " Approval was set to " + viewModel.PolicyCollection.ElementAtOrDefault(viewModel.SelectedPatchSetting), 171, _selectedDevice.ComputerID, objdbfrm, "", "", "")
                 Next
             End If
         End Sub
