@@ -173,7 +173,7 @@ Partial Public Class PatchDashboardDevicesViewModel
                                  getRequest.Credentials = CredentialCache.DefaultCredentials
 
                                  Try
-                                     getRequest.GetResponse()
+                                     getRequest.GetResponse().Close()
                                  Catch ex As Exception
                                  End Try
                              End Sub)
