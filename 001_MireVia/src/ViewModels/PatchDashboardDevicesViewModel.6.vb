@@ -44,7 +44,7 @@ Namespace ViewModels
                     '----) Set Auto Approvals grid to unapproved so that one good auto apply script can approve it again.
                     sql = $"UPDATE hotfix hf JOIN `patchgrouppolicies` sg ON sg.GroupID={DeviceGroupsCollection.Last().GroupID} AND hf.computerid=sg.computerLeveloverride " &
                             $" JOIN `patchgroupapprovalpolicies` pgap ON pgap.GroupID = sg.GroupID " &
-                            $" JOIN Patchapprovalsettings pas ON pas.hotfixid=hf.hotfixid AND (pas.ApprovalPolicyID = pgap.approvalpolicyID {policiesExclusion}) " &
+                            $" JOIN Patchapprovalsettings pas ON pas.hotfixid=hf.hotfixid AND (pas.ApprovalPolicyID = pgap.approvalpolicyID {If(previousPolicies.Count > 0, " OR" & policiesExclusion, String.Empty)}) " &
                             $" SET hf.approved = 0, hf.stage=0 " &
                             $" WHERE pas.setby=""Auto"" AND (hf.os=pas.os or pas.os = '');"
                     ' Only approvals with setby "Auto" are reset to approved 0 and stage 0, for
