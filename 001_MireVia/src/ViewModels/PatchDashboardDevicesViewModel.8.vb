@@ -24,7 +24,9 @@ Partial Public Class PatchDashboardDevicesViewModel
             GroupDetailsVisibility = Visibility.Visible
             Dim patchGroupPolicy = GetUnitOfWork.PatchGroupPolicies.GetAll.FirstOrDefault(Function(x) x.GroupID = SelectedDeviceGroup.GroupID)
             ' Membership 0 means autojoin, and any other value is shown as manual.
-            If patchGroupPolicy.Membership = 0 Then
+            If patchGroupPolicy Is Nothing Then
+                PopulationDetail = "Not Set"
+            ElseIf patchGroupPolicy.Membership = 0 Then
                 PopulationDetail = "Autojoin"
             Else
                 PopulationDetail = "Manual"
