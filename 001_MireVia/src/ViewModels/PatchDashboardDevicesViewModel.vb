@@ -436,7 +436,7 @@ Partial Public Class PatchDashboardDevicesViewModel
             ' Without a helper, the selected computers are still recorded but the menu stays
             ' empty.
             If Not _contextMenuHelper Is Nothing Then
-                _contextMenuHelper.HideSomeMenus = Not (_contextMenuHelper.HideSomeMenus)
+                _contextMenuHelper.HideSomeMenus = True
                 Dim commandsMenu As IContextSubMenu = ContextSubMenu.CreateLocalizedSubMenu("Global", "Commands")
                 commandsMenu.AppendCollection(_contextMenuHelper.BuildRemoteCommandsMenuForPatching())
 

@@ -421,7 +421,7 @@ Public Class PatchDashboardPatchesViewModel
 
             If _myContextMenuHelper IsNot Nothing Then
 
-                _myContextMenuHelper.HideSomeMenus = Not _myContextMenuHelper.HideSomeMenus
+                _myContextMenuHelper.HideSomeMenus = True
 
                 Dim RemoteCommadsSubMenu As IContextSubMenu = ContextSubMenu.CreateLocalizedSubMenu("Global", "Commands")
                 RemoteCommadsSubMenu.AppendCollection(_myContextMenuHelper.BuildRemoteCommandsMenuForPatching)
