@@ -834,8 +834,9 @@ Public Class PatchDashboardPatchesViewModel
                     _messagingService.Publish(controlMessage)
                 Next
 
-            Catch
-                DialogService.ShowDialog("Insufficient Permissions", "Command Error")
+            Catch ex As Exception
+                DialogService.ShowDialog("Error sending reboot command: " + ex.Message, "Command Error")
+                LogEvent("Error sending reboot command: " + ex.ToString())
             End Try
         End If
 
@@ -966,8 +967,8 @@ Public Class PatchDashboardPatchesViewModel
                     _showOverlayAction.Invoke()
                     modal.ShowDialog()
                     _hideOverlayAction.Invoke()
-                    ' This exits only when the dialog result is true and SelectedValue is -1.
-                    If viewmodel.DialogResult AndAlso viewmodel.SelectedValue = -1 Then
+                    ' This exits when the dialog was not accepted or no version was selected.
+                    If Not viewmodel.DialogResult OrElse viewmodel.SelectedValue = -1 Then
                         Exit Sub
                     End If
 
