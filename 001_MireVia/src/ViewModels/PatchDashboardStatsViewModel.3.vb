@@ -20,6 +20,7 @@ Partial Public Class PatchDashboardStatsViewModel
             Dim noneSelected As Boolean = True
 
             Dim selectedOptions As New List(Of PatchFilterItemViewModel)
+            Dim categoryFilters As New List(Of Expression(Of Func(Of ComputerPatchingStats, Boolean)))
 
             'Check if all in that category are selected
             For Each [option] As PatchFilterItemViewModel In category.FilterOptions
@@ -42,8 +43,8 @@ Partial Public Class PatchDashboardStatsViewModel
                 Continue For
             End If
 
-            ' Each management or stage option adds its own Where, so several selected options in
-            ' one category combine with AND.
+            ' Management and stage options in one category are OR'd together and applied as a
+            ' single Where for that category.
             For Each [option] As PatchFilterItemViewModel In selectedOptions
                 Select Case [option].CategoryID
                     Case 0
@@ -52,18 +53,18 @@ Partial Public Class PatchDashboardStatsViewModel
                             ' Values 0 and 2 test Microsoft management and 1 and 3 test
                             ' third-party management; any other value adds no condition.
                             Case (0)
-                                source = source.Where(Function(cps) cps.ManagedMicrosoft = 1)
+                                categoryFilters.Add(Function(cps) cps.ManagedMicrosoft = 1)
                             Case (2)
-                                source = source.Where(Function(cps) cps.ManagedMicrosoft = 0)
+                                categoryFilters.Add(Function(cps) cps.ManagedMicrosoft = 0)
                             Case (1)
-                                source = source.Where(Function(cps) cps.ManagedThirdParty = 1)
+                                categoryFilters.Add(Function(cps) cps.ManagedThirdParty = 1)
                             Case (3)
-                                source = source.Where(Function(cps) cps.ManagedThirdParty = 0)
+                                categoryFilters.Add(Function(cps) cps.ManagedThirdParty = 0)
                         End Select
                     Case 1
                         'Stage
                         Dim stageID As Integer = Convert.ToInt32([option].Value)
-                        source = source.Where(Function(cps) cps.Stage = stageID)
+                        categoryFilters.Add(Function(cps) cps.Stage = stageID)
                     Case 2
                         'System Type
                         useOrStage = True
@@ -76,6 +77,14 @@ Partial Public Class PatchDashboardStatsViewModel
                         optionFilters.Add(Function(cps) cps.OS = [option].Value)
                 End Select
             Next
+
+            If categoryFilters.Count > 0 Then
+                Dim categoryFinal As Expression(Of Func(Of ComputerPatchingStats, Boolean)) = categoryFilters(0)
+                For Each expr In categoryFilters.Skip(1)
+                    categoryFinal = PredicateBuilder.Or(categoryFinal, expr)
+                Next
+                source = source.Where(categoryFinal)
+            End If
         Next
 
         If useOrStage Then
