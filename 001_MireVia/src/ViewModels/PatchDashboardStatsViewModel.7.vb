@@ -399,7 +399,7 @@ Namespace ViewModels
         ''' rejected, which keeps the page-count division away from zero.
         ''' </summary>
         Private Sub ItemsPerPageEnterAction(prop As Object)
-            If IsNumeric(prop) AndAlso CInt(prop) <> 0 Then
+            If IsNumeric(prop) AndAlso CInt(prop) > 0 Then
                 PatchesPerPage = CInt(prop)
             End If
         End Sub
@@ -417,6 +417,7 @@ Namespace ViewModels
             If IsNumeric(prop) AndAlso CInt(prop) >= 1 AndAlso CInt(prop) <= PatchPageCount Then
                 If My.Settings.FeatureBranch Then
                     PatchPageNumber = CInt(prop)
+                    LoadPatchComplianceListAsync()
                 Else
                     If _loadPatchComplianceListWork.IsBusy = False Then
                         PatchPageNumber = CInt(prop)
