@@ -297,16 +297,16 @@ Namespace ViewModels
         ''' Switches the sort only when the current sort is Compliance. Otherwise it just hides the
         ''' sort options.
         ''' </summary>
-        Private Sub PatchSortNameAction(prop As Object)
+        Private Async Sub PatchSortNameAction(prop As Object)
             PatchSortOptionsVisible = False
             If _currentPatchSort = PatchSortOptions.Compliance Then
                 _currentPatchSort = PatchSortOptions.Name
                 _showLoadAction.Invoke()
                 ' Unlike the paging actions, a busy list worker is waited on here rather than
                 ' skipped, so the sort change is never dropped.
-                If _loadPatchComplianceListWork.IsBusy Then
-                    _loadPatchComplianceListWorkCompleted.WaitOne()
-                End If
+                While _loadPatchComplianceListWork.IsBusy
+                    Await Task.Delay(1)
+                End While
                 _workNeededToBeDone = 2
                 _loadPatchComplianceListWork.RunWorkerAsync()
 

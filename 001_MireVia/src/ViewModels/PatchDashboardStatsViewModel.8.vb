@@ -71,15 +71,21 @@ Partial Public Class PatchDashboardStatsViewModel
                 Me._workNeededToBeDone = 10
 
                 ' RunWorkerAsync throws InvalidOperationException on a busy BackgroundWorker, so
-                ' this blocks the calling thread until the earlier run signals completion. The
-                ' same rule holds for the two waits below.
-                If Me._loadPatchComplianceListWork.IsBusy Then Me._loadPatchComplianceListWorkCompleted.WaitOne()
+                ' this awaits, without blocking the calling thread, until the earlier run is no
+                ' longer busy. The same rule holds for the two waits below.
+                While Me._loadPatchComplianceListWork.IsBusy
+                    Await Task.Delay(1)
+                End While
                 Me._loadPatchComplianceListWork.RunWorkerAsync()
 
-                If Me._loadSeverityBarGraphsWork.IsBusy Then Me._loadSeverityBarGraphsWorkCompleted.WaitOne()
+                While Me._loadSeverityBarGraphsWork.IsBusy
+                    Await Task.Delay(1)
+                End While
                 Me._loadSeverityBarGraphsWork.RunWorkerAsync()
 
-                If Me._loadCvssBarGraphsWork.IsBusy Then Me._loadCvssBarGraphsWorkCompleted.WaitOne()
+                While Me._loadCvssBarGraphsWork.IsBusy
+                    Await Task.Delay(1)
+                End While
                 Me._loadCvssBarGraphsWork.RunWorkerAsync()
             End If
         Catch ex As Exception
@@ -109,9 +115,11 @@ Partial Public Class PatchDashboardStatsViewModel
 
             Me._showLoadAction.Invoke()
 
-            ' This blocks until any running compliance load signals completion, because a busy
-            ' worker cannot be started again.
-            If Me._loadPatchComplianceListWork.IsBusy Then Me._loadPatchComplianceListWorkCompleted.WaitOne()
+            ' This awaits, without blocking, until any running compliance load is no longer
+            ' busy, because a busy worker cannot be started again.
+            While Me._loadPatchComplianceListWork.IsBusy
+                Await Task.Delay(1)
+            End While
 
             Me._workNeededToBeDone = 2
             Me._loadPatchComplianceListWork.RunWorkerAsync()
@@ -163,11 +171,12 @@ Partial Public Class PatchDashboardStatsViewModel
             Await Task.Run(Sub()
                                Me.LoadStatusItems()
                            End Sub)
+        Catch ex As Exception
+            LogExceptionAndShowMessage("LoadStatusItemsAsync", ex, Me._showOverlayAction, Me._hideOverlayAction, Me.DialogService)
+        Finally
             Me.AreStatusItemsLoading = False
             Me._asyncStatusItemsLoadingCount -= 1
             Me.UpdateIsAnythingAsyncLoadingProperty()
-        Catch ex As Exception
-            LogExceptionAndShowMessage("LoadStatusItemsAsync", ex, Me._showOverlayAction, Me._hideOverlayAction, Me.DialogService)
         End Try
     End Function
 
