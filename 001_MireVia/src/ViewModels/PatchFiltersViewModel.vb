@@ -24,6 +24,7 @@ Namespace ViewModels
         Private _filterLoading As Boolean
         Private _loading As Boolean
         Private _saveFilterWork As System.ComponentModel.BackgroundWorker
+        Private _saveFilterPending As Boolean
         Private _isForApprovalsPage As Boolean
 #End Region
 
@@ -150,7 +151,7 @@ Namespace ViewModels
                 ' selection back or raise FilterChanged. After loading, every change saves the
                 ' selection in the background and notifies listeners once.
                 If _loading = False Then
-                    _saveFilterWork.RunWorkerAsync()
+                    StartSaveFilterSelected()
 
                     RaiseEvent FilterChanged(SelectedFilter)
                 End If
@@ -241,6 +242,7 @@ Namespace ViewModels
             _unitOfWork = GetUnitOfWork()
             _saveFilterWork = New System.ComponentModel.BackgroundWorker()
             AddHandler _saveFilterWork.DoWork, AddressOf SaveFilterSelected
+            AddHandler _saveFilterWork.RunWorkerCompleted, AddressOf SaveFilterSelectedCompleted
 
             If IsForApprovalsPage = True Then
                 OptionsVisibility = Visibility.Collapsed
@@ -463,7 +465,7 @@ Namespace ViewModels
 
             ' This runs the selection save again so a newly inserted filter is marked as the
             ' selected one.
-            _saveFilterWork.RunWorkerAsync()
+            StartSaveFilterSelected()
         End Sub
 #End Region
 
@@ -520,28 +522,44 @@ Namespace ViewModels
             FilterSelectedIndex = i
         End Sub
 
+        Private Sub StartSaveFilterSelected()
+            If _saveFilterWork.IsBusy Then
+                _saveFilterPending = True
+            Else
+                _saveFilterWork.RunWorkerAsync()
+            End If
+        End Sub
+
+        Private Sub SaveFilterSelectedCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+            If _saveFilterPending Then
+                _saveFilterPending = False
+                _saveFilterWork.RunWorkerAsync()
+            End If
+        End Sub
+
         ''' <summary>
-        ''' This runs on the BackgroundWorker thread and uses the shared _unitOfWork. It marks the
+        ''' This runs on the BackgroundWorker thread and uses its own unit of work. It marks the
         ''' chosen filter as the only selected one among this user's own rows and writes its current
         ''' name too, so a rename is also stored here. Shared filters with UserID 0 are never
         ''' touched.
         ''' </summary>
         Private Sub SaveFilterSelected(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+            Dim workUnitOfWork = GetUnitOfWork()
 
             'Save Which Filter is selected
             If SelectedFilter IsNot Nothing Then
 
-                For Each pf In _unitOfWork.PatchFilters.GetAll.Where(Function(p) p.UserID = g_Permissions.User.UserID)
+                For Each pf In workUnitOfWork.PatchFilters.GetAll.Where(Function(p) p.UserID = g_Permissions.User.UserID)
                     If pf.ID = SelectedFilter.ID Then
                         pf.IsSelected = True
                         pf.FilterName = SelectedFilter.Name
                     Else
                         pf.IsSelected = False
                     End If
-                    _unitOfWork.PatchFilters.Update(pf)
+                    workUnitOfWork.PatchFilters.Update(pf)
                 Next
 
-                _unitOfWork.CommitChanges()
+                workUnitOfWork.CommitChanges()
             End If
 
         End Sub
