@@ -240,9 +240,8 @@ Public Class PatchJobInfoPanelViewModel
     End Property
 
     Public Sub ShowPatchJobsModal(prop As Object)
-        ' An empty PatchesConcat splits into one empty string, so the modal then shows a single
-        ' blank row. A patch name containing a comma is split into two rows.
-        Dim patches = PatchesConcat.Split(","c).ToList
+        ' Each patch in Patches is shown as its own row; an empty collection shows no rows.
+        Dim patches = If(_patches Is Nothing, New List(Of String), _patches.ToList)
         Dim VM = New ListBoxTextModalViewModel(patches, LocalizationService.Instance.GetString("Global", "Patches", True))
         Dim win = New ListBoxTextModal(VM)
         win.ShowDialog()
@@ -315,7 +314,7 @@ Public Class PatchJobInfoPanelViewModel
                         _patchJobList.Add(item)
                     End If
                 Next
-                PatchJobCollection = New ObservableCollection(Of String)(listStrings)
+                Application.Current.Dispatcher.Invoke(Sub() PatchJobCollection = New ObservableCollection(Of String)(listStrings))
             End Function
         )
 
@@ -344,7 +343,7 @@ Public Class PatchJobInfoPanelViewModel
 
                     ' The "*" prefix marks a pending command, so it can be told apart from a
                     ' finished job date with the same format.
-                    PatchJobCollection.Add(String.Format("*{0}", item.DateUpdated))
+                    Application.Current.Dispatcher.Invoke(Sub() PatchJobCollection.Add(String.Format("*{0}", item.DateUpdated)))
 
                     If _runningCommands IsNot Nothing AndAlso Not _runningCommands.Contains(item) Then
                         _runningCommands.Add(item)
@@ -370,7 +369,7 @@ Public Class PatchJobInfoPanelViewModel
                 Await getCommands
 
                 For Each item In patchHistoryList.OrderByDescending(Function(pj) pj.QueuedDate)
-                    PatchJobCollection.Add(item.QueuedDate.ToString)
+                    Application.Current.Dispatcher.Invoke(Sub() PatchJobCollection.Add(item.QueuedDate.ToString))
                     If _hotfixHistoryList IsNot Nothing AndAlso Not _hotfixHistoryList.Contains(item) Then
                         _hotfixHistoryList.Add(item)
                     End If
