@@ -858,6 +858,7 @@ Namespace ViewModels
                         ' A False result means the user declined to take over RequiresApproval
                         ' from another policy. The loader is hidden and nothing else runs.
                         If (Not SavePolicyWork(_currentPolicy, ApproveCheckList.GetSelectedCategories, IgnoreCheckList.GetSelectedCategories, DenyCheckList.GetSelectedCategories, SaveWorkActionType.Add)) Then
+                            .ID = -1
                             _hideLoadAction.Invoke()
                             Exit Sub
                         End If
@@ -1019,6 +1020,7 @@ Namespace ViewModels
                     _showOverlayAction.Invoke()
                     DialogService.ShowDialog("A policy with this duplicated name already exists.", "Attention", IDialogService.DialogButtons.OK)
                     _hideOverlayAction.Invoke()
+                    _loading = False
                     Exit Sub
                 End If
             Next
@@ -1448,7 +1450,7 @@ Namespace ViewModels
                     ' See if our ID is in the new list of IDs
                     If Not newIDs.Contains(opp.CategoryID) Then
                         ' If not, our ID is not in the new list, remove it.
-                        Dim policyOpp = (From z In u.ApprovalPoliciesCategoryOptions.GetAll Where z.CategoryID = opp.CategoryID And z.ApprovalPolicyID = opp.ApprovalPolicyID).FirstOrDefault
+                        Dim policyOpp = (From z In u.ApprovalPoliciesCategoryOptions.GetAll Where z.CategoryID = opp.CategoryID And z.ApprovalPolicyID = opp.ApprovalPolicyID And z.Type = opp.Type).FirstOrDefault
                         ' The row is looked up again through this unit of work so the delete is
                         ' tracked by the same one that commits.
                         u.ApprovalPoliciesCategoryOptions.Delete(policyOpp)
@@ -1510,6 +1512,7 @@ Namespace ViewModels
                         _showOverlayAction.Invoke()
                         If DialogService.ShowDialog("Another approval policy already has Requires Approval set. Set this policy to Requires Approval instead?", "Requires Approval Warning", IDialogService.DialogButtons.YesNo) = IDialogService.DialogResult.No Then
                             _hideOverlayAction.Invoke()
+                            saveThreadActive = False
                             Return False
                         Else
                             _hideOverlayAction.Invoke()
