@@ -707,7 +707,7 @@ Namespace ViewModels
                         End If
 
                         g_Audit.AuditAction(String.Format("Patch '{0}' Approval was set to '{1}' for Approval Policy '{2}'",
-                                                              item.PatchTitle,
+                                                              item.PatchTitle.Title,
                                                               GetDescription(PatchApprovalSettings.NotSet),
                                                               _currentApprovalPolicy.Name),
                                                               171,
@@ -887,11 +887,13 @@ Namespace ViewModels
             ' Categories other than 2 and 3 are dropped when all their items are selected, since
             ' selecting every item filters nothing. Categories 2 and 3 are always kept, and both
             ' feed the OS list.
-            For Each cat In PatchFilterVM.SelectedFilter.FilterCategories
-                If (cat.CategoryID <> 3 AndAlso cat.CategoryID <> 2 AndAlso cat.AllItemsSelected) Then
-                    catIDs.Add(cat.CategoryID)
-                End If
-            Next
+            If PatchFilterVM.SelectedFilter IsNot Nothing Then
+                For Each cat In PatchFilterVM.SelectedFilter.FilterCategories
+                    If (cat.CategoryID <> 3 AndAlso cat.CategoryID <> 2 AndAlso cat.AllItemsSelected) Then
+                        catIDs.Add(cat.CategoryID)
+                    End If
+                Next
+            End If
 
             If PatchFilterVM.SelectedFilter IsNot Nothing Then
                 ' Category 8 values become CVSS buckets 0, 1 or 2, and category 4 values become
@@ -930,12 +932,14 @@ Namespace ViewModels
 
         ''' <summary>
         ''' System.Timers.Timer raises Elapsed on a thread-pool thread, not the UI thread, so
-        ''' everything called from here runs off the UI thread.
+        ''' the work is marshalled to the UI thread.
         ''' </summary>
         Private Sub ApplyFilter(ByVal sender As Object, ByVal e As ElapsedEventArgs)
-            LoadFilterItems()
-            RefreshDiscoveredPatchDataAction(Nothing)
-            RefreshSetPatchDataAction(Nothing)
+            System.Windows.Application.Current.Dispatcher.Invoke(Sub()
+                                                                      LoadFilterItems()
+                                                                      RefreshDiscoveredPatchDataAction(Nothing)
+                                                                      RefreshSetPatchDataAction(Nothing)
+                                                                  End Sub)
 
         End Sub
 
@@ -1292,8 +1296,7 @@ Namespace ViewModels
                 'Timeout cause 
                 If (WasExceptionCausedFromTimeout(ex)) Then
                     Dim errorString As String = String.Format("Unable to gather patch approval data due to query timeout. If you experience this frequently please inform your Automate Administrator so they can set the 'LTLongQueryTimeout'property to a higher value.{0}{0}Note: the value is in seconds.", Environment.NewLine)
-                    ' LoadSetPatches also runs from the filter timer on a thread-pool thread, so
-                    ' the dialog is marshalled to the UI thread. Dispatcher.Invoke blocks until
+                    ' The dialog is marshalled to the UI thread. Dispatcher.Invoke blocks until
                     ' the dialog closes.
                     System.Windows.Application.Current.Dispatcher.Invoke(Sub()
                                                                               ShowOverlayAction.Invoke()
