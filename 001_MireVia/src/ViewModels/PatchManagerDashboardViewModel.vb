@@ -96,11 +96,17 @@ Public Class PatchManagerDashboardViewModel
     ''' </summary>
     Private Sub TreeViewsWork(sender As Object, e As DoWorkEventArgs)
         IndicatorService.PatchManagerCompletionTracker.RegisterTask(True)
-        LoadTreeViews()
-        IndicatorService.PatchManagerCompletionTracker.CompleteTask()
+        Try
+            LoadTreeViews()
+        Finally
+            IndicatorService.PatchManagerCompletionTracker.CompleteTask()
+        End Try
     End Sub
 
     Private Sub WorkDone(sender As Object, e As RunWorkerCompletedEventArgs)
+        If e.Error IsNot Nothing Then
+            LogBackgroundEvent("PatchManagerDashboardViewModel.WorkDone error loading tree views: " & e.Error.Message)
+        End If
     End Sub
 
     Private Sub LoadFilters()
@@ -534,14 +540,22 @@ Public Class PatchManagerDashboardViewModel
         If _initialSetupNeeded Then
             LogBackgroundEvent("AfterInitialCreationSetup Started")
             Try
+                ' AutoReset False makes the timer fire once per Start. Together with the
+                ' Stop/Start in FilterChanged, this gives the 1000 ms debounce.
+                _filterTimer = New Timers.Timer
+                _filterTimer.AutoReset = False
+                _filterTimer.Interval = 1000
+                AddHandler _filterTimer.Elapsed, AddressOf ApplyFilter
                 LoadFilters()
                 _currentTreeItem = GetLastSelectedTreeItem()
                 TreeSelectionChanged(_currentTreeItem)
                 ' The worker handlers are attached only here, inside the one-time guard. Attaching
                 ' them again would run LoadTreeViews more than once per RunWorkerAsync.
+                RemoveHandler _loadTreeViewsWork.DoWork, AddressOf TreeViewsWork
+                RemoveHandler _loadTreeViewsWork.RunWorkerCompleted, AddressOf WorkDone
                 AddHandler _loadTreeViewsWork.DoWork, AddressOf TreeViewsWork
                 AddHandler _loadTreeViewsWork.RunWorkerCompleted, AddressOf WorkDone
-                _loadTreeViewsWork.RunWorkerAsync()
+                If Not _loadTreeViewsWork.IsBusy Then _loadTreeViewsWork.RunWorkerAsync()
                 ' Read after LoadFilters, which creates PatchFilterVM.
                 _currentFilter = PatchFilterVM.SelectedFilter
 
@@ -576,12 +590,6 @@ Public Class PatchManagerDashboardViewModel
                 End If
 
 
-                ' AutoReset False makes the timer fire once per Start. Together with the
-                ' Stop/Start in FilterChanged, this gives the 1000 ms debounce.
-                _filterTimer = New Timers.Timer
-                _filterTimer.AutoReset = False
-                _filterTimer.Interval = 1000
-                AddHandler _filterTimer.Elapsed, AddressOf ApplyFilter
                 _initialSetupNeeded = False
                 LogBackgroundEvent("AfterInitialCreationSetup Completed")
             Catch ex As Exception
