@@ -110,11 +110,15 @@ Namespace ViewModels
 		End Property
 		''' <summary>
 		''' The save runs off the UI thread. The loading indicator shown here is hidden at the end
-		''' of SaveSettings.
+		''' of SaveSettings, or by the continuation below if the save fails.
 		''' </summary>
 		Private Sub SaveSettingsAction(prop As Object)
 			Me._showLoadAction.Invoke()
-			Task.Factory.StartNew(Sub() Me.SaveSettings())
+			Task.Factory.StartNew(Sub() Me.SaveSettings()).ContinueWith(Sub(t)
+																			LogEvent("Error saving Patch Manager Settings: " & t.Exception.GetBaseException().Message)
+																			Me._hideLoadAction.Invoke()
+																			Me.DialogService.ShowDialog("Unable to save Patch Manager settings.", "Error")
+																		End Sub, System.Threading.CancellationToken.None, TaskContinuationOptions.OnlyOnFaulted, TaskScheduler.FromCurrentSynchronizationContext())
 		End Sub
 
 
@@ -185,15 +189,16 @@ Namespace ViewModels
 						' Reached only if the UPDATE succeeded. If it throws, the error is logged
 						' and no agent command is queued.
 						Me.DoAdminCommand(22, Param:="2")
+						' UserId 0 makes this a shared row, which ShowSettings reads without a user
+						' filter. The value is Now in the local culture's text form.
+						If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.eDBAgentThrottle) Then
+							objdbCMD.Execute(String.Format("REPLACE INTO PatchManagerSettings (`Name`, `UserId`, `Value`) VALUES('LastApprovalRun', 0, '{0}')", Now.ToString), False)
+						End If
 					End Using
 				Catch ex As Exception
 					LogEvent("Unable to update Hotfix Auto Approvals: " & ex.Message)
 				End Try
 
-				' Written whether or not the block above succeeded. UserId 0 makes this a shared
-				' row, which ShowSettings reads without a user filter. The value is Now in the
-				' local culture's text form.
-				objdbCMD.Execute(String.Format("REPLACE INTO PatchManagerSettings (`Name`, `UserId`, `Value`) VALUES('LastApprovalRun', 0, '{0}')", Now.ToString), False)
 			End If
 		End Sub
 
@@ -212,6 +217,7 @@ Namespace ViewModels
 
 			Dim tmpSetting As PatchManagerSetting = Nothing
 			Try
+				Me.LoadSetting("Low", Sub()
 				tmpSetting = Me._settingsQueryable.FirstOrDefault(Function(c) c.Name = "Low" AndAlso c.UserId = g_Permissions.User.UserID)
 				If tmpSetting IsNot Nothing Then
 					Me.ThresholdVM.OrigRed = tmpSetting.Value
@@ -221,6 +227,8 @@ Namespace ViewModels
 					Me.ThresholdVM.RedValue = 60
 					PatchManagerEnums.CreateUserSetting("Low", g_Permissions.User.UserID, "60", Me._unitOfWorkFactory)
 				End If
+				End Sub)
+				Me.LoadSetting("Medium", Sub()
 				tmpSetting = Me._settingsQueryable.FirstOrDefault(Function(c) c.Name = "Medium" AndAlso c.UserId = g_Permissions.User.UserID)
 				If tmpSetting IsNot Nothing Then
 					Me.ThresholdVM.OrigYellow = tmpSetting.Value
@@ -230,12 +238,13 @@ Namespace ViewModels
 					Me.ThresholdVM.YellowValue = 80
 					PatchManagerEnums.CreateUserSetting("Medium", g_Permissions.User.UserID, "80", Me._unitOfWorkFactory)
 				End If
+				End Sub)
 
+				Me.LoadSetting("Compliance", Sub()
 				tmpSetting = Me._settingsQueryable.FirstOrDefault(Function(c) c.Name = "Compliance" AndAlso c.UserId = g_Permissions.User.UserID)
 				If tmpSetting IsNot Nothing Then
 					' 1 and 2 select One or Two; any other number, including 0, selects None. A
-					' non-numeric value makes CInt throw, which skips every setting after this
-					' one.
+					' non-numeric value makes CInt throw, which skips only this setting.
 					Select Case CInt(tmpSetting.Value)
 						Case 1
 							Me.ComplianceOne = True
@@ -248,6 +257,8 @@ Namespace ViewModels
 					Me.ComplianceNone = True
 					PatchManagerEnums.CreateUserSetting("Compliance", g_Permissions.User.UserID, "0", Me._unitOfWorkFactory)
 				End If
+				End Sub)
+				Me.LoadSetting("Deployment", Sub()
 				tmpSetting = Me._settingsQueryable.FirstOrDefault(Function(c) c.Name = "Deployment" AndAlso c.UserId = g_Permissions.User.UserID)
 				If tmpSetting IsNot Nothing Then
 					Select Case CInt(tmpSetting.Value)
@@ -262,6 +273,7 @@ Namespace ViewModels
 					Me.DeploymentNone = True
 					PatchManagerEnums.CreateUserSetting("Deployment", g_Permissions.User.UserID, "0", Me._unitOfWorkFactory)
 				End If
+				End Sub)
 
 				If objConfig.IsLicensedForAppCare Then
 					Me.SoftwareStatus = "Enabled"
@@ -271,25 +283,32 @@ Namespace ViewModels
 
 
 				' No UserId filter here, because these last-run rows are shared.
+				Me.LoadSetting("LastGatherRun", Sub()
 				tmpSetting = Me._settingsQueryable.FirstOrDefault(Function(c) c.Name = "LastGatherRun")
 				If tmpSetting IsNot Nothing Then
 					Me.LastGatherRun = tmpSetting.Value
 				Else
 					Me.LastGatherRun = "None"
 				End If
+				End Sub)
+				Me.LoadSetting("LastPolicyRun", Sub()
 				tmpSetting = Me._settingsQueryable.FirstOrDefault(Function(c) c.Name = "LastPolicyRun")
 				If tmpSetting IsNot Nothing Then
 					Me.LastPolicyRun = tmpSetting.Value
 				Else
 					Me.LastPolicyRun = "None"
 				End If
+				End Sub)
+				Me.LoadSetting("LastApprovalRun", Sub()
 				tmpSetting = Me._settingsQueryable.FirstOrDefault(Function(c) c.Name = "LastApprovalRun")
 				If tmpSetting IsNot Nothing Then
 					Me.LastApprovalRun = tmpSetting.Value
 				Else
 					Me.LastApprovalRun = "None"
 				End If
+				End Sub)
 
+				Me.LoadSetting("UseComputerBasedComplianceCalculations", Sub()
 				tmpSetting = Me._settingsQueryable.FirstOrDefault(Function(c) c.Name = "UseComputerBasedComplianceCalculations" AndAlso c.UserId = g_Permissions.User.UserID)
 				If tmpSetting IsNot Nothing Then
 					' Convert.ToBoolean accepts the "True"/"False" text that SaveSettings writes.
@@ -298,10 +317,19 @@ Namespace ViewModels
 					PatchManagerEnums.CreateUserSetting("UseComputerBasedComplianceCalculations", g_Permissions.User.UserID, "False", Me._unitOfWorkFactory)
 					Me.UseComputerBasedComplianceCalculations = False
 				End If
+				End Sub)
 			Catch ex As Exception
 				' The setting name is logged only if the lookup that failed had already found a
 				' row.
 				LogEvent("Error getting Patch Manager Setting: " & If(tmpSetting IsNot Nothing, tmpSetting.Name & " ", "") & ex.Message)
+			End Try
+		End Sub
+
+		Private Sub LoadSetting(name As String, load As Action)
+			Try
+				load()
+			Catch ex As Exception
+				LogEvent("Error getting Patch Manager Setting: " & name & " " & ex.Message)
 			End Try
 		End Sub
 
