@@ -1172,7 +1172,9 @@ Public Class PatchManagerGroupsViewModel
                                 End If
                                 unitOfWork.PatchGroupPolicies.Update(patchGroupPolicy)
                                 unitOfWork.CommitChanges(False)
+                                Dim targetGroupId As Integer = SelectedGroup.groupID
                                 RefreshDataAction()
+                                SelectedGroup = GroupCollection.Where(Function(x As PatchManagerModels.GroupListItem) x.groupID = targetGroupId).FirstOrDefault
                             End If
                         End If
                         ' Show trigger of auto approval action if autojoin chnaged
@@ -1540,6 +1542,7 @@ Public Class PatchManagerGroupsViewModel
     ''' </summary>
     Private Sub AutoJoinAction()
         Try
+            Dim targetGroupId As Integer = SelectedGroup.groupID
             Dim factory = New EvvaLinConnection.EvvaLinConnectionFactory()
 
             Using connection = factory.CreateConnection(objConfig)
@@ -1555,7 +1558,7 @@ Public Class PatchManagerGroupsViewModel
                 ' Only hotfix rows whose approval was set by "Auto" under one of the group's
                 ' approval policies are cleared, for devices in the group's subgroupwchildren
                 ' rows. The OS must match, or the setting's OS must be blank.
-                params = $"UPDATE hotfix hf JOIN `subgroupwchildren` sg ON sg.GroupID={SelectedGroup.groupID} AND hf.computerid=sg.computerid  JOIN `patchgroupapprovalpolicies` pgap ON pgap.GroupID = sg.GroupID  JOIN Patchapprovalsettings pas ON pas.hotfixid=hf.hotfixid AND pas.ApprovalPolicyID = pgap.approvalpolicyID  SET hf.approved = 0, hf.stage=0  WHERE pas.setby=""Auto"" AND (hf.os=pas.os or pas.os = '');"
+                params = $"UPDATE hotfix hf JOIN `subgroupwchildren` sg ON sg.GroupID={targetGroupId} AND hf.computerid=sg.computerid  JOIN `patchgroupapprovalpolicies` pgap ON pgap.GroupID = sg.GroupID  JOIN Patchapprovalsettings pas ON pas.hotfixid=hf.hotfixid AND pas.ApprovalPolicyID = pgap.approvalpolicyID  SET hf.approved = 0, hf.stage=0  WHERE pas.setby=""Auto"" AND (hf.os=pas.os or pas.os = '');"
                 connection.ExecuteNonQuery(params)
 
                 params = "INSERT IGNORE INTO `dbaseagentcontrol` (`Command`, `Parameters`) VALUES (" & 22 & "," &
