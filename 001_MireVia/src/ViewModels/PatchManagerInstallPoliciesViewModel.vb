@@ -831,15 +831,22 @@ Public Class PatchManagerInstallPoliciesViewModel
 
             SavePolicyWork(SavePolicy)
 
+            Dim keptID As Integer = -1
+            If NoRefresh AndAlso SelectedPolicy > -1 AndAlso SelectedPolicy < InstallPolicyNameList.Count Then
+                keptID = InstallPolicyNameList(SelectedPolicy).ID
+            End If
+
             ' The rebuilt list is re-sorted by name, so a renamed or newly added policy can move.
             ' The reselection goes by ID. It relies on the commit having set SavePolicy.ID.
             RefreshPolicyList()
 
             ' When a save is triggered from a pending-changes prompt, the caller has already
-            ' chosen the next policy. The restored index is kept, rather than jumping back to the
-            ' saved one.
+            ' chosen the next policy. That policy is reselected by ID, rather than jumping back to
+            ' the saved one.
             If Not NoRefresh Then
                 SelectedPolicy = _installPoliciesID.FindIndex(Function(i) i = SavePolicy.ID)
+            ElseIf keptID <> -1 Then
+                SelectedPolicy = _installPoliciesID.FindIndex(Function(i) i = keptID)
             End If
 
             ShowPolicy()
@@ -850,6 +857,11 @@ Public Class PatchManagerInstallPoliciesViewModel
             _hideLoadAction()
         Catch ex As Exception
             modUtil.LogEvent("Error saving Install Policy: " & ex.Message)
+            saveThreadActive = False
+            _hideLoadAction()
+            _showOverlayAction()
+            DialogService.ShowDialog("Error saving policy: " & ex.Message, "Policy Save Error", Services.IDialogService.DialogButtons.OK, Nothing)
+            _hideOverlayAction()
         End Try
     End Sub
 
@@ -995,6 +1007,7 @@ Public Class PatchManagerInstallPoliciesViewModel
                 unitOfWork.InstallSoftwarePolicies.Delete(policyToRemove)
                 unitOfWork.CommitChanges(False)
                 g_Audit.AuditAction("Microsoft Update Policy " & _currentPolicy.Name & " was removed", 161, _currentPolicy.ID, objdbfrm, "", "", "")
+                ChangeEnabled = False
 
                 RefreshPolicyList()
 
@@ -1108,6 +1121,7 @@ Public Class PatchManagerInstallPoliciesViewModel
                 InstallPolicyNameList.RemoveAt(InstallPolicyNameList.Count - 1)
             End If
             _hideOverlayAction()
+            _loading = True
         End If
         ' With no selection or no stored policies, a blank policy is shown and the option panel is
         ' hidden.

@@ -1088,7 +1088,10 @@ Namespace ViewModels
                 If changes And Not saveThreadActive Then
                     _showOverlayAction.Invoke()
                     If DialogService.ShowDialog("Save pending changes?", "Save Changes", IDialogService.DialogButtons.YesNo) = IDialogService.DialogResult.Yes Then
+                        Dim targetID As Integer = If(SelectedPolicy > -1 AndAlso SelectedPolicy < _softwarePoliciesID.Count, _softwarePoliciesID(SelectedPolicy), -1)
                         SavePolicyAction(Nothing, True)
+                        If targetID <> -1 Then SelectedPolicy = _softwarePoliciesID.FindIndex(Function(c As Integer) c = targetID)
+                        _loading = True
                     End If
                     If SoftwarePolicyNameList.Last.ID = -1 Then
                         SoftwarePolicyNameList.RemoveAt(SoftwarePolicyNameList.Count - 1)
