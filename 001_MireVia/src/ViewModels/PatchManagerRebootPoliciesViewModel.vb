@@ -604,8 +604,8 @@ Public Class PatchManagerRebootPoliciesViewModel
                 _optionsMask = ToggleOption(PatchingOptions.RAF_SetMaintenance, _optionsMask)
             End If
             ' These defaults also run while loading. Turning maintenance on with ignore time "0"
-            ' gives "15". If neither ignore option is checked, both get checked, and outside
-            ' loading those nested setters flip their mask bits too.
+            ' gives "15". If neither ignore option is checked, both get checked and their mask
+            ' bits are set, by the nested setters outside loading and below while loading.
             If value Then
                 If IgnoreTime.Equals("0") Then
                     IgnoreTime = "15"
@@ -613,6 +613,10 @@ Public Class PatchManagerRebootPoliciesViewModel
                 If Not IgnoreAlertsOption AndAlso Not IgnoreScriptsOption Then
                     IgnoreAlertsOption = True
                     IgnoreScriptsOption = True
+                    If _loading Then
+                        _optionsMask = ToggleOption(PatchingOptions.RAF_IgnoreAlerts, _optionsMask)
+                        _optionsMask = ToggleOption(PatchingOptions.RAF_IgnoreOtherScripts, _optionsMask)
+                    End If
                 End If
                 MaintenanceOptionVisibility = Visibility.Visible
             Else
@@ -1053,7 +1057,7 @@ Public Class PatchManagerRebootPoliciesViewModel
 
             ' Tuple equality compares all three items, so Contains matches on name, flag and GUID.
             ' An empty GUID means no after script, which needs no warning.
-            If Not _loading AndAlso SelectedAfterScript.Item3.Length > 0 AndAlso
+            If Not _loading AndAlso SelectedAfterScript IsNot Nothing AndAlso SelectedAfterScript.Item3.Length > 0 AndAlso
                 Not maintenanceScripts.Contains(SelectedAfterScript) Then
                 _showOverlayAction.Invoke()
                 If DialogService.ShowDialog("The selected After Reboot Script is not a maintenance script and will not be able to run if maintenance mode is set to ignore scripts. Would you like to set maintenance mode to ignore scripts anyway?",
@@ -1154,7 +1158,7 @@ Public Class PatchManagerRebootPoliciesViewModel
                 Exit Sub
             End If
 
-            ' Only digits pass, so the CInt below sees no sign, space or separator. An empty
+            ' Only digits pass, so the parse below sees no sign, space or separator. An empty
             ' string is rejected separately because the pattern finds nothing in it.
             If Not IgnoreTime.Length > 0 OrElse Regex.Matches(IgnoreTime, "[\D]").Count > 0 Then
                 _showOverlayAction.Invoke()
@@ -1164,7 +1168,8 @@ Public Class PatchManagerRebootPoliciesViewModel
                 _hideOverlayAction.Invoke()
                 Exit Sub
             End If
-            If CInt(IgnoreTime) < 1 Then
+            Dim ignoreMinutes As Integer
+            If Not Integer.TryParse(IgnoreTime, ignoreMinutes) OrElse ignoreMinutes < 1 Then
                 _showOverlayAction.Invoke()
                 DialogService.ShowDialog("Ignore time must contain a value greater than 0",
                                         "Policy Save Error",
@@ -1278,7 +1283,7 @@ Public Class PatchManagerRebootPoliciesViewModel
                 Else
                     .BeforeScript = ""
                 End If
-                If SelectedAfterScript.Item3.Length > 0 Then
+                If SelectedAfterScript IsNot Nothing AndAlso SelectedAfterScript.Item3.Length > 0 Then
                     .AfterScript = SelectedAfterScript.Item3
                 Else
                     .AfterScript = ""
@@ -1499,7 +1504,10 @@ Public Class PatchManagerRebootPoliciesViewModel
             If DialogService.ShowDialog("Save pending changes?",
                                         "Save Changes",
                                         IDialogService.DialogButtons.YesNo, Nothing) = IDialogService.DialogResult.Yes Then
+                Dim targetID As Integer = If(SelectedPolicy > -1 AndAlso SelectedPolicy < _rebootPoliciesID.Count, _rebootPoliciesID(SelectedPolicy), -1)
                 SavePolicyAction(Nothing, True)
+                If targetID <> -1 Then SelectedPolicy = _rebootPoliciesID.FindIndex(Function(c As Integer) c = targetID)
+                _loading = True
             End If
             If RebootPolicyNameList.Last.ID = -1 Then
                 RebootPolicyNameList.RemoveAt(RebootPolicyNameList.Count - 1)
@@ -1517,8 +1525,9 @@ Public Class PatchManagerRebootPoliciesViewModel
         End If
 
         ' This must come before the checkbox assignments below. With _loading set they leave the
-        ' mask alone, so this copy is what gets saved if the user changes nothing.
+        ' masks alone, so these copies are what get saved if the user changes nothing.
         _optionsMask = _currentPolicy.Options
+        _workstationMask = _currentPolicy.WorkstationSuppressedOptions
 
         Name = _currentPolicy.Name
         SelectedRebootMode = RebootModes.FirstOrDefault(Function(t) t.Item1 = _currentPolicy.RebootMode)
@@ -1612,6 +1621,7 @@ Public Class PatchManagerRebootPoliciesViewModel
         End If
 
         _optionsMask = _currentPolicy.Options
+        _workstationMask = _currentPolicy.WorkstationSuppressedOptions
 
         Name = _currentPolicy.Name
         SelectedRebootMode = RebootModes.FirstOrDefault(Function(t) t.Item1 = _currentPolicy.RebootMode)
@@ -1805,11 +1815,12 @@ Public Class PatchManagerRebootPoliciesViewModel
     End Sub
 
     ''' <summary>
-    ''' This returns 0 for null, blank or non-digit text, and also sets input to "0".
+    ''' This returns 0 for null, blank, non-digit or too large text, and also sets input to "0".
     ''' </summary>
     Public Function ValidateInteger(ByRef input As String) As Integer
-        If Not String.IsNullOrWhiteSpace(input) AndAlso Regex.IsMatch(input, "^[0-9]*$") Then
-            Return CInt(input)
+        Dim parsed As Integer
+        If Not String.IsNullOrWhiteSpace(input) AndAlso Regex.IsMatch(input, "^[0-9]*$") AndAlso Integer.TryParse(input, parsed) Then
+            Return parsed
         Else
             input = "0"
             Return 0

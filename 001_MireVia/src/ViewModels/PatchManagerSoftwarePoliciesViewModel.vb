@@ -1286,7 +1286,7 @@ Namespace ViewModels
         ''' indicator, because callers show the loading indicator before validating.
         ''' </summary>
         Function ValidateInteger(input As String, inputSource As String) As Boolean
-            If input.Length <= 0 OrElse Regex.Matches(input, "[\D]").Count > 0 Then
+            If input.Length <= 0 OrElse Regex.Matches(input, "[\D]").Count > 0 OrElse Not Integer.TryParse(input, Nothing) Then
                 _showOverlayAction.Invoke()
                 DialogService.ShowDialog(String.Concat("Invalid value for ", inputSource, "."), "Policy Save Error")
                 _hideOverlayAction.Invoke()
