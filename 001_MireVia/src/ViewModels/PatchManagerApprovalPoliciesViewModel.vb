@@ -1002,10 +1002,10 @@ Namespace ViewModels
             ' category options are copied from the source ID afterwards.
             Dim sourcePolicyId As Integer = _currentPolicy.ID 'This is the source policy ID
             Dim newPolicyName As String = ""
-            ' Names over 250 characters get "-Copy" inserted at position 250 instead of appended.
-            ' Either way the result is 5 characters longer, e.g. 260 becomes 265.
+            ' Names over 250 characters are cut to 250 before "-Copy" is appended, so the copy
+            ' fits the 255-character column.
             If _currentPolicy.Name.Length > 250 Then
-                newPolicyName = _currentPolicy.Name.Insert(250, "-Copy")
+                newPolicyName = _currentPolicy.Name.Substring(0, 250) & "-Copy"
             Else
                 newPolicyName = _currentPolicy.Name & "-Copy"
             End If

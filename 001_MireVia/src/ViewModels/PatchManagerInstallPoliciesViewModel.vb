@@ -955,11 +955,10 @@ Public Class PatchManagerInstallPoliciesViewModel
             End If
             _loading = True
             Dim unitOfWork = GetUnitOfWork()
-            ' Names over 250 characters get "-Copy" inserted at position 250 instead of appended.
-            ' For example, a 260-character name becomes the first 250 characters, then "-Copy",
-            ' then the last 10 characters, for 265 in total.
+            ' Names over 250 characters are cut to 250 before "-Copy" is appended, so the copy
+            ' fits the 255-character column.
             If _currentPolicy.Name.Length > 250 Then
-                _currentPolicy.Name = _currentPolicy.Name.Insert(250, "-Copy")
+                _currentPolicy.Name = _currentPolicy.Name.Substring(0, 250) & "-Copy"
             Else
                 _currentPolicy.Name &= "-Copy"
             End If

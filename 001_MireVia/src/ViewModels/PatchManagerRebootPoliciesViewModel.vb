@@ -1396,11 +1396,10 @@ Public Class PatchManagerRebootPoliciesViewModel
             End If
             _loading = True
             With GetUnitOfWork()
-                ' A name longer than 250 characters gets "-Copy" inserted at position 250. For a
-                ' 260-character name, the suffix fills positions 250 to 254 and the last ten
-                ' original characters follow it.
+                ' A name longer than 250 characters is cut to 250 before "-Copy" is appended, so
+                ' the copy fits the 255-character column.
                 If _currentPolicy.Name.Length > 250 Then
-                    _currentPolicy.Name = _currentPolicy.Name.Insert(250, "-Copy")
+                    _currentPolicy.Name = _currentPolicy.Name.Substring(0, 250) & "-Copy"
                 Else
                     _currentPolicy.Name &= "-Copy"
                 End If

@@ -813,10 +813,6 @@ Namespace ViewModels
             ' updated through SavePolicyWOrk.
             If _currentPolicy.ID = -1 Then
                 With _currentPolicy
-                    ' Assigning Nothing sets an Integer to 0, which clears the -1 marker before
-                    ' the entity is added. The audit entry below reads whatever ID the commit
-                    ' leaves on the entity.
-                    .ID = Nothing
                     _showLoadAction.Invoke()
                     saveThreadActive = True
 
@@ -841,25 +837,35 @@ Namespace ViewModels
                         .PromptInterval = Convert.ToInt32(PromptInterval)
                         .RebootDeadline = Convert.ToInt32(RebootDeadline)
                         .SoftwareUpdateMessage = UpdateMessage
-                        If CVSS IsNot Nothing AndAlso Regex.IsMatch(CVSS, "\d+(\.\d+)?") Then
+                        If CVSS IsNot Nothing AndAlso Regex.IsMatch(CVSS, "\d+(\.\d+)?") AndAlso Double.TryParse(CVSS, Nothing) Then
                             Double.TryParse(CVSS, .CVSS)
                         Else
                             _showOverlayAction.Invoke()
                             DialogService.ShowDialog("Invalid value CVSS.", "Policy Save Error")
                             _hideLoadAction.Invoke()
                             _hideOverlayAction.Invoke()
+                            saveThreadActive = False
                             Return
                         End If
+                        ' Assigning Nothing sets an Integer to 0, which clears the -1 marker before
+                        ' the entity is added. The audit entry below reads whatever ID the commit
+                        ' leaves on the entity.
+                        .ID = Nothing
                         Dim repo = GetUnitOfWork()
                         repo.InstallSoftwarePolicies.Add(_currentPolicy)
                         repo.CommitChanges()
                         g_Audit.AuditAction("New Third Party Update Policy was added", 156, _currentPolicy.ID, objdbfrm)
 
                         RefreshPolicyList()
+                        If Not NoRefresh Then
+                            SelectedPolicy = _softwarePoliciesID.FindIndex(Function(c As Integer) c = _currentPolicy.ID)
+                        End If
                         ShowPolicy()
                         ChangeEnabled = False
                         saveThreadActive = False
                         _hideLoadAction.Invoke()
+                    Else
+                        saveThreadActive = False
                     End If
                 End With
             Else
@@ -887,17 +893,20 @@ Namespace ViewModels
                         .PromptInterval = Convert.ToInt32(PromptInterval)
                         .RebootDeadline = Convert.ToInt32(RebootDeadline)
                         .SoftwareUpdateMessage = UpdateMessage
-                        If CVSS IsNot Nothing AndAlso Regex.IsMatch(CVSS, "\d+(\.\d+)?") Then
+                        If CVSS IsNot Nothing AndAlso Regex.IsMatch(CVSS, "\d+(\.\d+)?") AndAlso Double.TryParse(CVSS, Nothing) Then
                             Double.TryParse(CVSS, .CVSS)
                         Else
                             _showOverlayAction.Invoke()
                             DialogService.ShowDialog("Invalid value CVSS.", "Policy Save Error")
                             _hideOverlayAction.Invoke()
                             _hideLoadAction.Invoke()
+                            saveThreadActive = False
                             Return
                         End If
 
                         SavePolicyWOrk(NoRefresh, _currentPolicy)
+                    Else
+                        saveThreadActive = False
                     End If
                 End With
             End If
@@ -997,7 +1006,7 @@ Namespace ViewModels
 
                 Dim repo = GetUnitOfWork()
                 If _currentPolicy.Name.Length > 250 Then
-                    _currentPolicy.Name = _currentPolicy.Name.Insert(250, "-Copy")
+                    _currentPolicy.Name = _currentPolicy.Name.Substring(0, 250) + "-Copy"
                 Else
                     _currentPolicy.Name = _currentPolicy.Name + "-Copy"
                 End If
