@@ -9,7 +9,7 @@ Namespace ViewModels
         Private _unitOfWorkFactory As IUnitOfWorkFactory
         Private _isForApprovalsPage As Boolean
 
-        Private Property _id As Integer
+        Private _id As Integer
         Public Property ID As Integer
             Get
                 Return _id
@@ -19,7 +19,7 @@ Namespace ViewModels
             End Set
         End Property
 
-        Private Property _name As String
+        Private _name As String
         Public Property Name As String
             Get
                 Return _name
@@ -39,7 +39,7 @@ Namespace ViewModels
             End Set
         End Property
 
-        Private Property _filterCategories As List(Of PatchFilterCategoryViewModel)
+        Private _filterCategories As List(Of PatchFilterCategoryViewModel)
         Public Property FilterCategories As List(Of PatchFilterCategoryViewModel)
             Get
                 Return _filterCategories
