@@ -196,7 +196,7 @@ Namespace ViewModels
                 Me.RedValue = 60
             End If
             If Me.YellowValue <> 80 Then
-                Me.YellowValue = 60
+                Me.YellowValue = 80
             End If
         End Sub
     End Class
