@@ -115,10 +115,10 @@ Public Class alertTemplate
 
 #Region "Functions"
     Private Sub combineMessages()
-        ' The parts must be non-Nothing here. Unless both message parts are non-empty, the
+        ' Parts that are Nothing count as empty. Unless both message parts are non-empty, the
         ' previous combined text is kept unchanged.
-        If _messageSuccess.Length > 0 AndAlso _messageFailure.Length > 0 Then
-            If _subjectSuccess.Length > 0 AndAlso _subjectFailure.Length > 0 Then
+        If Len(_messageSuccess) > 0 AndAlso Len(_messageFailure) > 0 Then
+            If Len(_subjectSuccess) > 0 AndAlso Len(_subjectFailure) > 0 Then
                 ' Example: "Up~~~Running!!!Down~~~Stopped".
                 _alertMessage = String.Format("{0}~~~{1}!!!{2}~~~{3}", stripDelimeters(_subjectSuccess), stripDelimeters(_messageSuccess), stripDelimeters(_subjectFailure), stripDelimeters(_messageFailure))
             Else
