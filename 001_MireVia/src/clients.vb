@@ -181,7 +181,7 @@ Partial Public Class frmClients
                                                         "locations.name as `Location`", _
                                                         "computers.name as `Probe Name`", _
                                                         "networkdevices.MAC  as `Device MAC`", "clients.clientid", "networkdevices.deviceid", "locations.locationid", _
-                                                        "IF(networkdevices.Devicetype=0;;'Network Device';;IF(networkdevices.Devicetype=1;;'Terminal';;IF(networkdevices.Devicetype=2;;'Printer';;IF(networkdevices.Devicetype=3;;'Computer';;IF(networkdevices.Devicetype=4;;'NAS Disk';;IF(networkdevices.Devicetype=5;;'VoIP Device';;IF(networkdevices.Devicetype=6;;'Camera/Scanner';;IF(networkdevices.Devicetype=7;;'Router';;IF(networkdevices.Devicetype=8;;'Firewall';;IF(networkdevices.Devicetype=9;;'Bridge';;IF(networkdevices.Devicetype=10;;'Network Switch';;IF(networkdevices.Devicetype=11;;'Wi-Fi Access Point';;IF(networkdevices.Devicetype=12;;'Multimedia Device';;IF(networkdevices.Devicetype=13;;'Home Automation';;IF(networkdevices.Devicetype=14;;'Programmable Logic Controller';;IF(networkdevices.Devicetype=15;;'UPS';;'Network Device')))))))))))))))) as 'Device Type`"})
+                                                        "IF(networkdevices.Devicetype=0;;'Network Device';;IF(networkdevices.Devicetype=1;;'Terminal';;IF(networkdevices.Devicetype=2;;'Printer';;IF(networkdevices.Devicetype=3;;'Computer';;IF(networkdevices.Devicetype=4;;'NAS Disk';;IF(networkdevices.Devicetype=5;;'VoIP Device';;IF(networkdevices.Devicetype=6;;'Camera/Scanner';;IF(networkdevices.Devicetype=7;;'Router';;IF(networkdevices.Devicetype=8;;'Firewall';;IF(networkdevices.Devicetype=9;;'Bridge';;IF(networkdevices.Devicetype=10;;'Network Switch';;IF(networkdevices.Devicetype=11;;'Wi-Fi Access Point';;IF(networkdevices.Devicetype=12;;'Multimedia Device';;IF(networkdevices.Devicetype=13;;'Home Automation';;IF(networkdevices.Devicetype=14;;'Programmable Logic Controller';;IF(networkdevices.Devicetype=15;;'UPS';;'Network Device')))))))))))))))) as `Device Type`"})
                 ' The LEFT JOINs keep devices with no probe computer. The WHERE on
                 ' clients.clientid still drops devices whose location has no matching client.
                 .SQLBody = "FROM networkdevices LEFT JOIN computers USING (computerid) LEFT JOIN locations ON locations.locationid=networkdevices.locationid LEFT JOIN clients ON locations.clientid=clients.clientid"
@@ -310,6 +310,10 @@ Partial Public Class frmClients
         End If
 
         Dim associatedComputerIds As List(Of Integer) = GetAssociatedComputersForContactId(contactId)
+        If associatedComputerIds Is Nothing Then
+            AssociatedComputersListBox.DataSource = Nothing
+            Return
+        End If
 
         AssociatedComputersListBox.DataSource = (From comp In _basicComputerInfos
             Where comp.ContactId = contactId OrElse associatedComputerIds.Contains(comp.ComputerID)
@@ -352,6 +356,7 @@ Partial Public Class frmClients
 
     Private Sub AssociateComputersToContact(computerIds As Integer(), contactId As Integer)
         Dim existingContactComputerIds As List(Of Integer) = GetAssociatedComputersForContactId(contactId)
+        If existingContactComputerIds Is Nothing Then Return
 
         Dim inserts As New List(Of String)
 
