@@ -70,7 +70,7 @@ Friend Class clsAuditing
             Dim strQuery As String = CStr(State)
             ObjdbAudit.Execute(strQuery)
         Catch ex As Exception
-
+            g_Logger.LogEventHandler("Auditing ", ex)
         End Try
     End Sub
 #End Region
