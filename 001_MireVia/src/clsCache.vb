@@ -440,7 +440,7 @@ Public Class clsCache
                 ' The VALUES list must have one entry per cachecontrol column. A column added to
                 ' that table needs another Now() here and in the Catch block.
                 objdb.Execute("INSERT IGNORE INTO `cachecontrol` VALUES (1, Now(), Now(), Now(), Now(), Now(), Now(), Now(), Now(),Now(), Now(), Now(),Now(), Now(), Now(), Now(),Now(),Now(), Now(),Now(),Now(),Now(),Now(), Now(),Now(),Now(),Now(),Now(), Now(),Now(),Now(),Now(),Now(),Now(),Now(),Now(),Now(),Now(),Now(),Now());")
-                DatabaseCacheDates = objdb.ExecuteDataTable("SELECT CacheControl.*,Users.Last_Date FROM CacheControl,Users WHERE userid=1")
+                DatabaseCacheDates = objdb.ExecuteDataTable("SELECT CacheControl.*,Users.Last_Date FROM CacheControl,Users WHERE userid=" & g_Permissions.User.UserID)
             End If
         Catch ex As Exception
             objdb.Execute("DELETE From CACHECONTROL;")
@@ -683,6 +683,8 @@ Public Class clsCache
             If Not RSEDF Is Nothing AndAlso RSEDF.Tables(0).Rows.Count > 0 Then
                 Dim DR As DataRow
                 EDFList.Clear()
+                EDFVarList.Clear()
+                EDFComputers.Clear()
                 For Each DR In RSEDF.Tables(0).Rows
                     ' Form 1 gives %eName%, and only those fields also go into EDFComputers. Form
                     ' 2 gives %elName% and form 3 gives %ecName%. Any other form appears only in
@@ -1186,7 +1188,7 @@ Public Class clsCache
                     End If
                 Else
                     'We won't attempt to refresh/add a computer if minimal information isn't present.
-                    If Not Computers.Contains(ComputerId) Then Return
+                    If Not Computers.Contains(ComputerId) Then Continue For
                 End If
 
                 If hasClientId Then
