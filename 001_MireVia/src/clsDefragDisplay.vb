@@ -38,6 +38,7 @@ Public Class clsDefragDisplay
     End Sub
 
     Private Sub DrawGraph()
+        If Width <= 0 Or Height <= 0 Then Exit Sub
         Dim BM As New Bitmap(Width, Height)
         Dim G As Graphics = Graphics.FromImage(BM)
 
@@ -74,7 +75,7 @@ Public Class clsDefragDisplay
         ' Seeds from the seconds since midnight, so each redraw scatters the blocks differently.
         Randomize(DateAndTime.Timer)
 
-        For I As Integer = 1 To TotalBlocks
+        For I As Integer = 0 To TotalBlocks - 1
 
             Dim D As Color
 
@@ -111,13 +112,17 @@ Public Class clsDefragDisplay
 
             ' Blocks fill left to right, then row by row, each 2 pixels square.
             G.FillRectangle(C, CInt(I Mod (Width \ 2)) * 2, CInt(I \ (Width \ 2)) * 2, 2, 2)
+            C.Dispose()
         Next
 
         G.Dispose()
+        Dim OldImage As Image = Image
         Image = BM
+        If OldImage IsNot Nothing Then OldImage.Dispose()
     End Sub
 
     Protected Overrides Sub OnResize(ByVal e As EventArgs)
+        MyBase.OnResize(e)
         DrawGraph()
     End Sub
 End Class
