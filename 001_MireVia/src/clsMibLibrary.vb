@@ -89,10 +89,9 @@ Public Class clsMibLibrary
                     Try
                         Dim cacheDataSet As DataSet
                         Dim serializer As New XmlSerializer(GetType(DataSet))
-                        Dim fs As New FileStream(mibCacheFilePath, FileMode.Open)
-                        cacheDataSet = DirectCast(serializer.Deserialize(fs), DataSet)
-                        fs.Close()
-                        fs.Dispose()
+                        Using fs As New FileStream(mibCacheFilePath, FileMode.Open)
+                            cacheDataSet = DirectCast(serializer.Deserialize(fs), DataSet)
+                        End Using
                         If cacheDataSet.Tables.Count > 0 Then
                             ' A cache hit replaces the table with the deserialized one and skips
                             ' parsing. An empty cache file or a read failure falls through to
@@ -157,6 +156,7 @@ Public Class clsMibLibrary
 
                 If openFD.ShowDialog = DialogResult.OK Then
                     For Each MIBFilePath In openFD.FileNames
+                        _currentMIBFileBeingLoaded = MIBFilePath
                         parser.LoadMib(MIBFilePath)
                     Next
                     parser.ListSuccessors()
