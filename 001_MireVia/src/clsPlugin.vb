@@ -438,7 +438,11 @@ Public Class clsPlugin
                 objTimer = Nothing
             Next
             For Each objTickets As EvvaLin.Interfaces.ITabs In Me.TabPlugin
-                objTickets.Decommision()
+                Try
+                    objTickets.Decommision()
+                Catch ex As Exception
+                    LogEvent("Error Decomissioning Plugin - " & ex.Message)
+                End Try
                 objTickets = Nothing
             Next
             For Each objTickets As EvvaLin.Interfaces.ITabs2 In Me.Tab2Plugin
@@ -533,8 +537,8 @@ Public Class clsPlugin
                     guidStr = dr("GUID").ToString()
                     'Is there a local copy of this file?
                     Dim bDownloadfromDatabase As Boolean = False
-                    ' Entries are added before the file check, so a plugin is listed for loading
-                    ' and marked loaded even when the download below fails. On a repeated file
+                    ' Entries are added before the file check, so a plugin is marked loaded even
+                    ' when the download below fails. On a repeated file
                     ' name, Hashtable.Add throws and the row is logged and skipped.
                     PluginsToLoad.Add(strPluginFileName, pluginId)
                     ' New Guid throws on a malformed string. At that point the file is already in
@@ -571,8 +575,9 @@ Public Class clsPlugin
                                 End Using
                             Catch ex As Exception
                                 ' A failed write is recorded with the bytes that were meant to be
-                                ' written. The plugin stays in PluginsToLoad.
+                                ' written. The plugin is removed from PluginsToLoad.
                                 PluginsFailedToLoad.Add(strPluginFileName, blob)
+                                PluginsToLoad.Remove(strPluginFileName)
                             End Try
                         Next dr2
                     End Using
@@ -1220,6 +1225,8 @@ Public Class clsPlugin
                 objClients = objPlugin.GetClients()
             Catch ex As Exception
                 MessageBox.Show("Error occurred getting Clients from Plugin", "Error Importing Client", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                modMain.objFrmMain.Cursor = Cursors.Default
+                modMain.objFrmMain.fullrefreshNodes()
                 Exit Sub
             End Try
             Using objFrmimporter As New frmImporter
@@ -1479,9 +1486,10 @@ Public Class clsPlugin
 
     ''' <summary>
     ''' Follows the same flow as ImportClients, for contacts, always with the main form as owner.
-    ''' Every exception is swallowed without logging.
+    ''' Failures while notifying plugins are swallowed without logging; other exceptions are logged.
     ''' </summary>
     Friend Sub ImportContacts(ByVal sender As Object, ByVal e As EventArgs)
+        Dim objFrmimporter As frmImporter = Nothing
         Try
             modMain.objFrmMain.Cursor = Cursors.WaitCursor
             Dim objPlugin As EvvaLin.Interfaces.IContact = Nothing, mnuItem As System.Windows.Forms.MenuItem
@@ -1496,9 +1504,10 @@ Public Class clsPlugin
                 objContacts = objPlugin.GetContacts()
             Catch ex As Exception
                 MsgBox("Error occurred getting Contacts from Plugin", MsgBoxStyle.Critical)
+                modMain.objFrmMain.Cursor = Cursors.Default
                 Exit Sub
             End Try
-            Dim objFrmimporter As New frmImporter
+            objFrmimporter = New frmImporter
             ' Contacts never get a location, so the location option is hidden.
             objFrmimporter.chkLocation.Visible = False
             Dim importerColumnState As modListView.ListViewState = PrepareListView(objFrmimporter.lst)
@@ -1699,7 +1708,9 @@ Public Class clsPlugin
             End If
             objFrmimporter.Dispose()
             objFrmimporter = Nothing
-        Catch
+        Catch ex As Exception
+            LogEvent(String.Format("CRM . Error Importing Contact. Ex: {0}", ex.Message))
+            If objFrmimporter IsNot Nothing Then objFrmimporter.Dispose()
         End Try
 
         modMain.objFrmMain.Cursor = Cursors.Default
