@@ -36,8 +36,8 @@ Public Class clsPrintListView
             If TempFileName = "" Then Exit Sub
 
             'instead of calling ExportToExcelXml, choose the method that actually does the export:
-            If TempFileName.EndsWith(".xlsx") Then
-                ' The match is case-sensitive, so only a lowercase ".xlsx" selects the xlsx
+            If TempFileName.EndsWith(".xlsx", StringComparison.OrdinalIgnoreCase) Then
+                ' The match ignores case, so any ".xlsx" ending selects the xlsx
                 ' writer. Every other name goes to the XML writer.
                 exportMethod = AddressOf DataExport.ExportToExcelXlsx
             Else
@@ -76,7 +76,7 @@ Public Class clsPrintListView
                     If strPrinter <> "" Then
                         ' Tries the printer on ports Ne01: to Ne99: and keeps the first one Excel
                         ' accepts. For example, i = 3 gives "<printer> on Ne03:". If all 99 are
-                        ' refused, the sub returns at once, without printing or calling Quit.
+                        ' refused, the sub returns at once without printing, first quitting a hidden Excel.
                         For i As Integer = 1 To 99
                             Try
                                 If i < 10 Then
@@ -87,6 +87,7 @@ Public Class clsPrintListView
                                 Exit For
                             Catch ex As Exception
                                 If i = 99 Then
+                                    If Not ShowExcel Then objExcel.quit()
                                     Return
                                 End If
                             End Try
@@ -101,8 +102,11 @@ Public Class clsPrintListView
                 If ShowExcel Then
 
                 Else
-                    objExcel.worksheets.PrintOut(Copies:=1, Collate:=True)
-                    objExcel.quit()
+                    Try
+                        objExcel.worksheets.PrintOut(Copies:=1, Collate:=True)
+                    Finally
+                        objExcel.quit()
+                    End Try
                 End If
 
                 worksheet = Nothing
@@ -194,14 +198,17 @@ Public Class clsPrintListView
     ''' </summary>
     Public Sub PrintPageHandler(ByVal sender As Object, ByVal e As Printing.PrintPageEventArgs)
         ' A monospaced font is what makes the space padding line columns up.
-        Dim printFont As New Font("Courier New", 8, FontStyle.Regular)
-        e.Graphics.DrawString( _
-            m_strPrintText, _
-            New Font(printFont, FontStyle.Regular), _
-            Brushes.Black, _
-            50.0F, _
-           50.0F _
-        )
+        Using printFont As New Font("Courier New", 8, FontStyle.Regular)
+            Using drawFont As New Font(printFont, FontStyle.Regular)
+                e.Graphics.DrawString( _
+                    m_strPrintText, _
+                    drawFont, _
+                    Brushes.Black, _
+                    50.0F, _
+                   50.0F _
+                )
+            End Using
+        End Using
     End Sub
 
 
