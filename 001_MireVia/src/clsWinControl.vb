@@ -22,10 +22,15 @@ Public Class clsWinControl
         Try
             ' Works on the g_OpenWindows registry rather than this instance's table. A form whose
             ' Tag is Nothing throws here, is logged, and nothing changes.
+            ' A new key already held by another window is logged and nothing changes.
+            If g_OpenWindows.List.ContainsKey(argNewKey) AndAlso g_OpenWindows.List(argNewKey) IsNot argForm Then
+                LogEvent("Error Rekeying form: key already in use: " & argNewKey)
+                Exit Sub
+            End If
             If g_OpenWindows.List.ContainsKey(argForm.Tag.ToString()) Then
                 g_OpenWindows.List.Remove(argForm.Tag.ToString())
             End If
-            ' Hashtable.Add throws if argNewKey is already present. The old key has then already
+            ' Hashtable.Add throws if argNewKey is still present. The old key has then already
             ' been removed, and the Tag keeps its old value.
             g_OpenWindows.List.Add(argNewKey, argForm)
             ' Updated only after Add succeeds, so the Tag stays equal to the key the form is
