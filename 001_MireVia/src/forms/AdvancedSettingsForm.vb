@@ -91,7 +91,7 @@ Public Class AdvancedSettingsForm
                 Return
             End If
         End If
-        _replicationTestCancellationSource.Cancel()
+        _replicationTestCancellationSource?.Cancel()
     End Sub
 
     Private Sub HbDbUpdateIntervalTextBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles HbDbUpdateIntervalTextBox.KeyPress
@@ -128,7 +128,7 @@ Public Class AdvancedSettingsForm
         field.Text = num.ToString
     End Sub
 
-    Private Sub Textboxes_TextChanged(sender As Object, e As EventArgs) Handles ReplicationServerAddressTextbox.TextChanged, ReplicationUserTextbox.TextChanged, HbForceScriptKeepAliveCheckBox.CheckedChanged, HbForceFasTalkCheckBox.CheckedChanged, HbDbUpdateIntervalTextBox.TextChanged
+    Private Sub Textboxes_TextChanged(sender As Object, e As EventArgs) Handles ReplicationServerAddressTextbox.TextChanged, ReplicationServerPortTextbox.TextChanged, ReplicationUserTextbox.TextChanged, HbForceScriptKeepAliveCheckBox.CheckedChanged, HbForceFasTalkCheckBox.CheckedChanged, HbDbUpdateIntervalTextBox.TextChanged
         _dataChanged = True
         ' Only address edits re-evaluate whether the Test button is enabled.
         If sender Is ReplicationServerAddressTextbox Then
@@ -216,7 +216,9 @@ Public Class AdvancedSettingsForm
             _replicationTestCancellationSource = New CancellationTokenSource()
             Try
                 VUELegalStuffTextbox.Text = "Loading legal text ..."
-                VUELegalStuffTextbox.Text = Await New Net.WebClient().DownloadStringTaskAsync("https://downloads.vendor.example/agent/legal-terms.txt")
+                Using legalTextClient As New Net.WebClient()
+                    VUELegalStuffTextbox.Text = Await legalTextClient.DownloadStringTaskAsync("https://downloads.vendor.example/agent/legal-terms.txt")
+                End Using
             Catch ex As Exception
                 ' A failed download is handled here so the loaded settings stay on screen.
                 g_Logger.LogException(ex)
