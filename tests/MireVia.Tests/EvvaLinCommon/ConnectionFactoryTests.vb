@@ -28,6 +28,20 @@ Namespace EvvaLinCommon
             End Using
         End Sub
 
+        <Fact>
+        Public Sub CreateConnectionString_KeepsAPasswordWithASemicolonWhole()
+            Dim built As String = New StringFactory().Build(New Settings With {.ServerName = "127.0.0.1", .Password = "Spring;2024"})
+
+            Assert.Equal("Spring;2024", New MySql.Data.MySqlClient.MySqlConnectionStringBuilder(built).Password)
+        End Sub
+
+        Private Class StringFactory
+            Inherits Global.MireVia.EvvaLinConnection.EvvaLinConnectionFactory
+            Public Function Build(settings As Global.EvvaLinCommon.IEvvaLinConnectionSettings) As String
+                Return CreateConnectionString(settings)
+            End Function
+        End Class
+
         Private Class Settings
             Implements Global.EvvaLinCommon.IEvvaLinConnectionSettings
             Public Property ServerName As String Implements Global.EvvaLinCommon.IEvvaLinConnectionSettings.ServerName
