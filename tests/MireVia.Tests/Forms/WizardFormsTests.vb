@@ -25,6 +25,24 @@ Public Class WizardFormsTests
     End Sub
 
     <Fact>
+    Public Sub DeviceMonitorWizard_SnmpModelListsItsChecks()
+        Run("DELETE FROM snmpchecks WHERE `Group`='scrtest group'")
+        Run("INSERT INTO snmpchecks (`Group`, Manufacturer, Model, `Check`, OID) VALUES ('scrtest group', 'scrtest maker', 'scrtest model', 'scrtest uptime', 7)")
+        Try
+            Using frm As New NewDeviceMonitorWizard(0, NewDeviceMonitorWizard.GroupModeType.Group, 0, Function() "", New EvvaLinConnection.EvvaLinConnectionFactory().CreateConnection(modMain.objConfig)), closer As New DialogCloser()
+                ShowWindow(frm)
+                ' Choosing the group fills its manufacturer and model, and the model its checks.
+                frm.SNMPGroupCombo.SelectedIndex = frm.SNMPGroupCombo.Items.IndexOf("scrtest group")
+                Assert.Equal("scrtest model", frm.SNMPModelCombo.Text)
+                Assert.Equal("scrtest uptime", frm.SNMPCheckCombo.Text)
+                Assert.Equal("7", frm.SNMPOIDTextBox.Text)
+            End Using
+        Finally
+            Run("DELETE FROM snmpchecks WHERE `Group`='scrtest group'")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AgentWizard_AlertFrequencySelectsTheAlertStyle()
         Using frm As New frmAgentWizard(0), closer As New DialogCloser()
             ShowWindow(frm)
