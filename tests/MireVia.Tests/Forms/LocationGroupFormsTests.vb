@@ -71,4 +71,19 @@ Public Class LocationGroupFormsTests
             wizard.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Group_NewDeviceMonitorKeepsItsScript()
+        Dim groupId As Integer = CInt(Run("INSERT INTO mastergroups (Name, FullName, Parents, Children, GUID) VALUES ('v22test group', 'v22test group', ',', ',', UUID()); SELECT LAST_INSERT_ID();"))
+        Dim data As New GroupMonitorData(New EvvaLinConnection.EvvaLinConnectionFactory().CreateConnection(modMain.objConfig))
+        Dim monitor As New GroupMonitor With {.GroupID = groupId, .Name = "v22test ping", .CheckAction = modEnums.Actions.NetworkPing, .Interval = 300,
+                                              .What = "", .DataOut = "", .DataIn = "", .ScriptID = 4711}
+        Try
+            data.CreateMonitor(monitor)
+            Assert.False(monitor.IsNew)
+            Assert.Equal(4711, CInt(Run("SELECT ScriptID FROM groupagents WHERE AgentID=@p0", monitor.MonitorID)))
+        Finally
+            Run("DELETE FROM groupagents WHERE GroupID=@p0", groupId)
+        End Try
+    End Sub
 End Class
