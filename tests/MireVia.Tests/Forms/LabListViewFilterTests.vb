@@ -49,4 +49,22 @@ Public Class LabListViewFilterTests
             Assert.Equal({"p34c test zip"}, Rows(frm.lstSoftware, 1))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub SaveListInfo_OfAListWithoutSettingsName_KeepsTheOtherListsSettings()
+        Const other As String = "Software\Evvalin\Client\Lists\p34c test other list"
+        Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(other)
+            key.SetValue("PageSize", 25)
+        End Using
+        Try
+            Using list As New LabListView()
+                list.SaveListInfo()
+            End Using
+            Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(other)
+                Assert.NotNull(key)
+            End Using
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(other, False)
+        End Try
+    End Sub
 End Class
