@@ -41,6 +41,19 @@ Public Class PluginHostTests
         Assert.Equal("ftest-switch|10.0.0.10", Run("SELECT CONCAT_WS('|', Name, IPAddress) FROM networkdevices WHERE DeviceID=992615").ToString())
     End Sub
 
+    <Fact>
+    Public Sub CreateTicket_ForAComputerWithoutClientTakesTheLevelOfTheComputersClient()
+        ' The client of the computer is chargeable (Flags bit 1), so its ticket gets level 0.
+        Run("UPDATE clients SET Flags=1 WHERE ClientID=992611")
+        Dim host As IControlCenter6 = New clsPluginHost()
+        Dim ticketId As Integer = host.CreateTicket(0, 992613, 0, "ann@ftest.example", "", "ftest host ticket", 10)
+        Try
+            Assert.Equal("992611|0", Run("SELECT CONCAT_WS('|', ClientID, Level) FROM tickets WHERE TicketID=@p0", ticketId).ToString())
+        Finally
+            Run("DELETE FROM tickets WHERE TicketID=@p0", ticketId)
+        End Try
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Run("DELETE FROM networkdevices WHERE DeviceID=992615")
         Run("DELETE FROM mastergroups WHERE GroupID=992614")
