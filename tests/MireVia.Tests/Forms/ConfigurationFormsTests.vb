@@ -91,6 +91,26 @@ Public Class ConfigurationFormsTests
     End Sub
 
     <Fact>
+    Public Sub Dashboard_AuthenticationPageListsAFolderLinkedToAnotherServiceOnce()
+        Run("DELETE FROM authuserfolders WHERE FolderId = 926201")
+        Run("DELETE FROM userfolders WHERE FolderID = 926201")
+        Run("INSERT INTO userfolders (FolderID, Name) VALUES (926201, 'cft SSO folder')")
+        Run("INSERT INTO authuserfolders (FolderId, ServiceId) VALUES (926201, 926301), (926201, 926302)")
+        Try
+            Dim read = DirectCast(GetType(SSO.Helpers.DatabaseAccess).GetMethod("GetFoldersWithService", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(New SSO.Helpers.DatabaseAccess(), {926301}), Task(Of IEnumerable(Of SSO.DomainModels.UserFolder)))
+            Dim sw As Stopwatch = Stopwatch.StartNew()
+            Do Until read.IsCompleted OrElse sw.ElapsedMilliseconds > 8000
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+            Assert.True(Assert.Single(read.Result.Where(Function(f) f.Id = 926201)).IsEnabled)
+        Finally
+            Run("DELETE FROM authuserfolders WHERE FolderId = 926201")
+            Run("DELETE FROM userfolders WHERE FolderID = 926201")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RouterList_DeleteRemovesOnlyTheChosenRouter()
         Run("DELETE FROM routers WHERE RouterID IN (926101, 926102)")
         Run("INSERT INTO routers (RouterID, MFG, Model) VALUES (926101, 'cft Cisco', 'RV340'), (926102, 'cft Netgear', 'R7000')")
