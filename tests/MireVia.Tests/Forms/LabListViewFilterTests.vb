@@ -67,4 +67,25 @@ Public Class LabListViewFilterTests
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(other, False)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub SoftwareList_ExportToExcel_WritesTheVersionsAsNumbers()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "p34c test export.xlsx")
+        Using frm As New frmOutput(Pc) With {.Tag = "Computers\p34c test filter pc"}
+            ShowWindow(frm)
+            frm.fillSoftware()
+            Assert.Equal(2, Rows(frm.lstSoftware, 2).Length)
+            ' What the list's Export To Excel runs, with the file the save dialog would give.
+            Call New clsPrintListView().psPrintListView(frm.lstSoftware.MainList, True, Nothing, file)
+        End Using
+        For Each excel As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Text.StartsWith("Excel stand-in")).ToList()
+            excel.Close()
+        Next
+        Using package As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(file))
+            Dim sheet As OfficeOpenXml.ExcelWorksheet = package.Workbook.Worksheets(1)
+            Dim versionColumn As Integer = Enumerable.Range(1, sheet.Dimension.End.Column).First(Function(c) CStr(sheet.Cells(1, c).Value) = "Version")
+            Assert.Equal({19.0, 8.0}, {2, 3}.Select(Function(r) sheet.Cells(r, versionColumn).Value).OrderByDescending(Function(v) v).ToArray())
+        End Using
+        IO.File.Delete(file)
+    End Sub
 End Class
