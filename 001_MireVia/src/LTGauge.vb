@@ -816,6 +816,39 @@ Partial Public Class LTGauge
         Return System.Text.RegularExpressions.Regex.IsMatch(sql, "\b" & table & "\b", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
     End Function
 
+    ''' <summary>
+    ''' The permission filter of a gauge query: a condition for each permission table the query
+    ''' names, joined with "and".
+    ''' </summary>
+    Private Shared Function UserFilterFor(ByVal sql As String) As String
+        Dim m_UserFilter As String = ""
+        If HasTable(sql, "usersec") Then
+            m_UserFilter += "UserSec.UserID=" & g_Permissions.User.UserID
+        End If
+        If HasTable(sql, "clients") Then
+            m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " clients.clientid in (" & g_Permissions.ClientList & ")"
+        End If
+        If HasTable(sql, "timeslips") Then
+            m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " timeslips.clientid in (" & g_Permissions.ClientList & ")"
+        End If
+        If HasTable(sql, "tickets") Then
+            m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " tickets.clientid in (" & g_Permissions.ClientList & ")"
+        End If
+        If HasTable(sql, "documents") Then
+            m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " documents.clientid in (" & g_Permissions.ClientList & ")"
+        End If
+        If HasTable(sql, "locations") Then
+            m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " locations.locationid in (" & g_Permissions.LocationList & ")"
+        End If
+        If HasTable(sql, "users") OrElse HasTable(sql, "mastergroups") OrElse HasTable(sql, "links") Then
+            m_UserFilter += " "
+        End If
+        If HasTable(sql, "computers") Then
+            m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " computers.computerid in (" & g_Permissions.ComputerList & ")"
+        End If
+        Return m_UserFilter
+    End Function
+
     Private Sub CheckForData(ByVal state As Object)
 
         If Not Me.Visible Then Return
@@ -843,31 +876,7 @@ Partial Public Class LTGauge
 
             If m_DataXSQL IsNot Nothing AndAlso m_DataXSQL.Trim <> "" Then
                 Try
-                    Dim m_UserFilter As String = ""
-                    If HasTable(m_DataXSQL, "usersec") Then
-                        m_UserFilter += "UserSec.UserID=" & g_Permissions.User.UserID
-                    End If
-                    If HasTable(m_DataXSQL, "clients") Then
-                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " clients.clientid in (" & g_Permissions.ClientList & ")"
-                    End If
-                    If HasTable(m_DataXSQL, "timeslips") Then
-                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " timeslips.clientid in (" & g_Permissions.ClientList & ")"
-                    End If
-                    If HasTable(m_DataXSQL, "tickets") Then
-                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " tickets.clientid in (" & g_Permissions.ClientList & ")"
-                    End If
-                    If HasTable(m_DataXSQL, "documents") Then
-                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " documents.clientid in (" & g_Permissions.ClientList & ")"
-                    End If
-                    If HasTable(m_DataXSQL, "locations") Then
-                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " locations.locationid in (" & g_Permissions.LocationList & ")"
-                    End If
-                    If HasTable(m_DataXSQL, "users") OrElse HasTable(m_DataXSQL, "mastergroups") OrElse HasTable(m_DataXSQL, "links") Then
-                        m_UserFilter += " "
-                    End If
-                    If HasTable(m_DataXSQL, "computers") Then
-                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " computers.computerid in (" & g_Permissions.ComputerList & ")"
-                    End If
+                    Dim m_UserFilter As String = UserFilterFor(m_DataXSQL)
                     Dim xSql As String = m_DataXSQL & m_UserFilter
                     If m_UserFilter.Trim <> "" Then
                         xSql = ApplyUserFilter(m_DataXSQL, m_UserFilter)
@@ -927,31 +936,7 @@ Partial Public Class LTGauge
             End If
             If m_DataYSQL <> "" Then
                 Try
-                    Dim m_UserFilter As String = ""
-                    If HasTable(m_DataYSQL, "usersec") Then
-                        m_UserFilter += "UserSec.UserID=" & g_Permissions.User.UserID
-                    End If
-                    If HasTable(m_DataYSQL, "clients") Then
-                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " clients.clientid in (" & g_Permissions.ClientList & ")"
-                    End If
-                    If HasTable(m_DataYSQL, "timeslips") Then
-                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " timeslips.clientid in (" & g_Permissions.ClientList & ")"
-                    End If
-                    If HasTable(m_DataYSQL, "tickets") Then
-                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " tickets.clientid in (" & g_Permissions.ClientList & ")"
-                    End If
-                    If HasTable(m_DataYSQL, "documents") Then
-                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " documents.clientid in (" & g_Permissions.ClientList & ")"
-                    End If
-                    If HasTable(m_DataYSQL, "locations") Then
-                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " locations.locationid in (" & g_Permissions.LocationList & ")"
-                    End If
-                    If HasTable(m_DataYSQL, "users") OrElse HasTable(m_DataYSQL, "mastergroups") OrElse HasTable(m_DataYSQL, "links") Then
-                        m_UserFilter += " "
-                    End If
-                    If HasTable(m_DataYSQL, "computers") Then
-                        m_UserFilter += If(m_UserFilter.Trim <> "", " and", "") & " computers.computerid in (" & g_Permissions.ComputerList & ")"
-                    End If
+                    Dim m_UserFilter As String = UserFilterFor(m_DataYSQL)
                     Dim ySql As String = m_DataYSQL & m_UserFilter
                     If m_UserFilter.Trim <> "" Then
                         ySql = ApplyUserFilter(m_DataYSQL, m_UserFilter)
