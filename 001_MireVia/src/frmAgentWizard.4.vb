@@ -426,10 +426,10 @@ Partial Public Class frmAgentWizard
 
     Private Sub txtFileDirSizeG_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFileDirSizeG.TextChanged
         Try
-            ' A numeric value here resets the lower bound to "0". Non-numeric text is replaced by
+            ' A nonzero numeric value here resets the lower bound to "0". Non-numeric text is replaced by
             ' "0", which raises this handler again with a numeric value.
             If IsNumeric(txtFileDirSizeG.Text) Then
-                txtFileDirSizeL.Text = "0"
+                If CDbl(txtFileDirSizeG.Text) <> 0 Then txtFileDirSizeL.Text = "0"
             Else
                 txtFileDirSizeG.Text = "0"
             End If
@@ -438,10 +438,10 @@ Partial Public Class frmAgentWizard
 
     Private Sub txtFileDirSizeL_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFileDirSizeL.TextChanged
         Try
-            ' Mirror of the greater-than box: a numeric value resets the greater-than bound to
+            ' Mirror of the greater-than box: a nonzero numeric value resets the greater-than bound to
             ' "0".
             If IsNumeric(txtFileDirSizeL.Text) Then
-                txtFileDirSizeG.Text = "0"
+                If CDbl(txtFileDirSizeL.Text) <> 0 Then txtFileDirSizeG.Text = "0"
             Else
                 txtFileDirSizeL.Text = "0"
             End If
