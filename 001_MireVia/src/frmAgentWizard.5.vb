@@ -302,7 +302,8 @@ Partial Public Class frmAgentWizard
                 For Each cat As String In list
                     cbxPerfObject.Items.Add(cat)
                 Next
-            Catch
+            Catch ex As Exception
+                MsgBox("Could not load the performance counter categories: " & ex.Message, MsgBoxStyle.Critical)
             End Try
 
         End If
