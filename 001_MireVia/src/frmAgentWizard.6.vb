@@ -136,9 +136,9 @@ Partial Public Class frmAgentWizard
     Private Sub btnOftenNext_Click(sender As Object, e As EventArgs) Handles btnOftenNext.Click
         Try
             ' IsNumeric accepts decimals, and CType rounds them, so "0.4" becomes 0 and is
-            ' rejected. A value beyond Integer range throws, and the empty Catch swallows it, so
-            ' the click does nothing and shows no message.
-            If IsNumeric(TxtInterval.Text) AndAlso TxtInterval.Text.Length > 0 AndAlso CType(TxtInterval.Text, Integer) > 0 Then
+            ' rejected. A value beyond Integer range is rejected before conversion and shows the
+            ' message below.
+            If IsNumeric(TxtInterval.Text) AndAlso TxtInterval.Text.Length > 0 AndAlso CDbl(TxtInterval.Text) > 0 AndAlso CDbl(TxtInterval.Text) < Integer.MaxValue + 0.5 AndAlso CType(TxtInterval.Text, Integer) > 0 Then
                 ' Agent type 1 skips the alert action and message pages. btnFinishBack_Click
                 ' mirrors this by returning to index 13.
                 If AgentType = 1 Then
