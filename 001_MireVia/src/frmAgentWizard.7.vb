@@ -187,7 +187,7 @@ Partial Public Class frmAgentWizard
                     ' "*" or an empty box means any source. Conditions are joined with AND only
                     ' after a previous one, so none starts with AND.
                     If txtEvtSource.Text.Length > 0 AndAlso txtEvtSource.Text.Trim <> "*" Then
-                        EventSQL &= "eventlogs.Source=" & CheckString(txtEvtSource.Text.Replace("*", "%"), " ", True)
+                        EventSQL &= "eventlogs.Source Like " & CheckString(txtEvtSource.Text.Replace("*", "%"), " ", True)
                     End If
                     If txtEventID.Text.Length > 0 AndAlso txtEventID.Text.Trim <> "0" Then
                         If EventSQL.Length > 0 Then EventSQL &= " AND "
@@ -329,7 +329,7 @@ Partial Public Class frmAgentWizard
                         Case "NTBackup Failed"
                             cmdStr &= CheckString("eventlogs", ",", True)
                             cmdStr &= CheckString("EventType", ",", True)
-                            cmdStr &= CheckString("STR_TO_DATE(eventlogs.TimeGen ,'%m/%d/%Y %H:%i:%S') > DATE_ADD(NOW(),INTERVAL -" & IntervalSeconds & " SECOND) and (eventlogs.Source='NTBackup' and eventlogs.EventID in (8019,8017)) or (eventlogs.Source='SmallBusinessServer' and eventlogs.EventID in (5633,5634)) " & WhereDayNot, ",", True)
+                            cmdStr &= CheckString("STR_TO_DATE(eventlogs.TimeGen ,'%m/%d/%Y %H:%i:%S') > DATE_ADD(NOW(),INTERVAL -" & IntervalSeconds & " SECOND) and ((eventlogs.Source='NTBackup' and eventlogs.EventID in (8019,8017)) or (eventlogs.Source='SmallBusinessServer' and eventlogs.EventID in (5633,5634))) " & WhereDayNot, ",", True)
                             'g:Warning .. information are success
                             cmdStr &= "4,"
                             cmdStr &= CheckString("3", ",", True)
@@ -376,7 +376,7 @@ Partial Public Class frmAgentWizard
                         Case "Hardware Raid Failures"
                             cmdStr &= CheckString("eventlogs", ",", True)
                             cmdStr &= CheckString("EventType", ",", True)
-                            cmdStr &= CheckString("STR_TO_DATE(eventlogs.TimeGen ,'%m/%d/%Y %H:%i:%S') > DATE_ADD(NOW(),INTERVAL -" & IntervalSeconds & " SECOND) and (eventlogs.Source='ServeRAID Manager Agent' and eventlogs.EventID in (104,503,509)) or (eventlogs.Source='PercPro' and eventlogs.EventID in (500,503,509)) or (eventlogs.Source='Adaptec Storage Manager Agent' and eventlogs.EventID=338) " & WhereDayNot, ",", True)
+                            cmdStr &= CheckString("STR_TO_DATE(eventlogs.TimeGen ,'%m/%d/%Y %H:%i:%S') > DATE_ADD(NOW(),INTERVAL -" & IntervalSeconds & " SECOND) and ((eventlogs.Source='ServeRAID Manager Agent' and eventlogs.EventID in (104,503,509)) or (eventlogs.Source='PercPro' and eventlogs.EventID in (500,503,509)) or (eventlogs.Source='Adaptec Storage Manager Agent' and eventlogs.EventID=338)) " & WhereDayNot, ",", True)
                             'g:Warning .. information are success
                             cmdStr &= "4,"
                             cmdStr &= CheckString("3", ",", True)
@@ -651,8 +651,11 @@ Partial Public Class frmAgentWizard
                     End If
                     id = GetIDFromCombo(cbxAgentGroup)
                     If id > 0 Then
-                        str &= " or ComputerID in (Select ComputerID from AgentGroups Where GroupID=" & id & ")"
+                        If str.EndsWith("Where ") = False Then str &= " or"
+                        str &= " ComputerID in (Select ComputerID from AgentGroups Where GroupID=" & id & ")"
                     End If
+                    ' "All Clients" with no group means every computer.
+                    If str.EndsWith("Where ") Then str &= "1=1"
                 Else
                     str &= " ComputerID=" & mComputerID
                 End If
@@ -679,9 +682,10 @@ Partial Public Class frmAgentWizard
             End If
             cmdStr = Nothing
         Catch ex As Exception
-            ' The user gets no message. This method opens no transaction, so rows inserted for
+            ' The user is told the save failed. This method opens no transaction, so rows inserted for
             ' earlier computers stay when a later one fails.
             LogEvent(String.Format("Error creating Monitor from Wizard. Ex: {0}", ex.Message))
+            MessageBox.Show("The monitor could not be created: " & ex.Message, "Monitor not created", MessageBoxButtons.OK)
         End Try
         ' Runs after success, after Exit Try, and after a caught error alike.
         FullTreeRefresh()
