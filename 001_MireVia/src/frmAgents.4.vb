@@ -627,10 +627,10 @@ LIMIT  1", agentID))
 							ltgReliablity.SensorYColor = Drawing.Color.FromArgb(CInt(objConfig.Colors("AgentFail")))
 							Dim tempColorFail As Drawing.Color = Drawing.Color.FromArgb(CInt(objConfig.Colors("AgentFail")))
 
-							If CType(dr.Item("Checks"), Integer) <> 0 And CType(dr.Item("Fails"), Integer) <> 0 Then
+							If CType(dr.Item("Checks"), Integer) + CType(dr.Item("Fails"), Integer) <> 0 Then
 								' Reliability is the share of checks among checks plus fails,
 								' rounded to 3 places and scaled to percent. For example, 90
-								' checks and 10 fails give 90. If either count is 0, the chart
+								' checks and 10 fails give 90. If both counts are 0, the chart
 								' shows 100.
 								Dim avgFails As Integer = Int(Math.Round(CType(dr.Item("Checks"), Integer) / (CType(dr.Item("Checks"), Integer) + CType(dr.Item("Fails"), Integer)), 3) * 100)
 								ltgReliablity.XValue = avgFails
@@ -692,8 +692,8 @@ LIMIT  1", agentID))
 							' Pads the chart to 150 points. With 150 or more points already
 							' plotted, the loop body does not run.
 							For fillCounter = 1 To 150 - LTCounter
-								ltgHistory.YValue = ltgHistory.XValue
-								ltgHistory.XValue = ltgHistory.YValue
+								ltgHistory.YValue = ltgHistory.YValue
+								ltgHistory.XValue = ltgHistory.XValue
 								LTCounter = LTCounter + 1
 
 							Next
