@@ -7,6 +7,7 @@ Imports EvvaLin.Interfaces
 ''' </summary>
 Public Class frmAlerts
     Inherits System.Windows.Forms.Form
+    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
     Private objDB As db
     Private tTip As ToolTip
     Private m_ComputerID As Integer
@@ -76,7 +77,11 @@ Public Class frmAlerts
     Private Sub frmAlerts_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         ' objDB must be assigned before displayData, which runs its queries through it.
         objDB = objdbfrmauto
-        Me.Icon = Drawing.Icon.FromHandle(CType(objFrmMain.imgListNav.Images(26), Bitmap).GetHicon)
+        Dim hIcon As IntPtr = CType(objFrmMain.imgListNav.Images(26), Bitmap).GetHicon
+        Using tmpIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
+            Me.Icon = CType(tmpIcon.Clone, Drawing.Icon)
+        End Using
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
         Me.KeyPreview = True
         Settings.getObjectBounds(Me)
         refreshToolTips()
@@ -135,6 +140,7 @@ Public Class frmAlerts
         newMenu = New MenuItem
         newMenu.Text = "Send Message to Tech"
         AddHandler newMenu.Click, AddressOf sendCommand
+        cmTabTech.MenuItems.Add(newMenu)
         If g_Permissions.User.Manager Then
             ' CloneMenu gives a separate copy, so the main window's status menu keeps its own
             ' item.
@@ -477,12 +483,12 @@ Public Class frmAlerts
     End Sub
     Private re As Boolean
     Private Sub frmAlerts_KeyUp(sender As Object, e As KeyEventArgs) Handles MyBase.KeyUp
+        ' re is set while a key is being handled, so a KeyUp raised during that handling is
+        ' ignored.
+        If re Then Exit Sub
+        re = True
         Try
             Dim TC As TabControl = Me.tabAlerts
-            ' re is set while a key is being handled, so a KeyUp raised during that handling is
-            ' ignored.
-            If re Then Exit Sub
-            re = True
             Select Case e.KeyCode
                 Case Keys.F5
                     tab_Click(TC, Nothing)
@@ -533,8 +539,9 @@ Public Class frmAlerts
                         objFrmMain.OpenWindow_Computer(lstAlerts, e)
                     End If
             End Select
-            re = False
         Catch
+        Finally
+            re = False
         End Try
     End Sub
 
