@@ -462,6 +462,7 @@ Public Class frmClientSummmary
             ds = Nothing
 
         Catch
+            pnlSummary.ResumeLayout()
             strSQL = Nothing
             m_isRefreshing = False
         End Try
@@ -621,6 +622,7 @@ Public Class frmClientSummmary
                                 .SubItems.Add(row(intColIndex).ToString)
                             Next
                         End With
+                        RemoveHandler lv.DoubleClick, AddressOf ItemData_DoubleClick
                         AddHandler lv.DoubleClick, AddressOf ItemData_DoubleClick
                     Next
                 End If
