@@ -180,6 +180,7 @@ Partial Public Class frmClients
                 ' With Nothing as the event args, the tab that is left still loads its content.
                 ' Exit Sub skips all of the permission, ticket menu and plugin setup below.
                 tab_Click(tbMain, Nothing)
+                Cursor = Cursors.Default
                 Exit Sub
             End If
 
@@ -354,13 +355,13 @@ Partial Public Class frmClients
     Private Sub addProductKeyMenus(ByRef llv As LabListView)
         Dim objMenuItem As System.Windows.Forms.MenuItem = Nothing
         objMenuItem = New System.Windows.Forms.MenuItem("Delete Product Key", AddressOf KeyMenu_Click)
-        If g_Permissions.ClientAccess(PermissionsManager.ClientPermissions.AddKeysToClient, m_ClientID) = False Then objMenuItem.Enabled = False
+        If g_Permissions.ClientAccess(PermissionsManager.ClientPermissions.EditKeysOfClient, m_ClientID) = False Then objMenuItem.Enabled = False
         llv.AddMenus(objMenuItem)
         objMenuItem = New System.Windows.Forms.MenuItem("Edit Product Key", AddressOf KeyMenu_Click)
         If g_Permissions.ClientAccess(PermissionsManager.ClientPermissions.EditKeysOfClient, m_ClientID) = False Then objMenuItem.Enabled = False
         llv.AddMenus(objMenuItem)
         objMenuItem = New System.Windows.Forms.MenuItem("Add Product Key", AddressOf KeyMenu_Click)
-        If g_Permissions.ClientAccess(PermissionsManager.ClientPermissions.EditKeysOfClient, m_ClientID) = False Then objMenuItem.Enabled = False
+        If g_Permissions.ClientAccess(PermissionsManager.ClientPermissions.AddKeysToClient, m_ClientID) = False Then objMenuItem.Enabled = False
         llv.AddMenus(objMenuItem)
 
     End Sub
