@@ -178,7 +178,7 @@ Partial Public Class frmClients
                 Next
             End If
 
-            objData.Dispose()
+            If objData IsNot Nothing Then objData.Dispose()
             objData = Nothing
 
             ' The CRM button appears only when the client has a GUID and objConfig.Outlook(10) is
@@ -199,7 +199,11 @@ Partial Public Class frmClients
             ' disabled again only after all fields are loaded.
             btnAddNew.Enabled = False
             m_beenWarned = False
-        Catch
+        Catch ex As Exception
+            LogEvent(String.Format("Error loading client {0}: {1}", clientID, ex.Message))
+            RemoveHandler chkSupport.CheckedChanged, AddressOf chkSupport_CheckedChanged
+            AddHandler chkSupport.CheckedChanged, AddressOf chkSupport_CheckedChanged
+            btnAddNew.Enabled = False
         End Try
     End Sub
 
@@ -361,7 +365,7 @@ Partial Public Class frmClients
                     tmpItem.SubItems.Add("")
                 End If
                 ' A due date equal to the start date is shown blank.
-                If CDate(myrow(5)) = CDate(myrow(4)) Then
+                If Not myrow.IsNull(5) AndAlso Not myrow.IsNull(4) AndAlso CDate(myrow(5)) = CDate(myrow(4)) Then
                     tmpItem.SubItems.Add("")
                 Else
                     tmpItem.SubItems.Add(myrow(5).ToString)
