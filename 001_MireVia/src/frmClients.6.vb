@@ -56,13 +56,14 @@ Partial Public Class frmClients
                     Case "SAVE"
                         If CInt(objConfig.Prop("HostedClientLock", "0")) > m_ClientID Then
                             MessageBox.Show("This item is controlled by a Master system and cannot be changed here.", "Edit Access Denied", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            Me.Cursor = Cursors.Default
                             Exit Sub
                         End If
                         Dim TempDate As Date = CDate(objDB.GetValue("Select Last_Date from clients where clientID=" & m_ClientID, "-9999"))
                         Dim tDate = TempDate.AddSeconds(gTZOffset)
                         If RecordDate <> tDate Then
                             Dim User As String = objDB.GetValue(String.Format("Select Last_user from clients where clientID={0}", m_ClientID), "-9999")
-                            If MessageBox.Show(String.Format("Record was saved by {0} on {1}. Do you want to replace this record with your data?", User, tDate.ToString), "Replace?", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then Exit Sub
+                            If MessageBox.Show(String.Format("Record was saved by {0} on {1}. Do you want to replace this record with your data?", User, tDate.ToString), "Replace?", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then Me.Cursor = Cursors.Default : Exit Sub
                         End If
                         strSQL = "Update clients SET "
                         strSQL &= "FirstName=" & CheckString(txtFirstName.Text, ",")
@@ -90,7 +91,7 @@ Partial Public Class frmClients
                         ElseIf cbxSupportContract.SelectedIndex = 2 Then
                             strSQL &= "SupportMins=-1,"
                         Else
-                            strSQL &= "SupportMins=" & CInt(CDbl(IIf(CInt(txtSupportHours.Text) > 0, txtSupportHours.Text, 1)) * 60) & ","
+                            strSQL &= "SupportMins=" & CInt(CDbl(IIf(CDbl(txtSupportHours.Text) > 0, txtSupportHours.Text, 1)) * 60) & ","
                         End If
                         strSQL &= "Flags=" & (Math.Abs(CInt(chkSupport.Checked)) + (Math.Abs(CInt(chkDisabled.Checked)) * 2) + (Math.Abs(CInt(chkHideClient.Checked)) * 4)) & ","
                         If TicketCategoryComboBox.SelectedItem IsNot Nothing Then
@@ -167,8 +168,9 @@ Partial Public Class frmClients
                             strSQL = strSQL & CheckString(txtComment.Text, " ") & ")"
 
                             Dim tmpInsertID = objDB.ExecuteSQLL(strSQL)
-                            If tmpInsertID = -9999 Then
+                            If tmpInsertID <= 0 Then
                                 MessageBox.Show("The client could not be created.", "Error")
+                                AddClient = False
                             Else
                                 m_ClientID = tmpInsertID
                                 objConfig.SaveProp("NewTicketNotification" & tmpInsertID, txtNewTicketNotification.Text, objDB)
@@ -233,8 +235,8 @@ Partial Public Class frmClients
                 Case "delete"
                     If lvDocuments.SelectedItems.Count > 0 Then
                         For Each item As ListViewItem In lvDocuments.SelectedItems
-                            If UpdateDocument(CInt(lvDocuments.SelectedItems(0).Tag), Nothing, Now, m_ClientID) = 0 Then
-                                Call lvDocuments.Items.Remove(lvDocuments.SelectedItems(0))
+                            If UpdateDocument(CInt(item.Tag), Nothing, Now, m_ClientID) = 0 Then
+                                Call lvDocuments.Items.Remove(item)
                             End If
                         Next
                     End If
@@ -264,7 +266,9 @@ Partial Public Class frmClients
                         End If
                     End If
             End Select
-        Catch
+        Catch ex As Exception
+            LogEvent(String.Format("Error Processing Document. Ex: {0}", ex.Message))
+            MessageBox.Show(String.Format("The document operation could not be completed. {0}", ex.Message), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -308,7 +312,7 @@ Partial Public Class frmClients
             MenuItem18.Enabled = True
             MenuItem19.Enabled = True
         Else
-            MenuItem1.Enabled = False
+            MenuItemPassword.Enabled = False
             MenuItemPassDel.Enabled = False
             MenuItem16.Enabled = False
             MenuItem17.Enabled = False
@@ -368,7 +372,9 @@ Partial Public Class frmClients
                     m_ShowFinishedProjects = Not m_ShowFinishedProjects
                     LoadProjects(m_ClientID)
             End Select
-        Catch
+        Catch ex As Exception
+            LogEvent(String.Format("Error Processing Project. Ex: {0}", ex.Message))
+            MessageBox.Show(String.Format("The project operation could not be completed. {0}", ex.Message), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
