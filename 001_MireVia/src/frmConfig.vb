@@ -32,6 +32,8 @@ End Class
 
 Partial Public Class frmConfig
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Public Sub SetSQL(ByVal SQL As String)
         lSQL = SQL
         displayData()
@@ -74,7 +76,9 @@ Partial Public Class frmConfig
         End Try
         Try
             If (Not objFrmMain Is Nothing) Then
-                Me.Icon = System.Drawing.Icon.FromHandle(CType(objFrmMain.imgListNav.Images.Item("NetworkDevice.png"), System.Drawing.Bitmap).GetHicon())
+                Dim hIcon As IntPtr = CType(objFrmMain.imgListNav.Images.Item("NetworkDevice.png"), System.Drawing.Bitmap).GetHicon()
+                Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+                If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
             End If
         Catch ex As Exception
         End Try
@@ -181,6 +185,8 @@ Partial Public Class frmConfig
                                     aItem.SubItems.Add(oRow.Item(i).ToString)
                                 Case "System.String"
                                     aItem.SubItems.Add(oRow.Item(i).ToString)
+                                Case Else
+                                    aItem.SubItems.Add(oRow.Item(i).ToString)
                             End Select
                         Next
                         aItem.BackColor = swapColor(MyColor)
@@ -226,7 +232,9 @@ Partial Public Class frmConfig
 
             FinishListView(iState, True)
 
-        Catch : End Try
+        Catch ex As Exception
+            MsgBox("Error in your SQL Statement. " & ex.Message, MsgBoxStyle.Critical)
+        End Try
     End Sub
 
 #Region "ListView Sorting Procedures"
@@ -305,6 +313,7 @@ Partial Public Class frmConfig
                                 With New frmRouterDialog(0)
                                     .StartPosition = FormStartPosition.CenterParent
                                     .ShowDialog()
+                                    .Dispose()
                                 End With
                             Case Else
                                 objDB.Execute(AddNew)
@@ -322,6 +331,7 @@ Partial Public Class frmConfig
                             With New frmRouterDialog(CInt(CStr(Me.lstTickets.SelectedItems(0).Tag).Substring(CStr(Me.lstTickets.SelectedItems(0).Tag).LastIndexOf("=") + 1).Trim(";"c).Trim("'"c)))
                                 .StartPosition = FormStartPosition.CenterParent
                                 .ShowDialog()
+                                .Dispose()
                             End With
                         End If
                 End Select
@@ -344,6 +354,7 @@ Partial Public Class frmConfig
                         .StartPosition = FormStartPosition.CenterParent
                         .ShowDialog()
                         If .DialogResult = Windows.Forms.DialogResult.OK Then displayData()
+                        .Dispose()
                     End With
                 End If
                 Select Case lstTickets.Columns(0).Text.ToLower
