@@ -317,7 +317,9 @@ Public Class frmContacts
         Else
             textbox.BackColor = SystemColors.Window
         End If
-        Me.btnAddNew.Enabled = True
+        If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CanWrite) Then
+            Me.btnAddNew.Enabled = True
+        End If
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
@@ -343,6 +345,7 @@ Public Class frmContacts
                         Dim HostedContactLock As Integer = CType(objConfig.Prop("HostedContactLock", "0"), Integer)
                         If HostedContactLock > m_ContactID Then
                             MsgBox("This item is controlled by a Master system and cannot be changed here.", MsgBoxStyle.Critical, "Edit Access Denied")
+                            Me.Cursor = Cursors.Default
                             Exit Sub
                         End If
 
@@ -461,7 +464,9 @@ Public Class frmContacts
             Else
                 MsgBox("Missing First or Last Name or Web Password requires at least 4 characters.", MsgBoxStyle.Critical)
             End If
-        Catch
+        Catch ex As Exception
+            LogEvent("Error at 'frmContacts.vb -> btnAddNew_Click'.  Message: " & ex.Message)
+            MsgBox("The contact could not be saved: " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
         Me.Cursor = Cursors.Default
@@ -475,7 +480,7 @@ Public Class frmContacts
                 cbxLocations.Items.AddRange(objCache.GetList(objCache.RSLocations.Tables(0).Select("ClientID=" & GetIDFromCombo(cbxClients)), "Name", "LocationID", "", Chr(0)))
             End If
             cbxLocations.SelectedIndex = 0
-            btnAddNew.Enabled = True
+            If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CanWrite) Then btnAddNew.Enabled = True
         Catch
         End Try
     End Sub
