@@ -2,6 +2,7 @@ Public Class frmCrossRef
 
     Public Sub New()
         InitializeComponent()
+        Me.KeyPreview = True
     End Sub
 
     Public Sub displayData(ByVal sender As Object, ByVal computerID As Integer, ByVal table As String, ByVal scope As Integer)
