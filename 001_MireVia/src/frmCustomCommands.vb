@@ -30,8 +30,12 @@ Public Class frmCustomCommands
     Me.Close()
   End Sub
 
+  Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
+
   Private Sub frmCustomCommands_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-    Me.Icon = Drawing.Icon.FromHandle(DirectCast(objFrmMain.imgListNav.Images(21), System.Drawing.Bitmap).GetHicon)
+    Dim hIcon As IntPtr = DirectCast(objFrmMain.imgListNav.Images(21), System.Drawing.Bitmap).GetHicon
+    Me.Icon = DirectCast(Drawing.Icon.FromHandle(hIcon).Clone(), Drawing.Icon)
+    If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
     objDB = objdbfrm
     getObjectBounds(Me)
     refreshToolTips()
@@ -70,7 +74,11 @@ Public Class frmCustomCommands
 
   Private Sub DeselectText()
     Try
-      System.Threading.Thread.Sleep(100)
+      If Me.InvokeRequired Then
+        System.Threading.Thread.Sleep(100)
+        Me.BeginInvoke(New MethodInvoker(AddressOf DeselectText))
+        Exit Sub
+      End If
       'Deselect and Remove Focus from Main Text Box
       cbxAppid.Select(0, 0)
       cbxExtraField.Select(0, 0)
@@ -180,7 +188,7 @@ Public Class frmCustomCommands
           sSQL &= "ExtraField=" & GetIDFromCombo(Me.cbxExtraField) & ","
           sSQL &= "Local=" & Me.cbxLocal.SelectedIndex
           sSQL &= " Where ID=" & m_CMDID
-          objDB.Execute(sSQL)
+          If objDB.Execute(sSQL) < 0 Then Throw New Exception("The database refused the statement.")
           FullTreeRefresh()
         Case "NEW"
           sSQL = "Insert into CustomCommands (Name,Command,Parameters,OutPutFile,DataToSend,AppID,ExtraField,Local) Values("
@@ -192,15 +200,16 @@ Public Class frmCustomCommands
           sSQL &= GetIDFromCombo(cbxAppid) & ","
           sSQL &= GetIDFromCombo(cbxExtraField) & ","
           sSQL &= Me.cbxLocal.SelectedIndex & ");"
-          objDB.Execute(sSQL)
+          If objDB.Execute(sSQL) < 0 Then Throw New Exception("The database refused the statement.")
           sSQL = Nothing
           FullTreeRefresh()
       End Select
       Me.btnAddNew.Enabled = False
-    Catch
-      'ignore errors
+    Catch ex As Exception
+      MsgBox("The command could not be saved." & vbCrLf & ex.Message, MsgBoxStyle.Critical, "Save Failed")
+      Exit Sub
     End Try
-    ' The form closes whether or not the statement succeeded, because errors above are swallowed.
+    ' The form closes only when the statement succeeded; on an error it stays open with the edits.
     Me.Close()
   End Sub
 
