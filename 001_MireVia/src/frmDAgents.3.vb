@@ -325,9 +325,9 @@ Partial Public Class frmDAgents
 					' "In the past" applies only to intervals over 14400 s whose last scan is more
 					' than 8 intervals old. A last scan more than 4 intervals in the future counts
 					' as disabled.
-					If (DateDiff(DateInterval.Second, CType(drw.Item("LastScan"), Date), Now) > ConsideredDisabeled) AndAlso CInt(drw.Item("interval")) > 14400 Then
+					If (DateDiff(DateInterval.Second, dtpNextRunTime.Value, Now) > ConsideredDisabeled) AndAlso CInt(drw.Item("interval")) > 14400 Then
 						Me.txtErrorMessageStatus.Text = "Monitor is in the past, Reset this monitor to bring it back in service"
-					ElseIf (DateDiff(DateInterval.Second, CType(drw.Item("LastScan"), Date), Now) < -ConsideredBroken) Then
+					ElseIf (DateDiff(DateInterval.Second, dtpNextRunTime.Value, Now) < -ConsideredBroken) Then
 						Me.txtErrorMessageStatus.Text = "Monitor has been disabled, Reset this monitor to bring it back in service"
 					Else
 						Me.txtErrorMessageStatus.Text = ""
@@ -440,6 +440,7 @@ Partial Public Class frmDAgents
         Try
             Dim itm As String
             ' The group ID is the part after the null character. An empty result becomes "0".
+            m_Groups = Nothing
             For Each itm In lstGroups.Items
                 m_Groups = m_Groups & itm.Substring(itm.IndexOf(vbNullChar) + 1) & ","
             Next
