@@ -289,7 +289,7 @@ Partial Public Class frmDAgents
     Private Function getAlertAction(ByVal alertAction As Integer) As String
         Dim returnVal As String = ""
         Do While alertAction > 0
-            Select Case alertAction
+            Select Case alertAction And -alertAction
                 Case (1 And alertAction)
                     returnVal &= "Raise Alert "
                     alertAction -= 1
@@ -521,8 +521,9 @@ Partial Public Class frmDAgents
             End If
 
             fp = Nothing
-        Catch
-
+        Catch ex As Exception
+            g_Logger.LogEventHandler("None", ex)
+            MessageBox.Show("Export failed: " & ex.Message, "Export", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
