@@ -57,6 +57,7 @@ Partial Public Class frmDataMine
 
     Private Sub refreshToolTips()
         With Me
+            If tTip IsNot Nothing Then tTip.Dispose()
             tTip = New ToolTip
             ' A new ToolTip is created on every call, and tips are only added when the
             ' ShowToolTips window setting is true.
@@ -265,6 +266,8 @@ Partial Public Class frmDataMine
             Cursor = Cursors.Default
         Catch ex As Exception
             LogException(ex, "Error in TicketMenuClick: ")
+        Finally
+            Cursor = Cursors.Default
         End Try
     End Sub
 
@@ -603,6 +606,9 @@ Partial Public Class frmDataMine
                         iconControl = contactsIconString
                         ' Client ID 0 is always included along with the user's own clients.
                         sih.WhereStatement.AppendFormat("{0} contacts.clientid in (0, {1}) ", If(String.IsNullOrEmpty(sih.WhereStatement.ToString()), String.Empty, " AND"), g_Permissions.ClientList)
+                    Else
+                        ResetLabListView()
+                        Return
                     End If
                 Case SearchTypes.AdvancedNetDevices
                     Id = "networkdevices.deviceid"
