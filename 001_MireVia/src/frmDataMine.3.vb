@@ -117,6 +117,7 @@ Partial Public Class frmDataMine
                 ' stay after Trim and before any category is filled.
                 Keyword = Keyword.Replace("'", "''")
                 lvMain.BeginUpdate()
+                Try
 
                 ' The ALL test ignores case. A single category gets its header index from the
                 ' upper-cased name, but is passed on with its typed case.
@@ -136,7 +137,9 @@ Partial Public Class frmDataMine
                 ' Runs once after all categories have filled, while redraw is still suspended.
                 modMainHelper.setColumnWidth(lvMain, 350)
 
+                Finally
                 lvMain.EndUpdate()
+                End Try
 
             End If
 
