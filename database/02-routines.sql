@@ -242,7 +242,7 @@ END//
 -- against objCache.Clients on column 0, Tickets and Passwords on column 6, Product keys on
 -- column 7, Locations on column 9. Only rows of clients/computers in the user's usersec are
 -- returned; page 1 is the first pageSize rows. A page below 1 is an error: the caller steps back
--- a page from an empty one and stops at the failed call (no rows, no result).
+-- a page from an empty one, but not below page 1.
 DROP PROCEDURE IF EXISTS `sp_ComputerSimpleSearch`//
 CREATE PROCEDURE `sp_ComputerSimpleSearch`(IN p_s VARCHAR(255), IN p_pg INT, IN p_sz INT, IN p_uid INT)
 BEGIN

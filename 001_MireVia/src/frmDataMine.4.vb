@@ -37,23 +37,23 @@ Partial Public Class frmDataMine
 
                         If g_ContactsPage = 1 Then
                             ' On page 1 the heading may still carry an older suffix. Dropping the
-                            ' last two characters removes one digit and the closing parenthesis,
+                            ' closing parenthesis and the trailing digits removes the old number,
                             ' so "Contacts (Page3)" becomes "Contacts (Page1)". A "(" at position
                             ' 0 is not counted, and then " (Page1)" is appended instead.
                             If (lvMain.Items(i).Text).IndexOf("(") > 0 Then
                                 Dim Text As String = lvMain.Items(i).Text
-                                Text = Mid(Text, 1, Text.Length - 2)
+                                Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                                 Text = Text & g_ContactsPage & ")"
                                 lvMain.Items(i).Text = Text
                             Else
                                 lvMain.Items(i).Text = lvMain.Items(i).Text & " (Page1)"
                             End If
                         Else
-                            ' Later pages expect the heading to already end in a one-digit page
+                            ' Later pages expect the heading to already end in a page
                             ' number and ")", as page 1 leaves it. For example, "Contacts (Page1)"
                             ' on page 2 becomes "Contacts (Page2)".
                             Dim Text As String = lvMain.Items(i).Text
-                            Text = Mid(Text, 1, Text.Length - 2)
+                            Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                             Text = Text & g_ContactsPage & ")"
                             lvMain.Items(i).Text = Text
                         End If
@@ -73,25 +73,25 @@ Partial Public Class frmDataMine
                                     ' gives "ID-42". A null id leaves the item without a tag.
                                     If Not (dr.IsNull(0)) Then lvItem.Tag = "ID-" & CStr(dr.Item(0))
                                     If Not (dr.IsNull(1)) Then lvItem.Text = dr.Item(1)
-                                    ' A null cell adds no sub item, so every later value in that
-                                    ' row moves one column to the left.
-                                    If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2)))
+                                    ' A null cell adds an empty sub item, so every later value in
+                                    ' that row stays under its own column.
+                                    If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2))) Else lvItem.SubItems.Add("")
 
-                                    If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3)))
-                                    If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4)))
-                                    If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5)))
-                                    If Not (dr.IsNull(6)) Then lvItem.SubItems.Add(CStr(dr.Item(6)))
-                                    If Not (dr.IsNull(7)) Then lvItem.SubItems.Add(CStr(dr.Item(7)))
-                                    If Not (dr.IsNull(8)) Then lvItem.SubItems.Add(CStr(dr.Item(8)))
-                                    If Not (dr.IsNull(9)) Then lvItem.SubItems.Add(CStr(dr.Item(9)))
-                                    If Not (dr.IsNull(10)) Then lvItem.SubItems.Add(CStr(dr.Item(10)))
-                                    If Not (dr.IsNull(11)) Then lvItem.SubItems.Add(CStr(dr.Item(11)))
-                                    If Not (dr.IsNull(12)) Then lvItem.SubItems.Add(CStr(dr.Item(12)))
-                                    If Not (dr.IsNull(13)) Then lvItem.SubItems.Add(CStr(dr.Item(13)))
-                                    If Not (dr.IsNull(14)) Then lvItem.SubItems.Add(CStr(dr.Item(14)))
-                                    If Not (dr.IsNull(15)) Then lvItem.SubItems.Add(CStr(dr.Item(15)))
-                                    If Not (dr.IsNull(16)) Then lvItem.SubItems.Add(CStr(dr.Item(16)))
-                                    If Not (dr.IsNull(17)) Then lvItem.SubItems.Add(CStr(dr.Item(17)))
+                                    If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(6)) Then lvItem.SubItems.Add(CStr(dr.Item(6))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(7)) Then lvItem.SubItems.Add(CStr(dr.Item(7))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(8)) Then lvItem.SubItems.Add(CStr(dr.Item(8))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(9)) Then lvItem.SubItems.Add(CStr(dr.Item(9))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(10)) Then lvItem.SubItems.Add(CStr(dr.Item(10))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(11)) Then lvItem.SubItems.Add(CStr(dr.Item(11))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(12)) Then lvItem.SubItems.Add(CStr(dr.Item(12))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(13)) Then lvItem.SubItems.Add(CStr(dr.Item(13))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(14)) Then lvItem.SubItems.Add(CStr(dr.Item(14))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(15)) Then lvItem.SubItems.Add(CStr(dr.Item(15))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(16)) Then lvItem.SubItems.Add(CStr(dr.Item(16))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(17)) Then lvItem.SubItems.Add(CStr(dr.Item(17))) Else lvItem.SubItems.Add("")
                                     ' rowIndex starts at 1, so the rows go straight below the
                                     ' heading in result order. With the heading at index 3, three
                                     ' rows land at 4, 5 and 6.
@@ -99,14 +99,16 @@ Partial Public Class frmDataMine
                                     rowIndex = rowIndex + 1
                                 Next
                             Else
-                                ' An empty page steps the counter back one and runs the fill
-                                ' again, so paging past the end shows the last page that had rows.
-                                ' The repeat call rebuilds the heading text and reruns the query,
-                                ' and Exit Sub returns at once because that call has already done
-                                ' the work.
-                                g_ContactsPage = g_ContactsPage - 1
-                                psFillArea(i, category, search)
-                                Exit Sub
+                                ' An empty page after page 1 steps the counter back one and runs
+                                ' the fill again, so paging past the end shows the last page that
+                                ' had rows. The repeat call rebuilds the heading text and reruns
+                                ' the query, and Exit Sub returns at once because that call has
+                                ' already done the work.
+                                If g_ContactsPage > 1 Then
+                                    g_ContactsPage = g_ContactsPage - 1
+                                    psFillArea(i, category, search)
+                                    Exit Sub
+                                End If
                             End If
                         End If
 
@@ -126,7 +128,7 @@ Partial Public Class frmDataMine
                         If g_ClientsPage = 1 Then
                             If (lvMain.Items(i).Text).IndexOf("(") > 0 Then
                                 Dim Text As String = lvMain.Items(i).Text
-                                Text = Mid(Text, 1, Text.Length - 2)
+                                Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                                 Text = Text & g_ClientsPage & ")"
                                 lvMain.Items(i).Text = Text
                             Else
@@ -134,7 +136,7 @@ Partial Public Class frmDataMine
                             End If
                         Else
                             Dim Text As String = lvMain.Items(i).Text
-                            Text = Mid(Text, 1, Text.Length - 2)
+                            Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                             Text = Text & g_ClientsPage & ")"
                             lvMain.Items(i).Text = Text
                         End If
@@ -152,24 +154,26 @@ Partial Public Class frmDataMine
                                     If objCache.Clients.ContainsKey(CInt(dr(0))) Then
                                         If Not (dr.IsNull(0)) Then lvItem.Tag = "ID-" & CStr(dr.Item(0))
                                         If Not (dr.IsNull(1)) Then lvItem.Text = dr.Item(1)
-                                        If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2)))
-                                        If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3)))
-                                        If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4)))
-                                        If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5)))
-                                        If Not (dr.IsNull(6)) Then lvItem.SubItems.Add(CStr(dr.Item(6)))
-                                        If Not (dr.IsNull(7)) Then lvItem.SubItems.Add(CStr(dr.Item(7)))
-                                        If Not (dr.IsNull(8)) Then lvItem.SubItems.Add(CStr(dr.Item(8)))
-                                        If Not (dr.IsNull(9)) Then lvItem.SubItems.Add(CStr(dr.Item(9)))
-                                        If Not (dr.IsNull(10)) Then lvItem.SubItems.Add(CStr(dr.Item(10)))
-                                        If Not (dr.IsNull(11)) Then lvItem.SubItems.Add(CStr(dr.Item(11)))
+                                        If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(6)) Then lvItem.SubItems.Add(CStr(dr.Item(6))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(7)) Then lvItem.SubItems.Add(CStr(dr.Item(7))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(8)) Then lvItem.SubItems.Add(CStr(dr.Item(8))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(9)) Then lvItem.SubItems.Add(CStr(dr.Item(9))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(10)) Then lvItem.SubItems.Add(CStr(dr.Item(10))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(11)) Then lvItem.SubItems.Add(CStr(dr.Item(11))) Else lvItem.SubItems.Add("")
                                         lvMain.Items.Insert(i + (rowIndex), lvItem)
                                         rowIndex = rowIndex + 1
                                     End If
                                 Next
                             Else
-                                g_ClientsPage = g_ClientsPage - 1
-                                psFillArea(i, category, search)
-                                Exit Sub
+                                If g_ClientsPage > 1 Then
+                                    g_ClientsPage = g_ClientsPage - 1
+                                    psFillArea(i, category, search)
+                                    Exit Sub
+                                End If
                             End If
                         End If
 
@@ -189,7 +193,7 @@ Partial Public Class frmDataMine
                         If g_TicketsPage = 1 Then
                             If (lvMain.Items(i).Text).IndexOf("(") > 0 Then
                                 Dim Text As String = lvMain.Items(i).Text
-                                Text = Mid(Text, 1, Text.Length - 2)
+                                Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                                 Text = Text & g_TicketsPage & ")"
                                 lvMain.Items(i).Text = Text
                             Else
@@ -197,7 +201,7 @@ Partial Public Class frmDataMine
                             End If
                         Else
                             Dim Text As String = lvMain.Items(i).Text
-                            Text = Mid(Text, 1, Text.Length - 2)
+                            Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                             Text = Text & g_TicketsPage & ")"
                             lvMain.Items(i).Text = Text
                         End If
@@ -214,19 +218,21 @@ Partial Public Class frmDataMine
                                         ' Ticket rows use column 0, the same value as the tag, as
                                         ' their text.
                                         If Not (dr.IsNull(0)) Then lvItem.Text = dr.Item(0)
-                                        If Not (dr.IsNull(1)) Then lvItem.SubItems.Add(CStr(dr.Item(1)))
-                                        If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2)))
-                                        If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3)))
-                                        If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4)))
-                                        If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5)))
+                                        If Not (dr.IsNull(1)) Then lvItem.SubItems.Add(CStr(dr.Item(1))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5))) Else lvItem.SubItems.Add("")
                                         lvMain.Items.Insert(i + (rowIndex), lvItem)
                                         rowIndex = rowIndex + 1
                                     End If
                                 Next
                             Else
-                                g_TicketsPage = g_TicketsPage - 1
-                                psFillArea(i, category, search)
-                                Exit Sub
+                                If g_TicketsPage > 1 Then
+                                    g_TicketsPage = g_TicketsPage - 1
+                                    psFillArea(i, category, search)
+                                    Exit Sub
+                                End If
                             End If
                         End If
 
@@ -244,7 +250,7 @@ Partial Public Class frmDataMine
                         If g_ComputersPage = 1 Then
                             If (lvMain.Items(i).Text).IndexOf("(") > 0 Then
                                 Dim Text As String = lvMain.Items(i).Text
-                                Text = Mid(Text, 1, Text.Length - 2)
+                                Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                                 Text = Text & g_ComputersPage & ")"
                                 lvMain.Items(i).Text = Text
                             Else
@@ -252,7 +258,7 @@ Partial Public Class frmDataMine
                             End If
                         Else
                             Dim Text As String = lvMain.Items(i).Text
-                            Text = Mid(Text, 1, Text.Length - 2)
+                            Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                             Text = Text & g_ComputersPage & ")"
                             lvMain.Items(i).Text = Text
                         End If
@@ -268,26 +274,25 @@ Partial Public Class frmDataMine
                                     If Not (dr.IsNull(0)) Then lvItem.Tag = "ID-" & CStr(dr.Item(0))
                                     If Not (dr.IsNull(1)) Then lvItem.Text = dr.Item(1)
 
-                                    If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2)))
-                                    If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3)))
-                                    If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4)))
-                                    If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5)))
-                                    If Not (dr.IsNull(6)) Then lvItem.SubItems.Add(CStr(dr.Item(6)))
-                                    If Not (dr.IsNull(7)) Then lvItem.SubItems.Add(CStr(dr.Item(7)))
-                                    If Not (dr.IsNull(8)) Then lvItem.SubItems.Add(CStr(dr.Item(8)))
-                                    If Not (dr.IsNull(9)) Then lvItem.SubItems.Add(CStr(dr.Item(9)))
+                                    If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(6)) Then lvItem.SubItems.Add(CStr(dr.Item(6))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(7)) Then lvItem.SubItems.Add(CStr(dr.Item(7))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(8)) Then lvItem.SubItems.Add(CStr(dr.Item(8))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(9)) Then lvItem.SubItems.Add(CStr(dr.Item(9))) Else lvItem.SubItems.Add("")
 
-                                    If Not (dr.IsNull(10)) Then lvItem.SubItems.Add(CStr(dr.Item(10)))
-                                    If Not (dr.IsNull(11)) Then lvItem.SubItems.Add(CStr(dr.Item(11)))
-                                    If Not (dr.IsNull(12)) Then lvItem.SubItems.Add(CStr(dr.Item(12)))
-                                    If Not (dr.IsNull(13)) Then lvItem.SubItems.Add(CStr(dr.Item(13)))
-                                    If Not (dr.IsNull(14)) Then lvItem.SubItems.Add(CStr(dr.Item(14)))
-                                    If Not (dr.IsNull(15)) Then lvItem.SubItems.Add(CStr(dr.Item(15)))
-                                    If Not (dr.IsNull(16)) Then lvItem.SubItems.Add(CStr(dr.Item(16)))
+                                    If Not (dr.IsNull(10)) Then lvItem.SubItems.Add(CStr(dr.Item(10))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(11)) Then lvItem.SubItems.Add(CStr(dr.Item(11))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(12)) Then lvItem.SubItems.Add(CStr(dr.Item(12))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(13)) Then lvItem.SubItems.Add(CStr(dr.Item(13))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(14)) Then lvItem.SubItems.Add(CStr(dr.Item(14))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(15)) Then lvItem.SubItems.Add(CStr(dr.Item(15))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(16)) Then lvItem.SubItems.Add(CStr(dr.Item(16))) Else lvItem.SubItems.Add("")
 
-                                    ' Columns 17 and 18 add an empty sub item when null, so the
-                                    ' values after them stay under their own headings. Other null
-                                    ' cells still shift later values left.
+                                    ' A null cell adds an empty sub item, so the values after it
+                                    ' stay under their own headings.
                                     If Not (dr.IsNull(17)) Then
                                         lvItem.SubItems.Add(CStr(dr.Item(17)))
                                     Else
@@ -300,17 +305,19 @@ Partial Public Class frmDataMine
                                         lvItem.SubItems.Add("")
                                     End If
 
-                                    If Not (dr.IsNull(19)) Then lvItem.SubItems.Add(CStr(dr.Item(19)))
-                                    If Not (dr.IsNull(20)) Then lvItem.SubItems.Add(CStr(dr.Item(20)))
-                                    If Not (dr.IsNull(21)) Then lvItem.SubItems.Add(CStr(dr.Item(21)))
-                                    If Not (dr.IsNull(22)) Then lvItem.SubItems.Add(CStr(dr.Item(22)))
+                                    If Not (dr.IsNull(19)) Then lvItem.SubItems.Add(CStr(dr.Item(19))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(20)) Then lvItem.SubItems.Add(CStr(dr.Item(20))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(21)) Then lvItem.SubItems.Add(CStr(dr.Item(21))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(22)) Then lvItem.SubItems.Add(CStr(dr.Item(22))) Else lvItem.SubItems.Add("")
                                     lvMain.Items.Insert(i + rowIndex, lvItem)
                                     rowIndex = rowIndex + 1
                                 Next
                             Else
-                                g_ComputersPage = g_ComputersPage - 1
-                                psFillArea(i, category, search)
-                                Exit Sub
+                                If g_ComputersPage > 1 Then
+                                    g_ComputersPage = g_ComputersPage - 1
+                                    psFillArea(i, category, search)
+                                    Exit Sub
+                                End If
                             End If
                         End If
 
@@ -329,7 +336,7 @@ Partial Public Class frmDataMine
                         If g_ComputersPage = 1 Then
                             If (lvMain.Items(i).Text).IndexOf("(") > 0 Then
                                 Dim Text As String = lvMain.Items(i).Text
-                                Text = Mid(Text, 1, Text.Length - 2)
+                                Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                                 Text = Text & g_ComputersPage & ")"
                                 lvMain.Items(i).Text = Text
                             Else
@@ -337,7 +344,7 @@ Partial Public Class frmDataMine
                             End If
                         Else
                             Dim Text As String = lvMain.Items(i).Text
-                            Text = Mid(Text, 1, Text.Length - 2)
+                            Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                             Text = Text & g_ComputersPage & ")"
                             lvMain.Items(i).Text = Text
                         End If
@@ -351,22 +358,22 @@ Partial Public Class frmDataMine
                                     If Not (dr.IsNull(0)) Then lvItem.Tag = "ID-" & CStr(dr.Item(0))
                                     If Not (dr.IsNull(1)) Then lvItem.Text = dr.Item(1)
 
-                                    If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2)))
-                                    If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3)))
-                                    If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4)))
-                                    If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5)))
-                                    If Not (dr.IsNull(6)) Then lvItem.SubItems.Add(CStr(dr.Item(6)))
-                                    If Not (dr.IsNull(7)) Then lvItem.SubItems.Add(CStr(dr.Item(7)))
-                                    If Not (dr.IsNull(8)) Then lvItem.SubItems.Add(CStr(dr.Item(8)))
-                                    If Not (dr.IsNull(9)) Then lvItem.SubItems.Add(CStr(dr.Item(9)))
+                                    If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(6)) Then lvItem.SubItems.Add(CStr(dr.Item(6))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(7)) Then lvItem.SubItems.Add(CStr(dr.Item(7))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(8)) Then lvItem.SubItems.Add(CStr(dr.Item(8))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(9)) Then lvItem.SubItems.Add(CStr(dr.Item(9))) Else lvItem.SubItems.Add("")
 
-                                    If Not (dr.IsNull(10)) Then lvItem.SubItems.Add(CStr(dr.Item(10)))
-                                    If Not (dr.IsNull(11)) Then lvItem.SubItems.Add(CStr(dr.Item(11)))
-                                    If Not (dr.IsNull(12)) Then lvItem.SubItems.Add(CStr(dr.Item(12)))
-                                    If Not (dr.IsNull(13)) Then lvItem.SubItems.Add(CStr(dr.Item(13)))
-                                    If Not (dr.IsNull(14)) Then lvItem.SubItems.Add(CStr(dr.Item(14)))
-                                    If Not (dr.IsNull(15)) Then lvItem.SubItems.Add(CStr(dr.Item(15)))
-                                    If Not (dr.IsNull(16)) Then lvItem.SubItems.Add(CStr(dr.Item(16)))
+                                    If Not (dr.IsNull(10)) Then lvItem.SubItems.Add(CStr(dr.Item(10))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(11)) Then lvItem.SubItems.Add(CStr(dr.Item(11))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(12)) Then lvItem.SubItems.Add(CStr(dr.Item(12))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(13)) Then lvItem.SubItems.Add(CStr(dr.Item(13))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(14)) Then lvItem.SubItems.Add(CStr(dr.Item(14))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(15)) Then lvItem.SubItems.Add(CStr(dr.Item(15))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(16)) Then lvItem.SubItems.Add(CStr(dr.Item(16))) Else lvItem.SubItems.Add("")
 
                                     If Not (dr.IsNull(17)) Then
                                         lvItem.SubItems.Add(CStr(dr.Item(17)))
@@ -380,17 +387,19 @@ Partial Public Class frmDataMine
                                         lvItem.SubItems.Add("")
                                     End If
 
-                                    If Not (dr.IsNull(19)) Then lvItem.SubItems.Add(CStr(dr.Item(19)))
-                                    If Not (dr.IsNull(20)) Then lvItem.SubItems.Add(CStr(dr.Item(20)))
-                                    If Not (dr.IsNull(21)) Then lvItem.SubItems.Add(CStr(dr.Item(21)))
-                                    If Not (dr.IsNull(22)) Then lvItem.SubItems.Add(CStr(dr.Item(22)))
+                                    If Not (dr.IsNull(19)) Then lvItem.SubItems.Add(CStr(dr.Item(19))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(20)) Then lvItem.SubItems.Add(CStr(dr.Item(20))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(21)) Then lvItem.SubItems.Add(CStr(dr.Item(21))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(22)) Then lvItem.SubItems.Add(CStr(dr.Item(22))) Else lvItem.SubItems.Add("")
                                     lvMain.Items.Insert(i + rowIndex, lvItem)
                                     rowIndex = rowIndex + 1
                                 Next
                             Else
-                                g_ComputersPage = g_ComputersPage - 1
-                                psFillArea(i, category, search)
-                                Exit Sub
+                                If g_ComputersPage > 1 Then
+                                    g_ComputersPage = g_ComputersPage - 1
+                                    psFillArea(i, category, search)
+                                    Exit Sub
+                                End If
                             End If
                         End If
 
@@ -407,7 +416,7 @@ Partial Public Class frmDataMine
                         If g_LocationsPage = 1 Then
                             If (lvMain.Items(i).Text).IndexOf("(") > 0 Then
                                 Dim Text As String = lvMain.Items(i).Text
-                                Text = Mid(Text, 1, Text.Length - 2)
+                                Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                                 Text = Text & g_LocationsPage & ")"
                                 lvMain.Items(i).Text = Text
                             Else
@@ -415,7 +424,7 @@ Partial Public Class frmDataMine
                             End If
                         Else
                             Dim Text As String = lvMain.Items(i).Text
-                            Text = Mid(Text, 1, Text.Length - 2)
+                            Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                             Text = Text & g_LocationsPage & ")"
                             lvMain.Items(i).Text = Text
                         End If
@@ -430,21 +439,23 @@ Partial Public Class frmDataMine
                                         Dim lvItem As New ListViewItem
                                         If Not (dr.IsNull(0)) Then lvItem.Tag = "ID-" & CStr(dr.Item(0))
                                         If Not (dr.IsNull(1)) Then lvItem.Text = dr.Item(1)
-                                        If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2)))
-                                        If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3)))
-                                        If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4)))
-                                        If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5)))
-                                        If Not (dr.IsNull(6)) Then lvItem.SubItems.Add(CStr(dr.Item(6)))
-                                        If Not (dr.IsNull(7)) Then lvItem.SubItems.Add(CStr(dr.Item(7)))
-                                        If Not (dr.IsNull(8)) Then lvItem.SubItems.Add(CStr(dr.Item(8)))
+                                        If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(6)) Then lvItem.SubItems.Add(CStr(dr.Item(6))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(7)) Then lvItem.SubItems.Add(CStr(dr.Item(7))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(8)) Then lvItem.SubItems.Add(CStr(dr.Item(8))) Else lvItem.SubItems.Add("")
                                         lvMain.Items.Insert(i + rowIndex, lvItem)
                                         rowIndex = rowIndex + 1
                                     End If
                                 Next
                             Else
-                                g_LocationsPage = g_LocationsPage - 1
-                                psFillArea(i, category, search)
-                                Exit Sub
+                                If g_LocationsPage > 1 Then
+                                    g_LocationsPage = g_LocationsPage - 1
+                                    psFillArea(i, category, search)
+                                    Exit Sub
+                                End If
                             End If
                         End If
 
@@ -462,7 +473,7 @@ Partial Public Class frmDataMine
                         If g_ProductKeysPage = 1 Then
                             If (lvMain.Items(i).Text).IndexOf("(") > 0 Then
                                 Dim Text As String = lvMain.Items(i).Text
-                                Text = Mid(Text, 1, Text.Length - 2)
+                                Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                                 Text = Text & g_ProductKeysPage & ")"
                                 lvMain.Items(i).Text = Text
                             Else
@@ -470,7 +481,7 @@ Partial Public Class frmDataMine
                             End If
                         Else
                             Dim Text As String = lvMain.Items(i).Text
-                            Text = Mid(Text, 1, Text.Length - 2)
+                            Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                             Text = Text & g_ProductKeysPage & ")"
                             lvMain.Items(i).Text = Text
                         End If
@@ -485,19 +496,21 @@ Partial Public Class frmDataMine
                                         Dim lvItem As New ListViewItem
                                         If Not (dr.IsNull(0)) Then lvItem.Tag = "ID-" & CStr(dr.Item(0))
                                         If Not (dr.IsNull(1)) Then lvItem.Text = dr.Item(1)
-                                        If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2)))
-                                        If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3)))
-                                        If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4)))
-                                        If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5)))
-                                        If Not (dr.IsNull(6)) Then lvItem.SubItems.Add(CStr(dr.Item(6)))
+                                        If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(6)) Then lvItem.SubItems.Add(CStr(dr.Item(6))) Else lvItem.SubItems.Add("")
                                         lvMain.Items.Insert(i + rowIndex, lvItem)
                                         rowIndex = rowIndex + 1
                                     End If
                                 Next
                             Else
-                                g_ProductKeysPage = g_ProductKeysPage - 1
-                                psFillArea(i, category, search)
-                                Exit Sub
+                                If g_ProductKeysPage > 1 Then
+                                    g_ProductKeysPage = g_ProductKeysPage - 1
+                                    psFillArea(i, category, search)
+                                    Exit Sub
+                                End If
                             End If
                         End If
 
@@ -515,7 +528,7 @@ Partial Public Class frmDataMine
                         If g_PasswordsPage = 1 Then
                             If (lvMain.Items(i).Text).IndexOf("(") > 0 Then
                                 Dim Text As String = lvMain.Items(i).Text
-                                Text = Mid(Text, 1, Text.Length - 2)
+                                Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                                 Text = Text & g_PasswordsPage & ")"
                                 lvMain.Items(i).Text = Text
                             Else
@@ -523,7 +536,7 @@ Partial Public Class frmDataMine
                             End If
                         Else
                             Dim Text As String = lvMain.Items(i).Text
-                            Text = Mid(Text, 1, Text.Length - 2)
+                            Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                             Text = Text & g_PasswordsPage & ")"
                             lvMain.Items(i).Text = Text
                         End If
@@ -538,18 +551,20 @@ Partial Public Class frmDataMine
                                         Dim lvItem As New ListViewItem
                                         If Not (dr.IsNull(0)) Then lvItem.Tag = "ID-" & CStr(dr.Item(0))
                                         If Not (dr.IsNull(1)) Then lvItem.Text = dr.Item(1)
-                                        If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2)))
-                                        If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3)))
-                                        If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4)))
-                                        If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5)))
+                                        If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4))) Else lvItem.SubItems.Add("")
+                                        If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5))) Else lvItem.SubItems.Add("")
                                         lvMain.Items.Insert(i + rowIndex, lvItem)
                                         rowIndex = rowIndex + 1
                                     End If
                                 Next
                             Else
-                                g_PasswordsPage = g_PasswordsPage - 1
-                                psFillArea(i, category, search)
-                                Exit Sub
+                                If g_PasswordsPage > 1 Then
+                                    g_PasswordsPage = g_PasswordsPage - 1
+                                    psFillArea(i, category, search)
+                                    Exit Sub
+                                End If
                             End If
                         End If
 
@@ -568,7 +583,7 @@ Partial Public Class frmDataMine
                         If g_NetworkDevicesPage = 1 Then
                             If (lvMain.Items(i).Text).IndexOf("(") > 0 Then
                                 Dim Text As String = lvMain.Items(i).Text
-                                Text = Mid(Text, 1, Text.Length - 2)
+                                Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                                 Text = Text & g_NetworkDevicesPage & ")"
                                 lvMain.Items(i).Text = Text
                             Else
@@ -576,7 +591,7 @@ Partial Public Class frmDataMine
                             End If
                         Else
                             Dim Text As String = lvMain.Items(i).Text
-                            Text = Mid(Text, 1, Text.Length - 2)
+                            Text = Text.TrimEnd(")"c).TrimEnd("0123456789".ToCharArray())
                             Text = Text & g_NetworkDevicesPage & ")"
                             lvMain.Items(i).Text = Text
                         End If
@@ -590,23 +605,25 @@ Partial Public Class frmDataMine
                                     Dim lvItem As New ListViewItem
                                     If Not (dr.IsNull(0)) Then lvItem.Tag = "ID-" & CStr(dr.Item(0))
                                     If Not (dr.IsNull(1)) Then lvItem.Text = dr.Item(1)
-                                    If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2)))
-                                    If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3)))
+                                    If Not (dr.IsNull(2)) Then lvItem.SubItems.Add(CStr(dr.Item(2))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(3)) Then lvItem.SubItems.Add(CStr(dr.Item(3))) Else lvItem.SubItems.Add("")
                                     ' Column 8 is shown third, ahead of columns 4 to 7, so the
                                     ' display order differs from the order of the result columns.
-                                    If Not (dr.IsNull(8)) Then lvItem.SubItems.Add(CStr(dr.Item(8)))
-                                    If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4)))
-                                    If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5)))
+                                    If Not (dr.IsNull(8)) Then lvItem.SubItems.Add(CStr(dr.Item(8))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(4)) Then lvItem.SubItems.Add(CStr(dr.Item(4))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(5)) Then lvItem.SubItems.Add(CStr(dr.Item(5))) Else lvItem.SubItems.Add("")
 
-                                    If Not (dr.IsNull(6)) Then lvItem.SubItems.Add(CStr(dr.Item(6)))
-                                    If Not (dr.IsNull(7)) Then lvItem.SubItems.Add(CStr(dr.Item(7)))
+                                    If Not (dr.IsNull(6)) Then lvItem.SubItems.Add(CStr(dr.Item(6))) Else lvItem.SubItems.Add("")
+                                    If Not (dr.IsNull(7)) Then lvItem.SubItems.Add(CStr(dr.Item(7))) Else lvItem.SubItems.Add("")
                                     lvMain.Items.Insert(i + rowIndex, lvItem)
                                     rowIndex = rowIndex + 1
                                 Next
                             Else
-                                g_NetworkDevicesPage = g_NetworkDevicesPage - 1
-                                psFillArea(i, category, search)
-                                Exit Sub
+                                If g_NetworkDevicesPage > 1 Then
+                                    g_NetworkDevicesPage = g_NetworkDevicesPage - 1
+                                    psFillArea(i, category, search)
+                                    Exit Sub
+                                End If
                             End If
                         End If
                         Try
