@@ -151,7 +151,7 @@ Partial Public Class frmDataMine
                         ' Each limiting subquery gets its own alias (limTemp1, limTemp2, ...). The
                         ' inner JOIN drops every contact with no matching row in that subquery.
                         additionalJoinClauses.AppendFormat("     JOIN ({0}) as limTemp{1}" & NewLine & _
-                                                           "       ON {2} = limtemp{1}.{3}" & NewLine, _
+                                                           "       ON {2} = limTemp{1}.{3}" & NewLine, _
                                                            modifiedJoinClause, _
                                                            limitingJoinClauseCounter, _
                                                            key, _
@@ -531,7 +531,7 @@ Partial Public Class frmDataMine
                 If toConstrainTable = "networkdevices" OrElse usedTables.Contains(toConstrainTable.ToLower()) Then
                     Dim modifiedJoinClause As String = limitingJoinClauses(key)
                     sFromDelta.AppendFormat("JOIN ({0}) as limTemp{1}" & NewLine & _
-                                                           "  ON {2} = limtemp{1}.{3}" & NewLine, _
+                                                           "  ON {2} = limTemp{1}.{3}" & NewLine, _
                                                           modifiedJoinClause, _
                                                           limitingJoinClauseCounter, _
                                                           key, _
@@ -613,7 +613,7 @@ Partial Public Class frmDataMine
                                     Else
                                         ' The value is escaped before quoting. Because LIKE is
                                         ' used, % and _ in it still act as wildcards.
-                                        Return " computers.ComputerID NOT IN (SELECT ComputerID FROM " & related & " WHERE ComputerID = Computers.ComputerID AND " & related & "." & field & " LIKE '" & MySqlHelper.EscapeString(variable) & "') "
+                                        Return " computers.ComputerID NOT IN (SELECT ComputerID FROM " & related & " WHERE ComputerID = Computers.ComputerID AND " & related & ".`" & field & "` LIKE '" & MySqlHelper.EscapeString(variable) & "') "
                                     End If
                                 Else
                                     Return ""
@@ -659,11 +659,12 @@ Partial Public Class frmDataMine
                             whereClause = pfGetOp(op, variable, relatedTableAndColumn)
                         Else
                             Dim dictWithSql = New Dictionary(Of String, Object)()
-                            dictWithSql.Add("relatedTableAndColumn", relatedTableAndColumn.Split("."c)(0))
+                            dictWithSql.Add("relatedTable", relatedTableAndColumn.Split("."c)(0))
+                            dictWithSql.Add("relatedTableAndColumn", relatedTableAndColumn)
                             dictWithSql.Add("var", MySqlHelper.EscapeString(variable))
                             dictWithSql.Add("mainTable", mainTable)
                             dictWithSql.Add("IDcol", mainIdCol)
-                            whereClause = StringUtilities.DictFormat(" {mainTable}.{IDcol} NOT IN (SELECT {IDcol} FROM {relatedTableAndColumn} WHERE {IDcol} = {mainTable}.{IDcol} AND {relatedTableAndColumn} LIKE '{var}') ", dictWithSql)
+                            whereClause = StringUtilities.DictFormat(" {mainTable}.{IDcol} NOT IN (SELECT {IDcol} FROM {relatedTable} WHERE {IDcol} = {mainTable}.{IDcol} AND {relatedTableAndColumn} LIKE '{var}') ", dictWithSql)
                         End If
                     ElseIf Not field = "" Then
                         Dim fullFieldName As String
