@@ -14,6 +14,8 @@ Public Class frmDataView
     Dim mWorkspaceGuid As Guid
     Public LoadingList As Boolean
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
 
     Private Sub frmDataView_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         lstDataView.SaveListInfo()
@@ -33,7 +35,10 @@ Public Class frmDataView
     Private Sub frmDataView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Cursor = Cursors.WaitCursor
 
-        Me.Icon = System.Drawing.Icon.FromHandle(CType(objFrmMain.imgListNav.Images(105), System.Drawing.Bitmap).GetHicon())
+        Dim hIcon As IntPtr = CType(objFrmMain.imgListNav.Images(105), System.Drawing.Bitmap).GetHicon()
+        Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+        ' user32 is there on Windows only; elsewhere (Mono) the handle is no Win32 icon.
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
 
         If Me.Tag.ToString <> "Dataview Main" Then
 
@@ -55,6 +60,7 @@ Public Class frmDataView
         Dim strSQL As String
         Dim strName As String
         strName = InputBox("Enter name to save Dataview as", "Save Dataview", "Copy of " & mName, " "c, Nothing)
+        If strName = "" Then Exit Sub
         ' The comparison ignores case, and it only checks against the current view's name.
         If strName.ToLower = mName.ToLower Then
             MsgBox("Dataview cannot be the same name.", MsgBoxStyle.Critical)
@@ -187,7 +193,6 @@ Public Class frmDataView
                         .SQLWhere = curRow("SQLWhere").ToString.Trim
                     End If
 
-                    .SQLWhere = curRow("SQLWhere").ToString.Trim
                     .IDColumn = curRow("IDColumn").ToString.Trim
 
                     .SortField = curRow("SortField").ToString.Trim
