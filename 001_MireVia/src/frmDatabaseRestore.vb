@@ -127,7 +127,6 @@ Public Class frmDatabaseRestore
                 Else
                     MsgBox("No backup files found in folder """ & txtBackupFolder.Text & "\" & txtTablebase.Text & """", MsgBoxStyle.Critical)
                 End If
-                lstTables.EndUpdate()
             Else
                 MsgBox("Folder """ & txtBackupFolder.Text & "\" & txtTablebase.Text & """ does not Exist", MsgBoxStyle.Critical)
                 gbxBackupTables.Enabled = False
@@ -135,6 +134,7 @@ Public Class frmDatabaseRestore
         Catch ex As Exception
             MsgBox("Load Tables Error " & ex.Message, MsgBoxStyle.Critical)
         End Try
+        lstTables.EndUpdate()
         Me.Cursor = Cursors.Default
     End Sub
 
@@ -500,9 +500,11 @@ Public Class frmDatabaseRestore
             processInfo.UseShellExecute = False
             processInfo.CreateNoWindow = True
             theProcess = Process.Start(processInfo)
-            Dim result As String = theProcess.StandardError.ReadToEnd()
-            theProcess.WaitForExit()
-            Return result
+            Using theProcess
+                Dim result As String = theProcess.StandardError.ReadToEnd()
+                theProcess.WaitForExit()
+                Return result
+            End Using
         Catch ex As Exception
             Return ex.Message
         End Try
