@@ -135,7 +135,13 @@ Partial Public Class frmDataviewCreator
         ' Only six-character text is used to preset the dialog, read as RRGGBB pairs: "FF8000"
         ' gives 255, 128, 0. Any other length keeps the dialog's previous colour. The alpha is
         ' always 255.
-        If subject.Length = 6 Then colorDialogPicker.Color = Color.FromArgb(CInt("&H" & subject.Substring(0, 2)), CInt("&H" & subject.Substring(2, 2)), CInt("&H" & subject.Substring(4, 2)))
+        If subject.Length = 6 Then
+            Try
+                colorDialogPicker.Color = Color.FromArgb(CInt("&H" & subject.Substring(0, 2)), CInt("&H" & subject.Substring(2, 2)), CInt("&H" & subject.Substring(4, 2)))
+            Catch ex As InvalidCastException
+                ' Text that is not valid hex keeps the dialog's previous colour.
+            End Try
+        End If
         If (colorDialogPicker.ShowDialog(Me) = DialogResult.OK) Then
             With CType(MyButton.Parent.Controls(MyButton.Tag.ToString), TextBox)
                 ' Hex drops leading zeros, so Hex(10) is "A". Each channel is padded to two
