@@ -338,18 +338,18 @@ Partial Public Class frmDataviewCreator
 
         'List View Fields
         For Each objFieldListViewItem As ListViewItem In listViewFields.Items
-            If objFieldListViewItem.SubItems(11).Text = listViewTables.SelectedItems(0).Text Then
+            If objFieldListViewItem.SubItems(11).Text = listViewTables.SelectedItems(0).Text.ToLower Then
                 objFieldListViewItem.Remove()
             End If
         Next
 
         'Tree View Fields
         For Each objFieldTreeNode As TreeNode In treeViewFields.Nodes
-            If objFieldTreeNode.Text = listViewTables.SelectedItems(0).Text Then
+            If objFieldTreeNode.Text = listViewTables.SelectedItems(0).Text.ToLower Then
                 objFieldTreeNode.Nodes.Clear()
                 ' The table returns to the available list only by name. Its column nodes are
                 ' rebuilt by addTable.
-                treeViewAvailableTables.Nodes.Add(objFieldTreeNode.Text)
+                treeViewAvailableTables.Nodes.Add(listViewTables.SelectedItems(0).Text)
                 objFieldTreeNode.Remove()
             End If
         Next
@@ -423,6 +423,7 @@ Partial Public Class frmDataviewCreator
                 .SubItems.Add(nodeObject.Parent.Text)
                 .SubItems.Add("")
                 .SubItems.Add("")
+                .Tag = nodeObject
 
             End With
 
@@ -608,8 +609,8 @@ Partial Public Class frmDataviewCreator
     ''' <summary>
     ''' The first eight parts are font style ("A" for index 0), two color texts, alignment index,
     ''' null replacement, divisor, prefix and suffix. Each following group of six is: condition
-    ''' index, value, font style, two text values, and scope ("0" reads as Column, anything else as
-    ''' Row).
+    ''' index plus one, value, font style, two text values, and scope ("2" reads as Row, anything
+    ''' else as Column).
     ''' </summary>
     Private Sub loadFormat(ByVal formatString As String)
 
@@ -639,7 +640,7 @@ Partial Public Class frmDataviewCreator
             For i As Integer = 8 To formatStringSplit.Length - 1 Step 6
                 ' The combo is used to turn the stored index into its display text. This also
                 ' changes the combo's selection.
-                comboBoxFieldConditionCondition.SelectedIndex = CInt(formatStringSplit(i))
+                comboBoxFieldConditionCondition.SelectedIndex = CInt(formatStringSplit(i)) - 1
                 With listViewFieldConditions.Items.Add(comboBoxFieldConditionCondition.Text)
 
                     .SubItems.Add(formatStringSplit(i + 1))
@@ -651,7 +652,7 @@ Partial Public Class frmDataviewCreator
                     .SubItems.Add(comboBoxFieldConditionFontStyle.Text)
                     .SubItems.Add(formatStringSplit(i + 3))
                     .SubItems.Add(formatStringSplit(i + 4))
-                    If formatStringSplit(i + 5) = "0" Then
+                    If formatStringSplit(i + 5) <> "2" Then
                         .SubItems.Add("Column")
                     Else
                         .SubItems.Add("Row")
@@ -816,7 +817,7 @@ Partial Public Class frmDataviewCreator
 
         If ReferenceEquals(sender, checkBoxFieldShowColumn) Then
 
-            NumericUpDownShowOrder.Enabled = True
+            NumericUpDownShowOrder.Enabled = checkBoxFieldShowColumn.Checked
 
         End If
 
@@ -972,7 +973,14 @@ Partial Public Class frmDataviewCreator
     Handles fieldListRemoveColumnToolStripMenuItem.Click
 
         ' This assumes a field row is selected.
-        listViewFields.SelectedItems(0).Remove()
+        Dim removedItem As ListViewItem = listViewFields.SelectedItems(0)
+        Dim columnNode As TreeNode = TryCast(removedItem.Tag, TreeNode)
+        If columnNode IsNot Nothing Then
+            For Each tableNode As TreeNode In treeViewFields.Nodes
+                If tableNode.Text = removedItem.SubItems(11).Text Then tableNode.Nodes.Add(columnNode)
+            Next
+        End If
+        removedItem.Remove()
 
     End Sub
 
