@@ -328,13 +328,15 @@ Partial Public Class frmDataviewCreator
     End Function
 
     ''' <summary>
-    ''' This assumes a table row is selected. The table's fields are dropped from the field list by
-    ''' subitem 11, and its tree node goes back to the available tables.
+    ''' With no table row selected nothing is removed. The table's fields are dropped from the field
+    ''' list by subitem 11, and its tree node goes back to the available tables.
     ''' </summary>
     Private Sub RemoveToolStripMenuItem_Click(
     sender As Object,
     e As System.EventArgs) _
     Handles tableListRemoveToolStripMenuItem.Click
+
+        If listViewTables.SelectedItems.Count = 0 Then Return
 
         'List View Fields
         For Each objFieldListViewItem As ListViewItem In listViewFields.Items
@@ -972,7 +974,7 @@ Partial Public Class frmDataviewCreator
     e As System.EventArgs) _
     Handles fieldListRemoveColumnToolStripMenuItem.Click
 
-        ' This assumes a field row is selected.
+        If listViewFields.SelectedItems.Count = 0 Then Return
         Dim removedItem As ListViewItem = listViewFields.SelectedItems(0)
         Dim columnNode As TreeNode = TryCast(removedItem.Tag, TreeNode)
         If columnNode IsNot Nothing Then

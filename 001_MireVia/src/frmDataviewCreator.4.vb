@@ -6,6 +6,8 @@ Partial Public Class frmDataviewCreator
 
     Private Sub conditionListRemoveConditionToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles conditionListRemoveConditionToolStripMenuItem.Click
 
+        If listViewFieldConditions.SelectedItems.Count = 0 Then Return
+
         listViewFieldConditions.SelectedItems(0).Remove()
 
         buttonFieldCancel.Enabled = True
@@ -397,13 +399,12 @@ Partial Public Class frmDataviewCreator
                     ' The last row marked for sorting wins. The same holds for groupField and
                     ' idColumn below.
                     _props.sortField = li.SubItems(0).Text.Trim("`")
-                End If
-                If li.SubItems(5).Text = "Ascending" Then
-                    ' Every row in this branch overwrites sortOrder, so the last such row decides
-                    ' the order, whichever row is the sort field.
-                    _props.sortOrder = 0
-                Else
-                    _props.sortOrder = 1
+                    If li.SubItems(5).Text = "Ascending" Then
+                        ' The order is taken from the same row as the sort field.
+                        _props.sortOrder = 0
+                    Else
+                        _props.sortOrder = 1
+                    End If
                 End If
 
                 If li.SubItems(6).Text = "True" Then
@@ -424,7 +425,7 @@ Partial Public Class frmDataviewCreator
                     _props.formatControl &= li.SubItems(0).Text.Trim("`") & "," & li.SubItems(13).Text & "|"
                 End If
                 'if its showing dont show in description
-                If li.SubItems(7).Text = "True" And li.SubItems(3).Text = "None" Then
+                If li.SubItems(7).Text = "True" And li.SubItems(3).Text = "No Linking" Then
                     _props.hiddenlist &= li.SubItems(1).Text.Replace(",", ";;") & " as `" & li.SubItems(0).Text.Trim("`").Replace(",", ";;") & "`, "
                 End If
             End If
