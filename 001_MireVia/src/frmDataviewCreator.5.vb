@@ -16,10 +16,12 @@ Partial Public Class frmDataviewCreator
     Private Sub buttonLoadDataview_Click(sender As Object, e As EventArgs) Handles buttonLoadDataview.Click
         ' Fills the editor from one DataViews row. Any exception, such as a bad number in a stored
         ' field, ends the load with a message showing the error and stack trace.
+        Dim listsUpdating As Boolean = False
         Try
             Cursor = Cursors.WaitCursor
             listViewFields.BeginUpdate()
             listViewTables.BeginUpdate()
+            listsUpdating = True
             ' The id comes from the combo and the query has Limit 1, so the row loop below runs at
             ' most once.
             Dim dataviewdr As DataSet = objdbfrm.ExecuteDataTable("Select `DataViewID`, `Name`, `FieldList`, `ColumnList`, `HiddenList`, `SQLBody`, `IDColumn`, `SQLWhere`, `ClientLink`, `ComputerLink`, `SortField`, `GroupField`, `SortOrder`,FilterControl,FormatControl,LocationLink,IconControl,FolderID,SystemPermission,UserClassName,SystemPermissionHigh From DataViews Where DataViewID=" & GetIDFromCombo(cbxDataviews).ToString & " Limit 1")
@@ -179,7 +181,7 @@ Partial Public Class frmDataviewCreator
                                 'Find the name of the table
                                 Dim tmpMatch As Match = Regex.Match(tmpColumn, "([A-Za-z0-9_]+)\.`?[A-Za-z0-9_]+`?")
                                 If tmpMatch.Success Then
-                                    If Not TableArray.Contains(tmpMatch.Groups(1).Value) Then TableArray.Add(tmpMatch.Groups(1).Value.ToLower)
+                                    If Not TableArray.Contains(tmpMatch.Groups(1).Value.ToLower) Then TableArray.Add(tmpMatch.Groups(1).Value.ToLower)
                                     lvi.SubItems.Add(tmpMatch.Groups(1).Value.ToLower)
                                 Else
                                     lvi.SubItems.Add("")
@@ -231,11 +233,11 @@ Partial Public Class frmDataviewCreator
                                 ' are read.
                                 For bitpos As Integer = 0 To 62
                                     ' Extract the lower 64 bits of the aggregate value
-                                    If ((1 << bitpos And colCompleteLowerPart) = (1 << bitpos)) Then
+                                    If ((1L << bitpos And colCompleteLowerPart) = (1L << bitpos)) Then
                                         tmpPermissionIndex.Add(bitpos)
                                     End If
                                     ' Extract the upper 64 bits of the aggregate value
-                                    If ((1 << bitpos And colCompleteHigherPart) = (1 << bitpos)) Then
+                                    If ((1L << bitpos And colCompleteHigherPart) = (1L << bitpos)) Then
                                         tmpPermissionIndex.Add(bitpos + 64)
                                     End If
                                 Next
@@ -261,6 +263,9 @@ Partial Public Class frmDataviewCreator
                         If Not IconControlArray(0) = "" Then
                             toolStripDropDownButtonIcon.Image = objFrmMain.imgListNav.Images(CInt(IconControlArray(0)))
                             toolStripDropDownButtonIcon.Tag = CInt(IconControlArray(0))
+                        Else
+                            toolStripDropDownButtonIcon.Image = Nothing
+                            toolStripDropDownButtonIcon.Tag = Nothing
                         End If
                         ' Rules start at element 2. A rule without a comma is skipped, and one
                         ' with fewer than three parts throws.
@@ -279,6 +284,7 @@ Partial Public Class frmDataviewCreator
                         Next
                         listViewFields.EndUpdate()
                         listViewTables.EndUpdate()
+                        listsUpdating = False
                         treeViewAvailableTables.Nodes.Clear()
                         treeViewAvailableTables.BeginUpdate()
 
@@ -346,6 +352,12 @@ Partial Public Class frmDataviewCreator
 
         Catch e1 As Exception
             MessageBox.Show("Unable to load dataview:" & Environment.NewLine & e1.Message & Environment.NewLine & e1.StackTrace)
+        Finally
+            If listsUpdating Then
+                listViewFields.EndUpdate()
+                listViewTables.EndUpdate()
+            End If
+            Cursor = Cursors.Default
         End Try
     End Sub
     ''' <summary>
@@ -364,9 +376,9 @@ Partial Public Class frmDataviewCreator
             ' Values below 64 set bit (value) in SystemPermission. Higher values set bit (value -
             ' 64) in SystemPermissionHigh.
             If permissionName.Value < 64 Then
-                FinalPermission64 = FinalPermission64 Or (1 << permissionName.Value)
+                FinalPermission64 = FinalPermission64 Or (1L << permissionName.Value)
             Else
-                FinalPermissionHigh = FinalPermissionHigh Or (1 << (permissionName.Value - 64))
+                FinalPermissionHigh = FinalPermissionHigh Or (1L << (permissionName.Value - 64))
             End If
         Next
         ' Checking only the value-0 item is stored as -1, the marker the loader maps back to that
@@ -447,9 +459,9 @@ Partial Public Class frmDataviewCreator
         For Each permissionName As PermissionNameValue In PermissionsCheckedListBox.CheckedItems
 
             If permissionName.Value < 64 Then
-                FinalPermission64 = FinalPermission64 Or (1 << permissionName.Value)
+                FinalPermission64 = FinalPermission64 Or (1L << permissionName.Value)
             Else
-                FinalPermissionHigh = FinalPermissionHigh Or (1 << (permissionName.Value - 64))
+                FinalPermissionHigh = FinalPermissionHigh Or (1L << (permissionName.Value - 64))
             End If
         Next
         ' Checking only the value-0 item is stored as -1, the marker the loader maps back to that
