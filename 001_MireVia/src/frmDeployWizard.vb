@@ -76,7 +76,7 @@ Public Class frmDeployWizard
 
     Private Sub btnNext2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNext2.Click
         Try
-            If txtFileName.Text.Length > 0 Or cbxFileName.Text.Length > 0 Then
+            If (Not rbServerInstall.Checked AndAlso txtFileName.Text.Length > 0) OrElse (rbServerInstall.Checked AndAlso cbxFileName.Text.Length > 0) Then
                 ' Index 2 is InstallShield, the only type that visits the ISS page; btnBack4_Click
                 ' must use the same test.
                 If cbxType.SelectedIndex = 2 Then
