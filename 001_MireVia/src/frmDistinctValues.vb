@@ -45,6 +45,7 @@ Public Class frmDistinctValues
         Me.Cursor = Cursors.WaitCursor
         Application.DoEvents()
 
+        ListBox1.BeginUpdate()
         Try
             ListBox1.Items.Clear()
 
@@ -78,7 +79,6 @@ Public Class frmDistinctValues
                 SQL += " order by `" + sField + "` ASC"
                 dbfrm.SQLString = SQL
             End If
-            ListBox1.BeginUpdate()
             d = dbfrm.ExecuteDataTable(dbfrm.SQLString)
             If Not d Is Nothing Then
                 If d.Tables(0).Rows.Count > 0 Then
@@ -92,8 +92,10 @@ Public Class frmDistinctValues
                     Next
                 End If
             End If
-            ListBox1.EndUpdate()
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            ListBox1.EndUpdate()
         End Try
         Me.Cursor = Cursors.Default
     End Sub
