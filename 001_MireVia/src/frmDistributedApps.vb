@@ -85,7 +85,6 @@ Public Class frmDistributedApps
         Dim bGotResults As Boolean = False
         Try
             m_AppID = AppID
-            bGotResults = True
             Dim dsResults As DataSet
             If removeReg Then
                 objDB.SQLString = "select Name,Filename,Arguments,postinstall,Uninstall,description From availableapps where AppID= " & m_AppID
@@ -100,12 +99,13 @@ Public Class frmDistributedApps
                         txtName.Text = drRow.Item(0).ToString()
                         txtFileBrowse.Text = drRow.Item(1).ToString()
                         txtCmdArgs.Text = drRow.Item(2).ToString()
-                        txtPostInstall.Text = drRow.Item(3).ToString().Replace("%%", "%").Replace("%1", "|")
-                        txtUnInstall.Text = drRow.Item(4).ToString().Replace("%%", "%").Replace("%1", "|")
+                        txtPostInstall.Text = UnescapeCommand(drRow.Item(3).ToString())
+                        txtUnInstall.Text = UnescapeCommand(drRow.Item(4).ToString())
                         txtDescription.Text = drRow.Item(5).ToString()
-                        If removeReg = False Then txtRegFile.Text = HttpUtility.UrlDecode(drRow.Item(6).ToString().Replace("%%", "%").Replace("%1", "|"))
+                        If removeReg = False Then txtRegFile.Text = HttpUtility.UrlDecode(UnescapeCommand(drRow.Item(6).ToString()))
                     Next
                 End If
+                bGotResults = True
             End If
             Try
                 dsResults.Dispose()
@@ -115,6 +115,20 @@ Public Class frmDistributedApps
         Catch
         End Try
         Return bGotResults
+    End Function
+    Private Function UnescapeCommand(ByVal s As String) As String
+        Dim sb As New System.Text.StringBuilder()
+        Dim i As Integer = 0
+        While i < s.Length
+            If s(i) = "%"c AndAlso i + 1 < s.Length AndAlso (s(i + 1) = "%"c OrElse s(i + 1) = "1"c) Then
+                sb.Append(If(s(i + 1) = "%"c, "%"c, "|"c))
+                i += 2
+            Else
+                sb.Append(s(i))
+                i += 1
+            End If
+        End While
+        Return sb.ToString()
     End Function
     Private Sub frmDistributedApps_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Try
@@ -221,6 +235,8 @@ Public Class frmDistributedApps
             btnAddNew.Enabled = False
         Catch ex As Exception
             LogEvent(String.Format("There was an error saving tool information: {0}", ex.Message))
+            MessageBox.Show(String.Format("There was an error saving tool information: {0}", ex.Message), "Error Saving Tool", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
         End Try
         Me.Close()
     End Sub
@@ -244,7 +260,7 @@ Public Class frmDistributedApps
             Dim saveFileDialog1 As String = saveFile("SQL File|*.sql|EvvaLin Expansion|*.exe", "")
             If saveFileDialog1.Length > 0 Then
                 If saveFileDialog1.ToLower.EndsWith(".exe") Then
-                    objDB.MakeExpansion("availableapps", "AppID", m_AppID.ToString(), True, saveFileDialog1, objConfig.Main("ElnoLin").ToString & "\Transfer\Apps\" & txtFileBrowse.Text)
+                    objDB.MakeExpansion("availableapps", "AppID", m_AppID.ToString(), True, saveFileDialog1, objConfig.Main("ElnoLin").ToString & "\Transfer\Apps\" & Path.GetFileName(txtFileBrowse.Text))
                 Else
                     objDB.ExportTable("availableapps", "AppID", m_AppID.ToString(), True, saveFileDialog1, False, "", "", "", "")
                 End If
