@@ -219,6 +219,7 @@ Partial Public Class frmGetStarted
                             frmCSV.chkAll.Visible = False
                             frmCSV.Text = "Select Your Company"
                             frmCSV.StartPosition = FormStartPosition.CenterParent
+                            Try
                             If frmCSV.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                                 If frmCSV.lst.CheckedItems.Count > 0 Then
                                     Dim clt As EvvaLin.Interfaces.ClientInfo = CType(frmCSV.lst.CheckedItems(0).Tag, EvvaLin.Interfaces.ClientInfo)
@@ -290,7 +291,9 @@ Partial Public Class frmGetStarted
                                     objdb.Execute(strSql)
                                 End If
                             End If
-                            frmCSV.Dispose()
+                            Finally
+                                frmCSV.Dispose()
+                            End Try
                             frmCSV = Nothing
                         Catch ex As Exception
                             MsgBox("A Plugin Startup Error Occurred, Please check your settings and try again.", MsgBoxStyle.Exclamation, "Plugin Error")
@@ -319,7 +322,9 @@ Partial Public Class frmGetStarted
             ' Back acts as Cancel on the first tab, matching btnBack_Click, which closes the form
             ' at index 0.
             If TabControl1.SelectedIndex = 0 Then btnBack.Text = "Cancel" Else btnBack.Text = "Back"
-        Catch
+        Catch exNext As Exception
+            MsgBox("An error occurred on this step, please check your settings and try again.", MsgBoxStyle.Exclamation, "Getting Started")
+            LogEvent("Getting Started step " & TabControl1.SelectedIndex & " " & exNext.Message)
         End Try
     End Sub
 
