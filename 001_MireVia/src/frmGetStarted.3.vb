@@ -225,7 +225,7 @@ Partial Public Class frmGetStarted
                 Next dr
             End If
         End If
-        Ds.Dispose()
+        If Ds IsNot Nothing Then Ds.Dispose()
         Ds = Nothing
         lblConfig.Text = "Technicians use the Control Center to connect and use EvvaLin.  On the technicians workstation, map the " & objConfig.Main("ElnoLin").ToString & " drive to the EvvaLin server’s ElnoLin.  To install the Control Center for the technician, run the setup.exe in the ElnoLin\WksInstall Folder."
         lblMapped.Text = "Share        \\" & System.Environment.MachineName & "\ElnoLin" & vbCrLf & "Drive         " & objConfig.Main("ElnoLin").ToString
@@ -333,6 +333,8 @@ Partial Public Class frmGetStarted
                                 Dim img As System.Drawing.Icon
                                 img = New System.Drawing.Icon(ms)
                                 .pbxTray.Image = img.ToBitmap
+                                img.Dispose()
+                                ms.Dispose()
                                 .pbxTray.Enabled = True
                             End If
                         End If
@@ -488,7 +490,7 @@ Partial Public Class frmGetStarted
             LoadUsers()
 
         Catch ex As Exception
-
+            MsgBox("The user could not be added. " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
