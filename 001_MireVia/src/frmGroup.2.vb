@@ -233,6 +233,8 @@ Partial Public Class frmGroup
                         Dim SplitTemplate() As String = Split(vals(6), "~~~")
                         txtSubjectSuccess.Text = SplitTemplate(0)
                         txtAlertMessage.Text = SplitTemplate(1)
+                        txtAlertMessageFailure.Text = ""
+                        txtSubjectFailure.Text = ""
                     Else 'Old style single templates
                         txtAlertMessage.Text = vals(6)
                         txtSubjectSuccess.Text = ""
@@ -414,6 +416,8 @@ Partial Public Class frmGroup
                                         Dim SplitTemplate() As String = Split(Row("AlertMessage").ToString, "~~~")
                                         txtSubjectSuccess.Text = SplitTemplate(0)
                                         txtAlertMessage.Text = SplitTemplate(1)
+                                        txtAlertMessageFailure.Text = ""
+                                        txtSubjectFailure.Text = ""
                                     Else 'Old style single templates
                                         txtAlertMessage.Text = Row("AlertMessage").ToString
                                         txtSubjectSuccess.Text = ""
@@ -506,8 +510,10 @@ Partial Public Class frmGroup
                     Catch : End Try
                 End If
             End If
-        Catch
-            ' Any exception ends the handler silently, leaving whatever was already filled in.
+        Catch ex As Exception
+            ' Any exception ends the handler with a message and disables Update, so a partly filled editor is not saved.
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            btnMonAdd.Enabled = False
             Return
         End Try
     End Sub
@@ -523,7 +529,7 @@ Partial Public Class frmGroup
     End Sub
 
     Private Sub CompRemoteMonitorDuplicateMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompRemoteMonitorDuplicateMenuItem.Click
-        ' An error stops the remaining copies without a message. Copies already inserted stay.
+        ' An error stops the remaining copies and is shown in a message. Copies already inserted stay.
         Try
             ' Permission is checked before anything is copied.
             If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.UpdateGroupScripts) = False Then
@@ -536,7 +542,7 @@ Partial Public Class frmGroup
                         ' Each selected monitor is copied into the current group with one INSERT
                         ' ... SELECT. AgentID is not in the column list, so it is not copied from
                         ' the source row.
-                        objDB.Execute("Insert Into GroupAgents (`GroupID`, `SearchID`, `Name`, `CheckAction`, `AlertAction`, `AlertMessage`, `ContactID`, `interval`, `Where`, `What`, `DataOut`, `Comparor`, `DataIn`, `IDField`, `AlertStyle`, `ScriptID`,`Category`,`TicketCategory`) (Select " & m_GroupID & ", `SearchID`, `Name`, `CheckAction`, `AlertAction`, `AlertMessage`, `ContactID`, `interval`, `Where`, `What`, `DataOut`, `Comparor`, `DataIn`, `IDField`, `AlertStyle`, `ScriptID`,`Category`,`TicketCategory` From GroupAgents Where AgentID=" & CInt(itmX.Tag).ToString & ")")
+                        objDB.Execute("Insert Into GroupAgents (`GroupID`, `SearchID`, `Name`, `CheckAction`, `AlertAction`, `AlertMessage`, `ContactID`, `interval`, `Where`, `What`, `DataOut`, `Comparor`, `DataIn`, `IDField`, `AlertStyle`, `ScriptID`,`Category`,`TicketCategory`,`DataCollector`) (Select " & m_GroupID & ", `SearchID`, `Name`, `CheckAction`, `AlertAction`, `AlertMessage`, `ContactID`, `interval`, `Where`, `What`, `DataOut`, `Comparor`, `DataIn`, `IDField`, `AlertStyle`, `ScriptID`,`Category`,`TicketCategory`,`DataCollector` From GroupAgents Where AgentID=" & CInt(itmX.Tag).ToString & ")")
                         ' One audit entry is written per copied monitor, named by its list text.
                         g_Audit.AuditAction("Copy Monitor " & itmX.Text, 134, m_GroupID, objDB, "")
                     Next
@@ -544,7 +550,10 @@ Partial Public Class frmGroup
                     LoadMonitors(GetRemoteMonitorFilterString())
                 End If
             End If
-        Catch : End Try
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Try : LoadMonitors(GetRemoteMonitorFilterString()) : Catch : End Try
+        End Try
 
     End Sub
 End Class
