@@ -35,7 +35,9 @@ Public NotInheritable Class frmLoadItem
             pbMain.Value = value
             ' Wraps after the fifth image, index 4, so the background cycles one frame per call.
             If Me.m_ImageIndex > 4 Then Me.m_ImageIndex = 0
+            Dim oldImage As System.Drawing.Image = Me.BackgroundImage
             Me.BackgroundImage = Me.imgsMain.Images(Me.m_ImageIndex)
+            If oldImage IsNot Nothing Then oldImage.Dispose()
             Me.m_ImageIndex += 1
         Else
             pbMain.Visible = False
@@ -43,7 +45,9 @@ Public NotInheritable Class frmLoadItem
             pbMain.Value = 0
             ' Reset the background image.
             Me.m_ImageIndex = 0
+            Dim oldImage As System.Drawing.Image = Me.BackgroundImage
             Me.BackgroundImage = Me.imgsMain.Images(Me.m_ImageIndex)
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         End If
         ' Allow the UI to update.
         Application.DoEvents()
