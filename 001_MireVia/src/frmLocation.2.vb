@@ -18,7 +18,7 @@ Partial Public Class frmLocation
 
         InitializeComponent()
         Catch ex As Exception
-
+            Throw
         End Try
 
 
