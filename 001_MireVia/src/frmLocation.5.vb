@@ -131,8 +131,8 @@ Partial Public Class frmLocation
         Catch ex3 As Exception
             LogEvent("Unable to create Visio Viewer 2:" & ex3.Message)
             Try
-                tpgVisio.Controls.Clear()
-                tpgVisio.Controls.Add(MakeVisioErrirLabel())
+                tpgVisio2.Controls.Clear()
+                tpgVisio2.Controls.Add(MakeVisioErrirLabel())
             Catch ex4 As Exception
                 LogEvent("Unable to create Visio Viewer 2 Eror Panel:" & ex4.Message)
             End Try
@@ -198,7 +198,7 @@ Partial Public Class frmLocation
                     If RSClient IsNot Nothing AndAlso RSClient.Tables(0).Rows.Count > 0 Then
                         For Each Crow As DataRow In RSClient.Tables(0).Rows
                             ' In QAMode the title stays generic and the client name is not shown.
-                            If Not CBool(objConfig.Prop("QAMode", "False")) AndAlso Not Crow.IsNull(1) Then Me.Text = "Add a New Location to " & Crow.Item("Name").ToString
+                            If Not CBool(objConfig.Prop("QAMode", "False")) AndAlso Not Crow.IsNull("Name") Then Me.Text = "Add a New Location to " & Crow.Item("Name").ToString
                             ' NULL columns leave the matching field as it is. Any lookup failure
                             ' is swallowed, and the form opens with blank address fields.
                             If Not Crow.IsNull("Address1") Then txtAddress.Text = Crow.Item("Address1").ToString
@@ -417,7 +417,11 @@ Partial Public Class frmLocation
                 If CInt(dataRecord2("clientCatID")) = 0 Then
                     ClientTicketCategoryLabel.Text = CStr(dataRecord2("globalCatName")) + " (Using Global Settings)"
                 Else
-                    ClientTicketCategoryLabel.Text = CStr(dataRecord2("clientCatName")) + " (Client Assigned)"
+                    If dataRecord2("clientCatName").GetType IsNot GetType(DBNull) Then
+                        ClientTicketCategoryLabel.Text = CStr(dataRecord2("clientCatName")) + " (Client Assigned)"
+                    Else
+                        ClientTicketCategoryLabel.Text = "(Failed to retrieve information.)"
+                    End If
                 End If
             Else
                 ClientTicketCategoryLabel.Text = "(Failed to retrieve information.)"
