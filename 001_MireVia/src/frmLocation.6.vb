@@ -183,8 +183,8 @@ Partial Public Class frmLocation
   If rs IsNot Nothing AndAlso rs.Tables(0).Rows.Count > 0 Then
    For Each row In rs.Tables(0).Rows
     ' Parameters is pipe-separated key=value pairs. Slot 1 is the directory, 2 the password, 3 the
-    ' size, and 4 the extension list. Only the text between the first and second "=" is taken, so
-    ' a value that contains "=" is cut short.
+    ' size, and 4 the extension list. The directory and password take everything after the first
+    ' "="; the size and extension list take only the text up to a second "=".
     ss = Split(row(0).ToString, "|")
     For Each Control In gbxExtensions.Controls
 
@@ -192,17 +192,17 @@ Partial Public Class frmLocation
       ' Every control nested in gbxExtensions must be a CheckBox. Any other type throws here, and
       ' nothing in this method catches it.
       KBox = CType(Control1, CheckBox)
-      ' This is a substring match, so a box is also checked when its text appears inside a longer
-      ' listed entry.
-      If ss(4).Split("="c)(1).IndexOf(KBox.Text) > -1 Then
+      ' A box is checked when its text appears in the list with no letter, digit or underscore
+      ' directly before or after it, so a longer listed entry does not check it.
+      If System.Text.RegularExpressions.Regex.IsMatch(ss(4).Split("="c)(1), "(?<!\w)" & System.Text.RegularExpressions.Regex.Escape(KBox.Text) & "(?!\w)") Then
        KBox.Checked = True
       Else
        KBox.Checked = False
       End If
      Next
     Next
-    txtBackupDir.Text = ss(1).Split("="c)(1)
-    txtBackupPass.Text = ss(2).Split("="c)(1)
+    txtBackupDir.Text = ss(1).Substring(ss(1).IndexOf("="c) + 1)
+    txtBackupPass.Text = ss(2).Substring(ss(2).IndexOf("="c) + 1)
     txtBackupSize.Text = ss(3).Split("="c)(1)
     dtpNextRun.Value = CType(row(1), Date)
     cbxInterval.Text = row(2).ToString
@@ -227,7 +227,7 @@ Partial Public Class frmLocation
   Else
    ' With no schedule row, the backup group is disabled and the checkbox is locked.
    gbxBackup.Enabled = False
-   chkbackup.Checked = True
+   chkbackup.Checked = False
    chkbackup.Enabled = False
   End If
   Try
@@ -294,6 +294,7 @@ Partial Public Class frmLocation
     rs = Nothing
    End If
   Catch ex As Exception
+   LogEvent("Error loading location diagrams: " & ex.Message)
   End Try
 
  End Sub
@@ -416,10 +417,12 @@ Partial Public Class frmLocation
     Dim tbox As TextBox = DirectCast(sender, TextBox)
     Dim EDFID As Integer
     EDFID = CType(tbox.Tag, Integer)
-    ' The value is saved only on Enter, and any failure is ignored.
+    ' The value is saved only on Enter, and any failure is logged and shown.
     ExtraDataFields.WriteEDF(objDB, EDFID, Me.m_LocationID, CheckString(tbox.Text, "", True))
    End If
-  Catch
+  Catch ex As Exception
+   LogEvent("Error saving extra field: " & ex.Message)
+   MessageBox.Show("The field could not be saved: " & ex.Message)
   End Try
  End Sub
 

@@ -42,10 +42,10 @@ Partial Public Class frmLocation
                             For Each ctrl As Control In gbxExtensions.Controls
                                 For Each c As Control In ctrl.Controls
                                     Dim chk As CheckBox = CType(c, CheckBox)
-                                    ' A checkbox is ticked when its text appears anywhere in the
-                                    ' stored extension string. This is a substring test, not a
-                                    ' whole-token match.
-                                    If bakext.IndexOf(chk.Text) > -1 Then
+                                    ' A checkbox is ticked when its text appears in the stored
+                                    ' extension string with no letter, digit or underscore
+                                    ' next to it, so "*.docx" does not tick "*.doc".
+                                    If System.Text.RegularExpressions.Regex.IsMatch(bakext, "(?<!\w)" & System.Text.RegularExpressions.Regex.Escape(chk.Text) & "(?!\w)") Then
                                         chk.Checked = True
                                     Else
                                         chk.Checked = False
