@@ -46,17 +46,17 @@ Partial Public Class frmLocation
                         If RecordDate <> LastUpdated Then
                             If MsgBox("Record was saved by " & objDB.GetValue("Select Last_user from Locations where LocationID=" & m_LocationID, "-9999") & " on " & LastUpdated.ToString & " , do you want to replace this record with your data?", MsgBoxStyle.YesNo, "Replace") = MsgBoxResult.No Then Return
                         End If
-                        ' If either diagram upload throws, both IDs are set to 0. Data1 and Data2
-                        ' are then written as 0, which detaches both diagrams even when only one
-                        ' upload failed.
+                        ' If either diagram upload throws, the error is logged and shown, and
+                        ' nothing is saved, so the stored diagrams stay attached.
                         Try
                             ' On SAVE, only a viewer whose file was replaced in this session is
                             ' uploaded again. The NEW branch uploads both viewers unconditionally.
                             If V1Loaded Then V1ID = UpdateDocument(V1ID, AxViewer1.SRC, V1Date, m_ClientID)
                             If V2Loaded Then V2ID = UpdateDocument(V2ID, AxViewer2.SRC, V2Date, m_ClientID)
                         Catch ex As Exception
-                            V1ID = 0
-                            V2ID = 0
+                            LogEvent(String.Format("Error saving location diagrams: {0}", ex.Message))
+                            MsgBox("The diagrams could not be saved. The location was not changed.", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Save Failed")
+                            Return
                         End Try
                         Dim strSQL As String = "UPDATE `locations` SET "
                         strSQL &= "`Address` = " & CheckString(txtAddress.Text, ",", True)
@@ -166,11 +166,12 @@ Partial Public Class frmLocation
                         strSQL &= modUtil.GetIDFromCombo(cbxTemplate) & ")" 'Auditing
                         ' The value returned by ExecuteSQLL is used as the audit target. The
                         ' backup text is empty because there is no earlier row to preserve.
-                        g_Audit.AuditAction(Me.Tag.ToString & "-" & Me.Text, 44, objDB.ExecuteSQLL(strSQL), objDB, "")
+                        Dim newLocationID = objDB.ExecuteSQLL(strSQL)
+                        g_Audit.AuditAction(Me.Tag.ToString & "-" & Me.Text, 44, newLocationID, objDB, "")
                         ' Call all Plugins for new location
                         Try
                             For Each plugin As IClient In objPlugin.ClientPlugin
-                                plugin.UpdateLocation(objPlugin.GetLocationInfo(m_LocationID))
+                                plugin.UpdateLocation(objPlugin.GetLocationInfo(newLocationID))
                             Next
                         Catch ex As Exception
                             'NOTHING
@@ -385,24 +386,23 @@ Partial Public Class frmLocation
         Dim objMen As MenuItem = CType(sender, MenuItem)
         Select Case objMen.Text
             Case "Add Entry", "Delete Entry", "Edit Entry"
-                ' The list is rebuilt only when it is empty, so an already populated list is not
-                ' refreshed after an add, edit or delete.
-                If cbxPasswords.Items.Count = 0 Then
-                    'Refresh Combobox with fresh data
-                    cbxPasswords.Items.Clear()
-                    ' Items are "Title" & Chr(0) & "ID". The sentinel uses the same layout, with
-                    ' ID 0 meaning none is selected.
-                    cbxPasswords.Items.Add("Not Selected " & Chr(0) & "0")
-                    ' Titles are converted to latin1 and joined to the ID with CHAR(0), which
-                    ' matches the sentinel's layout.
-                    cbxPasswords.Items.AddRange(objDB.GetValues("select convert(Concat(Title,CHAR(0),PasswordID) using latin1) From Passwords where clientid=" & m_ClientID & " ORDER BY Title").ToArray)
-                    ' A count of 1 means only the sentinel exists, so its caption is changed to
-                    ' say there are no passwords.
-                    If cbxPasswords.Items.Count = 1 Then
-                        cbxPasswords.Items(0) = "No Passwords for Location " & Chr(0) & "0"
-                    End If
-                    cbxPasswords.SelectedIndex = 0
+                ' The list is rebuilt after an add, edit or delete, keeping the current selection
+                ' when that entry still exists.
+                Dim prevID As Integer = modUtil.GetIDFromCombo(cbxPasswords)
+                'Refresh Combobox with fresh data
+                cbxPasswords.Items.Clear()
+                ' Items are "Title" & Chr(0) & "ID". The sentinel uses the same layout, with
+                ' ID 0 meaning none is selected.
+                cbxPasswords.Items.Add("Not Selected " & Chr(0) & "0")
+                ' Titles are converted to latin1 and joined to the ID with CHAR(0), which
+                ' matches the sentinel's layout.
+                cbxPasswords.Items.AddRange(objDB.GetValues("select convert(Concat(Title,CHAR(0),PasswordID) using latin1) From Passwords where clientid=" & m_ClientID & " ORDER BY Title").ToArray)
+                ' A count of 1 means only the sentinel exists, so its caption is changed to
+                ' say there are no passwords.
+                If cbxPasswords.Items.Count = 1 Then
+                    cbxPasswords.Items(0) = "No Passwords for Location " & Chr(0) & "0"
                 End If
+                cbxPasswords.SelectedIndex = FindInCombo(cbxPasswords, prevID, 0)
         End Select
     End Sub
     ''' <summary>
