@@ -159,6 +159,9 @@ Partial Public Class frmLocation
                 End If
             End If
         Catch ex As Exception
+            MessageBox.Show(String.Format("Backup could not be deleted. The following error occurred: {0}", ex.Message), "Control Center", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            LogEvent(String.Format("Failed to delete backup. Ex: {0}", ex.Message))
+            chkbackup.Checked = True
         End Try
     End Sub
 
@@ -491,7 +494,7 @@ Partial Public Class frmLocation
                         If g_Permissions.ClientAccess(PermissionsManager.ClientPermissions.Remove_Visio_1, m_ClientID) Then MenuVisio.MenuItems(1).Enabled = True
                     End If
                 End If
-                MenuVisio.Show(TabControlLocationSettings, PointToClient(MousePosition))
+                MenuVisio.Show(TabControlLocationSettings, TabControlLocationSettings.PointToClient(MousePosition))
             End If
         End If
     End Sub
