@@ -242,7 +242,7 @@ Partial Public Class frmClients
                 .PrepareListItemHandler = New  _
                   EvvaLin.Interfaces.ILabListView.PrepareSubItem(AddressOf PrepareSubItem)
                 .ClearList()
-                LabListview_LinkMenus(ContactsListView, "", "clients.clientid", "locations.locationid", 0, 0, "", "")
+                LabListview_LinkMenus(ContactsListView, "", "contacts.clientid", "locations.locationid", 0, 0, "", "")
                 .RefreshList()
                 .ResumeLayout()
             End With

@@ -60,7 +60,7 @@ Partial Public Class frmLocation
             .PrepareListItemHandler = AddressOf PrepareSubItem
             .ClearList()
             ' Menu links are keyed on the clientid and locationid fields fetched above.
-            LabListview_LinkMenus(ContactsListView, "", "clients.clientid", "locations.locationid", 0, 0, "", "")
+            LabListview_LinkMenus(ContactsListView, "", "contacts.clientid", "locations.locationid", 0, 0, "", "")
             .RefreshList()
             .ResumeLayout()
         End With
