@@ -54,8 +54,8 @@ Public Class frmMailDialog
      Handles Editor.KeyUp
         ' If spell check throws, the error is swallowed and Editor keeps its text.
         Try
-            ' KeyPreview is on, so F7 typed in Editor also reaches MEKeyUp on the form before this
-            ' handler.
+            ' KeyPreview is on, so F7 typed in Editor reaches MEKeyUp on the form first, which
+            ' marks it handled, and the text is not checked here a second time.
             If e.KeyCode = Keys.F7 Then
                 If g_SpellCheck IsNot Nothing Then
                     Editor.Text = g_SpellCheck.CheckSpelling(Editor.Text, True)
@@ -71,6 +71,7 @@ Public Class frmMailDialog
             Select Case e.KeyCode
                 Case Keys.F7 ' Spell Check
                     If g_SpellCheck IsNot Nothing Then g_SpellCheck.SpellCheck(Me)
+                    e.Handled = True
                 Case Keys.F8 ' Cancel
                     ' F6 and F8 close without setting DialogResult, so ShowDialog reports Cancel
                     ' as with the Cancel button.
