@@ -513,11 +513,10 @@ Partial Public Class frmMain
 
             mnuInstallApp.MenuItems.Clear()
 
-            ' Returning inside the Try also skips the visibility update at the end. The menu keeps
-            ' its previous Visible value with no items, and AvailableApps and AppNames keep their
-            ' old contents.
+            ' Leaving the Try here still runs the visibility update at the end, so the emptied menu
+            ' is hidden. AvailableApps and AppNames keep their old contents.
             If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ManageAppStore) Then
-                Return
+                Exit Try
             End If
 
             objCache.AvailableApps.Clear()
@@ -530,11 +529,12 @@ Partial Public Class frmMain
 
                     If d.Tables(0).Rows.Count > 0 Then
                         For Each r As DataRow In d.Tables(0).Rows
+                            Try
                             h = New Hashtable
                             ' Every column is copied as a string, with NULL stored as "". A row
-                            ' that then fails CInt on AppID, or repeats a name or ID, ends the
-                            ' whole loop. Menu items added so far remain, but the tree gets no
-                            ' apps.
+                            ' that then fails CInt on AppID, or repeats a name or ID, is logged
+                            ' and skipped. Cache entries added for it before the failure remain,
+                            ' and the other apps are still listed.
                             For i As Integer = 0 To d.Tables(0).Columns.Count - 1
                                 If r.IsNull(i) Then
                                     h.Add(d.Tables(0).Columns(i).ColumnName, "")
@@ -559,6 +559,9 @@ Partial Public Class frmMain
                             arrApps.Add(c)
 
                             mnuInstallApp.MenuItems.Add(h("Name").ToString, New EventHandler(AddressOf MenuHandler))
+                            Catch ex As Exception
+                                g_Logger.LogEventHandler("Error in fillAppsNodes filling apps.", ex)
+                            End Try
                         Next
                     End If '<--- End Row Count Check
                     Try
@@ -575,6 +578,7 @@ Partial Public Class frmMain
                 Root.Nodes.AddRange(treeApps)
             End If
         Catch ex As Exception
+            g_Logger.LogEventHandler("fillAppsNodes ", ex)
         End Try
 
         ' The install menu is hidden when no apps were listed.
