@@ -116,7 +116,9 @@ Partial Public Class frmMain
                                         ' An empty icon array leaves the button with text only.
                                         If ImageArr.Length > 0 Then
                                             strm = New IO.MemoryStream(ImageArr)
-                                            tbbHUD.Image = New Drawing.Icon(strm).ToBitmap
+                                            Using icoHUD As New Drawing.Icon(strm)
+                                                tbbHUD.Image = icoHUD.ToBitmap
+                                            End Using
                                             strm.Close()
                                             strm.Dispose()
                                             strm = Nothing
