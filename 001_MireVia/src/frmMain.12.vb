@@ -64,11 +64,11 @@ Partial Public Class frmMain
 
             'Make sure the user may manage custom commands
             If Not (g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.svcCreateEditDeleteCustomCommands)) Then
-                ' Return leaves the whole Sub, not just this Try. A user without this permission
-                ' therefore gets no custom menus and no plugin menu items either. The tree node
-                ' and mnuCCommands have already been cleared and reset above by this point, so
-                ' both stay empty.
-                Return
+                ' Exit Try leaves only this Try, so a user without this permission gets no custom
+                ' commands, while custom menus and plugin menu items still load below. The tree
+                ' node and mnuCCommands have already been cleared and reset above by this point,
+                ' so neither holds custom commands.
+                Exit Try
             End If
 
             ' Grab the info we want
