@@ -70,6 +70,7 @@ Partial Public Class frmMain
             al = Nothing
             adminNode.Nodes.AddRange(nodes)
         Catch ex As Exception
+            modUtil.LogEvent(String.Format("Error loading schedule nodes from cache. Ex: {0}", ex.Message))
         End Try
     End Sub
 
@@ -117,6 +118,7 @@ Partial Public Class frmMain
             al = Nothing
             adminNode.Nodes.AddRange(nodes)
         Catch ex As Exception
+            modUtil.LogEvent(String.Format("Error loading template nodes from cache. Ex: {0}", ex.Message))
         End Try
     End Sub
 
