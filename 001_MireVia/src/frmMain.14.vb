@@ -241,8 +241,8 @@ Partial Public Class frmMain
                                     strID = strSelect.Substring(strSelect.IndexOf(Chr(0)) + 1)
                                     strName = strName.Replace("\", "\\").Replace("'", "''")
                                     ' Search groups added here sit directly under the selected
-                                    ' group and use iDepth as their Depth.
-                                    nNew = objDB.ExecuteSQLL("Insert into MasterGroups (ParentID,Parents,Name,Depth,fullname,Children,GroupType,`Guid`) (select GroupID,CONVERT(CONCAT(Parents,GroupID,',') using latin1),'" & strName & "'," & iDepth & ",CONVERT(CONCAT(Fullname,'." & strName & "') using latin1),',',GroupType,uuid() from MasterGroups where GroupID=" & CInt(Node.Tag.ToString) & ");")
+                                    ' group and use iDepth - 1 as their Depth.
+                                    nNew = objDB.ExecuteSQLL("Insert into MasterGroups (ParentID,Parents,Name,Depth,fullname,Children,GroupType,`Guid`) (select GroupID,CONVERT(CONCAT(Parents,GroupID,',') using latin1),'" & strName & "'," & iDepth - 1 & ",CONVERT(CONCAT(Fullname,'." & strName & "') using latin1),',',GroupType,uuid() from MasterGroups where GroupID=" & CInt(Node.Tag.ToString) & ");")
                                     If nNew > 0 Then
                                         Dim strLMP As String = "0"
                                         Dim strMast As String = "0"
@@ -411,9 +411,8 @@ Partial Public Class frmMain
                             g_Permissions.AccessGroupIDList.Add(nNew)
                             objCache.Groups.Add(nNew, FormLocalizer.GetString("Global.NewGroup"))
                             objCache.AddNode(nNew, clsCache.NodeType.Groups, Node)
+                            g_Audit.AuditAction("New Group", 38, nNew, objDB, "")
                         End If
-
-                        g_Audit.AuditAction("New Group", 38, nNew, objDB, "")
                 End Select
                 Return
             ElseIf Node.FullPath.StartsWith(FormLocalizer.GetString("Global.Clients") & "\") Then
@@ -546,12 +545,14 @@ Partial Public Class frmMain
                             ' Steps are copied after the header because they need its new
                             ' ScriptID. The Sort and Continue values keep the original step order
                             ' and flow.
-                            objDB.Execute("Insert Into ScriptSteps (ScriptID,Action,FunctionID,Param1,Param2,Param3,PAram4,Param5,`Sort`,`Continue`,OSLimit) (Select " & nNew & ",Action,FunctionID,Param1,Param2,Param3,PAram4,Param5,`Sort`,`Continue`,OSLimit From ScriptSteps Where ScriptID=" & Node.Tag.ToString & ");")
+                            If nNew > 0 Then
+                                objDB.Execute("Insert Into ScriptSteps (ScriptID,Action,FunctionID,Param1,Param2,Param3,PAram4,Param5,`Sort`,`Continue`,OSLimit) (Select " & nNew & ",Action,FunctionID,Param1,Param2,Param3,PAram4,Param5,`Sort`,`Continue`,OSLimit From ScriptSteps Where ScriptID=" & Node.Tag.ToString & ");")
+                            End If
                         End If
 
                         ' The audit text names the source script, and the new ID is passed
                         ' separately.
-                        g_Audit.AuditAction("Copy Script #" & Node.Tag.ToString, 64, nNew, objDB, "")
+                        If nNew > 0 Then g_Audit.AuditAction("Copy Script #" & Node.Tag.ToString, 64, nNew, objDB, "")
                         FullTreeRefresh()
 
                     Case "Ren"
