@@ -316,7 +316,7 @@ Partial Public Class frmMain
                     ' Reuses one builder across rows. A row reads like "ClientA-Main-Switch1",
                     ' with " (42)" added when IDs are shown.
                     nodeText.Length = 0
-                    nodeText.AppendFormat("{0}-{1}-{2}", getClientName(CInt(drNetDevice.Item("clientID")), "Not Selected"), _
+                    nodeText.AppendFormat("{0}-{1}-{2}", If(IsDBNull(drNetDevice.Item("clientID")), "Not Selected", getClientName(CInt(drNetDevice.Item("clientID")), "Not Selected")), _
                                                          getLocationName(CInt(drNetDevice.Item("locationID")), "Not Selected"), _
                                                          drNetDevice.Item("name"))
                     If bShowIDs Then
