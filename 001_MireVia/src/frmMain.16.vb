@@ -45,6 +45,7 @@ Partial Public Class frmMain
 
                     'get the computerID
                     Dim CID As Integer = CInt(rowComp(0))
+                    Dim User As String = ""
 
                     'get the text for the node
                     Dim nodeText As String
