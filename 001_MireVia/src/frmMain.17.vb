@@ -10,8 +10,8 @@ Partial Public Class frmMain
     ''' tooltip and subfolders.
     ''' </summary>
     Public Sub FillLocationNode(TargetNode As TreeNode, LocationID As Integer)
-        ' Any exception after the Clear lands in the empty outer Catch. If it happens before
-        ' AddRange, the location node is left empty.
+        ' Any exception after the Clear lands in the outer Catch, which logs it. If it happens
+        ' before AddRange, the location node is left empty.
         Try
             objFrmMain.Cursor = Cursors.WaitCursor
             Dim arrNodes As ArrayList = New ArrayList()
@@ -428,6 +428,7 @@ Partial Public Class frmMain
             ' are already added, so only the expand is skipped.
             If CBool(objConfig.Prop("TreeAutoExpand", "False")) Then TargetNode.Expand()
         Catch Ex As Exception
+            LogEvent(String.Format("Error Loading Location tree node. Ex: {0}", Ex.Message))
         End Try
 
         ' This sits outside the Try, so the cursor is restored even when loading failed.
@@ -488,7 +489,7 @@ Partial Public Class frmMain
                         Try
                             tnNodeProcessing = Nothing
                             If bShowIDs Then
-                                tnNodeProcessing = New TreeNode((rsDevices("Name").ToString().Trim() + " (" & rsDevices("IpAddress").ToString()) & ")")
+                                tnNodeProcessing = New TreeNode((rsDevices("Name").ToString().Trim() + " (" & rsDevices("IpAddress").ToString()) & ") (" & rsDevices("DeviceID").ToString() & ")")
                             Else
                                 tnNodeProcessing = New TreeNode((rsDevices("Name").ToString().Trim() + " (" & rsDevices("IpAddress").ToString()) & ")")
                             End If
@@ -511,7 +512,7 @@ Partial Public Class frmMain
                                 tnNodeProcessing.ForeColor = Color.Blue
                             End If
 
-                            If Not (CInt(rsDevices("DeviceType")) = 7) Then
+                            If Not (deviceType = 7) Then
                                 tip = " " & rsDevices("Name").ToString() & vbCrLf
                                 If Not rsDevices.IsNull("Description") AndAlso rsDevices("Description").ToString().Length > 2 Then
                                     tip &= " " & rsDevices("Description").ToString() & vbCrLf
@@ -536,10 +537,10 @@ Partial Public Class frmMain
                             End If
 
                             ' Offline color
-                            If CInt(rsDevices("Status")) = 0 Then tnNodeProcessing.ForeColor = Color.Gray
+                            If Not status Then tnNodeProcessing.ForeColor = Color.Gray
 
-                            ' A null Status throws at the offline-colour test above, so that
-                            ' device is left out of both the list and the node cache.
+                            ' A null Status counts as offline above, and the device is still
+                            ' added to both the list and the node cache.
                             arrNodes.Add(tnNodeProcessing)
                             objCache.AddNode(rsDevices("DeviceID"), clsCache.NodeType.NetDevice, tnNodeProcessing)
                         Catch
@@ -556,9 +557,10 @@ Partial Public Class frmMain
                 If ds IsNot Nothing AndAlso ds.Tables(0).Rows.Count > 0 Then
                     tnRoot.Tag = String.Empty
                     arrNodes.Add(tnRoot)
-                    ' This loop has no per-row Catch. One bad row jumps to the outer Catch before
-                    ' AddRange, leaving the whole node empty.
+                    ' One bad row is logged and skipped, and the remaining devices are still
+                    ' listed.
                     For Each rsDevices As DataRow In ds.Tables(0).Rows
+                      Try
                         Dim tnNode = New TreeNode(rsDevices("IpAddress").ToString())
                         With tnNode
                             ' The tag packs "IP|LocationId|yyyy-MM-dd HH:mm:ss". In a custom
@@ -579,6 +581,9 @@ Partial Public Class frmMain
                         Else
                             objCache.TreeTips.Add(CInt(rsDevices("Id")) + 0.21, tip)
                         End If
+                      Catch Ex As Exception
+                        LogEvent(String.Format("Error Loading found device node. Ex: {0}", Ex.Message))
+                      End Try
                     Next
                 End If
 
