@@ -87,6 +87,8 @@ Partial Public Class frmMain
 
             End If
         Catch ex As Exception
+            g_Logger.LogEventHandler("FillMonitorNode", ex)
+            If TargetNode.Nodes.Count = 0 Then TargetNode.Nodes.Add("HOLDER")
         End Try
         ' This sits outside the Try, and the Catch swallows every error, so the wait cursor is
         ' reset even when the fill fails.
