@@ -483,7 +483,7 @@ Partial Public Class frmMain
                                 End If
                             Next
                             If (mnuTreeMain.MenuItems(mnuTreeMain.MenuItems.Count - 1).Text = "-") Then
-                                mnuTreeMain.MenuItems.Add(New MenuItem("-"))
+                                mnuTreeMain.MenuItems.RemoveAt(mnuTreeMain.MenuItems.Count - 1)
                             End If
                             mnuTreeMain.MenuItems.Add(New MenuItem("Network Map", AddressOf MenuHandler))
                             mnuTreeMain.MenuItems.Add(New MenuItem("Alerts", AddressOf OpenWindow_Alerts))
@@ -572,7 +572,7 @@ Partial Public Class frmMain
                                     End If
                                 Next
                                 If (mnuTreeMain.MenuItems(mnuTreeMain.MenuItems.Count - 1).Text = "-") Then
-                                    mnuTreeMain.MenuItems.Add(New MenuItem("-"))
+                                    mnuTreeMain.MenuItems.RemoveAt(mnuTreeMain.MenuItems.Count - 1)
                                 End If
                                 mnuTreeMain.MenuItems.Add(New MenuItem("Monitors", AddressOf OpenWindow_ViewAgents))
                                 mnuTreeMain.MenuItems.Add(New MenuItem(FormLocalizer.GetString("Global.Alerts"), AddressOf OpenWindow_Alerts))
@@ -860,7 +860,7 @@ Partial Public Class frmMain
                             mnuCommands.MenuItems(3).MenuItems(2).Enabled = False
                             mnuCommands.MenuItems(3).MenuItems(3).Enabled = False
                             mnuCommands.MenuItems(4).MenuItems(6).Enabled = False 'Delete PC 
-                            mnuCommands.MenuItems(4).MenuItems(8).Enabled = False 'move pc
+                            mnuCommands.MenuItems(4).MenuItems(7).Enabled = False 'move pc
                             mnuCommands.MenuItems(5).MenuItems(1).Enabled = False
                             mnuCommands.MenuItems(6).MenuItems(2).Enabled = False 'Send To Exchange Server
 
@@ -918,7 +918,7 @@ Partial Public Class frmMain
 
             If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.UserEdit) Then mnuUsers.MenuItems(0).Enabled = True
             mnuCMDs.Enabled = True
-            If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ScriptAccess_Full) Then mnuCMDs.MenuItems(0).Enabled = True
+            If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ScriptAccess_Full) AndAlso g_Permissions.SystemAccess(PermissionsManager.UserPermissions.AppEdit) Then mnuCMDs.MenuItems(0).Enabled = True
             mnuContacts.Enabled = True
             If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ContactEdit) Then mnuContacts.MenuItems(0).Enabled = True
             mnuSchedules.Enabled = True
