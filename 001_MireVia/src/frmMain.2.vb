@@ -23,6 +23,9 @@ Partial Public Class frmMain
        ' gets disposed below.
        Try
            If disposing Then
+               If RegTech IsNot Nothing Then
+                   RegTech.Close()
+               End If
                If Not (components Is Nothing) Then
                    components.Dispose()
                End If
@@ -46,7 +49,15 @@ Partial Public Class frmMain
    ''' each Windows user gets their own settings. CreateSubKey opens each subkey if it already
    ''' exists and creates it if not, and the key is held writable for the life of the form.
    ''' </summary>
-   Dim RegTech As RegistryKey = BaseKey.OpenSubKey("SOFTWARE", True).CreateSubKey("EvvaLin").CreateSubKey("Client")
+   Dim RegTech As RegistryKey = OpenClientKey(BaseKey)
+
+   Private Shared Function OpenClientKey(ByVal root As RegistryKey) As RegistryKey
+       Using soft As RegistryKey = root.OpenSubKey("SOFTWARE", True)
+           Using evva As RegistryKey = soft.CreateSubKey("EvvaLin")
+               Return evva.CreateSubKey("Client")
+           End Using
+       End Using
+   End Function
 
 #Region "TreeComponents"
 
