@@ -662,6 +662,9 @@ Partial Public Class frmMain
                                     mnuCommands.MenuItems(1).MenuItems(11).Enabled = True 'Load Monitors
                                     mnuCommands.MenuItems(1).MenuItems(12).Enabled = True 'Reload Alerts
                                     mnuCommands.MenuItems(2).MenuItems(6).Enabled = True 'terminal services
+                                    mnuCommands.MenuItems(3).MenuItems(1).Enabled = True
+                                    mnuCommands.MenuItems(3).MenuItems(2).Enabled = True
+                                    mnuCommands.MenuItems(3).MenuItems(3).Enabled = True
                                     mnuCommands.MenuItems(4).MenuItems(6).Enabled = True 'Delete PC
                                     mnuCommands.MenuItems(4).MenuItems(7).Enabled = True 'move pc
                                     ' Logoff is enabled only when LoggedOnUsers has an entry

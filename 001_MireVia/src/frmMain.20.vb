@@ -300,8 +300,7 @@ Partial Public Class frmMain
                 If g_Permissions.ComputerAccess(PermissionsManager.ComputerPermissions.canViewSchedule, CInt(sn.Tag)) Then mnuTreeMain.MenuItems.Add(New MenuItem("Scheduled", New EventHandler(AddressOf OpenWindow_ScheduledCommands)))
 
 
-                ' These lines undo the group-level disabling above, using the same positions. An
-                ' item disabled there but missing here stays disabled on computer nodes.
+                ' These lines undo the group-level disabling above, using the same positions.
                 mnuCommands.MenuItems(1).MenuItems(0).Enabled = True
                 mnuCommands.MenuItems(1).MenuItems(1).Enabled = True
                 mnuCommands.MenuItems(1).MenuItems(6).Enabled = True
@@ -311,6 +310,9 @@ Partial Public Class frmMain
                 mnuCommands.MenuItems(1).MenuItems(11).Enabled = True
                 mnuCommands.MenuItems(1).MenuItems(12).Enabled = True
                 mnuCommands.MenuItems(2).MenuItems(6).Enabled = True
+                mnuCommands.MenuItems(3).MenuItems(1).Enabled = True
+                mnuCommands.MenuItems(3).MenuItems(2).Enabled = True
+                mnuCommands.MenuItems(3).MenuItems(3).Enabled = True
                 mnuCommands.MenuItems(4).MenuItems(6).Enabled = True
                 mnuCommands.MenuItems(4).MenuItems(7).Enabled = True
                 mnuCommands.MenuItems(5).MenuItems(1).Enabled = True
