@@ -3,6 +3,10 @@ Imports EvvaLinCommon.PermissionsManager
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
+    ' Windows only: Mono's user32 has no DestroyIcon (the call throws), so callers check the
+    ' platform first.
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Sub treeMain_ItemDrag(sender As Object, e As ItemDragEventArgs) Handles treeMain.ItemDrag
         Try
             Dim xTree As TreeView = DirectCast(sender, TreeView)
@@ -25,10 +29,12 @@ Partial Public Class frmMain
             ' Each drag builds a new bitmap, icon and cursor. The previous ones are released first
             ' so repeated drags do not keep accumulating GDI objects.
             If mTreeCursor IsNot Nothing Then
+                treeMain.ResetCursor()
                 mTreeCursor.Dispose()
                 mTreeCursor = Nothing
             End If
             If mTreeIcon IsNot Nothing Then
+                If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(mTreeIcon.Handle)
                 mTreeIcon.Dispose()
                 mTreeIcon = Nothing
             End If
@@ -239,7 +245,7 @@ Partial Public Class frmMain
                     If (TreeOverCount = 30) Then
                         'Check the mouse is hovering over this period.
                         'Expand nodes if they're collapsed.
-                        Dim nodeCheck() As String = node.FullPath.ToLower.Split("\"c)
+                        Dim nodeCheck() As String = node.FullPath.Split("\"c)
 
                         ' Only Clients nodes less than three path parts deep, and any Groups or
                         ' Scripts node, expand on hover.
@@ -310,10 +316,9 @@ Partial Public Class frmMain
                         Dim dropNode As TreeNode = DirectCast(e.Data.GetData("System.Windows.Forms.TreeNode"), TreeNode)
 
                         ' dropNode holds the dragged node taken from the drag data, and node is
-                        ' the one under the pointer. The last test matches by text, so any target
-                        ' whose full path contains the dragged node's text is refused, not just
-                        ' real descendants.
-                        If (node Is dropNode) OrElse (node Is dropNode.Parent) OrElse (dropNode.Nodes.Contains(node)) OrElse (node.FullPath.Contains(dropNode.Text)) Then
+                        ' the one under the pointer. The last test refuses any target whose full
+                        ' path lies under the dragged node's full path.
+                        If (node Is dropNode) OrElse (node Is dropNode.Parent) OrElse (dropNode.Nodes.Contains(node)) OrElse (node.FullPath.StartsWith(dropNode.FullPath & "\")) Then
                             e.Effect = DragDropEffects.None
                             Exit Sub
                         Else
@@ -409,6 +414,7 @@ Partial Public Class frmMain
 
                             Case FormLocalizer.GetString("Global.Searches")
                                 If xLevel > 0 Then
+                                    e.Effect = DragDropEffects.None
                                     If node.Tag IsNot Nothing Then
                                         If (node.ImageIndex = 100 Or node.ImageIndex = 99) AndAlso (dropNode.ImageIndex = 191 Or dropNode.ImageIndex = 192 Or dropNode.ImageIndex = 193) Then
                                             e.Effect = DragDropEffects.Move
@@ -469,6 +475,7 @@ Partial Public Class frmMain
             End If
 
         Catch ex As Exception
+            e.Effect = DragDropEffects.None
         End Try
     End Sub
     ''' <summary>
