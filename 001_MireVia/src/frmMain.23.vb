@@ -34,14 +34,19 @@ Partial Public Class frmMain
                     If g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.CreateUpdateContacts) Then
                         Me.Cursor = Cursors.WaitCursor
                         ' Dropping on the Contacts root detaches the contact by setting client and
-                        ' location to zero. Plugin failures are swallowed here, unlike the Clients
+                        ' location to zero. Plugin failures are logged per plugin, as in the Clients
                         ' branch.
                         objDB.Execute("Update Contacts Set LocationID=0,ClientID=0 Where ContactID=" & CInt(objSourceNode.Tag))
                         Try
                             For Each Contact In objPlugin.ContactPlugin
-                                Contact.UpdateContact(objPlugin.GetContactInfo(CInt(objSourceNode.Tag)))
+                                Try
+                                    Contact.UpdateContact(objPlugin.GetContactInfo(CInt(objSourceNode.Tag)))
+                                Catch ex As Exception
+                                    LogEvent(String.Format("Plugin Error Updating Contact. Ex: {0}", ex.Message))
+                                End Try
                             Next
-                        Catch
+                        Catch ex As Exception
+                            LogEvent(String.Format("Error getting Plugin objects. Ex: {0}", ex.Message))
                         End Try
 
                         Me.Cursor = Cursors.Default
@@ -206,14 +211,16 @@ Partial Public Class frmMain
                             If objDB.Execute("Update SensorChecks Set FolderID=0 Where SensID=" & objSourceNode.Tag.ToString & ";") > -1 Then
                                 Dim nIndex As Integer = -1
                                 Try
+                                    objCache.RSSearches.Tables(0).Select("sensID = " & objSourceNode.Tag.ToString).First().Item("FolderId") = 0
+                                Catch
+                                End Try
+                                Try
                                     ' The new node is inserted before the first child whose
                                     ' ImageIndex is not 99, so children with ImageIndex 99 stay at
                                     ' the top. With no such child, First throws, nIndex stays -1
-                                    ' and the node is appended. The cache update sits after that
-                                    ' lookup in the same Try, so it runs only when such a child
-                                    ' exists.
+                                    ' and the node is appended. The cache update runs before this
+                                    ' lookup in its own Try, so it does not depend on such a child.
                                     nIndex = objDest.Nodes.Cast(Of TreeNode).Where(Function(treenode As TreeNode) treenode.ImageIndex <> 99).First.Index
-                                    objCache.RSSearches.Tables(0).Select("sensID = " & objSourceNode.Tag.ToString).First().Item("FolderId") = 0
                                 Catch
                                 End Try
 
@@ -275,6 +282,7 @@ Partial Public Class frmMain
         Catch ex As Exception
             ' Errors are only logged and the user gets no message.
             LogEvent(String.Format("Error performing DragDrop operation. Ex: {0}", ex.Message))
+            Me.Cursor = Cursors.Default
         End Try
 
     End Sub
