@@ -88,8 +88,8 @@ Partial Public Class frmMain
                 ' trimming, full names are rebuilt for the dragged group and its whole subtree
                 ' once the parent links are rewritten.
                 objDB.Execute("Update mastergroups mg set mg.fullname=f_GroupFullName(mg.GroupID) Where FIND_IN_SET(mg.groupid,'" & objDB.GetValue("Select CONCAT(Children,Groupid) from MasterGroups Where GroupID=" & dropNode.Tag.ToString, "-9999").TrimStart(",").TrimEnd(",") & "');")
-                objDB.Execute("UPDATE MasterGroups SET GroupType=(SELECT GroupType FROM MasterGroups WHERE GroupID=" & targetNode.Tag.ToString & ") WHERE " & _
-                " FIND_IN_SET(GroupID,(SELECT Children FROM MasterGroups WHERE GroupID=" & targetNode.Tag.ToString & "));")
+                objDB.Execute("UPDATE MasterGroups SET GroupType=(SELECT GroupType FROM MasterGroups WHERE GroupID=" & dropNode.Tag.ToString & ") WHERE " & _
+                " FIND_IN_SET(GroupID,(SELECT Children FROM MasterGroups WHERE GroupID=" & dropNode.Tag.ToString & "));")
 
             End If
         ElseIf ((targetNode.ImageIndex = 31) Or (targetNode.ImageIndex = 30) Or (targetNode.ImageIndex = 37) Or (targetNode.ImageIndex = 166) Or (targetNode.ImageIndex = 167) Or (targetNode.ImageIndex = 168)) And (Not (targetNode.Tag Is Nothing)) Then
