@@ -275,6 +275,8 @@ Partial Public Class frmMain
                 g_Audit.AuditAction(scriptName & "-" & f.Text, AuditManager.AuditsAction.FormOpen, CInt(computerid), objDB, "")
             End If
         Catch ex As Exception
+            MessageBox.Show("Could not open Scheduled Scripts. Check logs for more details.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            LogEvent("Error opening Scheduled Scripts.  Message: " & ex.Message)
         End Try
     End Sub
 
@@ -341,6 +343,13 @@ Partial Public Class frmMain
                 If CType(sender, ToolStripMenuItem).OwnerItem.Text.Contains("Open") Then
                     If Scriptid = 0 Then
                         Scriptid = CInt(IIf(CType(sender, ToolStripMenuItem).Tag Is Nothing, 0, CType(sender, ToolStripMenuItem).Tag))
+                    End If
+                    If Scriptid > 0 Then
+                        If objCache.NodeExists(Scriptid, clsCache.NodeType.Scripts) Then
+                            nodeKey = objCache.GetNode(Scriptid, clsCache.NodeType.Scripts).FullPath
+                        Else
+                            nodeKey = nodeKey & "\" & Scriptid
+                        End If
                     End If
                 ElseIf CType(sender, ToolStripMenuItem).OwnerItem.Text.Contains("New") Then
                     If CType(sender, ToolStripMenuItem).Text.Contains("Folder") Then
