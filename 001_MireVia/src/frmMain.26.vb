@@ -124,12 +124,15 @@ Partial Public Class frmMain
 
 				Dim NodeKey As String = "Ticket" & "\New Ticket"
 
-				' Add runs without a ContainsKey check. If a "Ticket\New Ticket" window is already
-				' open, Add throws and the error box is shown instead.
+				' If a "Ticket\New Ticket" window is already open, it is brought forward instead.
+				If g_OpenWindows.List.ContainsKey(NodeKey) Then
+					BringFormToFront(DirectCast(g_OpenWindows.List(NodeKey), Form))
+				Else
 				g_OpenWindows.List.Add(NodeKey, New frmTicket(subject, body, email, cc))
 				Dim f = DirectCast(g_OpenWindows.List.Item(NodeKey), frmTicket)
 				SetupWindow(f, NodeKey, CBool(objConfig.Windows("Ticket")), True, False)
 				g_Audit.AuditAction(NodeKey & "-" + f.Text, 17, 0, objDB, "")
+				End If
 
 		Catch ex As Exception
 			MessageBox.Show("Could not open Ticket Window. Check logs for more details.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -321,7 +324,7 @@ Partial Public Class frmMain
 
             Try
                 'Permission check
-                If lv.Items.Count > 0 Then
+                If lv IsNot Nothing AndAlso lv.Items.Count > 0 Then
                     If TypeOf lv.Tag Is EvvaLinListArguments Then
                         ClientID = CInt(lv.Items(0).SubItems(DirectCast(lv.Tag, EvvaLinListArguments).ClientColumn).Tag)
                     Else
@@ -342,12 +345,17 @@ Partial Public Class frmMain
                     Dim objForm As New frmSelectID("SELECT ClientID AS 'ID', NAME, Phone AS 'Notes' FROM clients order by Name", "", False)
                     objForm.ShowDialog()
                     ClientID = CInt(objForm.ID)
+                    objForm.Dispose()
                     objForm = Nothing
+                    If Not g_Permissions.ClientAccess(PM.ClientPermissions.Projects, ClientID) Then
+                        MsgBox("Permission Denied.", MsgBoxStyle.Exclamation)
+                        Exit Sub
+                    End If
                     projectID = 0
                     NodeKey = "Project" & "\" & "Project"
                 ElseIf projectID > 0 Then
                     NodeKey = "Project" & "\" & "Project#" & projectID
-                ElseIf lv.SelectedItems.Count > 0 Then
+                ElseIf lv IsNot Nothing AndAlso lv.SelectedItems.Count > 0 Then
                     If TypeOf lv.Tag Is EvvaLinListArguments Then
                         projectID = CInt(lv.SelectedItems(0).Tag)
                     Else
@@ -369,7 +377,7 @@ Partial Public Class frmMain
                 Else
                     ' The hosting frmClients form is passed only when the list sits on one;
                     ' otherwise Nothing is passed.
-                    If (TypeOf lv.FindForm Is frmClients) Then
+                    If lv IsNot Nothing AndAlso (TypeOf lv.FindForm Is frmClients) Then
                         'Open The Project Window
                         g_OpenWindows.List.Add(NodeKey, New frmProjects(ClientID, projectID, DirectCast(lv.FindForm, frmClients)))
                     Else
@@ -448,6 +456,9 @@ Partial Public Class frmMain
 		' As in OpenWindow_License, a sender that is not a ListView throws here, outside the Try.
 		Dim lv As ListView = DirectCast(sender, ListView)
 		Try
+			If ProductKeyID = 0 AndAlso lv.SelectedItems.Count > 0 Then
+				ProductKeyID = CInt(lv.Items(lv.SelectedIndices.Item(0)).Tag)
+			End If
 			'Permission check
 			ClientID = CInt(objDB.GetValue("Select ClientID from ProductKeys Where ID=" & ProductKeyID, "-9999"))
 			If Not g_Permissions.ClientAccess(PM.ClientPermissions.Licenses, ClientID) Then
