@@ -432,8 +432,10 @@ Partial Public Class frmMain
             frmAlert = CType(g_OpenWindows.List(nKey), frmViewAlert)
             ' The two False arguments to SetupWindow mean Show is called explicitly below.
             SetupWindow(frmAlert, nKey, False, False)
-            ' The alert's icon image must be a Bitmap; its HICON becomes the window icon.
-            frmAlert.Icon = System.Drawing.Icon.FromHandle(CType(alert.pbxIcon.Image, System.Drawing.Bitmap).GetHicon)
+            ' The alert's icon image must be a Bitmap; a copy of its HICON becomes the window icon.
+            Dim hIcon As IntPtr = CType(alert.pbxIcon.Image, System.Drawing.Bitmap).GetHicon
+            frmAlert.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone, System.Drawing.Icon)
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
             frmAlert.Show()
         End If
         frmAlert = Nothing
