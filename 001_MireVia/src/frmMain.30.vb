@@ -32,7 +32,8 @@ Partial Public Class frmMain
                     End If
                 End If
             End If
-        Catch
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub ClearPermissions_Click(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -44,7 +45,8 @@ Partial Public Class frmMain
                     g_Audit.AuditAction("Cleared", gObjectType.Action, CInt(objNode.Tag.ToString), objDB, GenerateUpdateBackup(FormLocalizer.GetString("Global.Clients"), CInt(objNode.Tag.ToString), "ClientID", objDB))
                 End If
             End If
-        Catch
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub ExpandSystem(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -133,7 +135,7 @@ Partial Public Class frmMain
                                     Next
                                     ' The first statement's result of each SQL file is kept, so
                                     ' later files can refer to it as %IDM1%, %IDM2%, ...
-                                    arrJobids.Add(objTestStrings(0))
+                                    If objTestStrings.Count > 0 Then arrJobids.Add(objTestStrings(0))
                                 End If
                                 Flag = Flag + 1
                                 strSQL = inifile.GetString("Command", ("SQL" & Flag), "NotFound")
@@ -163,8 +165,8 @@ Partial Public Class frmMain
                             End If
                         End If
                         Try
-                            ' An exception in any earlier step goes to the outer Catch. That skips
-                            ' this cleanup, the message and the refresh.
+                            ' An exception in any earlier step goes to the outer Catch. That
+                            ' reports it and removes the temp folder, but skips the refresh.
                             Directory.Delete(Path.GetTempPath & "_LTExpand", True)
                         Catch
                         End Try
@@ -173,7 +175,12 @@ Partial Public Class frmMain
                     End If
                 End If
             End If
-        Catch
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Try
+                Directory.Delete(Path.GetTempPath & "_LTExpand", True)
+            Catch
+            End Try
         End Try
     End Sub
     Private Function IsInsideFolder(ByVal strBase As String, ByVal strCandidate As String) As Boolean
@@ -228,7 +235,7 @@ Partial Public Class frmMain
             ' the Agent registry key.
             If (objConfig.Server AndAlso (LibWrap.GetAsyncKeyState(Keys.ShiftKey) < 0)) Then
 
-                Dim regkey As RegistryKey = Registry.LocalMachine.OpenSubKey(String.Format("SOFTWARE{0}\EvvaLin\Agent", RegPath), True)
+                Dim regkey As RegistryKey = Registry.LocalMachine.OpenSubKey(String.Format("SOFTWARE{0}\EvvaLin\Agent", RegPath), False)
                 Dim lp As New EvvaLinSecurity("<ENCRYPTION_PASSPHRASE>")
                 ' If the Agent key is missing, nothing is started.
                 If (regkey IsNot Nothing) Then
@@ -236,10 +243,11 @@ Partial Public Class frmMain
                     ' when the value is absent.
                     Dim MysPass As String = CStr((lp.Decrypt(CStr(regkey.GetValue("MysqlPass", lp.Encrypt("pass"))))))
                     Dim s As Process = New Process
-                    s.StartInfo.UseShellExecute = True
+                    s.StartInfo.UseShellExecute = False
                     s.StartInfo.FileName = System.Environment.ExpandEnvironmentVariables(MySqlClientPath)
+                    s.StartInfo.EnvironmentVariables("MYSQL_PWD") = MysPass
                     ' The host is the server name with its scheme, slashes and colons removed.
-                    s.StartInfo.Arguments = String.Format(" -h {0} -u root -p --password={1} Evvalin", objConfig.ServerName.ToLower().Replace("https://", "").Replace("http://", "").Replace("/", "").Replace(":", ""), MysPass)
+                    s.StartInfo.Arguments = String.Format(" -h {0} -u root Evvalin", objConfig.ServerName.ToLower().Replace("https://", "").Replace("http://", "").Replace("/", "").Replace(":", ""))
                     s.Start()
                     regkey.Close()
                 End If
@@ -255,7 +263,8 @@ Partial Public Class frmMain
                 s.Start()
             End If
 
-        Catch
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     ''' <summary>

@@ -301,13 +301,15 @@ Namespace ControlCenter
                     ' credentials are used.
                     If objConfig.Server AndAlso LibWrap.GetAsyncKeyState(CInt(Keys.ShiftKey)) < 0 Then
                         Dim c As Microsoft.Win32.RegistryKey
-                        c = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(String.Format("SOFTWARE{0}\EvvaLin\Agent", RegPath), True)
+                        c = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(String.Format("SOFTWARE{0}\EvvaLin\Agent", RegPath), False)
                         Dim ls As EvvaLinSecurity = New EvvaLinSecurity("YOUR_ENCRYPTION_KEY")
                         ' Without the agent registry key, nothing is started and no message is
                         ' shown.
                         If Not (c Is Nothing) Then
                             Dim MysqlPass As String = ls.Decrypt(CType(c.GetValue("MysqlPass", ls.Encrypt("pass")), String))
-                            System.Diagnostics.Process.Start(System.Environment.ExpandEnvironmentVariables(mysqlClientPath), String.Format(" -h {0} -u root -p --password={1} Evvalin", objConfig.ServerName.ToLower().Replace("https://", "").Replace("http://", "").Replace("/", "").Replace(":", ""), MysqlPass))
+                            Dim psi As New ProcessStartInfo(System.Environment.ExpandEnvironmentVariables(mysqlClientPath), String.Format(" -h {0} -u root Evvalin", objConfig.ServerName.ToLower().Replace("https://", "").Replace("http://", "").Replace("/", "").Replace(":", ""))) With {.UseShellExecute = False}
+                            psi.EnvironmentVariables("MYSQL_PWD") = MysqlPass
+                            System.Diagnostics.Process.Start(psi)
                             c.Close()
                         End If
                         c = Nothing
