@@ -159,7 +159,7 @@ Partial Public Class frmMain
                             End If
 
 
-                            If n IsNot Nothing Then
+                            If n Is Nothing Then
                                 ' Location nodes are cached under LocationID + 0.2. The computer
                                 ' node is attached beneath that node.
                                 If objCache.SavedNodes.ContainsKey(CInt(dr.Item("locationID")) + 0.2) Then
