@@ -186,7 +186,7 @@ Partial Public Class frmMain
             If (Flags And 32768) = 32768 Then
                 objCache.TunnelActivePCs.Add(ComputerID)
             Else
-                If TunnelComputers.Contains(ComputerID) Then
+                If objCache.TunnelActivePCs.Contains(ComputerID) Then
                     objCache.TunnelActivePCs.Remove(ComputerID)
                 End If
             End If
@@ -260,7 +260,7 @@ Partial Public Class frmMain
         Try
             OpenWindow_PatchManger()
         Catch ex As Exception
-
+            LogEvent("Error at 'frmMain.vb -> menuMain_PatchManager_Click'.  Message: " & ex.Message)
         End Try
     End Sub
 
@@ -346,7 +346,7 @@ Partial Public Class frmMain
         Try
             OpenWindow_PatchManger()
         Catch ex As Exception
-
+            LogEvent("Error at 'frmMain.vb -> btnPatchManager_Click'.  Message: " & ex.Message)
         End Try
     End Sub
     Private Sub menuTools_DataviewCreator_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolsMenu_DataviewCreator.Click
@@ -406,13 +406,14 @@ Partial Public Class frmMain
     Private Sub menuMain_Messages_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainMenu_Messages.Click, btnMessages.Click, btnMyMessages.ButtonClick
         Try
             ' This window is not registered in g_OpenWindows, so each click opens another one.
-            ' Clearing the locals does not close it, and any error while building it is silently
-            ' ignored.
+            ' Clearing the locals does not close it, and any error while building it is logged.
             Dim tc As New Form
             Dim msgs As New ucMessages(0, 3)
             With tc
                 .Controls.Add(msgs)
-                .Icon = Icon.FromHandle(My.Resources.Message.GetHicon())
+                Dim hIcon As IntPtr = My.Resources.Message.GetHicon()
+                .Icon = DirectCast(Icon.FromHandle(hIcon).Clone(), Icon)
+                If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
                 .Text = "Messaging System"
                 .Width = Me.Width
                 .Height = Me.Height
@@ -434,7 +435,8 @@ Partial Public Class frmMain
             msgs = Nothing
             tc.Show()
             tc = Nothing
-        Catch
+        Catch ex As Exception
+            LogEvent("Error at 'frmMain.vb -> menuMain_Messages_Click'.  Message: " & ex.Message)
         End Try
     End Sub
 
