@@ -222,7 +222,7 @@ Partial Public Class frmMain
         If Not CBool(objConfig.Branding(8)) Then
             Try
                 Dim request As System.Net.WebRequest
-                Dim response As System.Net.WebResponse
+                Dim response As System.Net.WebResponse = Nothing
 
                 ' A timeout, missing header or non-numeric version is swallowed, so the check
                 ' fails silently.
@@ -241,6 +241,8 @@ Partial Public Class frmMain
                     request = Nothing
                     response = Nothing
                 Catch
+                Finally
+                    If response IsNot Nothing Then response.Close()
                 End Try
             Catch exAdd As Exception
             End Try
