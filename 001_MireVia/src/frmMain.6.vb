@@ -95,7 +95,9 @@ Partial Public Class frmMain
                         End If
                     ElseIf TypeOf objLocation.Sender Is TreeView Then
                         objCommandVars.Add("%treetext%", CType(objLocation.Sender, TreeView).SelectedNode.Text)
-                        objCommandVars.Add("%treeparenttext%", CType(objLocation.Sender, TreeView).SelectedNode.Parent.Text)
+                        If CType(objLocation.Sender, TreeView).SelectedNode.Parent IsNot Nothing Then
+                            objCommandVars.Add("%treeparenttext%", CType(objLocation.Sender, TreeView).SelectedNode.Parent.Text)
+                        End If
 
                         If CType(objLocation.Sender, TreeView).SelectedNode.Tag IsNot Nothing Then
                             objCommandVars.Add("%treetag%", CType(objLocation.Sender, TreeView).SelectedNode.Tag)
@@ -150,7 +152,7 @@ Partial Public Class frmMain
                         End If
                         If dataviewID > 0 Then
                             objFrmMain.OpenWindow_DataView(dataviewID, 0, 0, "", ReplaceVariables(commandArgs, objCommandVars), False)
-                        Else
+                        ElseIf IsNumeric(commandLine) Then
                             MessageBox.Show(String.Format("Error creating Dataview: Value ""{0}"" is non-positive", commandLine))
                         End If
 
@@ -168,6 +170,7 @@ Partial Public Class frmMain
 
             Next
         Catch ex As Exception
+            g_Logger.LogEventHandler("None", ex)
         End Try
     End Sub
     Private Sub menuMain_PrinterSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainMenu_PrinterSetup.Click
