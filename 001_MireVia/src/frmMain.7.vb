@@ -329,7 +329,8 @@ Partial Public Class frmMain
                 ' The tree is refreshed so imported rows appear without a restart.
                 refreshNodes(True, False)
             End If
-        Catch
+        Catch ex As Exception
+            MsgBox("Import could not be completed: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -488,22 +489,25 @@ Partial Public Class frmMain
             ' server.
             wr.Timeout = 10000
             Dim resp As WebResponse = wr.GetResponse()
-
-            ' The version header is compared by stripping dots and reading the digits as one
-            ' integer, so "3.1.25" becomes 3125. A missing header throws, and the empty Catch
-            ' means no message is shown.
-            If CInt(resp.Headers("WKSVersion3").ToString().Replace(".", "")) > CInt(objConfig.Main("ClientVersion")) Then
-                MsgBox(
-                    "An Update is available for your system, please download it at support.vendor.example",
-                    MsgBoxStyle.Exclamation)
-            Else
-                MsgBox("System is current no updates are available.", MsgBoxStyle.Information)
-            End If
-            resp.Close()
+            Try
+                ' The version header is compared by stripping dots and reading the digits as one
+                ' integer, so "3.1.25" becomes 3125. A missing header throws, and the outer Catch
+                ' reports that the check could not be completed.
+                If CInt(resp.Headers("WKSVersion3").ToString().Replace(".", "")) > CInt(objConfig.Main("ClientVersion")) Then
+                    MsgBox(
+                        "An Update is available for your system, please download it at support.vendor.example",
+                        MsgBoxStyle.Exclamation)
+                Else
+                    MsgBox("System is current no updates are available.", MsgBoxStyle.Information)
+                End If
+            Finally
+                resp.Close()
+            End Try
 
             wr = Nothing
             resp = Nothing
-        Catch
+        Catch ex As Exception
+            MsgBox("Unable to check for updates: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
