@@ -257,36 +257,28 @@ Partial Public Class frmMain
 				' Menu folders left with no scripts are removed from their parent.
 				Try
 					For Each aMenu As MenuItem In MenuFolders.Values
-						If aMenu.MenuItems.Count = 0 Then
-							aMenu.Parent.MenuItems.Remove(aMenu)
-						End If
+						RemoveEmptyMenuFolder(aMenu, mnuComputerScripts)
 					Next
 				Catch ex As Exception
 					g_Logger.LogEventHandler("FillScripts.SavedMenus", ex)
 				End Try
 				Try
 					For Each aMenu As MenuItem In CMenuFolders.Values
-						If aMenu.MenuItems.Count = 0 Then
-							aMenu.Parent.MenuItems.Remove(aMenu)
-						End If
+						RemoveEmptyMenuFolder(aMenu, mnuClientScripts)
 					Next
 				Catch ex As Exception
 					g_Logger.LogEventHandler("FillScripts.SavedCMenus", ex)
 				End Try
 				Try
 					For Each aMenu As MenuItem In NetDevMenuFolders.Values
-						If aMenu.MenuItems.Count = 0 Then
-							aMenu.Parent.MenuItems.Remove(aMenu)
-						End If
+						RemoveEmptyMenuFolder(aMenu, mnuNetDeviceScripts)
 					Next
 				Catch ex As Exception
 					g_Logger.LogEventHandler("FillScripts.savedNetDevMenus", ex)
 				End Try
 				Try
 					For Each aMenu As MenuItem In ContactMenuFolders.Values
-						If aMenu.MenuItems.Count = 0 Then
-							aMenu.Parent.MenuItems.Remove(aMenu)
-						End If
+						RemoveEmptyMenuFolder(aMenu, mnuContactScripts)
 					Next
 				Catch ex As Exception
 					g_Logger.LogEventHandler("FillScripts.savedContactMenus", ex)
@@ -333,6 +325,18 @@ Partial Public Class frmMain
 		Catch ex As Exception
 			g_Logger.LogEventHandler("FillScripts", ex)
 		End Try
+	End Sub
+
+	''' <summary>
+	''' Removes a script menu folder left with no items, and each parent folder that this leaves
+	''' empty, up to the root menu.
+	''' </summary>
+	Private Sub RemoveEmptyMenuFolder(ByVal aMenu As MenuItem, ByVal root As MenuItem)
+		Do While aMenu IsNot Nothing AndAlso aMenu IsNot root AndAlso aMenu.Parent IsNot Nothing AndAlso aMenu.MenuItems.Count = 0
+			Dim p As MenuItem = TryCast(aMenu.Parent, MenuItem)
+			aMenu.Parent.MenuItems.Remove(aMenu)
+			aMenu = p
+		Loop
 	End Sub
 
 	Private Sub FillGroups()
