@@ -163,7 +163,8 @@ Partial Public Class frmNTicket
                     cbxAsset.SelectedIndex = FindInCombo(cbxAsset, mTicketID, 0)
                 Catch
                 End Try
-                txtEmail.Text = objdb.GetSQL("Select Email From Contacts JOIN Computers Using (ContactID) Where ComputerID=" & mTicketID, "")
+                Dim strContactEmail As String = CStr(objdb.GetSQL("Select Email From Contacts JOIN Computers Using (ContactID) Where ComputerID=" & mTicketID, ""))
+                If strContactEmail.Length > 0 Then txtEmail.Text = strContactEmail
             ElseIf M_userid = -2 Then
                 cbxClients.Items.AddRange(OBJCACHE.ClientList.ToArray)
                 Try
@@ -192,8 +193,7 @@ Partial Public Class frmNTicket
             cbxUsers.SelectedIndex = FindInCombo(cbxUsers, G_Permissions.User.UserID, 0)
         End If
         ' VB names are case-insensitive, so this overwrites M_userid, which served above as the
-        ' mode flag. From here on it holds the current user, and DisplayData compares the ticket
-        ' owner against it to offer Assign.
+        ' mode flag. From here on it holds the current user.
         m_userid = G_Permissions.User.UserID
         ' Each plugin is guarded on its own. A failing tab is logged, and the remaining plugins
         ' still load.
@@ -302,7 +302,7 @@ Partial Public Class frmNTicket
                 tsbRespond.Enabled = True
                 tsbFinish.Enabled = True
                 tsbNew.Enabled = True
-                If m_OwnerID = m_userid Then
+                If m_OwnerID = G_Permissions.User.UserID Then
                     'display take as assign option to allow other techs to take the problem from you quickly
                     tsbTake.Text = "Assign"
                     tsbTake.DropDown = cmnuUsers
