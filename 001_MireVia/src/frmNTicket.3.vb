@@ -69,7 +69,7 @@ Partial Public Class frmNTicket
                                 chkInfoPublic.Checked = True
                             Else
                                 lblInfoClient.Text = getClientName(CInt(dr("ClientLimited")), "Not Selected")
-                                chkInfoArticle.Checked = False
+                                chkInfoPublic.Checked = False
                             End If
                             chkPublish.Tag = 1
                             Exit For

@@ -329,13 +329,12 @@ Partial Public Class frmTicket
                             chkInfoArticle.Checked = True
                         End If
 
-                        ' ClientLimited 0 means public. Otherwise the entry is tied to one client
-                        ' and is not flagged as an article.
+                        ' ClientLimited 0 means public. Otherwise the entry is tied to one client.
                         If tdr.Item("ClientLimited") = 0 Then
                             chkInfoPublic.Checked = True
                         Else
                             lblInfoClient.Text = getClientName(tdr.Item("ClientLimited"), "Not Selected")
-                            chkInfoArticle.Checked = False
+                            chkInfoPublic.Checked = False
                         End If
                         ' 1 marks a ticket with a knowledge-base row, 0 one without; the row is
                         ' joined on informationbase.ID = TicketID.
