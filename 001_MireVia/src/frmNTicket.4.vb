@@ -348,12 +348,13 @@ Partial Public Class frmNTicket
                                 If txtDueDate.Value > Now.AddDays(-1) Then
                                     objdb.Execute("Update Tickets set DueDate='" & txtDueDate.Value.ToString("yyyy-MM-dd HH:mm:ss") & "' Where TicketID=" & mTicketID)
                                 End If
-                                txtData.Text = pnlExtraData.Controls("txtNewMSG").Text
+                                If pnlExtraData.Controls.ContainsKey("txtNewMSG") Then txtData.Text = pnlExtraData.Controls("txtNewMSG").Text
                                 bNewTicket = True
                             Else
                                 MsgBox("Could Not Create Ticket", MsgBoxStyle.Critical)
                                 Me.Cursor = Cursors.Default
                                 Me.Close()
+                                Exit Sub
                             End If
                         Else
                             ' With an empty requestor email the header is left unchanged, but the

@@ -295,6 +295,7 @@ Partial Public Class frmTicket
                                 MsgBox("Could Not Create Ticket", MsgBoxStyle.Critical)
                                 Me.Cursor = Cursors.Default
                                 Me.Close()
+                                Exit Sub
                             End If
                         ElseIf mTicketID > 0 Then
                             Dim strSQL As String = "Update Tickets set "
