@@ -198,9 +198,9 @@ Partial Public Class frmNTicket
 
                         If Not mFullHeaders Then
                             If InStr(str2, "->") > 0 Then
-                                ' InStr is 1-based and is used as a length, so the cut keeps the
-                                ' first "-"; for example "Hi->old" becomes "Hi-".
-                                str = str2.Substring(0, InStr(str2, "->"))
+                                ' InStr is 1-based, so one less gives the length before the
+                                ' marker; for example "Hi->old" becomes "Hi".
+                                str = str2.Substring(0, InStr(str2, "->") - 1)
                             Else
                                 str = str2
                             End If
@@ -285,8 +285,8 @@ Partial Public Class frmNTicket
                 If data.IndexOf("<-Attachment->") > -1 AndAlso data.IndexOf("<-Attachment->") + 16 < Len(data) Then
 
                     file = data.Substring(data.IndexOf("<-Attachment->") + 16)
-                    ' The file name must be followed by a line break.
-                    file = file.Substring(0, file.IndexOf(vbNewLine))
+                    ' The file name ends at the next line break or at the end of the text.
+                    If file.IndexOf(vbNewLine) > -1 Then file = file.Substring(0, file.IndexOf(vbNewLine))
 
                 End If
                 If data.IndexOf("<-Message Headers->") > -1 Then
