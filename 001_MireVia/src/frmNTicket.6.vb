@@ -162,7 +162,7 @@ Partial Public Class frmNTicket
                 Else
                     MsgBox("Client must be set before publishing this aricle.", MsgBoxStyle.Exclamation)
                 End If
-            ElseIf CInt(chkPublish.Tag) = 1 Then
+            ElseIf CInt(chkPublish.Tag) = 1 AndAlso Not chkPublish.Checked Then
                 If MsgBox("Remove Ticket from the Information Base", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     objdb.Execute("Delete From informationbase Where ID=" & mTicketID)
                     txtInfoTitle.Text = ""
@@ -181,7 +181,10 @@ Partial Public Class frmNTicket
                     chkPublish.Checked = True
                 End If
             End If
-        Catch
+        Catch ex As Exception
+            LogEvent(String.Format("Error on publish change. Ex: {0}", ex.Message))
+            MsgBox("Information Base could not be updated: " & ex.Message, MsgBoxStyle.Exclamation)
+            chkPublish.Checked = (CInt(chkPublish.Tag) = 1)
         End Try
     End Sub
 
@@ -225,6 +228,8 @@ Partial Public Class frmNTicket
                     FillInfo()
             End Select
         Catch ex As Exception
+            LogEvent(String.Format("Error on tab change. Ex: {0}", ex.Message))
+            MsgBox("Tab data could not be loaded or saved: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
         ' This sits outside the Try, so an error while filling a tab cannot leave the wait cursor
         ' showing.
@@ -237,12 +242,13 @@ Partial Public Class frmNTicket
             Dim lst As ListView = sender
 
             If lst.SelectedItems.Count > 0 Then
+                Dim nextId As Object = lst.SelectedItems(0).Tag
                 If tsbSave.Enabled Then
                     If CBool(objConfig.Windows("SaveWarning")) AndAlso MsgBox("Save Time Data?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                        Exit Sub
+                        SaveOrClose("Save")
                     End If
                 End If
-                LoadHeader(lst.SelectedItems(0).Tag)
+                LoadHeader(nextId)
             Else
                 ClearWorkTime()
             End If
@@ -288,7 +294,7 @@ Partial Public Class frmNTicket
                     Next
 
                 End If
-                dt.Dispose()
+                If dt IsNot Nothing Then dt.Dispose()
                 dt = Nothing
                 txtTimeDesc.ForeColor = Color.Black
                 If Not g_SpellCheck Is Nothing Then
@@ -306,7 +312,9 @@ Partial Public Class frmNTicket
             End If
             ' Fields now match the stored slip, so there is nothing to save.
             tsbSave.Enabled = False
-        Catch
+        Catch ex As Exception
+            LogEvent(String.Format("Error loading time slip. Ex: {0}", ex.Message))
+            MsgBox("Time entry could not be loaded: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -343,6 +351,8 @@ Partial Public Class frmNTicket
                 LoadHeader(0)
             End If
         Catch ex As Exception
+            LogEvent(String.Format("Error saving time slip. Ex: {0}", ex.Message))
+            MsgBox("Time entry could not be saved: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 

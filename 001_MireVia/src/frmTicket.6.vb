@@ -61,7 +61,10 @@ Partial Public Class frmTicket
                     chkPublish.Checked = True
                 End If
             End If
-        Catch
+        Catch ex As Exception
+            LogEvent(String.Format("Error on publish change. Ex: {0}", ex.Message))
+            MsgBox("Information Base could not be updated: " & ex.Message, MsgBoxStyle.Exclamation)
+            chkPublish.Checked = (CInt(chkPublish.Tag) = 1)
         End Try
     End Sub
 
