@@ -212,7 +212,7 @@ Partial Public Class frmNTicket
                         'Lets move the Information base items
                         Me.objdb.Execute("Update TicketData Set TicketID=" & sTicketID & " Where TicketID =" & Me.mTicketID & ";")
                         ' Each statement runs on its own, so a failure partway leaves earlier
-                        ' moves in place. The empty Catch then ends the combine without a message.
+                        ' moves in place. The Catch then ends the combine and reports the error.
                         Me.objdb.Execute("Update Projects Set TicketID=" & sTicketID & " Where TicketID =" & Me.mTicketID & ";")
                         Me.objdb.Execute("Update Timeslips Set TicketID=" & sTicketID & " Where TicketID =" & Me.mTicketID & ";")
                         ' The ticketid<> check means combining a ticket into itself moves rows
@@ -228,7 +228,9 @@ Partial Public Class frmNTicket
                     MsgBox("Ticket #" & sTicketID & " does not exist.", MsgBoxStyle.Information)
                 End If
             End If
-        Catch
+        Catch ex As Exception
+            modUtil.LogEvent("Exception combining tickets: " & ex.Message)
+            MsgBox("Error combining tickets: " & ex.Message, MsgBoxStyle.Critical, "Combine")
         End Try
     End Sub
 

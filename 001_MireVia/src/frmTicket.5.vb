@@ -432,8 +432,9 @@ Partial Public Class frmTicket
                     MsgBox("Ticket #" & mTicket & " does not exist.", MsgBoxStyle.Information)
                 End If
             End If
-        Catch
-
+        Catch ex As Exception
+            modUtil.LogEvent("Exception combining tickets: " & ex.Message)
+            MsgBox("Error combining tickets: " & ex.Message, MsgBoxStyle.Critical, "Combine")
         End Try
         ' The window closes on every path, including a cancelled prompt, a non-numeric entry and
         ' an error.
