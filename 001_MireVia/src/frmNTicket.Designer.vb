@@ -118,9 +118,13 @@ Partial Class frmNTicket
             Next
             If mTempFiles IsNot Nothing Then
                 For Each tempFile As String In mTempFiles
-                    If System.IO.File.Exists(tempFile) Then
-                        System.IO.File.Delete(tempFile)
-                    End If
+                    Try
+                        If System.IO.File.Exists(tempFile) Then
+                            System.IO.File.Delete(tempFile)
+                        End If
+                    Catch ex As Exception
+                        modUtil.LogEvent(String.Format("Error dispossing frmNTickets temp files at Dispose. Ex: {0}", ex.Message))
+                    End Try
                 Next
             End If
             If mFilewatchers IsNot Nothing Then
