@@ -6,6 +6,9 @@ Partial Public Class frmNetDevice
         Dim currentPasswordId As Integer
 
         Try
+            For ctlIndex As Integer = pnlExtraProbeData.Controls.Count - 1 To 0 Step -1
+                If pnlExtraProbeData.Controls(ctlIndex) IsNot txtDesc Then pnlExtraProbeData.Controls(ctlIndex).Dispose()
+            Next
             pnlExtraProbeData.Controls.Clear()
 
             ' Later lines read columns by position, so this select list must keep its order: 2
