@@ -58,7 +58,7 @@ Public Class frmNewGroups
   End Sub
 
   Private Sub MEKeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
-    ' Any exception from a hotkey action is discarded here.
+    ' Any exception from a hotkey action is reported to the user here.
     Try
       Select Case e.KeyCode
         Case Keys.F6
@@ -76,6 +76,7 @@ Public Class frmNewGroups
           modUtil.Search(Me)
       End Select
     Catch ex As Exception
+      MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Try
   End Sub
 
