@@ -8,6 +8,7 @@ Friend Class frmODBCLogon
 	
 	Private Declare Function SQLDataSources Lib "ODBC32.DLL" (ByVal henv As Integer, ByVal fDirection As Short, ByVal szDSN As String, ByVal cbDSNMax As Short, ByRef pcbDSN As Short, ByVal szDescription As String, ByVal cbDescriptionMax As Short, ByRef pcbDescription As Short) As Short
 	Private Declare Function SQLAllocEnv Lib "ODBC32.DLL" (ByRef env As Integer) As Short
+	Private Declare Function SQLFreeEnv Lib "ODBC32.DLL" (ByVal env As Integer) As Short
 	
 	Private Const SQL_SUCCESS As Integer = 0
 	Private Const SQL_FETCH_NEXT As Integer = 1
@@ -63,14 +64,15 @@ Friend Class frmODBCLogon
 					cboDSNList.Items.Add(DSN.Substring(0, CInt(DSNLen)))
 				End If
 			Loop 
+			SQLFreeEnv(henv)
 		End If
 		
 		If cboDSNList.Items.Count > 0 Then
-			With cbxTables
+			With cboDSNList
 				If .Items.Count > 1 Then
 					direction = 0
 					Do While direction < .Items.Count
-						If cbxTables.Items(direction) = cbxTables.Items(direction + 1) Then
+						If .Items.IndexOf(.Items(direction)) < direction Then
 							.Items.RemoveAt(direction)
 						Else
 							direction = direction + 1
