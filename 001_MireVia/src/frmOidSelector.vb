@@ -168,9 +168,9 @@ Public Class frmOidSelector
             ' Entries with an empty parent, the special key among them, are never attached and
             ' stay top-level nodes.
             For Each oid In nodeDict.Keys.Skip(1)
-                If nodeDict(oid).Parent IsNot Nothing AndAlso nodeDict(oid).Parent <> "" Then
-                    ' A parent OID that is not in the dictionary throws KeyNotFoundException. The
-                    ' Catch logs it, and every later entry stays unlinked.
+                If nodeDict(oid).Parent IsNot Nothing AndAlso nodeDict(oid).Parent <> "" AndAlso nodeDict.ContainsKey(nodeDict(oid).Parent) Then
+                    ' A parent OID that is not in the dictionary is skipped, and only that entry
+                    ' stays unlinked.
                     nodeDict(nodeDict(oid).Parent).Node.Nodes.Add(nodeDict(oid).Node)
                 End If
             Next
@@ -758,7 +758,11 @@ Public Class frmOidSelector
 
         If oidText.Length > 0 AndAlso tvMIBTree.Nodes.Count > 0 Then
             Try
-                Dim foundNode As TreeNode = nodesDictionary(oidText).Node
+                Dim foundNode As TreeNode = Nothing
+                For Each rootNode As TreeNode In tvMIBTree.Nodes
+                    foundNode = SelectNodeFromOIDRecursively(rootNode, oidText)
+                    If Not foundNode Is Nothing Then Exit For
+                Next
 
                 If Not foundNode Is Nothing Then
                     tvMIBTree.SelectedNode = foundNode
@@ -855,11 +859,11 @@ Public Class frmOidSelector
     Private Sub TreeBuildBackgroundWorker_RunWorkerCompleted(sender As System.Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) _
                                                     Handles TreeBuildBackgroundWorker.RunWorkerCompleted
 
-        ' If DoWork threw, reading e.Result rethrows that error here, before the Try below.
-        nodesDictionary = DirectCast(e.Result, Dictionary(Of String, NodeAndParent))
-
         Try
             Me.Cursor = Cursors.Arrow
+
+            ' If DoWork threw, reading e.Result rethrows that error here, inside the Try.
+            nodesDictionary = DirectCast(e.Result, Dictionary(Of String, NodeAndParent))
 
             '**********************  LOADED MIBS PROVIDE NEEDED RESULTS **************************************
             '**********************  ELNOLIN PROVIDE NEEDED RESULTS      **************************************
@@ -878,6 +882,9 @@ Public Class frmOidSelector
                     tvMIBTree.Nodes.Add(nodesDictionary("1").Node)
                     tvMIBTree.ExpandAll()
                     tvMIBTree.EndUpdate()
+
+                    'Clear the drop-down fields
+                    ClearFields()
 
                     'Select topmost node in tree if it exists
                     If tvMIBTree.Nodes.Count > 0 Then
@@ -900,9 +907,6 @@ Public Class frmOidSelector
 
                     'Scroll to the root node to show the tree, always
                     nodesDictionary("1").Node.EnsureVisible()
-
-                    'Clear the drop-down fields
-                    ClearFields()
 
                 Else
                     MsgBox(String.Format("Loaded MIBS do not contain iso (1) node - please ensure you have required MIBs"))
@@ -961,7 +965,7 @@ Public Class frmOidSelector
                     newNodeDictionary.Add("__SpecialRootNode__", nodesDictionary("__SpecialRootNode__"))
 
                     Dim nodeParentList As String
-                    For Each key As String In newNodeDictionary.Keys
+                    For Each key As String In newNodeDictionary.Keys.ToList()
                         nodeParentList = newNodeDictionary(key).Parent
                         tvMIBTree.Nodes.Clear()
                         While nodeParentList <> ""
