@@ -81,17 +81,25 @@ Public Class frmOptions
             Try
                 ' Each key is checked before deleting, because DeleteSubKeyTree throws when the
                 ' subkey does not exist.
-                If RegTech.OpenSubKey("WindowSettings") IsNot Nothing Then
+                Dim subKey As RegistryKey = RegTech.OpenSubKey("WindowSettings")
+                If subKey IsNot Nothing Then
+                    subKey.Close()
                     RegTech.DeleteSubKeyTree("WindowSettings")
                 End If
-                If RegTech.OpenSubKey("Navigation") IsNot Nothing Then
+                subKey = RegTech.OpenSubKey("Navigation")
+                If subKey IsNot Nothing Then
+                    subKey.Close()
                     RegTech.DeleteSubKeyTree("Navigation")
                 End If
 
-                If Registry.CurrentUser.OpenSubKey("Software\Evvalin\Client\Lists\") IsNot Nothing Then
+                subKey = Registry.CurrentUser.OpenSubKey("Software\Evvalin\Client\Lists\")
+                If subKey IsNot Nothing Then
+                    subKey.Close()
                     Registry.CurrentUser.DeleteSubKeyTree("Software\Evvalin\Client\Lists\")
                 End If
-                If Registry.CurrentUser.OpenSubKey("Software\Evvalin\Client\List\") IsNot Nothing Then
+                subKey = Registry.CurrentUser.OpenSubKey("Software\Evvalin\Client\List\")
+                If subKey IsNot Nothing Then
+                    subKey.Close()
                     Registry.CurrentUser.DeleteSubKeyTree("Software\Evvalin\Client\List\")
                 End If
 
@@ -150,11 +158,10 @@ Public Class frmOptions
     End Sub
 
     ''' <summary>
-    ''' This handler runs on CheckedChanged, not Click, so it also fires when LoadMDISettings sets
-    ''' the box on load or F5. If the stored value is "1", that saves "1" again and opens the feed
-    ''' window.
+    ''' This handler runs on Click, not CheckedChanged, so it does not fire when LoadMDISettings sets
+    ''' the box on load or F5.
     ''' </summary>
-    Private Sub chkEnableNewsFeed_CheckedChanged(sender As Object, e As EventArgs) Handles chkEnableNewsFeed.CheckedChanged
+    Private Sub chkEnableNewsFeed_CheckedChanged(sender As Object, e As EventArgs) Handles chkEnableNewsFeed.Click
         objConfig.SaveProp("LTNewsEnabled", If(chkEnableNewsFeed.Checked, "1", "0"), objdbfrm)
         If chkEnableNewsFeed.Checked Then
             ' The feed window is reopened only if none exists or the last one was disposed.
