@@ -291,6 +291,7 @@ Partial Public Class frmOutput
                         End If
                     Else
                         barStatus.Controls.Remove(Tunnel)
+                        If Tunnel IsNot Nothing Then Tunnel.Timer1.Stop() : Tunnel.Dispose()
                         Tunnel = Nothing
                     End If
                 End If
