@@ -169,8 +169,8 @@ Partial Public Class frmOutput
                 msgstring = objMNU.Text
                 Select Case msgstring
                     Case "Delete"
-                        ' With nothing selected, SelectedItems(0) throws and the empty Catch ends
-                        ' the command with no message.
+                        ' With nothing selected, SelectedItems(0) throws and the Catch logs it and
+                        ' ends the command.
                         sendCommand(m_intComputerID, 52, "%ltsvcdir%\TFTP\" & lstLocalTFTP.SelectedItems(0).Text, -1, False, 0, Me.Tag.ToString, False, False, False, 0, 0, "", "", 0)
                         sendCommand(m_intComputerID, 124, "", -1, False, 0, Me.Tag.ToString, False, False, False, 0, 0, "", "", 0) 'Refresh TFTP List
                     Case "Transfer"
@@ -185,7 +185,7 @@ Partial Public Class frmOutput
                 End Select
             End If
         Catch ex As Exception
-
+            LogEvent("Error at 'frmOutput.vb -> TFTPCommands'.  Message: " & ex.Message)
         End Try
     End Sub
 
@@ -380,11 +380,11 @@ Partial Public Class frmOutput
 
             m_strTitle = getClientName(m_intClientID, "Not Selected") & " \ " & getLocationName(m_intLocationID, "Not Selected") & " \ " & m_strComputerName & " ( " & m_intComputerID & " )"
             m_strTitle &= Space(5) & "Phone: " & computersHash("Phone").ToString
-            ' Shows the machine's local time: the viewer's whole-hour UTC offset is removed, then
+            ' Shows the machine's local time: the viewer's UTC offset is removed, then
             ' the stored TimeZone hours are added. For example, a viewer at UTC+2 at 14:30 with
-            ' TimeZone -5 gets 14:30 - 2 = 12:30, then - 5 = 07:30. Only the Hours part of the
-            ' local offset is used, so a +5:30 zone is treated as +5.
-            m_strTitle &= Space(5) & "Time: " & DateTime.Now.AddHours(TimeZone.CurrentTimeZone.GetUtcOffset(Now()).Hours * -1).AddHours(CDbl(computersHash("TimeZone"))).ToShortTimeString
+            ' TimeZone -5 gets 14:30 - 2 = 12:30, then - 5 = 07:30. The full local offset is
+            ' used, so a +5:30 zone is treated as +5.5.
+            m_strTitle &= Space(5) & "Time: " & DateTime.Now.AddHours(TimeZone.CurrentTimeZone.GetUtcOffset(Now()).TotalHours * -1).AddHours(CDbl(computersHash("TimeZone"))).ToShortTimeString
 
             barStatus.Text = "Refreshing Tooltips"
             Call refreshToolTips()
