@@ -44,9 +44,9 @@ Partial Public Class frmOutput
 							' CheckBox, or DirectCast throws and the rest of the backup display is
 							' skipped.
 							Dim chkbox As CheckBox = DirectCast(control2, CheckBox)
-							' IndexOf is a substring test, so a box is ticked whenever its text
-							' appears anywhere in the extension value.
-							If Parms(4).Split("="c)(1).IndexOf(chkbox.Text) > -1 Then
+							' A box is ticked only when its text appears in the extension value
+							' with no letter or digit directly before or after it.
+							If System.Text.RegularExpressions.Regex.IsMatch(Parms(4).Split("="c)(1), "(?<![A-Za-z0-9])" & System.Text.RegularExpressions.Regex.Escape(chkbox.Text) & "(?![A-Za-z0-9])") Then
 								chkbox.Checked = True
 							Else
 								chkbox.Checked = False
@@ -613,9 +613,10 @@ Partial Public Class frmOutput
 					txtMaintStartTime.Text = startDate.ToString()
 					txtMaintDuration.Text = maintHashTable("Durration").ToString & " minutes"
 					pbMaintStatus.Image = imgListMaintMode.Images(0)
-					' The title is appended to, so each call made inside the window adds the
-					' suffix again.
-					Me.Text &= "     In Maintenance Mode "
+					' The suffix is appended to the title only once while inside the window.
+					If Not Me.Text.Contains("     In Maintenance Mode ") Then
+						Me.Text &= "     In Maintenance Mode "
+					End If
 				Else
 					' A start time whose window has already ended is shown the same as no
 					' maintenance.
