@@ -369,7 +369,7 @@ Partial Class frmOutput
         Me.Label41.Name = "Label41"
         Me.Label41.Size = New System.Drawing.Size(90, 13)
         Me.Label41.TabIndex = 0
-        Me.Label41.Tag = "computers|LocalAddress|%RVF%||Computers.Name|txtLocalAddress|1"
+        Me.Label41.Tag = "computers|RouterAddress|%RVF%||Computers.Name|txtRouterAddress|1"
         Me.Label41.Text = "Router Address"
         Me.Label41.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
@@ -403,7 +403,7 @@ Partial Class frmOutput
         Me.Label42.Name = "Label42"
         Me.Label42.Size = New System.Drawing.Size(90, 13)
         Me.Label42.TabIndex = 0
-        Me.Label42.Tag = "computers|RouterAddress|%RVF%||Computers.Name|txtRouterAddress|1"
+        Me.Label42.Tag = "computers|LocalAddress|%RVF%||Computers.Name|txtLocalAddress|1"
         Me.Label42.Text = "Local Address"
         Me.Label42.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
