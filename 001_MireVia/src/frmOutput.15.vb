@@ -132,9 +132,10 @@ Partial Public Class frmOutput
 #End Region
 
     Private Sub NewShadowProtect(Optional ByVal sender As Object = Nothing, Optional ByVal e As EventArgs = Nothing)
+        Dim sdfrmWizShadowProtect As frmSPWizard = Nothing
         Try
           
-            Dim sdfrmWizShadowProtect As New frmSPWizard(m_intComputerID)
+            sdfrmWizShadowProtect = New frmSPWizard(m_intComputerID)
             Dim drives As String
             sdfrmWizShadowProtect.ShowDialog(Me)
             ' Only DialogResult.Yes queues anything. Any other way of closing the wizard just
@@ -292,8 +293,9 @@ Partial Public Class frmOutput
                 sendCommand(Me.m_intComputerID, 117, str, , , , Me.Tag.ToString)
                 sendCommand(Me.m_intComputerID, 116, "0|0|0", , , , Me.Tag.ToString)
             End If
-            sdfrmWizShadowProtect.Dispose()
         Catch ex As Exception
+        Finally
+            If sdfrmWizShadowProtect IsNot Nothing Then sdfrmWizShadowProtect.Dispose()
         End Try
     End Sub
 
