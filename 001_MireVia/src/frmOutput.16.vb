@@ -180,6 +180,9 @@ Partial Public Class frmOutput
 
         ' A new control is built on every visit and replaces whatever the page held.
         Dim vwControl As New ViewDetectedRolesControl(m_intComputerID)
+        While RoleDefTabPage.Controls.Count > 0
+            RoleDefTabPage.Controls(0).Dispose()
+        End While
         RoleDefTabPage.Controls.Clear()
         RoleDefTabPage.Controls.Add(vwControl)
         vwControl.Dock = DockStyle.Fill
@@ -377,7 +380,7 @@ Partial Public Class frmOutput
                     ' When no Agents row matches, the "-9999" default is used as the lookup
                     ' result.
                     Dim iComputerID As Integer = CInt(objDB.GetSQL(String.Format("Select DeviceId from Agents where agentid={0}", Math.Abs(DeviceID)), "-9999"))
-                    objFrmMain.OpenWindow_AgentToSection(-1 * iComputerID, Nothing, Math.Abs(DeviceID), Nothing)
+                    If iComputerID <> -9999 Then objFrmMain.OpenWindow_AgentToSection(-1 * iComputerID, Nothing, Math.Abs(DeviceID), Nothing)
                 End If
             End If
         Catch
@@ -391,10 +394,13 @@ Partial Public Class frmOutput
         FillScripts()
     End Sub
     Sub FillScripts()
+        Dim lvs As ListViewState = Nothing
+        Dim blnPrepared As Boolean = False
         Try
             ' The state returned here must be passed back to FinishListView. An exception before
-            ' that point skips the call.
-            Dim lvs As ListViewState = PrepareListView(lstScripts)
+            ' that point is logged and the list is finished in the Catch below.
+            lvs = PrepareListView(lstScripts)
+            blnPrepared = True
             Dim Sql As String
 
             lstSAgentDisplay.GridLines = True
@@ -411,9 +417,9 @@ Partial Public Class frmOutput
                 ' union is sorted. Messages are cut to 20000 characters.
                 Sql &= " UNION (SELECT 0 as ScriptID, LT_Scripts.ScriptName, IF( ScriptStatus =2, 'Information', 'Result' ) , HistoryDate, LEFT(h_Scripts.Message,20000),LT_Scripts.ScriptID FROM LT_Scripts JOIN h_scripts ON LT_Scripts.ScriptID = h_scripts.ScriptID WHERE date_add( Now( ) , INTERVAL -100 DAY ) < HistoryDate AND h_scripts.ComputerID=" & m_intComputerID & " ORDER BY historydate DESC,hisid desc LIMIT 30) ORDER BY historydate DESC"
             Else
-                Sql = "Select RunningScripts.ThreadID as ScriptID,lt_Scripts.ScriptName,IF(Running=1,'Running','Waiting'),Start As HistoryDate,Params,LT_Scripts.ScriptID From Scripts JOIN RunningScripts on Scripts.ScriptID=RunningScripts.ScriptID Where RunningScripts.ComputerID=" & m_intComputerID
-                Sql &= " UNION (Select scheduledscripts.scheduledID as ScriptID,lt_Scripts.ScriptName,'Queued',NextRun As HistoryDate,scheduledscripts.Parameters,LT_Scripts.ScriptID From lt_Scripts JOIN scheduledscripts on  lt_Scripts.ScriptID=scheduledscripts.ScriptID Where scheduledscripts.ComputerID=" & m_intComputerID & ")"
-                Sql &= " UNION (SELECT 0 as ScriptID, lt_Scripts.ScriptName, IF( ScriptStatus =2, 'Information', 'Result' ) , HistoryDate, Message,LT_Scripts.ScriptID FROM Scripts JOIN h_scripts ON lt_Scripts.ScriptID = h_scripts.ScriptID WHERE date_add( Now( ) , INTERVAL -100 DAY ) < HistoryDate AND h_scripts.ComputerID=" & m_intComputerID & " ORDER BY historydate DESC,hisid desc LIMIT 30) ORDER BY historydate DESC"
+                Sql = "Select RunningScripts.ThreadID as ScriptID,Scripts.Name,IF(Running=1,'Running','Waiting'),Start As HistoryDate,Params,Scripts.ScriptID From Scripts JOIN RunningScripts on Scripts.ScriptID=RunningScripts.ScriptID Where RunningScripts.ComputerID=" & m_intComputerID
+                Sql &= " UNION (Select scheduledscripts.scheduledID as ScriptID,Scripts.Name,'Queued',NextRun As HistoryDate,scheduledscripts.Parameters,Scripts.ScriptID From Scripts JOIN scheduledscripts on  Scripts.ScriptID=scheduledscripts.ScriptID Where scheduledscripts.ComputerID=" & m_intComputerID & ")"
+                Sql &= " UNION (SELECT 0 as ScriptID, Scripts.Name, IF( ScriptStatus =2, 'Information', 'Result' ) , HistoryDate, Message,Scripts.ScriptID FROM Scripts JOIN h_scripts ON Scripts.ScriptID = h_scripts.ScriptID WHERE date_add( Now( ) , INTERVAL -100 DAY ) < HistoryDate AND h_scripts.ComputerID=" & m_intComputerID & " ORDER BY historydate DESC,hisid desc LIMIT 30) ORDER BY historydate DESC"
             End If
             ' Records which computer the script list was filled for.
             lstScripts.Tag = m_intComputerID
@@ -446,9 +452,11 @@ Partial Public Class frmOutput
             End Try
 
             dtsGeneric = Nothing
+            blnPrepared = False
             FinishListView(lvs, True)
         Catch ex As Exception
-
+            modUtil.LogEvent("Error at 'frmOutput.vb -> FillScripts'.  Message: " & ex.Message)
+            If blnPrepared Then FinishListView(lvs, True)
         End Try
     End Sub
 #End Region
