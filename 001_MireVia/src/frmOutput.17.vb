@@ -150,7 +150,7 @@ Partial Public Class frmOutput
                             ' truncated to a whole percent. For example, 2 checks and 1 fail give
                             ' 0.667, which shows as 66. With no checks and no fails the division
                             ' is 0/0, the result is "NaN", and the branches below show it as 0%.
-                            Dim strPercent As String = CStr(Int(Math.Round(CInt(row("Checks")) / (CInt(row("Checks")) + CInt(row("Fails"))), 3) * 100))
+                            Dim strPercent As String = CStr(Int(Math.Round(CInt(If(IsDBNull(row("Checks")), 0, row("Checks"))) / (CInt(If(IsDBNull(row("Checks")), 0, row("Checks"))) + CInt(If(IsDBNull(row("Fails")), 0, row("Fails")))), 3) * 100))
 
                             ' Event monitors have no timing data, so fixed placeholders fill the
                             ' remaining columns.
@@ -178,7 +178,7 @@ Partial Public Class frmOutput
                                 ' second case is labelled Offline instead of Failure.
                                 If CType(row("FailCount"), Integer) > 0 OrElse DateDiff(DateInterval.Minute, DateTime.Parse(txtLastContact.Text), AldaNia(True)) >= 10 Then
                                     'do success date
-                                    SuccessDate = CType(CType(row("LastSuccessDate"), Date), Date)
+                                    SuccessDate = CDate(If(IsDBNull(row("LastSuccessDate")), Now, row("LastSuccessDate")))
                                     SuccessDiff = Now.Subtract(SuccessDate)
                                     TotalSeconds = SuccessDiff.TotalSeconds
                                     If DateDiff(DateInterval.Minute, DateTime.Parse(txtLastContact.Text), AldaNia(True)) >= 10 Then
@@ -203,7 +203,7 @@ Partial Public Class frmOutput
                                     End If
                                     lstAgentsName.SubItems.Add(row("LastFailData").ToString).BackColor = RowColor
                                 ElseIf CType(row("WarningCount"), Integer) > 0 Then
-                                    SuccessDate = CType(CType(row("LastSuccessDate"), Date), Date)
+                                    SuccessDate = CDate(If(IsDBNull(row("LastSuccessDate")), Now, row("LastSuccessDate")))
                                     SuccessDiff = Now.Subtract(SuccessDate)
                                     TotalSecondsWarning = SuccessDiff.TotalSeconds
                                     lstAgentsName.SubItems.Add("Warning").BackColor = System.Drawing.Color.FromArgb(CType(objConfig.Colors.Item("Alert4"), Integer))
@@ -219,7 +219,7 @@ Partial Public Class frmOutput
                                     lstAgentsName.SubItems.Add(row("LastWarningData").ToString).BackColor = RowColor
                                 Else
                                     'do fail date
-                                    FailDate = CType(CType(row("LastFailDate"), Date), Date)
+                                    FailDate = CDate(If(IsDBNull(row("LastFailDate")), Now, row("LastFailDate")))
                                     FailDiff = Now.Subtract(FailDate)
                                     TotalSecondsFail = FailDiff.TotalSeconds
 
@@ -239,7 +239,8 @@ Partial Public Class frmOutput
                             lstAgentsName = Nothing
                             AgentCount = AgentCount + 1
 
-                        Catch
+                        Catch ex As Exception
+                            LogEvent(String.Format("Error loading monitor {0}. Message: {1}", row("AgentID").ToString, ex.Message))
                         End Try
                     Next
                 End If
