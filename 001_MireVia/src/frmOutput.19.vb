@@ -223,7 +223,7 @@ Partial Public Class frmOutput
                     If Not (row.IsNull("CustomURL")) Then
                         ' The URL text is shown only when ShowCustom is exactly 1. Otherwise the
                         ' label appears with an empty value.
-                        ReturnNode.Nodes.Add("Custom Menu URL: " & IIf(CInt(row("ShowCustom")) = 1, row("CustomURL").ToString, "").ToString)
+                        ReturnNode.Nodes.Add("Custom Menu URL: " & IIf(Not row.IsNull("ShowCustom") AndAlso CInt(row("ShowCustom")) = 1, row("CustomURL").ToString, "").ToString)
                     End If
                     If Not (row.IsNull("BackupServer")) Then
                         ReturnNode.Nodes.Add("Backup Server: " & row("BackupServer").ToString)
