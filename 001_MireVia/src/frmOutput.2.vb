@@ -209,9 +209,14 @@ Partial Public Class frmOutput
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
             ' This runs whether or not disposing is True, so plugins are told the computer closed
-            ' on every Dispose path. Errors are ignored so the base Dispose below still runs.
+            ' on every Dispose path. Each plugin's error is logged and the next plugin is still
+            ' told, and the base Dispose below still runs.
             For Each oTab As EvvaLin.Interfaces.ITabs In modMain.objPlugin.TabPlugin
-                oTab.ComputerClose(m_intComputerID)
+                Try
+                    oTab.ComputerClose(m_intComputerID)
+                Catch ex As Exception
+                    modUtil.LogEvent(String.Format("Error closing computer tab for {0}: {1}", oTab.Name, ex.Message))
+                End Try
             Next
         Catch ex As Exception
 
