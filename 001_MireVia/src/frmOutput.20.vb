@@ -36,9 +36,9 @@ Public Function GetGroupNodes(ByVal GroupID As Integer) As TreeNode
                     tnParent.Text = drGroup(0).ToString
                     tnParent.ImageIndex = 61
                     tnParent.SelectedImageIndex = tnParent.ImageIndex
-                    ' A null Template makes CInt throw, so the outer Catch returns the node
-                    ' without the remaining lines.
-                    If CInt(drGroup(2)) > 0 Then
+                    ' A null Template adds no template node, and the remaining lines
+                    ' are still added.
+                    If Not drGroup.IsNull(2) AndAlso CInt(drGroup(2)) > 0 Then
                         tnParent.Nodes.Add(GetTemplateNodes(CInt(drGroup(2))))
                     End If
                     Dim master As String = "False"
