@@ -480,7 +480,7 @@ Partial Public Class frmOutput
                                     rNode.Nodes.Add("Group: " & getGroupName(CInt(tmpRow("GroupName").ToString.Split(","c)(0)))).Tag = "G" & tmpRow("GroupName").ToString
                                     rNode.Nodes.Add("KB: " & tmpRow("KBID").ToString)
                                     If Not tmpRow.IsNull("OS") Then rNode.Nodes.Add("OS: " & tmpRow("OS").ToString)
-                                ElseIf CInt(tmpRow("PERM")) = -1 Then
+                                ElseIf tmpRow("PERM").ToString().StartsWith("-") Then
                                     hfArr.Add(tmpRow("HotFixID").ToString())
                                     rNode = patchRoot.Nodes(1).Nodes.Add(tmpRow("Title").ToString)
                                     rNode.Nodes.Add("Action: Remove")
@@ -721,7 +721,8 @@ Partial Public Class frmOutput
                                     rNode.Nodes.Add("Repeat: Every " & tmpRow("Interval").ToString & " months")
                                     Dim tmpMNT As String = ""
                                     If CInt(tmpRow("ScheduleWeekofMonth")) > 30 Then tmpMNT = "Last Day"
-                                    rNode.Nodes.Add("On Day of Month: " & tmpRow("ScheduleWeekofMonth").ToString & " months")
+                                    If tmpMNT.Length = 0 Then tmpMNT = tmpRow("ScheduleWeekofMonth").ToString
+                                    rNode.Nodes.Add("On Day of Month: " & tmpMNT)
                             End Select
                         End If
                     Next
@@ -772,7 +773,8 @@ Partial Public Class frmOutput
             Dim ar(nArr.Count - 1) As TreeNode
             nArr.CopyTo(ar, 0)
             treeRSOP.Nodes.AddRange(ar)
-        Catch
+        Catch ex As Exception
+            LogEvent(" Policy tree build error " & ex.Message & " " & ex.StackTrace)
         End Try
         ' This sits outside the Try, so redrawing always resumes after BeginUpdate, even when
         ' building failed.
