@@ -193,6 +193,7 @@ Partial Public Class frmOutput
             Else
                 lstSubnets.Items.Add(txtIPAddress.Text).SubItems.Add(txtIPCount.Text)
             End If
+            btnSaveProbe.Enabled = True
         End If
     End Sub
 
@@ -206,6 +207,7 @@ Partial Public Class frmOutput
                 txtIPAddress.Text = L.SubItems(0).Text
                 txtIPCount.Text = L.SubItems(1).Text
                 lstSubnets.Items.Remove(L)
+                btnSaveProbe.Enabled = True
             Catch
             End Try
         Next
@@ -389,6 +391,8 @@ Partial Public Class frmOutput
                 For Each item As ListViewItem In lstSubnets.SelectedItems
                     selectedItems.Add(item)
                 Next
+                ' Moving down handles the lowest row first so adjacent rows do not swap back.
+                If sender.Equals(btnProbeSubnetDown) Then selectedItems.Reverse()
 
                 For Each selecteditem As ListViewItem In selectedItems
                     Dim iIndex As Integer = 0
@@ -548,9 +552,9 @@ Partial Public Class frmOutput
             Dim strUpdate As String = String.Format("update computers set SNMPCommunity='{0}',CollectionTemplate={1} where ComputerId={2}", encAccess, selectedCollectionTemplate, m_intComputerID)
             objDB.Execute(strUpdate)
         Catch ex As Exception
-            ' Failures are only logged and no message reaches the user, so a failed save looks the
-            ' same as a successful one.
-            LogEvent("Error saving SelfProbe Information")
+            ' Failures are logged with their message and reported to the user.
+            LogEvent("Error saving SelfProbe Information.  Message: " & ex.Message)
+            System.Windows.Forms.MessageBox.Show("Error saving SelfProbe Information: " & ex.Message)
         End Try
     End Sub
 
