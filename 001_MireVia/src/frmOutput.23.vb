@@ -272,6 +272,7 @@ Partial Public Class frmOutput
             rows = dsProcs.Tables(0).Rows
         Catch
             LogEvent("Failed to query the database for SMBIOS processor information.")
+            FinishListView(_ListViewState, True)
             Return
         End Try
 
@@ -291,10 +292,10 @@ Partial Public Class frmOutput
     End Sub
 
     Public Sub FillNewInv(ByVal lst As ListView, ByVal Table As String)
+        lst.Columns.Clear()
+        lst.Items.Clear()
+        Dim _ListViewState = PrepareListView(lst)
         Try
-            lst.Columns.Clear()
-            lst.Items.Clear()
-            Dim _ListViewState = PrepareListView(lst)
             ' The argument may be a bare table name or a full query. The check for "select"
             ' ignores case.
             If Not Table.ToLower.StartsWith("select") Then Table = "select * From " & Table
@@ -347,6 +348,8 @@ Partial Public Class frmOutput
             FinishListView(_ListViewState, True)
             dsProcs = Nothing
         Catch ex As Exception
+            LogEvent("Error at 'frmOutput.vb -> FillNewInv'.  Message: " & ex.Message)
+            FinishListView(_ListViewState, True)
         End Try
     End Sub
 
@@ -359,6 +362,8 @@ Partial Public Class frmOutput
                 " Where ComputerID=" & m_intComputerID
             objdbfrm.Execute(sqlQuery)
         Catch ex As Exception
+            LogEvent("Error at 'frmOutput.vb -> Button2_Click'.  Message: " & ex.Message)
+            MsgBox("The management address and port could not be saved.", vbOKOnly + vbCritical)
         End Try
     End Sub
 
