@@ -466,7 +466,7 @@ Partial Public Class frmOutput
         Me.lblRouterAddress.Name = "lblRouterAddress"
         Me.lblRouterAddress.Size = New System.Drawing.Size(98, 13)
         Me.lblRouterAddress.TabIndex = 4
-        Me.lblRouterAddress.Tag = "computers|LocalAddress|%RVF%||Computers.Name|txtLocalAddress|1"
+        Me.lblRouterAddress.Tag = "computers|RouterAddress|%RVF%||Computers.Name|txtRouterAddress|1"
         Me.lblRouterAddress.Text = "Router Address"
         Me.lblRouterAddress.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
@@ -501,7 +501,7 @@ Partial Public Class frmOutput
         Me.lblLocalAddress.Name = "lblLocalAddress"
         Me.lblLocalAddress.Size = New System.Drawing.Size(98, 13)
         Me.lblLocalAddress.TabIndex = 4
-        Me.lblLocalAddress.Tag = "computers|RouterAddress|%RVF%||Computers.Name|txtRouterAddress|1"
+        Me.lblLocalAddress.Tag = "computers|LocalAddress|%RVF%||Computers.Name|txtLocalAddress|1"
         Me.lblLocalAddress.Text = "Local Address"
         Me.lblLocalAddress.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
