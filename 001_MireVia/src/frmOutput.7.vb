@@ -7,6 +7,8 @@ Imports EvvaLinCommon.PermissionsManager
 Partial Public Class frmOutput
     Inherits System.Windows.Forms.Form
 
+    Private Declare Function DestroyIconHandle Lib "user32" Alias "DestroyIcon" (ByVal hIcon As IntPtr) As Boolean
+
 #Region " Public "
 
     Public ReadOnly Property isTrayRunning() As Boolean
@@ -147,7 +149,12 @@ Partial Public Class frmOutput
                 computersHash("Username").ToString(), computersHash("Name").ToString(), CInt(computersHash("DefaultRedirector")), CLng(computersHash("IdleTime")), computersHash("ServiceVersion").ToString())
             Try
                 ' A failing icon is logged and does not stop the refresh.
-                Icon = System.Drawing.Icon.FromHandle(CType(objFrmMain.imgListNav.Images(objCache.GetComputerIcon(CInt(computersHash("ComputerID")), Nothing)), System.Drawing.Bitmap).GetHicon())
+                Dim hIcon As IntPtr = CType(objFrmMain.imgListNav.Images(objCache.GetComputerIcon(CInt(computersHash("ComputerID")), Nothing)), System.Drawing.Bitmap).GetHicon()
+                Try
+                    Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+                Finally
+                    If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIconHandle(hIcon)
+                End Try
             Catch ex As Exception
                 LogEvent("Set ComputerIcon Error: " & ex.Message)
             End Try
@@ -157,7 +164,8 @@ Partial Public Class frmOutput
                 ' computer. "-9999" is the value GetSQL falls back to.
                 If Not g_Permissions.ComputerPerm.ContainsKey(m_intComputerID) Then
                     Dim cperms As Long = CLng(g_Permissions.ClientPerm(CInt(computersHash("ClientID"))))
-                    cperms = cperms Or CLng(objDB.GetSQL("Select Permission From UserSec Where UserID=" & g_Permissions.User.UserID & " and ComputerID=" & m_intComputerID, "-9999"))
+                    Dim uperms As Long = CLng(objDB.GetSQL("Select Permission From UserSec Where UserID=" & g_Permissions.User.UserID & " and ComputerID=" & m_intComputerID, "-9999"))
+                    If uperms <> -9999 Then cperms = cperms Or uperms
                     If g_Permissions.ComputerPerm.ContainsKey(m_intComputerID) Then
                         g_Permissions.ComputerPerm(m_intComputerID) = cperms
                     Else
@@ -232,7 +240,7 @@ Partial Public Class frmOutput
                 btnRedirectors.Visible = False
                 tabClients.TabPages.Remove(tabTelnet)
             Else
-                btnLabVnc.Visible = True
+                btnLabVnc.Visible = g_Permissions.ComputerAccess(ComputerPermissions.Remote_Control, m_intComputerID)
                 btnRedirectors.Visible = True
             End If
             If Not g_Permissions.ComputerAccess(ComputerPermissions.LabScripts, m_intComputerID) Then
@@ -275,6 +283,7 @@ Partial Public Class frmOutput
             ' further down marks items in this new menu, so it must run after this assignment.
             ' Example: flags 16512 is 16384 plus 128, which shows the probe tab and the full
             ' redirector menu unless DISABLETUNNELS is set.
+            If btnRedirectors.ContextMenu IsNot Nothing Then btnRedirectors.ContextMenu.Dispose()
             If (fl And 16384) <> 0 AndAlso Not CBool(objConfig.Prop("DISABLETUNNELS", "False")) Then
                 Dim conmen As New ContextMenu
 
@@ -490,7 +499,7 @@ Partial Public Class frmOutput
                 Next
             ElseIf e.Data.GetDataPresent("UniformResourceLocator", False) Then
                 ' The dropped URL is read from the "Text" format, not from the format tested
-                ' above. The outer Catch swallows any failure.
+                ' above. The outer Catch reports any failure.
                 Dim URL As String = CStr(e.Data.GetData("Text"))
                 If MsgBox("Download " & URL & " to this computers %windir%\Temp\ Directory", vbYesNo, "URL Transmit") = vbYes Then
                     Dim attempt As Integer = 0
@@ -500,7 +509,8 @@ Partial Public Class frmOutput
                                        Me.Tag.ToString, False, False, False, 0, 0, "", "", attempt)
                 End If
             End If
-        Catch
+        Catch ex As Exception
+            MsgBox("Transfer failed: " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 #End Region
