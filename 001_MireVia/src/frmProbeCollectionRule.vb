@@ -72,7 +72,7 @@ Friend Class frmProbeCollectionRule
             populateIntervals(cbMonitorInterval, cbMonitorInterval, monitorDisabled)
 
             ' * * * Main options * * *
-            cbCollectionInterval.SelectedIndex = 8 ' 15 min default (900s)
+            cbCollectionInterval.SelectedIndex = 9 ' 15 min default (900s)
 
             ' Initialize ucComparerControl
             Dim dictionary As Dictionary(Of Integer, String) = EvvaLinComparer.GetDictionaryOfOptions(Nothing)
