@@ -657,7 +657,7 @@ Public Class frmProbeControlCenter
                         "Click Yes to save and continue, No to discard changes and continue, or Cancel.",
                         "Save Changes?", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
                     Case System.Windows.Forms.DialogResult.Yes
-                        ucDTDetectionTemplates.SaveTemplateChanges()
+                        If Not ucDTDetectionTemplates.SaveTemplateChanges() Then Return
                     Case System.Windows.Forms.DialogResult.Cancel
                         Return
                 End Select
@@ -741,7 +741,7 @@ Public Class frmProbeControlCenter
                         "Click Yes to save and continue, No to discard changes and continue, or Cancel.",
                         "Save Changes?", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
                     Case System.Windows.Forms.DialogResult.Yes
-                        ucCTCollectionTemplates.SaveTemplateChanges()
+                        If Not ucCTCollectionTemplates.SaveTemplateChanges() Then Return
                     Case System.Windows.Forms.DialogResult.Cancel
                         Return
                 End Select
@@ -1749,6 +1749,8 @@ Public Class frmProbeControlCenter
             Try
                 If (defObjMibs.ContainsKey(OID)) Then
                     nameAtLevel = defObjMibs(OID)
+                Else
+                    nameAtLevel = ""
                 End If
 
                 fullName.Insert(0, nameAtLevel & ".")
