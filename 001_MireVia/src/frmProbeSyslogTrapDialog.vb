@@ -222,6 +222,7 @@ Public Class frmProbeSyslogTrapDialog
             Me.DialogResult = DialogResult.OK
         Catch ex As Exception
             LogEvent("Error at 'frmSNMPTrapDialog.vb -> btnSave_Click'.  Message: " & ex.Message)
+            MessageBox.Show("The trap could not be saved." & vbCrLf & vbCrLf & ex.Message, "Save Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
