@@ -219,7 +219,7 @@ Public Class frmProbeWalkCommandDialog
             MessageBox.Show(e.Result.ToString(), "SNMP Walk Command Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
-        Me._WalkSuccessful = True
+        If e.Result.ToString() = "Complete" Then Me._WalkSuccessful = True
 
         Me.btnSendCommand.Enabled = True
         Me.pbSnmpWalkProgress.Visible = False
