@@ -144,6 +144,8 @@ Public Class frmProductKey
 			End Try
 			ds = Nothing
 		Catch ex As Exception
+			MsgBox("Unable to load the product key: " & ex.Message, MsgBoxStyle.Critical)
+			Me.BeginInvoke(New MethodInvoker(AddressOf CloseMe))
 		End Try
 		' Filling the controls fires their change handlers, so the form is marked clean again
 		' after loading.
@@ -213,9 +215,10 @@ Public Class frmProductKey
 						SQLstring &= "ExpireDate=" & CheckString(txtExpireDate.Value.Date.ToString("yyyy-MM-dd HH:mm:ss"), " ", True)
 						SQLstring &= " Where ID=" & m_productID
 
+						' The backup argument is built before the update below runs.
+						Dim strBackup As String = GenerateUpdateBackup("productkeys", m_productID, "ID", objDB)
 						objDB.Execute(SQLstring)
-						' The backup argument is built after the update above has run.
-						g_Audit.AuditAction(txtName.Text, AuditRecord.AuditItem.EditProductKey, m_productID, objDB, GenerateUpdateBackup("productkeys", m_productID, "ID", objDB))
+						g_Audit.AuditAction(txtName.Text, AuditRecord.AuditItem.EditProductKey, m_productID, objDB, strBackup)
 					End If
 
 			End Select
@@ -223,6 +226,8 @@ Public Class frmProductKey
 			' form closes below.
 			btnOK.Enabled = False
 		Catch ex As Exception
+			MsgBox("Unable to save the product key: " & ex.Message, MsgBoxStyle.Critical)
+			Exit Sub
 		End Try
 
 
