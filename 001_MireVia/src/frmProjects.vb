@@ -17,6 +17,7 @@ Public Class frmProjects
     Private m_OrigDueDate As Date
     Private m_leaderID As Integer
     Private m_ticketID As Integer
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 #End Region
 
 
@@ -73,7 +74,9 @@ Public Class frmProjects
     ''' effect the form.
     ''' </remarks>
     Private Sub frmproject_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Icon = Icon.FromHandle(DirectCast(objFrmMain.imgListNav.Images(85), Bitmap).GetHicon)
+        Dim hIcon As IntPtr = DirectCast(objFrmMain.imgListNav.Images(85), Bitmap).GetHicon
+        Icon = DirectCast(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
 
         'Set the active Database.
         objDB = objdbfrm
@@ -196,8 +199,8 @@ Public Class frmProjects
                     txtName.Text = dr(0).ToString()
                     txtDescription.Text = dr(1).ToString()
                     m_leaderID = CInt(dr(2))
-                    ' A null TicketID makes CInt throw. The outer Catch swallows it, so the fields
-                    ' after this point keep their defaults.
+                    ' A null TicketID makes CInt throw. The outer Catch reports it and closes the
+                    ' form.
                     m_ticketID = CInt(dr(8))
                     cbxleader.SelectedIndex = FindInCombo(cbxleader, CInt(dr(2)), 0)
                     ' Getting the completion date
@@ -237,6 +240,8 @@ Public Class frmProjects
             ds = Nothing
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+            Me.BeginInvoke(New MethodInvoker(AddressOf CloseMe))
         End Try
 
         ' Set the OK button to false to disable it.
@@ -366,9 +371,11 @@ Public Class frmProjects
             ' OK is disabled before Close so Closing does not prompt again. If an exception skips
             ' this line, OK stays enabled and Closing asks about saving.
             btnOK.Enabled = False
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+            Exit Sub
         End Try
-        ' Close runs after any swallowed exception as well.
+        ' Close runs only when no exception was raised.
         Close()
     End Sub
 
@@ -395,8 +402,8 @@ Public Class frmProjects
 
                 End If
             End If
-        Catch
-
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
