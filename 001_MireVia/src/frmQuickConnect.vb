@@ -13,12 +13,14 @@ Public Class frmQuickConnect
 
     Public Sub refreshList()
         ' Guards against overlapping refreshes from the timer, the Refresh menu and Reject. The
-        ' outer Catch swallows every error, so the flag is always reset below.
+        ' outer Catch handles every error, so the flag is always reset below.
         If refreshing Then Exit Sub
         refreshing = True
+        Dim lvs As ListViewState = Nothing
+        Dim prepared As Boolean = False
         Try
-            Dim lvs As ListViewState
             lvs = PrepareListView(lstQuickConnect)
+            prepared = True
             If objConfig.Prop("NewQuickConnect", "0") = "1" Then
                 Dim results As DataRow
                 ' Ordering by Control lists waiting requests (1) ahead of connected ones (3), each
@@ -89,12 +91,19 @@ Public Class frmQuickConnect
                 ConnectToolStripMenuItem.Visible = False
                 RejectConnectionToolStripMenuItem.Visible = False
             End If
+            prepared = False
             FinishListView(lvs, True)
             ' A set ContextMenu takes precedence over ContextMenuStrip, so it is cleared to keep
             ' ContextMenuStrip1 active.
             lstQuickConnect.ContextMenu = Nothing
             tslStatus.Text = "Last Refresh " & Now.ToString("h:mm:ss tt")
         Catch ex As Exception
+            LogEvent(ex.TargetSite.Name & " Error2:" & ex.Message)
+            If prepared Then
+                Try
+                    FinishListView(lvs, True)
+                Catch : End Try
+            End If
         End Try
         refreshing = False
 
@@ -153,6 +162,7 @@ Public Class frmQuickConnect
                 Process.Start(Application.StartupPath & "\QC\QCTech.exe", lstQuickConnect.SelectedItems(0).Tag.ToString & " /r=4")
             End If
         Catch ex As Exception
+            LogEvent(ex.TargetSite.Name & " Error2:" & ex.Message)
         End Try
 
     End Sub
