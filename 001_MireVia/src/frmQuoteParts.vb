@@ -15,6 +15,16 @@ Public Class frmQuoteParts
 
     Private tTip As ToolTip
 
+    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
+
+    Private Function IconFromImage(ByVal img As System.Drawing.Image) As System.Drawing.Icon
+        Using bmp As New System.Drawing.Bitmap(img)
+            Dim hIcon As IntPtr = bmp.GetHicon
+            IconFromImage = CType(System.Drawing.Icon.FromHandle(hIcon).Clone, System.Drawing.Icon)
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+        End Using
+    End Function
+
     Public Sub New(Parts As Boolean)
         MyBase.New()
 
@@ -85,12 +95,12 @@ Public Class frmQuoteParts
                 lstPartQuotes.ContextMenu = PartsMenu
                 Me.Text = "Parts On Order"
                 ' The window icon comes from ImageList entry 0 for parts and entry 4 for quotes.
-                Me.Icon = System.Drawing.Icon.FromHandle(New System.Drawing.Bitmap(ImageList1.Images(0)).GetHicon)
+                Me.Icon = IconFromImage(ImageList1.Images(0))
             Else
                 Call displayDataQuotes()
                 lstPartQuotes.ContextMenu = QuotesMenu
                 Me.Text = "Quotes"
-                Me.Icon = System.Drawing.Icon.FromHandle(New System.Drawing.Bitmap(ImageList1.Images(4)).GetHicon)
+                Me.Icon = IconFromImage(ImageList1.Images(4))
             End If
         Catch ex As Exception
             MsgBox("Error in your SQL Statement. " & ex.Message, MsgBoxStyle.Critical)
@@ -123,7 +133,7 @@ Public Class frmQuoteParts
         ' from the last time page 1 was loaded.
         If PageNo = 1 Then
 
-            PageCount = CInt(objDB.GetValue("Select Count(*) From (((OrderParts Left Join TicketData on Orderparts.OrderPartID=TicketData.TicketDataID) Left Join Users on Users.userid=Ticketdata.userid) LEFT Join Tickets on Tickets.TicketID=Ticketdata.TicketID) Left Join Clients on Clients.ClientID=Tickets.ClientID Where OrderParts.Status<" & CStr(QuoteLevel), "-9999"))
+            PageCount = CInt(objDB.GetValue("Select Count(*) From (((OrderParts Left Join TicketData on Orderparts.OrderPartID=TicketData.TicketDataID) Left Join Users on Users.userid=Ticketdata.userid) LEFT Join Tickets on Tickets.TicketID=Ticketdata.TicketID) Left Join Clients on Clients.ClientID=Tickets.ClientID Where OrderParts.Status<" & CStr(QuoteLevel) & CStr(IIf(IsDate(txtFromDate.Text) And QuoteLevel > 3, " AND TicketData.TicketDataDate>'" & txtFromDate.Value.ToString("yyyy-MM-dd") & "'", "")), "-9999"))
 
             ' Rounds the row count up to whole pages. For example, 45 rows at 20 per page gives
             ' 45\20 = 2, plus Min(5,1) = 1, for 3 pages. 40 rows gives 2 + 0 = 2, and 0 rows gives
@@ -274,7 +284,7 @@ Public Class frmQuoteParts
 
         If PageNo = 1 Then
 
-            PageCount = CInt(objDB.GetValue("Select Count(*) From (((Quotes Left Join TicketData on Quotes.QuoteID=TicketData.TicketDataID) Left Join Users on Users.userid=Ticketdata.userid) LEFT Join Tickets on Tickets.TicketID=Ticketdata.TicketID) Left Join Clients on Clients.ClientID=Tickets.ClientID  Where Quotes.Status<" & QuoteLevel, "-9999"))
+            PageCount = CInt(objDB.GetValue("Select Count(*) From (((Quotes Left Join TicketData on Quotes.QuoteID=TicketData.TicketDataID) Left Join Users on Users.userid=Ticketdata.userid) LEFT Join Tickets on Tickets.TicketID=Ticketdata.TicketID) Left Join Clients on Clients.ClientID=Tickets.ClientID  Where Quotes.Status<" & QuoteLevel & CStr(IIf(IsDate(txtFromDate.Text) And QuoteLevel > 3, " AND TicketData.TicketDataDate>'" & txtFromDate.Value.ToString("yyyy-MM-dd") & "'", "")), "-9999"))
 
             PageCount = CInt(PageCount \ RecordsPerPage) + Math.Min((PageCount Mod RecordsPerPage), 1)
 
@@ -581,8 +591,8 @@ Public Class frmQuoteParts
 
             End If
 
-        Catch
-
+        Catch ex As Exception
+            MsgBox("Error in your SQL Statement. " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
@@ -680,6 +690,7 @@ Public Class frmQuoteParts
 
             If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Return Then
 
+                PageNo = CInt(txtCurPage.Text)
                 DisplayData()
             End If
 
@@ -712,8 +723,8 @@ Public Class frmQuoteParts
 
     Private Sub chkComplete_CheckedChanged(sender As Object, e As System.EventArgs) Handles chkComplete.CheckedChanged
 
-        ' The list is requeried without resetting PageNo, so the page count changes only when the
-        ' current page is 1.
+        ' The list is requeried from page 1, so the page count is recomputed.
+        PageNo = 1
         If chkComplete.Checked Then
             QuoteLevel = 4
         Else
