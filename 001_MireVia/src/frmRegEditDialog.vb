@@ -149,8 +149,14 @@ Public Class frmRegEditDialog
         Try
             If Me.rbHex.Checked Then
                 ' The caller always receives decimal text; "1A" is returned as "26". If the
-                ' conversion throws, bounds are not saved and the dialog still closes.
-                Me.txtValue.Text = CULng("&H" + Me.txtValue.Text)
+                ' conversion throws, an error is shown and the dialog stays open.
+                Try
+                    Me.txtValue.Text = CULng("&H" + Me.txtValue.Text)
+                Catch
+                    lblError.Text = "Error: Value cannot be converted"
+                    lblError.Visible = True
+                    Return
+                End Try
             End If
             Settings.setObjectBounds(Me)
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
@@ -221,8 +227,8 @@ Public Class frmRegEditDialog
             ' An empty name keeps OK disabled without showing an error.
             If Not txtName.Text = "" Then
 
-                ' The list lookup is case-sensitive, so "Foo" and "foo" are not duplicates.
-                If m_disallowDupeName AndAlso m_keyNames.Contains(txtName.Text) Then
+                ' The list lookup ignores case, so "Foo" and "foo" are duplicates.
+                If m_disallowDupeName AndAlso m_keyNames.Exists(Function(k) String.Equals(k, txtName.Text, StringComparison.OrdinalIgnoreCase)) Then
                     lblError.Visible = True
                     lblError.Text = "Error: Duplicate Key Name"
                     txtName.BackColor = Color.Red
