@@ -21,6 +21,8 @@ Partial Public Class frmReport
         End If
         Me.Cursor = Cursors.WaitCursor
         GroupBoxSort.Visible = False
+        Dim layoutSuspended As Boolean = False
+        Dim crReportDocument As ReportDocument = Nothing
         Try
 
 
@@ -29,6 +31,7 @@ Partial Public Class frmReport
 
                 ' Layout is held while many panels change visibility, and resumed near the end.
                 Me.SplitContainer1.SuspendLayout()
+                layoutSuspended = True
 
                 ' Field inputs from the previously selected report are removed so they do not
                 ' accumulate.
@@ -208,7 +211,7 @@ Partial Public Class frmReport
                             Me.XtraTabControlRecordSelections.Visible = True
                             Exit Try
                         End If
-                        Dim crReportDocument As New ReportDocument()
+                        crReportDocument = New ReportDocument()
                         crReportDocument.Load(rptPath)
                         Me.XtraTabControlRecordSelections.Visible = True
                         ' The category defaults are hidden only after Load succeeds. If the file
@@ -425,11 +428,18 @@ Partial Public Class frmReport
                     End If
                 End If
 
-                Me.SplitContainer1.ResumeLayout()
             End If
 
         Catch ex As Exception
             LogEvent("Exception in frmReport -> btnReadFilter_Click: " & ex.Message)
+        Finally
+            If crReportDocument IsNot Nothing Then
+                crReportDocument.Dispose()
+                crReportDocument = Nothing
+            End If
+            If layoutSuspended Then
+                Me.SplitContainer1.ResumeLayout()
+            End If
         End Try
         ' Placed after the Try so the cursor is reset even when an exception was logged.
         Me.Cursor = Cursors.Default
