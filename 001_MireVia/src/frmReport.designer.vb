@@ -442,7 +442,7 @@ Partial Class frmReport
         '
         Me.btnSearchTicketID.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnSearchTicketID.Image = CType(resources.GetObject("btnSearchTicketID.Image"), System.Drawing.Image)
-        Me.btnSearchTicketID.Location = New System.Drawing.Point(512, -1)
+        Me.btnSearchTicketID.Location = New System.Drawing.Point(245, -1)
         Me.btnSearchTicketID.Margin = New System.Windows.Forms.Padding(0)
         Me.btnSearchTicketID.Name = "btnSearchTicketID"
         Me.btnSearchTicketID.Padding = New System.Windows.Forms.Padding(0, 0, 3, 2)
