@@ -108,13 +108,14 @@ Public Class frmReportSchedule
 
 
                 ' OK is set only after the insert runs. If anything throws, the dialog stays open
-                ' and no message is shown.
+                ' and the error message is shown.
                 Me.DialogResult = Windows.Forms.DialogResult.OK
                 Me.Close()
             Else
                 MsgBox("Select a Contact to Schedule This Report For.", MsgBoxStyle.Critical)
             End If
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
