@@ -7,6 +7,8 @@ Public Class frmReports
     Private m_LastReport As Integer
     Private tTip As ToolTip
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Public Sub New(parent As Form, Optional reportName As String = "")
 
         ' This call is required by the Windows Form Designer.
@@ -32,7 +34,9 @@ Public Class frmReports
     End Sub
 
     Private Sub frmReports_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        Me.Icon = System.Drawing.Icon.FromHandle(DirectCast(objFrmMain.imgListNav.Images(20), System.Drawing.Bitmap).GetHicon)
+        Dim hIcon As IntPtr = DirectCast(objFrmMain.imgListNav.Images(20), System.Drawing.Bitmap).GetHicon
+        Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
         getObjectBounds(Me)
         LoadReports()
     End Sub
@@ -70,7 +74,9 @@ Public Class frmReports
             objdbfrm.Execute(objdbfrm.SQLString)
             g_Audit.AuditAction(cbxReportID.Text, Auditing.Actions.Modified, 0, objdbfrm, "")
             LoadReports()
-        Catch
+        Catch ex As Exception
+            MsgBox("Error deleting report " & cbxReportID.Text & ".", MsgBoxStyle.Critical)
+            LogEvent("Delete Report: " & ex.Message)
         Finally
         End Try
     End Sub
@@ -132,7 +138,13 @@ Public Class frmReports
                 g_Audit.AuditAction(reportName, Auditing.Actions.Modified, 0, objdbfrm, "")
             Next
             LoadReports()
-        Catch
+        Catch ex As Exception
+            MsgBox("Error deleting reports. Some of the selected reports may not have been deleted.", MsgBoxStyle.Critical)
+            LogEvent("Delete Reports: " & ex.Message)
+            Try
+                LoadReports()
+            Catch
+            End Try
         Finally
 
         End Try
