@@ -4,8 +4,9 @@ Imports Xunit
 
 ''' <summary>
 ''' The wizards: the kind of check chosen in the device monitor wizard shows on its pages, the
-''' monitor wizard's alert frequency picks the alert style, the getting-started wizard's "disable
-''' e-mail" switches off the mail fields, and the deployment wizard's Finish writes the script.
+''' monitor wizard's alert frequency picks the alert style and a file size typed as its lower
+''' bound stays, the getting-started wizard's "disable e-mail" switches off the mail fields, and
+''' the deployment wizard's Finish writes the script.
 ''' </summary>
 <Collection("Forms")>
 Public Class WizardFormsTests
@@ -49,6 +50,17 @@ Public Class WizardFormsTests
             Assert.True(frm.cbxAlertStyle.Items.Count > 2)
             frm.cbxAlertFreq.SelectedIndex = 2
             Assert.Equal(2, frm.cbxAlertStyle.SelectedIndex)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AgentWizard_FileSizeTypedAboveKeepsItsValue()
+        Using frm As New frmAgentWizard(0), closer As New DialogCloser()
+            ShowWindow(frm)
+            frm.txtFileDirSizeL.Text = "3"
+            frm.txtFileDirSizeG.Text = "5"
+            Assert.Equal("5", frm.txtFileDirSizeG.Text)
+            Assert.Equal("0", frm.txtFileDirSizeL.Text)
         End Using
     End Sub
 
