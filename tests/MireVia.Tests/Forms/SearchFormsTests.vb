@@ -65,6 +65,16 @@ Public Class SearchFormsTests
     End Sub
 
     <Fact>
+    Public Sub KeywordSearch_KeepsAHitsValuesUnderTheirColumnsPastAnEmptyCell()
+        ' The computer has no location, so its row's Location cell is null.
+        Using frm As New frmDataMine("STEST-PC", modEnums.SearchCategory.Computers_Fast), closer As New DialogCloser()
+            LogOnDebug(Sub() ShowWindow(frm))
+            Dim row = frm.lvMain.Items.Cast(Of ListViewItem)().First(Function(i) CStr(i.Tag) = "ID-" & ComputerId)
+            Assert.Equal("10.9.9.9", row.SubItems(8).Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AdvancedSearch_SearchRunsTheTableAndTheSavedSearchIsLoadedForTheTree()
         Using frm As New frmDataMine("", modEnums.SearchCategory.Computers_Fast), closer As New DialogCloser()
             ShowWindow(frm)
