@@ -361,7 +361,8 @@ Partial Public Class frmMain
                     Next
                 End If
             End If
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, Nothing)
         End Try
     End Sub
 
