@@ -248,6 +248,24 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Fact>
+    Public Sub TreeRefresh_AComputerNewAtAnOpenLocation_GetsItsNode()
+        Using main As frmMain = NewMain()
+            Invoke(main, "FillStaticNodes")
+            Dim location As TreeNode = main.treeMain.Nodes(5).Nodes.Add("mwj client").Nodes.Add("mwj location")
+            location.Tag = LocationId
+            modMain.objCache.AddNode(LocationId, clsCache.NodeType.Locations, location)
+            ' the location as the user opened it, before its second computer checked in
+            Run("DELETE FROM computers WHERE ComputerID=@p0", OtherComputerId)
+            modMain.objCache.SavedNodes.Remove(OtherComputerId + 0.3)
+            main.FillLocationNode(location, LocationId)
+            location.Expand()
+            Run("INSERT INTO computers (ComputerID, ClientID, LocationID, Name, OS, LastContact) VALUES (@p0, @p1, @p2, 'mwj-other', 'Microsoft Windows 10', NOW())", OtherComputerId, ClientId, LocationId)
+            main.UpdateClientNodes(modMain.objdbMain)
+            Assert.Contains(location.Nodes.Cast(Of TreeNode)(), Function(n) n.Text.StartsWith("mwj-other") AndAlso CInt(n.Tag) = OtherComputerId)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ComputerMonitors_ListOnlyThatComputersMonitors()
         Using main As frmMain = NewMain()
             RightClick(main, ComputerNode(main))
