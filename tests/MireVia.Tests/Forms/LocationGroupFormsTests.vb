@@ -55,6 +55,22 @@ Public Class LocationGroupFormsTests
     End Sub
 
     <Fact>
+    Public Sub Location_WithNoBackupScheduled_ShowsTheBackupUnticked()
+        m_ClientId = CInt(Run("INSERT INTO clients (Name) VALUES ('v22test client'); SELECT LAST_INSERT_ID();"))
+        m_LocationId = CInt(Run("INSERT INTO locations (ClientID, Name) VALUES (@p0, 'v22test site'); SELECT LAST_INSERT_ID();", m_ClientId))
+        modMain.objCache.Clients(m_ClientId) = "v22test client"
+        modMain.objCache.Locations(m_LocationId) = "v22test site"
+        modMain.objPlugin = LoaderWithoutAddOns()
+
+        Using frm As New frmLocation(modMain.objFrmMain, m_ClientId, m_LocationId) With {.Tag = "Locations\Location - " & m_LocationId}, closer As New DialogCloser()
+            ShowWindow(frm)
+            frm.TabControlLocationSettings.SelectedTab = frm.tpgBackup
+            Application.DoEvents()
+            Assert.False(frm.chkbackup.Checked)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Group_DeviceMonitorTabStartsTheNewMonitorWizard()
         Dim groupId As Integer = CInt(Run("INSERT INTO mastergroups (Name, FullName, Parents, Children, GUID) VALUES ('v22test group', 'v22test group', ',', ',', UUID()); SELECT LAST_INSERT_ID();"))
 
