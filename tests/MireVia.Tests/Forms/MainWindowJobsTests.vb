@@ -266,6 +266,25 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Fact>
+    Public Sub GroupNode_ListsItsDevices_AlsoOneWithNoLocation()
+        Const GroupId As Integer = 921401
+        Run("DELETE FROM subgroupsnetworkdevices WHERE groupID=@p0", GroupId)
+        Run("DELETE FROM networkdevices WHERE DeviceID IN (921501, 921502)")
+        Run("INSERT INTO networkdevices (DeviceID, LocationID, Name) VALUES (921501, @p0, 'mwj switch'), (921502, 0, 'mwj printer')", LocationId)
+        Run("INSERT INTO subgroupsnetworkdevices (groupID, deviceID) VALUES (@p0, 921501), (@p0, 921502)", GroupId)
+        Try
+            Using main As frmMain = NewMain()
+                Dim group As New TreeNode("mwj group") With {.Tag = GroupId}
+                main.FillGroupNode(group, GroupId)
+                Assert.Equal({"921501", "921502"}, group.Nodes.Cast(Of TreeNode)().Select(Function(n) CStr(n.Tag)).OrderBy(Function(t) t).ToArray())
+            End Using
+        Finally
+            Run("DELETE FROM subgroupsnetworkdevices WHERE groupID=@p0", GroupId)
+            Run("DELETE FROM networkdevices WHERE DeviceID IN (921501, 921502)")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ComputerMonitors_ListOnlyThatComputersMonitors()
         Using main As frmMain = NewMain()
             RightClick(main, ComputerNode(main))
