@@ -4,7 +4,8 @@ Imports Xunit
 
 ''' <summary>
 ''' The computer window's list items without a command id, clicked on the rows chosen: Uninstall of a
-''' distributed app, the sensor and monitor items, Print Software and Edit Task.
+''' distributed app, the sensor and monitor items, Print Software and Edit Task; and a monitor not
+''' yet checked, listed with its status.
 ''' </summary>
 <Collection("Forms")>
 Public Class ComputerWindowMenuTests
@@ -108,6 +109,16 @@ Public Class ComputerWindowMenuTests
         Assert.Equal("16:{""ComputerId"":991101,""DeviceType"":6,""DeviceTypeName"":""Humidity"",""MaxValue"":80.0000,""MonitorId"":0,""MonitorName"":null,""SensorId"":5,""SensorName"":""wtest room""}," &
                      "49:{""MonitorId"":" & agentId & ",""MonitorName"":null}",
                      Convert.ToString(Run("SELECT GROUP_CONCAT(CONCAT(InternalCommandID, ':', Data) ORDER BY ID SEPARATOR ',') FROM internalcommands")))
+    End Sub
+
+    <Fact>
+    Public Sub MonitorNotYetChecked_IsListedWithItsStatus()
+        Run("INSERT INTO agents (Name, ComputerID, CheckAction, `Where`, `What`, `interval`) VALUES ('wtest rdp', @p0, 2, '10.0.0.6', '3389', 300)", Pc)
+        Using frm As New frmOutput(Pc) With {.Tag = "Computers\wtest pc"}, answers As New Answers()
+            ShowWindow(frm)
+            frm.FillMonitors()
+            Assert.Equal("Success", frm.lstSAgentDisplay.Items(0).SubItems(3).Text)
+        End Using
     End Sub
 
     <Fact>
