@@ -5,7 +5,8 @@ Imports Xunit
 ''' <summary>
 ''' Device and computer windows, search, quick connect and the script manager: the SNMPv3
 ''' "show passwords" boxes unmask the passwords, a quick-connect request is taken, the type of
-''' an advanced search is chosen, and a selected script enables its tools.
+''' an advanced search is chosen, a selected script enables its tools, and a new registry value
+''' may not take an existing value's name in other case.
 ''' </summary>
 <Collection("Forms")>
 Public Class DeviceFormsTests
@@ -63,6 +64,15 @@ Public Class DeviceFormsTests
             uc.treeMain.SelectedNode = node
             Assert.True(uc.btnDelete.Enabled)
             Assert.True(uc.CopyToolStripMenuItem.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RegEdit_NewValueNamedAsAnotherInOtherCaseIsRefused()
+        Using frm As New frmRegEditDialog("", "x", "String Value", 3, New List(Of String) From {"Path"}, True), closer As New DialogCloser()
+            ShowWindow(frm)
+            frm.txtName.Text = "PATH"
+            Assert.False(frm.btnOK.Enabled)
         End Using
     End Sub
 End Class

@@ -4,7 +4,7 @@ Imports Xunit
 
 ''' <summary>
 ''' Editing windows: an edit of a field enables saving (group, monitors, schedules), a report's
-''' advanced option enables its row.
+''' advanced option enables its row and its ticket search button sits inside its row.
 ''' </summary>
 <Collection("Forms")>
 Public Class EditorFormsTests
@@ -51,6 +51,14 @@ Public Class EditorFormsTests
             Assert.True(frm.pnlAdv1.Enabled)
             frm.chkAdv1.Checked = False
             Assert.False(frm.pnlAdv1.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Report_TicketSearchButtonSitsInsideItsRow()
+        Using frm As New frmReport(0), closer As New DialogCloser()
+            ShowWindow(frm)
+            Assert.True(frm.btnSearchTicketID.Right <= frm.pnlTicketID.ClientSize.Width)
         End Using
     End Sub
 
