@@ -20,6 +20,7 @@ Public Class TicketFormsTests
     Private Shared Sub RemoveRows()
         Run("DELETE d FROM ticketdata d JOIN tickets t ON t.TicketID = d.TicketID WHERE t.Subject = 'ttest printer jams'")
         Run("DELETE FROM timeslips WHERE Description = 'ttest roller replaced'")
+        Run("DELETE i FROM informationbase i JOIN tickets t ON t.TicketID = i.ID WHERE t.Subject = 'ttest printer jams'")
         Run("DELETE FROM tickets WHERE Subject = 'ttest printer jams'")
         Run("DELETE r FROM msg_responses r JOIN msg_messages m ON m.MessageID = r.MessageID WHERE m.Name = 'ttest notice'")
         Run("DELETE FROM msg_messages WHERE Name = 'ttest notice'")
@@ -63,6 +64,44 @@ Public Class TicketFormsTests
         Finally
             modMain.objPlugin = Nothing
             modMain.objCache.ClientList.Remove(clientEntry)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TicketWindow_ShowsAnArticleOfOneClientAsAnArticleNotPublic()
+        Dim clientId As Integer = NewClient("ttest client a")
+        Dim ticketId As Integer = modTicket.CreateTicket(clientId, 0, 0, "ann@ttest.example", "", "ttest printer jams", 10, modMain.objdbTik.Conn)
+        Run("INSERT INTO informationbase (ID, Title, Article, ClientLimited, Importance) VALUES (@p0, 'ttest printer jams', 1, @p1, 5)", ticketId, clientId)
+        modMain.objPlugin = LoaderWithoutAddOns()
+        Try
+            Using frm As New frmNTicket(ticketId, modMain.g_Permissions.User.UserID), closer As New DialogCloser()
+                ShowWindow(frm)
+                frm.TabControl1.SelectedTab = frm.tbpInfo
+                Assert.Equal({True, False}, {frm.chkInfoArticle.Checked, frm.chkInfoPublic.Checked})
+            End Using
+        Finally
+            modMain.objPlugin = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TicketWindow_ItemWhoseAttachmentEndsItsTextOpensWithTheFile()
+        Dim clientId As Integer = NewClient("ttest client a")
+        Dim ticketId As Integer = modTicket.CreateTicket(clientId, 0, 0, "ann@ttest.example", "", "ttest printer jams", 10, modMain.objdbTik.Conn)
+        Dim itemId As Integer = CInt(Run("INSERT INTO ticketdata (TicketID, DataType, Data, Attachment) VALUES (@p0, 2, @p1, 'log'); SELECT LAST_INSERT_ID()", ticketId, "The log is attached.<-Message Headers-><-Attachment->" & vbCrLf & "jam.log" & vbCrLf))
+        modMain.objPlugin = LoaderWithoutAddOns()
+        Try
+            Using frm As New frmNTicket(ticketId, modMain.g_Permissions.User.UserID), closer As New DialogCloser()
+                ShowWindow(frm)
+                frm.TabControl1.SelectedTab = frm.tbpItems
+                frm.lstTicketData.Items.Cast(Of ListViewItem)().Single(Function(i) CStr(i.Tag) = CStr(itemId)).Selected = True
+                GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm.lstTicketData, {EventArgs.Empty})
+                Using item = CType(modMain.g_OpenWindows.List(CStr(itemId)), frmTicketData)
+                    Assert.Equal("jam.log", item.lblAttach.Text)
+                End Using
+            End Using
+        Finally
+            modMain.objPlugin = Nothing
         End Try
     End Sub
 
