@@ -19,7 +19,7 @@ Public Class TicketFormsTests
 
     Private Shared Sub RemoveRows()
         Run("DELETE d FROM ticketdata d JOIN tickets t ON t.TicketID = d.TicketID WHERE t.Subject = 'ttest printer jams'")
-        Run("DELETE FROM timeslips WHERE Description = 'ttest roller replaced'")
+        Run("DELETE FROM timeslips WHERE Description IN ('ttest roller replaced', 'ttest roller cleaned')")
         Run("DELETE i FROM informationbase i JOIN tickets t ON t.TicketID = i.ID WHERE t.Subject = 'ttest printer jams'")
         Run("DELETE FROM tickets WHERE Subject = 'ttest printer jams'")
         Run("DELETE r FROM msg_responses r JOIN msg_messages m ON m.MessageID = r.MessageID WHERE m.Name = 'ttest notice'")
@@ -27,6 +27,14 @@ Public Class TicketFormsTests
         Run("DELETE FROM commands WHERE ComputerID IN (@p0, @p1, @p2)", ComputerIds(0), ComputerIds(1), ComputerIds(2))
         Run("DELETE FROM computers WHERE ComputerID IN (@p0, @p1, @p2)", ComputerIds(0), ComputerIds(1), ComputerIds(2))
         Run("DELETE FROM clients WHERE Name LIKE 'ttest client %'")
+    End Sub
+
+    ''' <summary>
+    ''' Gives back to the pool the connections the ticket window and CreateTicket keep open.
+    ''' </summary>
+    Private Shared Sub ReleaseConnections()
+        modMain.objdbfrm.Close()
+        modMain.objdbTik.Close()
     End Sub
 
     Private Shared Function NewClient(name As String) As Integer
@@ -81,6 +89,7 @@ Public Class TicketFormsTests
             End Using
         Finally
             modMain.objPlugin = Nothing
+            ReleaseConnections()
         End Try
     End Sub
 
@@ -102,6 +111,33 @@ Public Class TicketFormsTests
             End Using
         Finally
             modMain.objPlugin = Nothing
+            ReleaseConnections()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TicketWindow_YesToSaveTimeDataSavesTheTypedSlipBeforeAnotherOpens()
+        Dim clientId As Integer = NewClient("ttest client a")
+        Dim ticketId As Integer = modTicket.CreateTicket(clientId, 0, 0, "ann@ttest.example", "", "ttest printer jams", 10, modMain.objdbTik.Conn)
+        Dim otherSlip As Integer = CInt(Run("INSERT INTO timeslips (TicketID, Hours, Description, Date) VALUES (@p0, 2, 'ttest roller replaced', NOW()); SELECT LAST_INSERT_ID()", ticketId))
+        Dim saveWarning As Object = modMain.objConfig.Windows("SaveWarning")
+        modMain.objConfig.Windows("SaveWarning") = True
+        modMain.objPlugin = LoaderWithoutAddOns()
+        Try
+            Using frm As New frmNTicket(ticketId, modMain.g_Permissions.User.UserID), closer As New DialogCloser(DialogResult.Yes)
+                ShowWindow(frm)
+                frm.TabControl1.SelectedTab = frm.tbpTime
+                frm.txtTimeHours.Text = "1"
+                frm.txtTimeDesc.Text = "ttest roller cleaned"
+                frm.lstTimeSheet.Items.Cast(Of ListViewItem)().Single(Function(i) CStr(i.Tag) = CStr(otherSlip)).Selected = True
+                Application.DoEvents()
+                Assert.Equal("ttest roller replaced", frm.txtTimeDesc.Text)
+            End Using
+            Assert.Equal(1L, CLng(Run("SELECT COUNT(*) FROM timeslips WHERE TicketID = @p0 AND Description = 'ttest roller cleaned'", ticketId)))
+        Finally
+            modMain.objPlugin = Nothing
+            ReleaseConnections()
+            modMain.objConfig.Windows("SaveWarning") = saveWarning
         End Try
     End Sub
 
