@@ -2,6 +2,22 @@ Imports MireVia
 
 ' The console's globals (objConfig, g_Permissions, objCache ...) are shared by the tests: run them one at a time.
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+<Assembly: Xunit.TestFramework("MireVia.Tests.ProviderTableFirstFramework", "MireVia.Tests")>
+
+''' <summary>
+''' xunit's test framework, which first reads the ADO.NET provider table (system.data) once, before
+''' any test starts a thread: Mono builds that table once, and built late in a run, with threads
+''' of earlier tests still running, it was seen to lack App.config's MySQL provider, which every
+''' later Entity Framework test then failed to find.
+''' </summary>
+Public Class ProviderTableFirstFramework
+    Inherits Xunit.Sdk.XunitTestFramework
+
+    Public Sub New(messageSink As Xunit.Abstractions.IMessageSink)
+        MyBase.New(messageSink)
+        System.Data.Common.DbProviderFactories.GetFactoryClasses()
+    End Sub
+End Class
 
 ''' <summary>
 ''' The session globals the console code reads (objConfig, g_Logger), pointed at the test
