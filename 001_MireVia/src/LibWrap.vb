@@ -214,6 +214,9 @@ Public NotInheritable Class LibWrap
 
 #Region "Device contexts, adapters, telephony, window flashing, file search"
     Private Class NativeMore
+        <DllImport("user32.dll")>
+        Friend Shared Function DestroyIcon(hIcon As IntPtr) As Boolean
+        End Function
         <DllImport("gdi32.dll")>
         Friend Shared Function CreateCompatibleDC(hDC As IntPtr) As IntPtr
         End Function
@@ -270,6 +273,15 @@ Public NotInheritable Class LibWrap
     Public Shared Function DeleteDC(hDC As IntPtr) As Boolean
         If IsWindows Then Return NativeMore.DeleteDC(hDC)
         Return hDC = IntPtr.Zero
+    End Function
+
+    ''' <summary>
+    ''' Frees the icon handle that Bitmap.GetHicon made (on Windows; elsewhere there is no user32
+    ''' to free it with, and the call does nothing).
+    ''' </summary>
+    Public Shared Function DestroyIcon(hIcon As IntPtr) As Boolean
+        If IsWindows Then Return NativeMore.DestroyIcon(hIcon)
+        Return False
     End Function
 
     Public Shared Function DeleteObject(hObject As IntPtr) As Boolean

@@ -7,7 +7,6 @@ Imports EvvaLin.Interfaces
 ''' </summary>
 Public Class frmAlerts
     Inherits System.Windows.Forms.Form
-    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
     Private objDB As db
     Private tTip As ToolTip
     Private m_ComputerID As Integer
@@ -81,7 +80,7 @@ Public Class frmAlerts
         Using tmpIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
             Me.Icon = CType(tmpIcon.Clone, Drawing.Icon)
         End Using
-        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+        LibWrap.DestroyIcon(hIcon)
         Me.KeyPreview = True
         Settings.getObjectBounds(Me)
         refreshToolTips()

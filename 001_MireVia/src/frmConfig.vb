@@ -32,8 +32,6 @@ End Class
 
 Partial Public Class frmConfig
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Public Sub SetSQL(ByVal SQL As String)
         lSQL = SQL
         displayData()
@@ -78,7 +76,7 @@ Partial Public Class frmConfig
             If (Not objFrmMain Is Nothing) Then
                 Dim hIcon As IntPtr = CType(objFrmMain.imgListNav.Images.Item("NetworkDevice.png"), System.Drawing.Bitmap).GetHicon()
                 Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-                If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+                LibWrap.DestroyIcon(hIcon)
             End If
         Catch ex As Exception
         End Try

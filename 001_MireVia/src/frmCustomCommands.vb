@@ -30,12 +30,10 @@ Public Class frmCustomCommands
     Me.Close()
   End Sub
 
-  Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
-
   Private Sub frmCustomCommands_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
     Dim hIcon As IntPtr = DirectCast(objFrmMain.imgListNav.Images(21), System.Drawing.Bitmap).GetHicon
     Me.Icon = DirectCast(Drawing.Icon.FromHandle(hIcon).Clone(), Drawing.Icon)
-    If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+    LibWrap.DestroyIcon(hIcon)
     objDB = objdbfrm
     getObjectBounds(Me)
     refreshToolTips()

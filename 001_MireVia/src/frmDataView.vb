@@ -14,8 +14,6 @@ Public Class frmDataView
     Dim mWorkspaceGuid As Guid
     Public LoadingList As Boolean
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
 
     Private Sub frmDataView_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         lstDataView.SaveListInfo()
@@ -37,8 +35,7 @@ Public Class frmDataView
 
         Dim hIcon As IntPtr = CType(objFrmMain.imgListNav.Images(105), System.Drawing.Bitmap).GetHicon()
         Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-        ' user32 is there on Windows only; elsewhere (Mono) the handle is no Win32 icon.
-        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+        LibWrap.DestroyIcon(hIcon)
 
         If Me.Tag.ToString <> "Dataview Main" Then
 

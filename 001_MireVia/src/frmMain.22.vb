@@ -3,10 +3,6 @@ Imports EvvaLinCommon.PermissionsManager
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    ' Windows only: Mono's user32 has no DestroyIcon (the call throws), so callers check the
-    ' platform first.
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub treeMain_ItemDrag(sender As Object, e As ItemDragEventArgs) Handles treeMain.ItemDrag
         Try
             Dim xTree As TreeView = DirectCast(sender, TreeView)
@@ -34,7 +30,7 @@ Partial Public Class frmMain
                 mTreeCursor = Nothing
             End If
             If mTreeIcon IsNot Nothing Then
-                If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(mTreeIcon.Handle)
+                LibWrap.DestroyIcon(mTreeIcon.Handle)
                 mTreeIcon.Dispose()
                 mTreeIcon = Nothing
             End If

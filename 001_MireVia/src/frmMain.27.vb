@@ -435,7 +435,7 @@ Partial Public Class frmMain
             ' The alert's icon image must be a Bitmap; a copy of its HICON becomes the window icon.
             Dim hIcon As IntPtr = CType(alert.pbxIcon.Image, System.Drawing.Bitmap).GetHicon
             frmAlert.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone, System.Drawing.Icon)
-            If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+            LibWrap.DestroyIcon(hIcon)
             frmAlert.Show()
         End If
         frmAlert = Nothing

@@ -413,7 +413,7 @@ Partial Public Class frmMain
                 .Controls.Add(msgs)
                 Dim hIcon As IntPtr = My.Resources.Message.GetHicon()
                 .Icon = DirectCast(Icon.FromHandle(hIcon).Clone(), Icon)
-                If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+                LibWrap.DestroyIcon(hIcon)
                 .Text = "Messaging System"
                 .Width = Me.Width
                 .Height = Me.Height

@@ -7,8 +7,6 @@ Imports EvvaLinCommon.PermissionsManager
 Partial Public Class frmOutput
     Inherits System.Windows.Forms.Form
 
-    Private Declare Function DestroyIconHandle Lib "user32" Alias "DestroyIcon" (ByVal hIcon As IntPtr) As Boolean
-
 #Region " Public "
 
     Public ReadOnly Property isTrayRunning() As Boolean
@@ -153,7 +151,7 @@ Partial Public Class frmOutput
                 Try
                     Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
                 Finally
-                    If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIconHandle(hIcon)
+                    LibWrap.DestroyIcon(hIcon)
                 End Try
             Catch ex As Exception
                 LogEvent("Set ComputerIcon Error: " & ex.Message)

@@ -19,10 +19,6 @@ Imports System.Threading.Tasks
 Partial Public Class frmOutput
     Inherits System.Windows.Forms.Form
 
-    <System.Runtime.InteropServices.DllImport("user32.dll", EntryPoint:="DestroyIcon")>
-    Private Shared Function DestroyMenuIconHandle(ByVal hIcon As IntPtr) As Boolean
-    End Function
-
     ''' <summary>
     ''' Builds every context menu of the agent window and attaches each one to its control. All
     ''' steps share one Try, so the first exception skips every menu after it and only the
@@ -194,7 +190,7 @@ Partial Public Class frmOutput
             mnuServices = New System.Windows.Forms.ContextMenu
             Dim b As New Bitmap(imgListMenu.Images(5))
             Dim serv As Icon = Icon.FromHandle(b.GetHicon)
-            If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyMenuIconHandle(serv.Handle)
+            LibWrap.DestroyIcon(serv.Handle)
             b.Dispose()
             Dim service_submenu_resend As MenuItem = New MenuItem("Resend Services", AddressOf modCommands.sendCommand)
             mnuServices.MenuItems.Add(service_submenu_resend)

@@ -17,7 +17,6 @@ Public Class frmProjects
     Private m_OrigDueDate As Date
     Private m_leaderID As Integer
     Private m_ticketID As Integer
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 #End Region
 
 
@@ -76,7 +75,7 @@ Public Class frmProjects
     Private Sub frmproject_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim hIcon As IntPtr = DirectCast(objFrmMain.imgListNav.Images(85), Bitmap).GetHicon
         Icon = DirectCast(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+        LibWrap.DestroyIcon(hIcon)
 
         'Set the active Database.
         objDB = objdbfrm

@@ -15,13 +15,11 @@ Public Class frmQuoteParts
 
     Private tTip As ToolTip
 
-    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
-
     Private Function IconFromImage(ByVal img As System.Drawing.Image) As System.Drawing.Icon
         Using bmp As New System.Drawing.Bitmap(img)
             Dim hIcon As IntPtr = bmp.GetHicon
             IconFromImage = CType(System.Drawing.Icon.FromHandle(hIcon).Clone, System.Drawing.Icon)
-            If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+            LibWrap.DestroyIcon(hIcon)
         End Using
     End Function
 

@@ -10,14 +10,12 @@ Partial Public Class frmReport
     Private objDB As db
     Private ReportID As Integer
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub frmReport_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         Dim hIcon As IntPtr = CType(objFrmMain.imgListNav.Images(20), Bitmap).GetHicon
         Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
             Me.Icon = CType(tmpIcon.Clone(), System.Drawing.Icon)
         End Using
-        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+        LibWrap.DestroyIcon(hIcon)
 
         objDB = objdbfrm
         ModCombos(Me)

@@ -7,8 +7,6 @@ Public Class frmReports
     Private m_LastReport As Integer
     Private tTip As ToolTip
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Public Sub New(parent As Form, Optional reportName As String = "")
 
         ' This call is required by the Windows Form Designer.
@@ -36,7 +34,7 @@ Public Class frmReports
     Private Sub frmReports_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Dim hIcon As IntPtr = DirectCast(objFrmMain.imgListNav.Images(20), System.Drawing.Bitmap).GetHicon
         Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+        LibWrap.DestroyIcon(hIcon)
         getObjectBounds(Me)
         LoadReports()
     End Sub
