@@ -8,7 +8,7 @@ Public Class frmRoleDetectionOverrides
     ''' <summary>
     ''' The currently applied overriding roles.  Does not contain ignores. Loaded in OnLoad handler.  Used as backing data source for Grid.
     ''' </summary>
-    Private _appliedRoles As List(Of RoleDefinitionControlViewModel.DetectedRole)
+    Private _appliedRoles As New List(Of RoleDefinitionControlViewModel.DetectedRole)
 
     Dim _roleRepo As RoleDefinitionControlViewModel.RoleDefRepo
 
@@ -33,7 +33,7 @@ Public Class frmRoleDetectionOverrides
     ''' Provide interface to select  new roles to add to override table.
     ''' </summary>
     Private Sub AddButton_Click(sender As Object, e As EventArgs) Handles AddButton.Click
-        Dim dlg As New frmAddRoleOverride(_compId)
+        Using dlg As New frmAddRoleOverride(_compId)
 
         Dim dr = dlg.ShowDialog()
 
@@ -48,6 +48,7 @@ Public Class frmRoleDetectionOverrides
             OverrideGridControl.DataSource = _appliedRoles  'Reset backing data
             OverrideGridControl.RefreshDataSource()         'Refresh UI
         End If
+        End Using
     End Sub
 
     ''' <summary>
