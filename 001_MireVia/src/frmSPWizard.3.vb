@@ -111,8 +111,8 @@ Partial Public Class frmSPWizard
         strSummary = strSummary & vbNewLine
 
         If Me.rbSLater.Checked = True Then
-          strSummary = strSummary & "Backup Day: " & Me.dtpStartTime.Value.ToString("yyyy-MM-dd") & vbNewLine
-          strSummary = strSummary & "Backup Time: " & Me.dtpStartDate.Value.ToString("h:mm tt") & vbNewLine
+          strSummary = strSummary & "Backup Day: " & Me.dtpStartDate.Value.ToString("yyyy-MM-dd") & vbNewLine
+          strSummary = strSummary & "Backup Time: " & Me.dtpStartTime.Value.ToString("h:mm tt") & vbNewLine
         ElseIf Me.rbSNow.Checked = True Then
           strSummary = strSummary & "Backup Time: Right Now" & vbNewLine
         ElseIf Me.rbSWeekly.Checked = True Then
@@ -325,7 +325,7 @@ Partial Public Class frmSPWizard
   Private Sub dtpIncStop_ValueChanged(sender As System.Object, e As System.EventArgs) Handles dtpinStart.ValueChanged, dtpIncStop.ValueChanged, txtMinutes.TextChanged
     Try
       If Me.dtpIncStop.Value.TimeOfDay < Me.dtpinStart.Value.TimeOfDay Then
-        Me.lblBackupsPerDay.Text = (CLng(Me.dtpinStart.Value.Subtract(Me.dtpIncStop.Value).TotalMinutes) \ CInt(Me.txtMinutes.Text) + 1L).ToString
+        Me.lblBackupsPerDay.Text = (CLng(Me.dtpIncStop.Value.TimeOfDay.Add(TimeSpan.FromDays(1)).Subtract(Me.dtpinStart.Value.TimeOfDay).TotalMinutes) \ CInt(Me.txtMinutes.Text) + 1L).ToString
       Else
         ' The count includes the start run, for example 08:00 to 18:00 every 60 minutes gives 600
         ' \ 60 + 1 = 11.
