@@ -175,6 +175,7 @@ Partial Public Class frmSchedule
         Try
             ' Gives the form time to finish loading and show before focus is moved.
             Threading.Thread.Sleep(100)
+            Me.Invoke(Sub()
             cbxUR.Select()
             cbxHR.Select()
             cbxDR.Select()
@@ -214,6 +215,7 @@ Partial Public Class frmSchedule
             Me.BringToFront()
             Me.Focus()
             Me.Activate()
+            End Sub)
         Catch
         End Try
     End Sub
@@ -258,9 +260,9 @@ Partial Public Class frmSchedule
                     txtName.Text = dr("Name").ToString
                     'update config 
                     If Not dr.IsNull("UpdateConfig") Then
-                        ' The empty-date value is compared as text, and it means no schedule is
+                        ' The empty date, as text or as Date.MinValue, means no schedule is
                         ' stored, so the defaults from Load are kept.
-                        If (dr("UpdateConfig").ToString() = "1/1/0001 12:00:00 AM") = False Then
+                        If (dr("UpdateConfig").ToString() = "1/1/0001 12:00:00 AM" OrElse CDate(dr("UpdateConfig")) = Date.MinValue) = False Then
                             Dim toLocalTz As Date
                             toLocalTz = CDate(dr("UpdateConfig"))
                             cbxUDay.SelectedIndex = ToServerTZ(toLocalTz).Month - 1
@@ -272,7 +274,7 @@ Partial Public Class frmSchedule
                     End If
                     'system inv
                     If Not dr.IsNull("SystemInv") Then
-                        If (dr("SystemInv").ToString() = "1/1/0001 12:00:00 AM") = False Then
+                        If (dr("SystemInv").ToString() = "1/1/0001 12:00:00 AM" OrElse CDate(dr("SystemInv")) = Date.MinValue) = False Then
                             Dim toLocalTz1 As Date
                             toLocalTz1 = CDate(dr("SystemInv"))
                             cbxHDay.SelectedIndex = ToServerTZ(toLocalTz1).Month - 1
@@ -282,7 +284,7 @@ Partial Public Class frmSchedule
                     End If
                     'drivescan 
                     If Not dr.IsNull("DriveScan") Then
-                        If (dr("DriveScan").ToString() = "1/1/0001 12:00:00 AM") = False Then
+                        If (dr("DriveScan").ToString() = "1/1/0001 12:00:00 AM" OrElse CDate(dr("DriveScan")) = Date.MinValue) = False Then
                             Dim toLocalTz2 As Date
                             toLocalTz2 = CDate(dr("DriveScan"))
                             cbxDDay.SelectedIndex = ToServerTZ(toLocalTz2).Month - 1
@@ -292,7 +294,7 @@ Partial Public Class frmSchedule
                     End If
                     'processscan 
                     If Not dr.IsNull("ProcessScan") Then
-                        If (dr("ProcessScan").ToString() = "1/1/0001 12:00:00 AM") = False Then
+                        If (dr("ProcessScan").ToString() = "1/1/0001 12:00:00 AM" OrElse CDate(dr("ProcessScan")) = Date.MinValue) = False Then
                             Dim toLocalTz3 As Date
                             toLocalTz3 = CDate(dr("ProcessScan"))
                             cbxPDay.SelectedIndex = ToServerTZ(toLocalTz3).Month - 1
@@ -302,7 +304,7 @@ Partial Public Class frmSchedule
                     End If
                     'spywarescan 
                     If Not dr.IsNull("SpywareScan") Then
-                        If (dr("SpywareScan").ToString() = "1/1/0001 12:00:00 AM") = False Then
+                        If (dr("SpywareScan").ToString() = "1/1/0001 12:00:00 AM" OrElse CDate(dr("SpywareScan")) = Date.MinValue) = False Then
                             Dim toLocalTz4 As Date
                             toLocalTz4 = CDate(dr("SpywareScan"))
                             cbxSDay.SelectedIndex = ToServerTZ(toLocalTz4).Month - 1
@@ -312,7 +314,7 @@ Partial Public Class frmSchedule
                     End If
                     'softwareinv 
                     If Not dr.IsNull("SoftwareInv") Then
-                        If (dr("SoftwareInv").ToString() = "1/1/0001 12:00:00 AM") = False Then
+                        If (dr("SoftwareInv").ToString() = "1/1/0001 12:00:00 AM" OrElse CDate(dr("SoftwareInv")) = Date.MinValue) = False Then
                             Dim toLocalTz5 As Date
                             toLocalTz5 = CDate(dr("SoftwareInv"))
                             cbxODay.SelectedIndex = ToServerTZ(toLocalTz5).Month - 1
@@ -322,7 +324,7 @@ Partial Public Class frmSchedule
                     End If
                     'eventscan 
                     If Not dr.IsNull("EventScan") Then
-                        If (dr("EventScan").ToString() = "1/1/0001 12:00:00 AM") = False Then
+                        If (dr("EventScan").ToString() = "1/1/0001 12:00:00 AM" OrElse CDate(dr("EventScan")) = Date.MinValue) = False Then
                             Dim toLocalTz6 As Date
                             toLocalTz6 = CDate(dr("EventScan"))
                             cbxEDay.SelectedIndex = ToServerTZ(toLocalTz6).Month - 1
@@ -332,7 +334,7 @@ Partial Public Class frmSchedule
                     End If
                     'printerscan 
                     If Not dr.IsNull("PrinterScan") Then
-                        If (dr("PrinterScan").ToString() = "1/1/0001 12:00:00 AM") = False Then
+                        If (dr("PrinterScan").ToString() = "1/1/0001 12:00:00 AM" OrElse CDate(dr("PrinterScan")) = Date.MinValue) = False Then
                             Dim toLocalTz7 As Date
                             toLocalTz7 = CDate(dr("PrinterScan"))
                             cbxRDay.SelectedIndex = ToServerTZ(toLocalTz7).Month - 1
@@ -342,7 +344,7 @@ Partial Public Class frmSchedule
                     End If
                     'netanalisys 
                     If Not dr.IsNull("NetAnalisys") Then
-                        If (dr("NetAnalisys").ToString() = "1/1/0001 12:00:00 AM") = False Then
+                        If (dr("NetAnalisys").ToString() = "1/1/0001 12:00:00 AM" OrElse CDate(dr("NetAnalisys")) = Date.MinValue) = False Then
                             Dim toLocalTz8 As Date
                             toLocalTz8 = CDate(dr("NetAnalisys"))
                             cbxNDay.SelectedIndex = ToServerTZ(toLocalTz8).Month - 1
@@ -352,7 +354,7 @@ Partial Public Class frmSchedule
                     End If
                     'HotFixScan 
                     If Not dr.IsNull("HotFixScan") Then
-                        If (dr("HotFixScan").ToString() = "1/1/0001 12:00:00 AM") = False Then
+                        If (dr("HotFixScan").ToString() = "1/1/0001 12:00:00 AM" OrElse CDate(dr("HotFixScan")) = Date.MinValue) = False Then
                             ' Each If block is its own scope, so reusing the name toLocalTz8 in
                             ' these blocks does not clash.
                             Dim toLocalTz8 As Date
@@ -364,7 +366,7 @@ Partial Public Class frmSchedule
                     End If
                     ' ServicesScan 
                     If Not dr.IsNull("ServicesScan") Then
-                        If (dr("ServicesScan").ToString() = "1/1/0001 12:00:00 AM") = False Then
+                        If (dr("ServicesScan").ToString() = "1/1/0001 12:00:00 AM" OrElse CDate(dr("ServicesScan")) = Date.MinValue) = False Then
                             Dim toLocalTz8 As Date
                             toLocalTz8 = CDate(dr("ServicesScan"))
                             cbxSvDay.SelectedIndex = ToServerTZ(toLocalTz8).Month - 1
@@ -374,7 +376,7 @@ Partial Public Class frmSchedule
                     End If
                     'NetworkScan 
                     If Not dr.IsNull("NetworkScan") Then
-                        If (dr("NetworkScan").ToString() = "1/1/0001 12:00:00 AM") = False Then
+                        If (dr("NetworkScan").ToString() = "1/1/0001 12:00:00 AM" OrElse CDate(dr("NetworkScan")) = Date.MinValue) = False Then
                             Dim toLocalTz8 As Date
                             toLocalTz8 = CDate(dr("NetworkScan"))
                             cbxNIday.SelectedIndex = ToServerTZ(toLocalTz8).Month - 1
@@ -384,7 +386,7 @@ Partial Public Class frmSchedule
                     End If
                     'SysInfoScan 
                     If Not dr.IsNull("SysInfoScan") Then
-                        If (dr("SysInfoScan").ToString() = "1/1/0001 12:00:00 AM") = False Then
+                        If (dr("SysInfoScan").ToString() = "1/1/0001 12:00:00 AM" OrElse CDate(dr("SysInfoScan")) = Date.MinValue) = False Then
                             Dim toLocalTz8 As Date
                             toLocalTz8 = CDate(dr("SysInfoScan"))
                             cbxSIday.SelectedIndex = ToServerTZ(toLocalTz8).Month - 1
@@ -394,7 +396,7 @@ Partial Public Class frmSchedule
                     End If
                     'ProbeScan 
                     If Not dr.IsNull("ProbeScan") Then
-                        If (dr("ProbeScan").ToString() = "1/1/0001 12:00:00 AM") = False Then
+                        If (dr("ProbeScan").ToString() = "1/1/0001 12:00:00 AM" OrElse CDate(dr("ProbeScan")) = Date.MinValue) = False Then
                             Dim toLocalTz8 As Date
                             toLocalTz8 = CDate(dr("ProbeScan"))
                             cbxPSday.SelectedIndex = ToServerTZ(toLocalTz8).Month - 1
