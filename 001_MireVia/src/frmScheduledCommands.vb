@@ -30,7 +30,9 @@ Public Class frmScheduledCommands
         'Add any initialization after the InitializeComponent() call
     End Sub
     Private Sub frmIncidents_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Icon = Icon.FromHandle(CType(objFrmMain.imgListNav.Images(34), System.Drawing.Bitmap).GetHicon())
+        Dim hIcon As IntPtr = CType(objFrmMain.imgListNav.Images(34), System.Drawing.Bitmap).GetHicon()
+        Me.Icon = CType(Icon.FromHandle(hIcon).Clone(), Icon)
+        LibWrap.DestroyIcon(hIcon)
         objDB = objdbfrm
 
         Settings.getObjectBounds(Me)
@@ -102,9 +104,12 @@ Public Class frmScheduledCommands
     End Function
 
     Public Sub LoadScheduledScripts()
+        Dim viewState As ListViewState = Nothing
+        Dim prepared As Boolean = False
         Try
             Dim bgColor As Color
-            Dim viewState As ListViewState = PrepareListView(lstScheduledCommands)
+            viewState = PrepareListView(lstScheduledCommands)
+            prepared = True
             ' With a computer given, only its schedules are listed and the UserSec filter is not
             ' applied.
             If m_intComputerID > 0 Then
@@ -159,6 +164,7 @@ Public Class frmScheduledCommands
 
                             Catch ex As Exception
                                 LogEvent("Error parsing string:" & ex.Message)
+                                client.SubItems.Add("Contact: ").Tag = 0
                             End Try
                         Else 'Empty, but known to be maintanance
                             client.SubItems.Add("Maintenance: ").Tag = 0
@@ -255,7 +261,14 @@ Public Class frmScheduledCommands
             ds = Nothing
             FinishListView(viewState, True)
         Catch ex As Exception
-
+            LogEvent("Error loading scheduled scripts:" & ex.Message)
+            If prepared Then
+                Try
+                    FinishListView(viewState, True)
+                Catch
+                End Try
+            End If
+            MessageBox.Show("Unable to load the scheduled scripts: " & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -309,18 +322,11 @@ Public Class frmScheduledCommands
     ''' as they are when several rows are selected.
     ''' </summary>
     Private Sub lstScheduledCommands_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles lstScheduledCommands.ItemSelectionChanged
-        If lstScheduledCommands.SelectedItems.Count > 1 Then
-            lstScheduledCommands.ContextMenu.MenuItems(1).Enabled = False
-            lstScheduledCommands.ContextMenu.MenuItems(3).Enabled = False
-            lstScheduledCommands.ContextMenu.MenuItems(4).Enabled = False
-            lstScheduledCommands.ContextMenu.MenuItems(5).Enabled = False
-            lstScheduledCommands.ContextMenu.MenuItems(6).Enabled = False
-        Else
-            lstScheduledCommands.ContextMenu.MenuItems(1).Enabled = True
-            lstScheduledCommands.ContextMenu.MenuItems(3).Enabled = True
-            lstScheduledCommands.ContextMenu.MenuItems(4).Enabled = True
-            lstScheduledCommands.ContextMenu.MenuItems(5).Enabled = True
-            lstScheduledCommands.ContextMenu.MenuItems(6).Enabled = True
-        End If
+        Dim enableItems As Boolean = lstScheduledCommands.SelectedItems.Count <= 1
+        For i As Integer = 1 To lstScheduledCommands.ContextMenu.MenuItems.Count - 1
+            If i <> 2 Then
+                lstScheduledCommands.ContextMenu.MenuItems(i).Enabled = enableItems
+            End If
+        Next
     End Sub
 End Class
