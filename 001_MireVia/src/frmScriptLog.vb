@@ -177,8 +177,8 @@ Public Class frmScriptLog
     End Function
 
     ''' <summary>
-    ''' Exceptions here are swallowed without a message, unlike the toolbar refresh. F6 and F8 both
-    ''' close the form.
+    ''' Refresh errors on F5 are shown as for the toolbar refresh; other exceptions here are
+    ''' swallowed without a message. F6 and F8 both close the form.
     ''' </summary>
     Private Sub frmScriptLog_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
         Try
@@ -190,7 +190,11 @@ Public Class frmScriptLog
                 Case Keys.F3
                 Case Keys.F4
                 Case Keys.F5
-                    Me.displayData()
+                    Try
+                        Me.displayData()
+                    Catch ex As Exception
+                        MsgBox("Error in your SQL Statement. " & ex.Message, MsgBoxStyle.Critical)
+                    End Try
                 Case Keys.F6
                     Me.Close()
                 Case Keys.F7
