@@ -78,8 +78,8 @@ Public Class frmScriptScheduler
                 For Each EnteredParameter In EnteredParameters
                     Dim splitParameter = EnteredParameter.Split("="c)
                     ' The loop does not stop at a match, so if a name repeats, the last pair wins.
-                    ' Every pair checked here must contain "=".
-                    If Parameter = System.Uri.UnescapeDataString(splitParameter(0)) Then
+                    ' Entries without "=" are skipped.
+                    If splitParameter.Length > 1 AndAlso Parameter = System.Uri.UnescapeDataString(splitParameter(0)) Then
                         paramTextBox.Text = System.Uri.UnescapeDataString(splitParameter(1))
                     End If
                 Next
