@@ -45,7 +45,9 @@ Public Class frmScriptTextEditor
 
     Private Sub frmScriptTextEditor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim bmp As Bitmap = My.Resources.Script_Edit
-        Me.Icon = Icon.FromHandle(bmp.GetHicon)
+        Dim hIcon As IntPtr = bmp.GetHicon
+        Me.Icon = CType(Icon.FromHandle(hIcon).Clone(), Icon)
+        LibWrap.DestroyIcon(hIcon)
 
         Loaded = True
 
@@ -83,7 +85,6 @@ Public Class frmScriptTextEditor
 
     Private Sub frmScriptTextEditor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
-        Caller.Enabled = True
         If DoSave = True Then
             TargetTextBox.Text = ScriptTextEditorTextBox.Text
             ParentSaveButton.Enabled = True
@@ -93,11 +94,14 @@ Public Class frmScriptTextEditor
             Dim result = MsgBox("Save unsaved changes?", MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, "Script Text Editor Unsaved!")
             If result = MsgBoxResult.Yes Then
                 TargetTextBox.Text = ScriptTextEditorTextBox.Text
+                ParentSaveButton.Enabled = True
             ElseIf result = MsgBoxResult.Cancel Then
                 e.Cancel = True
+                Exit Sub
             End If
         End If
 
+        Caller.Enabled = True
         ParentCancelButton.Enabled = True
         Loaded = False
     End Sub
