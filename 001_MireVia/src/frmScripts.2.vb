@@ -29,7 +29,7 @@ Partial Public Class frmScripts
             ' This is read before pnl.Controls.Clear, so when pnl is pnlThen the text already
             ' typed is kept. ifVal(cp) only seeds each text box. Per-function defaults and saved
             ' values written later replace it.
-            Dim ifVal(5) As String
+            Dim ifVal(Math.Max(pnlThen.Controls.Count, 6) - 1) As String
             For i As Integer = 0 To pnlThen.Controls.Count - 1
                 ifVal(i) = ""
                 If TypeOf pnlThen.Controls(i).Controls(1) Is TextBox Then
@@ -373,7 +373,7 @@ Partial Public Class frmScripts
                             pb.Controls.Add(t)
                         End If
                         With t
-                            .Text = ifVal(cp)
+                            If cp < ifVal.Length Then .Text = ifVal(cp)
                             If mainpnl Then
                                 .Dock = DockStyle.Left
                             Else
@@ -517,8 +517,9 @@ Partial Public Class frmScripts
                 Next
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         Finally
-            ' This runs on every exit path, including the early Exit Sub and any swallowed
+            ' This runs on every exit path, including the early Exit Sub and any reported
             ' exception, so the panel is never left hidden.
             mloading = False
             pnl.Visible = True
