@@ -468,8 +468,8 @@ Public Class frmSensorProp
             ' becomes the header, so "Disk - Free Space" gives "Free Space". MaxLength does not
             ' limit text set from code, so this can exceed 13 or 23 characters.
             Dim sqltext As String = cbxActions.SelectedItem.ToString.Substring(0, cbxActions.SelectedItem.ToString.IndexOf(Chr(0)) - 1)
-            If sqltext.Contains("-") Then
-                sqltext = sqltext.Substring(sqltext.IndexOf("-") + 2)
+            If sqltext.Contains("- ") Then
+                sqltext = sqltext.Substring(sqltext.IndexOf("- ") + 2)
             End If
             theader.Text = sqltext
             SetSqlString()
