@@ -51,8 +51,14 @@ Public Class frmServerRegConfig
     Private Function SaveValues() As Boolean 'Write the stored values to the registry
         ' The limit is checked before the registry is opened, so a rejected value leaves every
         ' setting unsaved. It applies even when chkMaxLogSize is unchecked.
-        If Not txtMaxLogSize.Text = "" AndAlso CInt(txtMaxLogSize.Text) > 5000 Then
+        Dim maxLogSize As Integer
+        If Not txtMaxLogSize.Text = "" AndAlso (Not Integer.TryParse(txtMaxLogSize.Text, maxLogSize) OrElse maxLogSize > 5000) Then
             MessageBox.Show("Max log size is 5MB (5000 kB)")
+            Return False
+        End If
+        Dim macSignupTimeLimit As Integer
+        If Not Integer.TryParse(txtMacSignupTimeLimit.Text, macSignupTimeLimit) Then
+            MessageBox.Show("Mac signup time limit must be a whole number")
             Return False
         End If
 
@@ -148,6 +154,8 @@ Public Class frmServerRegConfig
             Shell(Environment.ExpandEnvironmentVariables("%Windir%\System32\NET1.exe STOP LTAgent /Y"), AppWinStyle.MinimizedFocus, True)
             Shell(Environment.ExpandEnvironmentVariables("%Windir%\System32\NET1.exe START LTAgent "), AppWinStyle.MinimizedFocus, True)
         Catch ex As Exception
+            MessageBox.Show("Unexpected error occurred when restarting LTAgent.")
+            LogEvent("Error restarting LTAgent: " & ex.ToString())
         End Try
     End Sub
 
