@@ -107,7 +107,7 @@ Public Class frmServerStatus
                 With Me
                     .lblQuerys.Text = "Full Joins: " & Counters(7)
                     .lblConnections.Text = "SQL Connections: " & Counters(10) & "/" & Counters(2) & " max/" & Counters(3) & " total"
-                    .lblKeyReads.Text = "Key Reads: " & Counters(8) & " miss " & Counters(8) / Counters(9) & "%"
+                    .lblKeyReads.Text = "Key Reads: " & Counters(8) & " miss " & Counters(8) / Counters(9) * 100 & "%"
                     .lblThreads.Text = "Active Queries: " & Counters(1) & "    Cached: " & Counters(6)
                     ' An uptime of 90061 seconds shows as 1.01:01:01.
                     .lbluptime.Text = "Mysql Uptime: " & New TimeSpan(0, 0, Counters(0)).ToString()
