@@ -152,10 +152,14 @@ Partial Public Class frmTemplate
             ' Disabled before LoadData so that only edits made after loading count as unsaved
             ' changes.
             btnSave.Enabled = False
-            ' Any failure in LoadData is ignored; the form keeps the defaults set above.
+            ' A failure in LoadData is reported and the form closes instead of showing the defaults
+            ' set above.
             Try
                 LoadData()
-            Catch
+            Catch ex As System.Exception
+                MessageBox.Show("Error loading template data: " & ex.Message)
+                BeginInvoke(New MethodInvoker(AddressOf CloseMe))
+                Return
             End Try
 
             ' The computer view disables the template property editor entirely.
@@ -184,8 +188,9 @@ Partial Public Class frmTemplate
         ' Reset again after the defaults, bindings and LoadData above, so the form opens with no
         ' pending changes and closing it straight away does not prompt.
         btnSave.Enabled = False
-        ' DeselectText runs on a background thread marked IsBackground, so it never keeps the
-        ' process alive; any exception it raises is swallowed inside it.
+        ' DeselectText waits on a background thread marked IsBackground, so it never keeps the
+        ' process alive, then runs its control work on the UI thread; any exception it raises is
+        ' swallowed inside it.
         Dim tDeselect As New Threading.Thread(AddressOf DeselectText)
         tDeselect.IsBackground = True
         tDeselect.Start()
@@ -280,7 +285,11 @@ Partial Public Class frmTemplate
 
     Private Sub DeselectText()
         Try
-            Threading.Thread.Sleep(100)
+            If Me.InvokeRequired Then
+                Threading.Thread.Sleep(100)
+                Me.BeginInvoke(New MethodInvoker(AddressOf DeselectText))
+                Return
+            End If
             cbxFreq.Select()
             cbxSchedule.Select()
             cbxSchedule.Select()
