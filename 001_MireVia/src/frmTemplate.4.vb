@@ -68,7 +68,7 @@ Partial Public Class frmTemplate
 
     Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click, btnLoadIcon.Click
         Try
-            Dim dialog As New System.Windows.Forms.OpenFileDialog()
+            Using dialog As New System.Windows.Forms.OpenFileDialog()
             dialog.Filter = "ICON|*.ico"
             dialog.ShowDialog(Me)
             ' A cancelled dialog leaves FileName empty.
@@ -82,13 +82,15 @@ Partial Public Class frmTemplate
                 End If
                 ' Any failure reading or converting the file lands in the catch below and is
                 ' reported as an invalid icon.
-                Me.pbxTray.Image = New System.Drawing.Icon(dialog.FileName).ToBitmap
+                Using ico As New System.Drawing.Icon(dialog.FileName)
+                    Me.pbxTray.Image = ico.ToBitmap
+                End Using
                 ' The chosen path is kept in Tag alongside the rendered bitmap.
                 Me.pbxTray.Tag = dialog.FileName
                 pbxTray.Enabled = True
                 Me.btnSave.Enabled = True
             End If
-            dialog.Dispose()
+            End Using
         Catch
             MsgBox("This file is not a valid Icon File", MsgBoxStyle.Critical)
         End Try
@@ -98,12 +100,14 @@ Partial Public Class frmTemplate
         Try
             Dim sch As frmSchedule = New frmSchedule(0)
             sch.ShowDialog(Me)
+            Dim schedules As Object() = objDB.GetValues("Select convert(CONCAT(Name,CHAR(0),ScheduleID) using latin1) from schedules order by Name").ToArray
             cbxSchedule.Items.Clear()
             ' Each item packs the schedule name and its ID separated by a NUL character. The list
             ' is reloaded after the dialog so a new schedule appears, and clearing it also clears
             ' the current selection.
-            cbxSchedule.Items.AddRange(objDB.GetValues("Select convert(CONCAT(Name,CHAR(0),ScheduleID) using latin1) from schedules order by Name").ToArray)
-        Catch
+            cbxSchedule.Items.AddRange(schedules)
+        Catch ex As Exception
+            LogEvent("btnNewSched_Click Error: " & ex.Message)
         End Try
     End Sub
 
@@ -415,6 +419,7 @@ Partial Public Class frmTemplate
             ' row in the same order from the same DataSet.
             If Not (m_AllProperties Is Nothing) AndAlso
                 m_AllProperties.Tables.Count > 0 AndAlso
+                Me.ComboBoxPropertyNames.SelectedIndex >= 0 AndAlso
                 m_AllProperties.Tables(0).Rows.Count > Me.ComboBoxPropertyNames.SelectedIndex Then
                 Me.LabelPropertyDescription.Text = m_AllProperties.Tables(0).Rows(Me.ComboBoxPropertyNames.SelectedIndex).Item(1).ToString
             Else
@@ -562,7 +567,7 @@ Partial Public Class frmTemplate
             If selected.Id <> -1 Then
                 ' Templates pointing at the policy are reset to -1 first. The policy row and then
                 ' its data rows are deleted after that.
-                objDB.Execute("UPDATE templates SET `AvPolicyTemplateId`=-1 WHERE `AvPolicyTemplateId`= " & selected.Id)
+                objDB.Execute("UPDATE templates SET `AvTemplatePolicyId`=-1 WHERE `AvTemplatePolicyId`= " & selected.Id)
                 objDB.Execute("DELETE FROM `AntiVirusTemplatePolicy` WHERE `TemplatePolicyId`=" & selected.Id)
                 objDB.Execute("DELETE FROM `AntiVirusTemplatePolicyData` WHERE `TemplatePolicyId`=" & selected.Id)
             End If
