@@ -130,7 +130,7 @@ Partial Public Class frmNTicket
                         End If
                         With Me.lstTicketData.Items.Add(subject)
                             .Tag = dr(0).ToString
-                            If CInt(dr(5)) > 0 Then
+                            If Not dr.IsNull(5) AndAlso CInt(dr(5)) > 0 Then
                                 .ImageIndex = 9
                             End If
                             If Not dr.IsNull(3) Then
@@ -378,7 +378,7 @@ Partial Public Class frmNTicket
                                 End If
                             End If
                             btnAttach.Enabled = False
-                            If CInt(dr(5)) > 0 And Not dr.IsNull(4) Then
+                            If Not dr.IsNull(5) AndAlso CInt(dr(5)) > 0 AndAlso Not dr.IsNull(4) Then
                                 Dim t1 As String
                                 Try
                                     ' "<-Attachment->" is 14 characters, and the +16 also skips

@@ -369,7 +369,7 @@ Partial Public Class frmTicket
                         With lstTicketData.Items.Add(szFrom)
                             .Tag = tdr(0).ToString
                             ' Column 5 is the attachment length; any attachment gets image 9.
-                            If tdr(5) > 0 Then .ImageIndex = 9
+                            If Not tdr.IsNull(5) AndAlso tdr(5) > 0 Then .ImageIndex = 9
                             If Not tdr.IsNull(3) Then
                                 .SubItems.Add(tdr(3).ToString)
                             Else

@@ -87,9 +87,8 @@ Partial Public Class frmTicket
                             End If
                         End If
                         Me.btnAttach.Enabled = False
-                        ' And evaluates both sides, so a NULL attachment length makes CInt throw
-                        ' even when Data is NULL.
-                        If CInt(dr(5)) > 0 And Not dr.IsNull(4) Then
+                        ' A NULL attachment length or NULL Data is treated as no attachment.
+                        If Not dr.IsNull(5) AndAlso CInt(dr(5)) > 0 AndAlso Not dr.IsNull(4) Then
                             ' The + 16 skips the 14-character "<-Attachment->" marker plus the two
                             ' characters after it. The file name is read from the Data text, not
                             ' from the Attachment column.
