@@ -78,8 +78,8 @@ Partial Public Class frmTicket
                     txtHours.Text = "0"
                     lblAttach.Tag = ""
                 Case "Comment"
-                    m_FileName = objConfig.Prop("TicketDefaultComment", "")
-                    txtData.Text = ""
+                    m_FileName = ""
+                    txtData.Text = objConfig.Prop("TicketDefaultComment", "")
                     m_Type = TicketItemTypes.Comment
                     mTicketDataID = 0
                     btnAttach.Enabled = True
@@ -93,8 +93,8 @@ Partial Public Class frmTicket
                     txtHours.Text = "0"
                     lblAttach.Tag = ""
                 Case "Work Item", "Other"
-                    m_FileName = objConfig.Prop("TicketDefaultWorkItem", "")
-                    txtData.Text = ""
+                    m_FileName = ""
+                    txtData.Text = objConfig.Prop("TicketDefaultWorkItem", "")
                     m_Type = TicketItemTypes.WorkItem
                     mTicketDataID = 0
                     txtMins.Visible = True
