@@ -166,22 +166,27 @@ Partial Public Class frmNTicket
                     Exit Sub
                 Case "Edit"
 
-                    Dim FW As New FileSystemWatcher(Environment.ExpandEnvironmentVariables("%temp%"))
+                    ' Editing the same attachment again reuses its watcher.
+                    Dim FW As FileSystemWatcher = Nothing
+                    For Each w As FileSystemWatcher In mFilewatchers
+                        If w.Filter = File.Substring(File.LastIndexOf("\") + 1) Then FW = w
+                    Next
+                    If FW Is Nothing Then
+                        FW = New FileSystemWatcher(Environment.ExpandEnvironmentVariables("%temp%"))
 
-                    AddHandler FW.Changed, AddressOf SaveFile
-                    AddHandler FW.Deleted, AddressOf DeleteFile
-                    ' A single save by an editor can raise Changed more than once, so the upload
-                    ' can run several times for one edit.
-                    FW.NotifyFilter = IO.NotifyFilters.Size Or IO.NotifyFilters.LastWrite
-                    FW.IncludeSubdirectories = False
-                    ' The watcher covers the whole temp folder, but the filter limits events to
-                    ' this one file.
-                    FW.Filter = File.Substring(File.LastIndexOf("\") + 1)
+                        AddHandler FW.Changed, AddressOf SaveFile
+                        AddHandler FW.Deleted, AddressOf DeleteFile
+                        ' A single save by an editor can raise Changed more than once, so the upload
+                        ' can run several times for one edit.
+                        FW.NotifyFilter = IO.NotifyFilters.Size Or IO.NotifyFilters.LastWrite
+                        FW.IncludeSubdirectories = False
+                        ' The watcher covers the whole temp folder, but the filter limits events to
+                        ' this one file.
+                        FW.Filter = File.Substring(File.LastIndexOf("\") + 1)
+                        mFilewatchers.Add(FW)
+                    End If
                     FW.EnableRaisingEvents = True
                     info.lpVerb = "edit" : info.fMask = 13
-
-
-                    mFilewatchers.Add(FW)
                 Case "Reply"
                     Dim str As String
                     Dim str2 As String

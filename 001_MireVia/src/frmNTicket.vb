@@ -37,17 +37,17 @@ Partial Public Class frmNTicket
     Private mFullHeaders As Boolean
     ''' <summary>
     ''' Microsoft.VisualBasic.Collection indexes from 1, not 0, so loops over it run from 1 to
-    ''' Count. It stays Nothing until it is assigned a New instance.
+    ''' Count.
     ''' </summary>
-    Private mFilewatchers As Collection
+    Private mFilewatchers As New Collection
     ''' <summary>
     ''' Defaults to False until something sets it.
     ''' </summary>
     Private mloading As Boolean
     ''' <summary>
-    ''' Like mFilewatchers, this is a 1-based VB Collection and is Nothing until it is created.
+    ''' Like mFilewatchers, this is a 1-based VB Collection.
     ''' </summary>
-    Private mTempFiles As Collection
+    Private mTempFiles As New Collection
 
 #Region " Windows Form Designer generated code "
 

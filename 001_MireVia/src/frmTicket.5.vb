@@ -176,21 +176,25 @@ Partial Public Class frmTicket
                     ' and not added to mTempFiles.
                     Exit Sub
                 Case "Edit"
-                    Dim FileWatcher As FileSystemWatcher
-                    FileWatcher = New FileSystemWatcher(System.Environment.ExpandEnvironmentVariables("%temp%"))
-                    AddHandler FileWatcher.Changed, AddressOf SaveFile
-                    AddHandler FileWatcher.Deleted, AddressOf DeleteFile
-                    FileWatcher.NotifyFilter = NotifyFilters.Size Or NotifyFilters.LastWrite
-                    FileWatcher.IncludeSubdirectories = False
-                    ' The filter is the bare file name, so this watcher reacts only to its own
-                    ' temp copy and not to other files in %Temp%.
-                    FileWatcher.Filter = filename.Substring(filename.LastIndexOf("\") + 1)
+                    Dim FileWatcher As FileSystemWatcher = Nothing
+                    For Each tWatcher As FileSystemWatcher In mFilewatchers
+                        If tWatcher.Filter = filename.Substring(filename.LastIndexOf("\") + 1) Then FileWatcher = tWatcher
+                    Next
+                    If FileWatcher Is Nothing Then
+                        FileWatcher = New FileSystemWatcher(System.Environment.ExpandEnvironmentVariables("%temp%"))
+                        AddHandler FileWatcher.Changed, AddressOf SaveFile
+                        AddHandler FileWatcher.Deleted, AddressOf DeleteFile
+                        FileWatcher.NotifyFilter = NotifyFilters.Size Or NotifyFilters.LastWrite
+                        FileWatcher.IncludeSubdirectories = False
+                        ' The filter is the bare file name, so this watcher reacts only to its own
+                        ' temp copy and not to other files in %Temp%.
+                        FileWatcher.Filter = filename.Substring(filename.LastIndexOf("\") + 1)
+                        ' Editing the same attachment again reuses this watcher.
+                        mFilewatchers.Add(FileWatcher)
+                    End If
                     FileWatcher.EnableRaisingEvents = True
                     SEI.lpVerb = "edit"
                     SEI.fMask = &HD
-                    ' Each Edit adds a new watcher. Editing the same attachment twice leaves two
-                    ' watchers on one file, and each one calls SaveFile on every change.
-                    mFilewatchers.Add(FileWatcher)
                 Case "Reply"
                     ' Replies are only offered for statuses 2 and 3. Either way this case exits
                     ' before ShellExecute.
@@ -205,7 +209,7 @@ Partial Public Class frmTicket
                             ' Unless mFullHeaders is set, the quote is cut at the first "->",
                             ' which drops older quoted text.
                             If InStr(MessageHeaders, "->") > 0 Then
-                                MessageData = MessageHeaders.Substring(0, InStr(MessageHeaders, "->"))
+                                MessageData = MessageHeaders.Substring(0, MessageHeaders.IndexOf("->"))
                             Else
                                 MessageData = MessageHeaders
                             End If
@@ -577,7 +581,8 @@ Partial Public Class frmTicket
             ' txtInfoTitle_TextChanged.
             btnSaveInfo.Enabled = False
 
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 

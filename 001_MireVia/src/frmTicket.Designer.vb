@@ -14,8 +14,8 @@ Partial Class frmTicket
     Private m_StartDate As DateTime
     Private m_Type As Integer
     Private mFullHeaders As Boolean
-    Private mFilewatchers As Collection
-    Private mTempFiles As Collection
+    Private mFilewatchers As New Collection
+    Private mTempFiles As New Collection
     Private tTip As System.Windows.Forms.ToolTip
     Private changed As Boolean
     Friend WithEvents tbbStall As System.Windows.Forms.ToolBarButton
