@@ -88,13 +88,16 @@ Partial Public Class frmTicket
     'Form overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
 
-        ' Any exception here ends the whole block, so a file that cannot be deleted leaves the
-        ' later files and every watcher untouched. The Catch keeps disposal going.
+        ' A file that cannot be deleted is skipped, so the later files and every watcher are
+        ' still handled. The Catch keeps disposal going.
         Try
             If Not mTempFiles Is Nothing Then
                 For Each mFile As String In mTempFiles
                     If System.IO.File.Exists(mFile) Then
-                        System.IO.File.Delete(mFile)
+                        Try
+                            System.IO.File.Delete(mFile)
+                        Catch
+                        End Try
                     End If
                 Next
             End If
