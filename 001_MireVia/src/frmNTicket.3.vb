@@ -173,9 +173,7 @@ Partial Public Class frmNTicket
             If mTicketID = 0 Then Exit Sub
             Me.cbxTimeStatus.Items.Clear()
             cbxTimeStatus.Items.AddRange(objCache.TimeCategorylist.ToArray)
-            ' If TimeCategorylist is empty, this throws, the error is logged, and nothing else is
-            ' loaded.
-            Me.cbxTimeStatus.SelectedIndex = 0
+            If Me.cbxTimeStatus.Items.Count > 0 Then Me.cbxTimeStatus.SelectedIndex = 0
             Me.lstTimeSheet.Items.Clear()
             Dim lvState As ListViewState = PrepareListView(lstTimeSheet)
             Dim Color As Color = Color.WhiteSmoke

@@ -171,8 +171,8 @@ Public Class frmTicketData
         End If
 
         Me.cbxTimeCategory.Items.AddRange(objCache.TimeCategorylist.ToArray)
-        ' With an empty category list, setting index 0 throws.
-        Me.cbxTimeCategory.SelectedIndex = 0
+        ' Index 0 is selected only when at least one category is listed.
+        If Me.cbxTimeCategory.Items.Count > 0 Then Me.cbxTimeCategory.SelectedIndex = 0
         ' Places the caret at the start of any pre-filled text.
         Me.Editor.SelectionStart = 0
         Me.Editor.SelectionLength = 0
@@ -291,7 +291,8 @@ Public Class frmTicketData
 
             End Select
         Catch ex As Exception
-            ' Any exception in a button action closes the dialog without a message.
+            ' Any exception in a button action is reported, then the dialog closes.
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Close()
         End Try
     End Sub

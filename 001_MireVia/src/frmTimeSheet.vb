@@ -93,7 +93,7 @@ Partial Public Class frmTimeSheet
     Sub LoadAll()
 
         cbxTimeCategory.Items.AddRange(objCache.TimeCategorylist.ToArray)
-        cbxTimeCategory.SelectedIndex = 0
+        If cbxTimeCategory.Items.Count > 0 Then cbxTimeCategory.SelectedIndex = 0
         DateTimePicker1.Value = Now
         DateTimePicker2.Value = Now
         ' Tags are set only after the values, so these two assignments do not each trigger a
