@@ -15,6 +15,7 @@ Public Class frmTicketDialog
         cbxClients.Items.Add("Leave as is")
         cbxClients.Items.AddRange(objCache.ClientList.ToArray)
         cbxClients.SelectedIndex = 0
+        cbxComputers.Items.Clear()
         cbxComputers.Items.Add("Leave as is")
         cbxComputers.Items.AddRange(objCache.ComputersList.ToArray)
         cbxComputers.SelectedIndex = 0
@@ -75,7 +76,7 @@ Public Class frmTicketDialog
                     objdb.Execute("Update Tickets set UserID=" & GetIDFromCombo(cbxUsers) & " Where TicketID in (" & safeTickets & ");")
                 Else
                     Dim rtn As Integer = 0
-                    Dim splitTickets As String() = m_Tickets.Split(","c)
+                    Dim splitTickets As String() = safeTickets.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
                     ' Each ticket gets an assignment entry; its returned ID links the audit
                     ' record.
                     For Each tickid In splitTickets
