@@ -109,7 +109,8 @@ Public Class frmTicketWizard
                 Case "tp3"
                     FinishTicket()
             End Select
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -137,8 +138,8 @@ Public Class frmTicketWizard
     Private Sub LoadPriority()
         cbxPriority.Items.Clear()
         cbxPriority.Items.AddRange(objdb.GetValues("Select Name from ticketpriority order by Priority").ToArray)
-        ' Needs at least 11 rows in ticketpriority. With fewer, this throws, and btnNext_Click's
-        ' empty Catch keeps the wizard on the first page without a message.
+        ' Needs at least 11 rows in ticketpriority. With fewer, this throws, and btnNext_Click
+        ' shows the error and keeps the wizard on the first page.
         cbxPriority.SelectedIndex = 10 'Set to default priority
     End Sub
 
