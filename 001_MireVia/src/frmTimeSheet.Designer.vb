@@ -219,6 +219,7 @@ Partial Class frmTimeSheet
         Me.ToolBarDayButton.ImageIndex = 9
         Me.ToolBarDayButton.Name = "ToolBarButton7"
         Me.ToolBarDayButton.Pushed = True
+        Me.ToolBarDayButton.Style = System.Windows.Forms.ToolBarButtonStyle.ToggleButton
         Me.ToolBarDayButton.Text = "Day"
         Me.ToolBarDayButton.ToolTipText = "Shows entries for this day"
         '
