@@ -107,7 +107,7 @@ Partial Public Class frmTimeSheet
         End If
         displayData()
         'load header after main data so we can preselect the index
-        LoadHeader(0)
+        LoadHeader(m_slipid)
 
     End Sub
 
@@ -144,7 +144,7 @@ Partial Public Class frmTimeSheet
         ' Only the date part of m_DateFrom and m_DateTo is used. The filter spans whole days and
         ' ignores the time chosen in the pickers.
         objDB.SQLString = "select timeslips.TimeSlipID,clients.name as clientname,tickets.TicketID,tickets.subject,timeslips.Hours,timeslips.Mins,timeslips.Date,timeslips.Description,TimeCategory.Name from ((timeslips LEFT JOIN clients ON Clients.ClientID=Timeslips.clientid) LEFT JOIN Tickets ON Tickets.TicketID=Timeslips.TicketID) " & _
-             "Left Join TimeCategory on TimeCategory.ID=TimeSlips.Category Where billed=" & m_billed & " and timeslips.UserID=" & m_userid & " and timeslips.Date >= '" & m_DateFrom.ToString("yyyy-MM-dd 00:00:01") & "' and timeslips.Date <= '" & m_DateTo.ToString("yyyy-MM-dd 23:59:59") & "'"
+             "Left Join TimeCategory on TimeCategory.ID=TimeSlips.Category Where billed=" & m_billed & " and timeslips.UserID=" & m_userid & " and timeslips.Date >= '" & m_DateFrom.ToString("yyyy-MM-dd 00:00:00") & "' and timeslips.Date <= '" & m_DateTo.ToString("yyyy-MM-dd 23:59:59") & "'"
 
         TmpDs = objDB.ExecuteDataTable(objDB.SQLString)
         C = Color.WhiteSmoke
@@ -211,7 +211,7 @@ Partial Public Class frmTimeSheet
         ' Totals are summed in minutes per category, largest first. The chart labels and header
         ' convert to hours rounded to 2 places. Example: 150 + 45 minutes gives labels 2.5 and
         ' 0.75, with "Total Hours: 3.25".
-        objDB.SQLString = "select sum((hours*60)+mins) as `TimeS`,timecategory.name from timeslips left join timecategory on timecategory.id=timeslips.category where billed=" & m_billed & " and timeslips.UserID=" & m_userid & " and timeslips.Date >= '" & m_DateFrom.ToString("yyyy-MM-dd 00:00:01") & "' and timeslips.Date <= '" & m_DateTo.ToString("yyyy-MM-dd 23:59:59") & "' group by category order by  `TimeS` DESC"
+        objDB.SQLString = "select sum((hours*60)+mins) as `TimeS`,timecategory.name from timeslips left join timecategory on timecategory.id=timeslips.category where billed=" & m_billed & " and timeslips.UserID=" & m_userid & " and timeslips.Date >= '" & m_DateFrom.ToString("yyyy-MM-dd 00:00:00") & "' and timeslips.Date <= '" & m_DateTo.ToString("yyyy-MM-dd 23:59:59") & "' group by category order by  `TimeS` DESC"
         TmpDs = objDB.ExecuteDataTable(objDB.SQLString)
         L = 0
         TimeChart.Clear()
@@ -278,7 +278,7 @@ Partial Public Class frmTimeSheet
                                 If Me.cbxClients.Items.Contains(dr(2).ToString & " - #" & dr(3).ToString & " " & dr(4).ToString & Chr(0) & dr(3).ToString) Then
                                     Me.cbxClients.SelectedIndex = Me.cbxClients.Items.IndexOf(dr(2).ToString & " - #" & dr(3).ToString & " " & dr(4).ToString & Chr(0) & dr(3).ToString)
                                 Else
-                                    Me.cbxClients.Items.AddRange(objDB.GetValues("Select CONVERT(CONCAT(Clients.Name,' - #',Tickets.TicketID,' ',Tickets.Subject,CHAR(0),Tickets.TicketID) using latin1) From Tickets Join Clients on Clients.ClientID=Tickets.ClientID " & _
+                                    Me.cbxClients.Items.AddRange(objDB.GetValues("Select CONVERT(CONCAT(Clients.Name,' - #',Tickets.TicketID,' ',Tickets.Subject,CHAR(0),Tickets.TicketID) using utf8) From Tickets Join Clients on Clients.ClientID=Tickets.ClientID " & _
                                                                                   "Where Tickets.TicketID=" & dr(3).ToString).ToArray)
 
                                     If Me.cbxClients.Items.Contains(dr(2).ToString & " - #" & dr(3).ToString & " " & dr(4).ToString & Chr(0) & dr(3).ToString) Then
@@ -372,7 +372,7 @@ Partial Public Class frmTimeSheet
     Private Sub DeselectComboBoxes()
         Try
             Thread.Sleep(100)
-            Me.cbxClients.Select(0, 0)
+            Me.BeginInvoke(New MethodInvoker(Sub() Me.cbxClients.Select(0, 0)))
         Catch ex As Exception
             LogEvent(String.Format("Error deselecting ComboBoxes in frmTimeSheet. Ex: {0}", ex.Message))
         End Try

@@ -327,12 +327,11 @@ Public Class frmUserDash
     End Sub
 
     ''' <summary>
-    ''' Lists the user's unbilled entries dated today, with the TimeSlipID in Tag. The "&gt;
-    ''' yyyy-MM-dd 00:00:01" test leaves out entries stamped at 00:00:00 or 00:00:01.
+    ''' Lists the user's unbilled entries dated today, with the TimeSlipID in Tag.
     ''' </summary>
     Friend Sub GetSlips(Optional ByVal sender As Object = Nothing, Optional ByVal e As EventArgs = Nothing)
         Dim mlvstate As ListViewState = PrepareListView(lstTimeSheet)
-        objDB.SQLString = "select timeslips.TimeSlipID,clients.name as clientname,tickets.TicketID,tickets.subject,timeslips.Hours,timeslips.Mins,timeslips.Date,timeslips.Description,TimeCategory.Name from ((timeslips LEFT JOIN clients ON Clients.ClientID=Timeslips.clientid) LEFT JOIN Tickets ON Tickets.TicketID=Timeslips.TicketID) Left Join TimeCategory on TimeCategory.ID=TimeSlips.Category Where billed=0 and timeslips.UserID=" & g_Permissions.User.UserID & " and timeslips.Date > '" & Now.ToString("yyyy-MM-dd 00:00:01") & "'"
+        objDB.SQLString = "select timeslips.TimeSlipID,clients.name as clientname,tickets.TicketID,tickets.subject,timeslips.Hours,timeslips.Mins,timeslips.Date,timeslips.Description,TimeCategory.Name from ((timeslips LEFT JOIN clients ON Clients.ClientID=Timeslips.clientid) LEFT JOIN Tickets ON Tickets.TicketID=Timeslips.TicketID) Left Join TimeCategory on TimeCategory.ID=TimeSlips.Category Where billed=0 and timeslips.UserID=" & g_Permissions.User.UserID & " and timeslips.Date >= '" & Now.ToString("yyyy-MM-dd 00:00:00") & "'"
         Dim count As Integer
 
         Dim mColor As Color = Color.WhiteSmoke
@@ -476,11 +475,10 @@ Public Class frmUserDash
     End Sub
 
     Private Sub GetSummary(Optional ByVal sender As Object = Nothing, Optional ByVal e As EventArgs = Nothing)
-        ' Sums minutes as Hours*60+Mins. `Date` > 'yyyy-MM-dd' counts everything after midnight
-        ' today, so an entry stamped exactly at midnight is left out. An empty or non-numeric
-        ' result shows as 0.
+        ' Sums minutes as Hours*60+Mins. `Date` >= 'yyyy-MM-dd' counts everything from midnight
+        ' today. An empty or non-numeric result shows as 0.
         Dim tempstr As String = objDB.GetValue(
-            "Select Sum((Hours*60)+Mins) From TimeSlips Where `Date`>'" & Now.ToString("yyyy-MM-dd") &
+            "Select Sum((Hours*60)+Mins) From TimeSlips Where `Date`>='" & Now.ToString("yyyy-MM-dd") &
             "' and UserID=" & g_Permissions.User.UserID, "0")
         Dim Int As Integer
         If IsNumeric(tempstr) AndAlso CInt(tempstr) > 0 Then
