@@ -12,6 +12,7 @@ Public Class frmTips
     ''' as the default for both stored settings.
     ''' </summary>
     Private Sub frmTips_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.KeyPreview = True
         getTips()
         chkShowTips.Checked = CType(RegTech.GetValue("ShowTips", True), Boolean)
         chkAskAboutTips.Checked = CType(RegTech.GetValue("AskAboutTips", True), Boolean)
@@ -33,7 +34,7 @@ Public Class frmTips
                 CType(objConfig.Branding(7), String).Length > 1 AndAlso _
                 File.Exists(objConfig.Main.Item("ElnoLin").ToString & "\WksInstall\Branding\" & CType(objConfig.Branding(7), String)) Then
             ' Load Custom Tips
-            Dim strReader As StreamReader = New StreamReader(objConfig.Main.Item("ElnoLin").ToString & "\WksInstall\Branding\" & CType(objConfig.Branding(7), String), True)
+            Using strReader As StreamReader = New StreamReader(objConfig.Main.Item("ElnoLin").ToString & "\WksInstall\Branding\" & CType(objConfig.Branding(7), String), True)
             ' The True argument lets the reader detect the encoding from a byte order mark. Each
             ' line becomes one tip, blank lines included.
             Dim strBuff As String = strReader.ReadLine
@@ -42,9 +43,10 @@ Public Class frmTips
                 m_Tips.Add(strBuff)
                 strBuff = strReader.ReadLine()
             Loop
-            ' Closed here only on the normal path. An exception while reading leaves the reader
-            ' open.
+            ' Closed here on the normal path. The Using block also closes the reader if an
+            ' exception occurs while reading.
             strReader.Close()
+            End Using
         Else
             ' Load default tips
             m_Tips.Add("Increase computer response time by grouping computers that are on the same LAN into one location and enable MASTER on the server(s). This will use the master computer to tell the remote agent to check in when you issue a FasTalk to it. This will reduce the time until FasTalk, to 30 seconds. You may further reduce this time by having 20+ agents in the location or several master computers.")
@@ -96,8 +98,9 @@ Public Class frmTips
         If TipNumber > m_Tips.Count - 1 Then TipNumber = 0
 
         Dim rndm As New Random
-        ' The upper bound of Next is exclusive, so 35 tips give 0 to 34. The list needs at least
-        ' one tip, because Next(0, 0) returns 0 and Item(0) on an empty list throws.
+        ' The upper bound of Next is exclusive, so 35 tips give 0 to 34. An empty list returns an
+        ' empty string, because Next(0, 0) returns 0 and Item(0) on an empty list throws.
+        If m_Tips.Count = 0 Then Return String.Empty
         Dim num As Integer = rndm.Next(0, m_Tips.Count)
         Return m_Tips.Item(num).ToString
 
@@ -114,12 +117,21 @@ Public Class frmTips
     End Sub
 
     ''' <summary>
-    ''' Same pattern as chkAskAboutTips_MouseUp. Only a mouse release saves the setting.
+    ''' Same pattern as chkAskAboutTips_MouseUp. A mouse release or a space key release saves the setting.
     ''' </summary>
     Private Sub chkShowTips_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles chkShowTips.MouseUp
         Dim cb As CheckBox = CType(sender, CheckBox)
         RegTech.SetValue("ShowTips", cb.Checked)
         cb = Nothing
+    End Sub
+
+    Private Sub chkTips_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles chkAskAboutTips.KeyUp, chkShowTips.KeyUp
+        If e.KeyCode <> Keys.Space Then Exit Sub
+        If sender Is chkAskAboutTips Then
+            RegTech.SetValue("AskAboutTips", chkAskAboutTips.Checked)
+        Else
+            RegTech.SetValue("ShowTips", chkShowTips.Checked)
+        End If
     End Sub
     ''' <summary>
     ''' F5 shows the next tip, F6 or F8 closes the dialog, and F1 opens help for this form's name.
