@@ -109,7 +109,7 @@ Public Class frmTrapDialog
 
                         ' The column positions here follow the Select list built above for each
                         ' mode; change both together.
-                        If m_Mode > 1 Then
+                        If m_Mode <> 1 Then
                             ' Index 0 is "All Facilities"/"All Severities", so stored values are
                             ' index minus 1: "All" is -1 and "3 system daemons" at index 4 is 3.
                             cbxFacility.SelectedIndex = CInt(dr(4)) + 1
@@ -151,7 +151,7 @@ Public Class frmTrapDialog
                         ' reordering columns.
                         sSQL = "Update SNMPTraps Set IPAddress=" & modDBaseHelper.CheckString(txtIPAddress.Text.Replace("*", "\d+").Replace(".", "\."), ",", True) & "OID=" & modDBaseHelper.CheckString(txtOID.Text, ",", True) & "Comparor=" & cbxComparor.SelectedIndex + 1 & ",Result=" & modDBaseHelper.CheckString(txtResult.Text, ",", True) & "Name=" & modDBaseHelper.CheckString(txtName.Text, ",", True) & "AlertActionID=" & UcAlertTemplateSelector1.AlertTemplateID & ", AlertMessage=" & modDBaseHelper.CheckString(txtAlertMessage.Text, " ", True) & " Where TrapID=" & m_TrapID
                     Else
-                        sSQL = "INSERT into SNMPTraps (ComputerID,IPAddress,Comparor,Result,Name,OID,AlertActionID,AlertMessage) Values(" & m_ComputerID & "," & modDBaseHelper.CheckString(txtIPAddress.Text, ",", True) & cbxComparor.SelectedIndex + 1 & "," & modDBaseHelper.CheckString(txtResult.Text, ",", True) & modDBaseHelper.CheckString(txtName.Text, ",", True) & modDBaseHelper.CheckString(txtOID.Text, ",", True) & UcAlertTemplateSelector1.AlertTemplateID & "," & modDBaseHelper.CheckString(txtAlertMessage.Text, ");", True)
+                        sSQL = "INSERT into SNMPTraps (ComputerID,IPAddress,Comparor,Result,Name,OID,AlertActionID,AlertMessage) Values(" & m_ComputerID & "," & modDBaseHelper.CheckString(txtIPAddress.Text.Replace("*", "\d+").Replace(".", "\."), ",", True) & cbxComparor.SelectedIndex + 1 & "," & modDBaseHelper.CheckString(txtResult.Text, ",", True) & modDBaseHelper.CheckString(txtName.Text, ",", True) & modDBaseHelper.CheckString(txtOID.Text, ",", True) & UcAlertTemplateSelector1.AlertTemplateID & "," & modDBaseHelper.CheckString(txtAlertMessage.Text, ");", True)
                     End If
                     objdb.Execute(sSQL)
                 Case 2
@@ -160,7 +160,7 @@ Public Class frmTrapDialog
                         ' Reverses the display conversion: "*" becomes "\d+" and "." becomes "\.".
                         sSQL = "Update syslogtraps Set IPAddress=" & modDBaseHelper.CheckString(txtIPAddress.Text.Replace("*", "\d+").Replace(".", "\."), ",", True) & "Comparor=" & cbxComparor.SelectedIndex + 1 & ",Facility=" & cbxFacility.SelectedIndex - 1 & ",Severity=" & cbxSeverity.SelectedIndex - 1 & ",Result=" & modDBaseHelper.CheckString(txtResult.Text, ",", True) & "Name=" & modDBaseHelper.CheckString(txtName.Text, ",", True) & "AlertActionID=" & UcAlertTemplateSelector1.AlertTemplateID & ", AlertMessage=" & modDBaseHelper.CheckString(txtAlertMessage.Text, " ", True) & " Where TrapID=" & m_TrapID
                     Else
-                        sSQL = "INSERT into syslogtraps (ComputerID,IPAddress,Comparor,Result,Facility,Severity,Name,AlertActionID,AlertMessage) Values(" & m_ComputerID & "," & modDBaseHelper.CheckString(txtIPAddress.Text, ",", True) & cbxComparor.SelectedIndex + 1 & "," & modDBaseHelper.CheckString(txtResult.Text, ",", True) & cbxFacility.SelectedIndex - 1 & "," & cbxSeverity.SelectedIndex - 1 & "," & modDBaseHelper.CheckString(txtName.Text, ",", True) & UcAlertTemplateSelector1.AlertTemplateID & "," & modDBaseHelper.CheckString(txtAlertMessage.Text, ");", True)
+                        sSQL = "INSERT into syslogtraps (ComputerID,IPAddress,Comparor,Result,Facility,Severity,Name,AlertActionID,AlertMessage) Values(" & m_ComputerID & "," & modDBaseHelper.CheckString(txtIPAddress.Text.Replace("*", "\d+").Replace(".", "\."), ",", True) & cbxComparor.SelectedIndex + 1 & "," & modDBaseHelper.CheckString(txtResult.Text, ",", True) & cbxFacility.SelectedIndex - 1 & "," & cbxSeverity.SelectedIndex - 1 & "," & modDBaseHelper.CheckString(txtName.Text, ",", True) & UcAlertTemplateSelector1.AlertTemplateID & "," & modDBaseHelper.CheckString(txtAlertMessage.Text, ");", True)
                     End If
                     objdb.Execute(sSQL)
             End Select
