@@ -202,7 +202,12 @@ Public Class frmTrayMenuDialog
     Private Sub FillScriptsDropDown()
         cbxScripts.Items.Clear()
         cbxScripts.Items.AddRange(objCache.Scriptslist.ToArray)
-        cbxScripts.SelectedIndex = cbxScripts.Items.IndexOf(vbNullChar & m_TrayMenu.ScriptID)
+        For Each item As Object In cbxScripts.Items
+            If item.ToString.EndsWith(vbNullChar & m_TrayMenu.ScriptID) Then
+                cbxScripts.SelectedIndex = cbxScripts.Items.IndexOf(item)
+                Exit For
+            End If
+        Next
     End Sub
 
     Friend Property TrayMenu() As modMenus._TrayMenu
