@@ -463,11 +463,11 @@ Relay As String)
                 If Me.IsDisposed OrElse mFinished Then Exit Sub
                 RedirDef.mClientRunBefore = ReplaceVariables(RedirDef.mClientRunBefore, runvar)
                 If Not RedirDef.mClientRunBefore Is Nothing AndAlso RedirDef.mClientRunBefore.Length > 0 Then
-                    StatusBar.Text = " Client Run  " & RedirDef.mRunBefore
-                    SetStatusPanel(" Client Run  " & RedirDef.mRunBefore, "", "", -1)
+                    StatusBar.Text = " Client Run  " & RedirDef.mClientRunBefore
+                    SetStatusPanel(" Client Run  " & RedirDef.mClientRunBefore, "", "", -1)
                     runvar.Add("%ClientRunB4%", ClientRunBefore(RedirDef, mComputerID))
-                    StatusBar.Text = " Run Complete  " & RedirDef.mRunBefore
-                    SetStatusPanel(" Run Complete  " & RedirDef.mRunBefore, "", "", -1)
+                    StatusBar.Text = " Run Complete  " & RedirDef.mClientRunBefore
+                    SetStatusPanel(" Run Complete  " & RedirDef.mClientRunBefore, "", "", -1)
                 End If
                 If Me.IsDisposed OrElse mFinished Then Exit Sub
                 i2 = 1
