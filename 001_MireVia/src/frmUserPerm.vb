@@ -25,7 +25,9 @@ Public Class frmUserPerm
     ''' LoadUser, which queries through objdb.
     ''' </summary>
     Private Sub frmUserPerm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Icon = System.Drawing.Icon.FromHandle(CType(objFrmMain.imgListNav.Images(15), System.Drawing.Bitmap).GetHicon)
+        Dim hIcon As IntPtr = CType(objFrmMain.imgListNav.Images(15), System.Drawing.Bitmap).GetHicon
+        Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+        LibWrap.DestroyIcon(hIcon)
         Me.Cursor = Cursors.WaitCursor
         objdb = objdbfrm
         getObjectBounds(Me)
@@ -88,35 +90,48 @@ Public Class frmUserPerm
                 Dim rs As DataSet
                 ' ParentID<>0 is 0 for root folders, so they are read first. Name DESC together
                 ' with Insert(0) below leaves each level in ascending name order. A folder whose
-                ' parent has not been placed yet leaves objNode as Nothing, and the empty Catch
-                ' skips that row.
+                ' parent has not been placed yet is retried in a later pass, one level deeper each
+                ' time; a row whose parent never appears is skipped.
                 rs = objdb.ExecuteDataTable("select FolderID,ParentID,Name from ScriptFolders  order by ParentID<>0,Name DESC;")
                 If rs IsNot Nothing AndAlso rs.Tables(0).Rows.Count > 0 Then
-                    For Each dr As DataRow In rs.Tables(0).Rows
-                        Try
-                            Dim objNode As TreeNode = Nothing
-                            Dim objMenu As MenuItem = Nothing
-                            Dim strCommand As String = ""
-                            If CInt(dr("ParentID")) = 0 Then
-                                objNode = Me.tvMain.Nodes(3)
-                            ElseIf ht.ContainsKey(CInt(dr("ParentID"))) Then
-                                objNode = DirectCast(ht(CInt(dr("ParentID"))), TreeNode)
-                            End If
-                            Dim NewNode As New TreeNode(dr("Name").ToString())
-                            ' Folders are inserted at the front of the list and scripts are added
-                            ' at the end later, so folders always sit above the scripts in the
-                            ' same node.
-                            objNode.Nodes.Insert(0, NewNode)
-                            objNode = NewNode
-                            With objNode
-                                .Tag = dr("FolderID").ToString()
-                                .ImageIndex = 62
-                                .SelectedImageIndex = 62
-                            End With
-                            ht.Add(CInt(dr("FolderID")), objNode)
-                        Catch
-                        End Try
-                    Next
+                    Dim Pending As New ArrayList(rs.Tables(0).Rows)
+                    Do While Pending.Count > 0
+                        Dim Placed As New Hashtable
+                        Dim Waiting As New ArrayList
+                        For Each dr As DataRow In Pending
+                            Try
+                                Dim objNode As TreeNode = Nothing
+                                Dim objMenu As MenuItem = Nothing
+                                Dim strCommand As String = ""
+                                If CInt(dr("ParentID")) = 0 Then
+                                    objNode = Me.tvMain.Nodes(3)
+                                ElseIf ht.ContainsKey(CInt(dr("ParentID"))) Then
+                                    objNode = DirectCast(ht(CInt(dr("ParentID"))), TreeNode)
+                                Else
+                                    Waiting.Add(dr)
+                                    Continue For
+                                End If
+                                Dim NewNode As New TreeNode(dr("Name").ToString())
+                                ' Folders are inserted at the front of the list and scripts are added
+                                ' at the end later, so folders always sit above the scripts in the
+                                ' same node.
+                                objNode.Nodes.Insert(0, NewNode)
+                                objNode = NewNode
+                                With objNode
+                                    .Tag = dr("FolderID").ToString()
+                                    .ImageIndex = 62
+                                    .SelectedImageIndex = 62
+                                End With
+                                Placed.Add(CInt(dr("FolderID")), objNode)
+                            Catch
+                            End Try
+                        Next
+                        For Each key As Object In Placed.Keys
+                            If Not ht.ContainsKey(key) Then ht.Add(key, Placed(key))
+                        Next
+                        If Waiting.Count = Pending.Count Then Exit Do
+                        Pending = Waiting
+                    Loop
                 End If
                 Try
                     rs.Dispose()
@@ -127,14 +142,14 @@ Public Class frmUserPerm
                 If p.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.Is_Super_Admin) = True Then
                     objdb.SQLString = "select ScriptID,ScriptName as Name,ComputerScript,FolderID from LT_Scripts Order by ScriptName"
                 Else
-                    If g_Permissions.User.UserClasses.Count > 1 Then
+                    If p.User.UserClasses.Count > 1 Then
                         ' With several classes the CSV is turned into one FIND_IN_SET per class.
                         ' For classes 1,2 this gives FIND_IN_SET('1',EditPermission) OR
                         ' FIND_IN_SET('2',EditPermission). Rows whose EditPermission is '0,' or
                         ' empty match for every class.
-                        objdb.SQLString = "select ScriptID,ScriptName as Name,ComputerScript,FolderID from LT_Scripts Where  (FIND_IN_SET('" + EvvaLinCommon.SqlHelper.IntegerListToCSV(g_Permissions.User.UserClasses).Replace(",", "',EditPermission) OR FIND_IN_SET('") + "',EditPermission) or EditPermission like '0,' or EditPermission like '' or EditPermission like '0,') Order by ScriptName"
+                        objdb.SQLString = "select ScriptID,ScriptName as Name,ComputerScript,FolderID from LT_Scripts Where  (FIND_IN_SET('" + EvvaLinCommon.SqlHelper.IntegerListToCSV(p.User.UserClasses).Replace(",", "',EditPermission) OR FIND_IN_SET('") + "',EditPermission) or EditPermission like '0,' or EditPermission like '' or EditPermission like '0,') Order by ScriptName"
                     Else
-                        objdb.SQLString = "select ScriptID,ScriptName as Name,ComputerScript,FolderID from LT_Scripts Where  (FIND_IN_SET('" + EvvaLinCommon.SqlHelper.IntegerListToCSV(g_Permissions.User.UserClasses) + "',EditPermission) or EditPermission like '0,' or EditPermission like ''  or EditPermission like '0,') Order by ScriptName"
+                        objdb.SQLString = "select ScriptID,ScriptName as Name,ComputerScript,FolderID from LT_Scripts Where  (FIND_IN_SET('" + EvvaLinCommon.SqlHelper.IntegerListToCSV(p.User.UserClasses) + "',EditPermission) or EditPermission like '0,' or EditPermission like ''  or EditPermission like '0,') Order by ScriptName"
                     End If
                 End If
 
@@ -178,7 +193,7 @@ Public Class frmUserPerm
                 ' The nodes are collected first and removed afterwards, so the loop never changes
                 ' the collection it is indexing. Only direct children of Scripts are checked.
                 For f As Integer = 0 To tvMain.Nodes(3).Nodes.Count - 1
-                    If tvMain.Nodes(3).Nodes(f).Nodes.Count = 0 Then
+                    If tvMain.Nodes(3).Nodes(f).Nodes.Count = 0 AndAlso tvMain.Nodes(3).Nodes(f).ImageIndex = 62 Then
                         nodelist.Add(tvMain.Nodes(3).Nodes(f))
                     End If
                 Next
