@@ -116,6 +116,12 @@ Partial Public Class frmUsers
                     chkSSL.Checked = False
                     chkTicketSecurity.Checked = False
                     chkLocalNet.Checked = False
+                    chkAllowNavEdit.Checked = False
+                    chkAllowStatusEdit.Checked = False
+                    chkManager.Checked = False
+                    chkTicketRouter.Checked = False
+                    chkLoginReport.Checked = False
+                    chkLogoutReport.Checked = False
                     If (CLng(.Item(8)) And 1) = 1 Then chkWebAccess.Checked = True
                     If (CLng(.Item(8)) And 2) = 2 Then chkSSL.Checked = True
                     If (CLng(.Item(8)) And 4) = 4 Then chkTicketSecurity.Checked = True
@@ -336,15 +342,21 @@ Partial Public Class frmUsers
                             Catch
                             End Try
                             sqlStr = Nothing
+                            If txtUserName.Text = objConfig.Username Then
+                                btnOK.Enabled = False
+                                objFrmMain.Close()
+                            End If
                         End If
                     Else
                         cancel = False
-                        objFrmMain.Close()
+                        Exit Sub
                     End If
                     cancel = False
             End Select
             UserFlags = Nothing
-        Catch
+        Catch ex As Exception
+            MsgBox("The user could not be saved: " & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Error")
+            Exit Sub
         End Try
         btnOK.Enabled = False
         Me.Close()
