@@ -58,7 +58,8 @@ Public Class frmViewAlert
                 MsgBox("Permission Denied.", MsgBoxStyle.Exclamation)
                 Exit Sub
             End If
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         Finally
 
         End Try
@@ -71,17 +72,17 @@ Public Class frmViewAlert
                     objdbCMD.SQLString = "delete from alerts where AlertID = " & Me.m_AlertInfo.ID
                     objdbCMD.Execute(objdbCMD.SQLString)
                     objFrmConsole.AddLine(Me.m_AlertInfo.Source & " Deleted")
+                    Me.m_AlertDeleted = True
+                    Me.Close()
                 End If
-                Me.m_AlertDeleted = True
-                Me.Close()
             Else
 
                 MsgBox("Permission Denied.", MsgBoxStyle.Exclamation)
 
                 Exit Sub
             End If
-        Catch
-
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -98,7 +99,6 @@ Public Class frmViewAlert
                 ' ID above zero came back.
                 If newTicketID > 0 Then
                     modTicket.CreateTicketItem(newTicketID, 1, Me.m_AlertInfo.Message, "", g_Permissions.User.UserID, Me.m_AlertInfo.ClientID, 0, objdbTik.Conn, Nothing, "", "", 1, "NOW()", True, 0)
-                End If
 
                 ' The form is hidden rather than closed here, so the alert row below is still
                 ' deleted after the ticket window opens.
@@ -110,6 +110,9 @@ Public Class frmViewAlert
                 newTicketID = 0
                 Me.m_AlertDeleted = True
                 Me.Close()
+                Else
+                    MsgBox("Ticket could not be created.", MsgBoxStyle.Exclamation)
+                End If
             Else
                 MsgBox("Permission to Create Tickets Denied", MsgBoxStyle.Exclamation)
             End If
