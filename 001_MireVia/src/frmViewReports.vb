@@ -47,7 +47,7 @@ Public Class frmViewReports
         Try
             ' With nothing selected, SelectedItems(0) throws and the empty Catch makes the click
             ' do nothing.
-            Dim file As String = "\Reports\" & lstScripts.SelectedItems(0).Text.Replace(" ", "_") & ".rpt"
+            Dim file As String = "\Reports\" & lstScripts.SelectedItems(0).Text.Replace(" ", "_")
 
             ' The copy beside the program wins over the shared folder. If neither exists, the
             ' window closes without a message.
