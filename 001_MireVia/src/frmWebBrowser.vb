@@ -23,7 +23,9 @@ Public Class frmWebBrowser
     End Sub
 
     Private Sub frmWebBrowser_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Icon = Drawing.Icon.FromHandle(CType(objfrmMain.imgListNav.Images.Item(118), Bitmap).GetHicon)
+        Dim hIcon As IntPtr = CType(objfrmMain.imgListNav.Images.Item(118), Bitmap).GetHicon
+        Me.Icon = CType(Drawing.Icon.FromHandle(hIcon).Clone(), Drawing.Icon)
+        LibWrap.DestroyIcon(hIcon)
         ' Hash of the user id, server name and username, with fixed digit strings between the
         ' parts. It must be set before the first BrowseToUrl below, or that request carries an
         ' empty LTHash.
