@@ -88,7 +88,7 @@ Public Class frmWizTicketing
                 objdbfrm.Execute(strSQL)
                 ' With Wait set to True, the service restart finishes before the mail tests begin.
                 ' /Y also stops dependent services without prompting.
-                Shell("Net Stop MireVik /Y & Net Start MireVik", vbHide, True)
+                If Environment.OSVersion.Platform = PlatformID.Win32NT Then Shell("cmd /c Net Stop MireVik /Y & Net Start MireVik", vbHide, True)
                 '' Test Mail Server
                 txtResults.Text = ""
                 strSMTP = GetTCPString(CInt(txtSNMPPort.Text), System.Net.Dns.GetHostEntry(txtMailServer.Text).AddressList(0), "quit\n", 10, 60, False)
@@ -118,7 +118,9 @@ Public Class frmWizTicketing
                 '' Close =============================================================================
                 Me.Close()
             End If
-        Catch
+        Catch ex As Exception
+            Me.Cursor = Cursors.Default
+            MsgBox("Save and test failed: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
