@@ -42,11 +42,14 @@ Partial Public Class ltAlertItem
         m_Color = Nothing
         m_AlertInfo = Nothing
         m_Caption = Nothing
+        If m_ToolTip IsNot Nothing Then m_ToolTip.Dispose()
+        m_ToolTip = Nothing
     End Sub
     Private m_Icon As Drawing.Icon
     Private m_Color As Drawing.Color
     Private m_AlertInfo As AlertType
     Private m_Caption As String
+    Private m_ToolTip As ToolTip
 
     Private Sub ltAlert_Load(sender As Object, e As EventArgs) Handles MyBase.Load
     End Sub
@@ -93,9 +96,11 @@ Partial Public Class ltAlertItem
     End Sub
     Private Sub ltAlert_MessageChaged(ByVal value As Object) Handles Me.MessageChaged
         If m_AlertInfo.Message IsNot Nothing Then
-            ' A new ToolTip is created every time Message is set. A Nothing message leaves any
-            ' existing tooltip in place.
-            Dim oTT As New ToolTip()
+            ' Each time Message is set, the previous ToolTip is disposed and a new one made. A
+            ' Nothing message leaves any existing tooltip in place.
+            If m_ToolTip IsNot Nothing Then m_ToolTip.Dispose()
+            m_ToolTip = New ToolTip()
+            Dim oTT As ToolTip = m_ToolTip
             With oTT
                 .IsBalloon = True
                 .ToolTipIcon = ToolTipIcon.None
@@ -189,7 +194,10 @@ Partial Public Class ltAlertItem
             ' For example, (255,128,0,0) becomes (255,153,25,25).
             .FillColorGradient(2) = Color.FromArgb(clr.ToArgb() Or Color.FromArgb(25, 25, 25).ToArgb())
         End With
+        Dim oOldImage As Image = lblName.Image
         lblName.Image = modUtil.getRoundedRectangle(oSettings)
+        If oOldImage IsNot Nothing Then oOldImage.Dispose()
+        oFormat.Dispose()
         oFormat = Nothing
         oSize = Nothing
         oSettings = Nothing
@@ -208,7 +216,7 @@ Partial Public Class ltAlertItem
             Return m_Caption
         End Get
         Set(ByVal value As String)
-            m_Caption = value
+            m_Caption = If(value, "")
             ' Before any Severity is set, m_Color is an empty Color, and that is what gets drawn.
             DrawLabel(m_Color)
         End Set
