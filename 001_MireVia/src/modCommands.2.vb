@@ -179,7 +179,7 @@ Partial Module modCommands
                                     tI = 0
                                 End If
                                 tI = 0
-                                ltArgs = New EvvaLinCommandArgs(thisargs.ListItems.Length) {}
+                                ltArgs = New EvvaLinCommandArgs(thisargs.ListItems.Length - 1) {}
                                 For Each lvItem As ListViewItem In thisargs.ListItems
                                     If lvItem IsNot Nothing Then
                                         Dim tmp As EvvaLinCommandArgs = New EvvaLinCommandArgs(thisargs)
@@ -252,9 +252,9 @@ Partial Module modCommands
                                         x = -1
                                     End If
                                     ' Rows are de-duplicated on the ID that matches the top menu.
-                                    ' For an unrecognised menu every row keys to -1, so only the
-                                    ' first selected row is kept.
-                                    If Not selectedComps.Contains(x) Then
+                                    ' For an unrecognised menu every row keys to -1, and all such
+                                    ' rows are kept.
+                                    If x = -1 OrElse Not selectedComps.Contains(x) Then
                                         tmpArgs.Add(er)
                                         selectedComps.Add(x)
                                     End If
