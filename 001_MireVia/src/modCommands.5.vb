@@ -144,7 +144,7 @@ Partial Module modCommands
                     ' Identical clauses are added once. " OR " is appended after every entry and
                     ' the trailing one is removed at the end. For example, group 3 and computer 7
                     ' give "subgroupwchildren.GroupID = 3 OR computers.ComputerID=7".
-                    If Not SelectionResult.Contains(tmpResult) Then SelectionResult &= tmpResult
+                    If Not (" OR " & SelectionResult & " OR ").Contains(" OR " & tmpResult & " OR ") Then SelectionResult &= tmpResult
                 End If
                 If Not SelectionResult.EndsWith(" OR ") Then SelectionResult &= " OR "
             End If
@@ -248,7 +248,7 @@ Partial Module modCommands
                     Next
                 End If
 
-                Dim tmpfrm As New MireVia.frmScriptScheduler(CInt(ScriptID), isClientScript)
+                Using tmpfrm As New MireVia.frmScriptScheduler(CInt(ScriptID), isClientScript)
                 Dim ItemName As String = ""
                 ' The permission check, target type and item name all come from the first entry.
                 ' The multi-target loops below repeat the resulting schedule per entry. The Load
@@ -323,9 +323,9 @@ Partial Module modCommands
                 End If
                 ' Each multi-target path inserts and audits one row per entry under that entry's
                 ' own name, then returns without reaching the single insert below. The client test
-                ' comes before the location test because a location selection may also carry a
+                ' skips selections with a LocationID because a location selection may also carry a
                 ' ClientID.
-                If LTArgs.Length > 1 AndAlso LTArgs(0).ClientID > 0 Then
+                If LTArgs.Length > 1 AndAlso LTArgs(0).ClientID > 0 AndAlso LTArgs(0).LocationID = 0 Then
                     Dim insertsql As String = tmpfrm.UcScriptSchedule1.GetSQL(DataSent)
                     For Each l As modCommands.EvvaLinCommandArgs In LTArgs
                         Dim tmpsql As String = insertsql
@@ -373,6 +373,7 @@ Partial Module modCommands
                 End If
                 objdbCMD.Execute(dbstring)
                 g_Audit.AuditAction(auditMessage, 106, CInt(ScriptID), objdbCMD, "")
+                End Using
             End If
         Catch ex As Exception
             g_Logger.LogEventHandler("ScriptMenuClick", ex)
