@@ -123,6 +123,7 @@ Partial Module modCommands
                         Next
                     Else
                         ' With no locations to pick from, the case returns False.
+                        LocationForm.Dispose()
                         Return False
                     End If
                     FinishListView(ImporterCache, True)
@@ -134,6 +135,7 @@ Partial Module modCommands
                             Exit For
                         Next
                     Else
+                        LocationForm.Dispose()
                         Return False
                     End If
                     LocationForm.Dispose()
@@ -236,15 +238,18 @@ Partial Module modCommands
                                     g_Audit.AuditAction(LTA.CommandArguments(0) & " " & LTA.CommandArguments(1), AuditActions.SetMaintenance, CInt(lvItem.SubItems("Hidden_ComputerID").Tag), objdbCMD, "")
                                 Next
                                 DirectCast(DirectCast(LTA.Sender, ListView).Parent, LabListView).RefreshList()
+                                Import.Dispose()
                                 Return False
                             End If
                             objtf = Nothing
                         Else
                             objtf = Nothing
+                            Import.Dispose()
                             Return False
                         End If
                         objtf = Nothing
                     End If
+                    Import.Dispose()
                 Case "Clear Maintenance Mode"
                     If TypeOf LTA.Sender Is ListView AndAlso TypeOf DirectCast(LTA.Sender, ListView).Parent Is LabListView Then
                         For Each lvItem As ListViewItem In DirectCast(LTA.Sender, ListView).SelectedItems
@@ -438,7 +443,7 @@ Partial Module modCommands
                         sF.InitialDirectory = objConfig.Main.Item("ElnoLin").ToString & "\Transfer"
                         sF.Multiselect = False
                         sF.ShowDialog()
-                        If sF.FileName.ToLower.StartsWith(objConfig.Main.Item("ElnoLin").ToString.ToLower) Then
+                        If sF.FileName.ToLower.StartsWith((objConfig.Main.Item("ElnoLin").ToString & "\Transfer\").ToLower) Then
                             ' The kept path is relative to the Transfer folder and starts with a
                             ' backslash. With ElnoLin "X:\LT", picking "X:\LT\Transfer\sub\a.zip"
                             ' gives "\sub\a.zip".
