@@ -95,7 +95,12 @@ Module modFileIO
                                       System.Reflection.Assembly.GetEntryAssembly().GetName().Name.ToString & _
                                       CStr(IIf(ImageName.StartsWith("."), "", ".")) & ImageName.Replace("\", ".").Replace("/", "."))
         If Not (rStream Is Nothing) Then
-            GetImage = New Bitmap(rStream)
+            ' The bitmap reads from its stream for its whole life, so it gets a copy that
+            ' stays open and the resource stream can be closed.
+            Dim ms As New System.IO.MemoryStream()
+            rStream.CopyTo(ms)
+            ms.Position = 0
+            GetImage = New Bitmap(ms)
             rStream.Close()
             rStream = Nothing
         Else
