@@ -42,7 +42,9 @@ Module modImages
             ms = Nothing
             Return Nothing
         End If
-        ImageFromBase64 = Image.FromStream(ms)
+        Using img As Image = Image.FromStream(ms)
+            ImageFromBase64 = New Bitmap(img)
+        End Using
         ms.Close()
         ms.Dispose()
         ms = Nothing
@@ -69,7 +71,9 @@ Module modImages
             ms = Nothing
             Return Nothing
         End If
-        ImageFromBytes = Image.FromStream(ms)
+        Using img As Image = Image.FromStream(ms)
+            ImageFromBytes = New Bitmap(img)
+        End Using
         ms.Close()
         ms.Dispose()
         ms = Nothing
