@@ -228,6 +228,7 @@ Module modListView
             End If
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "Copy Text", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
         End Try
 
@@ -287,6 +288,7 @@ Module modListView
 
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "Print List", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
     End Sub
@@ -301,6 +303,7 @@ Module modListView
             plv.psPrintListView(listview, True, Nothing, "")
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "Export to Excel", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
         End Try
 
