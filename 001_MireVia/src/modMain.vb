@@ -185,7 +185,7 @@ Module modMain
                         Dim Rules As AuthorizationRuleCollection = acl.GetAccessRules(True, True, GetType(SecurityIdentifier))
                         If Rules IsNot Nothing Then
                             For Each Rule As FileSystemAccessRule In Rules
-                                If (Rule.FileSystemRights And 278) <> 278 Then
+                                If (Rule.FileSystemRights And 278) = 278 Then
                                     If Rule.AccessControlType = AccessControlType.Allow Then Cache = True
                                     If Rule.AccessControlType = AccessControlType.Deny Then Cache = False
                                 End If
@@ -360,8 +360,8 @@ Module modMain
                 Writer.Close()
 
                 Writer = Registry.LocalMachine.CreateSubKey("SOFTWARE\ODBC\ODBC.INI\ODBC Data Sources")
-                Dim parsedAnsi As String = If(MySqlODBC.Item1 >= New Version("5.2"), "ANSI", String.Empty)
-                Writer.SetValue("evvalin", String.Format("MySQL ODBC {0}.{1} {2} Driver", MySqlODBC.Item1.Major, MySqlODBC.Item1.Minor, parsedAnsi))
+                Dim parsedAnsi As String = If(MySqlODBC.Item1 >= New Version("5.2"), "ANSI ", String.Empty)
+                Writer.SetValue("evvalin", String.Format("MySQL ODBC {0}.{1} {2}Driver", MySqlODBC.Item1.Major, MySqlODBC.Item1.Minor, parsedAnsi))
                 Writer.Close()
                 objFrmLoading.SetStatus("Created", 1)
             Else
@@ -489,7 +489,8 @@ Module modMain
 
                     Dim Writer As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE" & RegPath & "\ODBC\ODBC.INI\evvalin", True)
                     If Not MySqlODBC.Item1 Is Nothing AndAlso _
-                       String.IsNullOrEmpty(MySqlODBC.Item2) Then
+                       Not String.IsNullOrEmpty(MySqlODBC.Item2) AndAlso Writer Is Nothing Then
+                        Writer = Registry.LocalMachine.CreateSubKey("SOFTWARE" & RegPath & "\ODBC\ODBC.INI\evvalin", RegistryKeyPermissionCheck.ReadWriteSubTree)
                         If Writer IsNot Nothing Then
                             Writer.SetValue("DATABASE", "evvalin")
                             Writer.SetValue("DESCRIPTION", "EvvaLin MSP")
@@ -500,12 +501,12 @@ Module modMain
                             Writer.Close()
 
                             Writer = Registry.LocalMachine.CreateSubKey("SOFTWARE" & RegPath & "\ODBC\ODBC.INI\ODBC Data Sources")
-                            Dim parsedAnsi As String = If(MySqlODBC.Item1 >= New Version("5.2"), "ANSI", String.Empty)
-                            Writer.SetValue("evvalin", String.Format("MySQL ODBC {0}.{1} {2} Driver", MySqlODBC.Item1.Major, MySqlODBC.Item1.Minor, parsedAnsi))
+                            Dim parsedAnsi As String = If(MySqlODBC.Item1 >= New Version("5.2"), "ANSI ", String.Empty)
+                            Writer.SetValue("evvalin", String.Format("MySQL ODBC {0}.{1} {2}Driver", MySqlODBC.Item1.Major, MySqlODBC.Item1.Minor, parsedAnsi))
                             Writer.Close()
                             objFrmLoading.SetStatus("Created", 1)
                         End If
-                    Else
+                    ElseIf Writer IsNot Nothing AndAlso Not String.IsNullOrEmpty(MySqlODBC.Item2) Then
                         If Not Writer.GetValue("SERVER", "").ToString = ServerName Then
                             Try
                                 Writer.SetValue("SERVER", ServerName)
@@ -515,7 +516,8 @@ Module modMain
                             End Try
                         End If
                     End If
-                Catch
+                Catch ex As Exception
+                    LogEvent("DSN Config Error: " & ex.Message)
                 End Try
             End If
 
@@ -653,7 +655,7 @@ Module modMain
                     objConfig.CachePath = Environment.ExpandEnvironmentVariables(args(9))
                 End If
 
-                If args.Length > 10 AndAlso args(8).Length > 3 AndAlso Not CBool(args(10)) Then
+                If args.Length > 10 AndAlso args(10).Length > 3 AndAlso Not CBool(args(10)) Then
                     objConfig.SaveLocalData = False
                 End If
                 If args.Length > 11 Then
@@ -837,7 +839,7 @@ Module modMain
                                         Else
                                             Try
                                                 objFrmLoading.SetStatus("Downloading File")
-                                                wc.DownloadFileAsync(New Uri(objConfig.Prop("SystemURL", "http://" & objConfig.ServerName) & "/Evvalin/Updates/ClientUpdate.exe"), Environment.ExpandEnvironmentVariables("%Temp%\ClientUpdate.exe"))
+                                                wc.DownloadFile(New Uri(objConfig.Prop("SystemURL", "http://" & objConfig.ServerName) & "/Evvalin/Updates/ClientUpdate.exe"), Environment.ExpandEnvironmentVariables("%Temp%\ClientUpdate.exe"))
                                             Catch exHttp As Exception
                                                 Try
                                                     objFrmLoading.SetStatus("Downloading File SSL")
@@ -1244,15 +1246,19 @@ Module modMain
             Dim dwLength As Integer = Marshal.SizeOf(ElevationType)
             pTokenElevationInfo = Marshal.AllocHGlobal(dwLength)
             Dim hProcToken As IntPtr
-            '// Get the token for the current process
+            Try
+                '// Get the token for the current process
 
-            LibWrap.OpenProcessToken(Process.GetCurrentProcess().Handle, AccessToken.TOKEN_QUERY, hProcToken)
-            '// Get the elevation type for the process from it's token
-            LibWrap.GetTokenInformation(hProcToken, TOKEN_INFORMATION_CLASS.TokenElevationType, pTokenElevationInfo.ToInt32, dwLength, dwReturnLength)
-            If dwLength = dwReturnLength Then
-                ElevationType = DirectCast(Marshal.PtrToStructure(pTokenElevationInfo, GetType(TOKEN_ELEVATION)), TOKEN_ELEVATION)
-            End If
-            LibWrap.CloseHandle(hProcToken)
+                LibWrap.OpenProcessToken(Process.GetCurrentProcess().Handle, AccessToken.TOKEN_QUERY, hProcToken)
+                '// Get the elevation type for the process from it's token
+                LibWrap.GetTokenInformation(hProcToken, TOKEN_INFORMATION_CLASS.TokenElevationType, pTokenElevationInfo.ToInt32, dwLength, dwReturnLength)
+                If dwLength = dwReturnLength Then
+                    ElevationType = DirectCast(Marshal.PtrToStructure(pTokenElevationInfo, GetType(TOKEN_ELEVATION)), TOKEN_ELEVATION)
+                End If
+            Finally
+                LibWrap.CloseHandle(hProcToken)
+                Marshal.FreeHGlobal(pTokenElevationInfo)
+            End Try
             '// Given the token type, determine whether UAC is on
             '//		Elevated means it's on and this is an elevated process
             '//		Limited means it's on and this is an limited process
