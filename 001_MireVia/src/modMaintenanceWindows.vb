@@ -95,7 +95,7 @@ Module modMaintenanceWindows
         Try
             ' The audit entry is written before the SQL runs, so it is recorded even if the write
             ' then fails.
-            g_Audit.AuditAction("Modify " & name & " " & comment, LTAuditAreas.MaintenanceWindow, 1, objdbCMD, "")
+            g_Audit.AuditAction("Modify " & name & " " & comment, LTAuditAreas.MaintenanceWindow, windowID, objdbCMD, "")
             If windowID > 0 Then
                 objdbfrm.Execute(objdbfrm.SQLString)
                 Return windowID
