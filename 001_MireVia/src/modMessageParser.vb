@@ -141,8 +141,8 @@ Module modMessageParser
                 ExtraInd = "EP"
             Case 15 'Ticket item
                 ' Keeps the text before '<-Message Headers->'. When the marker is absent, INSTR is
-                ' 0 and SUBSTRING with length -1 yields ''.
-                sSQL = "Select Ticketdata.TicketDataID,Substring(data,1,INSTR(data,'<-Message Headers->')-1) as TicketItemData,Address as TicketItemAddress,Users.Name as TicketItemUser,ticketdatatypes.ticketdatatype as TicketItemType,TicketDataDate as TicketItemDate From Ticketdata left join Users on Users.UserID=TicketData.UserID left join TicketDataTypes on TicketDataTypes.TicketDataID=TicketData.DataType Where Ticketdata.TicketDataID=" & ID & " LIMIT 1"
+                ' 0 and the whole text is kept.
+                sSQL = "Select Ticketdata.TicketDataID,IF(INSTR(data,'<-Message Headers->')=0,data,Substring(data,1,INSTR(data,'<-Message Headers->')-1)) as TicketItemData,Address as TicketItemAddress,Users.Name as TicketItemUser,ticketdatatypes.ticketdatatype as TicketItemType,TicketDataDate as TicketItemDate From Ticketdata left join Users on Users.UserID=TicketData.UserID left join TicketDataTypes on TicketDataTypes.TicketDataID=TicketData.DataType Where Ticketdata.TicketDataID=" & ID & " LIMIT 1"
             Case 16 'Ticket
                 sSQL = "Select TicketID,TicketPriority.Name as TicketPriorityName,Tickets.Priority as TicketPriority,Tickets.Subject as TicketSubject,RequestorEmail As TicketRequestor,Users.Name as TicketOwnerName,Tickets.DueDate,Tickets.StartedDate,TicketStatus.TicketStatus From Tickets left join TicketPriority on Tickets.Priority=TicketPriority.Priority left join TicketStatus on TicketStatus.TicketStatusID=Tickets.Status Left Join Users on Users.UserID=Tickets.UserID Where TicketID=" & ID & " LIMIT 1"
             Case 17 'Technician

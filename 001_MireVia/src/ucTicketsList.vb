@@ -242,8 +242,8 @@ Public Class ucTicketsList
                     "tickets.UserID, " & _
                     "tickets.Status as `Ticket Status #`," & _
                     "(Select Ticketdatatypes.Ticketdatatype From TicketData Straight_Join TicketDataTypes on TicketData.DataType=TicketDataTypes.TicketDataID Where TicketData.ticketid=tickets.ticketid Order by TicketData.TicketDataID DESC limit 1) as `Ticket Last Action`," & _
-                    "(Select Substring(ticketdata.data;;1;;INSTR(ticketdata.data;;'<-Message Headers->')-1) From TicketData Where TicketData.DataType=1 and TicketData.ticketid=tickets.ticketid Order by TicketData.TicketDataID ASC limit 1) as `Ticket Request`," & _
-                    "(Select Substring(Ticketdata.data;;1;;INSTR(Ticketdata.data;;'<-Message Headers->')-1) From TicketData Where TicketData.DataType=6 and TicketData.ticketid=tickets.ticketid Order by TicketData.TicketDataID DESC limit 1) as `Ticket Finish`," & _
+                    "(Select Substring_Index(ticketdata.data;;'<-Message Headers->';;1) From TicketData Where TicketData.DataType=1 and TicketData.ticketid=tickets.ticketid Order by TicketData.TicketDataID ASC limit 1) as `Ticket Request`," & _
+                    "(Select Substring_Index(Ticketdata.data;;'<-Message Headers->';;1) From TicketData Where TicketData.DataType=6 and TicketData.ticketid=tickets.ticketid Order by TicketData.TicketDataID DESC limit 1) as `Ticket Finish`," & _
                     "Tickets.Priority as `Ticket Priority #`," & _
                     "Tickets.CCEmail as `Ticket CC Email`," & _
                     "Tickets.Level as `Ticket Level`," & _
