@@ -21,7 +21,7 @@ Module modNavigation
             WindowName = "navigation\" & CType(openevent.Value, Hashtable)("Text").ToString()
         ElseIf TypeOf sender Is LinkLabel Then 'used when custom menu bar is selected
             Dim ll As LinkLabel = DirectCast(sender, LinkLabel)
-            If ll.Tag IsNot Nothing Then openevent = DirectCast(ll.Tag, OpenWindowEventArgs)
+            If ll.Tag IsNot Nothing Then openevent = TryCast(ll.Tag, OpenWindowEventArgs)
             If Not TypeOf ll.Tag Is OpenWindowEventArgs Then Exit Sub
             WindowName = "navigation\" & ll.Text
             ll = Nothing
