@@ -214,6 +214,8 @@ Module modOutlook
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             End Try
+
+            objNmsp.Logoff()
         Catch
         End Try
         objApp = Nothing
