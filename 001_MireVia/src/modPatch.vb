@@ -17,7 +17,7 @@ Module modPatch
                     sql = "SELECT Hotfix.ComputerID, HotFix.HotFixID" & _
                          " FROM HotFix JOIN HotFixData Using (HotFixID)" & _
                          " JOIN Computers ON HotFix.ComputerID=Computers.ComputerID" & _
-                          " WHERE Computers.ComputerID=" & computerid & " and (HotFixData.Severity<>'' OR  HotFixData.CategoryName='Critical Updates') AND HotFix.Installed=0" & _
+                          " WHERE Computers.ComputerID=" & computerid & " and (HotFixData.Severity IN ('Important','Critical') OR  HotFixData.CategoryName='Critical Updates') AND HotFix.Installed=0" & _
                          " ORDER BY HotFix.ComputerID"
                 Case 2
                     sql = "SELECT Hotfix.ComputerID, HotFix.HotFixID" & _
@@ -59,7 +59,7 @@ Module modPatch
                             CheckString(pids.Substring(0, 1).ToString, ");", True))
 
                         objdb.Execute("Update HotFix Set Failed=0,Success=0,QueuedDate=Now(),CmdID=" & cmdid & ",FinishedDate=Now(),InstallType=" & CheckString(pids.Substring(0, 1).ToString, ",", True) & _
-                                      " Where HotFixID in (" & inList.TrimEnd(CChar(",")) & ")")
+                                      " Where ComputerID=" & computerid & " and HotFixID in (" & inList.TrimEnd(CChar(",")) & ")")
                     End If
                 End If
             End If
