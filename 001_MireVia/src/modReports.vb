@@ -102,6 +102,7 @@ Module modReports
                                     ' GetTempFileName creates an empty file, and the export writes
                                     ' over it. It is deleted after the row is inserted.
                                     Dim PageName = IO.Path.GetTempFileName
+                                    Try
 
                                     DFD.DiskFileName = PageName
 
@@ -134,7 +135,9 @@ Module modReports
                                     sql = Nothing
                                     Data = Nothing
                                     Threading.Thread.Sleep(1000)
-                                    IO.File.Delete(PageName)
+                                    Finally
+                                        IO.File.Delete(PageName)
+                                    End Try
 
                                 End With
                                 objMail.Dispose()
@@ -200,6 +203,7 @@ Module modReports
                         .ExportOptions.ExportDestinationType = ExportDestinationType.DiskFile
                         Dim DFD As New DiskFileDestinationOptions
                         Dim PageName = IO.Path.GetTempFileName
+                        Try
 
                         DFD.DiskFileName = PageName
 
@@ -226,7 +230,9 @@ Module modReports
                         sql = Nothing
                         Data = Nothing
                         Threading.Thread.Sleep(1000)
-                        IO.File.Delete(PageName)
+                        Finally
+                            IO.File.Delete(PageName)
+                        End Try
 
                     End With
                     objMail.Dispose()
@@ -510,7 +516,7 @@ Module modReports
                     If myReportDocument.RecordSelectionFormula.Length > 0 Then
                         ' The caller's filter narrows the report's stored formula and never
                         ' replaces it.
-                        myReportDocument.RecordSelectionFormula &= " AND " & sSelectionFormula
+                        myReportDocument.RecordSelectionFormula = "(" & myReportDocument.RecordSelectionFormula & ") AND (" & sSelectionFormula & ")"
                     Else
                         myReportDocument.RecordSelectionFormula = sSelectionFormula
                     End If
@@ -559,9 +565,14 @@ Module modReports
         ' and position.
         Settings.setObjectBounds(CType(sender, Form))
         Try
-            For Each c As Control In CType(sender, Form).Controls
-                c.Dispose()
+            For i As Integer = CType(sender, Form).Controls.Count - 1 To 0 Step -1
+                CType(sender, Form).Controls(i).Dispose()
             Next
+            Dim objReport As ReportDocument = TryCast(CType(sender, Form).Tag, ReportDocument)
+            If Not objReport Is Nothing Then
+                objReport.Close()
+                objReport.Dispose()
+            End If
         Catch ex As Exception
         End Try
     End Sub

@@ -131,8 +131,13 @@ Namespace CrystalDecisions.CrystalReports.Engine
             End Using
         End Sub
 
-        Public Sub Dispose() Implements IDisposable.Dispose
+        ''' <summary>Unloads the report file.</summary>
+        Public Sub Close()
             _fileName = String.Empty
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Close()
         End Sub
     End Class
 
