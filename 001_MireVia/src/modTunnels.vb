@@ -513,7 +513,7 @@ Partial Module modTunnels
     End Class
     Public Function OldRedirector(ByVal LTRedir As Redirector, ByVal ID As Integer, ByVal ComputerID As Integer, ByVal IP As String, ByVal Console As Integer, ByVal TargetComputerID As Integer, ByVal LocalIp As String, ByVal RemoteIP As String, ByVal reason As String) As Integer
         Try
-            Dim HeartbeatEnabled As String = objdbCMD.GetValue("SELECT HeartbeatEnable FROM computerconfig WHERE ComputerID = " & ID, "0")
+            Dim HeartbeatEnabled As String = objdbCMD.GetValue("SELECT HeartbeatEnable FROM computerconfig WHERE ComputerID = " & ComputerID, "0")
             If CInt(HeartbeatEnabled) <> 1 OrElse objConfig.HBForceFasTalk Then
                 sendCommand(ComputerID, 35, "1", -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
             End If
