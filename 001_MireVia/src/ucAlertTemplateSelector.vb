@@ -49,8 +49,11 @@ Public Class ucAlertTemplateSelector
         Handles btnNewAlertTemplate.Click
         Dim frm = getAlertTemplateForm(0)
         If frm IsNot Nothing Then
-            frm.Icon = Icon.FromHandle(CType(btnNewAlertTemplate.Image, Bitmap).GetHicon)
+            Dim hIcon As IntPtr = CType(btnNewAlertTemplate.Image, Bitmap).GetHicon
+            frm.Icon = Icon.FromHandle(hIcon)
             frm.ShowDialog()
+            frm.Dispose()
+            LibWrap.DestroyIcon(hIcon)
             FullTreeRefresh()
             ' m_TemplateID is unchanged by the dialog, so the previous selection is kept after the
             ' reload.
@@ -66,8 +69,11 @@ Public Class ucAlertTemplateSelector
         Dim frm = getAlertTemplateItemsForm(GetIDFromCombo(cbxAlertTemplate), _
                                             cbxAlertTemplate.Text)
         If frm IsNot Nothing Then
-            frm.Icon = Icon.FromHandle(CType(btnEditAlerts.Image, Bitmap).GetHicon)
+            Dim hIcon As IntPtr = CType(btnEditAlerts.Image, Bitmap).GetHicon
+            frm.Icon = Icon.FromHandle(hIcon)
             frm.ShowDialog()
+            frm.Dispose()
+            LibWrap.DestroyIcon(hIcon)
             LoadData()
         End If
         frm = Nothing
