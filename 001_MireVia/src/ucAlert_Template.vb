@@ -101,8 +101,14 @@ Public Class ucAlert_Template
 
         itemForm = getAlertTemplateItemsForm(m_AlertTemplateID, txtName.Text)
         If itemForm IsNot Nothing Then
-            itemForm.Icon = Icon.FromHandle(DirectCast(btnAddAlerts.Image, Bitmap).GetHicon())
-            itemForm.ShowDialog()
+            Dim hIcon As IntPtr = DirectCast(btnAddAlerts.Image, Bitmap).GetHicon()
+            itemForm.Icon = Icon.FromHandle(hIcon)
+            Try
+                itemForm.ShowDialog()
+            Finally
+                itemForm.Dispose()
+                LibWrap.DestroyIcon(hIcon)
+            End Try
         End If
         itemForm = Nothing
         ' The panel closes after the items dialog whatever that dialog returns.
