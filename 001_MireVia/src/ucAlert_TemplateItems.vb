@@ -177,25 +177,30 @@ Public Class ucAlert_TemplateItems
     Private Sub btnNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNew.Click
         ' An item id of 0 opens the form for a new entry.
         Dim appForm As Form = getAlertTemplateItemForm(m_AlertActionID, 0)
-        appForm.Icon = System.Drawing.Icon.FromHandle(CType(btnNew.Image, System.Drawing.Bitmap).GetHicon)
-        appForm.ShowDialog()
-        If appForm.DialogResult = Windows.Forms.DialogResult.OK Then
-            FullTreeRefresh()
-            lstAlertTemplates.RefreshList()
-        End If
-        appForm = Nothing
-    End Sub
-
-    Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
-        ' Only the first selected row is edited. Its Tag is passed as the item id.
-        Dim appForm As Form = getAlertTemplateItemForm(m_AlertActionID, CInt(lstAlertTemplates.lstMain.SelectedItems(0).Tag))
-        appForm.Icon = System.Drawing.Icon.FromHandle(CType(btnEdit.Image, System.Drawing.Bitmap).GetHicon)
+        Dim hIcon As IntPtr = CType(btnNew.Image, System.Drawing.Bitmap).GetHicon
+        appForm.Icon = System.Drawing.Icon.FromHandle(hIcon)
         appForm.ShowDialog()
         If appForm.DialogResult = Windows.Forms.DialogResult.OK Then
             FullTreeRefresh()
             lstAlertTemplates.RefreshList()
         End If
         appForm.Dispose()
+        LibWrap.DestroyIcon(hIcon)
+        appForm = Nothing
+    End Sub
+
+    Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
+        ' Only the first selected row is edited. Its Tag is passed as the item id.
+        Dim appForm As Form = getAlertTemplateItemForm(m_AlertActionID, CInt(lstAlertTemplates.lstMain.SelectedItems(0).Tag))
+        Dim hIcon As IntPtr = CType(btnEdit.Image, System.Drawing.Bitmap).GetHicon
+        appForm.Icon = System.Drawing.Icon.FromHandle(hIcon)
+        appForm.ShowDialog()
+        If appForm.DialogResult = Windows.Forms.DialogResult.OK Then
+            FullTreeRefresh()
+            lstAlertTemplates.RefreshList()
+        End If
+        appForm.Dispose()
+        LibWrap.DestroyIcon(hIcon)
         appForm = Nothing
     End Sub
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
