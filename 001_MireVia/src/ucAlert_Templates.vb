@@ -79,15 +79,19 @@ Public Class ucAlert_Templates
     Private Sub btnNew_Click(sender As Object, e As EventArgs) Handles btnNew.Click
         Try
             Dim AlertTemplateFrm As Form = getAlertTemplateForm(0)
+            Dim hIcon As IntPtr = IntPtr.Zero
             If AlertTemplateFrm IsNot Nothing Then
                 ' The dialog takes its icon from the button that opened it.
-                AlertTemplateFrm.Icon = Icon.FromHandle(CType(btnNew.Image, Bitmap).GetHicon)
+                hIcon = CType(btnNew.Image, Bitmap).GetHicon
+                AlertTemplateFrm.Icon = Icon.FromHandle(hIcon)
                 AlertTemplateFrm.ShowDialog()
             End If
             If AlertTemplateFrm.DialogResult = Windows.Forms.DialogResult.OK Then
                 FullTreeRefresh()
                 LoadList()
             End If
+            If AlertTemplateFrm IsNot Nothing Then AlertTemplateFrm.Dispose()
+            If hIcon <> IntPtr.Zero Then LibWrap.DestroyIcon(hIcon)
             AlertTemplateFrm = Nothing
         Catch ex As Exception
             LogEvent("AlertTemplates: " & ex.Message)
@@ -98,14 +102,18 @@ Public Class ucAlert_Templates
         Try
             If lstTemplates.SelectedItems.Count > 0 Then
                 Dim AlertTemplateFrm As Form = getAlertTemplateForm(lstTemplates.SelectedItems(0).Text)
+                Dim hIcon As IntPtr = IntPtr.Zero
                 If AlertTemplateFrm IsNot Nothing Then
-                    AlertTemplateFrm.Icon = Icon.FromHandle(CType(btnEdit.Image, Bitmap).GetHicon)
+                    hIcon = CType(btnEdit.Image, Bitmap).GetHicon
+                    AlertTemplateFrm.Icon = Icon.FromHandle(hIcon)
                     AlertTemplateFrm.ShowDialog()
                 End If
                 If AlertTemplateFrm.DialogResult = Windows.Forms.DialogResult.OK Then
                     FullTreeRefresh()
                     LoadList()
                 End If
+                If AlertTemplateFrm IsNot Nothing Then AlertTemplateFrm.Dispose()
+                If hIcon <> IntPtr.Zero Then LibWrap.DestroyIcon(hIcon)
                 AlertTemplateFrm = Nothing
             End If
         Catch ex As Exception
