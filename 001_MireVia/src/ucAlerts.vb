@@ -74,6 +74,9 @@ Public Class ucAlerts
         m_Loading = True
         pnlAlerts.Visible = False
         pnlAlerts.SuspendLayout()
+        For i As Integer = pnlAlerts.Controls.Count - 1 To 0 Step -1
+            pnlAlerts.Controls(i).Dispose()
+        Next
         pnlAlerts.Controls.Clear()
 
         Dim IsOutputForm As Boolean
@@ -94,7 +97,8 @@ Public Class ucAlerts
                     If alertItem.ComputerName.Length > 0 AndAlso alertItem.Caption.Length > 0 Then
                         ' Only the part of Source before its first null character is kept,
                         ' followed by the computer name.
-                        alertItem.Caption = alertItem.Source.Substring(0, alertItem.Source.IndexOf(ChrW(0))) & " [ " & alertItem.ComputerName & "]"
+                        Dim nullPos As Integer = alertItem.Source.IndexOf(ChrW(0))
+                        alertItem.Caption = If(nullPos >= 0, alertItem.Source.Substring(0, nullPos), alertItem.Source) & " [ " & alertItem.ComputerName & "]"
                     End If
                 End If
                 alertItem.Dock = DockStyle.Top
@@ -115,12 +119,15 @@ Public Class ucAlerts
         Try
             Dim ltb As ltAlertItem = CType(sender, ltAlertItem)
             Dim frm As New frmViewAlert(ltb.AlertInfo)
-            frm.Icon = System.Drawing.Icon.FromHandle(CType(ltb.pbxIcon.Image, System.Drawing.Bitmap).GetHicon)
+            Dim hIcon As IntPtr = CType(ltb.pbxIcon.Image, System.Drawing.Bitmap).GetHicon
+            frm.Icon = System.Drawing.Icon.FromHandle(hIcon)
 
             frm.ShowDialog()
             If frm.AlertDeleted Then
                 LoadAlerts()
             End If
+            frm.Dispose()
+            LibWrap.DestroyIcon(hIcon)
             ltb = Nothing
             frm = Nothing
         Catch ex As Exception
