@@ -89,6 +89,7 @@ Public Class ucButtonPanel
         Catch ex As Exception
             Return Nothing
         Finally
+            objMenuItemEditor.Dispose()
             objMenuItemEditor = Nothing
         End Try
     End Function
@@ -156,9 +157,11 @@ Public Class ucButtonPanel
 
                 'Remove Control
                 If pnlMain.Controls.ContainsKey(.Item("Name").ToString) Then
+                    Dim ctlOld As Control = pnlMain.Controls(.Item("Name").ToString)
                     ' Take the label's height off the running total before the label is removed.
-                    m_Height -= pnlMain.Controls(.Item("Name").ToString).Height
-                    Me.pnlMain.Controls.RemoveByKey(.Item("Name").ToString)
+                    m_Height -= ctlOld.Height
+                    Me.pnlMain.Controls.Remove(ctlOld)
+                    ctlOld.Dispose()
 
                 End If
 
@@ -217,6 +220,7 @@ Public Class ucButtonPanel
             owea_New = objMenuItemEditor.WindowArgs
 
         End If
+        objMenuItemEditor.Dispose()
         objMenuItemEditor = Nothing
 
         'Check Return Value
@@ -385,7 +389,12 @@ Public Class ucButtonPanel
         Me.Items.Clear()
 
         'Clear All Menu Items
+        Dim arrOld(Me.pnlMain.Controls.Count - 1) As Control
+        Me.pnlMain.Controls.CopyTo(arrOld, 0)
         Me.pnlMain.Controls.Clear()
+        For Each ctlOld As Control In arrOld
+            ctlOld.Dispose()
+        Next
 
         'Reset Height
         m_Height = 29
@@ -568,6 +577,10 @@ Public Class ucButtonPanel
             CollapseMe()
         End If
     End Sub
+    Private Sub ucButtonPanel_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        RemoveHandler MenuButtonClick, AddressOf ucButtonPanel_MenuItemClick
+        RemoveHandler MenuItemProperty_SetForAll, AddressOf ucButtonPanel_MenuItemProperty_SetForAll
+    End Sub
     ''' <summary>
     ''' MenuItemProperty_SetForAll is Shared, so this runs in every panel and restyles the items of
     ''' all of them. The sender is a comma-separated list of property names, and e carries the new
@@ -612,7 +625,12 @@ Public Class ucButtonPanel
                 If arrProperties.Contains("Image") Then htItem.Item("Icon") = htNew.Item("Icon")
                 If arrProperties.Contains("ImageSize") Then htItem.Item("IconSize") = htNew.Item("IconSize")
                 If arrProperties.Contains("ResizeImage") Then htItem.Item("ResizeIcon") = htNew.Item("ResizeIcon")
-                If arrProperties.Contains("Font") Then htItem.Item("Font") = htNew.Item("Font")
+                If arrProperties.Contains("Font") Then
+                    htItem.Item("Font") = htNew.Item("Font")
+                    htItem.Item("FontName") = htNew.Item("FontName")
+                    htItem.Item("FontSize") = htNew.Item("FontSize")
+                    htItem.Item("FontBold") = htNew.Item("FontBold")
+                End If
                 If arrProperties.Contains("Height") Then htItem.Item("Height") = htNew.Item("Height")
                 If arrProperties.Contains("BackColor") Then htItem.Item("BackColor") = htNew.Item("BackColor")
 
