@@ -84,7 +84,7 @@ Partial Class ucClientSummary
             If lv.SelectedItems.Count > 0 Then
                 ' Index 0 is the first row of the list, which is a group header when the first
                 ' group has data. Header rows carry Tag "0" and must not open a window.
-                If lv.SelectedItems(0).Index <= 0 Then Exit Sub
+                If lv.SelectedItems(0).Index <= 0 OrElse CStr(lv.SelectedItems(0).Tag) = "0" Then Exit Sub
                 ' The group tag, not the item, picks which window opens. An item with no group
                 ' throws here, and the Catch below ends the handler.
                 Select Case CStr(lv.SelectedItems(0).Group.Tag)
@@ -240,6 +240,9 @@ Partial Class ucClientSummary
                 ' once per added bar.
                 pnlSummary.SuspendLayout()
                 pnlSummary.Visible = False
+                For i As Integer = pnlSummary.Controls.Count - 1 To 0 Step -1
+                    pnlSummary.Controls(i).Dispose()
+                Next
                 pnlSummary.Controls.Clear()
 
                 Me.Cursor = Cursors.WaitCursor
@@ -295,6 +298,9 @@ Partial Class ucClientSummary
             ds = Nothing
         Catch ex As Exception
             strSQL = Nothing
+            Me.Cursor = Cursors.Default
+            pnlSummary.Visible = True
+            pnlSummary.ResumeLayout()
             m_isRefreshing = False
         Finally
             ' ProgressChanged(0, 0) and an empty status mark the end of a load, including after an
