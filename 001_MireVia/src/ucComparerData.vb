@@ -70,7 +70,7 @@ Public Class ucComparerData
         End Get
         Set(value As String)
             If Not TextBoxWarningValue.Text.Equals(value) Then
-                TextBoxNormalValue.Text = value
+                TextBoxWarningValue.Text = value
             End If
         End Set
     End Property
