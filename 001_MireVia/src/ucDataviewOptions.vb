@@ -16,6 +16,8 @@ Public Class ucDataviewOptions
             cbxViewID.Items.AddRange(objdbfrm.GetValues("Select convert(concat(dataviewfolders.`Name`,'\\',dataviews.`Name`,CHAR(0),`DataViewID`) using UTF8) from dataviews join dataviewfolders using (FolderID) order by dataviewfolders.`Name`, dataviews.`Name`").ToArray)
             cbxType.SelectedIndex = 0
         Catch ex As Exception
+            If cbxType.SelectedIndex = -1 AndAlso cbxType.Items.Count > 0 Then cbxType.SelectedIndex = 0
+            MessageBox.Show("Unable to load the dataview list: " & ex.Message, "Dataview Options", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
     End Sub
     Private Sub cbxViewID_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles cbxViewID.SelectedIndexChanged
