@@ -242,7 +242,7 @@ Public Class ucDevXNavigationMenu
                         tmpImageStream = Nothing
                         .WriteValue("")
                     End Try
-                    tmpImageStream.Close()
+                    If tmpImageStream IsNot Nothing Then tmpImageStream.Close()
                     tmpImageStream = Nothing
                 Else
                     .WriteValue("")
@@ -270,19 +270,21 @@ Public Class ucDevXNavigationMenu
             .WriteEndDocument()
             .Close()
         End With
+        Dim saveFailed As Boolean = False
         Try
             stream.Position = 0
-            m_xmlFile = System.Text.Encoding.ASCII.GetString(stream.ToArray)
-            ' The writer was set to UTF-8, so the stream starts with the three-byte UTF-8
-            ' preamble. ASCII decoding turns each of those bytes into '?', and they are stripped
-            ' here so that LoadXml gets text starting at the XML declaration.
-            If m_xmlFile.StartsWith("???") Then m_xmlFile = m_xmlFile.Substring(3)
+            m_xmlFile = System.Text.Encoding.UTF8.GetString(stream.ToArray)
+            ' The writer was set to UTF-8, so the stream starts with the UTF-8 preamble, which
+            ' decodes to a leading byte order mark. It is stripped here so that LoadXml gets
+            ' text starting at the XML declaration.
+            If m_xmlFile.Length > 0 AndAlso m_xmlFile(0) = ChrW(&HFEFF) Then m_xmlFile = m_xmlFile.Substring(1)
 
             ' This is an UPDATE only, so a user with no users_extend row gets nothing stored. Any
-            ' exception here is swallowed, and m_ItemsChanged is still cleared below.
+            ' exception here is reported, and m_ItemsChanged is then left set below.
             objdbfrm.Execute("update users_extend SET `NavigationMenu`=" & CheckString(Compression.GZip(m_xmlFile), " ", True) & "where UserID='" & g_Permissions.User.UserID & "';")
         Catch ex As Exception
-
+            saveFailed = True
+            MsgBox("Your menus could not be saved." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly, "Error")
         End Try
         writer = Nothing
         stream.Close()
@@ -290,7 +292,7 @@ Public Class ucDevXNavigationMenu
         ' reload = True needs m_xmlDoc to exist already, i.e. LoadMenus must have run. Without
         ' reload, a later LoadMenus keeps building from the previously parsed document.
         If reload Then m_xmlDoc.LoadXml(m_xmlFile)
-        m_ItemsChanged = False
+        m_ItemsChanged = saveFailed
         Me.Cursor = Cursors.Default
 
     End Sub
