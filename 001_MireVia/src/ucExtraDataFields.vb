@@ -42,6 +42,7 @@ Public Class ucExtraDataFields
         End Get
         Set(ByVal Value As Integer)
             m_ID = Value
+            m_clientId = -1
         End Set
     End Property
 
@@ -69,6 +70,7 @@ Public Class ucExtraDataFields
         End Get
         Set(ByVal Value As Integer)
             m_ID = Value
+            m_clientId = -1
         End Set
     End Property
 
@@ -92,6 +94,8 @@ Public Class ucExtraDataFields
 
     Private m_DB As db
     Private m_Loading As Boolean
+    ' The ID the field controls were last built for.
+    Private m_LoadedID As Integer
 
     Dim m_ToolTip As ToolTip
     Dim NewLine As String = Environment.NewLine
@@ -195,10 +199,10 @@ Public Class ucExtraDataFields
                                  "JOIN userSec" & NewLine &
                                  "  ON subGroupWChildren.computerId = userSec.computerId " & NewLine &
                                  "WHERE userSec.userId = " & userId
-        Dim groupIdList As String = adb.GetValue(sqlQuery, "-9999")
+        Dim groupIdList As String = String.Join(",", adb.GetValues(sqlQuery).ToArray)
 
-        ' The result is read as a comma-separated list of group ids. The "-9999" fallback means no
-        ' rows, which gives False.
+        ' The result is read as a comma-separated list of group ids. No rows gives an empty list,
+        ' which gives False.
         If groupIdList <> "-9999" Then
             Dim groupIds As Integer() = groupIdList.Split({","c}, System.StringSplitOptions.RemoveEmptyEntries).Select(Function(s) CInt(s)).ToArray
             If groupIds.Contains(groupId) Then
@@ -224,8 +228,7 @@ Public Class ucExtraDataFields
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub LoadData()
-        ' Re-entrancy guard. The flag is cleared only in the Else branch, so after a load with
-        ' m_ID < 0 every later call returns here.
+        ' Re-entrancy guard. The flag is cleared when the load finishes.
         If m_Loading Then Return
         m_Loading = True
         If m_ID < 0 Then
@@ -233,12 +236,22 @@ Public Class ucExtraDataFields
                 c.Enabled = False
             Next
         Else
+            For Each c As Control In Me.Controls
+                c.Enabled = True
+            Next
             ' Reloading rebuilds every control, so unsaved edits would be lost without this
             ' prompt.
             If changedFieldIds.Count > 0 Then
                 If MsgBox("Would you like to save the changes before proceeding?", MsgBoxStyle.YesNo, "Save Changes?") = MsgBoxResult.Yes Then
+                    ' The edits belong to the object the controls were built for, even after
+                    ' InstanceId has moved on.
+                    Dim newId As Integer = m_ID
+                    m_ID = m_LoadedID
                     btnSave.PerformClick()
+                    m_ID = newId
                 End If
+                changedFieldIds.Clear()
+                btnSave.Enabled = False
             End If
             If m_DB IsNot Nothing Then
                 ' Hidden while the tabs are rebuilt, so each added control does not trigger a
@@ -246,10 +259,11 @@ Public Class ucExtraDataFields
                 tcMain.Visible = False
                 tcMain.TabPages.Clear()
                 CreateExtraFieldGroups(tcMain, m_ID, m_FormID, m_DB)
+                m_LoadedID = m_ID
                 tcMain.Visible = True
             End If
-            m_Loading = False
         End If
+        m_Loading = False
     End Sub
 
     Private Sub LoadIgniteGuids(ByVal objDb As db)
@@ -422,7 +436,7 @@ Public Class ucExtraDataFields
         ' Indeterminate.
         If rowData.IsNull("value") = False AndAlso IsNumeric(rowData("value")) Then
             c.CheckState = CInt(rowData("value"))
-        Else
+        ElseIf rowData.IsNull("value") Then
             c.Checked = False
         End If
         If rowData.IsNull("Fill") = False Then
@@ -759,7 +773,7 @@ Public Class ucExtraDataFields
                     ' panel.
                     typeParseSuccess = System.Enum.TryParse(r("FType").ToString(), myType)
                     If Not typeParseSuccess Then
-                        LogEvent(String.Format("Could not parse FType ({0}) while populating EDF page - defaulting to TextBox", myType))
+                        LogEvent(String.Format("Could not parse FType ({0}) while populating EDF page - defaulting to TextBox", r("FType").ToString()))
                         myType = EDFType.Textbox
                     End If
                     Select Case myType
@@ -842,7 +856,9 @@ Public Class ucExtraDataFields
             If objdbfrm.Execute("delete from extrafielddata where ExtraFieldID=" & extraFieldId & " and ID=" & m_ID & " limit 1;") > 0 Then
                 objdbfrm.Execute("INSERT IGNORE dbaseagentcontrol (Command,Parameters) Values(13,'')")
             End If
-        Catch
+        Catch ex As Exception
+            LogEvent("Error deleting EDF value for extrafield.id:" & extraFieldId.ToString & " " & ex.Message)
+            MsgBox("The value could not be removed: " & ex.Message, MsgBoxStyle.Exclamation, "Reset to default value")
         End Try
 
     End Sub
@@ -858,10 +874,10 @@ Public Class ucExtraDataFields
             Dim theControl As Control = Nothing
 
             If fieldId <> 0 Then
-                ' Instance id 0 holds the system-wide default. A result equal to missingValue
-                ' means no default exists, and the control is blanked.
+                ' Instance id 0 holds the system-wide default. A result equal to missingValue,
+                ' or ReadEDF's "-9999", means no default exists, and the control is blanked.
                 defaultValue = ExtraDataFields.ReadEDF(objdbfrm, fieldId, 0)
-                If defaultValue = missingValue Then
+                If defaultValue = missingValue OrElse defaultValue = "-9999" Then
                     defaultValue = ""
                 End If
             End If
@@ -871,13 +887,22 @@ Public Class ucExtraDataFields
                     DirectCast(theControl, TextBox).Text = defaultValue
 
                 ElseIf TypeOf theControl Is ComboBox Then
-                    DirectCast(theControl, ComboBox).SelectedItem = defaultValue
+                    Dim cb As ComboBox = DirectCast(theControl, ComboBox)
+                    If cb.Items.Count > 0 AndAlso IsNumeric(defaultValue) AndAlso cb.Items(0).ToString.Contains(Chr(0)) Then
+                        cb.SelectedIndex = FindInCombo(cb, CInt(defaultValue), -1)
+                    Else
+                        cb.SelectedItem = defaultValue
+                    End If
 
                 Else  ' must be a CheckBox
                     Dim boolChecked As Boolean = False
-                    ' Boolean.TryParse accepts only "True" or "False" in any case. A default of
-                    ' "1" leaves the box unchecked.
-                    Boolean.TryParse(defaultValue, boolChecked)
+                    ' Numeric defaults such as "1" are read as numbers; otherwise Boolean.TryParse
+                    ' accepts only "True" or "False" in any case.
+                    If IsNumeric(defaultValue) Then
+                        boolChecked = CInt(defaultValue) <> 0
+                    Else
+                        Boolean.TryParse(defaultValue, boolChecked)
+                    End If
                     DirectCast(theControl, CheckBox).Checked = boolChecked
                 End If
 
@@ -919,7 +944,9 @@ Public Class ucExtraDataFields
 
             changedFieldIds.Clear()
             btnSave.Enabled = False
-        Catch
+        Catch ex As Exception
+            LogEvent("Error deleting EDF values for form.id:" & m_FormID.ToString & " " & ex.Message)
+            MsgBox("The values could not be deleted: " & ex.Message, MsgBoxStyle.Exclamation, "Delete all values")
         End Try
 
 
