@@ -91,13 +91,16 @@ radLocal.Click
         If ofd.FileName.Length > 0 Then
             If IO.File.Exists(ofd.FileName) Then
                 Dim img As Image = Nothing
-                Dim fs As IO.FileStream
+                Dim fs As IO.FileStream = Nothing
                 Try
                     fs = New IO.FileStream(ofd.FileName, IO.FileMode.Open, IO.FileAccess.Read)
-                    img = Image.FromStream(fs)
-                    fs.Close()
+                    Using src As Image = Image.FromStream(fs)
+                        img = New Bitmap(src)
+                    End Using
                 Catch ex As Exception
                     img = Nothing
+                Finally
+                    If fs IsNot Nothing Then fs.Close()
                 End Try
 
                 If img IsNot Nothing Then
@@ -128,7 +131,7 @@ radLocal.Click
                     If DirectCast(DirectCast(sender, Button).Parent, Panel).Controls("cbxURL").Text.Length = 0 Then Exit Sub
                     ' The prefix is written back into the box, so the user sees the completed
                     ' address.
-                    If Not DirectCast(DirectCast(sender, Button).Parent, Panel).Controls("cbxURL").Text.ToLower.StartsWith("http://") Then
+                    If Not DirectCast(DirectCast(sender, Button).Parent, Panel).Controls("cbxURL").Text.ToLower.StartsWith("http://") AndAlso Not DirectCast(DirectCast(sender, Button).Parent, Panel).Controls("cbxURL").Text.ToLower.StartsWith("https://") Then
                         DirectCast(DirectCast(sender, Button).Parent, Panel).Controls("cbxURL").Text = "http://" & DirectCast(DirectCast(sender, Button).Parent, Panel).Controls("cbxURL").Text
                     End If
 
