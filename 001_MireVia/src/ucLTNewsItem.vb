@@ -76,7 +76,7 @@ Public Class ucLTNewsItem
             txtNewsTitle.Text = value
 
             ' Make the text fit in the control.
-            While txtNewsTitle.PreferredSize.Width > txtNewsTitle.Width
+            While txtNewsTitle.Text.Length > 0 AndAlso txtNewsTitle.PreferredSize.Width > txtNewsTitle.Width
                 ' Removes one character at a time until the single-line text fits the box width.
                 txtNewsTitle.Text = txtNewsTitle.Text.Substring(0, txtNewsTitle.Text.Length - 1)
                 displayDotsFlag = True
@@ -87,7 +87,7 @@ Public Class ucLTNewsItem
                 ' The last four remaining characters are replaced by " ...", so the trimmed length
                 ' stays the same. For example, 40 fitted characters become 36 characters plus "
                 ' ...".
-                txtNewsTitle.Text = txtNewsTitle.Text.Substring(0, txtNewsTitle.Text.Length - 4) & " ..."
+                txtNewsTitle.Text = txtNewsTitle.Text.Substring(0, Math.Max(0, txtNewsTitle.Text.Length - 4)) & " ..."
             End If
         End Set
     End Property
@@ -253,6 +253,7 @@ Public Class ucLTNewsItem
             ' BackColor changes immediately. Later fades in FadeIn and SelectionHighlightOff
             ' return to this value.
             Me.BackColor = If(argNewsRead, _newsReadColor, _newsUnReadColor)
+            If _backColorTimedColor IsNot Nothing AndAlso Not _isSelected AndAlso Not _isFaded Then SelectionHighlightOff()
             If argNewsRead Then
                 ' INSERT IGNORE skips the row instead of failing when it collides with an existing
                 ' key. A row is identified by news ID, user ID and post date.
@@ -831,7 +832,9 @@ Public Class ucLTNewsItem
             Dim arrayIcon As Byte() = e.Result
             ' Put the stream into the PictureBox control.
             Using ms = New IO.MemoryStream(arrayIcon)
-                pbNewsImage.Image = New Bitmap(ms)
+                Using img As New Bitmap(ms)
+                    pbNewsImage.Image = New Bitmap(img)
+                End Using
             End Using
         Catch ex As Exception
 
