@@ -22,8 +22,8 @@ Public Class ucMaintenanceWindowSelector
             ' Setting SelectedIndex can raise SelectedIndexChanged, which re-reads m_WindowID from
             ' the combo and notifies listeners.
             cbxMaintenanceWindow.SelectedIndex = FindInCombo(cbxMaintenanceWindow, m_WindowID, 0)
-        Catch
-
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Maintenance Windows", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         ' These run outside the Try, so the buttons still follow permissions when loading the list
         ' fails.
@@ -51,8 +51,11 @@ Public Class ucMaintenanceWindowSelector
     Private Sub btnNewWindow_Click(sender As System.Object, e As System.EventArgs) Handles btnNewWindow.Click
         Dim frm As Form = getMaintenanceWindowForm(0)
         If frm IsNot Nothing Then
-            frm.Icon = Icon.FromHandle(DirectCast(btnNewWindow.Image, Bitmap).GetHicon)
+            Dim hIcon As IntPtr = DirectCast(btnNewWindow.Image, Bitmap).GetHicon
+            frm.Icon = Icon.FromHandle(hIcon)
             frm.ShowDialog()
+            frm.Dispose()
+            LibWrap.DestroyIcon(hIcon)
             FullTreeRefresh()
             ' The reload keeps m_WindowID, so the earlier selection survives the refresh.
             loadData()
@@ -63,8 +66,11 @@ Public Class ucMaintenanceWindowSelector
         If cbxMaintenanceWindow.SelectedIndex > 0 Then
             Dim frm As Form = getMaintenanceTimeFramesForm(GetIDFromCombo(cbxMaintenanceWindow), cbxMaintenanceWindow.Text)
             If frm IsNot Nothing Then
-                frm.Icon = Icon.FromHandle(DirectCast(btnEditTimeFrames.Image, Bitmap).GetHicon)
+                Dim hIcon As IntPtr = DirectCast(btnEditTimeFrames.Image, Bitmap).GetHicon
+                frm.Icon = Icon.FromHandle(hIcon)
                 frm.ShowDialog()
+                frm.Dispose()
+                LibWrap.DestroyIcon(hIcon)
             End If
             frm = Nothing
         End If
