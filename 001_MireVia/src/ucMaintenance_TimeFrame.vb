@@ -43,6 +43,7 @@ Public Class ucMaintenance_TimeFrame
                     ' others, and Alerts with Scripts is stored as 3.
                     If (.Mode And 4) = 4 Then
                         lstMode.SelectedIndices.Add(2)
+                        EverythingFlag = True
                     Else
                         If (.Mode And 1) = 1 Then
                             lstMode.SelectedIndices.Add(0)
