@@ -161,11 +161,12 @@ Public Class ucMaintenance_TimeFrames
         End If
 
         ' Any result other than Cancel refreshes the tree; the list reloads in every case.
-        If Not myForm.DialogResult = DialogResult.Cancel Then
+        If Not myForm Is Nothing AndAlso Not myForm.DialogResult = DialogResult.Cancel Then
             'refresh the treeview.
             Call FullTreeRefresh()
         End If
 
+        If Not myForm Is Nothing Then myForm.Dispose()
         myForm = Nothing
 
         'Refresh listview
@@ -183,11 +184,12 @@ Public Class ucMaintenance_TimeFrames
             myForm.ShowDialog()
         End If
 
-        If Not myForm.DialogResult = DialogResult.Cancel Then
+        If Not myForm Is Nothing AndAlso Not myForm.DialogResult = DialogResult.Cancel Then
             'refresh the treeview.
             Call FullTreeRefresh()
         End If
 
+        If Not myForm Is Nothing Then myForm.Dispose()
         myForm = Nothing
         'Refresh listview
         LoadList(m_WindowID)
