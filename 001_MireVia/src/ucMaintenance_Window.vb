@@ -77,9 +77,9 @@ Public Class ucMaintenance_Window
 
     Private Sub btnAddFrames_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddFrames.Click
         If txtName.Text.Length > 0 Then
-            ' Only a new window (ID 0) is saved here, so the time frames dialog gets a stored ID
-            ' to attach frames to.
-            If m_WindowID = 0 Then
+            ' A new window (ID 0), or an existing one with unsaved edits, is saved here, so the
+            ' time frames dialog gets a stored ID to attach frames to.
+            If m_WindowID = 0 OrElse btnSave.Enabled Then
                 m_WindowID = saveMaintenanceWindow(m_WindowID, txtName.Text, txtComment.Text)
             End If
 
@@ -87,8 +87,14 @@ Public Class ucMaintenance_Window
 
             Dim tFrames As Form = getMaintenanceTimeFramesForm(m_WindowID, txtName.Text)
             If tFrames IsNot Nothing Then
-                tFrames.Icon = Icon.FromHandle(DirectCast(btnAddFrames.Image, Bitmap).GetHicon)
-                tFrames.ShowDialog()
+                Dim hIcon As IntPtr = DirectCast(btnAddFrames.Image, Bitmap).GetHicon
+                Try
+                    tFrames.Icon = Icon.FromHandle(hIcon)
+                    tFrames.ShowDialog()
+                Finally
+                    tFrames.Dispose()
+                    LibWrap.DestroyIcon(hIcon)
+                End Try
             End If
             tFrames = Nothing
 
