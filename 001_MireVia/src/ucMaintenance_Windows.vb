@@ -52,13 +52,16 @@ Public Class ucMaintenance_Windows
         ' ID 0 asks for a form for a new window; edit passes an existing ID.
         Dim dForm As Form = modMaintenanceWindows.getMaintenanceWindowForm(0)
         If dForm IsNot Nothing Then
-            dForm.Icon = System.Drawing.Icon.FromHandle(DirectCast(btnNewWindow.Image, Bitmap).GetHicon)
+            Dim hNewIcon As IntPtr = DirectCast(btnNewWindow.Image, Bitmap).GetHicon
+            dForm.Icon = System.Drawing.Icon.FromHandle(hNewIcon)
             dForm.ShowDialog()
+            LibWrap.DestroyIcon(hNewIcon)
         End If
         ' Cancel skips only the tree refresh; the list below is reloaded either way.
-        If dForm.DialogResult <> Windows.Forms.DialogResult.Cancel Then
+        If dForm IsNot Nothing AndAlso dForm.DialogResult <> Windows.Forms.DialogResult.Cancel Then
             modUtil.FullTreeRefresh()
         End If
+        If dForm IsNot Nothing Then dForm.Dispose()
         dForm = Nothing
         LoadList()
     End Sub
@@ -67,12 +70,15 @@ Public Class ucMaintenance_Windows
         If lstMaintenanceWindows.SelectedItems.Count <= 0 Then Exit Sub
         Dim eForm As Form = modMaintenanceWindows.getMaintenanceWindowForm(CInt(lstMaintenanceWindows.SelectedItems(0).Text))
         If eForm IsNot Nothing Then
-            eForm.Icon = System.Drawing.Icon.FromHandle(DirectCast(btnEditWindow.Image, Bitmap).GetHicon)
+            Dim hEditIcon As IntPtr = DirectCast(btnEditWindow.Image, Bitmap).GetHicon
+            eForm.Icon = System.Drawing.Icon.FromHandle(hEditIcon)
             eForm.ShowDialog()
+            LibWrap.DestroyIcon(hEditIcon)
         End If
-        If eForm.DialogResult <> Windows.Forms.DialogResult.Cancel Then
+        If eForm IsNot Nothing AndAlso eForm.DialogResult <> Windows.Forms.DialogResult.Cancel Then
             modUtil.FullTreeRefresh()
         End If
+        If eForm IsNot Nothing Then eForm.Dispose()
         eForm = Nothing
         LoadList()
     End Sub
