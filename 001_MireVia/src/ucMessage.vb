@@ -41,7 +41,8 @@ Public Class ucMessage
             Me.lblSubject.Text = m_Message.Subject
             Me.lblFrom.Text = m_Message.From
             ' A body that starts with "{" is passed through as RTF; anything else goes through
-            ' AppendTextAsRtf. Either way it is appended to whatever the box already holds.
+            ' AppendTextAsRtf. Either way the box is cleared first so only this body is shown.
+            Me.txtBody.Clear()
             If (m_Message.Body.StartsWith("{")) Then
                 Me.txtBody.AppendRtf(m_Message.Body)
             Else
@@ -67,6 +68,19 @@ Public Class ucMessage
         Try
             ' Clearing removes the previous ucQuestion, so only one question control is in the
             ' panel at a time.
+            For i As Integer = Me.pnlQuestions.Controls.Count - 1 To 0 Step -1
+                Dim old As Control = Me.pnlQuestions.Controls(i)
+                Dim oldQ As ucQuestion = TryCast(old, ucQuestion)
+                If (Not oldQ Is Nothing) Then
+                    RemoveHandler oldQ.QuestionAnswered, AddressOf ucMessage_QuestionAnswered
+                    RemoveHandler oldQ.NextQuestion, AddressOf ucMessage_NextQuestion
+                End If
+                If (Me.IsHandleCreated) Then
+                    Me.BeginInvoke(New MethodInvoker(AddressOf old.Dispose))
+                Else
+                    old.Dispose()
+                End If
+            Next
             Me.pnlQuestions.Controls.Clear()
             If (Not m_Message.Questions Is Nothing AndAlso m_Message.Questions.Count > 0 AndAlso Me.m_ShowQuestions = True) Then
                 Me.pnlQuestions.Visible = True
@@ -89,8 +103,7 @@ Public Class ucMessage
                 AddHandler q.QuestionAnswered, AddressOf ucMessage_QuestionAnswered
                 AddHandler q.NextQuestion, AddressOf ucMessage_NextQuestion
                 q.Dock = DockStyle.Fill
-                ' m_QuestionIndex must be below Questions.Count. Otherwise the exception is
-                ' swallowed, leaving the panel cleared and showing no question.
+                ' Setting Message resets m_QuestionIndex to 0, so it stays below Questions.Count.
                 q.Question = m_Message.Questions(m_QuestionIndex)
                 q.BringToFront()
 
@@ -224,6 +237,8 @@ Public Class ucMessage
         Set(ByVal value As _Message)
             ' The message is drawn at once, and any error while drawing is swallowed.
             m_Message = value
+            Me.m_QuestionIndex = 0
+            Me.m_LastQuestionIndex = 0
             Me.DisplayMessage()
         End Set
     End Property
