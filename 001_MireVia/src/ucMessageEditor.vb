@@ -489,6 +489,7 @@ Public Class ucMessageEditor
             Splitter1.Dock = DockStyle.Top
             Splitter1.BringToFront
             pnlQuestions.Visible = True
+            DisposeQuestionControls()
             pnlQuestions.Controls.Clear
             pnlQuestions.Dock = DockStyle.Fill
             pnlQuestions.BringToFront
@@ -497,8 +498,15 @@ Public Class ucMessageEditor
             pnlQuestionList.BringToFront
             Splitter1.Visible = False
             pnlQuestions.Visible = False
+            DisposeQuestionControls()
             pnlQuestions.Controls.Clear
         End If
+    End Sub
+
+    Private Sub DisposeQuestionControls()
+        For i As Integer = pnlQuestions.Controls.Count - 1 To 0 Step -1
+            pnlQuestions.Controls(i).Dispose()
+        Next
     End Sub
 
 #Region "Properties"
