@@ -389,10 +389,12 @@ Public Class ucMessages
 
     Friend Sub loadMessagesList()
         Dim selIndex As Integer = -1
+        Dim selID As Integer = 0
         Dim count As Integer = 0
         Dim msg As _Message
         If lstMessages.SelectedItems.Count > 0 Then
             selIndex = lstMessages.SelectedItems(0).Index
+            selID = DirectCast(lstMessages.SelectedItems(0).Tag, _Message).MessageID
         End If
         ' Clearing raises SelectedIndexChanged if a row was selected. Callers set m_ItemEdit first
         ' when the panel must keep its content.
@@ -441,6 +443,15 @@ Public Class ucMessages
             End With
             count += 1
         Next
+        ' While the panel keeps its content, the row it shows is selected again.
+        If m_ItemEdit AndAlso selIndex >= 0 Then
+            For Each itm As ListViewItem In lstMessages.Items
+                If DirectCast(itm.Tag, _Message).MessageID = selID Then
+                    itm.Selected = True
+                    Exit For
+                End If
+            Next
+        End If
         count = Nothing
         ' A zero maximum and an empty status reset the progress display.
         RaiseEvent ProgressChanged(0, 0)
