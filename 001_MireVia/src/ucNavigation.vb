@@ -69,8 +69,8 @@ Public Class ucNavigation
 
     Private Sub doSearch(sender As Object)
         Dim txtBox As TextBox = DirectCast(sender, TextBox)
-        ' Empty text raises nothing. Handlers run before the box is cleared.
-        If txtBox.Text.Length > 0 Then
+        ' Empty text or the grey placeholder raises nothing. Handlers run before the box is cleared.
+        If txtBox.Text.Length > 0 AndAlso Not (txtBox.Text = CStr(txtBox.Tag) AndAlso txtBox.ForeColor = Color.DarkGray) Then
             ' The search text itself is passed as the sender.
             RaiseEvent PerformSearch(txtBox.Text)
             txtBox.Text = ""
