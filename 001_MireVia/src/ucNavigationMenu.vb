@@ -91,6 +91,9 @@ Public Class ucNavigationMenu
 
         pButtonPanel = Nothing
         htItem = Nothing
+        For iIndex As Integer = Me.Controls.Count - 1 To 0 Step -1
+            Me.Controls(iIndex).Dispose()
+        Next
         Me.Controls.Clear()
         For Each xmlEnum In xmlRoot.ChildNodes
             If xmlEnum.Name = "Menu" Then
@@ -168,6 +171,7 @@ Public Class ucNavigationMenu
         Dim item As ucButtonPanel
         Dim item2 As OpenWindowEventArgs
         Dim attr As DictionaryEntry
+        Dim bSaved As Boolean = False
 
         With pWriterSettings
             .Encoding = Encoding.UTF8
@@ -251,14 +255,15 @@ Public Class ucNavigationMenu
 
         Try
             strStream.Position = 0
-            ' The writer uses UTF-8 with its three-byte preamble. ASCII decoding turns each of
-            ' those bytes into "?", and the next line strips them so that LoadXml sees the
-            ' declaration first.
-            m_xmlFile = System.Text.Encoding.ASCII.GetString(strStream.ToArray)
-            If m_xmlFile.StartsWith("???") Then m_xmlFile = m_xmlFile.Substring(3)
-            ' A failed update is ignored. m_xmlFile already holds the new layout, and the flag
-            ' below is cleared either way.
+            ' The writer uses UTF-8 with its preamble. UTF-8 decoding turns it into a leading
+            ' byte order mark, and the next line strips it so that LoadXml sees the declaration
+            ' first.
+            m_xmlFile = System.Text.Encoding.UTF8.GetString(strStream.ToArray)
+            m_xmlFile = m_xmlFile.TrimStart(ChrW(&HFEFF))
+            ' m_xmlFile already holds the new layout. The flag below is cleared only when the
+            ' update succeeds.
             objdbfrm.Execute("update users_extend SET `NavigationMenu`=" & CheckString(Compression.GZip(m_xmlFile), " ", True) & "where UserID='" & g_Permissions.User.UserID & "';")
+            bSaved = True
         Catch ex
         End Try
         pXmlWriter = Nothing
@@ -272,7 +277,7 @@ Public Class ucNavigationMenu
         End If
 
         'Mark button item changes as handled
-        m_ItemsChanged = False
+        If bSaved Then m_ItemsChanged = False
     End Sub
 
     Private Function NewButton(ByVal menuName As String, ByVal menuText As String, ByVal useEffects As Boolean, ByVal menuState As ucButtonPanel.Menu_State, Optional ByVal bAllowEdit As Boolean = True, Optional ByVal permissions As Integer = 0) As ucButtonPanel
@@ -337,6 +342,8 @@ Public Class ucNavigationMenu
 
         AddHandler pButtonPanel.MenuItemClick, New ucButtonPanel.MenuItemClickEventHandler(AddressOf ucNavigationMenu_MenuItem_Click)
         AddHandler pButtonPanel.MenuItemOptionsClick, New ucButtonPanel.MenuItemOptionsClickEventHandler(AddressOf ucNavigationMenu_MenuItemOptions_Click)
+        AddHandler pButtonPanel.MenuOpening, New ucButtonPanel.MenuOpeningEventHandler(AddressOf ucNavigationMenu_MenuOpening)
+        AddHandler pButtonPanel.MenuItemsChanged, New ucButtonPanel.MenuItemsChangedEventHandler(AddressOf ucNavigationMenu_MenuItemsChanged)
 
         pButtonPanel = Nothing
         pForm = Nothing
