@@ -204,8 +204,8 @@ Public Class ucPasswords
             End Select
 
             RaiseEvent MenuItem_Click(sender, e)
-        Catch
-            'Ignore errors
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -213,19 +213,24 @@ Public Class ucPasswords
         If m_objDB Is Nothing Then Return ""
         Try
             Dim url As String
-            url = lstPasswords.SelectedItems(0).SubItems("URL").Text.ToLower
-            url = url.Replace("%title%", System.Web.HttpUtility.UrlEncode(lstPasswords.SelectedItems(0).Text))
-            url = url.Replace("%username%", System.Web.HttpUtility.UrlEncode(lstPasswords.SelectedItems(0).SubItems("User Name").Text))
-            url = url.Replace("%password%", System.Web.HttpUtility.UrlEncode(lstPasswords.SelectedItems(0).SubItems("Hidden_Password").Tag.ToString))
-            url = url.Replace("%notes%", System.Web.HttpUtility.UrlEncode(lstPasswords.SelectedItems(0).SubItems("Notes").Text))
+            url = lstPasswords.SelectedItems(0).SubItems("URL").Text
+            url = ReplaceText(url, "%title%", System.Web.HttpUtility.UrlEncode(lstPasswords.SelectedItems(0).Text))
+            url = ReplaceText(url, "%username%", System.Web.HttpUtility.UrlEncode(lstPasswords.SelectedItems(0).SubItems("User Name").Text))
+            url = ReplaceText(url, "%password%", System.Web.HttpUtility.UrlEncode(lstPasswords.SelectedItems(0).SubItems("Hidden_Password").Tag.ToString))
+            url = ReplaceText(url, "%notes%", System.Web.HttpUtility.UrlEncode(lstPasswords.SelectedItems(0).SubItems("Notes").Text))
             Try
-                url = url.Replace("%router%", System.Web.HttpUtility.UrlEncode(m_objDB.GetValue("Select RouterAddress from computers where locationid=" & CStr(CInt(lstPasswords.SelectedItems(0).SubItems("Hidden_LocationID").Text)) & " and date_sub(curdate(),interval 7 minute) <= LastContact", "-9999")))
+                url = ReplaceText(url, "%router%", System.Web.HttpUtility.UrlEncode(m_objDB.GetValue("Select RouterAddress from computers where locationid=" & CStr(CInt(lstPasswords.SelectedItems(0).SubItems("Hidden_LocationID").Text)) & " and date_sub(now(),interval 7 minute) <= LastContact", "-9999")))
             Catch
             End Try
             Return url
         Catch
             Return ""
         End Try
+    End Function
+
+    Private Function ReplaceText(ByVal text As String, ByVal find As String, ByVal value As String) As String
+        If String.IsNullOrEmpty(text) Then Return text
+        Return Replace(text, find, value, 1, -1, CompareMethod.Text)
     End Function
 
 
