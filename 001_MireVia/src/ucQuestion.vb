@@ -29,11 +29,18 @@ Public Class ucQuestion
     Private Sub Initialize()
         m_ItemEdit = True
 
+        'Remove the previous question's options
+        For intCtl As Integer = Me.pnlOptions.Controls.Count - 1 To 0 Step -1
+            Me.pnlOptions.Controls(intCtl).Dispose()
+        Next
+
         'Set the body
         Me.lblBody.Text = m_Question.Body
         'Update the image
         If m_Question.ImageUrl.Length > 0 Then
             Me.pbxImage.Image = modUtil.LoadImageFromUrl(m_Question.ImageUrl)
+        Else
+            Me.pbxImage.Image = Nothing
         End If
 
         'Populate Options
@@ -74,22 +81,22 @@ Public Class ucQuestion
                                         ' decoding throws, the raw answer is compared instead.
                                         Try
                                             If m_Question.Answer IsNot Nothing Then
-                                                ' The match is by substring, so value "1" is also
-                                                ' selected when Answer is "10,2".
-                                                If System.Web.HttpUtility.UrlDecode(m_Question.Answer).Contains(strOpt.Split(CChar("~"))(1)) Then
+                                                ' The match is against the separated values, so
+                                                ' value "1" is not selected when Answer is "10,2".
+                                                If answerHas(System.Web.HttpUtility.UrlDecode(m_Question.Answer), strOpt.Split(CChar("~"))(1)) Then
                                                     .SelectedIndices.Add(intIndex)
                                                 End If
                                             End If
                                         Catch ex As Exception
                                             If m_Question.Answer IsNot Nothing Then
-                                                If m_Question.Answer.Contains(strOpt.Split(CChar("~"))(1)) Then
+                                                If answerHas(m_Question.Answer, strOpt.Split(CChar("~"))(1)) Then
                                                     .SelectedIndices.Add(intIndex)
                                                 End If
                                             End If
                                         End Try
                                     Else
                                         intIndex = .Items.Add(strOpt)
-                                        If m_Question.Answer IsNot Nothing AndAlso m_Question.Answer.Contains(strOpt) Then
+                                        If m_Question.Answer IsNot Nothing AndAlso answerHas(m_Question.Answer, strOpt) Then
                                             .SelectedIndices.Add(intIndex)
                                         End If
                                     End If
@@ -120,15 +127,15 @@ Public Class ucQuestion
                                         With DirectCast(objTemp, RadioButton)
                                             If (m_Question.Answer IsNot Nothing AndAlso m_Question.Answer.Length > 0) Then
                                                 ' Tag holds the part after "~", or the whole option
-                                                ' text. Matching is by substring.
-                                                .Checked = m_Question.Answer.Contains(.Tag.ToString)
+                                                ' text. Matching is against the separated values.
+                                                .Checked = answerHas(m_Question.Answer, .Tag.ToString)
                                             End If
                                             AddHandler .CheckedChanged, AddressOf ucQuestion_ValueChanged
                                         End With
                                     ElseIf TypeOf (objTemp) Is CheckBox Then
                                         With DirectCast(objTemp, CheckBox)
                                             If (m_Question.Answer IsNot Nothing AndAlso m_Question.Answer.Length > 0) Then
-                                                .Checked = m_Question.Answer.Contains(.Tag.ToString)
+                                                .Checked = answerHas(m_Question.Answer, .Tag.ToString)
                                             End If
                                             AddHandler .CheckedChanged, AddressOf ucQuestion_ValueChanged
                                         End With
@@ -146,9 +153,9 @@ Public Class ucQuestion
                         Next
                         If (m_Question.Type = modEnums.QuestionType.DropDownList) Then
                             With DirectCast(objTemp, ComboBox)
-                                ' Only an item whose whole text equals Answer is reselected.
-                                ' IndexOf gives -1 otherwise, which leaves nothing selected.
-                                If m_Question.Answer IsNot Nothing AndAlso m_Question.Answer.Length > 0 Then .SelectedIndex = .Items.IndexOf(m_Question.Answer)
+                                ' Only an item whose whole text, or value after NUL, equals Answer
+                                ' is reselected. comboIndex gives -1 otherwise, which leaves nothing selected.
+                                If m_Question.Answer IsNot Nothing AndAlso m_Question.Answer.Length > 0 Then .SelectedIndex = comboIndex(.Items, m_Question.Answer)
                                 AddHandler .SelectedIndexChanged, AddressOf ucQuestion_ValueChanged
                             End With
                             Me.pnlOptions.Controls.Add(objTemp)
@@ -162,9 +169,9 @@ Public Class ucQuestion
                 Me.pnlOptions.Controls.Add(objTemp)
                 With DirectCast(objTemp, DateTimePicker)
                     .Format = DateTimePickerFormat.Custom
-                    ' A short time pattern ending in "t" selects the 24-hour format. Any other
-                    ' pattern selects 12-hour with AM/PM.
-                    If Not System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern.EndsWith("t") Then
+                    ' A short time pattern ending in "t" selects 12-hour with AM/PM. Any other
+                    ' pattern selects the 24-hour format.
+                    If System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern.EndsWith("t") Then
                         .CustomFormat = "dddd MM/dd/yyyy  hh:mm:ss tt"
                     Else
                         .CustomFormat = "dddd MM/dd/yyyy  HH:mm:ss"
@@ -183,6 +190,7 @@ Public Class ucQuestion
                 Me.pnlOptions.Controls.Add(objTemp)
                 With DirectCast(objTemp, TextBox)
                     .Multiline = True
+                    .AcceptsTab = True
                     .Dock = DockStyle.Fill
                     AddHandler .TextChanged, AddressOf ucQuestion_ValueChanged
                     AddHandler .KeyDown, AddressOf Me.ucQuestion_KeyDown
@@ -290,6 +298,16 @@ Public Class ucQuestion
         tempTag = Nothing
 
         Return objReturn
+    End Function
+    Private Function answerHas(ByVal answer As String, ByVal value As String) As Boolean
+        Return Array.IndexOf(answer.Split(m_Seperator), value) >= 0
+    End Function
+    Private Function comboIndex(ByVal items As ComboBox.ObjectCollection, ByVal answer As String) As Integer
+        For intIndex As Integer = 0 To items.Count - 1
+            Dim strItem As String = items(intIndex).ToString
+            If strItem = answer OrElse (strItem.Contains(vbNullChar) AndAlso strItem.Split(CChar(vbNullChar))(1) = answer) Then Return intIndex
+        Next
+        Return -1
     End Function
 
 #End Region
