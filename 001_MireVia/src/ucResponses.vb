@@ -31,9 +31,11 @@ Public Class ucResponses
         Next
         sGroupName = Nothing
 
-        ' With no questions the list is not rebuilt, so any earlier rows stay.
+        ' With no questions the list is only cleared, not rebuilt.
         If m_Message.Questions Is Nothing = False Then
             displayResponses()
+        Else
+            lstResponses.Items.Clear()
         End If
     End Sub
     Private Sub ucResponses_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
@@ -125,8 +127,8 @@ Public Class ucResponses
         End If
 
         Dim _Q As modMessage._Question
-        ' Columns are only added while the list has none. They therefore reflect the questions of
-        ' the first message shown, and refreshing keeps them.
+        ' Columns are rebuilt each time, so they reflect the questions of the current message.
+        lstResponses.Columns.Clear()
         If lstResponses.Columns.Count = 0 Then
             lstResponses.Columns.Add("User Name", 100)
             lstResponses.Columns.Add("TimeReceived", 200)
