@@ -35,6 +35,7 @@ Public Class ucScheduledScripts
         End If
         m_Loading = True
         Cursor = Cursors.WaitCursor
+        Try
 
         ' The filter is kept so that paging and Refresh re-run the same query.
         m_itemID = itemID
@@ -108,7 +109,7 @@ Public Class ucScheduledScripts
                 ' plus Min(4, 1) = 1, so 3 pages.
                 m_Page_Total = intCount \ m_Page_Size + Math.Min(intCount Mod m_Page_Size, 1)
                 If IsNumeric(txtPage.Text) Then
-                    m_Page_Current = CType(txtPage.Text, Integer)
+                    m_Page_Current = Math.Max(1, Math.Min(CType(txtPage.Text, Integer), m_Page_Total))
                 Else
                     m_Page_Current = 1
                 End If
@@ -125,6 +126,7 @@ Public Class ucScheduledScripts
             m_Page_Total = 1
             lblTotal.Text = "0 Records"
         End If
+        txtPage.Text = CType(m_Page_Current, String)
         lblPageCount.Text = "of " & CType(m_Page_Total, String)
 
         intCount = 0
@@ -139,7 +141,7 @@ Public Class ucScheduledScripts
                     ' that search's SQL, narrowed to this computer, returns its ID. This filter
                     ' runs after the LIMIT, so a page can show fewer rows than the page size while
                     ' the total still counts the hidden ones.
-                    If itemID > 0 AndAlso CInt(item("SearchID")) > 0 Then
+                    If itemID > 0 AndAlso Not item.IsNull("SearchID") AndAlso CInt(item("SearchID")) > 0 Then
                         Dim tmpSQL As String = objdbfrm.GetValue("Select `SQL` From SensorChecks Where SensID=" & item("SearchID").ToString, "")
                         If tmpSQL.Length > 0 Then
                             If objdbfrm.GetValue(tmpSQL & " AND Computers.ComputerID=" & itemID, "-9999") <> itemID.ToString Then
@@ -266,20 +268,22 @@ Public Class ucScheduledScripts
         countSQL = Nothing
 
         FinishListView(tmpListView, True)
-        Cursor = Cursors.Default
-        m_Loading = False
+        Finally
+            Cursor = Cursors.Default
+            m_Loading = False
+        End Try
     End Sub
 
     Private Sub btnPrevious_Click(sender As Object, e As EventArgs) Handles btnPrevious.Click
         If m_Page_Current > 1 Then
-            txtPage.Text = CType(CType(txtPage.Text, Integer) - 1, String)
+            txtPage.Text = CType(m_Page_Current - 1, String)
             loadScheduledScripts(m_itemID, m_itemType, m_scriptID)
         End If
     End Sub
 
     Private Sub btnNext_Click(sender As Object, e As EventArgs) Handles btnNext.Click
         If m_Page_Current < m_Page_Total Then
-            txtPage.Text = CType(CType(txtPage.Text, Integer) + 1, String)
+            txtPage.Text = CType(m_Page_Current + 1, String)
             loadScheduledScripts(m_itemID, m_itemType, m_scriptID)
         End If
     End Sub
@@ -290,7 +294,7 @@ Public Class ucScheduledScripts
 
     Private Sub lstScheduledCommands_ItemSelectionChanged(sender As Object, e As ListViewItemSelectionChangedEventArgs) Handles lstScheduledCommands.ItemSelectionChanged
         lstScheduledCommands.ContextMenu.MenuItems(1).Enabled = (lstScheduledCommands.SelectedItems.Count > 0 AndAlso e.Item.SubItems(1) IsNot Nothing AndAlso (e.Item.SubItems(1).Text.Length > 0 OrElse e.Item.SubItems(2).Text.Length > 0 OrElse e.Item.SubItems(3).Text.Length > 0) AndAlso e.Item.SubItems(1).Text.ToUpper <> "GROUP")
-        lstScheduledCommands.ContextMenu.MenuItems(2).Enabled = lstScheduledCommands.ContextMenu.MenuItems(1).Enabled
+        lstScheduledCommands.ContextMenu.MenuItems(0).Enabled = lstScheduledCommands.ContextMenu.MenuItems(1).Enabled
     End Sub
 
 
