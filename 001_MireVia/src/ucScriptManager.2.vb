@@ -406,7 +406,7 @@ Partial Public Class ucScriptManager
         " JOIN Computers on Computers.ComputerID=h_Scripts.ComputerID)" &
         " JOIN Locations on Computers.LocationID=Locations.LocationID)" &
         " JOIN Clients on Clients.ClientID=Computers.ClientID)" &
-        " JOIN Contacts on Contacts.ContactID=Computers.ContactID)" &
+        " LEFT JOIN Contacts on Contacts.ContactID=Computers.ContactID)" &
         " LEFT JOIN ScriptSteps ON ScriptSteps.StepID=h_Scripts.StepID)" &
         " LEFT JOIN functions ON functions.functionid=scriptsteps.functionid"
         If labList.Name.Contains("Debug") Then
