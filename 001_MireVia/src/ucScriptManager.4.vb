@@ -184,7 +184,7 @@ Partial Public Class ucScriptManager
             Case Keys.Delete
                 ' While a label is being edited, Delete edits the text instead of deleting the
                 ' node.
-                If Not DirectCast(sender, TreeView).SelectedNode.IsEditing Then DeleteToolStripMenuItem.PerformClick()
+                If DirectCast(sender, TreeView).SelectedNode IsNot Nothing AndAlso Not DirectCast(sender, TreeView).SelectedNode.IsEditing Then DeleteToolStripMenuItem.PerformClick()
         End Select
     End Sub
 
@@ -353,11 +353,22 @@ Partial Public Class ucScriptManager
         If treeMain.SelectedNode Is Nothing Then Exit Sub
         If g_Permissions.SystemAccess(UserPermissions.ScriptAdministration) Then
             ' Set the drag cursor.
-            treeMain.Cursor = New Cursor(System.Drawing.Icon.FromHandle(New Bitmap(treeMain.ImageList.Images.Item(DirectCast(e.Item, TreeNode).ImageIndex)).GetHicon()).Handle)
-            ' Start the drag-and-drop operation with the node.
-            treeMain.DoDragDrop(e.Item, DragDropEffects.Move)
-            ' Reset the cursor.
-            treeMain.Cursor = Cursors.Default
+            Dim bmpDrag As New Bitmap(treeMain.ImageList.Images.Item(DirectCast(e.Item, TreeNode).ImageIndex))
+            Dim hIcon As IntPtr = bmpDrag.GetHicon()
+            Dim icoDrag As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+            Dim curDrag As New Cursor(icoDrag.Handle)
+            Try
+                treeMain.Cursor = curDrag
+                ' Start the drag-and-drop operation with the node.
+                treeMain.DoDragDrop(e.Item, DragDropEffects.Move)
+            Finally
+                ' Reset the cursor.
+                treeMain.Cursor = Cursors.Default
+                curDrag.Dispose()
+                icoDrag.Dispose()
+                LibWrap.DestroyIcon(hIcon)
+                bmpDrag.Dispose()
+            End Try
         End If
     End Sub
 
