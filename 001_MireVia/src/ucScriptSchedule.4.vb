@@ -15,7 +15,7 @@ Partial Public Class ucScriptSchedule
                 sql = "Update scheduledscripts SET "
                 sql &= "ScriptID=" & CheckString(mScriptID.ToString, ",", True)
                 Select Case mStyle
-                    Case 1
+                    Case 1, 5
                         sql &= "ClientID=0,"
                         sql &= "LocationID=0,"
                         sql &= "ComputerID=" & CheckString(GetIDFromCombo(cbxComputerID).ToString, ",", True)
@@ -42,6 +42,13 @@ Partial Public Class ucScriptSchedule
                         sql &= "ComputerID=0,"
                         sql &= "GroupID=" & CheckString(GetIDFromCombo(cbxGroupID).ToString, ",", True)
                         sql &= "IncludeSubGroups=" & CheckString(IIf(chkIncludeSubgroups.Checked, "1", "0").ToString, ",", True)
+                        sql &= "SearchID=" & CheckString(GetIDFromCombo(cbxSearchID).ToString, ",", True)
+                    Case 6
+                        sql &= "ClientID=0,"
+                        sql &= "LocationID=0,"
+                        sql &= "ComputerID=0,"
+                        sql &= "GroupID=0,"
+                        sql &= "IncludeSubGroups=0,"
                         sql &= "SearchID=" & CheckString(GetIDFromCombo(cbxSearchID).ToString, ",", True)
                 End Select
                 sql &= "Disabled=" & CheckString(IIf(chkDisabled.Checked, "1", "0").ToString, ",", True)
@@ -206,7 +213,8 @@ Partial Public Class ucScriptSchedule
                         sql &= CheckString(GetIDFromCombo(cbxGroupID).ToString, ",", True)
                         sql &= CheckString(IIf(chkIncludeSubgroups.Checked, "1", "0").ToString, ",", True)
                         sql &= CheckString(GetIDFromCombo(cbxSearchID).ToString, ",", True)
-                        txtParameters.Text = "GroupID=" & GetIDFromCombo(cbxGroupID).ToString & "|" & txtParameters.Text
+                        Dim groupPrefix As String = "GroupID=" & GetIDFromCombo(cbxGroupID).ToString & "|"
+                        If Not txtParameters.Text.StartsWith(groupPrefix) Then txtParameters.Text = groupPrefix & txtParameters.Text
                     Case 6
                         sql &= "0,"
                         sql &= "0,"
