@@ -7,7 +7,7 @@ Public Class ucSensorPanel
     Private SensorHold As Integer
     Private m_FileName As String = ""
     Private m_DB As db = Nothing
-    Private m_LastClicked As Integer = 0
+    Private m_LastClicked As Integer = -1
     Private m_LastClickTime As DateTime
     Private m_SensorData As Byte()
     Public Sensors As ArrayList
@@ -37,6 +37,7 @@ Public Class ucSensorPanel
 
 #Region "Destroy"
     Private Sub ucSensorPanel_Disposed(sender As Object, e As System.EventArgs) Handles Me.Disposed
+        StopSensors()
         If Not (m_DB Is Nothing) Then m_DB.Close()
         m_DB = Nothing
         setObjectBounds(Me)
@@ -179,6 +180,12 @@ Public Class ucSensorPanel
                 Try
                     NewSensor = myBinaryFormatter.Deserialize(f)
                     If Not loadOriginal AndAlso NewSensor.DataXSQL = "" AndAlso NewSensor.DataYSQL = "" Then
+                        For Each s As LTGauge In Me.Sensors
+                            Me.Controls.Remove(s)
+                            s.Dispose()
+                        Next
+                        Me.Sensors.Clear()
+                        f.Close()
                         Return False
                     End If
                     NewSensor.ContextMenu = Me.SensorMenu
@@ -189,6 +196,7 @@ Public Class ucSensorPanel
                     Me.Controls.Add(NewSensor)
                     Me.Sensors.Add(NewSensor)
                 Catch ex As Exception
+                    f.Close()
                     Return False
                 End Try
             End While
@@ -199,7 +207,7 @@ Public Class ucSensorPanel
 
             Dim path As String = String.Empty
             Try
-                path = Application.LocalUserAppDataPath.Substring(0, Application.LocalUserAppDataPath.LastIndexOf("\"c)) & "\sensors.dat"
+                path = Application.LocalUserAppDataPath.Substring(0, Application.LocalUserAppDataPath.LastIndexOf("\"c)) & "\" & m_FileName
 
                 If IO.File.Exists(path) Then
                     IO.File.Delete(path)
@@ -250,9 +258,13 @@ Public Class ucSensorPanel
                 ' make sure that if we are restarted we do not create a new thread
                 ' if the original never ended, even though the user now wants a thread going again.
                 TempSensor = Me.Sensors(i)
-                If Not TempSensor.ISRunning AndAlso (TempSensor.DataXSQL <> "" Or TempSensor.DataYSQL <> "") Then
-                    TempSensor.StartThread(m_DB)
-                End If
+                Try
+                    If Not TempSensor.ISRunning AndAlso (TempSensor.DataXSQL <> "" Or TempSensor.DataYSQL <> "") Then
+                        TempSensor.StartThread(m_DB)
+                    End If
+                Catch ex As Exception
+                    LogEvent(String.Format("Error starting Gauge. Ex: {0}", ex.Message))
+                End Try
 
             Next
         Catch
@@ -390,6 +402,8 @@ Public Class ucSensorPanel
                     Dim TempSensor As LTGauge = CType(mi.GetContextMenu.SourceControl, LTGauge) ' Save pointer to old one
                     Me.Sensors.Remove(TempSensor) ' de-reference
                     Me.Controls.Remove(TempSensor) ' Remove from tree
+                    TempSensor.StopThread()
+                    TempSensor.Dispose()
 
                     PositionSensors()
 
@@ -513,7 +527,9 @@ Public Class ucSensorPanel
                     Outline.Height = height
                     Outline.Width = width
                     Outline.Location = CType(sender, LTGauge).Location
+                    Dim oldImage As System.Drawing.Image = Outline.Image
                     Outline.Image = map
+                    If Not (oldImage Is Nothing) Then oldImage.Dispose()
                     ' Store the movement values.
                     MoveSensorX = e.X
                     MoveSensorY = e.Y
@@ -552,7 +568,7 @@ Public Class ucSensorPanel
                     For Each Sensor In Me.Sensors
                         If (Sensor.Bounds.IntersectsWith(Outline.Bounds)) Then
                             If (Sensor Is CType(sender, LTGauge)) Then
-                                If (m_LastClicked > -1) Then
+                                If (m_LastClicked > -1) AndAlso (DateTime.Now - m_LastClickTime).TotalMilliseconds <= SystemInformation.DoubleClickTime Then
                                     If (CType(Me.Sensors(m_LastClicked), LTGauge) Is CType(sender, LTGauge)) AndAlso (CType(Me.Sensors(m_LastClicked), LTGauge).DataViewID > 0) Then
                                         Outline.Visible = False
                                         objFrmMain.OpenWindow_DataView(CType(Me.Sensors(m_LastClicked), LTGauge).DataViewID, 0, 0, CType(Me.Sensors(m_LastClicked), LTGauge).AlarmString, "", False)
@@ -560,6 +576,7 @@ Public Class ucSensorPanel
                                     m_LastClicked = -1
                                 Else
                                     m_LastClicked = Me.Sensors.IndexOf(Sensor)
+                                    m_LastClickTime = DateTime.Now
                                 End If
 
                             Else
