@@ -1281,10 +1281,9 @@ Public Class ucStatusItem
             Select Case iIDType
                 Case 1
 
-                    ' Totals is counted again only when the ID type differs from the previous
-                    ' call. A new client ID after a client refresh keeps the earlier total. The
-                    ' count is limited by UserSec to computers the current user may see.
-                    If iIDType <> IDType Then
+                    ' Totals is counted again when the ID type or the ID differs from the previous
+                    ' call. The count is limited by UserSec to computers the current user may see.
+                    If iIDType <> IDType OrElse ID <> mID Then
                         Totals = ObjDB.GetValue("Select Count(*) From Computers Join UserSec Using (ComputerID) Where UserSec.UserID=" & g_Permissions.User.UserID & " and Computers.ClientID=" & ID, "1")
                     End If
                     'Adds the WHERE clause if needed
@@ -1304,8 +1303,8 @@ Public Class ucStatusItem
 
                 Case 2
 
-                    ' Same rule as for clients: Totals is re-counted only on a change of ID type.
-                    If iIDType <> IDType Then
+                    ' Same rule as for clients: Totals is re-counted on a change of ID type or ID.
+                    If iIDType <> IDType OrElse ID <> mID Then
                         Totals = ObjDB.GetValue("Select Count(*) From Computers Join UserSec Using (ComputerID) Where UserSec.UserID=" & g_Permissions.User.UserID & " and Computers.LocationID=" & ID, "1")
                     End If
                     'Adds the WHERE clause if needed
@@ -1349,7 +1348,7 @@ Public Class ucStatusItem
 
                     ' SubGroupWChildren is joined on ComputerID, so the total counts every
                     ' computer row listed for the group.
-                    If iIDType <> IDType Then
+                    If iIDType <> IDType OrElse ID <> mID Then
                         Totals = ObjDB.GetValue("Select Count(*) From SubGroupWChildren Join UserSec Using (ComputerID) Where UserSec.UserID=" & g_Permissions.User.UserID & " and SubGroupWChildren.GroupID=" & ID, "1")
                     End If
                     'Adds the WHERE clause if needed
@@ -1368,7 +1367,7 @@ Public Class ucStatusItem
                     End If
                 Case 5
 
-                    If iIDType <> IDType Then
+                    If iIDType <> IDType OrElse ID <> mID Then
                         ' Searches is joined the same way, so the total is the number of computers
                         ' in the saved search that the user may see.
                         Totals = ObjDB.GetValue("Select Count(*) From Searches Join UserSec Using (ComputerID) Where UserSec.UserID=" & g_Permissions.User.UserID & " and Searches.SearchID=" & ID, "1")
@@ -1400,7 +1399,7 @@ Public Class ucStatusItem
             ' The match is case-insensitive, and appending at the end relies on BaseSQL ending in
             ' its WHERE conditions.
             If iSQL.ToLower.Contains(" usersec ") Then
-                If Not ContainsWhereClause Then
+                If Not ContainsWhereClause AndAlso iSQL = Me.BaseSQL Then
                     iSQL &= " WHERE UserSec.UserID=" & g_Permissions.User.UserID
                 Else
                     iSQL &= " AND UserSec.UserID=" & g_Permissions.User.UserID
@@ -1525,7 +1524,7 @@ Public Class ucStatusItem
                     ' The digital gauge shows the raw count. It has room for five digits.
                     CType(gcMain.Gauges(0), DevExpress.XtraGauges.Win.Gauges.Digital.DigitalGauge).Text = i.ToString
 
-                    CType(CType(gcMain.Gauges(0), DevExpress.XtraGauges.Win.Gauges.Circular.CircularGauge).Labels(1), DevExpress.XtraGauges.Core.Model.Label).Text = Me.TitleText
+                    CType(CType(gcMain.Gauges(0), DevExpress.XtraGauges.Win.Gauges.Digital.DigitalGauge).Labels(0), DevExpress.XtraGauges.Core.Model.Label).Text = Me.TitleText
                 Case 2
 
                     ' The linear gauge is Gauges(0), and its first scale is the one the level bar
