@@ -74,11 +74,11 @@ Public Class ucSummary
                 lblTime.Text = "Daily Time Summary"
             Case 1
                 dStartDate = dNow.AddDays(0 - dNow.DayOfWeek)
-                dEndDate = dNow.AddDays(7 - dNow.DayOfWeek)
+                dEndDate = dNow.AddDays(6 - dNow.DayOfWeek)
                 lblTime.Text = "Weekly Time Summary"
             Case 2
                 dStartDate = New DateTime(dNow.Year, dNow.Month, 1)
-                dEndDate = dStartDate.AddMonths(1)
+                dEndDate = dStartDate.AddMonths(1).AddDays(-1)
                 lblTime.Text = "Monthly Time Summary"
             Case Else
                 dStartDate = dNow
@@ -87,8 +87,8 @@ Public Class ucSummary
         End Select
         ' Each bound is padded to a full day. Weekly mode starts on Sunday because DayOfWeek
         ' counts from Sunday as 0; on a Wednesday (3) the range runs from the previous Sunday to
-        ' the next Sunday.
-        sSQL = " timeslips.Date >= '" & dStartDate.ToString("yyyy-MM-dd 00:00:01") & "' and timeslips.Date <= '" & dEndDate.ToString("yyyy-MM-dd 23:59:59") & "'"
+        ' the next Saturday.
+        sSQL = " timeslips.Date >= '" & dStartDate.ToString("yyyy-MM-dd 00:00:00") & "' and timeslips.Date <= '" & dEndDate.ToString("yyyy-MM-dd 23:59:59") & "'"
 
         Try
             objDB.SQLString = "select sum(hours),sum(mins),TimeCategory.Name as TimeCategory,Users.Name as Usersname,users.userid from (timeslips left join timecategory on timecategory.id=timeslips.category) left join users on users.userid=timeslips.userid  where " + sSQL + modDBaseHelper.ClientWhere("AND", False, "timeslips", False, Nothing) + " group by category,timeslips.userid order by users.name,timecategory.name"
@@ -150,7 +150,7 @@ Public Class ucSummary
             sTime = txtTotalTechs.Text
             sValue = objDB.GetValue("Select count(*) From ((timers LEFT JOIN Tickets ON Tickets.TicketID=timers.TicketID) LEFT JOIN clients ON Clients.ClientID=tickets.clientid) Left Join Users on USers.Userid=Tickets.UserID", "0")
             txttimers.Text = sValue
-            sValue = objDB.GetValue("Select count(*) From Clients where ClientID in (Select distinct ClientID From TimeSlips Where " + sSQL + modDBaseHelper.ClientWhere("AND", False, "timeslips", False, Nothing) + " Group By UserID)", "0")
+            sValue = objDB.GetValue("Select count(*) From Clients where ClientID in (Select distinct ClientID From TimeSlips Where " + sSQL + modDBaseHelper.ClientWhere("AND", False, "timeslips", False, Nothing) + ")", "0")
             txtClients.Text = sValue
             ' This uses the whole-hour figure already shown in txtHours, so leftover minutes are
             ' not included in the per-client average.
