@@ -13,6 +13,7 @@ Public Class ucTextBoxButton
         f.ParentCancelButton = ParentCancelButton
         f.TargetTextBox = TextBoxText
         f.ShowDialog()
+        f.Dispose()
 
     End Sub
     Private Sub TextBoxText_TextChanged(sender As Object, e As EventArgs) Handles TextBoxText.TextChanged
