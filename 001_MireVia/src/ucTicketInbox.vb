@@ -72,13 +72,13 @@ Public Class ucTicketInbox
 
             ' Each group is emptied first because Initialize is called again after every menu
             ' action and would otherwise add duplicate nodes.
-            .Nodes("node_Tickets_New").Nodes("node_Tickets_New_My").Nodes.Clear()
-            .Nodes("node_Tickets_New").Nodes("node_Tickets_New_Unassigned").Nodes.Clear()
-            .Nodes("node_Tickets_New").Nodes("node_Tickets_New_Other").Nodes.Clear()
+            ClearGroup(.Nodes("node_Tickets_New").Nodes("node_Tickets_New_My"))
+            ClearGroup(.Nodes("node_Tickets_New").Nodes("node_Tickets_New_Unassigned"))
+            ClearGroup(.Nodes("node_Tickets_New").Nodes("node_Tickets_New_Other"))
             .Nodes("node_Tickets_New").Expand()
-            .Nodes("node_Tickets_Open").Nodes.Clear()
-            .Nodes("node_Tickets_Stalled").Nodes.Clear()
-            .Nodes("node_Tickets_Complete").Nodes.Clear()
+            ClearGroup(.Nodes("node_Tickets_Open"))
+            ClearGroup(.Nodes("node_Tickets_Stalled"))
+            ClearGroup(.Nodes("node_Tickets_Complete"))
         End With
 
         ' Without a database form or permissions, the groups stay empty after clearing.
@@ -164,6 +164,11 @@ Public Class ucTicketInbox
         End If
 
 
+    End Sub
+
+    Private Sub ClearGroup(ByVal group As TreeNode)
+        group.Nodes.Clear()
+        group.Text = group.Name.Substring(group.Name.LastIndexOf("_"c) + 1) & " [0]"
     End Sub
 
     Private Sub treeMain_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles treeMain.NodeMouseClick
@@ -325,7 +330,7 @@ Public Class ucTicketInbox
                 Case "Assign"
                     Dim Users As New frmTicketDialog(CType(tmpNode.Tag, String))
                     Users.ShowDialog()
-
+                    Users.Dispose()
                     Users = Nothing
                 Case "Combine"
 
