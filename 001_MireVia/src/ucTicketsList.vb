@@ -141,10 +141,11 @@ Public Class ucTicketsList
                     Application.DoEvents()
 
                     ' Only the first selected ticket is previewed. Its Tag must convert to
-                    ' Integer; otherwise the exception is swallowed and the pane stays blank.
+                    ' Integer; otherwise the exception is logged and the pane stays blank.
                     wbReading.Document.Body.InnerHtml = ReadingView(CType(labList.SelectedItems(0).Tag, Integer), m_objDB.Conn, True, m_TempFiles, False)
                 End If
-            Catch
+            Catch ex As Exception
+                LogEvent("Exception in ucTicketsList.lstTickets_SelectedIndexChanged -> reading view: " & ex.Message)
             End Try
         End If
 
