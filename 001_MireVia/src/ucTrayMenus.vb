@@ -68,6 +68,7 @@ Public Class ucTrayMenus
             ' the menu from the sender.
             RaiseEvent MenuSaved(dlgMenu.TrayMenu, e)
         End If
+        dlgMenu.Dispose()
         dlgMenu = Nothing
     End Sub
 
@@ -91,6 +92,7 @@ Public Class ucTrayMenus
             If dlgMenu.DialogResult = Windows.Forms.DialogResult.OK Then
                 RaiseEvent MenuSaved(dlgMenu.TrayMenu, e)
             End If
+            dlgMenu.Dispose()
             dlgMenu = Nothing
         ElseIf lstMenus.SelectedIndex > -1 Then
             Dim dlgMenu As New frmTrayMenuDialog(GetIDFromLBox(lstMenus, -1))
@@ -99,6 +101,7 @@ Public Class ucTrayMenus
             If dlgMenu.DialogResult = Windows.Forms.DialogResult.OK Then
                 RaiseEvent MenuSaved(dlgMenu.TrayMenu, e)
             End If
+            dlgMenu.Dispose()
             dlgMenu = Nothing
         End If
     End Sub
