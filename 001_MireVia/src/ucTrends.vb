@@ -282,7 +282,9 @@ Public Class ucTrends
 
                 Chart1.Legend.Visible = True
             End If
-        Catch
+        Catch ex As Exception
+            g_Logger.LogEventHandler("btnViewTrend_Click", ex)
+            MsgBox("Unable to view trend: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -419,10 +421,10 @@ Public Class ucTrends
                         cbx2Field.SelectedIndex = lstTrends.SelectedItems(0).Tag.ToString.Split(":")(1)
                     End If
                 Else
-                    cbxField.Text = lstTrends.SelectedItems(0).SubItems(4).Text
-                    cbx2Field.Text = lstTrends.SelectedItems(0).SubItems(5).Text
                     chkSimpleMode.Checked = False
                     cbxWhat.SelectedIndex = cbxWhat.Items.IndexOf(lstTrends.SelectedItems(0).SubItems(1).Text)
+                    cbxField.Text = lstTrends.SelectedItems(0).SubItems(4).Text
+                    cbx2Field.Text = lstTrends.SelectedItems(0).SubItems(5).Text
                     cbxMethod.SelectedIndex = lstTrends.SelectedItems(0).Tag.ToString.Split(":")(0)
                     cbxOper.SelectedIndex = lstTrends.SelectedItems(0).Tag.ToString.Split(":")(1)
                 End If
@@ -600,10 +602,6 @@ Public Class ucTrends
 
             If g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.Dashtrend) = True Then
                 If txtTrend.Text.Length > 1 And lstTrends.Items.Count > 0 Then
-                    If CInt(btnSaveTrend.Tag) > 0 Then
-                        objdbfrm.Execute("Delete From SensorChecks where SensID=" & btnSaveTrend.Tag.ToString)
-                    End If
-
                     Dim Sql As String = "Insert Into SensorChecks (Name,QueryType,`SQL`) Values(" & CheckString(UCase(txtTrend.Text.Substring(0, 1)) & LCase(txtTrend.Text.Substring(1)), ",", True) & "3,"
                     Dim SQL2 As String = ""
                     For Each lvi As ListViewItem In lstTrends.Items
@@ -622,6 +620,9 @@ Public Class ucTrends
                     Sql &= CheckString(SQL2, ");", True)
 
                     objdbfrm.Execute(Sql)
+                    If CInt(btnSaveTrend.Tag) > 0 Then
+                        objdbfrm.Execute("Delete From SensorChecks where SensID=" & btnSaveTrend.Tag.ToString)
+                    End If
                     cbxTrends.Items.Clear()
                     cbxTrends.Items.AddRange(objdbfrm.GetValues("Select convert(CONCAT(Name,' ',CHAR(0),SensID) using latin1) From sensorchecks where querytype= 3 order by Name;").ToArray)
                     txtTrend.Text = ""
@@ -633,7 +634,9 @@ Public Class ucTrends
             Else
                 MsgBox("You do not have Dashboard Trending permissions to save Trends", MsgBoxStyle.OkOnly)
             End If
-        Catch
+        Catch ex As Exception
+            g_Logger.LogEventHandler("btnSaveTrend_Click", ex)
+            MsgBox("Unable to save trend: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
