@@ -34,13 +34,13 @@ Public Class BindableStaticResource
         ' here.
         Dim targetElement As FrameworkElement = DirectCast(targetObject, FrameworkElement)
 
-        Binding.Source = targetElement.DataContext
+        Dim localBinding As New Binding() With {.Path = Binding.Path, .XPath = Binding.XPath, .Mode = Binding.Mode, .Converter = Binding.Converter, .ConverterParameter = Binding.ConverterParameter, .ConverterCulture = Binding.ConverterCulture, .StringFormat = Binding.StringFormat, .FallbackValue = Binding.FallbackValue, .TargetNullValue = Binding.TargetNullValue, .Source = targetElement.DataContext}
 
         Dim bindableSourceProvider As New DependencyObject()
 
         ' Binding to a throwaway object evaluates the binding once, now, against the DataContext
         ' seen at load time; later DataContext changes are not followed.
-        BindingOperations.SetBinding(bindableSourceProvider, DummyProperty, Binding)
+        BindingOperations.SetBinding(bindableSourceProvider, DummyProperty, localBinding)
 
         ' The bound value becomes the key that the base extension looks up.
         Me.ResourceKey = bindableSourceProvider.GetValue(DummyProperty)
