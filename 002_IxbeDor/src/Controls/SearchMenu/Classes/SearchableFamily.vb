@@ -100,7 +100,7 @@ Public Class SearchableFamily
             End If
         End Get
     End Property
-    Private _children As IList(Of ISearchable)
+    Private _children As IList(Of ISearchable) = New List(Of ISearchable)
 
     Public ReadOnly Property ChildrenCount As Integer Implements ISearchableFamily.ChildrenCount
         Get
