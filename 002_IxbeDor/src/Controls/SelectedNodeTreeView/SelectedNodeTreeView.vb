@@ -27,7 +27,7 @@ Public Class SelectedNodeTreeView
     End Sub
 
     Private Sub SIC(ByVal sender As Object, ByVal e As RoutedPropertyChangedEventArgs(Of Object))
-        If e.NewValue Is Nothing AndAlso TypeOf e.NewValue Is LTTreeViewItem Then Return
+        If e.NewValue IsNot Nothing AndAlso Not TypeOf e.NewValue Is LTTreeViewItem Then Return
         SelectedNode = e.NewValue
     End Sub
 End Class
