@@ -144,9 +144,9 @@ Public Class SearchMenu
         _viewModel = New SearchMenuViewModel()
         AddHandler _viewModel.PropertyChanged, AddressOf Me.ViewModel_NotifyPropertyChanged
 
-        ' The view model is the DataContext of the whole control, so bindings in the XAML resolve
+        ' The view model is the DataContext of the control's content, so bindings in the XAML resolve
         ' against it.
-        DataContext = _viewModel
+        DirectCast(Content, FrameworkElement).DataContext = _viewModel
     End Sub
 
     ''' <summary>
@@ -185,11 +185,11 @@ Public Class SearchMenu
         End If
         Select Case e.PropertyName
             Case "Pinnables"
-                Pinnables = _viewModel.Pinnables
+                SetCurrentValue(PinnablesProperty, _viewModel.Pinnables)
             Case "Searchables"
-                Searchables = _viewModel.Searchables
+                SetCurrentValue(SearchablesProperty, _viewModel.Searchables)
             Case "SearchInput"
-                SearchInput = _viewModel.SearchInput
+                SetCurrentValue(SearchInputProperty, _viewModel.SearchInput)
         End Select
     End Sub
 
