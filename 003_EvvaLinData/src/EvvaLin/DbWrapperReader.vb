@@ -58,7 +58,16 @@ Public Class DBWrapperReader
     End Function
 
     Public Overrides Function GetBytes(ordinal As Integer, dataOffset As Long, buffer() As Byte, bufferOffset As Integer, length As Integer) As Long
-        Return CType(Me.GetValue(ordinal), Long)
+        Dim data As Byte() = DirectCast(Me.GetValue(ordinal), Byte())
+        If buffer Is Nothing Then
+            Return data.Length
+        End If
+        Dim count As Long = Math.Min(CLng(length), data.Length - dataOffset)
+        If count <= 0 Then
+            Return 0
+        End If
+        Array.Copy(data, dataOffset, buffer, CLng(bufferOffset), count)
+        Return count
     End Function
 
     Public Overrides Function GetChar(ordinal As Integer) As Char
