@@ -54,7 +54,7 @@ Public Class MySQLDBContext
     End Property
 
     Public Function ExecuteScalar(sqlStatement As String, ByVal ParamArray args() As KeyValuePair(Of String, Object)) As Object
-        Dim cmd As DbCommand = Database.Connection.CreateCommand
+        Using cmd As DbCommand = Database.Connection.CreateCommand
         cmd.CommandText = sqlStatement
         cmd.CommandType = CommandType.Text
 
@@ -66,13 +66,19 @@ Public Class MySQLDBContext
             param.Value = itm.Value
             cmd.Parameters.Add(param)
         Next
-        cmd.Connection.Open()
-        ' Returns the first column of the first row, or Nothing when the statement yields no rows.
-        Return cmd.ExecuteScalar()
+        Dim wasClosed As Boolean = cmd.Connection.State = ConnectionState.Closed
+        If wasClosed Then cmd.Connection.Open()
+        Try
+            ' Returns the first column of the first row, or Nothing when the statement yields no rows.
+            Return cmd.ExecuteScalar()
+        Finally
+            If wasClosed Then cmd.Connection.Close()
+        End Try
+        End Using
     End Function
 
     Public Sub ExecuteNonQuery(sqlStatement As String, ByVal ParamArray args() As KeyValuePair(Of String, Object))
-        Dim cmd As DbCommand = Database.Connection.CreateCommand
+        Using cmd As DbCommand = Database.Connection.CreateCommand
         cmd.CommandText = sqlStatement
         cmd.CommandType = CommandType.Text
 
@@ -83,8 +89,14 @@ Public Class MySQLDBContext
             param.Value = itm.Value
             cmd.Parameters.Add(param)
         Next
-        cmd.Connection.Open()
-        cmd.ExecuteNonQuery()
+        Dim wasClosed As Boolean = cmd.Connection.State = ConnectionState.Closed
+        If wasClosed Then cmd.Connection.Open()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            If wasClosed Then cmd.Connection.Close()
+        End Try
+        End Using
     End Sub
 
     ''' <summary>
