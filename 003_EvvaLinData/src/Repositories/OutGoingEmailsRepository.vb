@@ -9,7 +9,7 @@ Namespace Repositories
     Public Class OutGoingEmailsRepository
         Inherits GenericRepository(Of OutGoingEmail)
         Implements IOutGoingEmailsRepository
-        Private ReadOnly _emailRegex As New Regex("[a-zA-Z0-9_\-\.\&\^\~\$\#\*]+@[a-zA-Z0-9_\-\.]+\.[a-zA-Z]{2,5}")
+        Private ReadOnly _emailRegex As New Regex("[a-zA-Z0-9_\-\.\&\^\~\$\#\*]+@[a-zA-Z0-9_\-\.]+\.[a-zA-Z]{2,}")
         Private ReadOnly _context As MySQLDBContext
         Friend Sub New(context As MySQLDBContext, permissions As IAccessPermissions)
             MyBase.New(context, permissions)
@@ -38,7 +38,7 @@ Namespace Repositories
             End If
 
             [to] = m(0).Groups(0).Value
-            cc = String.Join(";", m.Cast(Of Match).Skip(1).Union(_emailRegex.Matches(cc).Cast(Of Match)).Select(Function(m1) m1.Groups(0).Value))
+            cc = String.Join(";", m.Cast(Of Match).Skip(1).Select(Function(m1) m1.Groups(0).Value).Union(_emailRegex.Matches(cc).Cast(Of Match).Select(Function(m1) m1.Groups(0).Value)))
 
             Return New OutGoingEmail With {.From = from, .To = [to], .CC = cc, .Subject = subject, .Body = body, .AttachName = "", .Attachment = New Byte() {}}
         End Function
