@@ -48,7 +48,7 @@ Public Class DatabaseJobsTests
                                    "DELETE FROM contacts WHERE FirstName LIKE 'dbj%'", "DELETE FROM snmptraps WHERE Name LIKE 'dbj%'",
                                    "DELETE FROM scheduledscripts WHERE ComputerID=990881", "DELETE FROM computers WHERE ComputerID=990881",
                                    "DELETE FROM probeconfig WHERE ProbeID=990881", "DELETE FROM lt_scripts WHERE ScriptID=990882",
-                                   "DELETE FROM links WHERE Name LIKE 'dbj%'", "DELETE FROM templates WHERE Name LIKE 'dbj%'",
+                                   "DELETE FROM links WHERE Name LIKE 'dbj%'", "DELETE FROM templates WHERE Name LIKE 'dbj%'", "DELETE FROM antivirustemplatepolicy WHERE Name LIKE 'dbj%'",
                                    "DELETE FROM mastergroups WHERE Name LIKE 'm40b%'"}
             Run(sql)
         Next
@@ -277,6 +277,18 @@ Public Class DatabaseJobsTests
             Assert.Equal(CheckState.Checked, frm.chkShowTray.CheckState)
             Assert.False(frm.chkNASDrive.Checked)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Template_DeleteOfItsAvPolicy_TakesThePolicyOffTheTemplate()
+        Dim policyId As Integer = CInt(Run("INSERT INTO antivirustemplatepolicy (Name) VALUES ('dbj av policy'); SELECT LAST_INSERT_ID();"))
+        Dim templateId As Integer = CInt(Run("INSERT INTO templates (Name, GUID, AvTemplatePolicyId) VALUES ('dbj av', UUID(), @p0); SELECT LAST_INSERT_ID();", policyId))
+        Using frm As New frmTemplate(templateId), answerer As New Answerer()
+            GetType(frmTemplate).GetField("objDB", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, modMain.objdbfrm)
+            GetType(frmTemplate).GetMethod("LoadAvPolicyTemplates", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing)
+            RaiseClick(frm.DeleteAvPolicyButton)
+        End Using
+        Assert.Equal(-1, CInt(Run("SELECT AvTemplatePolicyId FROM templates WHERE TemplateID=@p0", templateId)))
     End Sub
 
     Private Shared Sub ProbeComputer()

@@ -69,6 +69,16 @@ Public Class ScriptFormsTests
     End Sub
 
     <Fact>
+    Public Sub Schedule_WithAnEmptyScanDate_OpensWithItsSetScans()
+        Dim id As Integer = CInt(Run("INSERT INTO schedules (Name, SystemInv) VALUES ('ftest schedule empty', '2020-06-15 10:00:00'); SELECT LAST_INSERT_ID();"))
+        Using frm As New frmSchedule(id), closer As New DialogCloser()
+            ShowWindow(frm)
+            Assert.Equal(5, frm.cbxHDay.SelectedIndex)
+        End Using
+        Run("DELETE FROM schedules WHERE ScheduleID=@p0", id)
+    End Sub
+
+    <Fact>
     Public Sub AddTemplate_TwiceSavesTwoTemplatesThatReopenWithTheirSettings()
         ' Mono's data binding refuses the language pack combo's SelectedValue in Load; the rest of the
         ' window is unaffected.
