@@ -8,11 +8,19 @@ Imports Xunit
 ''' </summary>
 <Collection("Forms")>
 Public Class TicketItemTypeTests
+    Implements IDisposable
+
     Public Sub New()
         SignInForForms()
         Run("DELETE d FROM ticketdata d JOIN tickets t ON t.TicketID = d.TicketID WHERE t.Subject = 'p31a toner low'")
         Run("DELETE FROM tickets WHERE Subject = 'p31a toner low'")
         Run("DELETE FROM clients WHERE Name = 'p31a client t'")
+    End Sub
+
+    ''' <summary>Gives back to the pool the connections the ticket window and CreateTicket keep open.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        modMain.objdbfrm.Close()
+        modMain.objdbTik.Close()
     End Sub
 
     <Fact>
@@ -37,5 +45,28 @@ Public Class TicketItemTypeTests
             modMain.objCache.ClientList.Remove(clientEntry)
         End Try
         Assert.Equal("Request,Take,Reply", CStr(Run("SELECT GROUP_CONCAT(y.TicketDataType ORDER BY d.TicketDataID) FROM ticketdata d JOIN ticketdatatypes y ON y.TicketDataID = d.DataType WHERE d.TicketID = @p0", ticketId)))
+    End Sub
+
+    ''' <summary>
+    ''' An item whose Attachment is NULL (no length) is listed, and choosing it after an item with
+    ''' a file clears the file's label and leaves Save off.
+    ''' </summary>
+    <Fact>
+    Public Sub TicketWindow_ItemWithNullAttachmentClearsTheFileOfTheItemBefore()
+        Dim ticketId As Integer = modTicket.CreateTicket(0, 0, 0, "cy@rvb.example", "", "rvb scanner offline", 10, modMain.objdbTik.Conn)
+        Try
+            Run("INSERT INTO ticketdata (TicketID, DataType, Data, Attachment) VALUES (@p0, 1, @p1, 'log')", ticketId, "The log is attached.<-Message Headers-><-Attachment->" & vbCrLf & "scan.log" & vbCrLf)
+            Dim bareItem As Integer = CInt(Run("INSERT INTO ticketdata (TicketID, DataType, Data, Attachment) VALUES (@p0, 3, 'rvb restarted', NULL); SELECT LAST_INSERT_ID()", ticketId))
+            Using frm As New frmTicket(ticketId, modMain.g_Permissions.User.UserID), closer As New DialogCloser()
+                ShowWindow(frm)
+                Assert.Equal("scan.log", frm.lblAttach.Text)
+                frm.lstTicketData.Items.Cast(Of ListViewItem)().Single(Function(i) CStr(i.Tag) = CStr(bareItem)).Selected = True
+                Application.DoEvents()
+                Assert.Equal(New Object() {"", False}, New Object() {frm.lblAttach.Text, frm.tbbSave.Enabled})
+            End Using
+        Finally
+            Run("DELETE FROM ticketdata WHERE TicketID = @p0", ticketId)
+            Run("DELETE FROM tickets WHERE TicketID = @p0", ticketId)
+        End Try
     End Sub
 End Class
