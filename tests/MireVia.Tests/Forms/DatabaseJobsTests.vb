@@ -46,7 +46,7 @@ Public Class DatabaseJobsTests
                                    "DELETE FROM customcommands WHERE Name LIKE 'dbj%'", "DELETE FROM dataviews WHERE Name LIKE 'dbj%'",
                                    "DELETE FROM reportscheduler WHERE Subject LIKE 'dbj%'", "DELETE FROM reports WHERE Name LIKE 'dbj%'",
                                    "DELETE FROM contacts WHERE FirstName LIKE 'dbj%'", "DELETE FROM snmptraps WHERE Name LIKE 'dbj%'",
-                                   "DELETE FROM scheduledscripts WHERE ComputerID=990881", "DELETE FROM computers WHERE ComputerID=990881",
+                                   "DELETE FROM scheduledscripts WHERE ComputerID=990881 OR ScriptID=990882", "DELETE FROM computers WHERE ComputerID=990881",
                                    "DELETE FROM probeconfig WHERE ProbeID=990881", "DELETE FROM lt_scripts WHERE ScriptID=990882",
                                    "DELETE FROM links WHERE Name LIKE 'dbj%'", "DELETE FROM templates WHERE Name LIKE 'dbj%'", "DELETE FROM antivirustemplatepolicy WHERE Name LIKE 'dbj%'",
                                    "DELETE FROM mastergroups WHERE Name LIKE 'm40b%'"}
@@ -309,6 +309,22 @@ Public Class DatabaseJobsTests
             modCommands.ScriptMenuClick(New modCommands.EvvaLinCommandArgs() {New modCommands.EvvaLinCommandArgs With {.CommandID = 990882, .CommandName = "dbj script", .computerID = 990881}}, EventArgs.Empty)
         End Using
         Assert.Equal(1L, CLng(Run("SELECT COUNT(*) FROM scheduledscripts WHERE ComputerID=990881 AND ScriptID=990882 AND EffectiveEndDate IS NULL AND ExcludeTimeStart IS NULL")))
+    End Sub
+
+    <Fact>
+    Public Sub ScriptSchedule_ForTwoLocationsOfAClient_SavesARowForEachLocation()
+        Dim clientId As Integer = NewClient("dbj Schedule client")
+        Dim first As Integer = CInt(Run("INSERT INTO locations (ClientID, Name) VALUES (@p0, 'dbj site one'); SELECT LAST_INSERT_ID();", clientId))
+        Dim second As Integer = CInt(Run("INSERT INTO locations (ClientID, Name) VALUES (@p0, 'dbj site two'); SELECT LAST_INSERT_ID();", clientId))
+        Run("INSERT INTO lt_scripts (ScriptID, ScriptName, Permission, EditPermission, Parameters, ScriptGuid) VALUES (990882, 'dbj script', '', '', '', UUID())")
+        modMain.objCache.ReloadCache(modMain.objdbfrm)
+        ' Locations chosen in a grid carry their client too.
+        Dim targets = {first, second}.Select(Function(id) New modCommands.EvvaLinCommandArgs With {.CommandID = 990882, .CommandName = "dbj script", .LocationID = id, .ClientID = clientId}).ToArray()
+        Using answerer As New Answerer()
+            answerer.WhenShown(Of frmScriptScheduler)(Sub(d) d.btnOk.PerformClick())
+            modCommands.ScriptMenuClick(targets, EventArgs.Empty)
+        End Using
+        Assert.Equal(first & "," & second, Run("SELECT GROUP_CONCAT(LocationID ORDER BY LocationID) FROM scheduledscripts WHERE ScriptID=990882").ToString())
     End Sub
 
     <Fact>
