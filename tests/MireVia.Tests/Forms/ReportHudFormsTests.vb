@@ -38,6 +38,32 @@ Public Class ReportHudFormsTests
     End Sub
 
     <Fact>
+    Public Sub Reports_TheChosenReportOpens()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "htest" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(IO.Path.Combine(folder, "Reports"))
+        IO.File.WriteAllText(IO.Path.Combine(folder, "Reports", "htest_report.rpt"), "")
+        Dim elnoLin As Object = modMain.objConfig.Main("ElnoLin")
+        modMain.objConfig.Main("ElnoLin") = folder
+        Try
+            Using closer As New DialogCloser()
+                modMain.objFrmMain.OpenWindow_Reports(Nothing, Nothing)
+                Using frm = CType(modMain.g_OpenWindows.List("Reports\Reports"), frmViewReports)
+                    ' The list holds the report files' names, as the Reports folder gives them.
+                    frm.lstScripts.Items.Add("htest_report.rpt").Selected = True
+                    RaiseClick(frm.Button1)
+                    Dim report As Form = modMain.objFrmMain.MdiChildren.FirstOrDefault(Function(f) f.Text = "htest report")
+                    Assert.NotNull(report)
+                    report.Close()
+                    frm.Close()
+                End Using
+            End Using
+        Finally
+            modMain.objConfig.Main("ElnoLin") = elnoLin
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Hud_ShowsItsItemsInTheirSections()
         Dim hudId As Integer = CInt(Run("INSERT INTO hudmain (Name, WindowTitle, SectionType, Section1HW, Section2HW, Enabled) VALUES ('htest hud', 'htest hud', 1, '.5', '.5', 1); SELECT LAST_INSERT_ID()"))
         Run("INSERT INTO huduser (HUDID, Section, Position, Name, `SQL`) VALUES (@p0, 1, 2, 'two', 'SELECT 2 AS n UNION SELECT 3'), (@p0, 1, 1, 'one', 'SELECT 1 AS n'), (@p0, 2, 1, 'three', 'SELECT ''x'' AS s')", hudId)
