@@ -54,6 +54,22 @@ Public Class PluginHostTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ReplacementVariables_TicketItemKeepsItsTextBeforeTheMailHeaders()
+        Dim host As IControlCenter6 = New clsPluginHost()
+        Dim plain As Integer = CInt(Run("INSERT INTO ticketdata (TicketID, DataType, Data) VALUES (992616, 1, 'ftest the printer jams'); SELECT LAST_INSERT_ID()"))
+        Dim mailed As Integer = CInt(Run("INSERT INTO ticketdata (TicketID, DataType, Data) VALUES (992616, 1, 'ftest it jams again<-Message Headers->From: ann'); SELECT LAST_INSERT_ID()"))
+        Try
+            Dim vars As New Hashtable
+            host.LoadEvvaLinReplacementVariables(vars, plain, CType(15, ReplacementVariableIdType))
+            Assert.Equal("ftest the printer jams", vars("%ticketitemdata%"))
+            host.LoadEvvaLinReplacementVariables(vars, mailed, CType(15, ReplacementVariableIdType))
+            Assert.Equal("ftest it jams again", vars("%ticketitemdata%"))
+        Finally
+            Run("DELETE FROM ticketdata WHERE TicketID=992616")
+        End Try
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Run("DELETE FROM networkdevices WHERE DeviceID=992615")
         Run("DELETE FROM mastergroups WHERE GroupID=992614")
