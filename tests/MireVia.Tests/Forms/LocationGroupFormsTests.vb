@@ -55,6 +55,26 @@ Public Class LocationGroupFormsTests
     End Sub
 
     <Fact>
+    Public Sub MaintenanceWindow_RenamedThenAddTimeFrames_SavesTheNewName()
+        Run("INSERT INTO maintenancewindow (MaintenanceID, Name, Permission) VALUES (@p0, 'v22test nights', '')", WindowId)
+        Using host As Form = getMaintenanceWindowForm(WindowId), frames As New Timer With {.Interval = 200}
+            ' The time frames dialog that Add Time Frames opens is closed unchanged.
+            AddHandler frames.Tick, Sub()
+                                        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(o) o.Modal AndAlso o.Text.StartsWith("Edit the Time Frames")).ToList()
+                                            f.Close()
+                                        Next
+                                    End Sub
+            ShowWindow(host)
+            Dim window As ucMaintenance_Window = host.Controls.OfType(Of ucMaintenance_Window)().Single()
+            window.txtName.Text = "v22test weekends"
+            GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(window.txtName, {New KeyEventArgs(Keys.S)})
+            frames.Start()
+            window.btnAddFrames.PerformClick()
+        End Using
+        Assert.Equal("v22test weekends", CStr(Run("SELECT Name FROM maintenancewindow WHERE MaintenanceID=@p0", WindowId)))
+    End Sub
+
+    <Fact>
     Public Sub Location_WithNoBackupScheduled_ShowsTheBackupUnticked()
         m_ClientId = CInt(Run("INSERT INTO clients (Name) VALUES ('v22test client'); SELECT LAST_INSERT_ID();"))
         m_LocationId = CInt(Run("INSERT INTO locations (ClientID, Name) VALUES (@p0, 'v22test site'); SELECT LAST_INSERT_ID();", m_ClientId))

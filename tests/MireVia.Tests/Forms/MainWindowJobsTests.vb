@@ -204,6 +204,23 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Fact>
+    Public Sub NavigationMenu_SavesAnAccentedCaptionAsWritten()
+        Dim userId As Integer = modMain.g_Permissions.User.UserID
+        If CInt(Run("SELECT COUNT(*) FROM users_extend WHERE UserID=@p0", userId)) = 0 Then Run("INSERT INTO users_extend (UserID) VALUES (@p0)", userId)
+        Dim saved As Object = Run("SELECT NavigationMenu FROM users_extend WHERE UserID=@p0", userId)
+        Try
+            Using menu As New ucDevXNavigationMenu()
+                menu.LoadMenus(False)
+                menu.navMain.Groups(0).Caption = "mwj Büro"
+                menu.SaveMenus(True)
+            End Using
+            Assert.Contains("""mwj Büro""", Compression.GUnZip(CStr(Run("SELECT NavigationMenu FROM users_extend WHERE UserID=@p0", userId))))
+        Finally
+            Run("UPDATE users_extend SET NavigationMenu=@p1 WHERE UserID=@p0", userId, saved)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Captions_ReadTheDefaultLanguage()
         Run("UPDATE users_extend SET Status=1 WHERE UserID=@p0", modMain.g_Permissions.User.UserID)
         If CInt(Run("SELECT COUNT(*) FROM users_extend WHERE UserID=@p0", modMain.g_Permissions.User.UserID)) = 0 Then
