@@ -75,6 +75,23 @@ Public Class LocationGroupFormsTests
     End Sub
 
     <Fact>
+    Public Sub LocationInfo_CheckBoxStoredAsCheckedText_ShowsTicked()
+        Const instanceId As Integer = 990222
+        Dim fieldId As Integer = CInt(Run("INSERT INTO extrafield (Form, FType, Name, Section) VALUES (2, 1, 'v22test seen', 'v22test'); SELECT LAST_INSERT_ID();"))
+        Try
+            Run("INSERT INTO extrafielddata (ExtraFieldID, ID, `Value`) VALUES (@p0, @p1, 'Checked')", fieldId, instanceId)
+            Using host As New Form, info As New ucExtraDataFields(instanceId, 2)
+                host.Controls.Add(info)
+                ShowWindow(host)
+                Assert.True(info.tcMain.TabPages("v22test").Controls(0).Controls.OfType(Of CheckBox)().Single().Checked)
+            End Using
+        Finally
+            Run("DELETE FROM extrafielddata WHERE ExtraFieldID=@p0", fieldId)
+            Run("DELETE FROM extrafield WHERE ID=@p0", fieldId)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Location_WithNoBackupScheduled_ShowsTheBackupUnticked()
         m_ClientId = CInt(Run("INSERT INTO clients (Name) VALUES ('v22test client'); SELECT LAST_INSERT_ID();"))
         m_LocationId = CInt(Run("INSERT INTO locations (ClientID, Name) VALUES (@p0, 'v22test site'); SELECT LAST_INSERT_ID();", m_ClientId))
