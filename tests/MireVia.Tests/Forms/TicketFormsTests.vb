@@ -175,4 +175,18 @@ Public Class TicketFormsTests
         Next
         Assert.Equal({ComputerIds(0), ComputerIds(1)}, sent.ToArray())
     End Sub
+
+    <Fact>
+    Public Sub Messages_QuestionShowsOnlyTheSavedAnswer()
+        Using host As New Form(), q As New ucQuestion()
+            host.Controls.Add(q)
+            ShowWindow(host)
+            q.Question = New modMessage._Question With {.Type = modEnums.QuestionType.CheckBox, .TypeData = "One~1|Ten~10", .Answer = "10"}
+            Dim boxes = q.pnlOptions.Controls.OfType(Of CheckBox)().ToDictionary(Function(c) c.Text, Function(c) c.Checked)
+            Assert.False(boxes("One"))
+            Assert.True(boxes("Ten"))
+            q.Question = New modMessage._Question With {.Type = modEnums.QuestionType.DropDownList, .TypeData = "Red~R|Blue~B", .Answer = "B"}
+            Assert.Equal(1, q.pnlOptions.Controls.OfType(Of ComboBox)().Single().SelectedIndex)
+        End Using
+    End Sub
 End Class
