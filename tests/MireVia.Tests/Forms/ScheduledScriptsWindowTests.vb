@@ -76,4 +76,19 @@ Public Class ScheduledScriptsWindowTests
         End Using
         Assert.Equal("cmd.exe:/c ver:12", Convert.ToString(Run("SELECT GROUP_CONCAT(Command, ':', Parameters, ':', Local) FROM customcommands WHERE Name='p32 test cmd' AND ID<>@p0", id)))
     End Sub
+
+    <Fact>
+    Public Sub ScriptManagerSchedules_StalePageShowsTheLastPageAndARowCanBeChosen()
+        Run("INSERT INTO scheduledscripts (ScheduledID, ScriptID, ComputerID, NextRun, ScheduleType, EffectiveStartDate) VALUES (932054, 932041, 932031, NOW(), 1, NOW()), (932055, 932041, 932031, NOW(), 1, NOW()), (932056, 932041, 932031, NOW(), 1, NOW())")
+        Using host As New Form(), uc As New ucScheduledScripts() With {.Height = 65}
+            host.Controls.Add(uc)
+            ShowWindow(host)
+            ' two rows a page, and a page number left from an earlier, longer list
+            uc.txtPage.Text = "5"
+            uc.loadScheduledScripts(932031, "Agent")
+            Assert.Equal("of " & uc.txtPage.Text, uc.lblPageCount.Text)
+            uc.lstScheduledCommands.Items(0).Selected = True
+            Assert.True(uc.lstScheduledCommands.ContextMenu.MenuItems(0).Enabled)
+        End Using
+    End Sub
 End Class
