@@ -94,4 +94,28 @@ Public Class TechCenterTimerTests
                      CStr(Run("SELECT CONCAT_WS('|',Category,Hours,Mins,`Date`,Description) FROM timeslips WHERE ClientID=@p0", ClientId)))
         Assert.Equal(1L, CLng(Run("SELECT COUNT(*) FROM timers WHERE TimerID IN (@p0,@p1)", m_TimerA, m_TimerB)))
     End Sub
+
+    ''' <summary>A slip of today dated at midnight (as a date picker without time gives it).</summary>
+    Private Function NewMidnightSlip() As Integer
+        Return CInt(Run("INSERT INTO timeslips (UserID, ClientID, Category, Hours, Mins, `Date`, Description) VALUES (@p0, @p1, @p2, 500, 0, CURDATE(), 'p31c midnight'); SELECT LAST_INSERT_ID()", modMain.g_Permissions.User.UserID, ClientId, m_CategoryId))
+    End Function
+
+    <Fact>
+    Public Sub TimeSummary_Daily_CountsTheSlipDatedAtMidnight()
+        NewMidnightSlip()
+        Using summary As New ucSummary With {.m_objDB = modMain.objdbfrm, .ItemMode = 0}
+            summary.RefreshData()
+            Assert.True(CInt(summary.txtHours.Text) >= 500, summary.txtHours.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TechCenter_ListsTheSlipDatedAtMidnight()
+        Dim slipId As Integer = NewMidnightSlip()
+        Dim dash As New frmUserDash()
+        ShowWindow(dash)
+        dash.GetSlips()
+        Assert.Contains(dash.lstTimeSheet.Items.Cast(Of ListViewItem)(), Function(item) CStr(item.Tag) = CStr(slipId))
+        dash.Close()
+    End Sub
 End Class
