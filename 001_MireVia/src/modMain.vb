@@ -744,7 +744,9 @@ Module modMain
                                     Call SaveFileFromSql(Environment.ExpandEnvironmentVariables("%ALLUSERSPROFILE%\EvvaLin Client\Cache\" & objConfig.ServerName.ToLower.Replace("https://", "").Replace("http://", "").Replace("/", "").Replace(":", "") & "\" & DR(0).ToString), "Select Data,LENGTH(Data) from Documents where DocumentID=-1", objdbLogin)
                                 End If
                                 Dim logFile As New FileStream(Environment.ExpandEnvironmentVariables("%ALLUSERSPROFILE%\EvvaLin Client\Cache\" & objConfig.ServerName.ToLower.Replace("https://", "").Replace("http://", "").Replace("/", "").Replace(":", "") & "\" & DR(0).ToString), FileMode.Open, FileAccess.Read)
-                                objFrmLoading.BackgroundImage = Image.FromStream(logFile)
+                                Using img As Image = Image.FromStream(logFile)
+                                    objFrmLoading.BackgroundImage = New Bitmap(img)
+                                End Using
                                 logFile.Close()
                             Next
 
