@@ -135,7 +135,11 @@ Partial Public Class frmAgentsList
     ''' </summary>
     Private Sub frmAlerts_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         objDB = objdbfrmauto
-        Me.Icon = System.Drawing.Icon.FromHandle(DirectCast(objFrmMain.imgListNav.Images(35), Bitmap).GetHicon)
+        Dim hIcon As IntPtr = DirectCast(objFrmMain.imgListNav.Images(35), Bitmap).GetHicon
+        Using tmpIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
+            Me.Icon = CType(tmpIcon.Clone, Drawing.Icon)
+        End Using
+        LibWrap.DestroyIcon(hIcon)
         Me.KeyPreview = True
         ARecordsPerPage = RecordsPerPage
         Call getObjectBounds(Me)

@@ -33,7 +33,11 @@ Public Class frmDistributedApps
         Me.Close()
     End Sub
     Private Sub frmDistributedApps_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Me.Icon = Icon.FromHandle(DirectCast(objFrmMain.imgListNav.Images(17), Bitmap).GetHicon())
+        Dim hIcon As IntPtr = DirectCast(objFrmMain.imgListNav.Images(17), Bitmap).GetHicon()
+        Using tmpIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
+            Me.Icon = CType(tmpIcon.Clone, Drawing.Icon)
+        End Using
+        LibWrap.DestroyIcon(hIcon)
         objDB = objdbfrm
         Settings.getObjectBounds(Me)
         refreshToolTips()

@@ -61,7 +61,11 @@ Partial Public Class frmTimeSheet
     Private Sub frmTimeSheet_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
 
-        Me.Icon = System.Drawing.Icon.FromHandle(CType(objFrmMain.imgListNav.Images(13), Bitmap).GetHicon)
+        Dim hIcon As IntPtr = CType(objFrmMain.imgListNav.Images(13), Bitmap).GetHicon
+        Using tmpIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
+            Me.Icon = CType(tmpIcon.Clone, Drawing.Icon)
+        End Using
+        LibWrap.DestroyIcon(hIcon)
         Me.KeyPreview = True
 
         Call getObjectBounds(Me)
