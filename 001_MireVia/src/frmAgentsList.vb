@@ -135,11 +135,7 @@ Partial Public Class frmAgentsList
     ''' </summary>
     Private Sub frmAlerts_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         objDB = objdbfrmauto
-        Dim hIcon As IntPtr = DirectCast(objFrmMain.imgListNav.Images(35), Bitmap).GetHicon
-        Using tmpIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
-            Me.Icon = CType(tmpIcon.Clone, Drawing.Icon)
-        End Using
-        LibWrap.DestroyIcon(hIcon)
+        Me.Icon = modMainHelper.GetListIcon(objFrmMain.imgListNav, 35)
         Me.KeyPreview = True
         ARecordsPerPage = RecordsPerPage
         Call getObjectBounds(Me)

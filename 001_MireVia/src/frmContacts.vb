@@ -103,11 +103,7 @@ Public Class frmContacts
 
     Private Sub frmContacts_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Dim hIcon As IntPtr = CType(objFrmMain.imgListNav.Images.Item(28), Bitmap).GetHicon
-            Using tmpIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
-                Me.Icon = CType(tmpIcon.Clone, Drawing.Icon)
-            End Using
-            LibWrap.DestroyIcon(hIcon)
+            Me.Icon = modMainHelper.GetListIcon(objFrmMain.imgListNav, 28)
             If Me.Tag Is Nothing Then Me.Tag = ""
             Me.objDB = objdbfrm
             Settings.getObjectBounds(Me)

@@ -33,11 +33,7 @@ Public Class frmDistributedApps
         Me.Close()
     End Sub
     Private Sub frmDistributedApps_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim hIcon As IntPtr = DirectCast(objFrmMain.imgListNav.Images(17), Bitmap).GetHicon()
-        Using tmpIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
-            Me.Icon = CType(tmpIcon.Clone, Drawing.Icon)
-        End Using
-        LibWrap.DestroyIcon(hIcon)
+        Me.Icon = modMainHelper.GetListIcon(objFrmMain.imgListNav, 17)
         objDB = objdbfrm
         Settings.getObjectBounds(Me)
         refreshToolTips()

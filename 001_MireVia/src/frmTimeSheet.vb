@@ -61,11 +61,7 @@ Partial Public Class frmTimeSheet
     Private Sub frmTimeSheet_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
 
-        Dim hIcon As IntPtr = CType(objFrmMain.imgListNav.Images(13), Bitmap).GetHicon
-        Using tmpIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
-            Me.Icon = CType(tmpIcon.Clone, Drawing.Icon)
-        End Using
-        LibWrap.DestroyIcon(hIcon)
+        Me.Icon = modMainHelper.GetListIcon(objFrmMain.imgListNav, 13)
         Me.KeyPreview = True
 
         Call getObjectBounds(Me)

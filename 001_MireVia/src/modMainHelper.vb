@@ -44,12 +44,17 @@ Module modMainHelper
     End Sub
 
     ''' <summary>
-    ''' An image of an image list as an icon (status bar panels).
+    ''' An image of an image list as an icon (status bar panels, window icons). The icon is a copy,
+    ''' so the handle made for it is freed here.
     ''' </summary>
     Public Function GetListIcon(images As ImageList, index As Integer) As Icon
         If images Is Nothing OrElse index < 0 OrElse index >= images.Images.Count Then Return Nothing
         Using bmp As New Bitmap(images.Images(index))
-            Return Icon.FromHandle(bmp.GetHicon())
+            Dim hIcon As IntPtr = bmp.GetHicon()
+            Using tmpIcon As Icon = Icon.FromHandle(hIcon)
+                GetListIcon = CType(tmpIcon.Clone, Icon)
+            End Using
+            LibWrap.DestroyIcon(hIcon)
         End Using
     End Function
 
