@@ -33,7 +33,7 @@ Partial Public Class frmMain
             ' empty rather than keeping stale entries.
             adminNode.Nodes.Clear()
 
-            If (g_Permissions.SystemAccess(CType(6, PermissionsManager.UserPermissions)) = False) Then Return
+            If (g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CanAccessAgentTemplates) = False) Then Return
 
             rsSchedules = objCache.RSSchedule
             If Not rsSchedules Is Nothing Then
@@ -87,7 +87,7 @@ Partial Public Class frmMain
             ' Cleared before the permission check, so a denied user sees no stale templates.
             adminNode.Nodes.Clear()
 
-            If (g_Permissions.SystemAccess(CType(6, PermissionsManager.UserPermissions)) = False) Then Return
+            If (g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CanAccessAgentTemplates) = False) Then Return
 
             rsTemplates = objCache.RSTemplates
             If Not rsTemplates Is Nothing Then
@@ -156,7 +156,7 @@ Partial Public Class frmMain
 
             ' The branch shows with either DataView_Visible or the permission that also gates
             ' reports.
-            If Not (g_Permissions.SystemAccess(PermissionsManager.UserPermissions.DataView_Visible) OrElse g_Permissions.SystemAccess(CType(12, PermissionsManager.UserPermissions))) Then Return
+            If Not (g_Permissions.SystemAccess(PermissionsManager.UserPermissions.DataView_Visible) OrElse g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ViewReports)) Then Return
 
             Dim n As TreeNode
             Dim folders As New Hashtable
@@ -261,7 +261,7 @@ Partial Public Class frmMain
                 .Tag = 0
             End With
 
-            If Not (g_Permissions.SystemAccess(CType(12, PermissionsManager.UserPermissions))) Then Return
+            If Not (g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ViewReports)) Then Return
 
             Dim n As TreeNode
             Dim nm As MenuItem
