@@ -356,7 +356,7 @@ Partial Public Class frmMain
                             objDB.Execute("Insert Into Permissions (PermID,ClassID,Permission) Values " & OldPerms)
                             Dim backup As String = modUtil.GenerateUpdateBackup(FormLocalizer.GetString("Global.Clients"), CInt(CL("ClientID")), "ClientID", objDB)
                             Call objDB.Execute("Update Clients Set Permissions=" & newPermID & " Where ClientID=" & CL("ClientID").ToString)
-                            g_Audit.AuditAction("Set", 98, CType(CL("ClientID"), Integer), objDB, backup)
+                            g_Audit.AuditAction("Set", gObjectType.Action, CType(CL("ClientID"), Integer), objDB, backup)
                         End If
                     Next
                 End If
