@@ -19,7 +19,7 @@ Partial Public Class frmMain
                 g_OpenWindows.List.Add(strKey, New frmQuickConnect)
                 QuickConnect = CType(g_OpenWindows.List(strKey), frmQuickConnect)
                 SetupWindow(QuickConnect, strKey, CBool(objConfig.Windows("Alerts")))
-                g_Audit.AuditAction((strKey & "-" & QuickConnect.Text), 17, , objDB)
+                g_Audit.AuditAction((strKey & "-" & QuickConnect.Text), AuditActions.OpenWindow, , objDB)
             End If
         Catch
         End Try
@@ -53,7 +53,7 @@ Partial Public Class frmMain
                 g_OpenWindows.List.Add(nKey, New frmReport(ReportID))
                 Dim frmReportManager As frmReport = CType(g_OpenWindows.List(nKey), frmReport)
                 SetupWindow(frmReportManager, nKey)
-                g_Audit.AuditAction((nKey & "-" & frmReportManager.Text), 17, , objDB)
+                g_Audit.AuditAction((nKey & "-" & frmReportManager.Text), AuditActions.OpenWindow, , objDB)
             End If
         Catch
         End Try
@@ -115,7 +115,7 @@ Partial Public Class frmMain
                 Dim frmAlert As New frmAlerts(Computerid, LocationID, ClientID, strSqlOption, strSqlSubKey)
                 g_OpenWindows.List.Add(strNodeKey, frmAlert)
                 SetupWindow(frmAlert, strNodeKey, CBool(objConfig.Windows("Alerts")))
-                g_Audit.AuditAction((strNodeKey & "-" & frmAlert.Text), 17, , objDB)
+                g_Audit.AuditAction((strNodeKey & "-" & frmAlert.Text), AuditActions.OpenWindow, , objDB)
             End If
         Catch
         End Try
@@ -132,7 +132,7 @@ Partial Public Class frmMain
                 g_OpenWindows.List.Add(nodekey, New frmOptions(Me))
                 Dim ose = CType(g_OpenWindows.List(nodekey), frmOptions)
                 SetupWindow(ose, nodekey)
-                g_Audit.AuditAction((nodekey & "-" & ose.Text), 17, , objDB)
+                g_Audit.AuditAction((nodekey & "-" & ose.Text), AuditActions.OpenWindow, , objDB)
             End If
         Catch
         End Try
@@ -202,7 +202,7 @@ Partial Public Class frmMain
                 g_OpenWindows.List.Add(nKey, New frmGroup(userId))
                 Group = CType(g_OpenWindows.List(nKey), frmGroup)
                 SetupWindow(Group, nKey, CBool(objConfig.Windows(FormLocalizer.GetString("Global.Clients"))))
-                g_Audit.AuditAction((nKey & "-" & Group.Text), 17, userId, objDB)
+                g_Audit.AuditAction((nKey & "-" & Group.Text), AuditActions.OpenWindow, userId, objDB)
             End If
 
             ' The tab is focused on either path, whether the window already existed or was just
@@ -248,7 +248,7 @@ Partial Public Class frmMain
                 g_OpenWindows.List.Add(nKey, New frmUserPerm(ID))
                 Dim UserPermManager = CType(g_OpenWindows.List(nKey), frmUserPerm)
                 SetupWindow(UserPermManager, nKey)
-                g_Audit.AuditAction((nKey & "-" & UserPermManager.Text), 17, ID, objDB)
+                g_Audit.AuditAction((nKey & "-" & UserPermManager.Text), AuditActions.OpenWindow, ID, objDB)
             End If
         Catch
         End Try
@@ -287,7 +287,7 @@ Partial Public Class frmMain
                 g_OpenWindows.List.Add(nKey, New frmUsers(ID))
                 Dim User = CType(g_OpenWindows.List(nKey), frmUsers)
                 SetupWindow(User, nKey, CBool(objConfig.Windows("Users")))
-                g_Audit.AuditAction((nKey & "-" & User.Text), 17, ID, objDB)
+                g_Audit.AuditAction((nKey & "-" & User.Text), AuditActions.OpenWindow, ID, objDB)
             End If
         Catch
         End Try
@@ -348,7 +348,7 @@ Partial Public Class frmMain
                 End If
                 Dim User = CType(g_OpenWindows.List(nKey), frmUsers)
                 SetupWindow(User, nKey, CBool(objConfig.Windows("Users")))
-                g_Audit.AuditAction((nKey & "-" & User.Text), 17, ID, objDB)
+                g_Audit.AuditAction((nKey & "-" & User.Text), AuditActions.OpenWindow, ID, objDB)
             End If
         Catch
         End Try
@@ -389,7 +389,7 @@ Partial Public Class frmMain
                 Dim NetworkMap = CType(g_OpenWindows.List(nKey), frmImageViewer)
                 NetworkMap.Text = "Network Map"
                 SetupWindow(NetworkMap, nKey)
-                g_Audit.AuditAction((nKey & "-" & NetworkMap.Text), 17, , objDB)
+                g_Audit.AuditAction((nKey & "-" & NetworkMap.Text), AuditActions.OpenWindow, , objDB)
             End If
         Catch ex As Exception
         End Try
@@ -409,7 +409,7 @@ Partial Public Class frmMain
                 g_OpenWindows.List.Add(nodeKey, New frmViewReports(Me))
                 Dim viewReports = CType(g_OpenWindows.List(nodeKey), frmViewReports)
                 SetupWindow(viewReports, nodeKey)
-                g_Audit.AuditAction((nodeKey & "-" & viewReports.Text), 17, , objDB)
+                g_Audit.AuditAction((nodeKey & "-" & viewReports.Text), AuditActions.OpenWindow, , objDB)
             End If
         Catch
         End Try

@@ -310,7 +310,7 @@ Partial Class frmMain
             Dim frm As New frmDataView(ViewID, Type, ID, ExtraWhere, extraWhereOnly, disableSave, workspaceGuid)
             g_OpenWindows.List.Add(NodeKey, frm)
             SetupWindow(frm, NodeKey, NodeKey = "Dataview Main" OrElse NodeKey.Contains("navigation\"), True, False)
-            g_Audit.AuditAction(NodeKey & "-" & frm.Text, 17, ViewID, objDB, "")
+            g_Audit.AuditAction(NodeKey & "-" & frm.Text, AuditActions.OpenWindow, ViewID, objDB, "")
         End If
     End Sub
 

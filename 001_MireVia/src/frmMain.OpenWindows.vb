@@ -138,7 +138,7 @@ Partial Public Class frmMain
             If frm Is Nothing Then Return Nothing
             g_OpenWindows.List.Add(key, frm)
             SetupWindow(frm, key, maximized)
-            g_Audit.AuditAction((key & "-" & frm.Text), 17, id, objDB)
+            g_Audit.AuditAction((key & "-" & frm.Text), AuditActions.OpenWindow, id, objDB)
         End If
         Return frm
     End Function
@@ -280,7 +280,7 @@ Partial Public Class frmMain
                     g_OpenWindows.List.Add(key, screen)
                     screen.Tag = key
                     SetupWindow(screen, key, False)
-                    g_Audit.AuditAction(key & "-" & getComputerName(id), 17, id, objDB)
+                    g_Audit.AuditAction(key & "-" & getComputerName(id), AuditActions.OpenWindow, id, objDB)
                 End If
                 If TypeOf tileGuid Is Guid Then screen.MaximizeTile(CType(tileGuid, Guid))
             Next

@@ -101,7 +101,7 @@ Partial Public Class frmMain
 		        Dim frm = DirectCast(g_OpenWindows.List(NodeKey), frmConfig)
 
 		        SetupWindow(frm, NodeKey, InMultiView, True, False)
-		        g_Audit.AuditAction(NodeKey & "-" + frm.Text, 17, 0, objDB, "")
+		        g_Audit.AuditAction(NodeKey & "-" + frm.Text, AuditActions.OpenWindow, 0, objDB, "")
 
 		    End If
 
@@ -131,7 +131,7 @@ Partial Public Class frmMain
 				g_OpenWindows.List.Add(NodeKey, New frmTicket(subject, body, email, cc))
 				Dim f = DirectCast(g_OpenWindows.List.Item(NodeKey), frmTicket)
 				SetupWindow(f, NodeKey, CBool(objConfig.Windows("Ticket")), True, False)
-				g_Audit.AuditAction(NodeKey & "-" + f.Text, 17, 0, objDB, "")
+				g_Audit.AuditAction(NodeKey & "-" + f.Text, AuditActions.OpenWindow, 0, objDB, "")
 				End If
 
 		Catch ex As Exception
@@ -222,7 +222,7 @@ Partial Public Class frmMain
 				frm = DirectCast(g_OpenWindows.List(NodeKey), frmNTicket)
 
 				SetupWindow(frm, NodeKey, CBool(objConfig.Windows("Ticket")), True, False)
-				g_Audit.AuditAction(NodeKey & "-" + frm.Text, 17, TicketID, objDB, "")
+				g_Audit.AuditAction(NodeKey & "-" + frm.Text, AuditActions.OpenWindow, TicketID, objDB, "")
 			End If
 
 			' The section is focused whether the window was just created or reused.
@@ -291,7 +291,7 @@ Partial Public Class frmMain
 					WithinOtherWindow = CBool(objConfig.Windows("Tickets"))
 				End If
 				SetupWindow(f, NodeKey, WithinOtherWindow, True, False)
-				g_Audit.AuditAction(NodeKey & "-" + f.Text, 17, UserID, objDB, "")
+				g_Audit.AuditAction(NodeKey & "-" + f.Text, AuditActions.OpenWindow, UserID, objDB, "")
 
 			End If
 		Catch ex As Exception
@@ -387,7 +387,7 @@ Partial Public Class frmMain
 					' Project, license and product key windows pass False here, while ticket,
 					' config and data view windows use a setting or True.
 					SetupWindow(f, NodeKey, False, False, False)
-					g_Audit.AuditAction(NodeKey & "-" + f.Text, 17, projectID, objDB, "")
+					g_Audit.AuditAction(NodeKey & "-" + f.Text, AuditActions.OpenWindow, projectID, objDB, "")
 				End If
             Catch ex As Exception
                 MessageBox.Show("Could not open Project Window. Check logs for more details.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -437,7 +437,7 @@ Partial Public Class frmMain
 
 				Dim f = DirectCast(g_OpenWindows.List(NodeKey), frmLicense)
 				SetupWindow(f, NodeKey, False, False, False)
-				g_Audit.AuditAction(NodeKey & "-" + f.Text, 17, LicenseID, objDB, "")
+				g_Audit.AuditAction(NodeKey & "-" + f.Text, AuditActions.OpenWindow, LicenseID, objDB, "")
 
 			End If
 		Catch ex As Exception
@@ -496,7 +496,7 @@ Partial Public Class frmMain
 
 				Dim f = DirectCast(g_OpenWindows.List(NodeKey), frmProductKey)
 				SetupWindow(f, NodeKey, False, False, False)
-				g_Audit.AuditAction(NodeKey & "-" + f.Text, 17, ProductKeyID, objDB, "")
+				g_Audit.AuditAction(NodeKey & "-" + f.Text, AuditActions.OpenWindow, ProductKeyID, objDB, "")
 
 			End If
 		Catch ex As Exception
@@ -595,7 +595,7 @@ Partial Public Class frmMain
 				InMultiView = True
 			End If
 			SetupWindow(frm, NodeKey, InMultiView, True, False)
-			g_Audit.AuditAction(NodeKey & "-" + frm.Text, 17, ViewID, objDB, "")
+			g_Audit.AuditAction(NodeKey & "-" + frm.Text, AuditActions.OpenWindow, ViewID, objDB, "")
 
 		End If
 	End Sub
