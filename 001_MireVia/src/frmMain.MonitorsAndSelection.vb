@@ -41,7 +41,7 @@ Partial Public Class frmMain
                     ' A row that fails to convert is skipped, so one bad row drops only its own
                     ' node.
                     Try
-                        sTemp = HackAround_FixNodeName(objNodeRow.Item("AgentName").ToString())
+                        sTemp = ReplaceBackslashInNodeName(objNodeRow.Item("AgentName").ToString())
 
                         ' A "*" marks an agent that belongs to a group. For example, agent "Disk
                         ' C" with ID 17 in a group reads "Disk C* (17)" when IDs are shown and
@@ -100,7 +100,7 @@ Partial Public Class frmMain
 #End Region
 
 
-    Private Function HackAround_FixNodeName(ByVal name As String) As String
+    Private Function ReplaceBackslashInNodeName(ByVal name As String) As String
         If (name Is Nothing) Then Return ""
         If (name = "") Then Return ""
         ' The TreeView builds FullPath with "\" as its separator, and NodeDepth and the StartsWith
