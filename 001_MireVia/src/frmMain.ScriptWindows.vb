@@ -272,7 +272,7 @@ Partial Public Class frmMain
                 g_OpenWindows.List.Add(scriptName, New frmScheduledCommands(computerid))
                 Dim f As frmScheduledCommands = CType(g_OpenWindows.List(scriptName), frmScheduledCommands)
                 SetupWindow(f, scriptName, CBool(objConfig.Windows(WindowKey)), True, False)
-                g_Audit.AuditAction(scriptName & "-" & f.Text, AuditManager.AuditsAction.FormOpen, CInt(computerid), objDB, "")
+                g_Audit.AuditAction(scriptName & "-" & f.Text, AuditManager.AuditsAction.FormOpen, computerid, objDB, "")
             End If
         Catch ex As Exception
             MessageBox.Show("Could not open Scheduled Scripts. Check logs for more details.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -406,7 +406,7 @@ Partial Public Class frmMain
                 g_OpenWindows.List.Add(nodeKey, New frmScripts(Scriptid, FolderID))
                 Dim f As frmScripts = CType(g_OpenWindows.List(nodeKey), frmScripts)
                 SetupWindow(f, nodeKey, False, True, False)
-                g_Audit.AuditAction(nodeKey & "-" & f.Text, AuditManager.AuditsAction.FormOpen, CInt(Scriptid), objDB, "")
+                g_Audit.AuditAction(nodeKey & "-" & f.Text, AuditManager.AuditsAction.FormOpen, Scriptid, objDB, "")
             End If
         Catch ex As Exception
         End Try

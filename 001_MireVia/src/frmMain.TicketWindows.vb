@@ -229,7 +229,7 @@ Partial Public Class frmMain
 			If Not String.IsNullOrEmpty(section) Then
 				focusTabOnWindow(frm, section)
 			End If
-			Return DirectCast(frm, Form)
+			Return frm
 
 		Catch ex As Exception
 			MessageBox.Show("Could not open Ticket Window to section. Check logs for more details.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
