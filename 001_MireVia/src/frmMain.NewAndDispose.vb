@@ -66,7 +66,7 @@ Partial Public Class frmMain
    Friend LocationReportIndex As Object = Nothing
    Friend ClientReportIndex As Object = Nothing
    Dim TreeDub As Boolean = False
-   Dim TreeLableEdit As Boolean = False
+   Dim TreeLabelEdit As Boolean = False
    Dim lastalert As String = "1901-06-04 09:12:45"
 
 #End Region

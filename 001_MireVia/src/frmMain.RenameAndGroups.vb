@@ -19,11 +19,11 @@ Partial Public Class frmMain
 
 #Region "Tree Events"
     ''' <summary>
-    ''' Renames are only allowed while TreeLableEdit is set. The handled branches below clear it
+    ''' Renames are only allowed while TreeLabelEdit is set. The handled branches below clear it
     ''' again, so each rename has to set it anew.
     ''' </summary>
     Private Sub treeMain_BeforeLabelEdit(sender As Object, e As System.Windows.Forms.NodeLabelEditEventArgs) Handles treeMain.BeforeLabelEdit
-        If (Not TreeLableEdit) Then
+        If (Not TreeLabelEdit) Then
             e.CancelEdit = True
         End If
     End Sub
@@ -78,7 +78,7 @@ Partial Public Class frmMain
                     Else
                         e.CancelEdit = True
                     End If
-                    TreeLableEdit = False
+                    TreeLabelEdit = False
                     'Clients
                 ElseIf (e.Node.FullPath.StartsWith(FormLocalizer.GetString("Global.Clients") & "\") AndAlso NodeDepth(e.Node.FullPath) = 2) Then
                     If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CanManageClients) Then
@@ -88,7 +88,7 @@ Partial Public Class frmMain
                     Else
                         e.CancelEdit = True
                     End If
-                    TreeLableEdit = False
+                    TreeLabelEdit = False
                     'Scripts root folder
                 ElseIf (e.Node.FullPath.StartsWith(FormLocalizer.GetString("Global.Scripts") & "\") AndAlso e.Node.ImageIndex = 95) Then
                     ' A False result cancels the edit, so the node keeps its old text.
@@ -96,7 +96,7 @@ Partial Public Class frmMain
                     If Not e.CancelEdit Then
                         e.Node.Text = e.Label
                     End If
-                    TreeLableEdit = False
+                    TreeLabelEdit = False
 
                     'Search folder
                 ElseIf (e.Node.FullPath.StartsWith(FormLocalizer.GetString("Global.Searches") & "\") AndAlso e.Node.ImageIndex = 100) Then
@@ -106,7 +106,7 @@ Partial Public Class frmMain
                     Else
                         e.CancelEdit = True
                     End If
-                    TreeLableEdit = False
+                    TreeLabelEdit = False
                     'Users folder
                 ElseIf (e.Node.FullPath.StartsWith(localizer.FormatLocalString("{0}\{1}", "Global.Admin", "Global.Users")) AndAlso e.Node.ImageIndex = 93) Then
                     If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CanManageUsers) Then
@@ -115,7 +115,7 @@ Partial Public Class frmMain
                     Else
                         e.CancelEdit = True
                     End If
-                    TreeLableEdit = False
+                    TreeLabelEdit = False
                     'Report Folders
                 ElseIf (e.Node.FullPath.StartsWith(localizer.FormatLocalString("{0}\{1}", "Global.Admin", "Global.Reports")) AndAlso e.Node.ImageIndex = 97) Then
                     If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CanManageReports) Then
@@ -125,7 +125,7 @@ Partial Public Class frmMain
                     Else
                         e.CancelEdit = True
                     End If
-                    TreeLableEdit = False
+                    TreeLabelEdit = False
                     'Tools And Tweaks
                 ElseIf (e.Node.FullPath.StartsWith(localizer.FormatLocalString("{0}\{1}", "Global.Admin", "Global.ToolsAndTweaks")) AndAlso NodeDepth(e.Node.FullPath) = 3) Then
                     If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CanManageApplications) Then
@@ -135,7 +135,7 @@ Partial Public Class frmMain
                     Else
                         e.CancelEdit = True
                     End If
-                    TreeLableEdit = False
+                    TreeLabelEdit = False
                     'Custom Commands
                 ElseIf (e.Node.FullPath.StartsWith(localizer.FormatLocalString("{0}\{1}", "Global.Admin", "Global.CustomCommands")) AndAlso NodeDepth(e.Node.FullPath) = 3) Then
                     If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CanManageCommands) Then
@@ -145,7 +145,7 @@ Partial Public Class frmMain
                     Else
                         e.CancelEdit = True
                     End If
-                    TreeLableEdit = False
+                    TreeLabelEdit = False
                     'Templates
                 ElseIf (e.Node.FullPath.StartsWith(localizer.FormatLocalString("{0}\{1}", "Global.Admin", "Global.Templates")) AndAlso NodeDepth(e.Node.FullPath) = 3) Then
                     ' Templates and schedules are both gated by the agent e-mail settings
@@ -157,7 +157,7 @@ Partial Public Class frmMain
                     Else
                         e.CancelEdit = True
                     End If
-                    TreeLableEdit = False
+                    TreeLabelEdit = False
                     'Schedule
                 ElseIf (e.Node.FullPath.StartsWith(localizer.FormatLocalString("{0}\{1}", "Global.Admin", "Global.Schedules")) AndAlso NodeDepth(e.Node.FullPath) = 3) Then
                     If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CanManageAgentEmailSettings) Then
@@ -167,14 +167,14 @@ Partial Public Class frmMain
                     Else
                         e.CancelEdit = True
                     End If
-                    TreeLableEdit = False
+                    TreeLabelEdit = False
                     'Scripts
                 ElseIf (e.Node.FullPath.StartsWith(FormLocalizer.GetString("Global.Scripts") & "\") AndAlso e.Node.ImageIndex = 63) Then
                     e.CancelEdit = Not RenameScript(CInt(e.Node.Tag), e.Label)
                     If Not e.CancelEdit Then
                         e.Node.Text = e.Label & IIf(bShowIDs, " (" & e.Node.Tag.ToString & ")", "").ToString
                     End If
-                    TreeLableEdit = False
+                    TreeLabelEdit = False
                     'Client / Contact Locations
                 ElseIf (e.Node.FullPath.StartsWith(FormLocalizer.GetString("Global.Clients") & "\") AndAlso NodeDepth(e.Node.FullPath) = 3 AndAlso e.Node.Text <> FormLocalizer.GetString("Global.Contacts")) Then
                     'check if location is a contact location or client location
@@ -188,7 +188,7 @@ Partial Public Class frmMain
                     Else
                         e.CancelEdit = True
                     End If
-                    TreeLableEdit = False
+                    TreeLabelEdit = False
 
                 Else
                     'Search items
@@ -204,7 +204,7 @@ Partial Public Class frmMain
                                 Else
                                     e.CancelEdit = True
                                 End If
-                                TreeLableEdit = False
+                                TreeLabelEdit = False
                                 Exit Sub
                         End Select
                     End If
@@ -220,7 +220,7 @@ Partial Public Class frmMain
                         Else
                             e.CancelEdit = True
                         End If
-                        TreeLableEdit = False
+                        TreeLabelEdit = False
                         ' Dataviews
                     ElseIf (e.Node.FullPath.StartsWith(localizer.FormatLocalString("{0}\{1}", "Global.Operations", "Global.Dataviews")) AndAlso e.Node.ImageIndex <> 106) Then
                         If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CanManageDataviews) Then
@@ -237,9 +237,9 @@ Partial Public Class frmMain
                         Else
                             e.CancelEdit = True
                         End If
-                        TreeLableEdit = False
+                        TreeLabelEdit = False
                     Else
-                        ' Any node not matched above refuses the rename. TreeLableEdit is left as
+                        ' Any node not matched above refuses the rename. TreeLabelEdit is left as
                         ' it was on this path.
                         e.CancelEdit = True
                     End If

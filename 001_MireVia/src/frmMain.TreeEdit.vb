@@ -295,7 +295,7 @@ Partial Public Class frmMain
                             If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ltAdmin_SystemGroupsTab) Then Return
                             objFrmMain.OpenWindow_Group(Nothing, Nothing, CInt(Node.Tag))
                         Case mnuItem.Text.StartsWith("Rename Group")
-                            TreeLableEdit = True
+                            TreeLabelEdit = True
                             ' A parenthesised number is stripped before editing. For example,
                             ' "Servers (12)" becomes "Servers".
                             Node.Text = Regex.Replace(Node.Text, "\(\d+\)", "").Trim
@@ -339,7 +339,7 @@ Partial Public Class frmMain
                             ExclamationMessage(FormLocalizer.GetString("InfoDeleteUserFolder"), "")
                         End If
                     Case "Ren"
-                        TreeLableEdit = True
+                        TreeLabelEdit = True
                         Node.BeginEdit()
                 End Select
 
@@ -373,7 +373,7 @@ Partial Public Class frmMain
                             ExclamationMessage(FormLocalizer.GetString("InfoDeleteReportFolder"), "")
                         End If
                     Case "Ren"
-                        TreeLableEdit = True
+                        TreeLabelEdit = True
                         Node.BeginEdit()
                 End Select
             ElseIf Node.FullPath.StartsWith(FormLocalizer.GetString("Global.Groups")) Then
@@ -426,7 +426,7 @@ Partial Public Class frmMain
                         DeleteSearch(CInt(Node.Tag))
                     Case "Ren"
                         If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ltAdmin_SearchDBTab_Rename) Then Return
-                        TreeLableEdit = True
+                        TreeLabelEdit = True
                         Node.BeginEdit()
                     Case ""
                         Return
@@ -460,7 +460,7 @@ Partial Public Class frmMain
                         End If
                     Case "Ren"
                         If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ltAdmin_SearchDBTab_Rename) Then Return
-                        TreeLableEdit = True
+                        TreeLabelEdit = True
                         Node.BeginEdit()
                 End Select
 
@@ -556,7 +556,7 @@ Partial Public Class frmMain
                         FullTreeRefresh()
 
                     Case "Ren"
-                        TreeLableEdit = True
+                        TreeLabelEdit = True
                         Node.BeginEdit()
                     Case "Fin"
                         Dim sm As New frmSearchBox()
@@ -614,7 +614,7 @@ Partial Public Class frmMain
                 Select Case mnuItem.Text.Substring(0, 3)
                     Case "Ren"
                         If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ltOperations_Dataviews_Rename) Then Return
-                        TreeLableEdit = True
+                        TreeLabelEdit = True
                         Node.BeginEdit()
                     Case "Del"
                         If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ltOperations_Dataviews_Delete) Then Return

@@ -382,38 +382,38 @@ done:
                                 ' "Servers". Replace removes every occurrence of "(12)", not only
                                 ' the trailing one.
                                 If ClickedNode.Text.EndsWith("(" & ClickedNode.Tag.ToString & ")") Then ClickedNode.Text = ClickedNode.Text.Replace("(" & ClickedNode.Tag.ToString & ")", "").Trim
-                                TreeLableEdit = True
+                                TreeLabelEdit = True
                             ElseIf strTreeElementParent.StartsWith(FormLocalizer.GetString("Global.Searches") & "\") And ClickedNode.ImageIndex = 100 Then
                                 If ClickedNode.Text.EndsWith("(" & ClickedNode.Tag.ToString & ")") Then ClickedNode.Text = ClickedNode.Text.Replace("(" & ClickedNode.Tag.ToString & ")", "").Trim
-                                TreeLableEdit = True
+                                TreeLabelEdit = True
                             ElseIf strTreeElementParent.StartsWith(FormLocalizer.GetString("Global.Scripts") & "\") Then
                                 If ClickedNode.Text.EndsWith("(" & ClickedNode.Tag.ToString & ")") Then ClickedNode.Text = ClickedNode.Text.Replace("(" & ClickedNode.Tag.ToString & ")", "").Trim
-                                TreeLableEdit = True
+                                TreeLabelEdit = True
                             ElseIf ClickedNode.FullPath.StartsWith(localizer.FormatLocalString("{0}\{1}", "Global.Admin", "Global.Users")) AndAlso ClickedNode.ImageIndex = 93 Then
                                 If ClickedNode.Text.EndsWith("(" & ClickedNode.Tag.ToString & ")") Then ClickedNode.Text = ClickedNode.Text.Replace("(" & ClickedNode.Tag.ToString & ")", "").Trim
-                                TreeLableEdit = True
+                                TreeLabelEdit = True
                             ElseIf ClickedNode.FullPath.StartsWith(localizer.FormatLocalString("{0}\{1}", "Global.Admin", "Global.Reports")) AndAlso ClickedNode.ImageIndex = 106 Then
-                                TreeLableEdit = True
+                                TreeLabelEdit = True
                             ElseIf ClickedNode.FullPath.StartsWith(localizer.FormatLocalString("{0}\{1}", "Global.Admin", "Global.ToolsAndTweaks")) AndAlso NodeDepth = 3 Then
-                                TreeLableEdit = True
+                                TreeLabelEdit = True
                             ElseIf ClickedNode.FullPath.StartsWith(localizer.FormatLocalString("{0}\{1}", "Global.Admin", "Global.Templates")) AndAlso NodeDepth = 3 Then
-                                TreeLableEdit = True
+                                TreeLabelEdit = True
                             ElseIf ClickedNode.FullPath.StartsWith(localizer.FormatLocalString("{0}\{1}", "Global.Admin", "Global.Schedules")) AndAlso NodeDepth = 3 Then
-                                TreeLableEdit = True
+                                TreeLabelEdit = True
                             ElseIf ClickedNode.FullPath.StartsWith(localizer.FormatLocalString("{0}\{1}", "Global.Admin", "Global.CustomCommands")) AndAlso NodeDepth = 3 Then
-                                TreeLableEdit = True
+                                TreeLabelEdit = True
                             ElseIf ClickedNode.FullPath.StartsWith(FormLocalizer.GetString("Global.Searches")) AndAlso NodeDepth > 1 Then
                                 If ClickedNode.Text.EndsWith("(" & ClickedNode.Tag.ToString & ")") Then ClickedNode.Text = ClickedNode.Text.Replace("(" & ClickedNode.Tag.ToString & ")", "").Trim
-                                TreeLableEdit = True
+                                TreeLabelEdit = True
                             ElseIf ClickedNode.FullPath.StartsWith(FormLocalizer.GetString("Global.Clients") & "\") AndAlso NodeDepth = 2 Then
                                 If ClickedNode.Text.EndsWith("(" & ClickedNode.Tag.ToString & ")") Then ClickedNode.Text = ClickedNode.Text.Replace("(" & ClickedNode.Tag.ToString & ")", "").Trim
-                                TreeLableEdit = True
+                                TreeLabelEdit = True
                             ElseIf ClickedNode.FullPath.StartsWith(FormLocalizer.GetString("Global.Clients") & "\") AndAlso NodeDepth = 3 AndAlso ClickedNode.Text <> FormLocalizer.GetString("Global.Contacts") Then
                                 If ClickedNode.Text.EndsWith("(" & ClickedNode.Tag.ToString & ")") Then ClickedNode.Text = ClickedNode.Text.Replace("(" & ClickedNode.Tag.ToString & ")", "").Trim
-                                TreeLableEdit = True
+                                TreeLabelEdit = True
                             ElseIf ClickedNode.FullPath.StartsWith(FormLocalizer.GetString("Global.Clients") & "\") AndAlso NodeDepth = 6 AndAlso ClickedNode.Parent.Text = FormLocalizer.GetString("Global.Monitors") Then
                                 If ClickedNode.Text.EndsWith("(" & ClickedNode.Tag.ToString & ")") Then ClickedNode.Text = ClickedNode.Text.Replace("(" & ClickedNode.Tag.ToString & ")", "").Trim
-                                TreeLableEdit = True
+                                TreeLabelEdit = True
                             End If
                         Catch ex As Exception
                         End Try
@@ -424,7 +424,7 @@ done:
                         TreeLeftClick = ClickedNode.FullPath
                         tmrTreeClick.Enabled = True
                     Else
-                        TreeLableEdit = False
+                        TreeLabelEdit = False
                         TreeLeftClick = ClickedNode.FullPath
                         TreeLastClick = TreeLeftClick
                         tmrTreeClick.Enabled = True
