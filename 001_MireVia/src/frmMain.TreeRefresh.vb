@@ -46,14 +46,14 @@ Partial Public Class frmMain
         objFrmMain.treeMain.SelectedNode = tn
     End Sub
 
-    Dim rq As Boolean
+    Dim flashInProgress As Boolean
     Friend Sub pFlashNode(ByVal tn As TreeNode)
-        ' DoEvents below pumps messages, so a second flash request could arrive mid-flash. rq
-        ' drops it instead of nesting. rq is reset after the Catch, and a Nothing tn throws at
+        ' DoEvents below pumps messages, so a second flash request could arrive mid-flash. flashInProgress
+        ' drops it instead of nesting. flashInProgress is reset after the Catch, and a Nothing tn throws at
         ' EnsureVisible and is only logged.
-        If rq Then Exit Sub
+        If flashInProgress Then Exit Sub
         Try
-            rq = True
+            flashInProgress = True
             tn.EnsureVisible()
             Dim objBG As Color = tn.BackColor, objFG As Color = tn.ForeColor
             Dim sTemp As String = tn.Text
@@ -74,7 +74,7 @@ Partial Public Class frmMain
         Catch ex As Exception
             g_Logger.LogEventHandler("pFlashNode", ex)
         End Try
-        rq = False
+        flashInProgress = False
     End Sub
 
     Friend Sub SuperRefresh()
