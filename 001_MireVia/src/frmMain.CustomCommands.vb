@@ -300,17 +300,17 @@ Partial Public Class frmMain
             'Plugin Custom Menus
             '========================================================================================================
 
-            Dim vPCC As ICustomMenu
+            Dim customMenu As ICustomMenu
 
-            For Each vPCC In objPlugin.CustomMenuPlugin.Values
+            For Each customMenu In objPlugin.CustomMenuPlugin.Values
                 'Verify that the plugin wants the menu shown to that technician
-                If vPCC.ShowMenu(g_Permissions.User.CommandLevel, g_Permissions.UserPermissionLow, SqlHelper.IntegerListToCSV(g_Permissions.User.UserClasses)) Then
+                If customMenu.ShowMenu(g_Permissions.User.CommandLevel, g_Permissions.UserPermissionLow, SqlHelper.IntegerListToCSV(g_Permissions.User.UserClasses)) Then
 
                     ' Same text layout as custom commands, with the plugin's MenuGUID in place of
                     ' the numeric ID. A dedup match below therefore needs both the same text and
                     ' the same GUID.
-                    TableName = vPCC.MenuText & vbNullChar & vPCC.MenuGUID
-                    Select Case vPCC.MenuLocation
+                    TableName = customMenu.MenuText & vbNullChar & customMenu.MenuGUID
+                    Select Case customMenu.MenuLocation
                         Case MenuLocations.mlCommandsMenu_under_CustomCommands : mnuCCommands.MenuItems(0).MenuItems.Add(TableName, New EventHandler(AddressOf SendCustomPluginCommand))
                         Case MenuLocations.mlCommandsMenu_under_CustomReports : mnuCCommands.MenuItems(1).MenuItems.Add(TableName, New EventHandler(AddressOf SendCustomPluginCommand))
                         Case MenuLocations.mlCommandsMenu_under_Groups : mnuCCommands.MenuItems(2).MenuItems.Add(TableName, New EventHandler(AddressOf SendCustomPluginCommand))

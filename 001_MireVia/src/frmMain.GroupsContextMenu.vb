@@ -168,10 +168,10 @@ Partial Public Class frmMain
             ' Only plugins placed in DataView that accept this node id, permission level and user
             ' classes get an entry. The text carries the plugin GUID after Chr(0) for
             ' SendCustomPluginCommand.
-            For Each obji As EvvaLin.Interfaces.ICustomMenu In objPlugin.CustomMenuPlugin.Values
-                If (obji.MenuLocation = EvvaLin.Interfaces.MenuLocations.DataView) Then
-                    If obji.ShowMenu(CInt(sn.Tag), g_Permissions.UserPermissionLow, SqlHelper.IntegerListToCSV(g_Permissions.User.UserClasses)) Then
-                        Dim mnuPlug As String = obji.MenuText + Chr(0) + obji.MenuGUID
+            For Each customMenu As EvvaLin.Interfaces.ICustomMenu In objPlugin.CustomMenuPlugin.Values
+                If (customMenu.MenuLocation = EvvaLin.Interfaces.MenuLocations.DataView) Then
+                    If customMenu.ShowMenu(CInt(sn.Tag), g_Permissions.UserPermissionLow, SqlHelper.IntegerListToCSV(g_Permissions.User.UserClasses)) Then
+                        Dim mnuPlug As String = customMenu.MenuText + Chr(0) + customMenu.MenuGUID
                         mnuMod.Add(New MenuItem(mnuPlug, New EventHandler(AddressOf SendCustomPluginCommand)))
                     End If
                 End If
