@@ -321,9 +321,9 @@ Partial Public Class frmMain
                     ' A True result from any policy plugin rejects the password and returns before
                     ' the change is queued.
                     If Policy.CheckPassword(objPlugin.GetUserInfo(g_Permissions.User.UserID), newPass) Then
-                        Dim PoilcyCheckErrorMessageText As String = String.Format("The password you entered did not meet the complexity requirements of the ""{0}"" plugin. Please try again.", Policy.Name)
+                        Dim PolicyCheckErrorMessageText As String = String.Format("The password you entered did not meet the complexity requirements of the ""{0}"" plugin. Please try again.", Policy.Name)
 
-                        MessageBox.Show(PoilcyCheckErrorMessageText, "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        MessageBox.Show(PolicyCheckErrorMessageText, "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Return
                     End If
                 Next
