@@ -377,16 +377,16 @@ Partial Public Class frmMain
                 modTips.ShowTipToUser("ScheduleDragGroup", My.Resources.tipScheduleDrag)
 
                 If ConfirmMessage(FormLocalizer.GetString("QuesChangeGroupTemplate"), "") = DialogResult.Yes Then
-                    Dim TemParents As String
-                    Dim TemTemplate As String
-                    Dim TemStr As String
-                    TemParents = objDB.GetSQL("Select Parents from MasterGroups Where groupID=" & targetNode.Tag.ToString, "-9999")
-                    ' TemParents ends with a comma, so appending the target id gives a full list.
+                    Dim targetParents As String
+                    Dim targetTemplateID As String
+                    Dim updateSql As String
+                    targetParents = objDB.GetSQL("Select Parents from MasterGroups Where groupID=" & targetNode.Tag.ToString, "-9999")
+                    ' targetParents ends with a comma, so appending the target id gives a full list.
                     ' The deepest group in it with a Template above 0 wins. If none is found the
                     ' result is "0".
-                    TemTemplate = objDB.GetSQL("Select Template From  MasterGroups  where mastergroups.template>0 and FIND_IN_SET(MasterGroups.GroupID,'" & TemParents & targetNode.Tag.ToString & "') order by depth desc limit 1", "0")
-                    TemStr = "Update Templates Set ScheduleID=" & dropNode.Tag.ToString & " Where TemplateID=" & TemTemplate & ";"
-                    objDB.Execute(TemStr)
+                    targetTemplateID = objDB.GetSQL("Select Template From  MasterGroups  where mastergroups.template>0 and FIND_IN_SET(MasterGroups.GroupID,'" & targetParents & targetNode.Tag.ToString & "') order by depth desc limit 1", "0")
+                    updateSql = "Update Templates Set ScheduleID=" & dropNode.Tag.ToString & " Where TemplateID=" & targetTemplateID & ";"
+                    objDB.Execute(updateSql)
                 End If
             ElseIf dropNode.ImageIndex = 191 Then 'Computers
                 If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.UpdateGroups) Then
