@@ -55,7 +55,6 @@ Partial Public Class frmMain
                 ' back.
                 dropNode.Parent.Nodes.Remove(dropNode)
                 targetNode.Nodes.Add(dropNode)
-                Dim parsbrk As String = ","
                 ' Children and Parents are comma lists with a leading and a trailing comma, such
                 ' as ",3,7,". A root group has ",". The REPLACE of ",id," with "," depends on that
                 ' shape.
