@@ -142,7 +142,7 @@ Friend Module frmMainGroupSearch
     ''' group), asks the database agent to rebuild the group memberships (command 16).
     ''' </summary>
     Friend Sub SearchGroupAdd(ByVal searchId As String, ByVal groupId As Object, ByVal master As Object, ByVal limitToParent As Boolean, ByVal db As db)
-        SendDBAgentCommand(16, groupId.ToString())
+        SendDBAgentCommand(DBAgentCommands.RebuildSubgroups, groupId.ToString())
         g_Audit.AuditAction("Auto-join search " & searchId & If(limitToParent, " (limited to parent)", ""), EvvaLinCommon.AuditManager.AuditType.Group, CInt(groupId), db)
     End Sub
 

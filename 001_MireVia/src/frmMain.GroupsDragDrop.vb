@@ -233,7 +233,7 @@ Partial Public Class frmMain
                                 ' database.
                                 Dim strSQL As String = String.Format("INSERT IGNORE INTO subGroupsNetworkDevices (groupID, deviceID) VALUES ({0},{1})", CInt(targetNode.Tag), CInt(dropNode.Tag))
                                 If objDB.Execute(strSQL) > -1 Then
-                                    modMainHelper.SendDBAgentCommand(16)
+                                    modMainHelper.SendDBAgentCommand(DBAgentCommands.RebuildSubgroups)
 
                                     ' sp_FixMasterGroups takes the group id, then one member id in
                                     ' the computer, device or contact position, with 0 in the
@@ -254,7 +254,7 @@ Partial Public Class frmMain
 
                                 Dim strSQL As String = String.Format("INSERT IGNORE INTO subGroupsContacts (groupID, contactID) VALUES ({0},{1})", CInt(targetNode.Tag), CInt(dropNode.Tag))
                                 If objDB.Execute(strSQL) > -1 Then
-                                    modMainHelper.SendDBAgentCommand(16)
+                                    modMainHelper.SendDBAgentCommand(DBAgentCommands.RebuildSubgroups)
 
                                     objDB.Execute(String.Format("call sp_FixMasterGroups({0}, 0, 0, {1});", CInt(targetNode.Tag), CInt(dropNode.Tag)))
 
@@ -274,7 +274,7 @@ Partial Public Class frmMain
 
                                     Dim strSQL As String = String.Format("INSERT IGNORE INTO subGroups (groupID, computerID) VALUES ({0},{1})", CInt(targetNode.Tag), CInt(dropNode.Tag))
                                     If objDB.Execute(strSQL) > -1 Then
-                                        modMainHelper.SendDBAgentCommand(16)
+                                        modMainHelper.SendDBAgentCommand(DBAgentCommands.RebuildSubgroups)
 
                                         objDB.Execute(String.Format("call sp_FixMasterGroups({0}, {1}, 0, 0);", CInt(targetNode.Tag), CInt(dropNode.Tag)))
 
@@ -434,7 +434,7 @@ Partial Public Class frmMain
                     End If
                     Dim strSQL As String = String.Format("INSERT IGNORE INTO subGroupsNetworkDevices (groupID, deviceID) VALUES ({0},{1})", CInt(targetNode.Tag), CInt(dropNode.Tag))
                     If objDB.Execute(strSQL) > -1 Then
-                        modMainHelper.SendDBAgentCommand(16)
+                        modMainHelper.SendDBAgentCommand(DBAgentCommands.RebuildSubgroups)
 
                         objDB.Execute(String.Format("call sp_FixMasterGroups({0}, 0, {1}, 0);", CInt(targetNode.Tag), CInt(dropNode.Tag)))
                         With targetNode.Nodes.Add(dropNode.Text)
@@ -451,7 +451,7 @@ Partial Public Class frmMain
 
                     Dim strSQL As String = String.Format("INSERT IGNORE INTO subGroupsContacts (groupID, contactID) VALUES ({0},{1});", CInt(targetNode.Tag), CInt(dropNode.Tag))
                     If objDB.Execute(strSQL) > -1 Then
-                        modMainHelper.SendDBAgentCommand(16)
+                        modMainHelper.SendDBAgentCommand(DBAgentCommands.RebuildSubgroups)
 
                         objDB.Execute(String.Format("call sp_FixMasterGroups({0}, 0, 0, {1});", CInt(targetNode.Tag), CInt(dropNode.Tag)))
 
@@ -471,7 +471,7 @@ Partial Public Class frmMain
 
                         Dim strSQL As String = String.Format("INSERT IGNORE INTO subGroups (groupID, computerID) VALUES ({0},{1});", CInt(targetNode.Tag), CInt(dropNode.Tag))
                         If objDB.Execute(strSQL) > -1 Then
-                            modMainHelper.SendDBAgentCommand(16)
+                            modMainHelper.SendDBAgentCommand(DBAgentCommands.RebuildSubgroups)
 
                             objDB.Execute(String.Format("call sp_FixMasterGroups({0}, {1}, 0, 0);", CInt(targetNode.Tag), CInt(dropNode.Tag)))
 
