@@ -74,7 +74,7 @@ Partial Public Class frmMain
                                             objFrmMain.Invoke(New OpenWindow_Delegate(AddressOf OpenWindow_Clients), New Object() {Nothing, Nothing, CInt(splitCommand(1))})
 
                                         Case "vnc"
-                                            sendCommand(CInt(splitCommand(1).TrimStart("N")), 209, objConfig.Main("RedirHostName").ToString & "|" & objConfig.Main("RedirPassCode").ToString & "|" & IIf(objConfig.ServerName.ToLower.StartsWith("http"), "|*", "").ToString, -3, False, 0, "", False, False, False, 0, 0, "LabVNC", "", 0)
+                                            sendCommand(CInt(splitCommand(1).TrimStart("N")), modEnums.RemoteCommandIDs.LabVNC, objConfig.Main("RedirHostName").ToString & "|" & objConfig.Main("RedirPassCode").ToString & "|" & IIf(objConfig.ServerName.ToLower.StartsWith("http"), "|*", "").ToString, -3, False, 0, "", False, False, False, 0, 0, "LabVNC", "", 0)
                                         Case "computerid"
                                             If (splitCommand(1).StartsWith("N") = True) Then
                                                 objFrmMain.Invoke(New OpenWindow_Delegate(AddressOf OpenWindow_NetDevice), New Object() {Nothing, Nothing, CInt(splitCommand(1).TrimStart("N"))})
