@@ -27,7 +27,7 @@ Partial Public Class frmOutput
     ''' <summary>
     ''' Time of the last status read by the tick.
     ''' </summary>
-    Dim va As Date
+    Dim m_LastStatusRead As Date
 
     Friend WithEvents splitBar_Inventory As System.Windows.Forms.Splitter
     Friend WithEvents splitBar_Browsers As System.Windows.Forms.Splitter
@@ -333,8 +333,8 @@ Partial Public Class frmOutput
 
 
             'If a Screen Shot or MsgBox TAsk is running dont re-run.
-            If (Now.Subtract(va).TotalSeconds > 30) AndAlso (Not m_Refreshing) Then
-                'va will still be <> Now if the Timer didnt call it...(as we set va=now in the timer)..
+            If (Now.Subtract(m_LastStatusRead).TotalSeconds > 30) AndAlso (Not m_Refreshing) Then
+                'm_LastStatusRead will still be <> Now if the Timer didnt call it...(as we set m_LastStatusRead=now in the timer)..
                 'if the windows is doing a refresh then there is no point
                 'doing it again, wait until the process is complete before changing the time of the
                 'next thing.
@@ -390,7 +390,7 @@ CheckStatus:
 
             objStatusTable = Nothing
 
-            va = Now
+            m_LastStatusRead = Now
             ' Re-read so the countdown uses the tag as it stands after ComputerSetDate.
             strLastRunStatus = txtLastContact.Tag.ToString
             If strLastRunStatus IsNot Nothing AndAlso IsDate(strLastRunStatus) Then
