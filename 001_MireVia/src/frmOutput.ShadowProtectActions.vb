@@ -77,7 +77,7 @@ Partial Public Class frmOutput
     ''' Wired to mnuDisable.Click and sends action 2. The handler below is wired to mnuEnable and
     ''' sends action 1.
     ''' </summary>
-    Private Sub mnuEnable_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDisable.Click
+    Private Sub mnuDisable_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDisable.Click
         Try
             If lstSPJobs.SelectedItems.Count > 0 Then
                 sendCommand(Me.m_intComputerID, 116, "2|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|3", , , , Me.Tag.ToString)
@@ -87,7 +87,7 @@ Partial Public Class frmOutput
         End Try
     End Sub
 
-    Private Sub mnuEnable_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuEnable.Click
+    Private Sub mnuEnable_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuEnable.Click
         Try
             If lstSPJobs.SelectedItems.Count > 0 Then
                 sendCommand(Me.m_intComputerID, 116, "1|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|3", , , , Me.Tag.ToString)
