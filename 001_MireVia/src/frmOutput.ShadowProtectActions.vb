@@ -327,7 +327,7 @@ Partial Public Class frmOutput
     ''' window, and all others open a search by the item's ID. With no item selected, the exception
     ''' is swallowed.
     ''' </summary>
-    Private Sub lstGroups_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstGroups.DoubleClick
+    Private Sub lstGroups_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstGroups.DoubleClick
         Try
             If lstGroups.SelectedItem.ToString.Contains("-Group") Then
                 objFrmMain.OpenWindow_Group(sender, e, modUtil.GetIDFromLBox(lstGroups))
@@ -350,7 +350,7 @@ Partial Public Class frmOutput
         End Try
     End Sub
 
-    Private Sub tab_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tabClients.Click
+    Private Sub tabClients_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tabClients.Click
         Try
             ' With no pending flag, the click landed on the already selected tab, so tabclick runs
             ' here instead.

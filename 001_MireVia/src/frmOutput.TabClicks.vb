@@ -236,7 +236,7 @@ Partial Public Class frmOutput
             Dim tabMenu As TabControl = tabClients
             Select Case e.KeyCode
                 Case Keys.F5
-                    tab_click(tabMenu, Nothing)
+                    tabClients_Click(tabMenu, Nothing)
                 Case Keys.F7
                     ' Spell check runs only when a checker has been set up.
                     If Not (g_SpellCheck Is Nothing) Then g_SpellCheck.SpellCheck(Me)
@@ -266,7 +266,7 @@ Partial Public Class frmOutput
                     End If
                     ' F9 steps back and wraps. With TabCount 5, index 0 becomes 4.
                     If tabMenu.SelectedIndex = 0 Then tabMenu.SelectedIndex = tabMenu.TabCount - 1 Else tabMenu.SelectedIndex -= 1
-                    tab_click(tabMenu, Nothing)
+                    tabClients_Click(tabMenu, Nothing)
                 Case Keys.F10
                     If e.Modifiers = Keys.Shift Then
                         If tabMenu.SelectedTab.Text.ToLower = "devices" Then
@@ -277,7 +277,7 @@ Partial Public Class frmOutput
                     End If
                     ' F10 steps forward and wraps. With TabCount 5, index 4 becomes 0.
                     If tabMenu.SelectedIndex = tabMenu.TabCount - 1 Then tabMenu.SelectedIndex = 0 Else tabMenu.SelectedIndex += 1
-                    tab_click(tabMenu, Nothing)
+                    tabClients_Click(tabMenu, Nothing)
                 Case Keys.F2
                     'show the replacements for this control'
                     If Me.ActiveControl.Name = "txtAlertMessage" Or Me.ActiveControl.Name = "txtInput" Then modUtil.ShowReplacements(Me, "", 0, -2, Nothing)
@@ -325,7 +325,7 @@ Partial Public Class frmOutput
     ''' tabclick dispatches on the main tab's caption, so a click on a log sub-tab refreshes the
     ''' whole logs tab.
     ''' </summary>
-    Private Sub TabControl2_Click(sender As Object, e As System.EventArgs) Handles TAppagesLogs.Click
+    Private Sub TAppagesLogs_Click(sender As Object, e As System.EventArgs) Handles TAppagesLogs.Click
         Try
             tabclick()
         Catch ex As Exception
