@@ -4,7 +4,7 @@ Imports EvvaLinCommon
 Partial Public Class frmOutput
     Inherits System.Windows.Forms.Form
 
-    Private LastRefresh As String
+    Private m_SkipNextTabClick As String
 
     Friend WithEvents lstSPDetails As System.Windows.Forms.ListView
 
@@ -343,7 +343,7 @@ Partial Public Class frmOutput
         Try
             ' Setting the flag here makes the Click that follows skip its own call. One click that
             ' switches tabs then runs tabclick once.
-            LastRefresh = "1"
+            m_SkipNextTabClick = "1"
             Call tabclick()
         Catch ex As Exception
 
@@ -354,8 +354,8 @@ Partial Public Class frmOutput
         Try
             ' With no pending flag, the click landed on the already selected tab, so tabclick runs
             ' here instead.
-            If LastRefresh = "1" Then
-                LastRefresh = ""
+            If m_SkipNextTabClick = "1" Then
+                m_SkipNextTabClick = ""
             Else
                 Call tabclick()
             End If
