@@ -466,12 +466,12 @@ Partial Public Class frmOutput
                                     cc = Nothing
                                 End If
 
-                                Dim attempt As Integer = 0
+                                Dim cmdId As Integer = 0
                                 ' Only the file name travels in the command,
                                 ' "CCUpload/name|%windir%\Temp\name". Two dropped files with the
                                 ' same name in different folders overwrite each other.
                                 sendCommand(m_intComputerID, 5, "CCUpload/" & Path.GetFileName(FiletoTransfer) & "|%windir%\Temp\" & Path.GetFileName(FiletoTransfer), -1, False, 0,
-                                       Me.Tag.ToString, False, False, False, 0, 0, "", "", attempt)
+                                       Me.Tag.ToString, False, False, False, 0, 0, "", "", cmdId)
 
                             Catch ex As Exception
                                 ' This message appears for any failure in the block, including
@@ -486,9 +486,9 @@ Partial Public Class frmOutput
                                 If Not File.Exists(objConfig.Main("ElnoLin").ToString & "\Transfer\CCUpload\" & Path.GetFileName(FiletoTransfer)) OrElse MsgBox("Replace File On server?", MsgBoxStyle.YesNo) = vbYes Then
                                     File.Copy(FiletoTransfer, objConfig.Main("ElnoLin").ToString & "\Transfer\CCUpload\" & Path.GetFileName(FiletoTransfer), True)
                                 End If
-                                Dim attempt As Integer = 0
+                                Dim cmdId As Integer = 0
                                 sendCommand(m_intComputerID, 5, "CCUpload/" & Path.GetFileName(FiletoTransfer) & "|%windir%\Temp\" & Path.GetFileName(FiletoTransfer), -1, False, 0,
-                                       Me.Tag.ToString, False, False, False, 0, 0, "", "", attempt)
+                                       Me.Tag.ToString, False, False, False, 0, 0, "", "", cmdId)
                             Else
                                 MsgBox("ElnoLin Folder does not exist, File Upload Disabled.", MsgBoxStyle.Critical)
                             End If
@@ -500,11 +500,11 @@ Partial Public Class frmOutput
                 ' above. The outer Catch reports any failure.
                 Dim URL As String = CStr(e.Data.GetData("Text"))
                 If MsgBox("Download " & URL & " to this computers %windir%\Temp\ Directory", vbYesNo, "URL Transmit") = vbYes Then
-                    Dim attempt As Integer = 0
+                    Dim cmdId As Integer = 0
                     ' Path.GetFileName keeps the last segment of the URL. Example:
                     ' "dl/tools/a.zip" becomes "a.zip".
                     sendCommand(m_intComputerID, 6, URL & "|%windir%\Temp\" & Path.GetFileName(URL), -1, False, 0,
-                                       Me.Tag.ToString, False, False, False, 0, 0, "", "", attempt)
+                                       Me.Tag.ToString, False, False, False, 0, 0, "", "", cmdId)
                 End If
             End If
         Catch ex As Exception

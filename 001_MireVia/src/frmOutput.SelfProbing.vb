@@ -381,11 +381,11 @@ Partial Public Class frmOutput
                 MsgBox("Access Denied, you must have Send commands permission", vbOKOnly + vbCritical)
                 Return
             End If
-            Dim z As Integer
-            ' The two commands are queued in this order, and z is zeroed before the second call.
-            modCommands.sendCommand(m_intComputerID, 2, "%Windir%\System32\PowerCfg.exe!!!/S " & selectedPowerProfile, -1, False, 0, "", False, False, False, 0, 0, "", "", z)
-            z = 0
-            modCommands.sendCommand(m_intComputerID, 123, "", -1, False, 0, "", False, False, False, 0, 0, "", "", z)
+            Dim cmdId As Integer
+            ' The two commands are queued in this order, and cmdId is zeroed before the second call.
+            modCommands.sendCommand(m_intComputerID, 2, "%Windir%\System32\PowerCfg.exe!!!/S " & selectedPowerProfile, -1, False, 0, "", False, False, False, 0, 0, "", "", cmdId)
+            cmdId = 0
+            modCommands.sendCommand(m_intComputerID, 123, "", -1, False, 0, "", False, False, False, 0, 0, "", "", cmdId)
         Catch ex As Exception
         End Try
     End Sub
