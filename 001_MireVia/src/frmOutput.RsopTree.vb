@@ -22,7 +22,7 @@ Partial Public Class frmOutput
         treeRSOP.Nodes.Clear()
         Dim rNode As TreeNode, checkNode As TreeNode, tmpArr As ArrayList
         Dim nodeArr As ArrayList, tmpHash As Hashtable, tmpAgentArr As ArrayList, hfArr As ArrayList, nSearchArr As ArrayList
-        Dim als As DataSet, tmp As DataSet, tmp2 As DataSet
+        Dim alertTemplates As DataSet, tmp As DataSet, tmp2 As DataSet
         Dim tmpDrivID As Integer
         'Antivirus Policies
         Dim avRoot As TreeNode
@@ -167,12 +167,12 @@ Partial Public Class frmOutput
             nSearchArr = New ArrayList
             tmpAgentArr = New ArrayList
             tmpHash = New Hashtable
-            Dim agentIG As DataSet, agentDA As DataSet
+            Dim agentIgnore As DataSet, autofixIgnore As DataSet
             ' These three sets are loaded once and searched in memory for every monitor in the
             ' group loop below, so they must stay alive until that loop ends.
-            als = objDB.ExecuteDataTable("SELECT alertactionid, name AS 'Template' FROM alerttemplate ORDER BY alertactionid ASC")
-            agentIG = objDB.ExecuteDataTable("SELECT * FROM agentignore")
-            agentDA = objDB.ExecuteDataTable("SELECT * FROM autofixignore")
+            alertTemplates = objDB.ExecuteDataTable("SELECT alertactionid, name AS 'Template' FROM alerttemplate ORDER BY alertactionid ASC")
+            agentIgnore = objDB.ExecuteDataTable("SELECT * FROM agentignore")
+            autofixIgnore = objDB.ExecuteDataTable("SELECT * FROM autofixignore")
             'Passwords Nodes
             tmp = Nothing
             Try
@@ -311,8 +311,8 @@ Partial Public Class frmOutput
                                                         .Nodes.Add("Group: " & getGroupName(CInt(tmpRow("GroupID")))).Tag = "G" & tmpRow("GroupID").ToString
                                                     End If
 
-                                                    If Not tmpRow2.IsNull("AlertA") AndAlso CInt(tmpRow2("AlertA")) > 0 AndAlso Not als Is Nothing AndAlso als.Tables(0).Rows.Count > 0 Then
-                                                        For Each tmpRow3 As DataRow In als.Tables(0).Rows
+                                                    If Not tmpRow2.IsNull("AlertA") AndAlso CInt(tmpRow2("AlertA")) > 0 AndAlso Not alertTemplates Is Nothing AndAlso alertTemplates.Tables(0).Rows.Count > 0 Then
+                                                        For Each tmpRow3 As DataRow In alertTemplates.Tables(0).Rows
                                                             If CInt(tmpRow3(0)) = CInt(tmpRow2("AlertA")) Then
                                                                 .Nodes.Add("Alert Template: " & tmpRow3(1).ToString)
                                                                 Exit For
@@ -390,17 +390,17 @@ Partial Public Class frmOutput
                                             ' computer, and under Ignored when agentignore does.
                                             ' Each copy is made at most once.
                                             If Not monNode Is Nothing Then
-                                                If Not agentIG Is Nothing OrElse Not agentDA Is Nothing Then
-                                                    If Not agentDA Is Nothing AndAlso agentDA.Tables(0).Rows.Count > 0 Then
-                                                        For Each tmpIgnRow As DataRow In agentDA.Tables(0).Rows
+                                                If Not agentIgnore Is Nothing OrElse Not autofixIgnore Is Nothing Then
+                                                    If Not autofixIgnore Is Nothing AndAlso autofixIgnore.Tables(0).Rows.Count > 0 Then
+                                                        For Each tmpIgnRow As DataRow In autofixIgnore.Tables(0).Rows
                                                             If CInt(tmpIgnRow("AgentID")) = CInt(tmpRow2("AgentID")) AndAlso CInt(tmpIgnRow("ComputerID")) = m_intComputerID Then
                                                                 monRoot.Nodes(3).Nodes.Add(CType(monNode.Clone, TreeNode))
                                                                 Exit For
                                                             End If
                                                         Next
                                                     End If
-                                                    If Not agentIG Is Nothing AndAlso agentIG.Tables(0).Rows.Count > 0 Then
-                                                        For Each tmpIgnRow As DataRow In agentIG.Tables(0).Rows
+                                                    If Not agentIgnore Is Nothing AndAlso agentIgnore.Tables(0).Rows.Count > 0 Then
+                                                        For Each tmpIgnRow As DataRow In agentIgnore.Tables(0).Rows
                                                             If CInt(tmpIgnRow("AgentID")) = CInt(tmpRow2("AgentID")) AndAlso CInt(tmpIgnRow("ComputerID")) = m_intComputerID Then
                                                                 monRoot.Nodes(0).Nodes.Add(CType(monNode.Clone, TreeNode))
                                                                 Exit For
@@ -449,9 +449,9 @@ Partial Public Class frmOutput
             Catch ex As Exception
             End Try
             ' These are released only after the group loop, which reads them for every monitor.
-            als.Dispose()
-            agentDA.Dispose()
-            agentIG.Dispose()
+            alertTemplates.Dispose()
+            autofixIgnore.Dispose()
+            agentIgnore.Dispose()
 
             'Patching Nodes
             Try
