@@ -16,7 +16,7 @@ Partial Public Class frmOutput
                 " or Agents.IDField='" & m_intComputerID & "')"
 
             ' The list's tag records which computer it was filled for.
-            lstSAgentDisplay.Tag = CInt(m_intComputerID)
+            lstSAgentDisplay.Tag = m_intComputerID
             ' Monitors of other computers are included when their IDField matches this computer's
             ' ID, so those rows get the owning computer's name as a prefix in AgentsName.
             Dim rsAgents As DataSet = objDB.ExecuteDataTable(
