@@ -430,7 +430,7 @@ Partial Public Class frmOutput
         End If
     End Sub
 
-#Region " Drag Drop Section Of New Feature ~nf~ "
+#Region " Drag Drop "
 
     Private Sub frmOutput_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragEnter
         ' Other data leaves Effect at None, so no DragDrop event follows.
