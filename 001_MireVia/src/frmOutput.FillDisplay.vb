@@ -171,17 +171,17 @@ Partial Public Class frmOutput
                     Case "Delete"
                         ' With nothing selected, SelectedItems(0) throws and the Catch logs it and
                         ' ends the command.
-                        sendCommand(m_intComputerID, 52, "%ltsvcdir%\TFTP\" & lstLocalTFTP.SelectedItems(0).Text, -1, False, 0, Me.Tag.ToString, False, False, False, 0, 0, "", "", 0)
-                        sendCommand(m_intComputerID, 124, "", -1, False, 0, Me.Tag.ToString, False, False, False, 0, 0, "", "", 0) 'Refresh TFTP List
+                        sendCommand(m_intComputerID, RemoteCommandIDs.DelFile, "%ltsvcdir%\TFTP\" & lstLocalTFTP.SelectedItems(0).Text, -1, False, 0, Me.Tag.ToString, False, False, False, 0, 0, "", "", 0)
+                        sendCommand(m_intComputerID, RemoteCommandIDs.ReSendNetworkInventory, "", -1, False, 0, Me.Tag.ToString, False, False, False, 0, 0, "", "", 0) 'Refresh TFTP List
                     Case "Transfer"
-                        sendCommand(m_intComputerID, 4, "%ltsvcdir%\TFTP\" & lstLocalTFTP.SelectedItems(0).Text, -1, False, 0, Me.Tag.ToString, False, False, False, 0, 0, "", "", 0)
+                        sendCommand(m_intComputerID, RemoteCommandIDs.Upload, "%ltsvcdir%\TFTP\" & lstLocalTFTP.SelectedItems(0).Text, -1, False, 0, Me.Tag.ToString, False, False, False, 0, 0, "", "", 0)
                 End Select
             Else
                 msgstring = objMNU.Text
                 Select Case msgstring
                     Case "Transfer"
-                        sendCommand(m_intComputerID, 5, "TFTP/" & lstEvvalinTFTP.SelectedItems(0).Text & "|%ltsvcdir%\TFTP\" & lstEvvalinTFTP.SelectedItems(0).Text, -1, False, 0, Me.Tag.ToString, False, False, False, 0, 0, "", "", 0)
-                        sendCommand(m_intComputerID, 124, "", -1, False, 0, Me.Tag.ToString, False, False, False, 0, 0, "", "", 0) 'Refresh TFTP List
+                        sendCommand(m_intComputerID, RemoteCommandIDs.DownLoad_LT, "TFTP/" & lstEvvalinTFTP.SelectedItems(0).Text & "|%ltsvcdir%\TFTP\" & lstEvvalinTFTP.SelectedItems(0).Text, -1, False, 0, Me.Tag.ToString, False, False, False, 0, 0, "", "", 0)
+                        sendCommand(m_intComputerID, RemoteCommandIDs.ReSendNetworkInventory, "", -1, False, 0, Me.Tag.ToString, False, False, False, 0, 0, "", "", 0) 'Refresh TFTP List
                 End Select
             End If
         Catch ex As Exception

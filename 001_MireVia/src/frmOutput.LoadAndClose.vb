@@ -125,7 +125,7 @@ Partial Public Class frmOutput
             ' sent if FasTalk is already on or the computer is offline.
             If CInt(computersHash("HeartbeatEnable")) <> 1 OrElse objConfig.HBForceFasTalk Then
                 If CBool(objConfig.Windows("AutoFastTalk")) And Not m_bFastTalk And Not m_bOffline Then
-                    sendCommand(ComputerID, 35, "1", -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
+                    sendCommand(ComputerID, RemoteCommandIDs.FastTalk, "1", -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
                 ElseIf CBool(objConfig.Windows("ShowFastTalk")) And Not m_bFastTalk And Not m_bOffline Then
                     Dim msgReturned As MsgBoxResult = MsgBox("[ FasTalk is currently DISABLED ]" & vbCrLf & vbCrLf & _
                                                              "  Enabling FasTalk will increase the rate in which the remote PC " & vbCrLf & _
@@ -133,7 +133,7 @@ Partial Public Class frmOutput
                                                              "  ( This warning can be turned off from the Options Window. ) " & vbCrLf & vbCrLf & _
                                                              "    * Enable FasTalk Now?", MsgBoxStyle.YesNo, "Enable FasTalk?")
                     If msgReturned = MsgBoxResult.Yes Then
-                        sendCommand(ComputerID, 35, "1", -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
+                        sendCommand(ComputerID, RemoteCommandIDs.FastTalk, "1", -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
                     End If
                 End If
             End If

@@ -21,7 +21,7 @@ Partial Public Class frmOutput
 
     ' FasTalk on/off: command 35 with "1" turns it on, "0" turns it off.
     Private Sub btnFastTalk_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnFasTalk.Click
-        sendCommand(ComputerID, 35, If(m_bFastTalk, "0", "1"), -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
+        sendCommand(ComputerID, RemoteCommandIDs.FastTalk, If(m_bFastTalk, "0", "1"), -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
         m_bFastTalk = Not m_bFastTalk
     End Sub
 

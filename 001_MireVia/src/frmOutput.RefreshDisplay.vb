@@ -470,7 +470,7 @@ Partial Public Class frmOutput
                                 ' Only the file name travels in the command,
                                 ' "CCUpload/name|%windir%\Temp\name". Two dropped files with the
                                 ' same name in different folders overwrite each other.
-                                sendCommand(m_intComputerID, 5, "CCUpload/" & Path.GetFileName(FiletoTransfer) & "|%windir%\Temp\" & Path.GetFileName(FiletoTransfer), -1, False, 0,
+                                sendCommand(m_intComputerID, RemoteCommandIDs.DownLoad_LT, "CCUpload/" & Path.GetFileName(FiletoTransfer) & "|%windir%\Temp\" & Path.GetFileName(FiletoTransfer), -1, False, 0,
                                        Me.Tag.ToString, False, False, False, 0, 0, "", "", cmdId)
 
                             Catch ex As Exception
@@ -487,7 +487,7 @@ Partial Public Class frmOutput
                                     File.Copy(FiletoTransfer, objConfig.Main("ElnoLin").ToString & "\Transfer\CCUpload\" & Path.GetFileName(FiletoTransfer), True)
                                 End If
                                 Dim cmdId As Integer = 0
-                                sendCommand(m_intComputerID, 5, "CCUpload/" & Path.GetFileName(FiletoTransfer) & "|%windir%\Temp\" & Path.GetFileName(FiletoTransfer), -1, False, 0,
+                                sendCommand(m_intComputerID, RemoteCommandIDs.DownLoad_LT, "CCUpload/" & Path.GetFileName(FiletoTransfer) & "|%windir%\Temp\" & Path.GetFileName(FiletoTransfer), -1, False, 0,
                                        Me.Tag.ToString, False, False, False, 0, 0, "", "", cmdId)
                             Else
                                 MsgBox("ElnoLin Folder does not exist, File Upload Disabled.", MsgBoxStyle.Critical)
@@ -503,7 +503,7 @@ Partial Public Class frmOutput
                     Dim cmdId As Integer = 0
                     ' Path.GetFileName keeps the last segment of the URL. Example:
                     ' "dl/tools/a.zip" becomes "a.zip".
-                    sendCommand(m_intComputerID, 6, URL & "|%windir%\Temp\" & Path.GetFileName(URL), -1, False, 0,
+                    sendCommand(m_intComputerID, RemoteCommandIDs.DownLoad, URL & "|%windir%\Temp\" & Path.GetFileName(URL), -1, False, 0,
                                        Me.Tag.ToString, False, False, False, 0, 0, "", "", cmdId)
                 End If
             End If

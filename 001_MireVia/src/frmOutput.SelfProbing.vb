@@ -383,9 +383,9 @@ Partial Public Class frmOutput
             End If
             Dim cmdId As Integer
             ' The two commands are queued in this order, and cmdId is zeroed before the second call.
-            modCommands.sendCommand(m_intComputerID, 2, "%Windir%\System32\PowerCfg.exe!!!/S " & selectedPowerProfile, -1, False, 0, "", False, False, False, 0, 0, "", "", cmdId)
+            modCommands.sendCommand(m_intComputerID, RemoteCommandIDs.Execute, "%Windir%\System32\PowerCfg.exe!!!/S " & selectedPowerProfile, -1, False, 0, "", False, False, False, 0, 0, "", "", cmdId)
             cmdId = 0
-            modCommands.sendCommand(m_intComputerID, 123, "", -1, False, 0, "", False, False, False, 0, 0, "", "", cmdId)
+            modCommands.sendCommand(m_intComputerID, RemoteCommandIDs.ResendSystemInfo, "", -1, False, 0, "", False, False, False, 0, 0, "", "", cmdId)
         Catch ex As Exception
         End Try
     End Sub

@@ -21,27 +21,27 @@ Partial Public Class frmOutput
                     ' selected. Any exception, such as an unset form Tag, ends the handler
                     ' silently, and no later command is queued.
                     If lstSPJobs.SelectedItems.Count > 0 Then
-                        sendCommand(Me.m_intComputerID, 116, "6|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|3", , , , Me.Tag.ToString)
+                        sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "6|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|3", , , , Me.Tag.ToString)
                         ' Every job action is followed by the same "0|0|0" request that Refresh
                         ' queues, so updated status is requested after the change. The action must
                         ' be queued first.
-                        sendCommand(Me.m_intComputerID, 116, "0|0|0", , , , Me.Tag.ToString)
+                        sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "0|0|0", , , , Me.Tag.ToString)
                     End If
                 Case "Cancel"
                     If lstSPJobs.SelectedItems.Count > 0 Then
-                        sendCommand(Me.m_intComputerID, 116, "5|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|1", , , , Me.Tag.ToString)
-                        sendCommand(Me.m_intComputerID, 116, "0|0|0", , , , Me.Tag.ToString)
+                        sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "5|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|1", , , , Me.Tag.ToString)
+                        sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "0|0|0", , , , Me.Tag.ToString)
                     End If
                 Case "New"
                         NewShadowProtect()
                 Case "Delete"
                     If lstSPJobs.SelectedItems.Count > 0 Then
-                        sendCommand(Me.m_intComputerID, 116, "4|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|1", , , , Me.Tag.ToString)
-                        sendCommand(Me.m_intComputerID, 116, "0|0|0", , , , Me.Tag.ToString)
+                        sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "4|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|1", , , , Me.Tag.ToString)
+                        sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "0|0|0", , , , Me.Tag.ToString)
                     End If
                 Case "Edit"
                 Case "Refresh"
-                    sendCommand(Me.m_intComputerID, 116, "0|0|0", , , , Me.Tag.ToString)
+                    sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "0|0|0", , , , Me.Tag.ToString)
                 Case "Details"
                     TabControl2.SelectedTab = tabSPDetails
                 Case Else
@@ -56,8 +56,8 @@ Partial Public Class frmOutput
         Try
             If lstSPJobs.SelectedItems.Count > 0 Then
                 ' This sends 1 as the third field, while MenuItem3 and the toolbar Run send 3.
-                sendCommand(Me.m_intComputerID, 116, "6|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|1", , , , Me.Tag.ToString)
-                sendCommand(Me.m_intComputerID, 116, "0|0|0", , , , Me.Tag.ToString)
+                sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "6|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|1", , , , Me.Tag.ToString)
+                sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "0|0|0", , , , Me.Tag.ToString)
             End If
         Catch ex As Exception
         End Try
@@ -66,8 +66,8 @@ Partial Public Class frmOutput
     Private Sub MenuItem3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         Try
             If lstSPJobs.SelectedItems.Count > 0 Then
-                sendCommand(Me.m_intComputerID, 116, "6|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|3", , , , Me.Tag.ToString)
-                sendCommand(Me.m_intComputerID, 116, "0|0|0", , , , Me.Tag.ToString)
+                sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "6|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|3", , , , Me.Tag.ToString)
+                sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "0|0|0", , , , Me.Tag.ToString)
             End If
         Catch ex As Exception
         End Try
@@ -80,8 +80,8 @@ Partial Public Class frmOutput
     Private Sub mnuDisable_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDisable.Click
         Try
             If lstSPJobs.SelectedItems.Count > 0 Then
-                sendCommand(Me.m_intComputerID, 116, "2|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|3", , , , Me.Tag.ToString)
-                sendCommand(Me.m_intComputerID, 116, "0|0|0", , , , Me.Tag.ToString)
+                sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "2|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|3", , , , Me.Tag.ToString)
+                sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "0|0|0", , , , Me.Tag.ToString)
             End If
         Catch ex As Exception
         End Try
@@ -90,8 +90,8 @@ Partial Public Class frmOutput
     Private Sub mnuEnable_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuEnable.Click
         Try
             If lstSPJobs.SelectedItems.Count > 0 Then
-                sendCommand(Me.m_intComputerID, 116, "1|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|3", , , , Me.Tag.ToString)
-                sendCommand(Me.m_intComputerID, 116, "0|0|0", , , , Me.Tag.ToString)
+                sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "1|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|3", , , , Me.Tag.ToString)
+                sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "0|0|0", , , , Me.Tag.ToString)
             End If
         Catch ex As Exception
         End Try
@@ -100,8 +100,8 @@ Partial Public Class frmOutput
     Private Sub MenuItem8_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem8.Click
         Try
             If lstSPJobs.SelectedItems.Count > 0 Then
-                sendCommand(Me.m_intComputerID, 116, "4|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|3", , , , Me.Tag.ToString)
-                sendCommand(Me.m_intComputerID, 116, "0|0|0", , , , Me.Tag.ToString)
+                sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "4|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|3", , , , Me.Tag.ToString)
+                sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "0|0|0", , , , Me.Tag.ToString)
             End If
         Catch ex As Exception
         End Try
@@ -122,8 +122,8 @@ Partial Public Class frmOutput
                     End If
                 Case "Delete All"
                     ' Needs no selection. It always sends job field 1.
-                    sendCommand(Me.m_intComputerID, 116, "3|1|1", , , , Me.Tag.ToString)
-                    sendCommand(Me.m_intComputerID, 116, "0|0|0", , , , Me.Tag.ToString)
+                    sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "3|1|1", , , , Me.Tag.ToString)
+                    sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "0|0|0", , , , Me.Tag.ToString)
                 Case Else
             End Select
         Catch ex As Exception
@@ -290,8 +290,8 @@ Partial Public Class frmOutput
                     str &= "1, " & sdfrmWizShadowProtect.dtpinStart.Value.ToString("HH:mm:ss") & ", " & sdfrmWizShadowProtect.dtpIncStop.Value.ToString("HH:mm:ss") & "," & sdfrmWizShadowProtect.txtMinutes.Text & "," & idaysofweek & ",0,0!"
                 End If
                 ' Command 117 creates the job, and the status request then follows it.
-                sendCommand(Me.m_intComputerID, 117, str, , , , Me.Tag.ToString)
-                sendCommand(Me.m_intComputerID, 116, "0|0|0", , , , Me.Tag.ToString)
+                sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectCreate, str, , , , Me.Tag.ToString)
+                sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "0|0|0", , , , Me.Tag.ToString)
             End If
         Catch ex As Exception
         Finally

@@ -274,7 +274,7 @@ Partial Public Class frmOutput
 
     Private Sub btnRePush_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRePush.Click
         ' Me.Tag must be set before this is clicked, or ToString throws.
-        sendCommand(m_intComputerID, 126, "1|0", -1, , , Me.Tag.ToString)
+        sendCommand(m_intComputerID, RemoteCommandIDs.ProbeControl, "1|0", -1, , , Me.Tag.ToString)
     End Sub
 
     Private Sub btnReinventoryDevices_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnReinventoryDevices.Click
@@ -301,22 +301,22 @@ Partial Public Class frmOutput
     ''' </summary>
     Private Sub MenuItem7_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem7.Click
         If lstSPJobs.SelectedItems.Count > 0 Then
-            sendCommand(m_intComputerID, 116, "6|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|1", -1, , , Me.Tag.ToString)
-            sendCommand(m_intComputerID, 116, "0|0|0", -1, , , Me.Tag.ToString)
+            sendCommand(m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "6|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|1", -1, , , Me.Tag.ToString)
+            sendCommand(m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "0|0|0", -1, , , Me.Tag.ToString)
         End If
     End Sub
 
     Private Sub MenuItem10_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem10.Click
         If lstSPJobs.SelectedItems.Count > 0 Then
-            sendCommand(m_intComputerID, 116, "6|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|2", -1, , , Me.Tag.ToString)
-            sendCommand(m_intComputerID, 116, "0|0|0", -1, , , Me.Tag.ToString)
+            sendCommand(m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "6|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|2", -1, , , Me.Tag.ToString)
+            sendCommand(m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "0|0|0", -1, , , Me.Tag.ToString)
         End If
     End Sub
 
     Private Sub MenuItem9_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem9.Click
         If lstSPJobs.SelectedItems.Count > 0 Then
-            sendCommand(m_intComputerID, 116, "6|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|3", -1, , , Me.Tag.ToString)
-            sendCommand(m_intComputerID, 116, "0|0|0", -1, , , Me.Tag.ToString)
+            sendCommand(m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "6|" & lstSPJobs.SelectedItems(0).Tag.ToString & "|3", -1, , , Me.Tag.ToString)
+            sendCommand(m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "0|0|0", -1, , , Me.Tag.ToString)
         End If
     End Sub
 
