@@ -160,7 +160,7 @@ Partial Module modCommands
                                 ' sent before the custom command, so the install is queued ahead
                                 ' of it.
                                 If sAppLine <> "" AndAlso objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & p, "-9999").IndexOf(commandInfo("AppID").ToString & ",") = -1 Then
-                                    sendCommand(p, 3, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
+                                    sendCommand(p, modEnums.RemoteCommandIDs.Install, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
                                 End If
                                 Dim doScriptCommandReplacement As String = ""
                                 Dim lvsupdates As String = ""
@@ -185,7 +185,7 @@ Partial Module modCommands
                     End If
                     If c.bAllLocations Then
                         For Each p As Integer In modClients.getComputerIDsFromClient(c.ClientID)
-                            If sAppLine <> "" AndAlso objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & p, "-9999").IndexOf(commandInfo("AppID").ToString & ",") = -1 Then sendCommand(p, 3, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
+                            If sAppLine <> "" AndAlso objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & p, "-9999").IndexOf(commandInfo("AppID").ToString & ",") = -1 Then sendCommand(p, modEnums.RemoteCommandIDs.Install, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
                             Dim doScriptCommandReplacement As String = ""
                             Dim lvsupdates As String = ""
                             Dim strComputerParams As String = strParams
@@ -204,7 +204,7 @@ Partial Module modCommands
                     End If
                     If c.bAllComputers Then
                         For Each p As Integer In modLocations.getComputerIDsFromLocation(c.LocationID)
-                            If sAppLine <> "" AndAlso objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & p, "-9999").IndexOf(commandInfo("AppID").ToString & ",") = -1 Then sendCommand(p, 3, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
+                            If sAppLine <> "" AndAlso objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & p, "-9999").IndexOf(commandInfo("AppID").ToString & ",") = -1 Then sendCommand(p, modEnums.RemoteCommandIDs.Install, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
                             Dim doScriptCommandReplacement As String = ""
                             Dim lvsupdates As String = ""
                             Dim strComputerParams As String = strParams
@@ -223,7 +223,7 @@ Partial Module modCommands
                     End If
                     If c.GroupID > 0 Then
                         For Each p As Integer In modGroups.getComputerIDsFromGroup(c.GroupID)
-                            If sAppLine <> "" AndAlso objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & p, "-9999").IndexOf(commandInfo("AppID").ToString & ",") = -1 Then sendCommand(p, 3, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
+                            If sAppLine <> "" AndAlso objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & p, "-9999").IndexOf(commandInfo("AppID").ToString & ",") = -1 Then sendCommand(p, modEnums.RemoteCommandIDs.Install, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
                             Dim doScriptCommandReplacement As String = ""
                             Dim lvsupdates As String = ""
                             Dim strComputerParams As String = strParams
@@ -242,7 +242,7 @@ Partial Module modCommands
                     End If
                     If c.SearchID > 0 Then
                         For Each p As Integer In modGroups.getComputerIDsFromSearch(c.SearchID)
-                            If sAppLine <> "" AndAlso objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & p, "-9999").IndexOf(commandInfo("AppID").ToString & ",") = -1 Then sendCommand(p, 3, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
+                            If sAppLine <> "" AndAlso objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & p, "-9999").IndexOf(commandInfo("AppID").ToString & ",") = -1 Then sendCommand(p, modEnums.RemoteCommandIDs.Install, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
                             Dim doScriptCommandReplacement As String = ""
                             Dim lvsupdates As String = ""
                             Dim strComputerParams As String = strParams
@@ -259,7 +259,7 @@ Partial Module modCommands
                         Next
                         Continue For
                     End If
-                    If sAppLine <> "" AndAlso objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & c.computerID, "-9999").IndexOf(commandInfo("AppID").ToString & ",") = -1 Then sendCommand(c.computerID, 3, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
+                    If sAppLine <> "" AndAlso objdbCMD.GetValue("Select DistributedApps From Computers where computerid=" & c.computerID, "-9999").IndexOf(commandInfo("AppID").ToString & ",") = -1 Then sendCommand(c.computerID, modEnums.RemoteCommandIDs.Install, sAppLine, -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
                     Dim doScriptCommandReplacement2 As String = ""
                     Dim lvsupdates2 As String = ""
                     Dim strComputerParams2 As String = strParams

@@ -25,7 +25,7 @@ Partial Module modCommands
                         ' missing, the lookup gives Nothing and ToString throws. The Catch logs
                         ' it, and the remaining targets are skipped.
                         Dim data As String = appInfo("AppID").ToString & "|" & appInfo("Filename").ToString & "|" & appInfo("Arguments").ToString & "|" & appInfo("postinstall").ToString & "|" & appInfo("AddReg").ToString
-                        sendCommand(l.computerID, 3, data, -1, l.ShiftClicked, 0, l.Nodekey, l.bAllClients, l.bAllLocations, l.bAllComputers, l.GroupID, l.SearchID, "", "", 0)
+                        sendCommand(l.computerID, modEnums.RemoteCommandIDs.Install, data, -1, l.ShiftClicked, 0, l.Nodekey, l.bAllClients, l.bAllLocations, l.bAllComputers, l.GroupID, l.SearchID, "", "", 0)
                     End If
                 End If
             Next

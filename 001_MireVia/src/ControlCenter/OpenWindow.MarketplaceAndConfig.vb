@@ -56,7 +56,7 @@ Partial Public Class OpenWindow
 
                     frmLoc = New frmLocation(Nothing, clientId, locationId)
                     g_OpenWindows.List.Add(windowText, frmLoc)
-                    g_Audit.AuditAction(windowText, 17, CInt(clientId), _db, "", "", "")
+                    g_Audit.AuditAction(windowText, LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, CInt(clientId), _db, "", "", "")
                 Else
                     Return Nothing
                 End If
@@ -141,7 +141,7 @@ Partial Public Class OpenWindow
             g_OpenWindows.List.Add(windowName, frmNetDevice)
             SetupWindow(frmNetDevice, windowName, Convert.ToBoolean(objConfig.Windows("Computers")), True, False)
 
-            g_Audit.AuditAction(windowName & "-" & frmNetDevice.Text, 17, id, _db, "", "", "")
+            g_Audit.AuditAction(windowName & "-" & frmNetDevice.Text, LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, id, _db, "", "", "")
         End If
 
         Select Case tabPage
@@ -351,9 +351,9 @@ Partial Public Class OpenWindow
                 SetupWindow(frm_Win, windowName, blnRO, True, False)
 
                 If windowName = "Router List" Then
-                    g_Audit.AuditAction("Open Legacy Router List", 182, 9, Nothing, "", Classes.Constants.RouterListGuid.ToString(), "Router List")
+                    g_Audit.AuditAction("Open Legacy Router List", LTAuditingLib.AUDIT_EVENTS.Dataview_Opened, 9, Nothing, "", Classes.Constants.RouterListGuid.ToString(), "Router List")
                 Else
-                    g_Audit.AuditAction(windowName & "-" & frm_Win.Text, 17, 0, _db, "", "", "")
+                    g_Audit.AuditAction(windowName & "-" & frm_Win.Text, LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, 0, _db, "", "", "")
                 End If
             End If
         Catch e As Exception

@@ -78,7 +78,7 @@ Partial Public Class OpenWindow
 
                                         Case "vnc"
                                             If IsNumeric(kvp(1)) Then
-                                                sendCommand(Convert.ToInt32(kvp(1).TrimStart("N")), 209, (objConfig.Main("RedirHostName").ToString() + "|" + objConfig.Main("RedirPassCode").ToString() + "|" + IIf(objConfig.ServerName.ToLower.StartsWith("http"), "|*", "").ToString()), -3, False, 0, "", False, False, False, 0, 0, "LabVNC", "", 0)
+                                                sendCommand(Convert.ToInt32(kvp(1).TrimStart("N")), modEnums.RemoteCommandIDs.LabVNC, (objConfig.Main("RedirHostName").ToString() + "|" + objConfig.Main("RedirPassCode").ToString() + "|" + IIf(objConfig.ServerName.ToLower.StartsWith("http"), "|*", "").ToString()), -3, False, 0, "", False, False, False, 0, 0, "LabVNC", "", 0)
                                             Else
                                                 Exit Sub
                                             End If

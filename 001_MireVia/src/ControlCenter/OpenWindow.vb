@@ -129,7 +129,7 @@ Partial Public Class OpenWindow
         Try
             ' The permission is checked before the wait cursor is set, so a denial leaves the
             ' cursor unchanged.
-            If Not g_Permissions.SystemAccess(88) Then
+            If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.PatchManager) Then
                 ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                 Return
             End If
@@ -182,7 +182,7 @@ Partial Public Class OpenWindow
     End Sub
 
     Public Sub ViewAllMonitors() Implements IOpenWindow.ViewAllMonitors
-        If Not g_Permissions.SystemAccess(74) Then
+        If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.EventInternalMons) Then
             ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
             Return
         End If
@@ -194,7 +194,7 @@ Partial Public Class OpenWindow
                 Dim frm As New frmAgentsList(0, 0, 0)
                 g_OpenWindows.List.Add(sTitle, frm)
                 SetupWindow(frm, sTitle, CBool(objConfig.Windows("Monitors")), False, False)
-                g_Audit.AuditAction(sTitle & "-" & frm.Text, 17, 0, _db, "", "", "")
+                g_Audit.AuditAction(sTitle & "-" & frm.Text, LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, 0, _db, "", "", "")
             End If
         Catch ex As Exception
             g_Logger.LogEvent(String.Format("Error opening Monitors List Window.  Message: {0}", ex.Message), EventLogEntryType.Error, 1, False)
@@ -203,7 +203,7 @@ Partial Public Class OpenWindow
 
     Public Sub Schedule(Optional ByVal id As Integer = 0) Implements IOpenWindow.Schedule
         Try
-            If Not g_Permissions.SystemAccess(6) Then
+            If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CanAccessAgentTemplates) Then
                 ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                 Return
             End If
@@ -224,7 +224,7 @@ Partial Public Class OpenWindow
                 Dim frm As New frmSchedule(CInt(id))
                 g_OpenWindows.List.Add(sTitle, frm)
                 SetupWindow(frm, sTitle, False, True, False)
-                g_Audit.AuditAction(sTitle & "-" & frm.Text, 17, id, _db, "", "", "")
+                g_Audit.AuditAction(sTitle & "-" & frm.Text, LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, id, _db, "", "", "")
             End If
         Catch ex As Exception
             g_Logger.LogEvent(String.Format("Error opening Schedules Window.  Message: {0}", ex.Message), EventLogEntryType.Error, 1, False)
@@ -253,7 +253,7 @@ Partial Public Class OpenWindow
 
     Public Sub Reports() Implements IOpenWindow.Reports
         Try
-            If Not g_Permissions.SystemAccess(12) Then
+            If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Reports) Then
                 ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                 Return
             End If
@@ -264,7 +264,7 @@ Partial Public Class OpenWindow
                 Dim frm As New frmViewReports(New System.Windows.Forms.Form)
                 g_OpenWindows.List.Add(sTitle, frm)
                 SetupWindow(frm, sTitle, False, True, False)
-                g_Audit.AuditAction(sTitle & "-" & frm.Text, 17, 0, _db, "", "", "")
+                g_Audit.AuditAction(sTitle & "-" & frm.Text, LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, 0, _db, "", "", "")
             End If
         Catch ex As Exception
             g_Logger.LogEvent(String.Format("Error opening Report Center.  Message: {0}", ex.Message), EventLogEntryType.Error, 1, False)
@@ -273,7 +273,7 @@ Partial Public Class OpenWindow
 
     Public Sub ReportManager(Optional ByRef reportId As Integer = 0) Implements IOpenWindow.ReportManager
         Try
-            If Not g_Permissions.SystemAccess(12) Then
+            If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Reports) Then
                 ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                 Return
             End If
@@ -287,7 +287,7 @@ Partial Public Class OpenWindow
                 Dim frm As New frmReport(reportId)
                 g_OpenWindows.List.Add(sTitle, frm)
                 SetupWindow(frm, sTitle, False, True, False)
-                g_Audit.AuditAction("Open Legacy Report Manager", 182, 8, Nothing, "", MireVia.ControlCenter.Classes.Constants.ReportManagerGuid.ToString(), "Report Manager")
+                g_Audit.AuditAction("Open Legacy Report Manager", LTAuditingLib.AUDIT_EVENTS.Dataview_Opened, 8, Nothing, "", MireVia.ControlCenter.Classes.Constants.ReportManagerGuid.ToString(), "Report Manager")
             End If
         Catch ex As Exception
             g_Logger.LogEvent(String.Format("Error opening Report Manager window.  Message: {0}", ex.Message), EventLogEntryType.Error, 1, False)
@@ -296,7 +296,7 @@ Partial Public Class OpenWindow
 
     Public Sub ScheduledScripts(Optional ByVal computerId As Integer = 0) Implements IOpenWindow.ScheduledScripts
         Try
-            If Not g_Permissions.SystemAccess(24) Then
+            If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Scripts) Then
                 ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                 Return
             End If
@@ -315,7 +315,7 @@ Partial Public Class OpenWindow
                 Dim frm As New frmScheduledCommands(CInt(computerId))
                 g_OpenWindows.List.Add(sTitle, frm)
                 SetupWindow(frm, sTitle, CBool(objConfig.Windows("ScheduledScripts")), True, False)
-                g_Audit.AuditAction(sTitle & "-" & frm.Text, 17, computerId, _db, "", "", "")
+                g_Audit.AuditAction(sTitle & "-" & frm.Text, LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, computerId, _db, "", "", "")
             End If
         Catch ex As Exception
             g_Logger.LogEvent(String.Format("Error opening Scheduled Scripts window.  Message: {0}", ex.Message), EventLogEntryType.Error, 1, False)
@@ -335,7 +335,7 @@ Partial Public Class OpenWindow
                 Dim frm As New ManagedServiceCatalogForm()
                 frm.Init(ManagedServiceRepository)
                 SetupWindow(frm, sTitle, False, False, False)
-                g_Audit.AuditAction("ManagedServiceCatalog-" & frm.Text, 17, 0, Nothing, "", "", "")
+                g_Audit.AuditAction("ManagedServiceCatalog-" & frm.Text, LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, 0, Nothing, "", "", "")
                 g_OpenWindows.List.Add(sTitle, frm)
             End If
         Catch ex As Exception
@@ -345,7 +345,7 @@ Partial Public Class OpenWindow
 
     Public Sub ProbeTemplates() Implements IOpenWindow.ProbeTemplates
         Try
-            If Not g_Permissions.SystemAccess(46) Then
+            If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ProbeTemplates) Then
                 ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                 Return
             End If
@@ -357,7 +357,7 @@ Partial Public Class OpenWindow
                 Dim frm As New frmProbeControlCenter()
                 g_OpenWindows.List.Add(sTitle, frm)
                 SetupWindow(frm, sTitle, CBool(objConfig.Windows("ProbeTemplates")), True, False)
-                g_Audit.AuditAction(sTitle & "-" & frm.Text, 17, 0, _db, "", "", "")
+                g_Audit.AuditAction(sTitle & "-" & frm.Text, LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, 0, _db, "", "", "")
             End If
         Catch ex As Exception
             g_Logger.LogEvent(String.Format("Error opening Probe Templates window.  Message: {0}", ex.Message), EventLogEntryType.Error, 1, False)
@@ -377,12 +377,12 @@ Partial Public Class OpenWindow
             ' A positive computerId checks access to that computer in place of the system
             ' permission. Zero or a negative value falls back to the system check.
             If computerId > 0 Then
-                If Not g_Permissions.ComputerAccess(0, computerId) Then
+                If Not g_Permissions.ComputerAccess(PermissionsManager.ComputerPermissions.Edit_Template, computerId) Then
                     ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                     Return
                 End If
             Else
-                If Not g_Permissions.SystemAccess(6) Then
+                If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CanAccessAgentTemplates) Then
                     ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                     Return
                 End If
@@ -417,7 +417,7 @@ Partial Public Class OpenWindow
                 End If
                 g_OpenWindows.List.Add(sTitle, frm)
                 SetupWindow(frm, sTitle, False, True, False)
-                g_Audit.AuditAction(sTitle & "-" & frm.Text, 17, id, _db, "", "", "")
+                g_Audit.AuditAction(sTitle & "-" & frm.Text, LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, id, _db, "", "", "")
             End If
         Catch ex As Exception
             g_Logger.LogEvent(String.Format("Error opening AgentTemplate. Message: {0}", ex.Message), EventLogEntryType.Error, 1, False)
@@ -445,7 +445,7 @@ Partial Public Class OpenWindow
     Public Sub Tickets(Optional ByVal userId As Integer = 0) Implements IOpenWindow.Tickets
         Try
 
-            If Not g_Permissions.SystemAccess(80) Then
+            If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Tickets) Then
                 ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                 Return
             End If
@@ -465,7 +465,7 @@ Partial Public Class OpenWindow
                     bWin = CBool(objConfig.Windows("Tickets"))
                 End If
                 SetupWindow(frm, sTitle, bWin, False, False)
-                g_Audit.AuditAction("Open legacy Tickets window", 17, 0, Nothing, "", "",
+                g_Audit.AuditAction("Open legacy Tickets window", LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, 0, Nothing, "", "",
                                     "Service Desk - Tickets")
             End If
         Catch ex As Exception
@@ -480,7 +480,7 @@ Partial Public Class OpenWindow
                                , Optional ByVal list As ListView = Nothing) Implements IOpenWindow.TicketToSection
         Try
             ' All three system permissions are required. Lacking any one denies access.
-            If Not g_Permissions.SystemAccess(80) OrElse Not g_Permissions.SystemAccess(3) OrElse Not g_Permissions.SystemAccess(81) Then
+            If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Tickets) OrElse Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CreateTickets) OrElse Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.EditTickets) Then
                 ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                 Return
             End If
@@ -541,7 +541,7 @@ Partial Public Class OpenWindow
                 win = New frmNTicket(ticketId, UserId)
                 g_OpenWindows.List.Add(sTitle, win)
                 SetupWindow(win, sTitle, CBool(objConfig.Windows("Ticket")), False, False)
-                g_Audit.AuditAction(sTitle & "-" & win.Text, 17, ticketId, _db, "", "", "")
+                g_Audit.AuditAction(sTitle & "-" & win.Text, LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, ticketId, _db, "", "", "")
             End If
             ' The section is applied to an existing window as well as a new one. Every other
             ' argument only takes effect when the window is first created.
@@ -558,7 +558,7 @@ Partial Public Class OpenWindow
         ' frmAlerts.
         Dim LocationId As Integer, ClientId As Integer, ComputerId As Integer
         Try
-            If Not g_Permissions.SystemAccess(77) Then
+            If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Alerts) Then
                 ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
                 Return
             End If
@@ -584,7 +584,7 @@ Partial Public Class OpenWindow
                 Dim frm As New frmAlerts(ComputerId, LocationId, ClientId, "", sTitle)
                 g_OpenWindows.List.Add(sTitle, frm)
                 SetupWindow(frm, sTitle, CBool(objConfig.Windows("Alerts")), False, False)
-                g_Audit.AuditAction("Open Alerts Dataview", 17, 0, Nothing, "", "",
+                g_Audit.AuditAction("Open Alerts Dataview", LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, 0, Nothing, "", "",
                                     "Service Desk - Alerts")
             End If
         Catch ex As Exception
