@@ -47,7 +47,7 @@ Partial Public Class OpenWindow
 
                     frmLoc = New frmLocation(Nothing, clientId, locationId)
                     g_OpenWindows.List.Add(windowText, frmLoc)
-                    g_Audit.AuditAction(windowText, 44, CInt(clientId), _db, "", "", "")
+                    g_Audit.AuditAction(windowText, 44, clientId, _db, "", "", "")
                 ElseIf locationId > 0 Then
                     If (Not objCache.Locations.ContainsKey(locationId)) Then
                         _windowService.ShowDialog("Location has no computers and your user profile does not have the 'Show All Locations' permission. Please contact your administrator to add the permission.", "Permission Denied", IxbeDor.Services.WindowService.Enums.DialogButtons.Ok)
@@ -56,7 +56,7 @@ Partial Public Class OpenWindow
 
                     frmLoc = New frmLocation(Nothing, clientId, locationId)
                     g_OpenWindows.List.Add(windowText, frmLoc)
-                    g_Audit.AuditAction(windowText, LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, CInt(clientId), _db, "", "", "")
+                    g_Audit.AuditAction(windowText, LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, clientId, _db, "", "", "")
                 Else
                     Return Nothing
                 End If

@@ -221,7 +221,7 @@ Partial Public Class OpenWindow
             If g_OpenWindows.List.ContainsKey(sTitle) Then
                 BringFormToFront(CType(g_OpenWindows.List(sTitle), frmSchedule))
             Else
-                Dim frm As New frmSchedule(CInt(id))
+                Dim frm As New frmSchedule(id)
                 g_OpenWindows.List.Add(sTitle, frm)
                 SetupWindow(frm, sTitle, False, True, False)
                 g_Audit.AuditAction(sTitle & "-" & frm.Text, LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, id, _db, "", "", "")
@@ -312,7 +312,7 @@ Partial Public Class OpenWindow
             If g_OpenWindows.List.ContainsKey(sTitle) Then
                 BringFormToFront(CType(g_OpenWindows.List(sTitle), frmScheduledCommands))
             Else
-                Dim frm As New frmScheduledCommands(CInt(computerId))
+                Dim frm As New frmScheduledCommands(computerId)
                 g_OpenWindows.List.Add(sTitle, frm)
                 SetupWindow(frm, sTitle, CBool(objConfig.Windows("ScheduledScripts")), True, False)
                 g_Audit.AuditAction(sTitle & "-" & frm.Text, LTAuditingLib.AUDIT_EVENTS.Control_Center_Window_Opened, computerId, _db, "", "", "")
