@@ -99,9 +99,7 @@ Partial Public Class ControlCenterDAL
 
         ' Whatever GetValueAsync returns, including the "-9999" default, goes through
         ' Convert.ToInt32, so the default must stay a numeric string.
-        Dim amount = Convert.ToInt32(Await _dataBaseConnection.GetValueAsync(sqlCommand, "-9999", False))
-
-        Return amount
+        Return Convert.ToInt32(Await _dataBaseConnection.GetValueAsync(sqlCommand, "-9999", False))
     End Function
 
 
@@ -148,9 +146,7 @@ Partial Public Class ControlCenterDAL
                 String.Format("`ClientID` = {0}", clientId)
         Dim sqlCommand As String = String.Format(_computersCountSqlFormat, sqlFilterCheck)
 
-        Dim amount = Convert.ToInt32(Await _dataBaseConnection.GetValueAsync(sqlCommand, "-9999", False))
-
-        Return amount
+        Return Convert.ToInt32(Await _dataBaseConnection.GetValueAsync(sqlCommand, "-9999", False))
     End Function
 
     Public Async Function GetComputersForLocationAsync(locationId As Integer) _
@@ -193,9 +189,7 @@ Partial Public Class ControlCenterDAL
                 String.Format("`LocationID` = {0}", locationId)
         Dim sqlCommand As String = String.Format(_computersCountSqlFormat, sqlFilterCheck)
 
-        Dim amount = Convert.ToInt32(Await _dataBaseConnection.GetValueAsync(sqlCommand, "-9999", False))
-
-        Return amount
+        Return Convert.ToInt32(Await _dataBaseConnection.GetValueAsync(sqlCommand, "-9999", False))
     End Function
 
 #End Region

@@ -21,33 +21,25 @@ Partial Public Class ControlCenterDAL
         ' e.g. "`ClientID` = 42".
         Dim where As String = String.Format("`ClientID` = {0}", clientId)
 
-        Dim count As Integer = Await GetContactsCountBaseAsync(where)
-
-        Return count
+        Return Await GetContactsCountBaseAsync(where)
     End Function
 
     Public Async Function GetContactsForLocationCountAsync(locationId As Integer) As Task(Of Integer) Implements IControlCenterDAL.GetContactsForLocationCountAsync
         Dim where As String = String.Format("`LocationID` = {0}", locationId)
 
-        Dim count As Integer = Await GetContactsCountBaseAsync(where)
-
-        Return count
+        Return Await GetContactsCountBaseAsync(where)
     End Function
 
     Public Async Function GetContactsForGroupCountAsync(groupId As Integer) As Task(Of Integer) Implements IControlCenterDAL.GetContactsForGroupCountAsync
         Dim countText = Await _dataBaseConnection.GetValueAsync(String.Format(_getGroupContactsCountFormat, groupId), "-9999", False)
 
         ' Convert.ToInt32 throws if the returned text is not a whole number.
-        Dim count As Integer = Convert.ToInt32(countText)
-
-        Return count
+        Return Convert.ToInt32(countText)
     End Function
 
     Public Async Function GetSystemContactsCountAsync() As Task(Of Integer) Implements IControlCenterDAL.GetSystemContactsCountAsync
         ' System contacts belong to no client and no location, so both IDs are 0.
-        Dim count As Integer = Await GetContactsCountBaseAsync("`ClientID` = 0 AND `LocationID` = 0")
-
-        Return count
+        Return Await GetContactsCountBaseAsync("`ClientID` = 0 AND `LocationID` = 0")
     End Function
     
     Public Async Function DeleteContactsAsync(contactIds As IEnumerable(Of Integer)) As Task Implements IControlCenterDAL.DeleteContactsAsync

@@ -36,8 +36,7 @@ Partial Public Class ControlCenterDAL
     Public Async Function GetRetiredAssetsForLocationCountAsync(locationId As Integer) As Task(Of Integer) Implements IControlCenterDAL.GetRetiredAssetsForLocationCountAsync
         Dim retiredAssetsCountSql = String.Format(ControlCenterDAL._retiredAssetsCountSqlFormat, $"`RetiredAssets`.`LocationID` = {locationId}")
         Dim countStr = Await _dataBaseConnection.GetValueAsync(retiredAssetsCountSql, "-9999", False)
-        Dim count = Convert.ToInt32(countStr)
-        Return count
+        Return Convert.ToInt32(countStr)
     End Function
 
     Public Async Function DeleteNetworkDevicesAsync(ids As IEnumerable(Of Integer)) As Task Implements IControlCenterDAL.DeleteNetworkDevicesAsync
@@ -89,8 +88,7 @@ Partial Public Class ControlCenterDAL
 
         Dim countSql = String.Format(_networkDevicesCountSqlFormat, whereClause)
         ' Convert.ToInt32 throws if the returned value is not numeric text.
-        Dim count = Convert.ToInt32(Await _dataBaseConnection.GetValueAsync(countSql, "-9999", False))
-        Return count
+        Return Convert.ToInt32(Await _dataBaseConnection.GetValueAsync(countSql, "-9999", False))
     End Function
 
     Public Async Function GetAllNetworkDevicesForClientAsync(clientId As Integer) As Task(Of IEnumerable(Of ControlCenter.ViewModels.Dataviews.NetworkDeviceModel)) Implements IControlCenterDAL.GetAllNetworkDevicesForClientAsync
@@ -114,8 +112,7 @@ Partial Public Class ControlCenterDAL
     Public Async Function GetAllNetworkDevicesForClientCountAsync(clientId As Integer) As Task(Of Integer) Implements IControlCenterDAL.GetAllNetworkDevicesForClientCountAsync
         ' Uses the same client filter as the list query so the count matches it.
         Dim countSql = String.Format(_networkDevicesCountSqlFormat, $"`clients`.`ClientID` = {clientId}")
-        Dim count = Convert.ToInt32(Await _dataBaseConnection.GetValueAsync(countSql, "-9999", False))
-        Return count
+        Return Convert.ToInt32(Await _dataBaseConnection.GetValueAsync(countSql, "-9999", False))
     End Function
 
 End Class

@@ -33,8 +33,7 @@ Partial Public Class ControlCenterDAL
         Dim sql = String.Format(_computersCountSqlFormat, whereClause)
         ' "-9999" is the fallback value, so a missing result converts to -9999, not 0.
         Dim computerCountStr = Await _dataBaseConnection.GetValueAsync(sql, "-9999", False)
-        Dim computerCount = Convert.ToInt32(computerCountStr)
-        Return computerCount
+        Return Convert.ToInt32(computerCountStr)
     End Function
 
     Public Async Function DoesComputerExistAsync(computerId As Integer) As Task(Of Boolean) Implements IControlCenterDAL.DoesComputerExistAsync
@@ -104,8 +103,7 @@ Partial Public Class ControlCenterDAL
 
         Dim sql = String.Format(_retiredAssetsCountSqlFormat, whereClause)
         Dim assetCountStr = Await _dataBaseConnection.GetValueAsync(sql, "-9999", False)
-        Dim assetCount = Convert.ToInt32(assetCountStr)
-        Return assetCount
+        Return Convert.ToInt32(assetCountStr)
     End Function
 
     Public Async Function GetRetiredAssetsForClientAsync(clientId As Integer) As Task(Of IEnumerable(Of RetiredAssetsModel)) Implements IControlCenterDAL.GetRetiredAssetsForClientAsync
@@ -131,7 +129,6 @@ Partial Public Class ControlCenterDAL
         Dim whereClause = $"`RetiredAssets`.`ClientID` = {clientId}"
         Dim sql = String.Format(_retiredAssetsCountSqlFormat, whereClause)
         Dim assetCountStr = Await _dataBaseConnection.GetValueAsync(sql, "-9999", False)
-        Dim assetCount = Convert.ToInt32(assetCountStr)
-        Return assetCount
+        Return Convert.ToInt32(assetCountStr)
     End Function
 End Class

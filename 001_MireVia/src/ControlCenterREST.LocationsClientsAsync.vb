@@ -40,8 +40,7 @@ Partial Public Class ControlCenterREST
             ' Clearing cached Location entries first makes the result come from the service, not
             ' from an earlier cached read.
             _repoCache.ClearCacheEntity(Of Location)()
-            Dim result = Await _repoCache.GetAllAsync(Of Location)(_genericQueryOptions)
-            Return result
+            Return Await _repoCache.GetAllAsync(Of Location)(_genericQueryOptions)
         Catch ex As Exception
             g_Logger.LogEvent($"Unable to perform GetAllLocationsAsync with REST-API call. Message: {ex.Message}", EventLogEntryType.Error, 1, False)
             LogInnerException(ex)
@@ -70,8 +69,7 @@ Partial Public Class ControlCenterREST
     Public Async Function GetAllClientsAsync() As Task(Of IEnumerable(Of Client)) Implements IControlCenterDAL.GetAllClientsAsync
         Try
             _repoCache.ClearCacheEntity(Of Client)()
-            Dim result = Await _repoCache.GetAllAsync(Of Client)(_genericQueryOptions)
-            Return result
+            Return Await _repoCache.GetAllAsync(Of Client)(_genericQueryOptions)
         Catch ex As Exception
             g_Logger.LogEvent($"Error in GetAllClientsAsync: {ex.Message}", EventLogEntryType.Error, 1, False)
             Return Enumerable.Empty(Of Client)

@@ -27,9 +27,7 @@ Partial Public Class ControlCenterREST
 
     Public Async Function GetAllSearchFoldersAsync() As Task(Of IEnumerable(Of SearchFolder)) Implements IControlCenterDAL.GetAllSearchFoldersAsync
         Try
-            Dim searchFoldes = Await _repoCache.GetAllAsync(Of SearchFolder)(_genericQueryOptions)
-
-            Return searchFoldes
+            Return Await _repoCache.GetAllAsync(Of SearchFolder)(_genericQueryOptions)
 
         Catch ex As Exception
             g_Logger.LogEvent($"Error in GetAllSearchFoldersAsync: {ex.Message}", EventLogEntryType.Error, 1, False)
@@ -56,9 +54,7 @@ Partial Public Class ControlCenterREST
     End Function
 
     Public Async Function GetSearchFolderAsync(folderId As Integer) As Task(Of SearchFolder) Implements IControlCenterDAL.GetSearchFolderAsync
-        Dim searchFolder = Await SearchFolderRepo.GetByIdAsync(folderId.ToString, _genericQueryOptions)
-
-        Return searchFolder
+        Return Await SearchFolderRepo.GetByIdAsync(folderId.ToString, _genericQueryOptions)
     End Function
 
     Public Async Function GetSearchFoldersAsync(folderIds As IEnumerable(Of Integer)) As Task(Of IEnumerable(Of SearchFolder)) Implements IControlCenterDAL.GetSearchFoldersAsync
@@ -90,9 +86,7 @@ Partial Public Class ControlCenterREST
             ' batches succeeded.
             Dim searchFolders = Await Task.WhenAll(searchFolderTasks)
             ' Results are sorted by Id, so the order of the input IDs is not kept.
-            Dim allSearchFolders As IEnumerable(Of SearchFolder) = searchFolders.SelectMany(Function(items) items).OrderBy(Function(order) order.Id)
-
-            Return allSearchFolders
+            Return searchFolders.SelectMany(Function(items) items).OrderBy(Function(order) order.Id)
 
         Catch ex As Exception
             g_Logger.LogEvent($"Error in '{Filename}' performing '{NameOf(GetSearchFoldersAsync)}'. Message: {ex.Message}", EventLogEntryType.Error, 1, False)

@@ -34,8 +34,7 @@ Partial Public Class ControlCenterREST
                 searchTasks.Add(SearchRepo.GetAllAsync(New RepositoryQueryOptions With {.PageSize = pageSize, .Page = i}))
             Next
             Dim searchResults As IEnumerable(Of Search)() = Await Task.WhenAll(searchTasks)
-            Dim allSearches = searchResults.SelectMany(Function(items) items).OrderBy(Function(order) order.Id)
-            Return allSearches
+            Return searchResults.SelectMany(Function(items) items).OrderBy(Function(order) order.Id)
         Catch ex As Exception
             ' The caller gets an empty collection, the same as when no searches exist.
             g_Logger.LogEvent(String.Format("Error in '{0}' performing '{1}'. Message: {2}", Filename, "GetAllSearchesAsync", ex.Message), EventLogEntryType.Error, 1, False)
@@ -50,8 +49,7 @@ Partial Public Class ControlCenterREST
     End Function
 
     Public Async Function GetSearchAsync(id As Integer) As Task(Of Search) Implements IControlCenterDAL.GetSearchAsync
-        Dim search As Search = Await SearchRepo.GetByIdAsync(id.ToString(), _genericQueryOptions)
-        Return search
+        Return Await SearchRepo.GetByIdAsync(id.ToString(), _genericQueryOptions)
     End Function
 
     Public Async Function GetSearchesAsync(searchIds As IEnumerable(Of Integer)) As Task(Of IEnumerable(Of Search)) Implements IControlCenterDAL.GetSearchesAsync
@@ -72,8 +70,7 @@ Partial Public Class ControlCenterREST
                 searchTasks.Add(SearchRepo.GetByIdsAsync(searchIdsStr, New RepositoryQueryOptions With {.PageSize = pageSize, .Page = i}))
             Next
             Dim searchResults As IEnumerable(Of Search)() = Await Task.WhenAll(searchTasks)
-            Dim allSearches = searchResults.SelectMany(Function(items) items).OrderBy(Function(order) order.Id)
-            Return allSearches
+            Return searchResults.SelectMany(Function(items) items).OrderBy(Function(order) order.Id)
         Catch ex As Exception
             g_Logger.LogEvent(String.Format("Error in '{0}' performing '{1}'. Message: {2}", Filename, "GetSearchesAsync", ex.Message), EventLogEntryType.Error, 1, False)
         End Try

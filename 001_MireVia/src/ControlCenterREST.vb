@@ -452,9 +452,7 @@ Partial Public Class ControlCenterREST
 
             ' Any failure is logged and yields an empty sequence, including a null group or a
             ' null Computers collection.
-            Dim computers = result.Result.Computers.Select(Function(c) New ComputerModel(c))
-
-            Return computers
+            Return result.Result.Computers.Select(Function(c) New ComputerModel(c))
         Catch ex As Exception
             modMain.g_Logger.LogEvent(String.Format("Unable to perform GetComputersForGroup with REST-API call. Message: {0}", ex.Message), EventLogEntryType.Error)
             Return Enumerable.Empty(Of ComputerModel)()
@@ -474,8 +472,7 @@ Partial Public Class ControlCenterREST
             Dim result = GroupRepository.GetById(groupId.ToString(), opts)
             ' Ids arrive as strings. One non-numeric id makes Integer.Parse throw, and then
             ' the whole result is an empty list, not a partial one.
-            Dim resultIds = result.Computers.Select(Function(c) Integer.Parse(c.Id)).ToList
-            Return resultIds
+            Return result.Computers.Select(Function(c) Integer.Parse(c.Id)).ToList
         Catch ex As Exception
             modMain.g_Logger.LogEvent(String.Format("Unable to perform GetComputerIdsForGroupId with REST-API call. Message: {0}", ex.Message), EventLogEntryType.Error)
             Return New List(Of Integer)
