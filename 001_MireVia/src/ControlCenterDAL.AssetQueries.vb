@@ -146,23 +146,23 @@ Partial Public Class ControlCenterDAL
     ''' </summary>
     Public Function GetAllComputerIdsForGroupId(groupId As Integer) As List(Of Integer) Implements IControlCenterDAL.GetAllComputerIdsForGroupId
         Dim sql As String = $"SELECT `ComputerID` FROM `subgroupwchildren` WHERE `GroupID` = {groupId};"
-        Dim commpterIds = New List(Of Integer)
+        Dim computerIds = New List(Of Integer)
 
         Using ds As DataSet = _db.ExecuteDataSet(sql)
             If IsDataSetEmpty(ds) Then
-                Return commpterIds
+                Return computerIds
             End If
 
             For Each row As DataRow In ds.Tables(0).Rows
                 Try
-                    commpterIds.Add(Convert.ToInt32(row("ComputerID")))
+                    computerIds.Add(Convert.ToInt32(row("ComputerID")))
                 Catch ex As InvalidCastException
                     LogEvent($"Unable to cast object in ControlCenterDAL GetAllComputerIdsForGroupId. {ex.Message}.")
                 End Try
             Next
         End Using
 
-        Return commpterIds
+        Return computerIds
     End Function
 
 #Region "Client APIs"

@@ -498,12 +498,12 @@ Partial Module modCommands
                                                     ' The service name comes from the row's Tag and is
                                                     ' escaped with MySqlHelper.EscapeString before it
                                                     ' goes into the SQL text.
-                                                    Dim getsvid = String.Format("SELECT ServiceID FROM services WHERE ComputerID={0} AND `Name`='{1}';", ltArgs(tI).computerID, MySql.Data.MySqlClient.MySqlHelper.EscapeString(If(ltArgs(tI).tagData, "")))
+                                                    Dim serviceIdSql = String.Format("SELECT ServiceID FROM services WHERE ComputerID={0} AND `Name`='{1}';", ltArgs(tI).computerID, MySql.Data.MySqlClient.MySqlHelper.EscapeString(If(ltArgs(tI).tagData, "")))
                                                     ' "-9999" is the default passed to GetValue, and the
                                                     ' next line compares against it. Sub-item 1's Tag is
                                                     ' overwritten only when a different value comes
                                                     ' back.
-                                                    Dim serviceid As String = objdbCMD.GetValue(getsvid, "-9999")
+                                                    Dim serviceid As String = objdbCMD.GetValue(serviceIdSql, "-9999")
                                                     If serviceid <> "-9999" Then
                                                         ltArgs(tI).ListItems(0).SubItems(1).Tag = serviceid
                                                     End If

@@ -361,8 +361,8 @@ Namespace ControlCenter
                 If g_OpenWindows.List.ContainsKey(Title) Then
                     clsWinControl.BringWindowToFront(CType(g_OpenWindows.List.Item(Title), Window))
                 Else
-                    Dim CDGC As IGridControlViewModel = New SystemContactGridControlViewModel(dal, g_WindowOpener)
-                    Dim contactsWindow = WindowService.CreateWindow(CDGC, String.Format("{0} {1}", LocalizationService.GetString("Global", "System", True),
+                    Dim contactsGridViewModel As IGridControlViewModel = New SystemContactGridControlViewModel(dal, g_WindowOpener)
+                    Dim contactsWindow = WindowService.CreateWindow(contactsGridViewModel, String.Format("{0} {1}", LocalizationService.GetString("Global", "System", True),
                                                                                          LocalizationService.GetString("Global", "Contacts", True)), True, 780, 400)
                     ' The Tag is set to the list key, and Closed is wired to
                     ' RemoveWindowFromWinControl, matching the key added below.
