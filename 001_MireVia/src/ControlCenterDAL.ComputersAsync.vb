@@ -35,13 +35,13 @@ Partial Public Class ControlCenterDAL
     End Function
 
 
-    Public Async Function GetAllComputerIdsForLocationIdAsync(groupId As Integer) As Task(Of List(Of Integer)) Implements IControlCenterDAL.GetAllComputerIdsForLocationIdAsync
+    Public Async Function GetAllComputerIdsForLocationIdAsync(locationId As Integer) As Task(Of List(Of Integer)) Implements IControlCenterDAL.GetAllComputerIdsForLocationIdAsync
         Dim sqlTCommand =
                 String.Format(
                     "SELECT `ComputerID` " &
                     "FROM `computers` " &
                     "WHERE `LocationId` = {0};",
-                    groupId)
+                    locationId)
 
         Dim computersIdsList As New List(Of Integer)
 
