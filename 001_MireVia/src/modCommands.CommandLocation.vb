@@ -300,7 +300,7 @@ Partial Module modCommands
                                     selectedIndex += 1
                                 Next
                                 selectedIndex = 0
-                            ElseIf DirectCast(sourceControl, ListView).SelectedItems.Count < 1 Then 'this is a fix for when you click out of the listview and all items get deselected.
+                            ElseIf DirectCast(sourceControl, ListView).SelectedItems.Count < 1 Then ' Clicking outside the list view deselects every item.
                                 ' With nothing selected, only commands whose text starts with
                                 ' resend, refresh, reload, create or new go ahead, as one args set
                                 ' for the form's target. Other commands fall through with
