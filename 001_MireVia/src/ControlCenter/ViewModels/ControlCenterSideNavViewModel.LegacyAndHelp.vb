@@ -36,19 +36,19 @@ Namespace ControlCenter.ViewModels
                 Dim legacyItems As New List(Of ICategoryItem)
 
                 'Validate user permissions
-                If g_Permissions.SystemAccess(CType(80, UserPermissions)) AndAlso
-                   g_Permissions.SystemAccess(CType(3, UserPermissions)) AndAlso
-                   g_Permissions.SystemAccess(CType(81, UserPermissions)) Then
-                    ' Same permission set (80, 3, 81) as Tech Center and Ticket Wizard. Keep them
-                    ' in step if one changes.
+                If g_Permissions.SystemAccess(UserPermissions.ViewTickets) AndAlso
+                   g_Permissions.SystemAccess(UserPermissions.CreateTickets) AndAlso
+                   g_Permissions.SystemAccess(UserPermissions.EditTickets) Then
+                    ' Same permission set (ViewTickets, CreateTickets, EditTickets) as Tech Center
+                    ' and Ticket Wizard. Keep them in step if one changes.
                     legacyItems.Add(New CategoryItem(LocalizationService _
                                         .GetString("Global", "ActiveTimeslips"), Constants.ActiveTimeslipsGuid _
                                         , LaunchActiveTimeslipsDataviewCommand))
                 End If
 
                 'Validate user permissions
-                If g_Permissions.SystemAccess(CType(21, UserPermissions)) AndAlso
-                   g_Permissions.SystemAccess(CType(24, UserPermissions)) Then
+                If g_Permissions.SystemAccess(UserPermissions.CanUseTools) AndAlso
+                   g_Permissions.SystemAccess(UserPermissions.AccessScripts) Then
                     legacyItems.Add(New CategoryItem(LocalizationService _
                                         .GetString("Global", "CustomCommands"), Constants.CustomCommandsGuid _
                                         , LaunchLegacyCustomCommandsWindow))
@@ -104,18 +104,18 @@ Namespace ControlCenter.ViewModels
                 End If
 
                 'Validate user permissions
-                If g_Permissions.SystemAccess(CType(24, UserPermissions)) AndAlso
-                   g_Permissions.SystemAccess(CType(9, UserPermissions)) Then
+                If g_Permissions.SystemAccess(UserPermissions.AccessScripts) AndAlso
+                   g_Permissions.SystemAccess(UserPermissions.ViewClients) Then
                     legacyItems.Add(New CategoryItem(LocalizationService _
                                         .GetString("frmMain", "MainMenu_Messages.Text"), Constants.MessagingSystemGuid _
                                         , LaunchLegacyMessagingSystemWindowCommand))
                 End If
 
                 'Validate user permissions
-                If g_Permissions.SystemAccess(CType(80, UserPermissions)) AndAlso
-                   g_Permissions.SystemAccess(CType(81, UserPermissions)) AndAlso
-                   g_Permissions.SystemAccess(CType(83, UserPermissions)) Then
-                    ' Same permission set (80, 81, 83) as Quote Requests.
+                If g_Permissions.SystemAccess(UserPermissions.ViewTickets) AndAlso
+                   g_Permissions.SystemAccess(UserPermissions.EditTickets) AndAlso
+                   g_Permissions.SystemAccess(UserPermissions.TicketRequests) Then
+                    ' Same permission set (ViewTickets, EditTickets, TicketRequests) as Quote Requests.
                     legacyItems.Add(New CategoryItem(LocalizationService _
                                         .GetString("Global", "PartsOnOrder"), Constants.PartsOnOrderGuid _
                                         , LaunchLegacyPartsWindowCommand))
@@ -127,9 +127,9 @@ Namespace ControlCenter.ViewModels
                                     , LaunchLegacyProjectsDataviewCommand))
 
                 'Validate user permissions
-                If g_Permissions.SystemAccess(CType(80, UserPermissions)) AndAlso
-                   g_Permissions.SystemAccess(CType(81, UserPermissions)) AndAlso
-                   g_Permissions.SystemAccess(CType(83, UserPermissions)) Then
+                If g_Permissions.SystemAccess(UserPermissions.ViewTickets) AndAlso
+                   g_Permissions.SystemAccess(UserPermissions.EditTickets) AndAlso
+                   g_Permissions.SystemAccess(UserPermissions.TicketRequests) Then
                     legacyItems.Add(New CategoryItem(LocalizationService _
                                         .GetString("Global", "QuoteRequests"), Constants.QuoteRequestGuid _
                                         , LaunchLegacyQuoteWindowCommand))
@@ -141,32 +141,32 @@ Namespace ControlCenter.ViewModels
                 ' unparseable value is also treated as True, so Report Manager stays visible.
                 If Not Boolean.TryParse(objConfig.Prop("uselegacyreportmanager", "True"),
                                         notUseNewReportManager) Then notUseNewReportManager = True
-                If notUseNewReportManager AndAlso g_Permissions.SystemAccess(CType(12, UserPermissions)) Then
+                If notUseNewReportManager AndAlso g_Permissions.SystemAccess(UserPermissions.ViewReports) Then
                     legacyItems.Add(New CategoryItem(LocalizationService _
                                         .GetString("frmMain", "ToolsMenu_Reporting_ReportManager.Text"), Constants.ReportManagerGuid _
                                         , LaunchLegacyReportManagerWindowCommand))
                 End If
 
                 'Validate user permissions
-                If g_Permissions.SystemAccess(CType(1, UserPermissions)) Then
+                If g_Permissions.SystemAccess(UserPermissions.ConfigureSystem) Then
                     legacyItems.Add(New CategoryItem(LocalizationService _
                                         .GetString("Global", "RouterList"), Constants.RouterListGuid _
                                         , LaunchLegacyRouterListWindowCommand))
                 End If
 
                 'Validate user permissions
-                If g_Permissions.SystemAccess(CType(80, UserPermissions)) AndAlso
-                   g_Permissions.SystemAccess(CType(3, UserPermissions)) AndAlso
-                   g_Permissions.SystemAccess(CType(81, UserPermissions)) Then
+                If g_Permissions.SystemAccess(UserPermissions.ViewTickets) AndAlso
+                   g_Permissions.SystemAccess(UserPermissions.CreateTickets) AndAlso
+                   g_Permissions.SystemAccess(UserPermissions.EditTickets) Then
                     legacyItems.Add(New CategoryItem(LocalizationService _
                                         .GetString("Global", "TechCenter"), Constants.TechCenterGuid _
                                         , LaunchTechCenterWindowCommand))
                 End If
 
                 'Validate user permissions
-                If g_Permissions.SystemAccess(CType(80, UserPermissions)) AndAlso
-                   g_Permissions.SystemAccess(CType(3, UserPermissions)) AndAlso
-                   g_Permissions.SystemAccess(CType(81, UserPermissions)) Then
+                If g_Permissions.SystemAccess(UserPermissions.ViewTickets) AndAlso
+                   g_Permissions.SystemAccess(UserPermissions.CreateTickets) AndAlso
+                   g_Permissions.SystemAccess(UserPermissions.EditTickets) Then
                     legacyItems.Add(New CategoryItem(LocalizationService _
                                         .GetString("frmMain", "MainMenu_TicketWizard.Text"), Constants.TicketWizardGuid _
                                         , LaunchTicketWizardCommand))
@@ -226,7 +226,7 @@ Namespace ControlCenter.ViewModels
                                           , LaunchAboutWindowCommand), False)
 
                 'Validate user permissions
-                If g_Permissions.SystemAccess(CType(1, UserPermissions)) Then
+                If g_Permissions.SystemAccess(UserPermissions.BasicSetup) Then
                     helpCategory.Children.Add(New CategoryItem(LocalizationService _
                                                   .GetString("frmMain",
                                                              "HelpMenu_GettingStartedWizard.Text"), Constants.GettingStartedWizardCategoryGuid _
@@ -238,7 +238,7 @@ Namespace ControlCenter.ViewModels
                                           , LaunchOnlineManualWindowCommand), False)
 
                 'Validate user permissions
-                If g_Permissions.SystemAccess(CType(100, UserPermissions)) Then
+                If g_Permissions.SystemAccess(UserPermissions.eEditSystemServerStatus) Then
                     helpCategory.Children.Add(New CategoryItem(LocalizationService _
                                                   .GetString("frmMain", "HelpMenu_ServerStatus.Text"), Constants.ServerStatusCategoryGuid _
                                               , LaunchServerStatusWindowCommand), False)
