@@ -92,7 +92,7 @@ Partial Public Class PatchDashboardDevicesViewModel
     ''' Async Sub: callers cannot await this, and exceptions are not returned to them.
     ''' </summary>
     Private Async Sub DetermineInventoryAge()
-        Dim inventoryDate As DateTime? = Await modUtil.GetInventoryDateByCommandId(_selectedDevice.ComputerID, 101)
+        Dim inventoryDate As DateTime? = Await modUtil.GetInventoryDateByCommandId(_selectedDevice.ComputerID, modEnums.RemoteCommandIDs.Inventory_Patches)
         ' A default DateTime counts as no inventory, the same as Nothing.
         If inventoryDate.HasValue AndAlso inventoryDate <> New DateTime() Then
             ' Days counts whole days only, so 47 hours gives 1. A future date gives 0 or less,
