@@ -135,8 +135,8 @@ Namespace ComputerScreen.ViewModels
             Dim token = objJson(0)
             If Not token.HasValues Then Return 0
 
-            Dim intCommandId = CInt(token("Id").ToObject(Of Integer))
-            Dim dateExecuted = CDate(token("DateExecuted").ToObject(Of Date))
+            Dim intCommandId = token("Id").ToObject(Of Integer)()
+            Dim dateExecuted = token("DateExecuted").ToObject(Of Date)()
 
             ' Only a command run in the last 10 minutes counts; one run 12 minutes ago gives 0.
             If ToServerTZ(Date.Now).Subtract(dateExecuted).TotalMinutes > 10 Then Return 0
