@@ -111,8 +111,8 @@ Namespace ViewModels
                 DirectCast(menuArgs.MenuInfo.Menu, CustomizablePopupMenuBase).ClearItems()
                 For Each MenuItem In OnDemandMenuItems
                     If TypeOf MenuItem Is ContextMenuItem Then
-                        Dim menuButtom As ContextMenuItem = MenuItem
-                        DirectCast(menuArgs.MenuInfo.Menu, PopupMenu).Items.Add(ConvertContextMenutItemToBarButton(menuButtom))
+                        Dim contextMenuItem As ContextMenuItem = MenuItem
+                        DirectCast(menuArgs.MenuInfo.Menu, PopupMenu).Items.Add(ConvertContextMenutItemToBarButton(contextMenuItem))
                     Else
                         ' Anything that is not a ContextMenuItem is treated as a ContextSubMenu;
                         ' any other type fails this conversion.
@@ -214,7 +214,7 @@ Namespace ViewModels
                 If _devicesListSource IsNot Nothing Then RemoveHandler _devicesListSource.DataRequest, AddressOf DevicesListSourceDataRequestHandler
                 Dim categoryFilteredCriteria As IList(Of PatchFilterItemViewModel) = New List(Of PatchFilterItemViewModel)()
                 Dim stageFilteredCriteria As IList(Of PatchFilterItemViewModel) = New List(Of PatchFilterItemViewModel)()
-                Dim orderdSates As IList(Of PatchFilterItemViewModel) = New List(Of PatchFilterItemViewModel)()
+                Dim managedFilteredCriteria As IList(Of PatchFilterItemViewModel) = New List(Of PatchFilterItemViewModel)()
 
                 'Item Level Filter.
                 If CurrentTreeItem.Type <> TreeNodeTypes.Behaviour Then
@@ -249,7 +249,7 @@ Namespace ViewModels
                                     Case 2 'Device Group
                                         categoryFilteredCriteria.Add(item)
                                     Case 0 'Managment
-                                        orderdSates.Add(item)
+                                        managedFilteredCriteria.Add(item)
                                     Case 1
                                         stageFilteredCriteria.Add(item)
                                 End Select
@@ -279,8 +279,8 @@ Namespace ViewModels
                 End If
 
                 'Managed
-                If orderdSates.Count = 1 Then
-                    Select Case orderdSates(0).ID
+                If managedFilteredCriteria.Count = 1 Then
+                    Select Case managedFilteredCriteria(0).ID
                         Case 1
                             ManagedFilter = EvvaLinCriteria.CreateCriteriaEquals("`cps`.`managedmicrosoft`", "1")
                         Case 2
@@ -290,9 +290,9 @@ Namespace ViewModels
                         Case 4
                             ManagedFilter = EvvaLinCriteria.CreateCriteriaEquals("`cps`.`managedthirdparty`", "0")
                     End Select
-                ElseIf orderdSates.Count > 0 AndAlso orderdSates.Count < 4 Then
+                ElseIf managedFilteredCriteria.Count > 0 AndAlso managedFilteredCriteria.Count < 4 Then
                     ManagedFilter = EvvaLinCriteria.CreateCriteriaCriteriaOr(Nothing)
-                    For Each filterItem In orderdSates
+                    For Each filterItem In managedFilteredCriteria
                         Select Case filterItem.ID
                             Case 1
                                 ManagedFilter.AddGroupOperationValue(EvvaLinCriteria.CreateCriteriaEquals("`cps`.`managedmicrosoft`", "1"))

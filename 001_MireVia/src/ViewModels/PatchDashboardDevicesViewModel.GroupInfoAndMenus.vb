@@ -267,10 +267,10 @@ Partial Public Class PatchDashboardDevicesViewModel
                     ' The stop time is the start plus the duration in hours, printed as a short
                     ' time in the current culture with no date. For example, a 22:00 start with 4
                     ' hours shows "2:00 AM", the next day.
-                    Dim stop1 = start.AddHours(modEnums.DurationOptions(currentInstallPolicy.Duration))
+                    Dim stopTime = start.AddHours(modEnums.DurationOptions(currentInstallPolicy.Duration))
                     DetailWindow = "Every " & modEnums.GetDescription(CType(currentInstallPolicy.Day, modEnums.DayOptions)) & " At " &
                                  modEnums.GetDescription(CType(currentInstallPolicy.StartTime, modEnums.StartTime)) &
-                                 " - " & stop1.ToString("t")
+                                 " - " & stopTime.ToString("t")
 
                 Case Else
                     DetailWindow = modEnums.GetDescription(CType(currentInstallPolicy.Day, modEnums.DayOptions))

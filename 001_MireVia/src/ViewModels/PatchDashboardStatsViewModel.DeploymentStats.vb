@@ -304,8 +304,8 @@ Namespace ViewModels
 #End Region
 
                 Dim connectionFactory As New EvvaLinConnectionFactory
-                Dim stp As New Stopwatch
-                stp.Start()
+                Dim loadTimer As New Stopwatch
+                loadTimer.Start()
                 Using connection As EvvaLinCommon.IEvvaLinConnection = connectionFactory.CreateConnection(objConfig)
                     ' A missing setting counts as false, so the default is the ratio of installed
                     ' to approved hotfix rows.
@@ -354,12 +354,12 @@ Namespace ViewModels
 
                     End If
 
-                    Dim query1 As New ParameterizedQuery With {
+                    Dim stageCountQuery As New ParameterizedQuery With {
                                 .Parameters = queryParams,
                                 .Query = sqlTxt.ToString()
                             }
 
-                    Using dataRows = connection.ExecuteQuery(query1)
+                    Using dataRows = connection.ExecuteQuery(stageCountQuery)
                         If SqlHelper.IsDataSetPopulated(dataRows) Then
                             Dim returnedRow = dataRows.Tables(0).Rows(0)
                             ' Columns for stages left out of the SELECT are absent, so each read
@@ -408,7 +408,7 @@ Namespace ViewModels
                         End If
                     End Using
                 End Using
-                stp.Stop()
+                loadTimer.Stop()
 
                 ' Every chart lists its slices in the same order: Failed, Installed, Not
                 ' Attempted.

@@ -34,23 +34,23 @@ Namespace ComputerScreen.ViewModels
                     Return False
 
                 ' Build a string of the other computer ids at the current location that have the probe flag set.
-                Dim probeComputerNames As String = Nothing
+                Dim otherProbeComputerIds As String = Nothing
 
                 Dim probeRows = dbData.Tables(0).AsEnumerable
                 Dim probeCount = dbData.Tables(0).Rows.Count
                 Dim otherProbeId As Integer = 0
                 Dim otherProbeName As String = Nothing
-                Dim itselfRow As DataRow = Nothing
+                Dim locationProbeRow As DataRow = Nothing
 
                 ' An empty result has already returned False, so this branch means exactly one
                 ' flagged computer.
                 If Not probeCount > 1 Then
 
-                    itselfRow = probeRows.Single
+                    locationProbeRow = probeRows.Single
 
                     ' Get the id of the single probe.
-                    otherProbeId = itselfRow.Field(Of Integer)("ComputerId")
-                    otherProbeName = itselfRow.Field(Of String)("Name")
+                    otherProbeId = locationProbeRow.Field(Of Integer)("ComputerId")
+                    otherProbeName = locationProbeRow.Field(Of String)("Name")
 
                     ' Show a dialog that says there is already a probe this location.
                     DialogService.ShowDialog(String.Format(
@@ -66,31 +66,31 @@ Namespace ComputerScreen.ViewModels
                     ' With several flagged computers, one of them is normally the location's own probe
                     ' (ComputerId equal to LocationProbeId); when present, that row is the one excluded
                     ' from the list below.
-                    itselfRow = probeRows.FirstOrDefault(Function(r) r.Field(Of Integer)("ComputerId") = r.Field(Of Integer)(
+                    locationProbeRow = probeRows.FirstOrDefault(Function(r) r.Field(Of Integer)("ComputerId") = r.Field(Of Integer)(
                         "LocationProbeId"))
 
                     ' Get the id of the location's probe.
-                    If itselfRow IsNot Nothing Then
-                        otherProbeId = itselfRow.Field(Of Integer)("ComputerId")
-                        otherProbeName = itselfRow.Field(Of String)("Name")
+                    If locationProbeRow IsNot Nothing Then
+                        otherProbeId = locationProbeRow.Field(Of Integer)("ComputerId")
+                        otherProbeName = locationProbeRow.Field(Of String)("Name")
                     End If
 
                     ' Get the ids of the other probes at the location.
-                    probeComputerNames = String.Join(",", probeRows.Where(Function(r) r.Field(Of Integer)("ComputerId") _
+                    otherProbeComputerIds = String.Join(",", probeRows.Where(Function(r) r.Field(Of Integer)("ComputerId") _
                         <> otherProbeId). _
                         Select(Function(r) r.Field(Of Integer)("ComputerId")))
 
                     ' Show a dialog that says there are currently probes at the location.
                     DialogService.ShowDialog(String.Format(
                         "Probes are currently running on computers {0}. Please disable these probes before proceeding.",
-                        probeComputerNames),
+                        otherProbeComputerIds),
                                              Localization.LocalizationService.Instance.GetString("ComputerScreen",
                                                                                                     "NetworkProbeSettings",
                                                                                                     True),
                                              IDialogService.DialogButtons.Ok,
                                              Nothing)
                     Log("ToggleNetworkProbeAction: Enable: There were multiple computers with the probe flag ({0}) at location {1}.", _
-                        probeComputerNames, GeneralComputerInfo.ComputerLocationId)
+                        otherProbeComputerIds, GeneralComputerInfo.ComputerLocationId)
 
                 End If
 

@@ -222,14 +222,14 @@ Namespace ControlCenter.ViewModels
                             Dim lowestChildren As List(Of ICategoryItem)
                             lowestChildren = FindLowestChildren(treeItem)
 
-                            Dim add2Favors As String
+                            Dim favoriteMenuHeader As String
 
                             ' The label comes from each leaf's own IsFavorite.
                             For Each lowChild In lowestChildren
-                                add2Favors = If(lowChild.IsFavorite, "Remove From Favorites", "Add To Favorites")
+                                favoriteMenuHeader = If(lowChild.IsFavorite, "Remove From Favorites", "Add To Favorites")
                                 ' Insert at 0 puts the favorites item at the top of the menu. Each
                                 ' call to this method inserts another one.
-                                lowChild.MenuItems.Insert(0, New CategoryExplorerMenuItem(FavorCommand, add2Favors, lowChild))
+                                lowChild.MenuItems.Insert(0, New CategoryExplorerMenuItem(FavorCommand, favoriteMenuHeader, lowChild))
                             Next
 
                         Next

@@ -180,25 +180,25 @@ Namespace ControlCenter.ViewModels
         Private Sub FavorAction(param As Object)
             ' param must be an ICategoryItem that also implements ICloneable. Otherwise CType
             ' throws.
-            Dim cip = CType(param, ICategoryItem)
+            Dim selectedItem = CType(param, ICategoryItem)
             ' Favoriting an item that is already a favorite does nothing.
-            If Not IsAlreadyFavorited(cip) Then
+            If Not IsAlreadyFavorited(selectedItem) Then
 
                 Dim favorites As ICategory = LeftNavMenuTopCategories.FirstOrDefault(Function(c) c.Header = "Favorites")
                 ' The favorite is a clone, not the original item. This lets its menu differ from
                 ' the source: "Add To Favorites" is left out and "Remove From Favorites" is placed
                 ' first.
-                Dim rtnObj = CType(CType(cip, ICloneable).Clone(), ICategoryItem)
+                Dim favoriteItem = CType(CType(selectedItem, ICloneable).Clone(), ICategoryItem)
                 ' The skipped entry is matched by exact Header text. A menu item with any other
                 ' header text is copied.
-                CopyMenuItems(rtnObj, cip, "Add To Favorites")
-                rtnObj.MenuItems.Insert(0, New CategoryExplorerMenuItem(UnfavorCommand, "Remove From Favorites", rtnObj))
+                CopyMenuItems(favoriteItem, selectedItem, "Add To Favorites")
+                favoriteItem.MenuItems.Insert(0, New CategoryExplorerMenuItem(UnfavorCommand, "Remove From Favorites", favoriteItem))
 
                 ' IsFavorite is set only when the clone was actually added to the Favorites
                 ' category.
                 If favorites IsNot Nothing Then
-                    favorites.Children.Add(rtnObj, False)
-                    rtnObj.IsFavorite = True
+                    favorites.Children.Add(favoriteItem, False)
+                    favoriteItem.IsFavorite = True
                 End If
             End If
         End Sub

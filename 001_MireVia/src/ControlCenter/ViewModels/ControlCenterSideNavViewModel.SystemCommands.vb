@@ -299,19 +299,19 @@ Partial Public Class ControlCenterSideNavViewModel
     ''' then saves it in one call.
     ''' </summary>
     Private Sub SaveUserFavorites(userId As Int32, favorites As List(Of ICategoryExplorerObject))
-        Dim ufc As List(Of FavoriteCategoryItem)
+        Dim favoriteItems As List(Of FavoriteCategoryItem)
         Try
-            ufc = New List(Of FavoriteCategoryItem)
+            favoriteItems = New List(Of FavoriteCategoryItem)
             For Each fav As ICategoryExplorerObject In favorites
                 ' Only Links and LegacyPlugins favourites keep AdditionalData, stored as its
                 ' string form; every other favourite is saved with an empty string. If either of
                 ' those two has no AdditionalData, the exception is caught below and the whole
                 ' save is skipped.
-                ufc.Add(New FavoriteCategoryItem(fav.Guid, If(fav.Guid = LinksGuid OrElse fav.Guid = LegacyPluginsGuid, fav.AdditionalData.ToString(), "")))
+                favoriteItems.Add(New FavoriteCategoryItem(fav.Guid, If(fav.Guid = LinksGuid OrElse fav.Guid = LegacyPluginsGuid, fav.AdditionalData.ToString(), "")))
             Next
             ' Nothing is written until every favourite has been converted, so one bad item means
             ' no favourites are saved for this user.
-            _dal.SaveUserFavorites(userId, ufc)
+            _dal.SaveUserFavorites(userId, favoriteItems)
         Catch ex As Exception
             ' Failures are logged and swallowed, so closing the panel carries on even when the
             ' save fails.
@@ -362,14 +362,14 @@ Partial Public Class ControlCenterSideNavViewModel
     ''' Runs when the panel closes; the favourites category is expected to be loaded by then.
     ''' </summary>
     Public Sub PerformClosing()
-        Dim favcol As ICategory
+        Dim favoritesCategory As ICategory
 
         ' The favourites category must already be in _masterCategoryCollection; if TryGetValue
-        ' misses, favcol stays Nothing and the next line throws.
-        _masterCategoryCollection.TryGetValue(MireVia.ControlCenter.Classes.Constants.FavoritesCategoryGuid, favcol)
+        ' misses, favoritesCategory stays Nothing and the next line throws.
+        _masterCategoryCollection.TryGetValue(MireVia.ControlCenter.Classes.Constants.FavoritesCategoryGuid, favoritesCategory)
         ' The children are copied to a list first, and the save is always for the user in
         ' g_Permissions.
-        SaveUserFavorites(g_Permissions.User.UserID, favcol.Children.ToList)
+        SaveUserFavorites(g_Permissions.User.UserID, favoritesCategory.Children.ToList)
     End Sub
 #End Region
 

@@ -82,8 +82,8 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             ' loaded without ordering or limit.
             For Each receivedSyslog As Model.EventLog In Await uow.EventLogs.GetAll.Where(Function(e) e.EventSource = "Syslog Monitor" AndAlso e.ComputerID = ObjectId).ToListAsync()
                 ' FormattedSysLog always starts empty here.
-                Dim readlsyslogViewModel As New ReceivedSyslogViewModel With {.DateRecorded = receivedSyslog.TimeGen, .SysLog = receivedSyslog.Message, .FormattedSysLog = ""}
-                receivedSyslogs.Add(readlsyslogViewModel)
+                Dim syslogViewModel As New ReceivedSyslogViewModel With {.DateRecorded = receivedSyslog.TimeGen, .SysLog = receivedSyslog.Message, .FormattedSysLog = ""}
+                receivedSyslogs.Add(syslogViewModel)
             Next
             Return receivedSyslogs
         End Function

@@ -376,23 +376,23 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             For Each fileInfo In filesInfo
                 ' Empty fields are removed before the count check, so an entry with any empty
                 ' field is logged and skipped.
-                Dim ary = fileInfo.Split(",").Where(Function(s) Not String.IsNullOrEmpty(s))
-                If ary.Count <> 3 Then
+                Dim fileFields = fileInfo.Split(",").Where(Function(s) Not String.IsNullOrEmpty(s))
+                If fileFields.Count <> 3 Then
                     modUtil.LogEvent($"Computer Screen: Network Probe: Probe Files: Couldn't parse file info ({fileInfo}) on computer id {ObjectId}")
                     Continue For
                 End If
 
                 ' Decoding happens after splitting, so encoded commas or semicolons in a name
                 ' cannot break the split.
-                Dim fileName = Web.HttpUtility.UrlDecode(ary.ElementAt(0))
+                Dim fileName = Web.HttpUtility.UrlDecode(fileFields.ElementAt(0))
 
                 Dim size As Long = 0
                 ' An unparsable size leaves 0.
-                Long.TryParse(ary.ElementAt(1), size)
+                Long.TryParse(fileFields.ElementAt(1), size)
 
                 Dim modifiedTime As DateTime = Nothing
                 ' The parse uses the current culture. On failure the time is DateTime.MinValue.
-                DateTime.TryParse(Web.HttpUtility.UrlDecode(ary.ElementAt(2)), modifiedTime)
+                DateTime.TryParse(Web.HttpUtility.UrlDecode(fileFields.ElementAt(2)), modifiedTime)
 
                 files.Add(New Classes.ElnoLinFileTargetObject With {
                           .Name = fileName,

@@ -637,8 +637,8 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                     ' device's computer. If the query gives no value, the "-9999" default parses
                     ' to a negative count and is denied. Integer.Parse throws if the returned text
                     ' is not numeric.
-                    Dim lngCnt As Integer = Integer.Parse(objdbfrm.GetValue($"SELECT COUNT(*) FROM `usersec` JOIN `networkdevices` USING (`ComputerID`) WHERE `Userid` = {g_Permissions.User.UserID} AND `DeviceID` = {vm.TargetId};", "-9999", False))
-                    If lngCnt < 1 Then
+                    Dim accessRowCount As Integer = Integer.Parse(objdbfrm.GetValue($"SELECT COUNT(*) FROM `usersec` JOIN `networkdevices` USING (`ComputerID`) WHERE `Userid` = {g_Permissions.User.UserID} AND `DeviceID` = {vm.TargetId};", "-9999", False))
+                    If accessRowCount < 1 Then
                         ' permission denied
                         DialogService.ShowDialog("Permission denied.", String.Empty, IxbeDor.Services.IDialogService.DialogButtons.OK)
                         Exit Sub
