@@ -112,7 +112,7 @@ Namespace ViewModels
                 For Each MenuItem In OnDemandMenuItems
                     If TypeOf MenuItem Is ContextMenuItem Then
                         Dim contextMenuItem As ContextMenuItem = MenuItem
-                        DirectCast(menuArgs.MenuInfo.Menu, PopupMenu).Items.Add(ConvertContextMenutItemToBarButton(contextMenuItem))
+                        DirectCast(menuArgs.MenuInfo.Menu, PopupMenu).Items.Add(ConvertContextMenuItemToBarButton(contextMenuItem))
                     Else
                         ' Anything that is not a ContextMenuItem is treated as a ContextSubMenu;
                         ' any other type fails this conversion.

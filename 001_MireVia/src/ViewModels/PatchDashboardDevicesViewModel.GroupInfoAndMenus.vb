@@ -292,7 +292,7 @@ Partial Public Class PatchDashboardDevicesViewModel
 
 #Region "Context Menu"
 
-    Private Function ConvertContextMenutItemToBarButton(cmi As MireVia.Classes.ContextMenuHelper.ContextMenuItem) _
+    Private Function ConvertContextMenuItemToBarButton(cmi As MireVia.Classes.ContextMenuHelper.ContextMenuItem) _
         As BarButtonItem
         Dim ret = New BarButtonItem()
         ret.Content = cmi.DisplayText
@@ -313,7 +313,7 @@ Partial Public Class PatchDashboardDevicesViewModel
         For Each child As MireVia.Classes.ContextMenuHelper.Interfaces.IContextMenuBaseItem In parentCsm.Children
             If TypeOf child Is MireVia.Classes.ContextMenuHelper.ContextMenuItem Then
                 item = child
-                ret.Items.Add(ConvertContextMenutItemToBarButton(item))
+                ret.Items.Add(ConvertContextMenuItemToBarButton(item))
             Else
                 sub_menu = child
                 ret.Items.Add(ConvertContextSubMenuToBarSubItem(sub_menu))

@@ -17,7 +17,7 @@ Namespace ControlCenter.ViewModels
         ''' first use. primaryItem is added last, so a failure leaves catDict unchanged for this
         ''' item.
         ''' </summary>
-        Private Sub PopulateCateogryDict(catDict As Dictionary(Of Guid, List(Of ICategoryItem)),
+        Private Sub PopulateCategoryDict(catDict As Dictionary(Of Guid, List(Of ICategoryItem)),
                                                  catGuid As Guid,
                                                  item As ICategoryExplorerItem,
                                                  allItems As List(Of ICategoryExplorerItem))

@@ -243,27 +243,27 @@ Namespace ControlCenter.ViewModels
                 Select Case cat.ParentGuid
                     Case Constants.AutomationCategoryGuid
                         ' The full pluginItems list is passed along with the current item.
-                        PopulateCateogryDict(
+                        PopulateCategoryDict(
                             pluginCategoryExplorerItems,
                             Constants.AutomationCategoryGuid, cat, pluginItems)
                         Exit Select
                     Case Constants.ToolsCategoryGuid
-                        PopulateCateogryDict(
+                        PopulateCategoryDict(
                             pluginCategoryExplorerItems,
                             Constants.ToolsCategoryGuid, cat, pluginItems)
                         Exit Select
                     Case Constants.ServiceDeskCategoryGuid
-                        PopulateCateogryDict(
+                        PopulateCategoryDict(
                             pluginCategoryExplorerItems,
                             Constants.ServiceDeskCategoryGuid, cat, pluginItems)
                         Exit Select
                     Case Constants.LegacyCategoryGuid
-                        PopulateCateogryDict(
+                        PopulateCategoryDict(
                             pluginCategoryExplorerItems,
                             Constants.LegacyCategoryGuid, cat, pluginItems)
                         Exit Select
                     Case Constants.SystemCategoryGuid
-                        PopulateCateogryDict(
+                        PopulateCategoryDict(
                             pluginCategoryExplorerItems,
                             Constants.SystemCategoryGuid, cat, pluginItems)
                         Exit Select

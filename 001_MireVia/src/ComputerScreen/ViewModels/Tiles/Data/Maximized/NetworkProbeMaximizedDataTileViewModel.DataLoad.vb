@@ -58,7 +58,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                         Case NetworkProbePage.Snmp
 
                             If Not _snmpTrapAcceptanceCriterias.ContainsKey(ObjectId) OrElse getNewData Then
-                                tasksToWaitFor.Add(GetSnmpTrapAcceptanceCrtierias(uow).ContinueWith(
+                                tasksToWaitFor.Add(GetSnmpTrapAcceptanceCriterias(uow).ContinueWith(
                                     Sub(p) _snmpTrapAcceptanceCriterias(id) = p.Result))
                             End If
 

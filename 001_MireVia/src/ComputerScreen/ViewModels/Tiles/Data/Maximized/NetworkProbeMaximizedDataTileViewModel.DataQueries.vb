@@ -48,7 +48,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             Return If(IPAddress.TryParse(networkCard.Gateway, Nothing), networkCard.Gateway, "--")
         End Function
 
-        Private Async Function GetSnmpTrapAcceptanceCrtierias(uow As IUnitOfWork) As Task(Of ObservableCollection(Of SnmpTrapAcceptanceCriteriaViewModel))
+        Private Async Function GetSnmpTrapAcceptanceCriterias(uow As IUnitOfWork) As Task(Of ObservableCollection(Of SnmpTrapAcceptanceCriteriaViewModel))
             Dim snmpTrapViewModels As New ObservableCollection(Of SnmpTrapAcceptanceCriteriaViewModel)
             For Each snmpTrap As Model.SnmpTrapAcceptanceCriteria In Await uow.SnmpTrapAcceptanceCriterias.GetAll.Where(Function(sn) sn.NetworkProbeID = ObjectId).ToListAsync
                 Dim snmpTrapViewModel As New SnmpTrapAcceptanceCriteriaViewModel With {.StatusId = snmpTrap.SnmpTrapAcceptanceCriteriaID, .StatusColumn = snmpTrap.AcceptanceType, .MatchValue = snmpTrap.Value, .IgnoreCase = snmpTrap.IgnoreCase}
