@@ -1,4 +1,0 @@
-Partial Class frmTicket
-    Inherits System.Windows.Forms.Form
-
-End Class
