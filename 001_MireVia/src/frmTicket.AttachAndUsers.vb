@@ -269,9 +269,8 @@ Partial Public Class frmTicket
         Try
             If lstTicketData.SelectedItems.Count > 0 Then
                 If tbbSave.Enabled Then
-                    ' A result of 6 is Yes. Yes saves the pending edit instead of loading the
-                    ' newly selected item.
-                    If MsgBox("Save Ticket Data?", MsgBoxStyle.YesNo) = 6 Then
+                    ' Yes saves the pending edit instead of loading the newly selected item.
+                    If MsgBox("Save Ticket Data?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                         DoTicketItem("Save")
                     Else
                         LoadData(CInt(lstTicketData.SelectedItems(0).Tag))
@@ -335,7 +334,7 @@ Partial Public Class frmTicket
     Private Sub MenuItemLevel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Dim mItem As MenuItem = sender
-            If MsgBox("Change the Level of this Ticket", MsgBoxStyle.YesNo) = 6 Then
+            If MsgBox("Change the Level of this Ticket", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 ' The level is everything from the first space, so "Level 2" gives " 2". Text
                 ' without a space throws, and the reload below is then skipped.
                 Dim nLevel As String = mItem.Text.Substring(mItem.Text.IndexOf(" "))
@@ -370,7 +369,7 @@ Partial Public Class frmTicket
     Private Sub MenuItemUsers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Dim mMenuItem As MenuItem = sender
-            If MsgBox("Assign Ticket #" & mTicketID & "?", MsgBoxStyle.YesNo, "Assign Ticket?") = 6 Then
+            If MsgBox("Assign Ticket #" & mTicketID & "?", MsgBoxStyle.YesNo, "Assign Ticket?") = MsgBoxResult.Yes Then
                 Dim mUserID As Integer = mMenuItem.Text.Substring(mMenuItem.Text.IndexOf(Chr(0)) + 1)
                 ' The item text records the new owner, the acting user and the previous owner. The
                 ' returned ID is stored with the audit entry.
@@ -418,7 +417,7 @@ Partial Public Class frmTicket
             If IsNumeric(mTicket) And mTicket.Length > 0 Then
                 'MAKE SURE TICKET EXISTS TO TICKET PASSED
                 If objdb.GetValue("Select TicketID from Tickets where TicketID=" & mTicket, "-9999") = mTicket Then
-                    If MsgBox("Combine Tickets " & mTicketID & " into Ticket #" & mTicket & "?", MsgBoxStyle.YesNo, "Combine") = 6 Then
+                    If MsgBox("Combine Tickets " & mTicketID & " into Ticket #" & mTicket & "?", MsgBoxStyle.YesNo, "Combine") = MsgBoxResult.Yes Then
                         'MOVE TICKETDATA TO THE NEW MAIN TICKET
                         objdb.Execute("Update TicketData Set TicketID=" & mTicket & " Where TicketID =" & mTicketID & ";")
                         'MOVE PROJECT
