@@ -25,7 +25,7 @@ Partial Public Class frmLocation
 
    ' Only the visibility follows this check. The button is disabled again at the end of a
    ' successful load.
-   If g_Permissions.ClientAccess(19, m_ClientID) Then
+   If g_Permissions.ClientAccess(ClientPermissions.EditLocation, m_ClientID) Then
     btnAddNew.Visible = True
    Else
     btnAddNew.Visible = False
