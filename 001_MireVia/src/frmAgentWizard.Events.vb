@@ -1,6 +1,6 @@
 ''' <summary>
-''' Handlers of the monitor wizard that were missing: the SNMP page's group / manufacturer /
-''' model / check lists (table snmpchecks), which fill in the OID and the comparison of the
+''' Handlers of the monitor wizard's SNMP page: the group / manufacturer / model / check
+''' lists (table snmpchecks), which fill in the OID and the comparison of the
 ''' chosen check.
 ''' </summary>
 Partial Public Class frmAgentWizard

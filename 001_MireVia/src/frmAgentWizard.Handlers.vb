@@ -1,7 +1,7 @@
 Imports System.Management
 
 ''' <summary>
-''' Handlers of the monitor wizard that were missing: the group of a system monitor and its
+''' Handlers of the monitor wizard: the group of a system monitor and its
 ''' editor, the alert frequency and comparison, the performance counter presets, the WMI test and
 ''' the maintenance page header.
 ''' </summary>

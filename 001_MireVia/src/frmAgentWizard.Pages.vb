@@ -1,6 +1,6 @@
 ''' <summary>
-''' The Back / Next buttons of the WMI query and executable pages (their handlers were missing),
-''' in the way of the other pages: Back returns to the first page, Next checks the page and goes
+''' The Back / Next buttons of the WMI query and executable pages, in the way of the other
+''' pages: Back returns to the first page, Next checks the page and goes
 ''' on to the comparison page (11), whose Back returns here (PrevTab2).
 ''' </summary>
 Partial Public Class frmAgentWizard
@@ -30,7 +30,7 @@ Partial Public Class frmAgentWizard
 End Class
 
 ''' <summary>
-''' The environment variables menu of the path boxes (its handler was missing): the chosen
+''' The environment variables menu of the path boxes: the chosen
 ''' variable is typed into the box the menu was opened on, at the caret. F1 opens the help and F8
 ''' closes the wizard, as in the other windows.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Construction and loading of the monitor window (the pieces of frmAgents that were missing):
+''' Construction and loading of the monitor window:
 ''' the monitor of a computer or (negative id) of a network device; AgentID 0 opens a new one.
 ''' </summary>
 Partial Public Class frmAgents

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Handlers of the monitor window that were missing: a changed field turns Close into Save (or
+''' Handlers of the monitor window: a changed field turns Close into Save (or
 ''' Add), the check type shows its settings page, the history entry its details, the SNMP and
 ''' performance lists and the client / location / computer lists follow each other, and the SNMP
 ''' bandwidth and data collection options enable what they use.

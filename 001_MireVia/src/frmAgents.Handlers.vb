@@ -2,7 +2,7 @@ Imports System.Management
 Imports EvvaLin.Interfaces
 
 ''' <summary>
-''' Handlers of the monitor window that were missing: saving the monitor (the reverse of
+''' Handlers of the monitor window: saving the monitor (the reverse of
 ''' LoadData), the tabs that load when shown, deleting history and collected data, the tests, the
 ''' export and the performance counter presets.
 ''' </summary>

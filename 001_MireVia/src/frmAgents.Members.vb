@@ -1,5 +1,5 @@
 ''' <summary>
-''' Members of the monitor window that its code calls and that were missing: the registry's
+''' Members of the monitor window that its code calls: the registry's
 ''' performance counter names, clearing the bandwidth tab, and the tooltips.
 ''' </summary>
 Partial Public Class frmAgents

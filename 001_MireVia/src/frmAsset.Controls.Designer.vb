@@ -1,8 +1,7 @@
 Partial Class frmAsset
     Inherits System.Windows.Forms.Form
 
-    ' Declarations of the controls that the designer parts of frmAsset create and lay out but that no
-    ' part declared.
+    ' Declarations of controls that the designer parts of frmAsset create and lay out.
     Friend WithEvents ToolBarButton24 As System.Windows.Forms.ToolBarButton
     Friend WithEvents ToolBarButton2 As System.Windows.Forms.ToolBarButton
     Friend WithEvents ToolBarButton18 As System.Windows.Forms.ToolBarButton

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Construction and loading of the retired asset window (the code part of frmAsset was missing):
+''' Construction and loading of the retired asset window:
 ''' the stored record of a retired computer (retiredassets) in the fields of its designer.
 ''' </summary>
 Partial Class frmAsset

@@ -1,7 +1,7 @@
 Imports EvvaLin.Interfaces
 
 ''' <summary>
-''' Members of the client window that its code calls and that were missing: the permission
+''' Members of the client window that its code calls: the permission
 ''' check boxes of a user class, and deleting a project.
 ''' </summary>
 Partial Public Class frmClients
