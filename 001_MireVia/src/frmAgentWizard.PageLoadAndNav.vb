@@ -155,25 +155,25 @@ Partial Public Class frmAgentWizard
             ' "subject~~~message!!!failureSubject~~~failureMessage". The subject part and its
             ' "~~~" are left out when the subject is empty. For example, success subject "Up" with
             ' message "ok", and failure message "down" with no subject, gives "Up~~~ok!!!down".
-            Dim ggg = ""
+            Dim alertText = ""
             If txtAlertMessage.Text.Length > 0 AndAlso txtAlertMessageFailure.Text.Length > 0 Then
                 ' Both delimiters are stripped from user text so they can only appear as
                 ' separators. IIf returns Object, hence the ToString.
-                ggg = IIf(txtSubjectSuccess.Text.Length > 0, txtSubjectSuccess.Text.Replace("!!!", "").Replace("~~~", "") & "~~~", "").ToString & txtAlertMessage.Text.Replace("!!!", "").Replace("~~~", "")
-                ggg &= "!!!" & IIf(txtSubjectFailure.Text.Length > 0, txtSubjectFailure.Text.Replace("!!!", "").Replace("~~~", "") & "~~~", "").ToString & txtAlertMessageFailure.Text.Replace("!!!", "").Replace("~~~", "")
+                alertText = IIf(txtSubjectSuccess.Text.Length > 0, txtSubjectSuccess.Text.Replace("!!!", "").Replace("~~~", "") & "~~~", "").ToString & txtAlertMessage.Text.Replace("!!!", "").Replace("~~~", "")
+                alertText &= "!!!" & IIf(txtSubjectFailure.Text.Length > 0, txtSubjectFailure.Text.Replace("!!!", "").Replace("~~~", "") & "~~~", "").ToString & txtAlertMessageFailure.Text.Replace("!!!", "").Replace("~~~", "")
             ElseIf txtAlertMessage.Text.Length > 0 Then
-                ggg = IIf(txtSubjectSuccess.Text.Length > 0, txtSubjectSuccess.Text.Replace("!!!", "").Replace("~~~", "") & "~~~", "").ToString & txtAlertMessage.Text.Replace("!!!", "").Replace("~~~", "")
+                alertText = IIf(txtSubjectSuccess.Text.Length > 0, txtSubjectSuccess.Text.Replace("!!!", "").Replace("~~~", "") & "~~~", "").ToString & txtAlertMessage.Text.Replace("!!!", "").Replace("~~~", "")
                 ' With only a success message, that half is repeated as the failure half, so the
                 ' "!!!" split always yields two parts. Example: "Up~~~ok" becomes
                 ' "Up~~~ok!!!Up~~~ok".
-                ggg &= "!!!" & ggg
+                alertText &= "!!!" & alertText
             Else
                 ' Reached when only the failure message is set, or when neither is. With every
                 ' alert field empty the result is just "!!!".
-                ggg = IIf(txtSubjectFailure.Text.Length > 0, txtSubjectFailure.Text.Replace("!!!", "").Replace("~~~", "") & "~~~", "").ToString & txtAlertMessageFailure.Text.Replace("!!!", "").Replace("~~~", "")
-                ggg &= "!!!" & ggg
+                alertText = IIf(txtSubjectFailure.Text.Length > 0, txtSubjectFailure.Text.Replace("!!!", "").Replace("~~~", "") & "~~~", "").ToString & txtAlertMessageFailure.Text.Replace("!!!", "").Replace("~~~", "")
+                alertText &= "!!!" & alertText
             End If
-            lblSummary.Text &= "Alert Message: " & vbTab & ggg & vbCrLf
+            lblSummary.Text &= "Alert Message: " & vbTab & alertText & vbCrLf
         End If
     End Sub
 

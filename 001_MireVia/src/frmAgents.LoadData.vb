@@ -534,12 +534,12 @@ LIMIT  1", agentID))
 
 					Try
 						' This block needs both last-fail and last-success data, so it is skipped
-						' when the agent has no h_agents row. DonTime is measured from the last
+						' when the agent has no h_agents row. stateDuration is measured from the last
 						' success in the failing and warning states, and from the last failure
 						' otherwise.
 						If Not dr.IsNull("LastFailData") And Not dr.IsNull("LastSuccessData") Then
 							Dim errString As String = ""
-							Dim DonTime As TimeSpan
+							Dim stateDuration As TimeSpan
 
 							' Status order: a last contact 10 or more minutes ago, or a positive
 							' FailCount, wins first, then WarningCount, then FailCount -1, then
@@ -554,7 +554,7 @@ LIMIT  1", agentID))
 								txtStatusInfo.Text = dr.Item("LastFailData").ToString
 								Dim dtTime As String = " - Last Success on: " & dr.Item("LastSuccessDate").ToString
 								Dim nw As DateTime = Now
-								DonTime = nw.Subtract(CDate(dr.Item("LastSuccessDate").ToString))
+								stateDuration = nw.Subtract(CDate(dr.Item("LastSuccessDate").ToString))
 								If (dr.Item("LastFailData").ToString.Length > 0) Then
 									errString = dr.Item("LastFailData").ToString.Substring(0, Math.Max(0, dr.Item("LastFailData").ToString.IndexOf(" ")))
 								Else
@@ -566,7 +566,7 @@ LIMIT  1", agentID))
 								txtStatusInfo.Text = dr.Item("LastWarningData").ToString
 								Dim dtTime As String = " - Last Success on: " & dr.Item("LastSuccessDate").ToString
 								Dim nw As DateTime = Now
-								DonTime = nw.Subtract(CDate(dr.Item("LastSuccessDate").ToString))
+								stateDuration = nw.Subtract(CDate(dr.Item("LastSuccessDate").ToString))
 								If (dr.Item("LastWarningData").ToString.Length > 0) Then
 									errString = dr.Item("LastWarningData").ToString.Substring(0, Math.Max(0, dr.Item("LastWarningData").ToString.IndexOf(" ")))
 								Else
@@ -579,7 +579,7 @@ LIMIT  1", agentID))
 								txtStatusInfo.Text = dr.Item("LastSuccessData").ToString
 								Dim dtTime As String = " - Last Failed on: " & dr.Item("LastFailDate").ToString
 								Dim nw As DateTime = Now
-								DonTime = nw.Subtract(CDate(dr.Item("LastFailDate").ToString))
+								stateDuration = nw.Subtract(CDate(dr.Item("LastFailDate").ToString))
 								If (dr.Item("LastSuccessData").ToString.Length > 0) Then
 									errString = dr.Item("LastSuccessData").ToString.Substring(0, Math.Max(0, dr.Item("LastSuccessData").ToString.IndexOf(" ")))
 								Else
@@ -591,7 +591,7 @@ LIMIT  1", agentID))
 								txtStatusInfo.Text = dr.Item("LastSuccessData").ToString
 								Dim dtTime As String = " - Last Failed on: " & dr.Item("LastFailDate").ToString
 								Dim nw As DateTime = Now
-								DonTime = nw.Subtract(CDate(dr.Item("LastFailDate").ToString))
+								stateDuration = nw.Subtract(CDate(dr.Item("LastFailDate").ToString))
 								If (dr.Item("LastSuccessData").ToString.Length() > 0) Then
 									errString = dr.Item("LastSuccessData").ToString.Substring(0, Math.Max(0, dr.Item("LastSuccessData").ToString.IndexOf(" ")))
 								Else
@@ -601,13 +601,13 @@ LIMIT  1", agentID))
 							' Days, hours and minutes are left out when zero, and seconds are
 							' always shown. For example, 1 day, 0 hours, 5 minutes and 3 seconds
 							' reads "1 days, 5 minutes, 3 seconds".
-							txtDuration.Text = IIf(DonTime.Days > 0, DonTime.Days & " days, ", "").ToString &
-											   IIf(DonTime.Hours > 0, DonTime.Hours & " hours, ", "").ToString &
-											   IIf(DonTime.Minutes > 0, DonTime.Minutes & " minutes, ", "").ToString &
-											   DonTime.Seconds & " seconds"
+							txtDuration.Text = IIf(stateDuration.Days > 0, stateDuration.Days & " days, ", "").ToString &
+											   IIf(stateDuration.Hours > 0, stateDuration.Hours & " hours, ", "").ToString &
+											   IIf(stateDuration.Minutes > 0, stateDuration.Minutes & " minutes, ", "").ToString &
+											   stateDuration.Seconds & " seconds"
 
 							Dim timeNext As TimeSpan
-							Dim TotalSec As Double = DonTime.TotalSeconds
+							Dim TotalSec As Double = stateDuration.TotalSeconds
 							' Next scan is interval minus elapsed time mod interval. For example,
 							' interval 300 and 1000 s elapsed gives 1000 mod 300 = 100, so the
 							' next scan is in 200 s. A stored interval of 0 makes the conversion

@@ -77,7 +77,7 @@ Partial Public Class frmLocation
     ''' <summary>
     ''' This label fills the tab in place of a viewer that could not be created.
     ''' </summary>
-    Private Function MakeVisioErrirLabel() As Label
+    Private Function MakeVisioErrorLabel() As Label
         Dim VisioErrorLabel As Label
         VisioErrorLabel = New Label()
         VisioErrorLabel.Text = "Error loading Visio viewer - please make sure viewer is installed"
@@ -111,7 +111,7 @@ Partial Public Class frmLocation
             LogEvent("Unable to create Visio Viewer 1:" & ex.Message)
             Try
                 tpgVisio.Controls.Clear()
-                tpgVisio.Controls.Add(MakeVisioErrirLabel())
+                tpgVisio.Controls.Add(MakeVisioErrorLabel())
             Catch ex2 As Exception
                 LogEvent("Unable to create Visio Viewer 1 Error Panel:" & ex2.Message)
             End Try
@@ -132,7 +132,7 @@ Partial Public Class frmLocation
             LogEvent("Unable to create Visio Viewer 2:" & ex3.Message)
             Try
                 tpgVisio2.Controls.Clear()
-                tpgVisio2.Controls.Add(MakeVisioErrirLabel())
+                tpgVisio2.Controls.Add(MakeVisioErrorLabel())
             Catch ex4 As Exception
                 LogEvent("Unable to create Visio Viewer 2 Eror Panel:" & ex4.Message)
             End Try

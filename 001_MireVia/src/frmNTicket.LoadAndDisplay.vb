@@ -4,7 +4,7 @@ Partial Public Class frmNTicket
     Inherits System.Windows.Forms.Form
 
     Private Sub Ticket_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        Dim ts_ts As Threading.Thread
+        Dim deselectThread As Threading.Thread
         Dim strAMPM As String
         Dim intTime As Integer
         objdb = OBJDBfrm
@@ -208,10 +208,10 @@ Partial Public Class frmNTicket
             End Try
         Next
 
-        ts_ts = New Threading.Thread(New Threading.ThreadStart(AddressOf DeselectText))
+        deselectThread = New Threading.Thread(New Threading.ThreadStart(AddressOf DeselectText))
         ' As a background thread it does not keep the process alive after the form closes.
-        ts_ts.IsBackground = True
-        ts_ts.Start()
+        deselectThread.IsBackground = True
+        deselectThread.Start()
     End Sub
 
     Private Sub TextEdit_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing

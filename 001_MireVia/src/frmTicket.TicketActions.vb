@@ -327,16 +327,16 @@ Partial Public Class frmTicket
                                 g_Audit.AuditAction(mTicketID.ToString, AuditTables.AuditTickets, ItemID, objdb)
                             End If
                             If m_Type = TicketItemTypes.Appointment Then
-                                Dim ManE As String = getUserEmail(m_OwnerID)
+                                Dim ownerEmail As String = getUserEmail(m_OwnerID)
                                 Dim SenderEMail As String
-                                If ManE.Trim = txtEmail.Text.Trim Then
+                                If ownerEmail.Trim = txtEmail.Text.Trim Then
                                     SenderEMail = txtEmail.Text & ";" & txtCCEmail.Text
                                 Else
-                                    SenderEMail = ManE & ";" & txtEmail.Text & ";" & txtCCEmail.Text
+                                    SenderEMail = ownerEmail & ";" & txtEmail.Text & ";" & txtCCEmail.Text
                                 End If
                                 Dim entryID As String = CreateTicketMSG(mTicketID, txtData.Text, objdb)
                                 If IsNumeric(cbxLength.Text) = False Then cbxLength.Text = "30"
-                                CreateAppointmentItem(txtSubject.Text, CDate(dtApointment.Value.Date & " " & cbxAptTime.Text), entryID, getClientName(GetIDFromCombo(cbxClients), "Not Selected"), SenderEMail, chkMeeting.Checked, ManE, CInt(cbxLength.Text))
+                                CreateAppointmentItem(txtSubject.Text, CDate(dtApointment.Value.Date & " " & cbxAptTime.Text), entryID, getClientName(GetIDFromCombo(cbxClients), "Not Selected"), SenderEMail, chkMeeting.Checked, ownerEmail, CInt(cbxLength.Text))
                             ElseIf m_Type = TicketItemTypes.Finished Then
                                 If (cbxPriority.SelectedIndex > 15 And CBool(objConfig.Outlook(7))) Or (Not txtDueDateHidder.Visible And CBool(objConfig.Outlook(8))) Or CBool(objConfig.Outlook(6)) Then
                                     Dim entryID As String = CreateTicketMSG(mTicketID, txtData.Text, objdb)
