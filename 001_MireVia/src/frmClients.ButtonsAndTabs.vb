@@ -12,7 +12,7 @@ Partial Public Class frmClients
     Inherits System.Windows.Forms.Form
 
 #Region "Buttons.."
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
+    Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
         Try
             ' Reruns the loader for the current tab, which reloads its data from the database.
             tab_Click(sender, e)

@@ -295,10 +295,10 @@ Partial Public Class frmClients
         Next
     End Sub
     '
-    ' Function:     txtPager_KeyPress
+    ' Function:     txtPhone_KeyPress
     ' Description:  checks any time the user types a character into the provided text fields
     '
-    Private Sub txtPager_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPhone.KeyPress, txtFax.KeyPress
+    Private Sub txtPhone_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPhone.KeyPress, txtFax.KeyPress
         Try
             ' Letters and symbols are rejected. '+' is a math symbol, not punctuation, so it
             ' cannot be typed. Control characters pass, so Backspace and clipboard shortcuts still

@@ -281,7 +281,7 @@ Partial Public Class frmLocation
         End Try
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMapQuest.Click
+    Private Sub btnMapQuest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMapQuest.Click
         ' Slot {1} carries its own leading space, so the text reads "1 Main St Suite 4,
         ' Springfield, IL, 62701, USA" with Address2 and "1 Main St, Springfield, IL, 62701, USA"
         ' without it.

@@ -3,7 +3,7 @@ Imports MySql.Data.MySqlClient
 Partial Public Class frmNTicket
     Inherits System.Windows.Forms.Form
 
-    Private Sub frmTicket_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
+    Private Sub frmNTicket_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         Try
             Select Case e.KeyCode
                 Case Keys.F7
