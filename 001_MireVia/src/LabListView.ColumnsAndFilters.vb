@@ -71,17 +71,17 @@ Partial Public Class LabListView
     Public Sub SortHandler(sender As Object, e As EventArgs)
         Dim mnuSort As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         If m_SortField = mnuSort.Text Then
-            If m_SortOrder = 1 Then
-                m_SortOrder = 2
+            If m_SortOrder = ListSortOrder.Ascending Then
+                m_SortOrder = ListSortOrder.Descending
             Else
-                m_SortOrder = 1
+                m_SortOrder = ListSortOrder.Ascending
             End If
         Else
-            m_SortOrder = 1
+            m_SortOrder = ListSortOrder.Ascending
             m_SortField = mnuSort.Text
         End If
         Me.RemoveSortIndicator(sender, e)
-        If m_SortOrder = 1 Then
+        If m_SortOrder = ListSortOrder.Ascending Then
             mnuSort.Image = My.Resources.view_sort_ascending
         Else
             mnuSort.Image = My.Resources.view_sort_descending
@@ -124,9 +124,9 @@ Partial Public Class LabListView
         If m_GroupField = "" Then
             Try
                 Select Case m_SortOrder
-                    Case 0, 2
+                    Case ListSortOrder.None, ListSortOrder.Descending
                         ch.ImageIndex = ch.ImageList.Images.IndexOfKey("view_sort_descending.png")
-                    Case 1
+                    Case ListSortOrder.Ascending
                         ch.ImageIndex = ch.ImageList.Images.IndexOfKey("view_sort_ascending.png")
                 End Select
             Catch ex As Exception
@@ -151,7 +151,7 @@ Partial Public Class LabListView
         Next
         m_SortField = lstMain.Columns(CType(cmsColumnMenu.Tag, Integer)).Text
         m_OrderColumnID = CType(cmsColumnMenu.Tag, Integer)
-        m_SortOrder = 1
+        m_SortOrder = ListSortOrder.Ascending
         Me.AddSortIndicator(sender, e)
         m_PageNo = 1
         RefreshList()
@@ -172,7 +172,7 @@ Partial Public Class LabListView
         Next
         m_SortField = lstMain.Columns(CType(cmsColumnMenu.Tag, Integer)).Text
         m_OrderColumnID = CType(cmsColumnMenu.Tag, Integer)
-        m_SortOrder = 0
+        m_SortOrder = ListSortOrder.None
         Me.AddSortIndicator(sender, e)
         m_PageNo = 1
         RefreshList()
@@ -180,7 +180,7 @@ Partial Public Class LabListView
 
     Private Sub mnuDisableSorting_Click(sender As Object, e As EventArgs) Handles mnuDisableSorting.Click
         Me.RemoveSortIndicator(sender, e)
-        m_SortOrder = 1
+        m_SortOrder = ListSortOrder.Ascending
         m_OrderColumnID = - 1
         m_SortField = ""
         m_PageNo = 1

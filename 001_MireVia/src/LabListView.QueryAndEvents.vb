@@ -537,7 +537,7 @@ Partial Public Class LabListView
             Dim shift As Boolean = False
             ' A negative return means the key is down. Holding Shift prints through the export
             ' path instead of the plain print.
-            shift = Not LibWrap.GetAsyncKeyState(16) >= 0
+            shift = Not LibWrap.GetAsyncKeyState(CInt(Keys.ShiftKey)) >= 0
             If shift Then
                 printClass.psPrintListView(aListClass, True, Nothing, "")
             Else

@@ -407,7 +407,7 @@ Partial Public Class LabListView
                     If col = m_SortField Then
                         ' A sort order of 1 shows ascending, and any other value shows
                         ' descending.
-                        If m_SortOrder = 1 Then
+                        If m_SortOrder = ListSortOrder.Ascending Then
                             newMenu.Image = My.Resources.view_sort_ascending
                         Else : newMenu.Image = My.Resources.view_sort_descending
                         End If

@@ -15,35 +15,35 @@ Partial Public Class ucScriptSchedule
                 sql = "Update scheduledscripts SET "
                 sql &= "ScriptID=" & CheckString(mScriptID.ToString, ",", True)
                 Select Case mStyle
-                    Case 1, 5
+                    Case ScheduleTypes.Computer, ScheduleTypes.NetDevice
                         sql &= "ClientID=0,"
                         sql &= "LocationID=0,"
                         sql &= "ComputerID=" & CheckString(GetIDFromCombo(cbxComputerID).ToString, ",", True)
                         sql &= "GroupID=0,"
                         sql &= "IncludeSubGroups=0,"
                         sql &= "SearchID=" & CheckString(GetIDFromCombo(cbxSearchID).ToString, ",", True)
-                    Case 2
+                    Case ScheduleTypes.Client
                         sql &= "ClientID=" & CheckString(GetIDFromCombo(cbxClientID).ToString, ",", True)
                         sql &= "LocationID=0,"
                         sql &= "ComputerID=0,"
                         sql &= "GroupID=0,"
                         sql &= "IncludeSubGroups=0,"
                         sql &= "SearchID=" & CheckString(GetIDFromCombo(cbxSearchID).ToString, ",", True)
-                    Case 3
+                    Case ScheduleTypes.Location
                         sql &= "ClientID=0,"
                         sql &= "LocationID=" & CheckString(GetIDFromCombo(cbxLocationID).ToString, ",", True)
                         sql &= "ComputerID=0,"
                         sql &= "GroupID=0,"
                         sql &= "IncludeSubGroups=0,"
                         sql &= "SearchID=" & CheckString(GetIDFromCombo(cbxSearchID).ToString, ",", True)
-                    Case 4
+                    Case ScheduleTypes.Group
                         sql &= "ClientID=0,"
                         sql &= "LocationID=0,"
                         sql &= "ComputerID=0,"
                         sql &= "GroupID=" & CheckString(GetIDFromCombo(cbxGroupID).ToString, ",", True)
                         sql &= "IncludeSubGroups=" & CheckString(IIf(chkIncludeSubgroups.Checked, "1", "0").ToString, ",", True)
                         sql &= "SearchID=" & CheckString(GetIDFromCombo(cbxSearchID).ToString, ",", True)
-                    Case 6
+                    Case ScheduleTypes.Contact
                         sql &= "ClientID=0,"
                         sql &= "LocationID=0,"
                         sql &= "ComputerID=0,"
@@ -185,28 +185,28 @@ Partial Public Class ucScriptSchedule
                 sql &= "WakeOffline,WakeScript,DisableTimezone,RunScriptonProbe,Parameters,Priority,TimeZoneAdd,Last_User,Last_Date) Values("
                 sql &= CheckString(mScriptID.ToString, ",", True)
                 Select Case mStyle
-                    Case 1, 5
+                    Case ScheduleTypes.Computer, ScheduleTypes.NetDevice
                         sql &= "0,"
                         sql &= "0,"
                         sql &= CheckString(GetIDFromCombo(cbxComputerID).ToString, ",", True)
                         sql &= "0,"
                         sql &= "0,"
                         sql &= CheckString(GetIDFromCombo(cbxSearchID).ToString, ",", True)
-                    Case 2
+                    Case ScheduleTypes.Client
                         sql &= CheckString(GetIDFromCombo(cbxClientID).ToString, ",", True)
                         sql &= "0,"
                         sql &= "0,"
                         sql &= "0,"
                         sql &= "0,"
                         sql &= CheckString(GetIDFromCombo(cbxSearchID).ToString, ",", True)
-                    Case 3
+                    Case ScheduleTypes.Location
                         sql &= "0,"
                         sql &= CheckString(GetIDFromCombo(cbxLocationID).ToString, ",", True)
                         sql &= "0,"
                         sql &= "0,"
                         sql &= "0,"
                         sql &= CheckString(GetIDFromCombo(cbxSearchID).ToString, ",", True)
-                    Case 4
+                    Case ScheduleTypes.Group
                         sql &= "0,"
                         sql &= "0,"
                         sql &= "0,"
@@ -215,7 +215,7 @@ Partial Public Class ucScriptSchedule
                         sql &= CheckString(GetIDFromCombo(cbxSearchID).ToString, ",", True)
                         Dim groupPrefix As String = "GroupID=" & GetIDFromCombo(cbxGroupID).ToString & "|"
                         If Not txtParameters.Text.StartsWith(groupPrefix) Then txtParameters.Text = groupPrefix & txtParameters.Text
-                    Case 6
+                    Case ScheduleTypes.Contact
                         sql &= "0,"
                         sql &= "0,"
                         sql &= "0,"

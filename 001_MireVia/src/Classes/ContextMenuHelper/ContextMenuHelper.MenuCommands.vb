@@ -332,11 +332,10 @@ Namespace Classes.ContextMenuHelper
         End Function
 
         Private Function ConvertParameterToRedirectorRunInfo(param As Object) As RedirectorRunInfo
-            ' 16 is the Windows virtual-key code for Shift. GetAsyncKeyState returns a negative
-            ' value while the key is held down. The state is read each time this runs, including
-            ' from CanExecute.
+            ' GetAsyncKeyState returns a negative value while the key is held down. The state is
+            ' read each time this runs, including from CanExecute.
             Dim returnValue = New RedirectorRunInfo With {
-                    .ShiftKey = LibWrap.GetAsyncKeyState(16) < 0,
+                    .ShiftKey = LibWrap.GetAsyncKeyState(CInt(Keys.ShiftKey)) < 0,
                     .TargetId = Targets.First.TargetId,
                     .TargetType = If(Targets.First.TargetType = Constants.TargetTypes.Computer,
                                     EvvaLinCommon.ManagedEnums.ManagedTargetType.Computer,
