@@ -531,7 +531,7 @@ Partial Public Class LabListView
             Dim aListClass As ListView
             Dim printClass As clsPrintListView
 
-            aListClass = CType(lstMain, ListView)
+            aListClass = lstMain
             printClass = New clsPrintListView()
             printClass.Printer = objConfig.Printer
             Dim shift As Boolean = False

@@ -36,7 +36,7 @@ Partial Public Class ContextMenuHelper
         If NetworkDeviceCache.ContainsKey(networkDeviceId) Then Return NetworkDeviceCache(networkDeviceId)
         Dim nD = UnitOfWork.NetworkDevices.GetAll().FirstOrDefault(Function(n) n.DeviceID = networkDeviceId)
         If nD IsNot Nothing Then
-            Dim result As New NetworkDeviceInfo() With {.DeviceId = nD.DeviceID, .ComputerId = CType(nD.ComputerID, Integer), .Name = nD.Name, .LocationId = nD.LocationID}
+            Dim result As New NetworkDeviceInfo() With {.DeviceId = nD.DeviceID, .ComputerId = nD.ComputerID, .Name = nD.Name, .LocationId = nD.LocationID}
             NetworkDeviceCache.Add(result.DeviceId, result)
             Return result
         End If
