@@ -24,7 +24,7 @@ Partial Public Class LabListView
 
     ''This event can be used by the form to display a progress bar
 
-    Private oy As Boolean
+    Private m_BuildingFilterBar As Boolean
 #End Region
 
     Private Sub mnuAlignCenter_Click(sender As Object, e As EventArgs) Handles mnuAlignCenter.Click
@@ -314,8 +314,8 @@ Partial Public Class LabListView
 
     Public Sub BuildFilterBar()
         Try
-            If oy Then Return
-            oy = True
+            If m_BuildingFilterBar Then Return
+            m_BuildingFilterBar = True
             m_Loading = True
             Console.WriteLine("BuildFilterBar")
             tsFilter.SuspendLayout() ''Do Not Draw Until Done
@@ -401,7 +401,7 @@ Partial Public Class LabListView
             pnlMain.ScrollControlIntoView(tsFilter)
         Catch ex As Exception
         End Try
-        oy = False
+        m_BuildingFilterBar = False
         m_Loading = False
     End Sub
 

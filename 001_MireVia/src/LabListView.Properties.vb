@@ -12,7 +12,7 @@ Partial Public Class LabListView
     Private m_IconControlText As String = ""
     Private m_ListTag As Object
     ' Ticks of tmrRefresh since the last automatic refresh.
-    Private oz As Integer
+    Private m_RefreshTicks As Integer
 
 #Region " Properties "
 

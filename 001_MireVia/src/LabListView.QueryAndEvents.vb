@@ -339,31 +339,31 @@ Partial Public Class LabListView
     End Sub
 
     ''' <summary>
-    ''' oz counts ticks. For indexes 0 to 3 a refresh comes every index + 1 ticks, for index 4 every
-    ''' 11 ticks and for index 5 every 21. Any other index never refreshes.
+    ''' m_RefreshTicks counts ticks. For indexes 0 to 3 a refresh comes every index + 1 ticks, for
+    ''' index 4 every 11 ticks and for index 5 every 21. Any other index never refreshes.
     ''' </summary>
     Private Sub tmrRefresh_Tick(sender As Object, e As EventArgs) Handles tmrRefresh.Tick
         Select Case cbxRefreshTime.SelectedIndex
             Case 0, 1, 2, 3
-                If oz > cbxRefreshTime.SelectedIndex Then
+                If m_RefreshTicks > cbxRefreshTime.SelectedIndex Then
                     RefreshList()
-                    oz = 0
+                    m_RefreshTicks = 0
                 End If
                 Exit Select
             Case 4
-                If oz > 10 Then
+                If m_RefreshTicks > 10 Then
                     RefreshList()
-                    oz = 0
+                    m_RefreshTicks = 0
                 End If
                 Exit Select
             Case 5
-                If oz > 20 Then
+                If m_RefreshTicks > 20 Then
                     RefreshList()
-                    oz = 0
+                    m_RefreshTicks = 0
                 End If
                 Exit Select
         End Select
-        oz += 1
+        m_RefreshTicks += 1
 
     End Sub
 
