@@ -625,7 +625,7 @@ Partial Public Class LabListView
         If m_Loading = False Then lstMain.Columns(e.ColumnIndex).Tag = (CInt(lstMain.Columns(e.ColumnIndex).Tag)) And 126
     End Sub
 
-    '<S-547: Context menu - autofit column (#9>)
+    ' Column menu: autofit the column.
     Private Sub mnuBestFit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuBestFit.Click
         ' The width grows to the widest cell but is capped at 300. Example: current 80 and
         ' widest cell 150 give 150, and a widest cell of 400 gives 300. A current width over

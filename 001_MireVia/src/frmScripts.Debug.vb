@@ -1,6 +1,6 @@
 ''' <summary>
-''' Disables the debugger's step controls while the debugger loads or runs database work (the
-''' routine was missing); the callers enable Start / Reload again as each step allows.
+''' Disables the debugger's step controls while the debugger loads or runs database work; the
+''' callers enable Start / Reload again as each step allows.
 ''' </summary>
 Partial Public Class frmScripts
 
