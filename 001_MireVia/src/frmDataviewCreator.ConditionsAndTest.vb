@@ -283,12 +283,12 @@ Partial Public Class frmDataviewCreator
 
         _testingListView.PrepareListItemHandler = New ILabListView.PrepareSubItem(AddressOf PrepareSubItem)
 
-        Dim ccid As String = ""
-        Dim lastClientID As String = ""
-        Dim lastLocationID As String = ""
-        Dim _props As EvvaLin.Interfaces.ILabListView.LabListViewProperties = getDataView(lastLocationID, lastClientID, ccid)
+        Dim clientLink As String = ""
+        Dim locationLink As String = ""
+        Dim computerLink As String = ""
+        Dim _props As EvvaLin.Interfaces.ILabListView.LabListViewProperties = getDataView(computerLink, locationLink, clientLink)
         _testingListView.Properties = _props
-        LabListview_LinkMenus(_testingListView, lastLocationID, ccid, lastClientID, 0, 0, "", "")
+        LabListview_LinkMenus(_testingListView, computerLink, clientLink, locationLink, 0, 0, "", "")
         _testingListView.RefreshList()
     End Sub
 

@@ -33,14 +33,14 @@ Partial Public Class frmDataviewCreator
 
             Dim sqlstring As String = ""
 
-            Dim ViewString As String = ""
+            Dim locationLink As String = ""
 
-            Dim ViewName As String = ""
+            Dim computerLink As String = ""
 
 
             ' sqlstring is rebuilt from scratch on the next line, so nothing getDataView leaves in
             ' it reaches the file.
-            Dim dvlp As ILabListView.LabListViewProperties = getDataView(ViewName, ViewString, sqlstring)
+            Dim dvlp As ILabListView.LabListViewProperties = getDataView(computerLink, locationLink, sqlstring)
 
             ' The name comes from the combo box text, not from the properties returned by
             ' getDataView.

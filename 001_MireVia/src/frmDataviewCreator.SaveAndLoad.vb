@@ -364,10 +364,10 @@ Partial Public Class frmDataviewCreator
     ''' Saves new dataview
     ''' </summary>
     Private Sub btnSaveNew_Click(sender As Object, e As EventArgs) Handles buttonSaveNew.Click
-        Dim PermissionLocation As String = ""
+        Dim clientLink As String = ""
         Dim folderId As Integer
-        Dim formatControl As String = ""
         Dim locationLink As String = ""
+        Dim computerLink As String = ""
         Dim FinalPermission64 As Int64
         Dim FinalPermissionHigh As Int64
 
@@ -388,7 +388,7 @@ Partial Public Class frmDataviewCreator
             FinalPermission64 = -1
         End If
 
-        Dim myLVproperties As EvvaLin.Interfaces.ILabListView.LabListViewProperties = getDataView(locationLink, formatControl, PermissionLocation)
+        Dim myLVproperties As EvvaLin.Interfaces.ILabListView.LabListViewProperties = getDataView(computerLink, locationLink, clientLink)
         folderId = GetIDFromCombo(comboBoxFolder)
         If folderId = 0 Then
             ' A folder id of 0 means the folder text is not an existing folder. A folder row is
@@ -407,17 +407,16 @@ Partial Public Class frmDataviewCreator
         sql &= CheckString(myLVproperties.idColumn, ",", True)
         sql &= CheckString(myLVproperties.where, ",", True)
         sql &= CheckString(folderId, ",", True)
-        ' Values are positional against the column list above. PermissionLocation is written to
-        ' ClientLink, locationLink to ComputerLink, and formatControl, which follows the filter
-        ' and format values, to LocationLink. Keep both lists in step when adding a column.
-        sql &= CheckString(PermissionLocation, ",", True)
-        sql &= CheckString(locationLink, ",", True)
+        ' Values are positional against the column list above. Keep both lists in step when
+        ' adding a column.
+        sql &= CheckString(clientLink, ",", True)
+        sql &= CheckString(computerLink, ",", True)
         sql &= CheckString(myLVproperties.sortField, ",", True)
         sql &= CheckString(myLVproperties.groupField, ",", True)
         sql &= CheckString(myLVproperties.sortOrder.ToString(), ",", True)
         sql &= CheckString(myLVproperties.FilterControl, ",", True)
         sql &= CheckString(myLVproperties.FormatControl, ",", True)
-        sql &= CheckString(formatControl, ",", True)
+        sql &= CheckString(locationLink, ",", True)
         sql &= CheckString(myLVproperties.iconControl, ",", True)
         sql &= FinalPermission64.ToString & ","
         sql &= FinalPermissionHigh.ToString & ","
@@ -437,9 +436,9 @@ Partial Public Class frmDataviewCreator
         End If
         sql = Nothing
         folderId = Nothing
-        formatControl = Nothing
         locationLink = Nothing
-        PermissionLocation = Nothing
+        computerLink = Nothing
+        clientLink = Nothing
         myLVproperties = Nothing
     End Sub
 
@@ -447,11 +446,11 @@ Partial Public Class frmDataviewCreator
     ''' Saves loaded dataview
     ''' </summary>
     Private Sub btnSaveDataview_Click(sender As Object, e As EventArgs) Handles buttonSaveDataview.Click
-        Dim PermissionLocation As String = ""
+        Dim clientLink As String = ""
         Dim dataviewid As Integer
         Dim folderId As Integer
-        Dim FormatControl As String = ""
         Dim locationLink As String = ""
+        Dim computerLink As String = ""
         Dim FinalPermission64 As Int64
         Dim FinalPermissionHigh As Int64
 
@@ -470,7 +469,7 @@ Partial Public Class frmDataviewCreator
             FinalPermission64 = -1
         End If
 
-        Dim myLVproperties As EvvaLin.Interfaces.ILabListView.LabListViewProperties = getDataView(locationLink, FormatControl, PermissionLocation)
+        Dim myLVproperties As EvvaLin.Interfaces.ILabListView.LabListViewProperties = getDataView(computerLink, locationLink, clientLink)
 
         dataviewid = GetIDFromCombo(Me.cbxDataviews)
         folderId = GetIDFromCombo(comboBoxFolder)
@@ -497,17 +496,15 @@ Partial Public Class frmDataviewCreator
         sql &= CheckString(myLVproperties.idColumn, ",", True)
         sql &= CheckString(myLVproperties.where, ",", True)
         sql &= CheckString(folderId, ",", True)
-        ' Values are positional against the column list above. PermissionLocation is written to
-        ' ClientLink, locationLink to ComputerLink, and FormatControl, which follows the filter
-        ' and format values, to LocationLink.
-        sql &= CheckString(PermissionLocation, ",", True)
-        sql &= CheckString(locationLink, ",", True)
+        ' Values are positional against the column list above.
+        sql &= CheckString(clientLink, ",", True)
+        sql &= CheckString(computerLink, ",", True)
         sql &= CheckString(myLVproperties.sortField, ",", True)
         sql &= CheckString(myLVproperties.groupField, ",", True)
         sql &= CheckString(myLVproperties.sortOrder.ToString(), ",", True)
         sql &= CheckString(myLVproperties.FilterControl, ",", True)
         sql &= CheckString(myLVproperties.FormatControl, ",", True)
-        sql &= CheckString(FormatControl, ",", True)
+        sql &= CheckString(locationLink, ",", True)
         sql &= CheckString(myLVproperties.iconControl, ",", True)
         sql &= FinalPermission64.ToString & ","
         sql &= FinalPermissionHigh.ToString & ","
@@ -540,9 +537,9 @@ Partial Public Class frmDataviewCreator
         sql = Nothing
         dataviewid = Nothing
         myLVproperties = Nothing
-        FormatControl = Nothing
         locationLink = Nothing
-        PermissionLocation = Nothing
+        computerLink = Nothing
+        clientLink = Nothing
     End Sub
 
 #End Region 'Private Methods
