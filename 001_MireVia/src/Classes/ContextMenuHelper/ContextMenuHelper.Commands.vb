@@ -64,7 +64,7 @@ Namespace Classes.ContextMenuHelper
         ''' The virus commands go through the scanner of each computer; they need a target and the
         ''' privilege of the anti-virus command.
         ''' </summary>
-        Private Function CanExecuteExecute(sender As Object) As Boolean
+        Private Function CanVirusCommandExecute(sender As Object) As Boolean
             Return Targets IsNot Nothing AndAlso Targets.Count > 0 AndAlso CheckCommandPrivilege(RemoteCommandIDs.AntiVirusServerPluginCommand)
         End Function
 

@@ -29,12 +29,12 @@ Namespace Classes.ContextMenuHelper
                 Dim folder = TryCast(items.Children.FirstOrDefault(Function(fb As IContextMenuBaseItem) (CType(fb, IContextSubMenu)).Tag = folderId), IContextSubMenu)
                 ' A report whose FolderID matches no cached folder is left out of the menu.
                 If folder Is Nothing Then Continue For
-                Dim rpn As String = CStr(r("Name"))
+                Dim reportName As String = CStr(r("Name"))
                 ' Underscores are shown as spaces. The Tag keeps the ReportID and the raw name, so
                 ' opening a report does not depend on the display text. For example,
                 ' "Patch_Summary" is shown as "Patch Summary".
-                Dim rpu As String = rpn.Replace("_", " ")
-                folder.Children.Add(New ContextMenuItem() With {.DisplayText = rpu, .Tag = {CInt(r("ReportID")), rpn}, .Command = OpenReportCommand})
+                Dim displayName As String = reportName.Replace("_", " ")
+                folder.Children.Add(New ContextMenuItem() With {.DisplayText = displayName, .Tag = {CInt(r("ReportID")), reportName}, .Command = OpenReportCommand})
             Next
 
             Return items.Children
