@@ -1,5 +1,5 @@
 ''' <summary>
-''' Handlers of the device monitor wizard that were missing: the choice of the check type, the
+''' Handlers of the device monitor wizard: the choice of the check type, the
 ''' interval page, the port and comparison choices shown in the summary, and the SNMP group /
 ''' manufacturer / model / check lists.
 ''' </summary>

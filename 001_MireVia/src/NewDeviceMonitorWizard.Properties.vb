@@ -1,5 +1,5 @@
 ''' <summary>
-''' What the caller hands the wizard (the properties were missing): the ticket and report
+''' What the caller hands the wizard: the ticket and report
 ''' categories its lists offer, and the routine the finished monitor goes to.
 ''' </summary>
 Partial Public Class NewDeviceMonitorWizard

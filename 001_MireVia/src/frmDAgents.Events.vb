@@ -1,5 +1,5 @@
 ''' <summary>
-''' Handlers of the internal monitor window that were missing: hiding the monitor from the
+''' Handlers of the internal monitor window: hiding the monitor from the
 ''' overview, resetting and refreshing it, the details of a history entry, and taking entries
 ''' off its disable lists.
 ''' </summary>

@@ -1,7 +1,7 @@
 Imports EvvaLin.Interfaces
 
 ''' <summary>
-''' Handlers of the internal monitor window that were missing: building the query, the status
+''' Handlers of the internal monitor window: building the query, the status
 ''' list of the computers the monitor alerts on, and deleting its history.
 ''' </summary>
 Partial Public Class frmDAgents

@@ -1,7 +1,7 @@
 Imports EvvaLin.Interfaces
 
 ''' <summary>
-''' Members of the internal monitor window that its code calls and that were missing: the
+''' Members of the internal monitor window that its code calls: the
 ''' monitor's query, filling the status, history, results and exclusion tabs, and saving the
 ''' exclusion lists.
 ''' </summary>

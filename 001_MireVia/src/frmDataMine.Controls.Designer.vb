@@ -1,8 +1,7 @@
 Partial Class frmDataMine
     Inherits System.Windows.Forms.Form
 
-    ' Declarations of the controls that the designer parts of frmDataMine create and lay out but that no
-    ' part declared.
+    ' Declarations of the controls that the designer parts of frmDataMine create and lay out.
     Friend WithEvents TabTickets As System.Windows.Forms.TabPage
     Friend WithEvents Panel16 As System.Windows.Forms.Panel
     Friend WithEvents Panel23 As System.Windows.Forms.Panel

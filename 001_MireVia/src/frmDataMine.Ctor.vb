@@ -1,6 +1,5 @@
 ''' <summary>
-''' Construction, the start-up search and the SQL of the search table (the pieces of frmDataMine
-''' that were missing).
+''' Construction, the start-up search and the SQL of the search table.
 ''' </summary>
 Partial Public Class frmDataMine
     Inherits System.Windows.Forms.Form

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Handlers of the search window that were missing: the keyword search button, showing the SQL
+''' Handlers of the search window: the keyword search button, showing the SQL
 ''' of the advanced search, and the group filter menu.
 ''' </summary>
 Partial Public Class frmDataMine

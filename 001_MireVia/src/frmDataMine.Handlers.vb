@@ -1,7 +1,7 @@
 Imports EvvaLin.Interfaces
 
 ''' <summary>
-''' Handlers of the search window that were missing: the rows of the search table, the saved
+''' Handlers of the search window: the rows of the search table, the saved
 ''' searches (save, delete, export, choose), the client / location / contact / computer search,
 ''' the information base search, opening a keyword result, the reading pane and the page size.
 ''' </summary>

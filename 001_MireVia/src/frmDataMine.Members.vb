@@ -2,7 +2,7 @@ Imports EvvaLinCommon
 Imports EvvaLinCommon.EvvaLinXpress.Control
 
 ''' <summary>
-''' Members of the search window that its code calls and that were missing: switching between
+''' Members of the search window that its code calls: switching between
 ''' the search table and the advanced search control, the drive search, the ticket menu and
 ''' reading pane, the field lists of the network device and contact searches, and the pieces of
 ''' the computer search SQL (field names, operators, related fields).

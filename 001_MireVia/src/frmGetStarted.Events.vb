@@ -1,7 +1,7 @@
 Imports System.Data.Odbc
 
 ''' <summary>
-''' Handlers of the getting-started wizard that were missing: choosing the data source of the
+''' Handlers of the getting-started wizard: choosing the data source of the
 ''' client import, the tray icon, the mail server tests and the mail / host name options.
 ''' </summary>
 Partial Public Class frmGetStarted

@@ -1,7 +1,7 @@
 Imports System.Data.Odbc
 
 ''' <summary>
-''' Members of the getting started wizard that its code calls and that were missing.
+''' Members of the getting started wizard that its code calls.
 ''' </summary>
 Partial Public Class frmGetStarted
 

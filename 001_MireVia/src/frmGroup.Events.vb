@@ -1,5 +1,5 @@
 ''' <summary>
-''' Handlers of the group window that were missing: the group settings that enable Save, the
+''' Handlers of the group window: the group settings that enable Save, the
 ''' client / location link, the fields of the remote monitor editor in multi-select mode, and the
 ''' internal monitor settings panel.
 ''' </summary>

@@ -1,7 +1,7 @@
 Imports EvvaLin.Interfaces
 
 ''' <summary>
-''' Handlers of the group window that were missing: the remote monitor editor (its lists, the
+''' Handlers of the group window: the remote monitor editor (its lists, the
 ''' fields each check type uses, Add / Update), the filters of the remote monitor list, the
 ''' settings of the internal monitors, the template buttons and the export.
 ''' </summary>

@@ -1,8 +1,8 @@
 Imports EvvaLin.Interfaces
 
 ''' <summary>
-''' Construction, loading and saving of the group window (the pieces of frmGroup that were
-''' missing): the group's row of mastergroups on the Main tab, its remote monitors (its own and,
+''' Construction, loading and saving of the group window:
+''' the group's row of mastergroups on the Main tab, its remote monitors (its own and,
 ''' marked Inherited, those of its parent groups) and the tabs that load when first shown.
 ''' </summary>
 Partial Public Class frmGroup

@@ -1,6 +1,5 @@
 ''' <summary>
-''' Construction, loading and tab selection of the network device window (the pieces of
-''' frmNetDevice that were missing).
+''' Construction, loading and tab selection of the network device window.
 ''' </summary>
 Partial Public Class frmNetDevice
     Inherits System.Windows.Forms.Form

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Handlers of the network device window that were missing: the SNMP v3 settings, the SNMP
+''' Handlers of the network device window: the SNMP v3 settings, the SNMP
 ''' walk tree, the printer list, the split bars and the zoom, scroll and display options of the
 ''' interface graphs.
 ''' </summary>

@@ -1,7 +1,7 @@
 Imports EvvaLin.Interfaces
 
 ''' <summary>
-''' Handlers of the network device window that were missing: saving the device, the commands
+''' Handlers of the network device window: saving the device, the commands
 ''' sent to its probe (wake up, FasTalk, install, re-detect, collect, SNMP walk, get / set OID),
 ''' the monitors and ports lists, the tabs that load when shown, the SNMP walk results, the
 ''' interface graphs, the custom data of the collection templates and the status timer.

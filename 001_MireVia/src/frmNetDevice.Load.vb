@@ -1,7 +1,7 @@
 Imports EvvaLin.Interfaces
 
 ''' <summary>
-''' Members of the network device window that LoadData calls and that were missing: the uptime
+''' Members of the network device window that LoadData calls: the uptime
 ''' line, the SNMP v3 fields, the SNMP services text and the storage, printer and collected SNMP
 ''' data tabs (rows the probe stores per device).
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The report branding of the report window (its handlers were missing): the logo, its file
+''' The report branding of the report window: the logo, its file
 ''' location and options of the Report Branding tab, and the title, texts, colours and logo of
 ''' the older branding page, kept as system properties (objConfig.SaveProp) and shown again when
 ''' the window opens.

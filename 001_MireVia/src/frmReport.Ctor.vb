@@ -1,5 +1,5 @@
 ''' <summary>
-''' Construction and disposal of the report manager (the pieces of frmReport that were missing).
+''' Construction and disposal of the report manager.
 ''' frmReport.vb repeats the declarations of frmReport.2.vb, frmReport.2.designer.vb and
 ''' frmReport.3-5.vb and stays out of the build; what it alone added (the component container and
 ''' Dispose) is here.

@@ -1,7 +1,7 @@
 Imports CrystalDecisions.Shared
 
 ''' <summary>
-''' Handlers of the report manager that were missing: the advanced criteria rows, printing,
+''' Handlers of the report manager: the advanced criteria rows, printing,
 ''' mailing and scheduling the selected report, picking a ticket id, and the branding colours
 ''' and logo.
 ''' </summary>

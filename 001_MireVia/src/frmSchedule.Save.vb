@@ -1,5 +1,5 @@
 ''' <summary>
-''' Saving the schedule (the btnSave handler was missing). Each scan's time is stored the way
+''' Saving the schedule. Each scan's time is stored the way
 ''' fillSchedule reads it back: a date on the server's clock whose month is the day choice + 1,
 ''' whose day is the repeat choice + 1 and whose time is the chosen time; a scan with no day
 ''' chosen is stored as the zero date (not scheduled).

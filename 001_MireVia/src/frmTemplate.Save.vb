@@ -1,7 +1,7 @@
 Imports EvvaLin.Interfaces
 
 ''' <summary>
-''' Saving the template or the computer's settings (the btnSave handler was missing), written the
+''' Saving the template or the computer's settings, written the
 ''' way LoadData reads them back: an option whose check box is off is stored as NULL (not set), a
 ''' three-state check box in its middle state as NULL, and each agent time as a date whose month
 ''' is the day choice + 1, whose day is the window and whose time is the chosen time (the year

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Loading of the user window (its Load handler was missing): connection, tool tips, saved
+''' Loading of the user window: connection, tool tips, saved
 ''' bounds, then the user's data (LoadData; user 0 is a new user).
 ''' </summary>
 Partial Public Class frmUsers

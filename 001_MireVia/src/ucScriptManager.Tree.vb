@@ -1,5 +1,5 @@
 ''' <summary>
-''' Selecting a script or folder in the tree (its handler was missing): the buttons and menu items
+''' Selecting a script or folder in the tree: the buttons and menu items
 ''' follow the selection and the open tab reloads for it (tcMain_Click with the tree as sender
 ''' refreshes).
 ''' </summary>
