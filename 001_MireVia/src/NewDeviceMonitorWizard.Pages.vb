@@ -136,9 +136,8 @@ Partial Public Class NewDeviceMonitorWizard
     End Sub
 
     Private Sub ConfigurationSendTextBox_KeyUp(sender As Object, e As KeyEventArgs) Handles ConfigurationSendTextBox.KeyUp, SubjectSuccessTextbox.KeyUp, MessageSuccessTextbox.KeyUp
-        ' 113 is the key code of F2. The TypeOf test keeps non-TextBox senders from reaching
-        ' ShowReplacements.
-        If e.KeyValue = 113 AndAlso TypeOf sender Is TextBox Then
+        ' The TypeOf test keeps non-TextBox senders from reaching ShowReplacements.
+        If e.KeyValue = Keys.F2 AndAlso TypeOf sender Is TextBox Then
             'F2 Pressed
             modUtil.ShowReplacements(Me.FindForm, "", 0, -1, sender)
             e.Handled = True
