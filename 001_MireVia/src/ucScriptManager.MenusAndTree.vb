@@ -268,7 +268,7 @@ Partial Public Class ucScriptManager
         If Not destNode.Tag Is Nothing AndAlso destNode.ImageIndex = 95 AndAlso newnode.ImageIndex = 63 Then '** If destination is a script folder and dragged node is a script then move it.
             ' The node moves only when Execute returns more than -1, so a failed update leaves the
             ' tree as it was.
-            If objdbfrm.Execute("Update Scripts Set FolderID=" & CStr(destNode.Tag.ToString) & " Where ScriptID=" & CStr(newnode.Tag.ToString) & ";") > -1 Then
+            If objdbfrm.Execute("Update Scripts Set FolderID=" & destNode.Tag.ToString & " Where ScriptID=" & newnode.Tag.ToString & ";") > -1 Then
                 newnode.Remove()
                 destNode.Nodes.Add(newnode)
                 newnode.EnsureVisible()
@@ -276,7 +276,7 @@ Partial Public Class ucScriptManager
         ElseIf Not destNode.Tag Is Nothing AndAlso newnode.ImageIndex = 95 Then ' folder dragged
             ' Folders can be placed only under folders or the root.
             If destNode.ImageIndex = 95 OrElse destNode Is treeMain.Nodes.Item(0) Then ' folders cannot be children of scripts
-                If objdbfrm.Execute("Update scriptfolders Set ParentID=" & CStr(destNode.Tag.ToString) & " Where FolderID=" & CStr(newnode.Tag.ToString) & ";") > -1 Then
+                If objdbfrm.Execute("Update scriptfolders Set ParentID=" & destNode.Tag.ToString & " Where FolderID=" & newnode.Tag.ToString & ";") > -1 Then
                     newnode.Remove()
                     destNode.Nodes.Add(newnode)
                     newnode.EnsureVisible()
