@@ -59,7 +59,7 @@ Partial Public Class NewDeviceMonitorWizard
         End Try
     End Function
 
-    Private Sub LinkLabel1_LinkClicked _
+    Private Sub OIDLookupLinkLabel_LinkClicked _
         (ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) _
         Handles OIDLookupLinkLabel.LinkClicked
         SNMPOIDTextBox.Text = _getOidFunc.Invoke()

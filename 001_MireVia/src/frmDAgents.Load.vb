@@ -90,7 +90,7 @@ Partial Public Class frmDAgents
 	Private Sub CloseMe()
 		Close()
 	End Sub
-	Private Sub frmAgents_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+	Private Sub frmDAgents_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
 		objDB = objdbfrm
 		Settings.getObjectBounds(Me)

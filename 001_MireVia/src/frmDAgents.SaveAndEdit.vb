@@ -4,7 +4,7 @@ Imports EvvaLinCommon
 Partial Public Class frmDAgents
     Inherits System.Windows.Forms.Form
 
-    Private Sub btnClose_Click(sender As System.Object, e As System.EventArgs) Handles btnSave.Click
+    Private Sub btnSave_Click(sender As System.Object, e As System.EventArgs) Handles btnSave.Click
         If Me.txtName.Text = "" Then
             MessageBox.Show("Please give the monitor a name.", "Monitor name missing", MessageBoxButtons.OK)
             Return
@@ -419,7 +419,7 @@ Partial Public Class frmDAgents
 #End Region
 #End Region
 
-    Private Sub btnClose_Click_1(sender As System.Object, e As System.EventArgs) Handles btnClose.Click
+    Private Sub btnClose_Click(sender As System.Object, e As System.EventArgs) Handles btnClose.Click
         Me.Close()
     End Sub
     Private Sub txtWhat_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles txtWhat.SelectedIndexChanged
@@ -480,7 +480,7 @@ Partial Public Class frmDAgents
         End Try
 
     End Sub
-    Private Sub CheckBox1_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkOnline.CheckedChanged
+    Private Sub chkOnline_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkOnline.CheckedChanged
         If mLoading Then Return
 
         txtDataOUT.Text = Regex.Replace(txtDataOUT.Text, "( AND)? Computers.LastContact > DATE_ADD\(NOW\(\)\,INTERVAL \-15 MINUTE\)", "")
@@ -527,7 +527,7 @@ Partial Public Class frmDAgents
         End Try
     End Sub
 
-    Private Sub frmClients_KeyUp(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
+    Private Sub frmDAgents_KeyUp(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         Try
             Select Case e.KeyCode
                 Case Keys.F5

@@ -92,7 +92,7 @@ Partial Public Class frmGetStarted
         objFrmMain.OpenWindow_Link(lblAgentLink.Text, Nothing, False)
     End Sub
 
-    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles llConnectwiseHelp.LinkClicked
+    Private Sub llConnectwiseHelp_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles llConnectwiseHelp.LinkClicked
         ' The path is wrapped in quotes because the expanded program-files folder usually contains
         ' a space.
         RunProcess(Environment.ExpandEnvironmentVariables("""%programfiles%\Evvalin\ConnectWiseInstructions.mht"" "), "")

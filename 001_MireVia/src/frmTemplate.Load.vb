@@ -88,7 +88,7 @@ Partial Public Class frmTemplate
         LoadAvPolicyTemplates()
     End Sub
 
-    Private Sub frmUsers_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmTemplate_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         objDB = objdbfrm
         Settings.getObjectBounds(Me)
         Me.refreshToolTips()
@@ -315,7 +315,7 @@ Partial Public Class frmTemplate
         End Try
     End Sub
 
-    Private Sub frmUsers_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub frmTemplate_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         ' btnSave.Enabled is the unsaved-changes flag here: when it is set and SaveMessage returns
         ' True, the close is cancelled and the window bounds are not stored.
         If btnSave.Enabled AndAlso SaveMessage() Then

@@ -324,7 +324,7 @@ Partial Public Class frmUsers
         objFrmMain.OpenWindow_PermissionsManager(sender, e)
     End Sub
 
-    Private Sub RealoadUserClasses()
+    Private Sub ReloadUserClasses()
         ' Unsaved changes enable Save. When SaveMessage returns True, the reload is abandoned.
         If btnOK.Enabled Then
             If SaveMessage() Then

@@ -447,7 +447,7 @@ Partial Public Class ucScriptManager
         canRefresh = False
     End Sub
 
-    Private Sub btnRunScript_Click(sender As System.Object, e As System.EventArgs) Handles btnScheduleScript.Click
+    Private Sub btnScheduleScript_Click(sender As System.Object, e As System.EventArgs) Handles btnScheduleScript.Click
         Dim GroupID As Integer = 0
         Dim ClientID As Integer = 0
         Dim LocationID As Integer = 0
