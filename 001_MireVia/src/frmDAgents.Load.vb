@@ -216,32 +216,32 @@ Partial Public Class frmDAgents
 					If Not drw.IsNull("AlertMessage") Then
 						If drw.Item("AlertMessage").ToString.Contains("!!!") Then
 							Dim IPS As String()
-							Dim SSS() As String
-							Dim FSS() As String
+							Dim successParts() As String
+							Dim failureParts() As String
 							' AlertMessage holds "success!!!failure", and each half may be
 							' "subject~~~body". Only the first two pieces of each split are read.
 							IPS = Split(drw.Item("AlertMessage").ToString, "!!!")
 							If IPS(0).Contains("~~~") Then
-								SSS = Split(IPS(0), "~~~")
-								Me.txtSubjectSuccess.Text = SSS(0)
-								Me.txtAlertMessage.Text = SSS(1)
+								successParts = Split(IPS(0), "~~~")
+								Me.txtSubjectSuccess.Text = successParts(0)
+								Me.txtAlertMessage.Text = successParts(1)
 							Else
 								Me.txtAlertMessage.Text = IPS(0)
 								Me.txtSubjectSuccess.Text = ""
 							End If
 							If IPS(1).Contains("~~~") Then
-								FSS = Split(IPS(1), "~~~")
-								Me.txtSubjectFailure.Text = FSS(0)
-								Me.txtAlertMessageFailure.Text = FSS(1)
+								failureParts = Split(IPS(1), "~~~")
+								Me.txtSubjectFailure.Text = failureParts(0)
+								Me.txtAlertMessageFailure.Text = failureParts(1)
 							Else
 								Me.txtAlertMessageFailure.Text = IPS(1)
 								Me.txtSubjectFailure.Text = ""
 							End If
 						ElseIf drw.Item("AlertMessage").ToString.Contains("~~~") Then
-							Dim FSS() As String
-							FSS = Split(drw.Item("AlertMessage").ToString, "~~~")
-							Me.txtSubjectSuccess.Text = FSS(0)
-							Me.txtAlertMessage.Text = FSS(1)
+							Dim templateParts() As String
+							templateParts = Split(drw.Item("AlertMessage").ToString, "~~~")
+							Me.txtSubjectSuccess.Text = templateParts(0)
+							Me.txtAlertMessage.Text = templateParts(1)
 							Me.txtAlertMessageFailure.Text = Me.txtAlertMessage.Text
 							Me.txtSubjectFailure.Text = Me.txtSubjectSuccess.Text
 						Else
@@ -310,11 +310,11 @@ Partial Public Class frmDAgents
 					' The thresholds are 8 and 4 intervals. For example, 86400 gives 691200 s and
 					' 345600 s. Integer overflow throws in VB by default, so the catch saturates
 					' at Integer.MaxValue.
-					Dim ConsideredDisabeled As Integer
+					Dim ConsideredDisabled As Integer
 					Try
-						ConsideredDisabeled = CInt(drw.Item("interval")) * 8
+						ConsideredDisabled = CInt(drw.Item("interval")) * 8
 					Catch ex As OverflowException
-						ConsideredDisabeled = Integer.MaxValue
+						ConsideredDisabled = Integer.MaxValue
 					End Try
 					Dim ConsideredBroken As Integer
 					Try
@@ -325,7 +325,7 @@ Partial Public Class frmDAgents
 					' "In the past" applies only to intervals over 14400 s whose last scan is more
 					' than 8 intervals old. A last scan more than 4 intervals in the future counts
 					' as disabled.
-					If (DateDiff(DateInterval.Second, dtpNextRunTime.Value, Now) > ConsideredDisabeled) AndAlso CInt(drw.Item("interval")) > 14400 Then
+					If (DateDiff(DateInterval.Second, dtpNextRunTime.Value, Now) > ConsideredDisabled) AndAlso CInt(drw.Item("interval")) > 14400 Then
 						Me.txtErrorMessageStatus.Text = "Monitor is in the past, Reset this monitor to bring it back in service"
 					ElseIf (DateDiff(DateInterval.Second, dtpNextRunTime.Value, Now) < -ConsideredBroken) Then
 						Me.txtErrorMessageStatus.Text = "Monitor has been disabled, Reset this monitor to bring it back in service"

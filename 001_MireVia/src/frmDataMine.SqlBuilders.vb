@@ -421,7 +421,7 @@ Partial Public Class frmDataMine
         Dim ops As New List(Of String)
         Dim selectFields As String = ""
         Dim selectStatement As String = ""
-        Dim fieldsDicards As New List(Of String)
+        Dim fieldsDiscarded As New List(Of String)
         Dim usedTables As New List(Of String) From {"locations", "computers"}
         Dim fieldTestTable As String = ""
 
@@ -505,7 +505,7 @@ Partial Public Class frmDataMine
                 If field2.Contains(".") Then
                     field2 = field2.Substring(0, field2.IndexOf(".")).Trim()
                 End If
-                fieldsDicards.Add(field2)
+                fieldsDiscarded.Add(field2)
             Next
 
             'Start Create the JOIN clauses

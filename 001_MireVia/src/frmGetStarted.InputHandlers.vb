@@ -19,50 +19,50 @@ Partial Public Class frmGetStarted
             ' Disabled first so every early exit, and any swallowed exception, leaves Import off
             ' until the required fields are checked.
             btnImport.Enabled = False
-            Dim xbx As ComboBox = DirectCast(sender, ComboBox)
-            If xbx.SelectedIndex = 0 Then
+            Dim mappingCombo As ComboBox = DirectCast(sender, ComboBox)
+            If mappingCombo.SelectedIndex = 0 Then
                 Exit Sub
             End If
 
             ' If another box already uses this column, the box just changed is reset to 0, so the
             ' earlier mapping wins. The reset raises this handler again, and that inner call exits
             ' at index 0.
-            If cbxAddress1 IsNot xbx AndAlso cbxAddress1.SelectedIndex = xbx.SelectedIndex Then
-                xbx.SelectedIndex = 0
+            If cbxAddress1 IsNot mappingCombo AndAlso cbxAddress1.SelectedIndex = mappingCombo.SelectedIndex Then
+                mappingCombo.SelectedIndex = 0
             End If
-            If cbxAddress2 IsNot xbx AndAlso cbxAddress2.SelectedIndex = xbx.SelectedIndex Then
-                xbx.SelectedIndex = 0
+            If cbxAddress2 IsNot mappingCombo AndAlso cbxAddress2.SelectedIndex = mappingCombo.SelectedIndex Then
+                mappingCombo.SelectedIndex = 0
             End If
-            If cbxCity IsNot xbx AndAlso cbxCity.SelectedIndex = xbx.SelectedIndex Then
-                xbx.SelectedIndex = 0
+            If cbxCity IsNot mappingCombo AndAlso cbxCity.SelectedIndex = mappingCombo.SelectedIndex Then
+                mappingCombo.SelectedIndex = 0
             End If
-            If cbxCountry IsNot xbx AndAlso cbxCountry.SelectedIndex = xbx.SelectedIndex Then
-                xbx.SelectedIndex = 0
+            If cbxCountry IsNot mappingCombo AndAlso cbxCountry.SelectedIndex = mappingCombo.SelectedIndex Then
+                mappingCombo.SelectedIndex = 0
             End If
-            If cbxCompany IsNot xbx AndAlso cbxCompany.SelectedIndex = xbx.SelectedIndex Then
-                xbx.SelectedIndex = 0
+            If cbxCompany IsNot mappingCombo AndAlso cbxCompany.SelectedIndex = mappingCombo.SelectedIndex Then
+                mappingCombo.SelectedIndex = 0
             End If
-            If cbxEmail IsNot xbx AndAlso cbxEmail.SelectedIndex = xbx.SelectedIndex Then
-                xbx.SelectedIndex = 0
+            If cbxEmail IsNot mappingCombo AndAlso cbxEmail.SelectedIndex = mappingCombo.SelectedIndex Then
+                mappingCombo.SelectedIndex = 0
             End If
-            If cbxFax IsNot xbx AndAlso cbxFax.SelectedIndex = xbx.SelectedIndex Then
-                xbx.SelectedIndex = 0
+            If cbxFax IsNot mappingCombo AndAlso cbxFax.SelectedIndex = mappingCombo.SelectedIndex Then
+                mappingCombo.SelectedIndex = 0
             End If
-            If cbxFirstName IsNot xbx AndAlso cbxFirstName.SelectedIndex = xbx.SelectedIndex Then
-                xbx.SelectedIndex = 0
+            If cbxFirstName IsNot mappingCombo AndAlso cbxFirstName.SelectedIndex = mappingCombo.SelectedIndex Then
+                mappingCombo.SelectedIndex = 0
             End If
-            If cbxLastName IsNot xbx AndAlso cbxLastName.SelectedIndex = xbx.SelectedIndex Then
-                xbx.SelectedIndex = 0
+            If cbxLastName IsNot mappingCombo AndAlso cbxLastName.SelectedIndex = mappingCombo.SelectedIndex Then
+                mappingCombo.SelectedIndex = 0
             End If
-            If cbxPhone IsNot xbx AndAlso cbxPhone.SelectedIndex = xbx.SelectedIndex Then
-                xbx.SelectedIndex = 0
+            If cbxPhone IsNot mappingCombo AndAlso cbxPhone.SelectedIndex = mappingCombo.SelectedIndex Then
+                mappingCombo.SelectedIndex = 0
             End If
-            If cbxState IsNot xbx AndAlso cbxState.SelectedIndex = xbx.SelectedIndex Then
-                xbx.SelectedIndex = 0
+            If cbxState IsNot mappingCombo AndAlso cbxState.SelectedIndex = mappingCombo.SelectedIndex Then
+                mappingCombo.SelectedIndex = 0
             End If
 
-            If cbxZip IsNot xbx AndAlso cbxZip.SelectedIndex = xbx.SelectedIndex Then
-                xbx.SelectedIndex = 0
+            If cbxZip IsNot mappingCombo AndAlso cbxZip.SelectedIndex = mappingCombo.SelectedIndex Then
+                mappingCombo.SelectedIndex = 0
             End If
 
 

@@ -295,23 +295,23 @@ Partial Public Class frmReport
                                     ' such as boolean or memo, get no digit. Example: table
                                     ' "computers", Int32 field "ComputerID" gives
                                     ' "computers:ComputerID" + NUL + "{computers.ComputerID}1".
-                                    Dim desh As String = String.Format("{0}:{1}{2}{3}", crReportDocument.Database.Tables(i).Location, crReportDocument.Database.Tables(i).Fields(p).Name, Chr(0), crReportDocument.Database.Tables(i).Fields(p).FormulaName)
+                                    Dim advancedChoice As String = String.Format("{0}:{1}{2}{3}", crReportDocument.Database.Tables(i).Location, crReportDocument.Database.Tables(i).Fields(p).Name, Chr(0), crReportDocument.Database.Tables(i).Fields(p).FormulaName)
                                     Select Case crReportDocument.Database.Tables(i).Fields(p).ValueType
                                         Case FieldValueType.Int8sField, FieldValueType.Int8uField, FieldValueType.Int16sField, FieldValueType.Int16uField, FieldValueType.Int32sField, FieldValueType.Int32uField, FieldValueType.NumberField, FieldValueType.CurrencyField
-                                            desh = $"{desh}1"
+                                            advancedChoice = $"{advancedChoice}1"
                                         Case FieldValueType.DateField, FieldValueType.TimeField, FieldValueType.DateTimeField
-                                            desh = $"{desh}2"
+                                            advancedChoice = $"{advancedChoice}2"
                                         Case FieldValueType.StringField
-                                            desh = $"{desh}3"
+                                            advancedChoice = $"{advancedChoice}3"
                                     End Select
                                     ' All six advanced rows always get the same list, in table
                                     ' then field order, with no duplicate check.
-                                    Me.cbxAdv1.Items.Add(desh)
-                                    Me.cbxAdv2.Items.Add(desh)
-                                    Me.cbxAdv3.Items.Add(desh)
-                                    Me.cbxAdv4.Items.Add(desh)
-                                    Me.cbxAdv5.Items.Add(desh)
-                                    Me.cbxAdv6.Items.Add(desh)
+                                    Me.cbxAdv1.Items.Add(advancedChoice)
+                                    Me.cbxAdv2.Items.Add(advancedChoice)
+                                    Me.cbxAdv3.Items.Add(advancedChoice)
+                                    Me.cbxAdv4.Items.Add(advancedChoice)
+                                    Me.cbxAdv5.Items.Add(advancedChoice)
+                                    Me.cbxAdv6.Items.Add(advancedChoice)
                                 End If
                             Next
                         Next
@@ -326,15 +326,15 @@ Partial Public Class frmReport
                         For r = 0 To crReportDocument.ReportDefinition.Sections.Count - 1
                             For s = 0 To crReportDocument.ReportDefinition.Sections(r).ReportObjects.Count - 1
                                 If crReportDocument.ReportDefinition.Sections(r).ReportObjects(s).Kind = ReportObjectKind.FieldObject Then
-                                    Dim myre As FieldObject = CType(crReportDocument.ReportDefinition.Sections(r).ReportObjects(s), FieldObject)
-                                    If myre.DataSource.Kind = FieldKind.DatabaseField Then
-                                        Dim myDs As FieldDefinition = myre.DataSource
-                                        Dim fiename As String = myDs.Name.ToLower()
+                                    Dim reportField As FieldObject = CType(crReportDocument.ReportDefinition.Sections(r).ReportObjects(s), FieldObject)
+                                    If reportField.DataSource.Kind = FieldKind.DatabaseField Then
+                                        Dim myDs As FieldDefinition = reportField.DataSource
+                                        Dim dbFieldName As String = myDs.Name.ToLower()
                                         ' In VB an empty Case body does nothing and never falls
                                         ' through, so the ID, status and priority fields listed
                                         ' here get no field input (the fixed panels cover them).
                                         ' Only "name" reaches the block below.
-                                        Select Case fiename
+                                        Select Case dbFieldName
                                             Case "clientid"
                                             Case "computerid"
                                             Case "computerid"
@@ -385,8 +385,8 @@ Partial Public Class frmReport
                                                     End If
                                                 End If
                                         End Select
-                                    ElseIf myre.DataSource.Kind = FieldKind.FormulaField Then
-                                        Dim myFor As FormulaFieldDefinition = myre.DataSource
+                                    ElseIf reportField.DataSource.Kind = FieldKind.FormulaField Then
+                                        Dim myFor As FormulaFieldDefinition = reportField.DataSource
                                         ' Formulas whose text contains "LT_Remove" never get a
                                         ' field input.
                                         If Not myFor.Text.Contains("LT_Remove") Then
@@ -395,18 +395,18 @@ Partial Public Class frmReport
                                             ' "OS". A name without underscores is used whole. A
                                             ' last part of "name" is replaced by the formula name
                                             ' without braces, with dots turned into spaces.
-                                            Dim tsl() As String = myFor.Name.Split("_"c)
-                                            Dim kiddo As String = tsl(tsl.Length - 1).Trim()
-                                            tsl = Nothing
-                                            If kiddo.ToLower() = "name" Then
-                                                kiddo = myFor.FormulaName.TrimStart("{"c).TrimEnd("}"c).Replace(".", " ")
+                                            Dim nameParts() As String = myFor.Name.Split("_"c)
+                                            Dim fieldLabel As String = nameParts(nameParts.Length - 1).Trim()
+                                            nameParts = Nothing
+                                            If fieldLabel.ToLower() = "name" Then
+                                                fieldLabel = myFor.FormulaName.TrimStart("{"c).TrimEnd("}"c).Replace(".", " ")
                                             End If
 
-                                            kiddo = kiddo.Substring(0, 1).ToUpper() & kiddo.Substring(1)
-                                            If Not fieldlist.Contains(kiddo) Then
-                                                fieldlist.Add(kiddo)
+                                            fieldLabel = fieldLabel.Substring(0, 1).ToUpper() & fieldLabel.Substring(1)
+                                            If Not fieldlist.Contains(fieldLabel) Then
+                                                fieldlist.Add(fieldLabel)
 
-                                                Dim pnl As Panel = BuildPanel(kiddo, myFor.ValueType, myFor.FormulaName)
+                                                Dim pnl As Panel = BuildPanel(fieldLabel, myFor.ValueType, myFor.FormulaName)
                                                 If pnl IsNot Nothing Then
                                                     Me.FieldsPanel.Controls.Add(pnl)
                                                     pnl.Dock = DockStyle.Top
