@@ -54,7 +54,7 @@ Namespace Commands.Computer.SystemTools
             Get
                 ' A nonzero ID means this command uses the RemoteCommand model for its stored
                 ' parameters, unlike ID 0.
-                Return CType(89, RemoteCommandIDs)
+                Return EvvaLinCommon.ManagedEnums.RemoteCommandIDs.Add_New_Task
             End Get
         End Property
 

@@ -47,7 +47,7 @@ Namespace Commands.Computer.SystemTools
                 ' ID 83 is shared with the other Windows Update and WSUS commands here. Changing
                 ' it for one command alone would separate that command's stored parameters from
                 ' the rest.
-                Return CType(83, RemoteCommandIDs)
+                Return EvvaLinCommon.ManagedEnums.RemoteCommandIDs.RunWindowsUpdate
             End Get
         End Property
 

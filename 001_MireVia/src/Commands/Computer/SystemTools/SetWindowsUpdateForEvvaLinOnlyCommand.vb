@@ -47,7 +47,7 @@ Namespace Commands.Computer.SystemTools
             Get
                 ' The ID is the same 83 as the defaults and WSUS commands. Only the argument
                 ' passed in Execute separates this setting from them.
-                Return CType(83, RemoteCommandIDs)
+                Return EvvaLinCommon.ManagedEnums.RemoteCommandIDs.RunWindowsUpdate
             End Get
         End Property
         ''' <summary>

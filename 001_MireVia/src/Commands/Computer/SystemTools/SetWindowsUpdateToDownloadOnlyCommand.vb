@@ -51,7 +51,7 @@ Namespace Commands.Computer.SystemTools
             Get
                 ' The ID is shared with the other Windows Update commands. Execute never calls
                 ' ExecuteWithParameters, so nothing is sent under this ID from this class.
-                Return CType(83, RemoteCommandIDs)
+                Return EvvaLinCommon.ManagedEnums.RemoteCommandIDs.RunWindowsUpdate
             End Get
         End Property
 

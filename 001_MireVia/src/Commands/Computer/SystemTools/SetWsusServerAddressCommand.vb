@@ -51,7 +51,7 @@ Namespace Commands.Computer.SystemTools
             Get
                 ' The ID is shared with the other Windows Update commands. The "2|" prefix on the
                 ' argument is what identifies a WSUS address change.
-                Return CType(83, RemoteCommandIDs)
+                Return EvvaLinCommon.ManagedEnums.RemoteCommandIDs.RunWindowsUpdate
             End Get
         End Property
 
