@@ -38,7 +38,7 @@ Public Class AddSearchToGroup
     End Property
 
     Public Overrides Function MayExecute(parameter As Object) As Boolean
-        Return (g_Permissions.SystemAccess(CType(86, PermissionsManager.UserPermissions)) AndAlso g_Permissions.SystemAccess(CType(27, PermissionsManager.UserPermissions)))
+        Return (g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ManageSearches) AndAlso g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ManageGroups))
 
     End Function
 

@@ -27,7 +27,7 @@ Public Class GroupCreateCommand
 
     Public Overrides Function MayExecute(parameter As Object) As Boolean
         ' Both system permissions must be held. Missing either one makes the command unavailable.
-        Return g_Permissions.SystemAccess(CType(64, PermissionsManager.UserPermissions)) AndAlso g_Permissions.SystemAccess(CType(27, PermissionsManager.UserPermissions))
+        Return g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CreateGroup) AndAlso g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ManageGroups)
     End Function
 
     Public Overrides Function CanExecute(parameter As Object) As Boolean

@@ -93,7 +93,7 @@ Namespace Commands.Groups
         Private Sub OpenGroup(groupId As Integer)
             ' Either the system permission or this id being in the user's accessible group list is
             ' enough to open the group.
-            If Not (g_Permissions.SystemAccess(CType(66, PermissionsManager.UserPermissions)) OrElse g_Permissions.AccessGroupIDList.Contains(groupId)) Then
+            If Not (g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CanAccessAllGroups) OrElse g_Permissions.AccessGroupIDList.Contains(groupId)) Then
                 _windowOpener.ShowPermissionDeniedDialog(IOpenWindow.PermissionType.None)
             Else
                 _windowOpener.GroupForm(groupId, False, "")

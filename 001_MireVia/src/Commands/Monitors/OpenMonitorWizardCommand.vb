@@ -152,7 +152,7 @@ Public Class OpenMonitorWizardCommand
                     ' A group needs a positive id and both system permissions.
                     Return DirectCast(obj.TargetId, Int32) > 0 AndAlso
                            g_Permissions.SystemAccess(PermissionsManager.UserPermissions.AgentDeployment_Add) AndAlso
-                           g_Permissions.SystemAccess(CType(68, PermissionsManager.UserPermissions))
+                           g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Add_Edit_Delete_Monitors)
                 Case Else
                     Return False
             End Select
@@ -170,7 +170,7 @@ Public Class OpenMonitorWizardCommand
             Dim groupId = 0
             Return Int32.TryParse(DirectCast(parameter, Group).Id, groupId) AndAlso groupId > 0 AndAlso
                    g_Permissions.SystemAccess(PermissionsManager.UserPermissions.AgentDeployment_Add) AndAlso
-                   g_Permissions.SystemAccess(CType(68, PermissionsManager.UserPermissions))
+                   g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Add_Edit_Delete_Monitors)
         End If
 
         Return False

@@ -107,7 +107,7 @@ Namespace ContextMenuService.Services
             Dim primaryItems As New List(Of IContextMenuItem)()
 
             ' primaryItems
-            If (g_Permissions.SystemAccess(CType(37, PermissionsManager.UserPermissions)) OrElse g_Permissions.SystemAccess(CType(12, PermissionsManager.UserPermissions))) Then
+            If (g_Permissions.SystemAccess(PermissionsManager.UserPermissions.DataView_Visible) OrElse g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Reports)) Then
                 ' Add Open contextitem
                 primaryItems.Add(New ContextMenuItem(LocalizationService.GetString("Global", "Open", True), CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.OpenDataviewCommandGuid), parameter, False, CType(0, IContextMenuItem.SubItemSelectionMode)))
             End If
@@ -165,7 +165,7 @@ Namespace ContextMenuService.Services
             Dim objectCommandItems As New List(Of IContextMenuItem)()
 
             ' objectCommandItems
-            If (g_Permissions.SystemAccess(CType(36, PermissionsManager.UserPermissions))) Then
+            If (g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ltOperations_Dataviews_Delete)) Then
                 objectCommandItems.Add(New ContextMenuItem(LocalizationService.GetString("Global", "Delete", True), TryCast(CommandServiceSingleton.Instance.GetCommand(IxbeDor.Classes.Constants.DeleteDataviewCommandGuid), IPermissionCommand), parameter, False, CType(0, IContextMenuItem.SubItemSelectionMode)))
             End If
 
