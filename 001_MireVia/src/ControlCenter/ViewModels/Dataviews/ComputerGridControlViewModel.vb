@@ -92,7 +92,7 @@ Namespace ControlCenter.ViewModels.Dataviews
         End Property
 
         Public Sub New(dal As IControlCenterDAL, Optional restDal As IControlCenterDAL = Nothing)
-            MyBase.New(IxbeDor.Classes.Constants.ComputerGridControlGuid, Nothing, CType(3, ColumnMenuItem), True, True, True)
+            MyBase.New(IxbeDor.Classes.Constants.ComputerGridControlGuid, Nothing, ColumnMenuItem.Default, True, True, True)
 
             _dal = dal
             _restDal = restDal

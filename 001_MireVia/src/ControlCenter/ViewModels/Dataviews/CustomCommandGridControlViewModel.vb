@@ -77,7 +77,7 @@ Public Class CustomCommandGridControlViewModel
 #Region " Constructor "
     Public Sub New(dal As IControlCenterDAL, windowOpener As IOpenWindow)
 
-        MyBase.New(Constants.CustomCommandGridControlGuid, New GridColumn() {New GridColumn() With {.Header = "Name", .PropertyName = "Name", .IsDefault = True}}, CType(3, ColumnMenuItem), True, Nothing, True, False)
+        MyBase.New(Constants.CustomCommandGridControlGuid, New GridColumn() {New GridColumn() With {.Header = "Name", .PropertyName = "Name", .IsDefault = True}}, ColumnMenuItem.Default, True, Nothing, True, False)
         _dal = dal
         _windowOpener = windowOpener
 
@@ -137,7 +137,7 @@ Public Class CustomCommandGridControlViewModel
 
     Public Overrides ReadOnly Property ColumnMenuItems As ColumnMenuItem
         Get
-            Return CType(0, ColumnMenuItem)
+            Return ColumnMenuItem.None
         End Get
     End Property
 
@@ -292,7 +292,7 @@ Public Class HeadsUpDisplayGridControlViewModel
 #Region " Constructor "
     Public Sub New(dal As IControlCenterDAL, windowOpener As IOpenWindow)
 
-        MyBase.New(Constants.HeadsUpDisplayGridControlGuid, New GridColumn() {New GridColumn() With {.Header = "Name", .PropertyName = "Name", .IsDefault = True}}, CType(3, ColumnMenuItem), True, Nothing, True, False)
+        MyBase.New(Constants.HeadsUpDisplayGridControlGuid, New GridColumn() {New GridColumn() With {.Header = "Name", .PropertyName = "Name", .IsDefault = True}}, ColumnMenuItem.Default, True, Nothing, True, False)
         _dal = dal
         _windowOpener = windowOpener
 
@@ -345,7 +345,7 @@ Public Class HeadsUpDisplayGridControlViewModel
 
     Public Overrides ReadOnly Property ColumnMenuItems As ColumnMenuItem
         Get
-            Return CType(0, ColumnMenuItem)
+            Return ColumnMenuItem.None
         End Get
     End Property
     Private Property AddHudComboButtonViewModel As IComboButtonViewModel

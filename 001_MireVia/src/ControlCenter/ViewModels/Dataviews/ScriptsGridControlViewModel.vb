@@ -36,7 +36,7 @@ Public Class ScriptsGridControlViewModel
 
 #Region "Constructors"
     Public Sub New(dal As IControlCenterDAL)
-        MyBase.New(Constants.ScriptGridControlGuid, Nothing, CType(2, ColumnMenuItem), True, True, False)
+        MyBase.New(Constants.ScriptGridControlGuid, Nothing, ColumnMenuItem.SortDescending, True, True, False)
         DetailsViewFinder = New SingleViewFinderFactory(Of ScriptModel)().Create()
         DetailsViewFinder.Register(Of ScriptDetails)()
         _dal = dal
