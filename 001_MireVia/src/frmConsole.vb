@@ -917,7 +917,7 @@ skipPrompt:
                                                             End If
                                                             Try
                                                                 If VNCOptions.Length > 0 Then
-                                                                    If g_Permissions.SystemAccess(CType(51, EvvaLinCommon.PermissionsManager.UserPermissions)) Then
+                                                                    If g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.ViewDevicePasswords) Then
                                                                         AddLine(getTimeStamp() & "Trying to run: <font color=green>" & Application.StartupPath & "\" & ViewerName & " " & VNCOptions & " " & strHost & "::" & strClientPort & "</font>")
                                                                     Else
                                                                         AddLine(getTimeStamp() & "Trying to run: <font color=green>" & Application.StartupPath & "\" & ViewerName & " " & strHost & "::" & strClientPort & "</font>")
@@ -985,7 +985,7 @@ skipPrompt:
                                                                     strCmd = Environment.ExpandEnvironmentVariables(strCmd)
                                                                     strLocalHost = Environment.ExpandEnvironmentVariables(strLocalHost)
 
-                                                                    If g_Permissions.SystemAccess(CType(51, EvvaLinCommon.PermissionsManager.UserPermissions)) OrElse tmpPA.Length < 1 Then
+                                                                    If g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.ViewDevicePasswords) OrElse tmpPA.Length < 1 Then
                                                                         AddLine(getTimeStamp() & "Trying to run: <font color=green>" & strCmd & "</font>")
                                                                     Else
                                                                         AddLine(getTimeStamp() & "Trying to run: <font color=green>" & tmpPA & "</font>")
@@ -1094,7 +1094,7 @@ skipPrompt:
                                                                     Catch
                                                                     End Try
 
-                                                                    If g_Permissions.SystemAccess(CType(51, EvvaLinCommon.PermissionsManager.UserPermissions)) Then
+                                                                    If g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.ViewDevicePasswords) Then
                                                                         AddLine(getTimeStamp() & "Trying to run: <font color=green>" & Application.StartupPath & "\" & ViewerName & " " & objConfig.Windows("VNCOptions").ToString() & " " & data(0).ToString() & "</font>")
                                                                     Else
                                                                         AddLine(getTimeStamp() & "Trying to run: <font color=green>" & Application.StartupPath & "\" & ViewerName & "</font>")

@@ -218,7 +218,7 @@ Public Class frmServerStatus
     ''' </summary>
     Public Sub DoAdminCommand(ByVal command As Integer, Optional ByVal Param As String = "")
         ' Nothing is written unless the user has system access.
-        If g_Permissions.SystemAccess(CType(100, EvvaLinCommon.PermissionsManager.UserPermissions)) Then
+        If g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.eEditSystemServerStatus) Then
             Me.Cursor = Cursors.WaitCursor
             objdbCMD.Execute("INSERT IGNORE INTO `dbaseagentcontrol` (`Command`, `Parameters`) VALUES (" & command & "," & CheckString(Param, ");", True))
             MsgBox("Issued Command to Database Agent, please wait 60 seconds for the command to execute.", MsgBoxStyle.Information)

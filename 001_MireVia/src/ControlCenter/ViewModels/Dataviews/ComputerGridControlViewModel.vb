@@ -382,7 +382,7 @@ Namespace ControlCenter.ViewModels.Dataviews
 
             ' The Scripts button is added only for users with this system permission; Commands and
             ' Monitors are always present.
-            If g_Permissions.SystemAccess(CType(24, UserPermissions)) Then
+            If g_Permissions.SystemAccess(UserPermissions.Scripts) Then
                 ComboButtons.Add(BuildScriptsComboButton(), False)
             End If
 

@@ -492,7 +492,7 @@ Public Class HeadsUpDisplayGridControlViewModel
 
     Private Function HasEditHudPermission(param As Object) As Boolean
         ' The same permission value gates both Add and Delete.
-        Return g_Permissions.SystemAccess(CType(33, EvvaLinCommon.PermissionsManager.UserPermissions))
+        Return g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.EditHeadsUpDisplay)
     End Function
     Private Function IsAtLeastOneItemSelected(param As Object) As Boolean
         ' Selection can be Nothing, so it is checked before Count.
