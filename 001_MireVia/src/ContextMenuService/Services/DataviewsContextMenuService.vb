@@ -109,7 +109,7 @@ Namespace ContextMenuService.Services
             ' primaryItems
             If (g_Permissions.SystemAccess(PermissionsManager.UserPermissions.DataView_Visible) OrElse g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Reports)) Then
                 ' Add Open contextitem
-                primaryItems.Add(New ContextMenuItem(LocalizationService.GetString("Global", "Open", True), CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.OpenDataviewCommandGuid), parameter, False, CType(0, IContextMenuItem.SubItemSelectionMode)))
+                primaryItems.Add(New ContextMenuItem(LocalizationService.GetString("Global", "Open", True), CommandHelpers.GetPermissionCommand(IxbeDor.Classes.Constants.OpenDataviewCommandGuid), parameter, False, IContextMenuItem.SubItemSelectionMode.None))
             End If
 
             Return primaryItems
@@ -166,7 +166,7 @@ Namespace ContextMenuService.Services
 
             ' objectCommandItems
             If (g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ltOperations_Dataviews_Delete)) Then
-                objectCommandItems.Add(New ContextMenuItem(LocalizationService.GetString("Global", "Delete", True), TryCast(CommandServiceSingleton.Instance.GetCommand(IxbeDor.Classes.Constants.DeleteDataviewCommandGuid), IPermissionCommand), parameter, False, CType(0, IContextMenuItem.SubItemSelectionMode)))
+                objectCommandItems.Add(New ContextMenuItem(LocalizationService.GetString("Global", "Delete", True), TryCast(CommandServiceSingleton.Instance.GetCommand(IxbeDor.Classes.Constants.DeleteDataviewCommandGuid), IPermissionCommand), parameter, False, IContextMenuItem.SubItemSelectionMode.None))
             End If
 
             Return objectCommandItems

@@ -28,8 +28,8 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                         .LastDate = If(IsDBNull(row("Last_date")), Date.MinValue, Convert.ToDateTime(row("Last_date"))),
                         .Definition = row("Definition").ToString(),
                         .Location = row("Location").ToString(),
-                        .LocationType = If(IsDBNull(row("LType")), CType(0, AutoStartupLocationType), CType(Convert.ToInt32(row("LType")), AutoStartupLocationType)),
-                        .RemovalType = If(IsDBNull(row("RemoveMethod")), CType(0, AutoStartupRemovalType), CType(Convert.ToInt32(row("RemoveMethod")), AutoStartupRemovalType))
+                        .LocationType = If(IsDBNull(row("LType")), AutoStartupLocationType.All_Users, CType(Convert.ToInt32(row("LType")), AutoStartupLocationType)),
+                        .RemovalType = If(IsDBNull(row("RemoveMethod")), AutoStartupRemovalType.CreateAndRenameValueAndDA, CType(Convert.ToInt32(row("RemoveMethod")), AutoStartupRemovalType))
                     })
                 Next
             End Using
