@@ -108,7 +108,7 @@ Partial Class frmScriptLog
     Me.llvLogs.ShowOptionsMenu = False
     Me.llvLogs.Size = New System.Drawing.Size(431, 187)
     Me.llvLogs.SortField = ""
-    Me.llvLogs.SortOrder = CType(1, MireVia.LabListView.ListSortOrder)
+    Me.llvLogs.SortOrder = MireVia.LabListView.ListSortOrder.Ascending
     Me.llvLogs.SQLBody = ""
     Me.llvLogs.SQLWhere = ""
     Me.llvLogs.TabIndex = 5
