@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' Issue 29: the computer window checks its default redirector, a location's Passwords tab lists
+''' The computer window checks its default redirector, a location's Passwords tab lists
 ''' its passwords, and a gauge's double-click opens its data view.
 ''' </summary>
 <Collection("Forms")>
