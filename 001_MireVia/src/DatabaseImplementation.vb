@@ -99,10 +99,10 @@ Public Module DatabaseImplementation
                                          argProductKey As String, argExpectedResult As String, _
                                          argIsRemote As String, _
                                          ByVal guid As Guid, ByVal db As Interfaces.IDb) As String
-        Dim var As String
+        Dim columnList As String
         ' The INSERT's VALUES must follow this column order. argMethod fills ComparisonOperator
         ' and argExpectedResult fills ComparisonResult, which does not match the parameter order.
-        var = " `RoleName`, `RoleType`, `RoleSubType`, `DetectionString`, `ComparisonOperator`, `ComparisonResult`, `SerialKeyString`, `ProductKeyString`, `RoleDetectionGuid`, `IsRemote` "
+        columnList = " `RoleName`, `RoleType`, `RoleSubType`, `DetectionString`, `ComparisonOperator`, `ComparisonResult`, `SerialKeyString`, `ProductKeyString`, `RoleDetectionGuid`, `IsRemote` "
         Dim result As String
         ' A Guid's text holds only hex digits and hyphens, so LIKE matches here exactly as =
         ' would. A query error makes GetSQL return Nothing, which also differs from "-9999" and so
@@ -113,7 +113,7 @@ Public Module DatabaseImplementation
             db.Execute("UPDATE RoleDefinitions SET `RoleName`='" + StringUtilities.EscapeStringForSql(argName) + "', `RoleType`='" + StringUtilities.EscapeStringForSql(argType) + "', `RoleSubType`='" + StringUtilities.EscapeStringForSql(argSubType) + "', `DetectionString`='" + StringUtilities.EscapeStringForSql(argDetection) + "', `ComparisonOperator`='" + StringUtilities.EscapeStringForSql(argMethod) + "', `ComparisonResult`='" + StringUtilities.EscapeStringForSql(argExpectedResult) + "', `SerialKeyString`='" + StringUtilities.EscapeStringForSql(argSerialKey) + "', `ProductKeyString`='" + StringUtilities.EscapeStringForSql(argProductKey) + "', `IsRemote`=" + IsRemoteSqlValue(argIsRemote) + " WHERE RoleDetectionGUID LIKE '" + guid.ToString() + "' ", False)
             Return result
         End If
-        Return db.Execute("INSERT INTO RoleDefinitions(" + var + ") VALUES('" + StringUtilities.EscapeStringForSql(argName) + "','" + StringUtilities.EscapeStringForSql(argType) + "','" + StringUtilities.EscapeStringForSql(argSubType) + "','" + StringUtilities.EscapeStringForSql(argDetection) + "','" + StringUtilities.EscapeStringForSql(argMethod) + "','" + _
+        Return db.Execute("INSERT INTO RoleDefinitions(" + columnList + ") VALUES('" + StringUtilities.EscapeStringForSql(argName) + "','" + StringUtilities.EscapeStringForSql(argType) + "','" + StringUtilities.EscapeStringForSql(argSubType) + "','" + StringUtilities.EscapeStringForSql(argDetection) + "','" + StringUtilities.EscapeStringForSql(argMethod) + "','" + _
                                  StringUtilities.EscapeStringForSql(argExpectedResult) + "','" + _
                                  StringUtilities.EscapeStringForSql(argSerialKey) + "','" + StringUtilities.EscapeStringForSql(argProductKey) + "','" + guid.ToString() + "'," + IsRemoteSqlValue(argIsRemote) + ")", False).ToString
     End Function

@@ -489,7 +489,7 @@ NoData2:
 
                                     Dim TEmpstr As String = Bodydata.Trim
 
-                                    Dim test As String = ""
+                                    Dim messageBody As String = ""
                                     Try
                                         If TEmpstr.LastIndexOf("<-Message Headers->") > -1 Then TEmpstr = TEmpstr.Substring(0, TEmpstr.LastIndexOf("<-Message Headers->"))
                                         If TEmpstr.StartsWith(vbCrLf) Then TEmpstr = TEmpstr.Substring(2).Trim
@@ -502,25 +502,25 @@ NoData2:
                                         Dim repliedLabel As Match = Regex.Match(TEmpstr, "^ *(From\:|____|-----|\&gt\;|>|->|-\&gt\;)", System.Text.RegularExpressions.RegexOptions.Multiline)
 
                                         If repliedLabel.Success Then
-                                            test &= TEmpstr.Substring(0, repliedLabel.Groups(1).Index)
-                                            If test.EndsWith(vbCrLf) Then test = test.Substring(0, test.Length - 2)
-                                            test &= String.Format("<span onclick=""this.innerHTML=t{0}.innerHTML; ""><font color1=blue style='cursor:hand;'>...<u>quoted message</u>...</font></span><a id='t{1}' style='text-decoration:none;display:none;'>", dr("TicketDataID"), dr("TicketDataID"))
-                                            test &= TEmpstr.Substring(repliedLabel.Groups(1).Index)
-                                            test &= "</a>"
+                                            messageBody &= TEmpstr.Substring(0, repliedLabel.Groups(1).Index)
+                                            If messageBody.EndsWith(vbCrLf) Then messageBody = messageBody.Substring(0, messageBody.Length - 2)
+                                            messageBody &= String.Format("<span onclick=""this.innerHTML=t{0}.innerHTML; ""><font color1=blue style='cursor:hand;'>...<u>quoted message</u>...</font></span><a id='t{1}' style='text-decoration:none;display:none;'>", dr("TicketDataID"), dr("TicketDataID"))
+                                            messageBody &= TEmpstr.Substring(repliedLabel.Groups(1).Index)
+                                            messageBody &= "</a>"
                                         ElseIf TEmpstr.IndexOf("you wrote:") > -1 Then
-                                            test &= TEmpstr.Substring(0, TEmpstr.IndexOf("you wrote:") + 10)
-                                            If test.EndsWith(vbCrLf) Then test = test.Substring(0, test.Length - 2)
-                                            test &= String.Format("<span onclick=""this.innerHTML=t{0}.innerHTML; ""><font color1=blue style='cursor:hand;'>...<u><b>quoted message</b></u>...</font></span><a id='t{1}' style='text-decoration:none;display:none;'>", dr("TicketDataID"), dr("TicketDataID"))
-                                            test &= TEmpstr.Substring(TEmpstr.IndexOf("you wrote:") + 10)
-                                            test &= "</a>"
+                                            messageBody &= TEmpstr.Substring(0, TEmpstr.IndexOf("you wrote:") + 10)
+                                            If messageBody.EndsWith(vbCrLf) Then messageBody = messageBody.Substring(0, messageBody.Length - 2)
+                                            messageBody &= String.Format("<span onclick=""this.innerHTML=t{0}.innerHTML; ""><font color1=blue style='cursor:hand;'>...<u><b>quoted message</b></u>...</font></span><a id='t{1}' style='text-decoration:none;display:none;'>", dr("TicketDataID"), dr("TicketDataID"))
+                                            messageBody &= TEmpstr.Substring(TEmpstr.IndexOf("you wrote:") + 10)
+                                            messageBody &= "</a>"
                                         Else
-                                            test = TEmpstr
+                                            messageBody = TEmpstr
                                         End If
                                     Catch
-                                        test = ""
+                                        messageBody = ""
                                     End Try
-                                    test = test.Replace("   ", " ").Replace("  ", " ").Replace("  ", " ").Replace("<p><br></p>", "").Replace(vbCrLf & " ", vbCrLf).Replace(";" & vbCrLf, ";").Replace(">" & vbCrLf, ">").Replace(" " & vbCrLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf).Replace(vbCrLf, "<br>").Replace("<br><br><br>", "<br>").Replace("<br><br>", "<br>").Replace("<br><br>", "<br>").Replace("<br><br>", "<br>")
-                                    ViewMsg.Append(test & "</font></td></tr>")
+                                    messageBody = messageBody.Replace("   ", " ").Replace("  ", " ").Replace("  ", " ").Replace("<p><br></p>", "").Replace(vbCrLf & " ", vbCrLf).Replace(";" & vbCrLf, ";").Replace(">" & vbCrLf, ">").Replace(" " & vbCrLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf).Replace(vbCrLf, "<br>").Replace("<br><br><br>", "<br>").Replace("<br><br>", "<br>").Replace("<br><br>", "<br>").Replace("<br><br>", "<br>")
+                                    ViewMsg.Append(messageBody & "</font></td></tr>")
 
 
                                     ViewMsg.Append("<tr><td colspan=2 >&nbsp;</td></tr>")
@@ -560,7 +560,7 @@ NoData2:
                             End If
                             ViewMsg.Append(dr("ticketdataDate").ToString & vbCrLf & vbCrLf)
                             Dim TEmpstr As String = dr("Data").ToString.Trim
-                            Dim test As String = ""
+                            Dim messageBody As String = ""
                             Try
                                 If TEmpstr.IndexOf("<-Message Headers->") > -1 Then TEmpstr = TEmpstr.Substring(0, TEmpstr.IndexOf("<-Message Headers->"))
                                 If TEmpstr.StartsWith(vbCrLf) Then TEmpstr = TEmpstr.Substring(2).Trim
@@ -571,16 +571,16 @@ NoData2:
                                 Dim repliedLabel As Match = Regex.Match(TEmpstr, "^ *(From\:|____|\&gt\;|>|->)", System.Text.RegularExpressions.RegexOptions.Multiline)
                                 If repliedLabel.Success Then
 
-                                    test &= TEmpstr.Substring(0, repliedLabel.Groups(1).Index)
-                                    If test.EndsWith(vbCrLf) Then test = test.Substring(0, test.Length - 2)
+                                    messageBody &= TEmpstr.Substring(0, repliedLabel.Groups(1).Index)
+                                    If messageBody.EndsWith(vbCrLf) Then messageBody = messageBody.Substring(0, messageBody.Length - 2)
                                 Else
-                                    test = TEmpstr
+                                    messageBody = TEmpstr
                                 End If
                             Catch
-                                test = ""
+                                messageBody = ""
                             End Try
-                            test = test.Replace("   ", " ").Replace("  ", " ").Replace("  ", " ").Replace("<p><br></p>", "").Replace(vbCrLf & " ", vbCrLf).Replace(";" & vbCrLf, ";").Replace(">" & vbCrLf, ">").Replace(" " & vbCrLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf)
-                            ViewMsg.Append(test & vbCrLf & vbCrLf)
+                            messageBody = messageBody.Replace("   ", " ").Replace("  ", " ").Replace("  ", " ").Replace("<p><br></p>", "").Replace(vbCrLf & " ", vbCrLf).Replace(";" & vbCrLf, ";").Replace(">" & vbCrLf, ">").Replace(" " & vbCrLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf)
+                            ViewMsg.Append(messageBody & vbCrLf & vbCrLf)
                         End If
                     Next
                 End If

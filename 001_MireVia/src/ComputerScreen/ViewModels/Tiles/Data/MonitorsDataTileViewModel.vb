@@ -63,10 +63,10 @@ Namespace ComputerScreen.ViewModels.Tiles.Data
                     _normalViewModel = _threadSafeNormalViewModel.Value
                     ' The cast always holds, because the Lazy only ever produces a
                     ' MonitorsNormalDataTileViewModel.
-                    Dim foo = DirectCast(_normalViewModel, MonitorsNormalDataTileViewModel)
+                    Dim monitorsNormalViewModel = DirectCast(_normalViewModel, MonitorsNormalDataTileViewModel)
                     ' The handler is attached only when the field is first filled. Dispose
                     ' detaches it.
-                    AddHandler foo.DataPointClicked, AddressOf HandleNormalViewModel_DataPointClicked
+                    AddHandler monitorsNormalViewModel.DataPointClicked, AddressOf HandleNormalViewModel_DataPointClicked
                 End If
                 Return _normalViewModel
             End Get
