@@ -40,14 +40,14 @@ Namespace Commands.NetworkDevices
             If TypeOf target Is Integer Then
                 Return DirectCast(target, Integer) > 0
             ElseIf TypeOf target Is NetworkDevice Then
-                Dim tmp = -1
-                Return Integer.TryParse(DirectCast(target, NetworkDevice).Id, tmp) AndAlso tmp > 0
+                Dim deviceId = -1
+                Return Integer.TryParse(DirectCast(target, NetworkDevice).Id, deviceId) AndAlso deviceId > 0
             ElseIf TypeOf target Is IEnumerable(Of NetworkDevice) Then
                 Dim networkDevices = DirectCast(target, IEnumerable(Of NetworkDevice))
 
-                Dim tmp = -1
+                Dim deviceId = -1
                 For Each d In networkDevices
-                    If Not Integer.TryParse(d.Id, tmp) OrElse tmp < 1 Then
+                    If Not Integer.TryParse(d.Id, deviceId) OrElse deviceId < 1 Then
                         Return False
                     End If
                     Return True

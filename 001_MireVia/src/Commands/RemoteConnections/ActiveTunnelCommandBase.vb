@@ -96,10 +96,10 @@ Namespace Commands.RemoteConnections
             ' built.
             If String.IsNullOrWhiteSpace(model.ComputerName) Then Return False
 
-            Dim tmp = -1
-            If Not Int32.TryParse(model.Id, tmp) AndAlso tmp < 1 Then Return False
+            Dim computerId = -1
+            If Not Int32.TryParse(model.Id, computerId) AndAlso computerId < 1 Then Return False
 
-            Return _tunnelManager.DoesTunnelExist(TunnelTools.GetTunnelTag(modTunnels.TunnelID, modMain.objConfig.Username, model.ComputerName, tmp))
+            Return _tunnelManager.DoesTunnelExist(TunnelTools.GetTunnelTag(modTunnels.TunnelID, modMain.objConfig.Username, model.ComputerName, computerId))
         End Function
 
         ''' <summary>
@@ -109,10 +109,10 @@ Namespace Commands.RemoteConnections
         Public Function GetTunnelTagForModel(model As EvvaLin.Models.Computer) As String
             If String.IsNullOrWhiteSpace(model.ComputerName) Then Return ""
 
-            Dim tmp = -1
-            If Not Int32.TryParse(model.Id, tmp) AndAlso tmp < 1 Then Return ""
+            Dim computerId = -1
+            If Not Int32.TryParse(model.Id, computerId) AndAlso computerId < 1 Then Return ""
 
-            Return TunnelTools.GetTunnelTag(modTunnels.TunnelID, modMain.objConfig.Username, model.ComputerName, tmp)
+            Return TunnelTools.GetTunnelTag(modTunnels.TunnelID, modMain.objConfig.Username, model.ComputerName, computerId)
         End Function
 #End Region
 
