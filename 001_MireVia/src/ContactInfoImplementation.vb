@@ -8,7 +8,7 @@ Public Module ContactInfoImplementation
     ''' several rows match, the last one wins.
     ''' </summary>
     Public Function GetContactInfo(ByVal ID As Integer, ByVal db As Interfaces.IDb) As ContactInfo
-        Dim tmp As New ContactInfo
+        Dim info As New ContactInfo
         Try
             Dim sSQL As String
             sSQL = "select contacts.`ContactID`, contacts.`LocationID`, contacts.`ClientID`, contacts.`Firstname`, contacts.`LastName`, contacts.`Address1`, contacts.`Address2`, contacts.`City`, contacts.`State`, contacts.`Zip`, contacts.`Phone`, contacts.`Cell`, contacts.`Fax`, contacts.`Pager`, contacts.`Email`, contacts.`MSN`, contacts.`AIM`, contacts.`ICQ`, contacts.`NetBiosName`, contacts.`Last_Date`, contacts.`Last_User`, contacts.`ExternalID`, contacts.`GUID`, contacts.`password`,Clients.Name as ClientName From contacts LEFT Join Clients on Clients.ClientID=Contacts.ClientID where ContactID= " & ID
@@ -16,35 +16,35 @@ Public Module ContactInfoImplementation
                 If Not cDS Is Nothing AndAlso cDS.Tables.Count > 0 AndAlso cDS.Tables(0).Rows.Count > 0 Then
                     For Each DR As DataRow In cDS.Tables(0).Rows()
                         ' If appear not to have problems, then do the assignments
-                        tmp.ContactID = ID
+                        info.ContactID = ID
                         ' Columns are read by position, so these indexes must follow the SELECT
                         ' order exactly: 19 is Last_Date, 20 Last_User, 21 ExternalID, 22 GUID.
-                        tmp.LocationID = DR.Item(1)
-                        tmp.ClientID = DR.Item(2)
+                        info.LocationID = DR.Item(1)
+                        info.ClientID = DR.Item(2)
                         ' The LEFT JOIN gives a null ClientName when no client row matches, so the
                         ' name is only read for a positive ClientID.
-                        If tmp.ClientID > 0 Then
-                            tmp.ClientName = DR.Item("ClientName").ToString
+                        If info.ClientID > 0 Then
+                            info.ClientName = DR.Item("ClientName").ToString
                         End If
-                        tmp.FirstName = DR.Item(3).ToString
-                        tmp.LastName = DR.Item(4).ToString
-                        tmp.Address1 = DR.Item(5).ToString
-                        tmp.Address2 = DR.Item(6).ToString
-                        tmp.City = DR.Item(7).ToString
-                        tmp.State = DR.Item(8).ToString
-                        tmp.Zipcode = DR.Item(9).ToString
-                        tmp.Phone = DR.Item(10).ToString
-                        tmp.Cell = DR.Item(11).ToString
-                        tmp.Fax = DR.Item(12).ToString
-                        tmp.Pager = DR.Item(13).ToString
-                        tmp.Email = DR.Item(14).ToString
-                        tmp.MSN = DR.Item(15).ToString
-                        tmp.AIM = DR.Item(16).ToString
-                        tmp.ICQ = DR.Item(17).ToString
-                        tmp.NetBiosName = DR.Item(18).ToString
-                        tmp.ExternalID = DR.Item(21).ToString
+                        info.FirstName = DR.Item(3).ToString
+                        info.LastName = DR.Item(4).ToString
+                        info.Address1 = DR.Item(5).ToString
+                        info.Address2 = DR.Item(6).ToString
+                        info.City = DR.Item(7).ToString
+                        info.State = DR.Item(8).ToString
+                        info.Zipcode = DR.Item(9).ToString
+                        info.Phone = DR.Item(10).ToString
+                        info.Cell = DR.Item(11).ToString
+                        info.Fax = DR.Item(12).ToString
+                        info.Pager = DR.Item(13).ToString
+                        info.Email = DR.Item(14).ToString
+                        info.MSN = DR.Item(15).ToString
+                        info.AIM = DR.Item(16).ToString
+                        info.ICQ = DR.Item(17).ToString
+                        info.NetBiosName = DR.Item(18).ToString
+                        info.ExternalID = DR.Item(21).ToString
                         If Not DR.IsNull(22) Then
-                            tmp.GUID = DR.Item(22).ToString
+                            info.GUID = DR.Item(22).ToString
                         End If
 
                         ' A failure in this block is swallowed silently, and because Last_Date is
@@ -53,8 +53,8 @@ Public Module ContactInfoImplementation
                             ' Keeps the text before the first '@', so "admin@console" becomes
                             ' "admin"; with no '@', Math.Max turns IndexOf's -1 into 0 and the
                             ' result is an empty string.
-                            tmp.Last_User = DR.Item(20).ToString.Substring(0, Math.Max(DR.Item(20).ToString.IndexOf("@"c), 0))
-                            tmp.Last_Date = DR.Item(19)
+                            info.Last_User = DR.Item(20).ToString.Substring(0, Math.Max(DR.Item(20).ToString.IndexOf("@"c), 0))
+                            info.Last_Date = DR.Item(19)
                         Catch
                         End Try
                     Next
@@ -65,7 +65,7 @@ Public Module ContactInfoImplementation
         Catch ex As Exception
             LogEvent("Plugin Load Contact error: " & ex.Message)
         End Try
-        Return tmp
+        Return info
     End Function
 
     ''' <summary>

@@ -4,7 +4,7 @@ Public Module DeviceInfoImplementation
     ''' only logged and returns an unfilled DeviceInfo.
     ''' </summary>
     Public Function GetDeviceInfo(ByVal ID As Integer, ByVal db As Interfaces.IDb) As EvvaLin.Interfaces.DeviceInfo
-        Dim tmp As New EvvaLin.Interfaces.DeviceInfo
+        Dim info As New EvvaLin.Interfaces.DeviceInfo
         ' select * ties the reads below to NetworkDevices' column names; if any named column is
         ' absent, IsNull or Item throws.
         Using dTable As DataSet = db.ExecuteDataSet("select * from NetworkDevices Where DeviceID=" & ID, False)
@@ -12,32 +12,32 @@ Public Module DeviceInfoImplementation
             If Not dTable Is Nothing AndAlso dTable.Tables.Count > 0 AndAlso dTable.Tables(0).Rows.Count > 0 Then
                 For Each DR As DataRow In dTable.Tables(0).Rows()
                     ' If appear not to have problems, then do the assignments
-                    tmp.ID = ID
+                    info.ID = ID
                     If Not DR.IsNull("Name") Then
-                        tmp.Name = DR.Item("Name").ToString
+                        info.Name = DR.Item("Name").ToString
                     End If
                     If Not DR.IsNull("SNMPComm") Then
-                        tmp.Community = DR.Item("SNMPComm").ToString
+                        info.Community = DR.Item("SNMPComm").ToString
                     End If
                     If Not DR.IsNull("DeviceType") Then
                         ' DeviceType, AssetDate and SNMP are cast directly, so their stored values
                         ' must convert to Integer, Date and Boolean.
-                        tmp.DeviceType = CType(DR.Item("DeviceType"), Integer)
+                        info.DeviceType = CType(DR.Item("DeviceType"), Integer)
                     End If
                     If Not DR.IsNull("AssetDate") Then
-                        tmp.AssetDate = CType(DR.Item("AssetDate"), Date)
+                        info.AssetDate = CType(DR.Item("AssetDate"), Date)
                     End If
                     If Not DR.IsNull("IPAddress") Then
-                        tmp.IP = DR.Item("IPAddress").ToString
+                        info.IP = DR.Item("IPAddress").ToString
                     End If
                     If Not DR.IsNull("SNMP") Then
-                        tmp.SNMP = CType(DR.Item("SNMP"), Boolean)
+                        info.SNMP = CType(DR.Item("SNMP"), Boolean)
                     End If
                     If Not DR.IsNull("MAC") Then
-                        tmp.MAC = DR.Item("MAC").ToString
+                        info.MAC = DR.Item("MAC").ToString
                     End If
                     If Not DR.IsNull("OS") Then
-                        tmp.OS = DR.Item("OS").ToString
+                        info.OS = DR.Item("OS").ToString
                     End If
                 Next
             Else
@@ -45,7 +45,7 @@ Public Module DeviceInfoImplementation
             End If
 
         End Using
-        Return tmp
+        Return info
     End Function
 
 End Module

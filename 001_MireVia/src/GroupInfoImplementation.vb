@@ -4,7 +4,7 @@ Public Module GroupInfoImplementation
     ''' reach the caller. A missing group is only logged and returns an unfilled GroupInfo.
     ''' </summary>
     Public Function GetGroupInfo(ByVal ID As Integer, ByVal db As Interfaces.IDb) As EvvaLin.Interfaces.GroupInfo
-        Dim tmp As New EvvaLin.Interfaces.GroupInfo
+        Dim info As New EvvaLin.Interfaces.GroupInfo
         Dim sSQL As String = "select `GroupID`, `ParentID`, `Parents`, `Children`, `depth`, `Name`, `FullName`, `Permissions`, `Template`, `AutoJoinScript`, `Master`, `LimitToParent`, `Control`, `ControlID`, `Notes` " & _
             " FROM MasterGroups" & _
             " WHERE GroupID=" & ID
@@ -13,24 +13,24 @@ Public Module GroupInfoImplementation
             If Not dTable Is Nothing AndAlso dTable.Tables.Count > 0 AndAlso dTable.Tables(0).Rows.Count > 0 Then
                 For Each DR As DataRow In dTable.Tables(0).Rows()
                     ' If appear not to have problems, then do the assignments
-                    tmp.ID = ID
+                    info.ID = ID
                     ' Master is read unconditionally, so a null value throws to the caller; the
                     ' other columns are skipped when null.
-                    tmp.Master = CType(DR.Item("Master"), Integer)
+                    info.Master = CType(DR.Item("Master"), Integer)
                     If Not DR.IsNull("Name") Then
-                        tmp.Name = DR.Item("Name").ToString
+                        info.Name = DR.Item("Name").ToString
                     End If
 
                     If Not DR.IsNull("Notes") Then
-                        tmp.Notes = DR.Item("Notes").ToString
+                        info.Notes = DR.Item("Notes").ToString
                     End If
 
                     If Not DR.IsNull("AutoJoinScript") Then
-                        tmp.SearchID = DR.Item("AutoJoinScript")
+                        info.SearchID = DR.Item("AutoJoinScript")
                     End If
 
                     If Not DR.IsNull("Template") Then
-                        tmp.TemplateID = DR.Item("Template")
+                        info.TemplateID = DR.Item("Template")
                     End If
 
                 Next
@@ -38,6 +38,6 @@ Public Module GroupInfoImplementation
                 LogEvent("Plugin error Load Group Not Found: " & ID)
             End If
         End Using
-        Return tmp
+        Return info
     End Function
 End Module

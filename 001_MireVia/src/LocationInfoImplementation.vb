@@ -7,7 +7,7 @@ Public Module LocationInfoImplementation
   ''' thrown, and LocationID comes from the argument rather than the row.
   ''' </summary>
   Public Function GetLocationInfo(ByVal ID As Integer, db As Interfaces.IDb) As LocationInfo2
-    Dim tmp As New LocationInfo2
+    Dim info As New LocationInfo2
     Try
 
       Dim sSQL As String = "SELECT `ClientID`, `locations`.`Name`, `Address`, `Address2`, `City`, " &
@@ -22,66 +22,66 @@ Public Module LocationInfoImplementation
             If Not dTable Is Nothing AndAlso dTable.Tables.Count > 0 AndAlso dTable.Tables(0).Rows.Count > 0 Then
                 For Each DR As DataRow In dTable.Tables(0).Rows()
                     ' If appear not to have problems, then do the assignments
-                    tmp.LocationID = ID
+                    info.LocationID = ID
                     ' ClientID is read unconditionally; every later column except Data1 and Data2
                     ' is optional and skipped when null.
-                    tmp.ClientID = CType(DR.Item("ClientID"), Integer)
+                    info.ClientID = CType(DR.Item("ClientID"), Integer)
                     If Not DR.IsNull("Name") Then
-                        tmp.Name = DR.Item("Name").ToString
+                        info.Name = DR.Item("Name").ToString
                     End If
                     If Not DR.IsNull("Address") Then
-                        tmp.Address = DR.Item("Address").ToString
+                        info.Address = DR.Item("Address").ToString
                     End If
                     If Not DR.IsNull("Address2") Then
-                        tmp.Address2 = DR.Item("Address2").ToString
+                        info.Address2 = DR.Item("Address2").ToString
                     End If
                     If Not DR.IsNull("City") Then
-                        tmp.City = DR.Item("City").ToString
+                        info.City = DR.Item("City").ToString
                     End If
                     If Not DR.IsNull("State") Then
-                        tmp.State = DR.Item("State").ToString
+                        info.State = DR.Item("State").ToString
                     End If
                     If Not DR.IsNull("Zip") Then
-                        tmp.Zipcode = DR.Item("Zip").ToString
+                        info.Zipcode = DR.Item("Zip").ToString
                     End If
                     If Not DR.IsNull("Phone") Then
-                        tmp.Phone = DR.Item("Phone").ToString
+                        info.Phone = DR.Item("Phone").ToString
                     End If
                     If Not DR.IsNull("Country") Then
-                        tmp.Country = DR.Item("Country").ToString
+                        info.Country = DR.Item("Country").ToString
                     End If
                     If Not DR.IsNull("Fax") Then
-                        tmp.Fax = DR.Item("Fax").ToString
+                        info.Fax = DR.Item("Fax").ToString
                     End If
                     If Not DR.IsNull("ContactID") Then
-                        tmp.ContactID = CType(DR.Item("ContactID"), Integer)
+                        info.ContactID = CType(DR.Item("ContactID"), Integer)
                     End If
                     If Not DR.IsNull("PasswordID") Then
-                        tmp.PasswordID = CType(DR.Item("PasswordID"), Integer)
+                        info.PasswordID = CType(DR.Item("PasswordID"), Integer)
                     End If
                     If Not DR.IsNull("Comments") Then
-                        tmp.Comments = DR.Item("Comments").ToString
+                        info.Comments = DR.Item("Comments").ToString
                     End If
                     If Not DR.IsNull("Router") Then
-                        tmp.Router = DR.Item("Router").ToString
+                        info.Router = DR.Item("Router").ToString
                     End If
                     If Not DR.IsNull("RouterPort") Then
-                        tmp.RouterPort = CType(DR.Item("RouterPort"), Integer)
+                        info.RouterPort = CType(DR.Item("RouterPort"), Integer)
                     End If
                     Try
                         ' Without an '@', Last_User is left unset and Last_Date is still assigned.
                         Dim atPos As Integer = DR.Item("Last_User").ToString.IndexOf("@"c)
                         If atPos >= 0 Then
-                            tmp.Last_User = DR.Item("Last_User").ToString.Substring(0, atPos)
+                            info.Last_User = DR.Item("Last_User").ToString.Substring(0, atPos)
                         End If
-                        tmp.Last_Date = DR.Item("Last_Date")
+                        info.Last_Date = DR.Item("Last_Date")
                     Catch ex As Exception
                         LogEvent(String.Format("Error getting Last_User or Last_Date in GetLocationInfo: {0}", ex.Message))
                     End Try
                     ' Data1 and Data2 have no null guards. A conversion failure lands in the outer
                     ' Catch, which logs it and returns the fields filled so far.
-                    tmp.Data1 = CType(DR.Item("Data1"), Integer)
-                    tmp.Data2 = CType(DR.Item("Data2"), Integer)
+                    info.Data1 = CType(DR.Item("Data1"), Integer)
+                    info.Data2 = CType(DR.Item("Data2"), Integer)
                 Next
             Else
                 LogEvent("Plugin Load location Not Found: " & ID)
@@ -90,6 +90,6 @@ Public Module LocationInfoImplementation
     Catch ex As Exception
       LogEvent("Plugin error Load Location Into Plugin " & ex.Message)
     End Try
-    Return tmp
+    Return info
   End Function
 End Module
