@@ -156,7 +156,7 @@ Module modMainHelper
         Dim backup As String = modUtil.GenerateUpdateBackup("contacts", contactId, "ContactID", objdbfrm)
         ExecuteById("DELETE FROM contactcomputers WHERE ContactID=@id", contactId)
         If ExecuteById("DELETE FROM contacts WHERE ContactID=@id", contactId) > 0 Then
-            If g_Audit IsNot Nothing Then g_Audit.AuditAction("Deleted contact " & node.Text, 16, contactId, objdbfrm, backup)
+            If g_Audit IsNot Nothing Then g_Audit.AuditAction("Deleted contact " & node.Text, AuditActions.Delete, contactId, objdbfrm, backup)
             If node.TreeView IsNot Nothing Then node.Remove()
         End If
     End Sub
@@ -178,7 +178,7 @@ Module modMainHelper
         ExecuteById("DELETE FROM locations WHERE ClientID=@id", clientId)
         ExecuteById("DELETE FROM usersec WHERE ClientID=@id AND ComputerID=0", clientId)
         If ExecuteById("DELETE FROM clients WHERE ClientID=@id", clientId) > 0 Then
-            If g_Audit IsNot Nothing Then g_Audit.AuditAction("Deleted client " & node.Text, 16, clientId, objdbfrm, backup)
+            If g_Audit IsNot Nothing Then g_Audit.AuditAction("Deleted client " & node.Text, AuditActions.Delete, clientId, objdbfrm, backup)
             If node.TreeView IsNot Nothing Then node.Remove()
         End If
     End Sub

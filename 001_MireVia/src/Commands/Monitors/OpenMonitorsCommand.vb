@@ -155,7 +155,7 @@ Public Class OpenMonitorsCommand
             frmMonitor = New frmAgentsList(intClientId, intLocationId, intComputerId)
             g_OpenWindows.List.Add(strWindowKey, frmMonitor)
             SetupWindow(frmMonitor, strWindowKey, Convert.ToBoolean(objConfig.Windows("Monitors")), True, False)
-            g_Audit.AuditAction($"{strWindowKey} command accomplished", 17, 0, Nothing)
+            g_Audit.AuditAction($"{strWindowKey} command accomplished", AuditActions.OpenWindow, 0, Nothing)
         End If
     End Sub
 

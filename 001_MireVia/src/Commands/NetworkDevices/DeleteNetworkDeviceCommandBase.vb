@@ -123,7 +123,7 @@ Namespace Commands.NetworkDevices
                     Await _dal.DeleteNetworkDevicesAsync({id})
                     successFullyDeleted.Add(c)
                     ' An audit entry is written only after the delete succeeds.
-                    _dal.AuditAction("Deleted Network Device " & name, 16, id, backupName)
+                    _dal.AuditAction("Deleted Network Device " & name, AuditActions.Delete, id, backupName)
                 Catch ex As Exception
                     ' Every entry ends in a comma, which is trimmed once the loop is done.
                     errors.Append($"{name},")

@@ -84,7 +84,7 @@ Namespace Commands.Schedules
                 ' refresh and is logged as a warning.
                 For Each schedule As Schedule In schedules
                     'Delete Comp Schedule
-                    _dal.AuditAction($"Delete Schedule Id:{schedule.Id} Name:{schedule.Name}", 16, schedule.Id, _dal.GenerateBackupSql("schedules", schedule.Id, "ScheduleId"))
+                    _dal.AuditAction($"Delete Schedule Id:{schedule.Id} Name:{schedule.Name}", AuditActions.Delete, schedule.Id, _dal.GenerateBackupSql("schedules", schedule.Id, "ScheduleId"))
                     Await _restDal.DeleteScheduleAsync(schedule.Id)
                 Next schedule
 

@@ -311,7 +311,7 @@ Namespace Commands.Searches
                     CType(window, frmDataMine).SavedSearchesComboBox.Text = "NewSearch"
                 End If
                 CType(window, frmDataMine).TabControl1.SelectTab(CType(window, frmDataMine).TabAdvancedSearch)
-                _dal.AuditAction(key + "-" + window.Text, 17, 0, "")
+                _dal.AuditAction(key + "-" + window.Text, AuditActions.OpenWindow, 0, "")
             End If
         End Sub
     End Class

@@ -156,7 +156,7 @@ Namespace Commands.Searches
             ' The audit entry and the deleted-object message are only produced when the delete
             ' reports success.
             If Await _dal.DeleteSearchAsync(searchId) Then
-                _dal.AuditAction($"Delete Search '{searchModel.Name}' Id:({searchId})", 16, searchId, "")
+                _dal.AuditAction($"Delete Search '{searchModel.Name}' Id:({searchId})", AuditActions.Delete, searchId, "")
 
                 'Notify rest of application
                 MessageService.Publish(New ObjectDeletedEventMessage(Of Search)(searchModel, Nothing))

@@ -156,7 +156,7 @@ Partial Public Class UserOpenCommand
             SetupWindow(newForm, winText, CBool(objConfig.Windows("Users")), True, False)
             ' The audit entry is written only when a new window is created, not when an existing
             ' one is refocused.
-            _dal.AuditAction($"{winText}-{newForm.Text}", 17, userId, "")
+            _dal.AuditAction($"{winText}-{newForm.Text}", AuditActions.OpenWindow, userId, "")
         End If
     End Sub
 End Class

@@ -86,7 +86,7 @@ Partial Public Class CopyUserCommand
         g_OpenWindows.List.Add(s, frmU)
         SetupWindow(frmU, s, CBool(objConfig.Windows("Users")), True, False)
         ' The audit target is 0, so the copied user's id is not recorded.
-        _dal.AuditAction(s, 17, 0, "")
+        _dal.AuditAction(s, AuditActions.OpenWindow, 0, "")
     End Sub
 
 #End Region

@@ -75,7 +75,7 @@ Namespace Commands.User
                 window = New frmUserPerm(userId)
                 g_OpenWindows.List.Add(formName, window)
                 SetupWindow(window, formName, False, True, False)
-                _dal.AuditAction(formName, 17, userId, "")
+                _dal.AuditAction(formName, AuditActions.OpenWindow, userId, "")
             End If
         End Sub
 

@@ -78,7 +78,7 @@ Namespace Commands.User
                 g_OpenWindows.List.Add(formName, window)
                 SetupWindow(window, formName, CBool(objConfig.Windows("Users")), True, False)
                 ' No user exists yet, so the audit entry uses user id 0.
-                _dal.AuditAction(formName, 17, 0, "")
+                _dal.AuditAction(formName, AuditActions.OpenWindow, 0, "")
             End If
         End Sub
 

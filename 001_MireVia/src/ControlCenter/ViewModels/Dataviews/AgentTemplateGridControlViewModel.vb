@@ -275,7 +275,7 @@ Namespace ControlCenter.ViewModels.Dataviews
                 ' TemplateID, before it is deleted. Deletes run one at a time. An exception stops
                 ' the loop, leaves earlier deletes in place and skips the refresh.
                 For Each Template As AgentTemplate In templates
-                    _dal.AuditAction($"Delete Agent Template Id:{Template.Id} Name:{Template.Name}", 16, Template.Id, _dal.GenerateBackupSql("templates", Template.Id, "TemplateID"))
+                    _dal.AuditAction($"Delete Agent Template Id:{Template.Id} Name:{Template.Name}", AuditActions.Delete, Template.Id, _dal.GenerateBackupSql("templates", Template.Id, "TemplateID"))
                     Await _dal.DeleteAgentTemplate(Template.Id)
                 Next
                 ' Reloads only after every delete has completed.
