@@ -1,0 +1,6 @@
+Option Strict On
+
+Partial Public Class frmUsers
+    Inherits System.Windows.Forms.Form
+
+End Class
