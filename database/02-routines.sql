@@ -2,12 +2,12 @@
 -- Stored routines the Control Center calls. Their bodies are worked out from the callers (named
 -- above each routine) and from the tables they touch:
 --   mastergroups.Parents / Children  ",1,4," lists of ancestor / descendant group ids,
---   mastergroups.FullName            parent FullName & "." & Name (frmMain.14.vb),
+--   mastergroups.FullName            parent FullName & "." & Name (frmMain.TreeEdit.vb),
 --   subgroups                        the computers put in a group by hand,
 --   subgroupwchildren                the computers of a group and of all groups below it,
 --   usersec                          one row per user, client and computer the user may reach
 --                                    (ComputerID 0 for a client without computers),
---   users.ClientID                   comma list of the user's class ids (frmUsers.3.vb),
+--   users.ClientID                   comma list of the user's class ids (frmUsers.LoadAndSave.vb),
 --   clients.Permissions              PermID of the client's rows in permissions (ClassID, bits),
 --   searches                         result rows (SearchID = sensorchecks.SensID, ComputerID),
 --   commands                         the queue the agents poll (Status 0 = waiting).
@@ -20,7 +20,7 @@ CREATE FUNCTION `f_username`() RETURNS VARCHAR(255) NOT DETERMINISTIC NO SQL
   RETURN SUBSTRING_INDEX(USER(), '@', 1)//
 
 DROP FUNCTION IF EXISTS `f_GroupFullName`//
--- frmMain.15.vb, frmMain.24.vb: mastergroups.fullname=f_GroupFullName(GroupID) after a group is
+-- frmMain.RenameAndGroups.vb, frmMain.GroupsDragDrop.vb: mastergroups.fullname=f_GroupFullName(GroupID) after a group is
 -- moved. The full name is the names from the root down, joined by ".".
 CREATE FUNCTION `f_GroupFullName`(p_gid INT) RETURNS VARCHAR(255) READS SQL DATA
 BEGIN
@@ -42,7 +42,7 @@ BEGIN
 END//
 
 DROP PROCEDURE IF EXISTS `sp_FixMasterGroups`//
--- frmMain.24.vb: after a member is added to group gid (INSERT IGNORE INTO subGroups /
+-- frmMain.GroupsDragDrop.vb: after a member is added to group gid (INSERT IGNORE INTO subGroups /
 -- subGroupsNetworkDevices / subGroupsContacts), call sp_FixMasterGroups(gid, computer, device,
 -- contact) with 0 in the unused positions. The member is made part of the group and, for a
 -- computer, of every ancestor's subgroupwchildren.
@@ -69,7 +69,7 @@ BEGIN
 END//
 
 DROP PROCEDURE IF EXISTS `sp_setConfig`//
--- frmOutput.21.vb: CALL sp_setConfig(computerId) for an offline computer, "so every query below
+-- frmOutput.RsopTree.vb: CALL sp_setConfig(computerId) for an offline computer, "so every query below
 -- reads current settings": the group configuration read there comes from the computer's group
 -- memberships (subgroups and the groups above them), which this rebuilds, and from its
 -- computerconfig row, which this makes sure exists.
@@ -137,10 +137,10 @@ DROP PROCEDURE IF EXISTS `sp_UpdateUserSec`//
 -- usersec rows: each client granted to one of the user's classes (permissions rows of the
 -- client's PermID), with each of its computers, the permission being the BIT_OR over the classes
 -- (clsCache.vb reads client permissions the same way). The user's classes are the comma list in
--- users.ClientID (frmUsers.3.vb saves GetUserGroups() there and lists UserClasses from it).
+-- users.ClientID (frmUsers.LoadAndSave.vb saves GetUserGroups() there and lists UserClasses from it).
 -- The user's rows of clients that none of the classes grant stay, with the computers of those
 -- clients: the no-client row that lets the first user sign in (modMain.StartMe stops a user
--- without usersec rows) and the row frmClients.6.vb gives the maker of a new client.
+-- without usersec rows) and the row frmClients.SaveAndMenus.vb gives the maker of a new client.
 CREATE PROCEDURE `sp_UpdateUserSec`(IN p_userId INT)
 BEGIN
   DECLARE classes VARCHAR(255);
@@ -237,7 +237,7 @@ BEGIN
   SET @ind_configId = cfg, @ind_connId = con, @ind_sessId = p_sessId;
 END//
 
--- frmDataMine.4.vb: call sp_<Kind>SimpleSearch(text, page, pageSize, userId). Column 0 is the id
+-- frmDataMine.FillArea.vb: call sp_<Kind>SimpleSearch(text, page, pageSize, userId). Column 0 is the id
 -- (the list item's tag), column 1 the item text, the next ones its sub items; Clients is checked
 -- against objCache.Clients on column 0, Tickets and Passwords on column 6, Product keys on
 -- column 7, Locations on column 9. Only rows of clients/computers in the user's usersec are
@@ -540,7 +540,7 @@ CREATE TRIGGER `computers_ad_cache` AFTER DELETE ON `computers` FOR EACH ROW UPD
 CREATE TRIGGER `computers_au_cache` AFTER UPDATE ON `computers` FOR EACH ROW
   IF NEW.`ClientID` <> OLD.`ClientID` OR NEW.`LocationID` <> OLD.`LocationID` THEN UPDATE `cachecontrol` SET `Computers` = NOW(6); END IF//
 
--- frmClients.6.vb and frmLocation.7.vb compare Last_Date with the date they loaded before a save,
+-- frmClients.SaveAndMenus.vb and frmLocation.SaveAndMenus.vb compare Last_Date with the date they loaded before a save,
 -- and show Last_User up to its "@" (USER() gives user@host): the database keeps both.
 CREATE TRIGGER `clients_bi_last` BEFORE INSERT ON `clients` FOR EACH ROW SET NEW.`Last_Date` = NOW(), NEW.`Last_User` = USER()//
 CREATE TRIGGER `clients_bu_last` BEFORE UPDATE ON `clients` FOR EACH ROW SET NEW.`Last_Date` = NOW(), NEW.`Last_User` = USER()//

@@ -13,9 +13,9 @@ INSERT INTO `config` (`MajorVersion`, `MinorVersion`, `ClientVersion`, `LinuxCli
                       `License`, `ElnoLin`, `LocalElnoLin`, `SiteName`, `RedirHostName`, `RedirPort`, `RedirPasscode`)
 VALUES (1, 0, '000000', '', '', '', '', '', 'EvvaLin', '', 0, 0);
 
--- The first user, made as frmGetStarted.3.vb makes one: the class list in ClientID, the primary
+-- The first user, made as frmGetStarted.FillAndSave.vb makes one: the class list in ClientID, the primary
 -- client list in Permissions, and the password AES_ENCRYPT(password, UserID), which
--- frmUsers.3.vb decrypts with the UserID. clsCache.vb rebuilds cachecontrol against UserID 1.
+-- frmUsers.LoadAndSave.vb decrypts with the UserID. clsCache.vb rebuilds cachecontrol against UserID 1.
 INSERT INTO `users` (`UserID`, `ClientID`, `Name`, `Password`, `Email`, `Flags`, `Permissions`, `TicketLevel`,
                      `OpenTickets`, `NewTickets`, `Secondary`, `MapiProfile`, `CommandLevel`, `Manager`,
                      `LoginReport`, `LogoutReport`, `AuditLevel`, `TicketRouter`, `RegionID`, `GroupSecurity`,
@@ -23,18 +23,18 @@ INSERT INTO `users` (`UserID`, `ClientID`, `Name`, `Password`, `Email`, `Flags`,
 VALUES (1, '1,2,4,9', 'admin', AES_ENCRYPT('admin', 1), '', 1, '', 1, 0, 0, '1,', 'Default', 4, 0,
         0, 0, 5, 0, 0, 0, NOW(), 'admin');
 
--- Class 1 of the first user's classes (as frmGetStarted.3.vb gives them) holds the super-admin
+-- Class 1 of the first user's classes (as frmGetStarted.FillAndSave.vb gives them) holds the super-admin
 -- right (UserPermissions.SuperAdmin, bit 0), so that the first user may set up everything else.
 INSERT INTO `userclasses` (`ClassID`, `Name`, `Permissions`, `PermissionsHigh`) VALUES (1, 'Super Admin', 1, 0);
 
 -- modMain.StartMe sets Online/Status/Login/HostName here after sign-in.
 INSERT INTO `users_extend` (`UserID`) VALUES (1);
 
--- The rows the getting-started wizard fills in (frmGetStarted.2/3.vb): client 1 is the company
--- that runs the console (frmClients.6.vb and frmLocation.7.vb start map directions at its
+-- The rows the getting-started wizard fills in (frmGetStarted.Navigation.vb and frmGetStarted.FillAndSave.vb): client 1 is the company
+-- that runs the console (frmClients.SaveAndMenus.vb and frmLocation.SaveAndMenus.vb start map directions at its
 -- address), with locations 1 and 2 (the wizard names 2 "Main Office") and contact 2 its company
 -- contact; contact 1, of no client, is the administrator; template 1 takes the branding. Client 1's
--- permissions are the ones a client made later copies (frmGetStarted.4.vb; frmClients.6.vb by
+-- permissions are the ones a client made later copies (frmGetStarted.Import.vb; frmClients.SaveAndMenus.vb by
 -- ImportedClientPermissionID, 1 unless set): PermID 1 gives class 1 every box of the client
 -- window (bits 0-32).
 INSERT INTO `clients` (`ClientID`, `Name`, `Permissions`) VALUES (1, 'My Company', 1);
@@ -57,14 +57,14 @@ VALUES (-65536, -16744448, -23296, -256, -23296, -65536, -7667712,
         -65536, -8355712, -65536, -16744448, -16744448,
         -16744448, -16776961, '-8355712', '-65536', '-7667712', '-16776961', 1);
 
--- The ticket priorities: a ticket's Priority is the index in this list (frmNTicket.2.vb,
+-- The ticket priorities: a ticket's Priority is the index in this list (frmNTicket.LoadAndDisplay.vb,
 -- frmTicketWizard.vb: 10, Normal, is the default; above 15 counts as high), named as the ticket
 -- windows' designers list them.
 INSERT INTO `ticketpriority` (`Priority`, `name`) VALUES (0, 'Lowest'), (1, '1'), (2, '2'), (3, 'Very Low'), (4, 'Low'),
   (5, '5'), (6, '6'), (7, '7'), (8, '8'), (9, 'Below Normal'), (10, 'Normal'), (11, 'Above Normal'), (12, 'Important'),
   (13, 'Very Important'), (14, 'High'), (15, 'Very High'), (16, 'Urgent'), (17, 'Critical'), (18, 'Super Critical'), (19, 'Emergency');
 
--- The ticket statuses as the ticket windows treat them (frmNTicket.2.vb, frmNTicket.4/5.vb):
+-- The ticket statuses as the ticket windows treat them (frmNTicket.LoadAndDisplay.vb, frmNTicket.TicketActions.vb, frmNTicket.AttachAndUsers.vb):
 -- 1 a new ticket, 2 taken, 3 stalled, 4 closed, 5 resolved, 6 combined into another ticket.
 INSERT INTO `ticketstatus` (`TicketStatusID`, `TicketStatus`) VALUES (1, 'New'), (2, 'Open'), (3, 'Stalled'), (4, 'Closed'),
   (5, 'Resolved'), (6, 'Combined');
@@ -72,15 +72,15 @@ INSERT INTO `ticketstatus` (`TicketStatusID`, `TicketStatus`) VALUES (1, 'New'),
 -- The time category of a time entry (clsPluginHost.CreateTicketDataItem takes 1 when none is given).
 INSERT INTO `timecategory` (`ID`, `Name`) VALUES (1, 'Standard');
 
--- A location's router model (frmLocation.5.vb selects the first one for a new location); Port is
+-- A location's router model (frmLocation.FormLoad.vb selects the first one for a new location); Port is
 -- how its page is opened (ConfigureRouterCommand.vb: http or https).
 INSERT INTO `routers` (`RouterID`, `MFG`, `Model`, `Version`, `Port`, `UserID`, `Pass`) VALUES (1, 'Generic', 'Router', '', 'http', '', '');
 
--- The script steps the script editor offers (clsCache.BuildFunctionLists; frmScripts.2.vb builds a
+-- The script steps the script editor offers (clsCache.BuildFunctionLists; frmScripts.FunctionPanel.vb builds a
 -- row per parameter from ParamNames, "caption~choice~..." giving a list; Description is the title
 -- then one help text per parameter; FunctionType 1 is a condition, 2 a step; FunctionFlag says for
 -- which scripts: 1 every script, 2 computer, 4 network device, 8 mobile, 16 contact scripts). The ids and the
--- parameters are the ones frmScripts.3.vb describes a step by; the comparisons are modEnums.Comparors.
+-- parameters are the ones frmScripts.FunctionDescriptions.vb describes a step by; the comparisons are modEnums.Comparors.
 INSERT INTO `functions` (`FunctionID`, `Name`, `Parameters`, `FunctionType`, `ParamNames`, `Description`, `FunctionFlag`) VALUES
   (12, 'Process Terminate', 1, 2, 'Process', 'Ends a process|Name of the process', 2),
   (13, 'File Delete', 1, 2, 'File', 'Deletes a file|Full path of the file', 2),
@@ -110,7 +110,7 @@ INSERT INTO `functions` (`FunctionID`, `Name`, `Parameters`, `FunctionType`, `Pa
 INSERT INTO `configoutlook` (`SystemBox`, `CRMURL`) VALUES ('', '');
 
 -- The kinds of ticket item (ticketdata.DataType) as the ticket windows make them: the request,
--- a reply, a comment, an assignment, a take, a finish (frmTicketData, frmNTicket.4.vb), and the
+-- a reply, a comment, an assignment, a take, a finish (frmTicketData, frmNTicket.TicketActions.vb), and the
 -- items of the ticket window's New menu; 10 is the ticket inbox's Elevate (ucTicketInbox.vb).
 INSERT INTO `ticketdatatypes` (`TicketDataID`, `TicketDataType`) VALUES (1, 'Request'), (2, 'Reply'), (3, 'Comment'),
   (4, 'Assign'), (5, 'Take'), (6, 'Finish'), (7, 'Appointment'), (9, 'Work Item'), (10, 'Elevate'), (12, 'Equipment Taken'),

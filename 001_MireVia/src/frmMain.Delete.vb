@@ -1,9 +1,9 @@
 
 ''' <summary>
-''' Delete actions of the navigation tree (the Delete key and menu of frmMain.13/14): computers,
+''' Delete actions of the navigation tree (the Delete key and menu of frmMain.AdminNodes.vb and frmMain.TreeEdit.vb): computers,
 ''' network devices, monitors, schedules, templates, custom commands and searches, and the
 ''' auto-join search of a group. The main form is also the IProgramForm that plug-ins reach
-''' (its members are in frmMain.32).
+''' (its members are in frmMain.PluginsAndMenus.vb).
 ''' </summary>
 Partial Class frmMain
     Implements EvvaLin.Interfaces.IProgramForm

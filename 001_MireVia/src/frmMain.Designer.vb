@@ -2,7 +2,7 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     ' The designer code of the main window was missing: this builds the controls that frmMain.vb and
-    ' frmMain.4.vb declare, laid out plainly (tool bar and menus on top, navigation bar on the left,
+    ' frmMain.PropertiesAndShutdown.vb declare, laid out plainly (tool bar and menus on top, navigation bar on the left,
     ' the MDI area filling the rest, the status bar at the bottom).
 
     'NOTE: The following procedure is required by the Windows Form Designer
@@ -475,7 +475,7 @@ Partial Public Class frmMain
         Me.mnuCCommands.Text = "Custom Commands"
         Me.mnuCMenus.Text = "Custom Menus"
         ' The agent commands, in sections whose items the tree's menus enable by position
-        ' (frmMain.19.vb, frmMain.20.vb, frmOutput.7.vb): (1)(1) FasTalk, (1)(9) a divider, (5) the
+        ' (frmMain.TreeContextMenu.vb, frmMain.GroupsContextMenu.vb, frmOutput.RefreshDisplay.vb): (1)(1) FasTalk, (1)(9) a divider, (5) the
         ' shutdown commands; custom commands of Local 6 to 11 join sections 0 to 5, add-ons join
         ' Patching (6) and Remote Control (7).
         Me.mnuCommands.Text = "Commands"

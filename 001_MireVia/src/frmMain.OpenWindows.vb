@@ -3,7 +3,7 @@ Imports MireVia.Commands.History
 
 ' The OpenWindow_* routines, status-bar setters and tunnel buttons of the main window that the
 ' rest of the program calls. Each opens its window the way the OpenWindow_* routines of
-' frmMain.25-27.vb do: an open window (by key in g_OpenWindows) is brought to front, a new one is
+' frmMain.ScriptWindows.vb, frmMain.TicketWindows.vb and frmMain.AdminWindows.vb do: an open window (by key in g_OpenWindows) is brought to front, a new one is
 ' registered, set up (SetupWindow) and audited.
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Construction and disposal of the report manager.
-''' frmReport.vb repeats the declarations of frmReport.2.vb, frmReport.2.designer.vb and
-''' frmReport.3-5.vb and stays out of the build; what it alone added (the component container and
+''' frmReport.vb repeats the declarations of frmReport.BrandingControls.vb, frmReport.FilterControls.Designer.vb and
+''' frmReport.Load.vb, frmReport.ReportFilters.vb and frmReport.FilterPanels.vb and stays out of the build; what it alone added (the component container and
 ''' Dispose) is here.
 ''' </summary>
 Partial Public Class frmReport

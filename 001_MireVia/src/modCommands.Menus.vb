@@ -14,7 +14,7 @@ Partial Module modCommands
     ''' </summary>
     Private Function MenuItemCommands(ByRef LTA As EvvaLinCommandArgs) As List(Of IRemoteCommandMessage)
         If TypeOf LTA.TargetForm Is frmScheduledCommands Then Return ScheduledScriptCommands(LTA)
-        ' The computer's own items of the tree (frmMain.19/20) are the command they name.
+        ' The computer's own items of the tree (frmMain.TreeContextMenu.vb and frmMain.GroupsContextMenu.vb) are the command they name.
         Select Case LTA.CommandName
             Case "FasTalk" : Return New List(Of IRemoteCommandMessage) From {RemoteCommandMessageEncoder.CreateToggleFasTalkRemoteCommandMessage(LTA.computerID, TargetTypes.Computer)}
             Case "LabVNC" : Return New List(Of IRemoteCommandMessage) From {New RemoteCommandMessage(LTA.computerID, TargetTypes.Computer, CType(modEnums.RemoteCommandIDs.LabVNC, ManagedEnums.RemoteCommandIDs), "")}

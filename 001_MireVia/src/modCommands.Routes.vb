@@ -2,7 +2,7 @@
 Partial Module modCommands
 
     ''' <summary>
-    ''' The items of the tree's menus (frmMain.5/19/20) that carry no command id, done by the
+    ''' The items of the tree's menus (frmMain.LoadAndClosing.vb, frmMain.TreeContextMenu.vb and frmMain.GroupsContextMenu.vb) that carry no command id, done by the
     ''' routines the program has for their job: Delete PC retires the computer with the reason
     ''' ProcessCommandArgs asked for; Delete Asset, Delete All Retired Assets and Restore Agent run
     ''' the retired asset commands on the node's assets; Set / Clear Maintenance Mode set or clear

@@ -6,7 +6,7 @@
 Partial Public Class ucScriptManager
 
     ''' <summary>
-    ''' The image index of a tree node tells its kind (see the tree loading in ucScriptManager.2).
+    ''' The image index of a tree node tells its kind (see the tree loading in ucScriptManager.ScriptLists.vb).
     ''' </summary>
     Private Enum menuItemNames
         ScriptsGeneric = 63

@@ -1,6 +1,6 @@
 ' Part of the stand-in for the product's server: the payloads of the WebControlCenter web service,
 ' with the XML type names and namespaces of the Control Center's client types
-' (001_MireVia/src/WebControlCenter/IxbeTro.vb, Reference.vb, Reference.2.vb), so that the answers
+' (001_MireVia/src/WebControlCenter/IxbeTro.vb, Reference.vb, Reference.FreshScaleAndHandlers.vb), so that the answers
 ' read back into them.
 Imports System.Xml.Serialization
 

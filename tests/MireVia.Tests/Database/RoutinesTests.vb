@@ -147,7 +147,7 @@ Public Class RoutinesTests
 
     <Fact>
     Public Sub Seed_FirstUserSignsInWithItsPasswordAndHasAUserSecRow()
-        ' The sign-in reads users by name, decrypts Password with the UserID (frmUsers.3.vb) and
+        ' The sign-in reads users by name, decrypts Password with the UserID (frmUsers.LoadAndSave.vb) and
         ' StartMe refuses a user without usersec rows.
         Using cn = Open()
             Assert.Equal("admin", CStr(Run(cn, "SELECT CONVERT(AES_DECRYPT(Password, UserID) USING utf8) FROM users WHERE Name=@p0", "admin")))

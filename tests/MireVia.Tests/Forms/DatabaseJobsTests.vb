@@ -410,7 +410,7 @@ Public Class DatabaseJobsTests
     Public Sub Cache_ListsTheSeededTicketPrioritiesAndScriptSteps()
         modMain.objCache.CurrentCacheDates = Nothing
         modMain.objCache.ReloadCache(modMain.objdbfrm)
-        ' the ticket windows select index 10 (frmNTicket.2.vb, frmTicketWizard.vb)
+        ' the ticket windows select index 10 (frmNTicket.LoadAndDisplay.vb, frmTicketWizard.vb)
         Assert.Equal(20, modMain.objCache.TicketPrioritylist.Count)
         Assert.Equal("Normal", CStr(modMain.objCache.TicketPrioritylist(10)))
         Assert.Equal("New", CStr(Run("SELECT TicketStatus FROM ticketstatus WHERE TicketStatusID=1")))

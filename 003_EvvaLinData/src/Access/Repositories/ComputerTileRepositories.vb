@@ -128,7 +128,7 @@ Namespace Access.Repositories
         Implements IProbeCollectionTemplatesRepository
 
         ''' <summary>
-        ''' The template targets computers when bit 2 of Targets is set (as frmOutput.23 selects them).
+        ''' The template targets computers when bit 2 of Targets is set (as frmOutput.SelfProbing.vb selects them).
         ''' </summary>
         Private Const ComputerTarget As Integer = 2
 
