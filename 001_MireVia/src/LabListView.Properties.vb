@@ -1,6 +1,6 @@
 Imports EvvaLin.Interfaces
 
-' The pieces of LabListView that were missing: the settings a list is configured with (the SELECT
+' The pieces of LabListView that hold the settings a list is configured with (the SELECT
 ' parts, the columns shown and hidden, paging, sorting and grouping, formatting, filters and icons),
 ' the selection, RefreshList, and the filling of the rows once the background query is done.
 Partial Public Class LabListView

@@ -1,7 +1,7 @@
 Partial Class NewLocalizationResourceDialog
     Inherits System.Windows.Forms.Form
 
-    ' The designer code that builds the dialog was missing: the fields of a new localization
+    ' The designer code that builds the dialog: the fields of a new localization
     ' resource (category, key, default value, description, note) stacked in the layout control,
     ' the error line and the OK / Cancel buttons below.
 

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' A click on a column header sorts the list by that column (SetListViewSorter), as in the
-''' other lists of the program; these lists had no handler for it.
+''' other lists of the program.
 ''' </summary>
 Partial Public Class frmAgents
 

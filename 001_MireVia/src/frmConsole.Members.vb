@@ -1,5 +1,5 @@
 ''' <summary>
-''' Members of the console window that its code calls and that were missing.
+''' Members of the console window that its code calls.
 ''' </summary>
 Partial Public Class frmConsole
 

@@ -1,7 +1,7 @@
 Imports EvvaLin.Interfaces
 
 ''' <summary>
-''' Members of the cross reference window that its code calls and that were missing.
+''' Members of the cross reference window that its code calls.
 ''' </summary>
 Partial Public Class frmCrossRef
 

@@ -1,7 +1,7 @@
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    ' The designer code of the main window was missing: this builds the controls that frmMain.vb and
+    ' The designer code of the main window: this builds the controls that frmMain.vb and
     ' frmMain.PropertiesAndShutdown.vb declare, laid out plainly (tool bar and menus on top, navigation bar on the left,
     ' the MDI area filling the rest, the status bar at the bottom).
 

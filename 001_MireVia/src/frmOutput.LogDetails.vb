@@ -1,6 +1,6 @@
 ''' <summary>
 ''' A double-click on an entry of one of the event log lists shows the whole entry (every column,
-''' one a line) in a read-only text window; these lists had no handler for it.
+''' one a line) in a read-only text window.
 ''' </summary>
 Partial Public Class frmOutput
 

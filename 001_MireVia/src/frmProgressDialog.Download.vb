@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Progress of a file download shown in the dialog (the handlers a WebClient's download events
-''' are joined to were missing): the bar and the bytes received follow the download, and the
+''' are joined to): the bar and the bytes received follow the download, and the
 ''' dialog closes when it ends (reporting an error or a cancel).
 ''' </summary>
 Partial Public Class frmProgressDialog

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Connect (the menu item's handler was missing; a double-click in the newer mode calls it): takes
+''' Connect (the menu item's handler; a double-click in the newer mode calls it): takes
 ''' the selected request (Status 2) and starts the Quick Connect tool with the default connection
 ''' (/r=4), like the double-click of the older mode.
 ''' </summary>

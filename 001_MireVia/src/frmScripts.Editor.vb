@@ -1,8 +1,8 @@
 Imports EvvaLin.Interfaces
 
 ''' <summary>
-''' The script editor's opening and loading of a script (the constructor, Load and LoadScript
-''' were missing), the checks of the ids its step texts name, and the handlers of the parameter
+''' The script editor's opening and loading of a script (the constructor, Load and LoadScript),
+''' the checks of the ids its step texts name, and the handlers of the parameter
 ''' inputs that BuildFunctionPanel creates. A script is one LT_Scripts row (steps packed in
 ''' ScriptData) when g_UsingPackedScripts, else a Scripts row with its ScriptSteps rows. Steps of
 ''' Action 1 are the IF, 2 the THEN list and 3 the ELSE list. A step row of lstThen / lstElse

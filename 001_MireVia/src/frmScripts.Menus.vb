@@ -1,7 +1,7 @@
 Imports EvvaLin.Interfaces
 
 ''' <summary>
-''' The script editor's menus and tools (their handlers were missing): the user class menus of
+''' The script editor's menus and tools (their handlers): the user class menus of
 ''' the permission lists, disabling and enabling steps and limiting them to an operating system,
 ''' searching the steps, the script log, the export, and the Find Script tab (the scripts whose
 ''' steps use a function or hold a text).

@@ -1,7 +1,7 @@
 Imports EvvaLin.Interfaces
 
 ''' <summary>
-''' The script editor's editing and saving (its handlers were missing): a step of the THEN or
+''' The script editor's editing and saving (its handlers): a step of the THEN or
 ''' ELSE list is added or edited in the floating panel (function, its parameters built by
 ''' BuildFunctionPanel, failure handling and OS limit), steps are removed, moved, copied and
 ''' pasted, the parameters, globals and extra fields of the script are listed, and Save stores

@@ -1,7 +1,7 @@
 Imports EvvaLin.Interfaces
 
 ''' <summary>
-''' The tool bar of the time sheet (its handler was missing; the constructor and the F5/F6 keys
+''' The tool bar of the time sheet (its handler; the constructor and the F5/F6 keys
 ''' call it): refresh, save the slip being edited, clear it, the date range buttons (day, week
 ''' from Monday, month from the 1st, all), billed/unbilled, and print of the list.
 ''' </summary>
