@@ -15,19 +15,19 @@ Public Class ComputerPasswordsSensorTests
 
     Public Sub New()
         SignInForForms()
-        m_ClientId = CInt(Run("INSERT INTO clients (Name) VALUES ('p29a test client'); SELECT LAST_INSERT_ID();"))
-        m_LocationId = CInt(Run("INSERT INTO locations (ClientID, Name) VALUES (@p0, 'p29a test hq'); SELECT LAST_INSERT_ID();", m_ClientId))
+        m_ClientId = CInt(Run("INSERT INTO clients (Name) VALUES ('pwsensor test client'); SELECT LAST_INSERT_ID();"))
+        m_LocationId = CInt(Run("INSERT INTO locations (ClientID, Name) VALUES (@p0, 'pwsensor test hq'); SELECT LAST_INSERT_ID();", m_ClientId))
         ' the client and the location in the session's cache, as the sign-in loads them
-        modMain.objCache.Clients(m_ClientId) = "p29a test client"
-        modMain.objCache.Locations(m_LocationId) = "p29a test hq"
+        modMain.objCache.Clients(m_ClientId) = "pwsensor test client"
+        modMain.objCache.Locations(m_LocationId) = "pwsensor test hq"
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each table In {"passwords", "computers", "locations", "clients"}
             Run("DELETE FROM " & table & " WHERE ClientID=@p0", m_ClientId)
         Next
-        Run("DELETE FROM redirectors WHERE Name LIKE 'p34b test%'")
-        Run("DELETE FROM dataviews WHERE Name='p29a test view'")
+        Run("DELETE FROM redirectors WHERE Name LIKE 'redirect test%'")
+        Run("DELETE FROM dataviews WHERE Name='pwsensor test view'")
         modMain.objCache.Clients.Remove(m_ClientId)
         modMain.objCache.Locations.Remove(m_LocationId)
         modMain.objPlugin = Nothing
@@ -44,25 +44,25 @@ Public Class ComputerPasswordsSensorTests
 
     <Fact>
     Public Sub ComputerWindow_ChecksTheDefaultRedirector()
-        Run("INSERT INTO redirectors (Name, Computer, Device) VALUES ('p34b test rdp', 1, 0), ('p34b test vnc', 1, 0)")
+        Run("INSERT INTO redirectors (Name, Computer, Device) VALUES ('redirect test rdp', 1, 0), ('redirect test vnc', 1, 0)")
         ' DefaultRedirector: the second redirector (SetDefaultRemote reads the menu's first two
         ' entries as the global one and Clear Failed)
-        Dim vnc As Integer = CInt(Run("SELECT RedirectorID FROM redirectors WHERE Name='p34b test vnc'"))
+        Dim vnc As Integer = CInt(Run("SELECT RedirectorID FROM redirectors WHERE Name='redirect test vnc'"))
         Const pc As Integer = 934200
-        Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID, LastContact, OS, DefaultRedirector) VALUES (@p0, 'p34b test pc', @p1, @p2, NOW(), 'Microsoft Windows 10', @p3)", pc, m_ClientId, m_LocationId, vnc)
+        Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID, LastContact, OS, DefaultRedirector) VALUES (@p0, 'redirect test pc', @p1, @p2, NOW(), 'Microsoft Windows 10', @p3)", pc, m_ClientId, m_LocationId, vnc)
         modRedirectorMenus.InitRedirectors()
-        Using frm As New frmOutput(pc) With {.Tag = "Computers\p34b test pc"}, closer As New DialogCloser()
+        Using frm As New frmOutput(pc) With {.Tag = "Computers\redirect test pc"}, closer As New DialogCloser()
             ShowWindow(frm)
             WaitFor(Function() frm.btnRedirectors.ContextMenu IsNot Nothing)
             Dim entries = frm.btnRedirectors.ContextMenu.MenuItems(0).MenuItems.Cast(Of MenuItem)().ToList()
             Assert.Equal({0, -1}, entries.Take(2).Select(Function(m) CInt(m.Tag)))
-            Assert.Equal({"p34b test vnc"}, entries.Where(Function(m) m.Checked).Select(Function(m) m.Text))
+            Assert.Equal({"redirect test vnc"}, entries.Where(Function(m) m.Checked).Select(Function(m) m.Text))
         End Using
     End Sub
 
     <Fact>
     Public Sub LocationPasswordsTab_ListsTheLocationsPasswords()
-        For Each title In {"p29a test wifi", "p29a test printer"}
+        For Each title In {"pwsensor test wifi", "pwsensor test printer"}
             Run("INSERT INTO passwords (ClientID, LocationID, Title, Username, Password) VALUES (@p0, @p1, @p2, 'admin', AES_ENCRYPT('secret', SHA(@p3)))", m_ClientId, m_LocationId, title, " " & (m_ClientId + 1))
         Next
         modMain.objPlugin = LoaderWithoutAddOns()
@@ -70,13 +70,13 @@ Public Class ComputerPasswordsSensorTests
             ShowWindow(frm)
             frm.TabControlLocationSettings.SelectedTab = frm.tpgPasswords
             WaitFor(Function() frm.objPasswords.lstPasswords.Items.Count >= 2)
-            Assert.Equal({"p29a test printer", "p29a test wifi"}, frm.objPasswords.lstPasswords.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).OrderBy(Function(t) t))
+            Assert.Equal({"pwsensor test printer", "pwsensor test wifi"}, frm.objPasswords.lstPasswords.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).OrderBy(Function(t) t))
         End Using
     End Sub
 
     <Fact>
     Public Sub GaugeDoubleClick_OpensItsDataView()
-        Dim viewId As Integer = CInt(Run("INSERT INTO dataviews (Name, FieldList, ColumnList, SQLBody, IDColumn) VALUES ('p29a test view', 'computers.Name as `Name`', 'Name', 'from computers', 'computers.ComputerID'); SELECT LAST_INSERT_ID();"))
+        Dim viewId As Integer = CInt(Run("INSERT INTO dataviews (Name, FieldList, ColumnList, SQLBody, IDColumn) VALUES ('pwsensor test view', 'computers.Name as `Name`', 'Name', 'from computers', 'computers.ComputerID'); SELECT LAST_INSERT_ID();"))
         modMain.objCache.ReloadCache(modMain.objdbfrm)
         Dim main = modMain.objFrmMain
         Dim buttons = main.navMain.navButtons

@@ -18,9 +18,9 @@ Public Class CustomCommandScheduleTests
         ' The tree's texts come from the localization service StartMe sets.
         EvvaLin.Interfaces.Localization.FormLocalizer.LocalizationService = MireVia.Localization.LocalizationService.Instance
         CleanUp()
-        Run("INSERT INTO clients (ClientID, Name) VALUES (930511, 'p30 test client')")
-        Run("INSERT INTO locations (LocationID, Name, ClientID) VALUES (930521, 'p30 test location', 930511)")
-        Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID) VALUES (930531, 'p30 test pc a', 930511, 930521), (930532, 'p30 test pc b', 930511, 930521)")
+        Run("INSERT INTO clients (ClientID, Name) VALUES (930511, 'ccsched test client')")
+        Run("INSERT INTO locations (LocationID, Name, ClientID) VALUES (930521, 'ccsched test location', 930511)")
+        Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID) VALUES (930531, 'ccsched test pc a', 930511, 930521), (930532, 'ccsched test pc b', 930511, 930521)")
         Run("INSERT INTO agentcomputerdata (ComputerID) VALUES (930531), (930532)")
     End Sub
 
@@ -31,7 +31,7 @@ Public Class CustomCommandScheduleTests
         Run("DELETE FROM locations WHERE LocationID=930521")
         Run("DELETE FROM searches WHERE SearchID=930561")
         Run("DELETE FROM clients WHERE ClientID=930511")
-        Run("DELETE FROM customcommands WHERE Name LIKE 'p30 test%'")
+        Run("DELETE FROM customcommands WHERE Name LIKE 'ccsched test%'")
         Run("DELETE FROM scheduledscripts WHERE ScheduledID=930551")
         Run("DELETE FROM lt_scripts WHERE ScriptID=930541")
     End Sub
@@ -46,10 +46,10 @@ Public Class CustomCommandScheduleTests
     <InlineData("Global.Searches")>
     Public Sub CustomCommand_RunFromALocationOrSearchNode_QueuesItForEachComputerOfTheNode(top As String)
         Run("INSERT INTO searches (SearchID, ComputerID) VALUES (930561, 930531), (930561, 930532)")
-        Dim id As Integer = CInt(Run("INSERT INTO customcommands (Name, Command, Parameters, Local, ExtraField) VALUES ('p30 test cmd', 'cmd.exe', '/c echo %ComputerName%', 10, '0'); SELECT LAST_INSERT_ID();"))
+        Dim id As Integer = CInt(Run("INSERT INTO customcommands (Name, Command, Parameters, Local, ExtraField) VALUES ('ccsched test cmd', 'cmd.exe', '/c echo %ComputerName%', 10, '0'); SELECT LAST_INSERT_ID();"))
         Dim main As frmMain = modMain.objFrmMain
         Dim clients As New TreeNode(EvvaLin.Interfaces.Localization.FormLocalizer.GetString(top))
-        Dim location As TreeNode = clients.Nodes.Add("p30 test client").Nodes.Add("p30 test location")
+        Dim location As TreeNode = clients.Nodes.Add("ccsched test client").Nodes.Add("ccsched test location")
         clients.Nodes(0).Tag = 930511 : location.Tag = 930521
         ' a computer search (image 191) of the two computers
         If top = "Global.Searches" Then location = clients.Nodes(0) : location.Tag = "930561" : location.ImageIndex = 191
@@ -60,19 +60,19 @@ Public Class CustomCommandScheduleTests
             ' fillCCommands lists a command of Local 10 ("name" & Chr(0) & "id").
             Dim menu As ContextMenu = TreeMenuOf(location)
             Dim network As MenuItem = menu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Commands").MenuItems(4)
-            Dim item As MenuItem = network.MenuItems.Add("p30 test cmd" & ChrW(0) & id, New EventHandler(AddressOf modCommands.SendCustomCommand))
+            Dim item As MenuItem = network.MenuItems.Add("ccsched test cmd" & ChrW(0) & id, New EventHandler(AddressOf modCommands.SendCustomCommand))
             item.PerformClick()
             network.MenuItems.Remove(item)
         Finally
             clients.Remove()
         End Try
         ' each computer gets its own %ComputerName%
-        Assert.Equal("930531 cmd.exe!!!/c echo p30 test pc a,930532 cmd.exe!!!/c echo p30 test pc b", Convert.ToString(Run("SELECT GROUP_CONCAT(ComputerID, ' ', Parameters ORDER BY ComputerID) FROM commands WHERE Command=@p0", id)))
+        Assert.Equal("930531 cmd.exe!!!/c echo ccsched test pc a,930532 cmd.exe!!!/c echo ccsched test pc b", Convert.ToString(Run("SELECT GROUP_CONCAT(ComputerID, ' ', Parameters ORDER BY ComputerID) FROM commands WHERE Command=@p0", id)))
     End Sub
 
     <Fact>
     Public Sub EditScriptSchedule_SavedUnchanged_KeepsDisabledAndSkipOffline()
-        Run("INSERT INTO lt_scripts (ScriptID, ScriptName, ComputerScript) VALUES (930541, 'p30 test script', 1)")
+        Run("INSERT INTO lt_scripts (ScriptID, ScriptName, ComputerScript) VALUES (930541, 'ccsched test script', 1)")
         Run("INSERT INTO scheduledscripts (ScheduledID, ScriptID, ComputerID, NextRun, ScheduleType, `Interval`, Parameters, EffectiveStartDate, Disabled, SkipOffline) VALUES (930551, 930541, 930531, NOW(), 4, 1, '', NOW(), 1, 1)")
         modMain.objCache.ReloadScripts = True
         modMain.objCache.ReloadCache(modMain.objdbfrm)
@@ -83,7 +83,7 @@ Public Class CustomCommandScheduleTests
                                 If scheduler IsNot Nothing AndAlso scheduler.Modal Then scheduler.btnOk.PerformClick()
                             End Sub
         ok.Start()
-        Using frm As New frmScheduledCommands(930531) With {.Tag = "Scheduled\p30 test pc a Scheduled Scripts"}
+        Using frm As New frmScheduledCommands(930531) With {.Tag = "Scheduled\ccsched test pc a Scheduled Scripts"}
             ShowWindow(frm)
             Dim list As ListView = frm.lstScheduledCommands
             list.Items.Cast(Of ListViewItem)().First(Function(r) CInt(r.Tag) = 930551).Selected = True
@@ -96,13 +96,13 @@ Public Class CustomCommandScheduleTests
 
     <Fact>
     Public Sub CustomCommandExpansion_Imported_ArrivesAsANewCommand()
-        Dim id As Integer = CInt(Run("INSERT INTO customcommands (Name, Command, Parameters, DataToSend, Local, ExtraField) VALUES ('p30 test exp', 'cmd.exe', '/c dir', 'y', 12, '0'); SELECT LAST_INSERT_ID();"))
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "p30-test-expansion.xml")
+        Dim id As Integer = CInt(Run("INSERT INTO customcommands (Name, Command, Parameters, DataToSend, Local, ExtraField) VALUES ('ccsched test exp', 'cmd.exe', '/c dir', 'y', 12, '0'); SELECT LAST_INSERT_ID();"))
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "ccsched-test-expansion.xml")
         ' what the custom command window's Export writes
         Assert.True(modMain.objdbfrm.MakeExpansion("customcommands", "ID", id.ToString(), True, file, ""))
         Using closer As New DialogCloser()
             modExpansion.importExpansion(modExpansion.getExpansion(file), True)
         End Using
-        Assert.Equal("p30 test exp:cmd.exe:/c dir:y:12", Convert.ToString(Run("SELECT GROUP_CONCAT(Name, ':', Command, ':', Parameters, ':', DataToSend, ':', Local) FROM customcommands WHERE Name='p30 test exp' AND ID<>@p0", id)))
+        Assert.Equal("ccsched test exp:cmd.exe:/c dir:y:12", Convert.ToString(Run("SELECT GROUP_CONCAT(Name, ':', Command, ':', Parameters, ':', DataToSend, ':', Local) FROM customcommands WHERE Name='ccsched test exp' AND ID<>@p0", id)))
     End Sub
 End Class

@@ -29,7 +29,7 @@ Public Class InfoBaseGetStartedTests
 
     <Fact>
     Public Sub InformationBaseSearch_FindsAnEntryByAWordOfItAndNothingForAWordInNone()
-        Run("INSERT INTO informationbase (ID, Title, Author, Keywords, Data, DateUpdated) VALUES (@p0, 'p31b printer jams', 'admin', 'printer tray', 'Open the tray.', NOW()), (@p1, 'p31b vpn drops', 'admin', 'vpn', 'Renew the key.', NOW())", FirstEntry, FirstEntry + 1)
+        Run("INSERT INTO informationbase (ID, Title, Author, Keywords, Data, DateUpdated) VALUES (@p0, 'infobase printer jams', 'admin', 'printer tray', 'Open the tray.', NOW()), (@p1, 'infobase vpn drops', 'admin', 'vpn', 'Renew the key.', NOW())", FirstEntry, FirstEntry + 1)
         Try
             Using frm As New frmDataMine("", modEnums.SearchCategory.Computers_Fast), closer As New DialogCloser()
                 ShowWindow(frm)
@@ -37,7 +37,7 @@ Public Class InfoBaseGetStartedTests
                 frm.txtIKeyword.Text = "tray"
                 RaiseClick(frm.btnISearch)
                 Assert.Equal(New Object() {FirstEntry}, frm.lvMain.Items.Cast(Of ListViewItem)().Select(Function(i) i.Tag).ToArray())
-                frm.txtIKeyword.Text = "p31b nowhere"
+                frm.txtIKeyword.Text = "infobase nowhere"
                 RaiseClick(frm.btnISearch)
                 Assert.Empty(frm.lvMain.Items)
             End Using
@@ -58,15 +58,15 @@ Public Class InfoBaseGetStartedTests
                     ShowWindow(frm)
                     RaiseClick(frm.btnNext)
                     Assert.Equal(CStr(Run("SELECT Country FROM clients WHERE ClientID=1")), frm.txtCCountry.Text)
-                    frm.txtCCompany.Text = "p31b company" : frm.txtCCity.Text = "p31b city" : frm.txtCEmail.Text = "office@p31b.example"
+                    frm.txtCCompany.Text = "infobase company" : frm.txtCCity.Text = "infobase city" : frm.txtCEmail.Text = "office@infobase.example"
                     RaiseClick(frm.btnNext)
-                    frm.txtAFirstName.Text = "p31b" : frm.txtALastName.Text = "admin" : frm.txtAEmail.Text = "admin@p31b.example"
+                    frm.txtAFirstName.Text = "infobase" : frm.txtALastName.Text = "admin" : frm.txtAEmail.Text = "admin@infobase.example"
                     RaiseClick(frm.btnNext)
                     Assert.Equal(4, frm.TabControl1.SelectedIndex)
                 End Using
-                Assert.Equal("p31b company|p31b city", Run("SELECT CONCAT_WS('|', Name, City) FROM clients WHERE ClientID=1"))
-                Assert.Equal("p31b city|p31b city|Main Office", Run("SELECT GROUP_CONCAT(City, '' ORDER BY LocationID SEPARATOR '|') FROM locations WHERE LocationID IN (1, 2)") & "|" & CStr(Run("SELECT Name FROM locations WHERE LocationID=2")))
-                Assert.Equal("admin@p31b.example|office@p31b.example", Run("SELECT GROUP_CONCAT(Email ORDER BY ContactID SEPARATOR '|') FROM contacts WHERE ContactID IN (1, 2)"))
+                Assert.Equal("infobase company|infobase city", Run("SELECT CONCAT_WS('|', Name, City) FROM clients WHERE ClientID=1"))
+                Assert.Equal("infobase city|infobase city|Main Office", Run("SELECT GROUP_CONCAT(City, '' ORDER BY LocationID SEPARATOR '|') FROM locations WHERE LocationID IN (1, 2)") & "|" & CStr(Run("SELECT Name FROM locations WHERE LocationID=2")))
+                Assert.Equal("admin@infobase.example|office@infobase.example", Run("SELECT GROUP_CONCAT(Email ORDER BY ContactID SEPARATOR '|') FROM contacts WHERE ContactID IN (1, 2)"))
             Finally
                 modMain.objPlugin = Nothing
                 sql("REPLACE INTO clients SELECT * FROM k1; REPLACE INTO locations SELECT * FROM k2; REPLACE INTO contacts SELECT * FROM k3")
@@ -76,8 +76,8 @@ Public Class InfoBaseGetStartedTests
 
     <Fact>
     Public Sub GetStarted_ClientImportWithUnmappedColumnsPutsTheContactsPhoneInPhoneAndFaxInFax()
-        Dim csv = IO.Path.Combine(IO.Path.GetTempPath(), "p34d-import.csv")
-        IO.File.WriteAllText(csv, "Company,First,Last,Notes,Email,Phone,Fax,Country,Extra" & vbLf & "p34d test alpha,Ann,Alpha,no note,ann@p34d.example,555-0101,555-0191,Norway,spare" & vbLf)
+        Dim csv = IO.Path.Combine(IO.Path.GetTempPath(), "getstart-import.csv")
+        IO.File.WriteAllText(csv, "Company,First,Last,Notes,Email,Phone,Fax,Country,Extra" & vbLf & "getstart test alpha,Ann,Alpha,no note,ann@getstart.example,555-0101,555-0191,Norway,spare" & vbLf)
         ' The import gives every client without a location one, with a contact and permissions: the
         ' clients that had none (other tests' rows) are put back afterwards.
         Using keep As New MySqlConnection(ConnectionString)
@@ -102,14 +102,14 @@ Public Class InfoBaseGetStartedTests
                     For i = 0 To boxes.Length - 1 : boxes(i).SelectedIndex = If(i < 3, i + 1, i + 2) : Next
                     RaiseClick(frm.btnImport)
                 End Using
-                Assert.Equal("Ann|555-0101||555-0191|ann@p34d.example", Run("SELECT CONCAT_WS('|', FirstName, Phone, cell, Fax, Email) FROM contacts WHERE ClientID=(SELECT ClientID FROM clients WHERE Name='p34d test alpha')"))
+                Assert.Equal("Ann|555-0101||555-0191|ann@getstart.example", Run("SELECT CONCAT_WS('|', FirstName, Phone, cell, Fax, Email) FROM contacts WHERE ClientID=(SELECT ClientID FROM clients WHERE Name='getstart test alpha')"))
             Finally
                 modMain.objPlugin = Nothing
-                sql("INSERT INTO k4 SELECT ClientID, 0 FROM clients WHERE Name LIKE 'p34d test%'")
+                sql("INSERT INTO k4 SELECT ClientID, 0 FROM clients WHERE Name LIKE 'getstart test%'")
                 sql("DELETE p FROM permissions p JOIN clients c ON p.PermID=c.Permissions JOIN k4 ON k4.ClientID=c.ClientID AND k4.Permissions<>c.Permissions")
                 sql("DELETE l, ct FROM locations l JOIN k4 ON k4.ClientID=l.ClientID LEFT JOIN contacts ct ON ct.LocationID=l.LocationID")
                 sql("UPDATE clients c JOIN k4 ON k4.ClientID=c.ClientID SET c.Permissions=k4.Permissions")
-                sql("DELETE FROM clients WHERE Name LIKE 'p34d test%'")
+                sql("DELETE FROM clients WHERE Name LIKE 'getstart test%'")
             End Try
         End Using
     End Sub

@@ -14,8 +14,8 @@ Public Class LabListViewFilterTests
     Public Sub New()
         SignInForForms()
         CleanUp()
-        Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID, LastContact, OS) VALUES (@p0, 'p34c test filter pc', 0, 0, NOW(), 'Microsoft Windows 10')", Pc)
-        Run("INSERT INTO software (computerid, name, Version) VALUES (@p0, 'p34c test zip', '19'), (@p0, 'p34c test editor', '8')", Pc)
+        Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID, LastContact, OS) VALUES (@p0, 'labfilter test filter pc', 0, 0, NOW(), 'Microsoft Windows 10')", Pc)
+        Run("INSERT INTO software (computerid, name, Version) VALUES (@p0, 'labfilter test zip', '19'), (@p0, 'labfilter test editor', '8')", Pc)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -37,22 +37,22 @@ Public Class LabListViewFilterTests
 
     <Fact>
     Public Sub SoftwareList_FilterAppNameEquals_ListsOnlyTheMatchingRow()
-        Using frm As New frmOutput(Pc) With {.Tag = "Computers\p34c test filter pc"}
+        Using frm As New frmOutput(Pc) With {.Tag = "Computers\labfilter test filter pc"}
             ShowWindow(frm)
             frm.fillSoftware()
             Assert.Equal(2, Rows(frm.lstSoftware, 2).Length)
             Dim appName As ToolStripMenuItem = frm.lstSoftware.btnFilter.DropDownItems.OfType(Of ToolStripMenuItem)().First(Function(m) m.Text = "App Name")
             Assert.Equal("=", appName.DropDownItems(0).Text)
-            appName.DropDownItems(1).Text = "p34c test zip"
+            appName.DropDownItems(1).Text = "labfilter test zip"
             appName.PerformClick()
             frm.lstSoftware.btnFilter.PerformButtonClick()
-            Assert.Equal({"p34c test zip"}, Rows(frm.lstSoftware, 1))
+            Assert.Equal({"labfilter test zip"}, Rows(frm.lstSoftware, 1))
         End Using
     End Sub
 
     <Fact>
     Public Sub SaveListInfo_OfAListWithoutSettingsName_KeepsTheOtherListsSettings()
-        Const other As String = "Software\Evvalin\Client\Lists\p34c test other list"
+        Const other As String = "Software\Evvalin\Client\Lists\labfilter test other list"
         Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(other)
             key.SetValue("PageSize", 25)
         End Using
@@ -70,8 +70,8 @@ Public Class LabListViewFilterTests
 
     <Fact>
     Public Sub SoftwareList_ExportToExcel_WritesTheVersionsAsNumbers()
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "p34c test export.xlsx")
-        Using frm As New frmOutput(Pc) With {.Tag = "Computers\p34c test filter pc"}
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "labfilter test export.xlsx")
+        Using frm As New frmOutput(Pc) With {.Tag = "Computers\labfilter test filter pc"}
             ShowWindow(frm)
             frm.fillSoftware()
             Assert.Equal(2, Rows(frm.lstSoftware, 2).Length)

@@ -23,9 +23,9 @@ Public Class ProbeCommandsSendToTests
         SignInForForms()
         modMain.objPlugin = LoaderWithoutAddOns()
         Dispose()
-        Run("INSERT INTO clients (ClientID, Name) VALUES (@p0, 'p29b client')", Client)
-        Run("INSERT INTO locations (LocationID, ClientID, Name, ProbeID) VALUES (@p0, @p1, 'p29b site', @p2)", Location, Client, Probe)
-        Run("INSERT INTO computers (ComputerID, ClientID, LocationID, Name, Flags, LastContact, OS) VALUES (@p0, @p1, @p2, 'p29b probe', 128, NOW(), 'Windows 10')", Probe, Client, Location)
+        Run("INSERT INTO clients (ClientID, Name) VALUES (@p0, 'sendto client')", Client)
+        Run("INSERT INTO locations (LocationID, ClientID, Name, ProbeID) VALUES (@p0, @p1, 'sendto site', @p2)", Location, Client, Probe)
+        Run("INSERT INTO computers (ComputerID, ClientID, LocationID, Name, Flags, LastContact, OS) VALUES (@p0, @p1, @p2, 'sendto probe', 128, NOW(), 'Windows 10')", Probe, Client, Location)
         Run("INSERT INTO usersec (UserID, ClientID, ComputerID, Permission) VALUES (@p0, @p1, @p2, -1)", modMain.g_Permissions.User.UserID, Client, Probe)
     End Sub
 
@@ -48,7 +48,7 @@ Public Class ProbeCommandsSendToTests
 
     <Fact>
     Public Sub ProbeComputersTreeMenu_PurgeNetworkDevicesQueuesTheProbesReload()
-        Run("INSERT INTO networkdevices (DeviceID, LocationID, ComputerID, Name) VALUES (@p0, @p1, @p2, 'p29b router')", Device, Location, Probe)
+        Run("INSERT INTO networkdevices (DeviceID, LocationID, ComputerID, Name) VALUES (@p0, @p1, @p2, 'sendto router')", Device, Location, Probe)
         Dim main As frmMain = modMain.objFrmMain
         GetType(frmMain).GetField("objDB", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).SetValue(main, modMain.objdbMain)
         ' the location's branch of the tree (its texts from the localization service StartMe sets),
@@ -56,14 +56,14 @@ Public Class ProbeCommandsSendToTests
         Dim localizer = EvvaLin.Interfaces.Localization.FormLocalizer.LocalizationService
         EvvaLin.Interfaces.Localization.FormLocalizer.LocalizationService = MireVia.Localization.LocalizationService.Instance
         Dim clients As New TreeNode(EvvaLin.Interfaces.Localization.FormLocalizer.GetString("Global.Clients"))
-        Dim site As TreeNode = clients.Nodes.Add("p29b client").Nodes.Add("p29b site")
+        Dim site As TreeNode = clients.Nodes.Add("sendto client").Nodes.Add("sendto site")
         site.Tag = Location : site.Nodes.Add("HOLDER")
         main.treeMain.Nodes.Add(clients)
         ' the tree sits in the navigation pane, as the window's Load puts it
         If main.treeMain.FindForm() Is Nothing Then main.navMain.Panel_ViewAll.Controls.Add(main.treeMain)
         Try
             main.FillLocationNode(site, Location)
-            Dim probeNode As TreeNode = site.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "p29b probe")
+            Dim probeNode As TreeNode = site.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "sendto probe")
             Dim menu As ContextMenu = TreeMenuOf(probeNode)
             Dim probeCommands As MenuItem = menu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Commands").MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Probe Commands")
             Assert.True(probeCommands.Visible)
@@ -82,8 +82,8 @@ Public Class ProbeCommandsSendToTests
     Public Sub ProbeTab_LoadsTheLoginsAndKeepsTheAlertTemplateSaved()
         ' the probe's settings row as the computer screen adds it (no alert template yet)
         Run("INSERT INTO probeconfig (ProbeID, Usernames) VALUES (@p0, @p1)", Probe, Login.ToString())
-        Run("INSERT INTO passwords (PasswordID, ClientID, Title) VALUES (@p0, @p1, 'p29b switch login')", Login, Client)
-        Run("INSERT INTO alerttemplate (AlertActionID, Name) VALUES (@p0, 'p29b alerts')", Template)
+        Run("INSERT INTO passwords (PasswordID, ClientID, Title) VALUES (@p0, @p1, 'sendto switch login')", Login, Client)
+        Run("INSERT INTO alerttemplate (AlertActionID, Name) VALUES (@p0, 'sendto alerts')", Template)
         ' the cache's alert templates loaded again, as after a template is added
         modMain.objCache.RSAlertTemplates = Nothing
         modMain.objCache.ReloadCache(modMain.objdbfrm)
@@ -91,9 +91,9 @@ Public Class ProbeCommandsSendToTests
             ShowWindow(frm)
             frm.tabClients.SelectedTab = frm.tabProbe
             Application.DoEvents()
-            Assert.Equal("p29b switch login", frm.lstPasswords.Items(0).ToString().Split(ChrW(0))(0))
+            Assert.Equal("sendto switch login", frm.lstPasswords.Items(0).ToString().Split(ChrW(0))(0))
             Dim picker As ComboBox = frm.ProbeAlertTemplateSelector.cbxAlertTemplate
-            picker.SelectedIndex = picker.Items.Cast(Of Object)().ToList().FindIndex(Function(i) i.ToString().StartsWith("p29b alerts"))
+            picker.SelectedIndex = picker.Items.Cast(Of Object)().ToList().FindIndex(Function(i) i.ToString().StartsWith("sendto alerts"))
             RaiseClick(frm.btnSaveProbe)
         End Using
         Using frm As New frmOutput(Probe), closer As New DialogCloser()
@@ -106,16 +106,16 @@ Public Class ProbeCommandsSendToTests
 
     <Fact>
     Public Sub LocationSentToAGroup_IsAmongTheLocationsGroups()
-        Run("INSERT INTO mastergroups (GroupID, Name, FullName, Parents, Children, GUID) VALUES (@p0, 'p29b sites', 'p29b sites', ',', ',', UUID())", Group)
+        Run("INSERT INTO mastergroups (GroupID, Name, FullName, Parents, Children, GUID) VALUES (@p0, 'sendto sites', 'sendto sites', ',', ',', UUID())", Group)
         ' the session's cache as sign-in loads it with this location
-        modMain.objCache.Locations(Location) = "p29b site"
+        modMain.objCache.Locations(Location) = "sendto site"
         Dim sendTo As New Commands.SendTo.SendToGroup(modMain.objdbfrm, Nothing, Nothing, Nothing)
         Assert.True(sendTo.SendLocationToGroup(Location, Group))
 
         Dim subgroup As String = CStr(Run("SELECT GroupID FROM mastergroups WHERE ParentID=@p0", Group))
         Using picker As New frmGroupPicker(Location, frmGroupPicker.ListType.Groups, frmGroupPicker.ObjectType.Location)
             ShowWindow(picker)
-            Assert.Equal({"p29b sites.p29b site"}, picker.lstMain.CheckedItems.Cast(Of ListViewItem)().Where(Function(i) i.SubItems(2).Text = subgroup).Select(Function(i) i.Text).ToArray())
+            Assert.Equal({"sendto sites.sendto site"}, picker.lstMain.CheckedItems.Cast(Of ListViewItem)().Where(Function(i) i.SubItems(2).Text = subgroup).Select(Function(i) i.Text).ToArray())
         End Using
         Assert.Equal(1L, CLng(Run("SELECT COUNT(*) FROM subgroups WHERE GroupID=@p0 AND ComputerID=@p1", subgroup, Probe)))
     End Sub

@@ -14,10 +14,10 @@ Public Class ScheduledScriptsWindowTests
     Public Sub New()
         SignInForForms()
         CleanUp()
-        Run("INSERT INTO clients (ClientID, Name) VALUES (932011, 'p32 test client')")
-        Run("INSERT INTO locations (LocationID, Name, ClientID) VALUES (932021, 'p32 test location', 932011)")
-        Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID) VALUES (932031, 'p32 test pc', 932011, 932021)")
-        Run("INSERT INTO lt_scripts (ScriptID, ScriptName, ComputerScript) VALUES (932041, 'p32 test script', 1)")
+        Run("INSERT INTO clients (ClientID, Name) VALUES (932011, 'sscripts test client')")
+        Run("INSERT INTO locations (LocationID, Name, ClientID) VALUES (932021, 'sscripts test location', 932011)")
+        Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID) VALUES (932031, 'sscripts test pc', 932011, 932021)")
+        Run("INSERT INTO lt_scripts (ScriptID, ScriptName, ComputerScript) VALUES (932041, 'sscripts test script', 1)")
         modMain.objCache.ReloadScripts = True
         modMain.objCache.ReloadCache(modMain.objdbfrm)
     End Sub
@@ -29,7 +29,7 @@ Public Class ScheduledScriptsWindowTests
         Run("DELETE FROM computers WHERE ComputerID=932031")
         Run("DELETE FROM locations WHERE LocationID=932021")
         Run("DELETE FROM clients WHERE ClientID=932011")
-        Run("DELETE FROM customcommands WHERE Name='p32 test cmd'")
+        Run("DELETE FROM customcommands WHERE Name='sscripts test cmd'")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -38,7 +38,7 @@ Public Class ScheduledScriptsWindowTests
 
     ''' <summary>The rows of the window opened as the tree's Scheduled Scripts node opens it.</summary>
     Private Shared Function Listed(computerID As Integer) As List(Of ListViewItem)
-        Using frm As New frmScheduledCommands(computerID) With {.Tag = "Scheduled\p32 Scheduled Scripts"}
+        Using frm As New frmScheduledCommands(computerID) With {.Tag = "Scheduled\sscripts Scheduled Scripts"}
             ShowWindow(frm)
             Return frm.lstScheduledCommands.Items.Cast(Of ListViewItem)().ToList()
         End Using
@@ -63,18 +63,18 @@ Public Class ScheduledScriptsWindowTests
         Run("INSERT INTO scheduledscripts (ScheduledID, LocationID, ScriptID, NextRun, `Interval`, `Repeat`, `Priority`, Parameters) VALUES (932053, 932021, 932041, NOW(), 0, false, 8, '')")
         Run("INSERT INTO usersec (UserID, ClientID, Permission) VALUES (@p0, 932011, -1)", modMain.g_Permissions.User.UserID)
         Dim row As ListViewItem = Listed(0).Single(Function(r) CInt(r.Tag) = 932053)
-        Assert.Equal("Location: p32 test client\p32 test location", row.SubItems(1).Text)
+        Assert.Equal("Location: sscripts test client\sscripts test location", row.SubItems(1).Text)
     End Sub
 
     <Fact>
     Public Sub CustomCommand_WithExtraFieldLeftToDefault_ExportsAndImports()
-        Dim id As Integer = CInt(Run("INSERT INTO customcommands (Name, Command, Parameters, Local) VALUES ('p32 test cmd', 'cmd.exe', '/c ver', 12); SELECT LAST_INSERT_ID();"))
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "p32-test-expansion.xml")
+        Dim id As Integer = CInt(Run("INSERT INTO customcommands (Name, Command, Parameters, Local) VALUES ('sscripts test cmd', 'cmd.exe', '/c ver', 12); SELECT LAST_INSERT_ID();"))
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "sscripts-test-expansion.xml")
         Assert.True(modMain.objdbfrm.MakeExpansion("customcommands", "ID", id.ToString(), True, file, ""))
         Using closer As New DialogCloser()
             modExpansion.importExpansion(modExpansion.getExpansion(file), True)
         End Using
-        Assert.Equal("cmd.exe:/c ver:12", Convert.ToString(Run("SELECT GROUP_CONCAT(Command, ':', Parameters, ':', Local) FROM customcommands WHERE Name='p32 test cmd' AND ID<>@p0", id)))
+        Assert.Equal("cmd.exe:/c ver:12", Convert.ToString(Run("SELECT GROUP_CONCAT(Command, ':', Parameters, ':', Local) FROM customcommands WHERE Name='sscripts test cmd' AND ID<>@p0", id)))
     End Sub
 
     <Fact>

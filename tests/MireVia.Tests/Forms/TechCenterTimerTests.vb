@@ -18,17 +18,17 @@ Public Class TechCenterTimerTests
         ' as the main window's Load makes it
         modMain.g_Timers = New clsTimers(modMain.objFrmMain.TimersMenu)
         Dispose()
-        Run("INSERT INTO clients (ClientID, Name) VALUES (@p0, 'p31c client')", ClientId)
-        m_CategoryId = CInt(Run("INSERT INTO timecategory (Name) VALUES ('p31c Onsite'); SELECT LAST_INSERT_ID()"))
+        Run("INSERT INTO clients (ClientID, Name) VALUES (@p0, 'techctr client')", ClientId)
+        m_CategoryId = CInt(Run("INSERT INTO timecategory (Name) VALUES ('techctr Onsite'); SELECT LAST_INSERT_ID()"))
         modMain.objCache.ReloadCache(modMain.objdbfrm)
         ' A: stopped at 40 minutes, started today 08:30; B: running.
-        m_TimerA = NewTimer("p31c ticket A", "CONCAT(CURDATE(),' 08:30:00')", 0, 40)
-        m_TimerB = NewTimer("p31c ticket B", "NOW()", 1, 20)
+        m_TimerA = NewTimer("techctr ticket A", "CONCAT(CURDATE(),' 08:30:00')", 0, 40)
+        m_TimerB = NewTimer("techctr ticket B", "NOW()", 1, 20)
     End Sub
 
     Private Shared Function NewTimer(subject As String, start As String, running As Integer, minutes As Integer) As Integer
         Dim ticketId As Integer = CInt(Run("INSERT INTO tickets (ClientID, Subject, Status, UserID, StartedDate) VALUES (@p0, @p1, 2, @p2, NOW()); SELECT LAST_INSERT_ID()", ClientId, subject, modMain.g_Permissions.User.UserID))
-        Return CInt(Run("INSERT INTO timers (UserID, TicketID, StartTime, Running, TimerStart, Minutes, Notes) VALUES (@p0, @p1, " & start & ", @p2, NOW(), @p3, 'p31c'); SELECT LAST_INSERT_ID()", modMain.g_Permissions.User.UserID, ticketId, running, minutes))
+        Return CInt(Run("INSERT INTO timers (UserID, TicketID, StartTime, Running, TimerStart, Minutes, Notes) VALUES (@p0, @p1, " & start & ", @p2, NOW(), @p3, 'techctr'); SELECT LAST_INSERT_ID()", modMain.g_Permissions.User.UserID, ticketId, running, minutes))
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -37,7 +37,7 @@ Public Class TechCenterTimerTests
         Run("DELETE FROM ticketdata WHERE TicketID IN (SELECT TicketID FROM tickets WHERE ClientID=@p0)", ClientId)
         Run("DELETE FROM tickets WHERE ClientID=@p0", ClientId)
         Run("DELETE FROM clients WHERE ClientID=@p0", ClientId)
-        Run("DELETE FROM timecategory WHERE Name='p31c Onsite'")
+        Run("DELETE FROM timecategory WHERE Name='techctr Onsite'")
     End Sub
 
     ''' <summary>
@@ -85,19 +85,19 @@ Public Class TechCenterTimerTests
     Public Sub Finish_KeepsTheTimeAsASlipInTheChosenCategoryOnTheWorkDate()
         ClickTimerMenu({Tuple.Create(m_TimerA, "Finish Timer")},
                        Sub(dlg)
-                           dlg.cbxTimeCategory.SelectedIndex = dlg.cbxTimeCategory.Items.IndexOf("p31c Onsite" & vbNullChar & m_CategoryId)
+                           dlg.cbxTimeCategory.SelectedIndex = dlg.cbxTimeCategory.Items.IndexOf("techctr Onsite" & vbNullChar & m_CategoryId)
                            dlg.dtpWorkDate.Value = Date.Today.AddDays(-1)
-                           dlg.txtNotes.Text = "p31c replaced the fan"
+                           dlg.txtNotes.Text = "techctr replaced the fan"
                            dlg.btnSave.PerformClick()
                        End Sub)
-        Assert.Equal(m_CategoryId & "|0|40|" & Date.Today.AddDays(-1).ToString("yyyy-MM-dd") & " 08:30:00|p31c replaced the fan",
+        Assert.Equal(m_CategoryId & "|0|40|" & Date.Today.AddDays(-1).ToString("yyyy-MM-dd") & " 08:30:00|techctr replaced the fan",
                      CStr(Run("SELECT CONCAT_WS('|',Category,Hours,Mins,`Date`,Description) FROM timeslips WHERE ClientID=@p0", ClientId)))
         Assert.Equal(1L, CLng(Run("SELECT COUNT(*) FROM timers WHERE TimerID IN (@p0,@p1)", m_TimerA, m_TimerB)))
     End Sub
 
     ''' <summary>A slip of today dated at midnight (as a date picker without time gives it).</summary>
     Private Function NewMidnightSlip() As Integer
-        Return CInt(Run("INSERT INTO timeslips (UserID, ClientID, Category, Hours, Mins, `Date`, Description) VALUES (@p0, @p1, @p2, 500, 0, CURDATE(), 'p31c midnight'); SELECT LAST_INSERT_ID()", modMain.g_Permissions.User.UserID, ClientId, m_CategoryId))
+        Return CInt(Run("INSERT INTO timeslips (UserID, ClientID, Category, Hours, Mins, `Date`, Description) VALUES (@p0, @p1, @p2, 500, 0, CURDATE(), 'techctr midnight'); SELECT LAST_INSERT_ID()", modMain.g_Permissions.User.UserID, ClientId, m_CategoryId))
     End Function
 
     <Fact>

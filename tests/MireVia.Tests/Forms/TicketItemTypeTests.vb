@@ -12,9 +12,9 @@ Public Class TicketItemTypeTests
 
     Public Sub New()
         SignInForForms()
-        Run("DELETE d FROM ticketdata d JOIN tickets t ON t.TicketID = d.TicketID WHERE t.Subject = 'p31a toner low'")
-        Run("DELETE FROM tickets WHERE Subject = 'p31a toner low'")
-        Run("DELETE FROM clients WHERE Name = 'p31a client t'")
+        Run("DELETE d FROM ticketdata d JOIN tickets t ON t.TicketID = d.TicketID WHERE t.Subject = 'itemtype toner low'")
+        Run("DELETE FROM tickets WHERE Subject = 'itemtype toner low'")
+        Run("DELETE FROM clients WHERE Name = 'itemtype client t'")
     End Sub
 
     ''' <summary>Gives back to the pool the connections the ticket window and CreateTicket keep open.</summary>
@@ -25,11 +25,11 @@ Public Class TicketItemTypeTests
 
     <Fact>
     Public Sub TicketWindow_TakeGivesTheTicketItsOwnerAndRespondSavesAReply()
-        Dim clientId As Integer = CInt(Run("INSERT INTO clients (Name) VALUES ('p31a client t'); SELECT LAST_INSERT_ID()"))
-        Dim ticketId As Integer = modTicket.CreateTicket(clientId, 0, 0, "bob@p31a.example", "", "p31a toner low", 10, modMain.objdbTik.Conn)
+        Dim clientId As Integer = CInt(Run("INSERT INTO clients (Name) VALUES ('itemtype client t'); SELECT LAST_INSERT_ID()"))
+        Dim ticketId As Integer = modTicket.CreateTicket(clientId, 0, 0, "bob@itemtype.example", "", "itemtype toner low", 10, modMain.objdbTik.Conn)
         modTicket.CreateTicketItem(ticketId, 1, "The toner is low.", "", modMain.g_Permissions.User.UserID, clientId, 0, modMain.objdbTik.Conn)
         Dim userId As Integer = modMain.g_Permissions.User.UserID
-        Dim clientEntry As String = "p31a client t" & Chr(0) & clientId
+        Dim clientEntry As String = "itemtype client t" & Chr(0) & clientId
         modMain.objCache.ClientList.Add(clientEntry)
         Try
             Using frm As New frmTicket(ticketId, userId), closer As New DialogCloser()
@@ -38,7 +38,7 @@ Public Class TicketItemTypeTests
                 Assert.Equal(New Object() {userId, 2, True}, New Object() {CInt(Run("SELECT UserID FROM tickets WHERE TicketID = @p0", ticketId)), CInt(Run("SELECT Status FROM tickets WHERE TicketID = @p0", ticketId)), frm.tbbTimer.Enabled})
 
                 ToolBarClick(frm.ToolBar1, "Respond")
-                frm.txtData.Text = "p31a new cartridge ordered"
+                frm.txtData.Text = "itemtype new cartridge ordered"
                 ToolBarClick(frm.ToolBar1, "Save")
             End Using
         Finally
