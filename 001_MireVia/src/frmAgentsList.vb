@@ -221,7 +221,7 @@ Partial Public Class frmAgentsList
                 MessageBox.Show("Permission Denied, Need Internal Monitors Delete or Remote Monitors Delete permission.", String.Empty, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
-            If (m_ComputerID > 0 AndAlso g_Permissions.ComputerAccess(12, m_ComputerID) AndAlso m_ComputerID > 0) OrElse (m_ComputerID = 0 AndAlso (g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Delete_Internal_Monitors) OrElse g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Delete_Remote_Monitors))) Then
+            If (m_ComputerID > 0 AndAlso g_Permissions.ComputerAccess(PermissionsManager.ComputerPermissions.DeleteMonitor, m_ComputerID) AndAlso m_ComputerID > 0) OrElse (m_ComputerID = 0 AndAlso (g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Delete_Internal_Monitors) OrElse g_Permissions.SystemAccess(PermissionsManager.UserPermissions.Delete_Remote_Monitors))) Then
                 Dim lstv As ListView = Nothing
                 If TypeOf sender Is MenuItem Then
                     ' The sender is either a context menu item, in which case the list is the

@@ -22,7 +22,7 @@ Public Class frmTicketWizard
         ' written back as the integer value of CheckState.
         chkOpenAfter.CheckState = objConfig.Prop("open_ticket_onsave", "1")
 
-        If Not g_Permissions.SystemAccess(15) Or Not g_Permissions.SystemAccess(16) Then
+        If Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ViewContacts) Or Not g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CreateUpdateContacts) Then
             btnNewContact.Enabled = False
         End If
 
@@ -296,7 +296,7 @@ Public Class frmTicketWizard
         ' Finish again re-reads the address after the contact is edited.
         If txt = "" Then
             ' This is the same permission pair that enables btnNewContact in Load.
-            If g_Permissions.SystemAccess(15) And g_Permissions.SystemAccess(16) Then
+            If g_Permissions.SystemAccess(PermissionsManager.UserPermissions.ViewContacts) And g_Permissions.SystemAccess(PermissionsManager.UserPermissions.CreateUpdateContacts) Then
                 MsgBox(
                     "Contact does not have an Email Address associated with the Name." & _
                     " Please Add an Email Address to this Contact", MsgBoxStyle.Information)
