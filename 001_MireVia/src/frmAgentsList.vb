@@ -303,9 +303,9 @@ Partial Public Class frmAgentsList
                 Dim dr As DataRow
                 For Each dr In Asset.Tables(0).Rows
 
-                    Dim vv As ListViewItem
-                    vv = lstLocationsDisplay.Items.Add(dr("ClientName").ToString() + " - " + dr("LocationName").ToString())
-                    vv.Tag = dr("LocationID").ToString
+                    Dim locationItem As ListViewItem
+                    locationItem = lstLocationsDisplay.Items.Add(dr("ClientName").ToString() + " - " + dr("LocationName").ToString())
+                    locationItem.Tag = dr("LocationID").ToString
                     ' bgColor starts as an empty Color rather than WhiteSmoke, so rows alternate
                     ' WhiteSmoke, Beige, WhiteSmoke, starting with WhiteSmoke.
                     If bgColor.Equals(Color.WhiteSmoke) Then
@@ -313,24 +313,24 @@ Partial Public Class frmAgentsList
                     Else
                         bgColor = Color.WhiteSmoke
                     End If
-                    vv.BackColor = bgColor
+                    locationItem.BackColor = bgColor
                     ' Without this line, sub-item BackColor is ignored and the status cell would
                     ' not show its own color.
-                    vv.UseItemStyleForSubItems = False
-                    vv.SubItems.Add(dr("RouterAddress").ToString).BackColor = bgColor
+                    locationItem.UseItemStyleForSubItems = False
+                    locationItem.SubItems.Add(dr("RouterAddress").ToString).BackColor = bgColor
                     ' A location fails when its latest contact is older than 15 minutes before
                     ' LTNow(True). At 10:00, a contact at 09:44 shows FAIL and one at 09:46 shows
                     ' OK.
                     If CDate(dr("LastContact")) < DateAdd(DateInterval.Minute, -15, LTNow(True)) Then
-                        vv.SubItems.Add("FAIL").BackColor = Color.FromArgb(CInt(objConfig.Colors("AgentFail")))
+                        locationItem.SubItems.Add("FAIL").BackColor = Color.FromArgb(CInt(objConfig.Colors("AgentFail")))
                     Else
-                        vv.SubItems.Add("OK").BackColor = Color.FromArgb(CInt(objConfig.Colors("AgentOK")))
+                        locationItem.SubItems.Add("OK").BackColor = Color.FromArgb(CInt(objConfig.Colors("AgentOK")))
                     End If
-                    vv.SubItems.Add(dr("LastContact").ToString).BackColor = bgColor
-                    vv.SubItems.Add(dr("Name").ToString).BackColor = bgColor
+                    locationItem.SubItems.Add(dr("LastContact").ToString).BackColor = bgColor
+                    locationItem.SubItems.Add(dr("Name").ToString).BackColor = bgColor
                     ' A null reliability prints as "%" alone.
-                    vv.SubItems.Add(dr("Reliablity").ToString + "%").BackColor = bgColor
-                    vv = Nothing
+                    locationItem.SubItems.Add(dr("Reliablity").ToString + "%").BackColor = bgColor
+                    locationItem = Nothing
 
                 Next
             End If

@@ -337,29 +337,29 @@ Public Class frmAlerts
         sqlFilterField = "Client Name,Agent Name,Alert Source,Alert Severity,Alert Date,Alert Message"
         sqlhidden = "AlertID,Alert Level"
         sqlBody = " from (((alerts left join computers on computers.computerid=alerts.computerid) LEFT JOIN clients ON alerts.clientid = clients.clientid) LEFT JOIN locations on locations.LocationID=alerts.LocationID) Left Join Contacts on Contacts.ContactID=Computers.ContactID"
-        Dim Qutil1 As String = ""
-        ' The closing ")" is appended only when Qutil1 is non-empty, to balance the " AND ("
+        Dim clientFilter As String = ""
+        ' The closing ")" is appended only when clientFilter is non-empty, to balance the " AND ("
         ' passed as the first prefix.
-        Qutil1 = ClientWhere(" AND (", False, "Computers", False, Nothing) & ClientWhere(" OR ", False, "Clients", False, Nothing)
+        clientFilter = ClientWhere(" AND (", False, "Computers", False, Nothing) & ClientWhere(" OR ", False, "Clients", False, Nothing)
         ' The query checks a client ID before a location ID, but frmAlerts_Load picks the title by
         ' checking location first. A form given both IDs is filtered by client and titled by
         ' location.
         If m_ComputerID > 0 Then
-            sqlWhere = "alerts.ComputerID=" & m_ComputerID & Qutil1 & IIf(Qutil1 <> "", ")", "").ToString
+            sqlWhere = "alerts.ComputerID=" & m_ComputerID & clientFilter & IIf(clientFilter <> "", ")", "").ToString
         ElseIf m_ClientID > 0 Then
-            sqlWhere = "computers.ClientID=" & m_ClientID & Qutil1 & IIf(Qutil1 <> "", ")", "").ToString
+            sqlWhere = "computers.ClientID=" & m_ClientID & clientFilter & IIf(clientFilter <> "", ")", "").ToString
         ElseIf m_locationID > 0 Then
-            sqlWhere = "computers.LocationID=" & m_locationID & Qutil1 & IIf(Qutil1 <> "", ")", "").ToString
+            sqlWhere = "computers.LocationID=" & m_locationID & clientFilter & IIf(clientFilter <> "", ")", "").ToString
         Else
-            ' " 1 " is an always-true condition, so Qutil1 can follow it with AND when no
+            ' " 1 " is an always-true condition, so clientFilter can follow it with AND when no
             ' computer, client or location is given.
-            sqlWhere = " 1 " & Qutil1 & IIf(Qutil1 <> "", ")", "").ToString
+            sqlWhere = " 1 " & clientFilter & IIf(clientFilter <> "", ")", "").ToString
         End If
         sqlIDColumn = "alerts.AlertID"
         sqlSortField = "Alert Date"
         sqlGroupField = ""
         sqlExtra = ""
-        Qutil1 = ""
+        clientFilter = ""
         ' The same codes are passed here and to getAlertSeverityDescription, so each colour lines
         ' up with its label.
         Dim format_Info_back_Color As String = getAlertColorString(5)

@@ -36,7 +36,7 @@ Public Class frmTicketData
     End Sub
 
 
-    Public Sub New(ByVal InitalText As String, _
+    Public Sub New(ByVal InitialText As String, _
     ByVal TitleText As String, _
     ByVal TicketID As Integer, _
     ByVal TDataType As Integer, _
@@ -49,7 +49,7 @@ Public Class frmTicketData
         MyBase.New()
         'This call is required by the Windows Form Designer.
         InitializeComponent()
-        Editor.Text = InitalText
+        Editor.Text = InitialText
         Me.Text = TitleText
         mTimeSlip = Timeslip
         mViewOnly = ViewOnly

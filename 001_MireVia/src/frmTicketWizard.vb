@@ -267,30 +267,30 @@ Public Class frmTicketWizard
     End Sub
 
     Private Sub FinishTicket()
-        Dim cuID, coID, tID, uID, ccoID As Integer
+        Dim clientID, computerID, ticketID, userID, contactID As Integer
         Dim txt As String
 
         If cbxContacts.SelectedIndex > 0 Then
-            ccoID = GetIDFromCombo(cbxContacts)
+            contactID = GetIDFromCombo(cbxContacts)
         Else
-            ccoID = 0
+            contactID = 0
         End If
 
         If cbxClients.SelectedIndex > 0 Then
-            cuID = GetIDFromCombo(cbxClients)
+            clientID = GetIDFromCombo(cbxClients)
         Else
-            cuID = 0
+            clientID = 0
         End If
 
         If cbxComputers.SelectedIndex > 0 Then
-            coID = GetIDFromCombo(cbxComputers)
+            computerID = GetIDFromCombo(cbxComputers)
         Else
-            coID = 0
+            computerID = 0
         End If
 
-        uID = g_Permissions.User.UserID
+        userID = g_Permissions.User.UserID
         txt =
-            objdb.GetValue("select email from contacts " & "where contactID = " & ccoID, "-9999").ToString
+            objdb.GetValue("select email from contacts " & "where contactID = " & contactID, "-9999").ToString
 
         ' Only an empty string stops the save. The wizard stays on the finish page, so pressing
         ' Finish again re-reads the address after the contact is edited.
@@ -300,7 +300,7 @@ Public Class frmTicketWizard
                 MsgBox(
                     "Contact does not have an Email Address associated with the Name." & _
                     " Please Add an Email Address to this Contact", MsgBoxStyle.Information)
-                Dim frmCont As New frmContacts(ccoID)
+                Dim frmCont As New frmContacts(contactID)
                 frmCont.ShowDialog()
             Else
                 MsgBox(
@@ -313,14 +313,14 @@ Public Class frmTicketWizard
         ' The priority passed is the zero-based position in the list sorted by the Priority
         ' column, not a stored value. Reordering or adding priority rows changes what each index
         ' means.
-        tID = CreateTicket(cuID, coID, 0, txt, "", txtTicketSubject.Text, cbxPriority.SelectedIndex, objdb.Conn, 0, 0, 0, 0, 0)
+        ticketID = CreateTicket(clientID, computerID, 0, txt, "", txtTicketSubject.Text, cbxPriority.SelectedIndex, objdb.Conn, 0, 0, 0, 0, 0)
 
         ' The body is stored as the first ticket item only once the ticket has an ID above 0.
-        If tID > 0 Then
-            CreateTicketItem(tID, 1, txtTicketBody.Text, "", uID, cuID, 0, objdb.Conn, Nothing, "", "", 1, "NOW()", True, 0)
+        If ticketID > 0 Then
+            CreateTicketItem(ticketID, 1, txtTicketBody.Text, "", userID, clientID, 0, objdb.Conn, Nothing, "", "", 1, "NOW()", True, 0)
             SavedTicket = True
             If chkOpenAfter.Checked Then
-                objFrmMain.OpenWindow_Ticket(Me, EventArgs.Empty, tID)
+                objFrmMain.OpenWindow_Ticket(Me, EventArgs.Empty, ticketID)
             End If
         Else
             MsgBox("Error Creating Ticket", MsgBoxStyle.Exclamation)

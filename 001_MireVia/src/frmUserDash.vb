@@ -3,7 +3,7 @@ Imports EvvaLinCommon.PermissionsManager
 
 Public Class frmUserDash
     Dim objDB As db
-    Dim m_SaVedNode2 As TreeNode
+    Dim m_ClickedNode As TreeNode
     Private tTip As ToolTip
     Dim mOrderBy As String
     Dim TicketQuery As String = "select tickets.TicketID,clients.name as clientname,tickets.subject,ticketpriority.name as PriorityName,tickets.requestoremail,tickets.StartedDate,users.Name as username,tickets.DueDate,tickets.ContactDate,tickets.UpdateDate,tickets.UserID, tickets.Status,(Select Ticketdatatypes.Ticketdatatype From TicketData Left Join TicketDataTypes on TicketData.DataType=TicketDataTypes.TicketDataID Where TicketData.ticketid=tickets.ticketid Order by TicketData.TicketDataID DESC limit 1) as LastAction,Tickets.priority  from  (((( Tickets JOIN Ticketpriority on TicketPriority.Priority=Tickets.Priority) LEFT JOIN clients ON Clients.ClientID=Tickets.clientid) LEFT JOIN Projects ON Projects.ProjectID=Tickets.Projectid) LEFT JOIN Computers ON Computers.ComputerID=Tickets.ComputerID) LEFT JOIN Users ON Users.UserID=Tickets.UserID "
@@ -141,27 +141,27 @@ Public Class frmUserDash
 
         ' Daily Sumary
 
-        Dim mnuSumary As New ContextMenu()
-        Dim mnuSumary1 As New MenuItem()
-        mnuSumary1.Text = "Refresh"
-        AddHandler mnuSumary1.Click, New EventHandler(AddressOf GetSummary)
-        mnuSumary.MenuItems.Add(mnuSumary1)
+        Dim mnuSummary As New ContextMenu()
+        Dim mnuSummaryRefresh As New MenuItem()
+        mnuSummaryRefresh.Text = "Refresh"
+        AddHandler mnuSummaryRefresh.Click, New EventHandler(AddressOf GetSummary)
+        mnuSummary.MenuItems.Add(mnuSummaryRefresh)
 
-        pnlD5Sumary.ContextMenu = mnuSumary
+        pnlD5Sumary.ContextMenu = mnuSummary
     End Sub
 
     ''' <summary>
-    ''' Sets the user's status to 3 with the client taken from m_SaVedNode2, which
+    ''' Sets the user's status to 3 with the client taken from m_ClickedNode, which
     ''' treeMain_MouseDown must set first. Depths 2, 3 and 4 all resolve to the Tag of the depth-2
     ''' ancestor. Any other depth changes nothing.
     ''' </summary>
     Sub OutOfOfficeClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        If NodeDepth(m_SaVedNode2.FullPath) = 2 Then
-            objDB.Execute("Update users_extend Set Status=3,ClientID=" & CStr(m_SaVedNode2.Tag) & ",StatusMSG='' where UserID=" & g_Permissions.User.UserID)
-        ElseIf NodeDepth(m_SaVedNode2.FullPath) = 3 Then
-            objDB.Execute("Update users_extend Set Status=3,ClientID=" & CStr(m_SaVedNode2.Parent.Tag) & ",StatusMSG='' where UserID=" & g_Permissions.User.UserID)
-        ElseIf NodeDepth(m_SaVedNode2.FullPath) = 4 Then
-            objDB.Execute("Update users_extend Set Status=3,ClientID=" & CStr(m_SaVedNode2.Parent.Parent.Tag) & ",StatusMSG='' where UserID=" & g_Permissions.User.UserID)
+        If NodeDepth(m_ClickedNode.FullPath) = 2 Then
+            objDB.Execute("Update users_extend Set Status=3,ClientID=" & CStr(m_ClickedNode.Tag) & ",StatusMSG='' where UserID=" & g_Permissions.User.UserID)
+        ElseIf NodeDepth(m_ClickedNode.FullPath) = 3 Then
+            objDB.Execute("Update users_extend Set Status=3,ClientID=" & CStr(m_ClickedNode.Parent.Tag) & ",StatusMSG='' where UserID=" & g_Permissions.User.UserID)
+        ElseIf NodeDepth(m_ClickedNode.FullPath) = 4 Then
+            objDB.Execute("Update users_extend Set Status=3,ClientID=" & CStr(m_ClickedNode.Parent.Parent.Tag) & ",StatusMSG='' where UserID=" & g_Permissions.User.UserID)
         End If
     End Sub
 
@@ -608,7 +608,7 @@ Public Class frmUserDash
             m_SelectedNode = mTreeView.SelectedNode
         End If
         mTreeView.SelectedNode = m_SelectedNode
-        m_SaVedNode2 = m_SelectedNode
+        m_ClickedNode = m_SelectedNode
     End Sub
 
     Private Sub lstAlerts_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) _

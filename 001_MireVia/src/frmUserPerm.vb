@@ -213,7 +213,7 @@ Public Class frmUserPerm
         Try
             'clients node must be a two level tree, but dataset is flat
             Dim rs As DataSet
-            Dim lc As New Hashtable
+            Dim nodesByKey As New Hashtable
             Dim i As Integer = ClientNode
             tvMain.Nodes(i).ImageIndex = 29
             tvMain.Nodes(i).SelectedImageIndex = 29
@@ -249,7 +249,7 @@ Public Class frmUserPerm
                     ' is added to each ID to keep their keys apart: client 12 is stored as 12.1,
                     ' location 12 as 12.2 and computer 12 as 12.3. Every lookup must build the key
                     ' with the same offset, or it finds nothing.
-                    lc.Add(CInt(dr("ClientID")) + 0.1, cNode)
+                    nodesByKey.Add(CInt(dr("ClientID")) + 0.1, cNode)
                     ClientID = CInt(dr("ClientID"))
                     If dr.IsNull("Permission") = False Then
                         p.ClientPerm.Add(ClientID, Convert.ToInt64(dr("Permission")))
@@ -270,8 +270,8 @@ Public Class frmUserPerm
                 For Each dr As DataRow In rs.Tables(0).Rows
                     Name = dr("Name").ToString
                     ' A location is shown only when its client node exists in the tree.
-                    If lc.ContainsKey(CInt(dr("clientID")) + 0.1) Then
-                        cNode = DirectCast(lc(CInt(dr("clientID")) + 0.1), TreeNode)
+                    If nodesByKey.ContainsKey(CInt(dr("clientID")) + 0.1) Then
+                        cNode = DirectCast(nodesByKey(CInt(dr("clientID")) + 0.1), TreeNode)
                     Else
                         cNode = Nothing
                     End If
@@ -282,7 +282,7 @@ Public Class frmUserPerm
                             .ImageIndex = 31
                             .SelectedImageIndex = 31
                         End With
-                        lc.Add(CInt(dr("locationID")) + 0.2, locNode)
+                        nodesByKey.Add(CInt(dr("locationID")) + 0.2, locNode)
 
                     End If
                 Next
@@ -304,14 +304,14 @@ Public Class frmUserPerm
                     Name = dr("Name").ToString
                     ' A computer is shown only if its location node was built, so computers at
                     ' locations outside LocationList are left out.
-                    If lc.ContainsKey(CInt(dr("locationID")) + 0.2) Then
-                        locNode = DirectCast(lc(CInt(dr("locationID")) + 0.2), TreeNode)
+                    If nodesByKey.ContainsKey(CInt(dr("locationID")) + 0.2) Then
+                        locNode = DirectCast(nodesByKey(CInt(dr("locationID")) + 0.2), TreeNode)
                     Else
                         locNode = Nothing
                     End If
                     If locNode IsNot Nothing Then
                         compNode = locNode.Nodes.Add(Name)
-                        lc.Add(CInt(dr("ComputerID")) + 0.3, compNode)
+                        nodesByKey.Add(CInt(dr("ComputerID")) + 0.3, compNode)
                         Dim CompID As Integer = CInt(dr("computerID"))
 
                         ' The computer's permission must be stored before the ComputerAccess
@@ -338,8 +338,8 @@ Public Class frmUserPerm
                         End If
                         If p.ComputerAccess(EvvaLinCommon.PermissionsManager.ComputerPermissions.Schedule_Scripts, CompID) = True Then
 
-                            Dim tptr As TreeNode = compNode.Nodes.Add("Scheduled Scripts")
-                            With tptr
+                            Dim scriptsNode As TreeNode = compNode.Nodes.Add("Scheduled Scripts")
+                            With scriptsNode
                                 .Tag = CompID
                                 .ImageIndex = 34
                                 .SelectedImageIndex = 34
@@ -363,8 +363,8 @@ Public Class frmUserPerm
                     For Each dr As DataRow In rs.Tables(0).Rows
                         Try
                             Dim contNode As TreeNode
-                            If lc.ContainsKey(CInt(dr("ClientID")) + 0.1) Then
-                                contNode = DirectCast(lc(CInt(dr("ClientID")) + 0.1), TreeNode)
+                            If nodesByKey.ContainsKey(CInt(dr("ClientID")) + 0.1) Then
+                                contNode = DirectCast(nodesByKey(CInt(dr("ClientID")) + 0.1), TreeNode)
                                 ' The client's Contacts child is Nodes(0), because it is added
                                 ' before any location.
                                 contNode = contNode.Nodes(0)
@@ -452,12 +452,12 @@ Public Class frmUserPerm
             End Try
             rs = Nothing
 
-            Dim gcs As DataSet
+            Dim groupComputers As DataSet
             ' Computers whose group was not loaded above find no node in hGrps and are skipped.
             ' Can_view_all_groups_clients lifts the AccessGroups filter.
-            gcs = objdb.ExecuteDataTable("select computers.ComputerID,Computers.Name,GroupID from subgroups join computers Using (computerid)  " & IIf(p.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.Can_view_all_groups_clients) = True, "", "Where FIND_IN_SET(GroupID,'" & p.AccessGroups & "')") & " Order by OS LIKE '%server%' DESC,Computers.Name")
-            If gcs IsNot Nothing AndAlso gcs.Tables(0).Rows.Count > 0 Then
-                For Each dr As DataRow In gcs.Tables(0).Rows
+            groupComputers = objdb.ExecuteDataTable("select computers.ComputerID,Computers.Name,GroupID from subgroups join computers Using (computerid)  " & IIf(p.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.Can_view_all_groups_clients) = True, "", "Where FIND_IN_SET(GroupID,'" & p.AccessGroups & "')") & " Order by OS LIKE '%server%' DESC,Computers.Name")
+            If groupComputers IsNot Nothing AndAlso groupComputers.Tables(0).Rows.Count > 0 Then
+                For Each dr As DataRow In groupComputers.Tables(0).Rows
                     Dim GrpNod As TreeNode = Nothing
                     If hGrps.ContainsKey(CInt(dr("GroupID"))) Then
                         GrpNod = DirectCast(hGrps(CInt(dr("GroupID"))), TreeNode)
@@ -481,10 +481,10 @@ Public Class frmUserPerm
                 Next dr
             End If
             Try
-                gcs.Dispose()
+                groupComputers.Dispose()
             Catch
             End Try
-            gcs = Nothing
+            groupComputers = Nothing
             hGrps.Clear()
             hGrps = Nothing
 
