@@ -65,7 +65,7 @@ Partial Public Class frmAgentsList
         End Try
     End Sub
 
-    Private Sub TabControl1_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles tabAlerts.MouseLeave
+    Private Sub tabAlerts_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles tabAlerts.MouseLeave
 
         Try
             Dim tc As TabControl = DirectCast(sender, TabControl)
@@ -799,7 +799,7 @@ Partial Public Class frmAgentsList
         End Try
     End Sub
 
-    Private Sub frmAgentsList_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstLocationsDisplay.Resize
+    Private Sub lstLocationsDisplay_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstLocationsDisplay.Resize
         Try
 
             ' On a slow link the page size is not recomputed on resize.

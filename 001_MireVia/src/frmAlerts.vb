@@ -36,7 +36,7 @@ Public Class frmAlerts
         Catch
         End Try
     End Sub
-    Private Sub TabControl1_MouseLeave(sender As Object, e As System.EventArgs) Handles tabAlerts.MouseLeave
+    Private Sub tabAlerts_MouseLeave(sender As Object, e As System.EventArgs) Handles tabAlerts.MouseLeave
         Try
             Dim tabC As TabControl = CType(sender, TabControl)
             tTip.SetToolTip(tabC, Nothing)
@@ -431,7 +431,7 @@ Public Class frmAlerts
                     With Me.lstIgnoredAlerts.Items.Add(drC("PCName").ToString)
                         .UseItemStyleForSubItems = False
                         ' The tag has the form "ComputerID:AlertID", for example "42:7".
-                        ' Alerts_DoubleClick splits it on ":" and converts both parts to integers.
+                        ' lstIgnoredAlerts_DoubleClick splits it on ":" and converts both parts to integers.
                         ' ComputerID falls back to 0 when the agent has none.
                         .Tag = CInt(drC("ComputerID")) & ":" & CInt(drC("AlertID"))
                         .BackColor = bColor
@@ -547,7 +547,7 @@ Public Class frmAlerts
     ''' <summary>
     ''' This is wired only to lstMSGS.ColumnClick.
     ''' </summary>
-    Private Sub lstTechs_ColumnClick(sender As Object, e As System.Windows.Forms.ColumnClickEventArgs) Handles lstMSGS.ColumnClick
+    Private Sub lstMSGS_ColumnClick(sender As Object, e As System.Windows.Forms.ColumnClickEventArgs) Handles lstMSGS.ColumnClick
         SetListViewSorter(sender, e)
     End Sub
     Private Sub lstTickets_Resize(sender As Object, e As System.EventArgs)
@@ -613,7 +613,7 @@ Public Class frmAlerts
         End Try
     End Sub
 
-    Private Sub Alerts_DoubleClick(sender As Object, e As System.EventArgs) Handles lstIgnoredAlerts.DoubleClick
+    Private Sub lstIgnoredAlerts_DoubleClick(sender As Object, e As System.EventArgs) Handles lstIgnoredAlerts.DoubleClick
         Try
             If TypeOf sender Is ListView Then
                 Dim fAgents As frmAgents

@@ -189,7 +189,7 @@ Public Class frmClientSummmary
     ''' Each tick advances the timer icon 0..3, and the tick that finds 3 refreshes. At 5000 ms that
     ''' is a refresh about every 20 s.
     ''' </summary>
-    Private Sub tmrTest_Tick(sender As Object, e As EventArgs) Handles tmrRefresh.Tick
+    Private Sub tmrRefresh_Tick(sender As Object, e As EventArgs) Handles tmrRefresh.Tick
         ' While hidden, ticks do nothing and the icon does not advance.
         If Not Me.Visible Then Return
         If btnTimer.ImageIndex = 3 Then

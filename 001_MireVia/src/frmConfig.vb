@@ -241,7 +241,7 @@ Partial Public Class frmConfig
         displayData()
     End Sub
 
-    Private Sub lstAlerts_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstTickets.ColumnClick
+    Private Sub lstTickets_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstTickets.ColumnClick
         SetListViewSorter(sender, e)
     End Sub
 

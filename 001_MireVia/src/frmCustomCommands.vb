@@ -260,7 +260,7 @@ Public Class frmCustomCommands
   ''' This preset is wired to Click, not CheckedChanged. Like the others, it fills only empty boxes
   ''' and never overwrites user text.
   ''' </summary>
-  Private Sub RadioButton3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton3.Click
+  Private Sub RadioButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton3.Click
     If txtCommand.Text = "" Then txtCommand.Text = "%windir%\System32\RunAs.exe"
     ' Chr(34) & Chr(34) leaves an empty quoted pair for the command to go in.
     If txtCmdArgs.Text = "" Then txtCmdArgs.Text = "/profile /user:USERNAME cmd.exe /c " & Chr(34) & Chr(34) & ""

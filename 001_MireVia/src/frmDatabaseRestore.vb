@@ -449,7 +449,7 @@ Public Class frmDatabaseRestore
         SetListViewSorter(sender, e)
     End Sub
 
-    Private Sub ListView1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstTables.SelectedIndexChanged
+    Private Sub lstTables_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstTables.SelectedIndexChanged
         If lstTables.SelectedItems.Count > 1 Then
             btnRestoreTable.Enabled = True
             btnMountTable.Enabled = False
@@ -520,7 +520,7 @@ Public Class frmDatabaseRestore
         End If
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles btnRestoreDefault.Click
+    Private Sub btnRestoreDefault_Click(sender As Object, e As EventArgs) Handles btnRestoreDefault.Click
         If MsgBox("Restore System Defaults and Create Missing Items.", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Try
                 Me.Cursor = Cursors.WaitCursor
@@ -561,7 +561,7 @@ Public Class frmDatabaseRestore
     End Sub
 
 
-    Private Sub Button2_Click_1(sender As Object, e As EventArgs) Handles btnCheckTables.Click
+    Private Sub btnCheckTables_Click(sender As Object, e As EventArgs) Handles btnCheckTables.Click
         If MsgBox("Check Tables and fix Differences.", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Try
                 Me.Cursor = Cursors.WaitCursor

@@ -380,7 +380,7 @@ Public Class frmQuoteParts
 
     End Sub
 
-    Private Sub lstAlerts_ColumnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstPartQuotes.ColumnClick
+    Private Sub lstPartQuotes_ColumnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstPartQuotes.ColumnClick
 
         Call SetListViewSorter(sender, e)
 
@@ -402,7 +402,7 @@ Public Class frmQuoteParts
 
     End Sub
 
-    Private Sub lstTickets_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lstPartQuotes.MouseUp
+    Private Sub lstPartQuotes_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lstPartQuotes.MouseUp
 
         ' In-place editing exists only in the parts view.
         If Not mParts Then Exit Sub
@@ -486,7 +486,7 @@ Public Class frmQuoteParts
 
     End Sub
 
-    Private Sub lstTickets_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles lstPartQuotes.MouseDown
+    Private Sub lstPartQuotes_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles lstPartQuotes.MouseDown
 
         'make the textbox disappear
         txtEditField.Visible = False

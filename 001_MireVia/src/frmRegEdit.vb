@@ -83,7 +83,7 @@ Public Class frmRegEdit
                 barStatus.Panels(0).Icon = modMainHelper.GetListIcon(Me.imgList, 6)
 
                 ' For a cache older than 7 days the stale cache is still shown, and command 206 is
-                ' queued without waiting. Its result is picked up later in TreeView1_AfterSelect
+                ' queued without waiting. Its result is picked up later in tvRegHive_AfterSelect
                 ' through CacheCommand.
                 If DateDiff(DateInterval.Day, cachedDate, Now()) > 7 Then
                     'need to re-store the cache
@@ -323,7 +323,7 @@ Public Class frmRegEdit
         Return ""
     End Function
 
-    Private Sub TreeView1_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles tvRegHive.AfterSelect
+    Private Sub tvRegHive_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles tvRegHive.AfterSelect
 
         Try
             ' CacheCommand is non-zero only while the background refresh queued at load is

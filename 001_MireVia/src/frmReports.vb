@@ -79,7 +79,7 @@ Public Class frmReports
         End Try
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
         Try
             Dim reportFile As String
             reportFile = getFile("Reports (*.rpt)|*.rpt")

@@ -129,7 +129,7 @@ Public Class frmScriptLog
         End Select
     End Sub
 
-    Private Sub lstTickets_Mouse(ByVal li As EvvaLin.Interfaces.ILabListView) Handles llvLogs.SelectItemChanged
+    Private Sub llvLogs_SelectItemChanged(ByVal li As EvvaLin.Interfaces.ILabListView) Handles llvLogs.SelectItemChanged
         Dim Temp As ListViewItem.ListViewSubItem
         Dim i As String
         Dim I2 As Integer

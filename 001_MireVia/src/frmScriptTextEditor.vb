@@ -20,7 +20,7 @@ Public Class frmScriptTextEditor
     Public Property SelectedText As String = ""
 
 
-    Private Sub frmScriptTextEditor_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ScriptTextEditorTextBox.KeyUp
+    Private Sub ScriptTextEditorTextBox_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ScriptTextEditorTextBox.KeyUp
         Try
             Select Case e.KeyCode
                 Case Keys.F2
@@ -33,7 +33,7 @@ Public Class frmScriptTextEditor
 
     End Sub
 
-    Private Sub frmScriptTextEditor_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ScriptTextEditorTextBox.KeyDown 'basic shortcut tests
+    Private Sub ScriptTextEditorTextBox_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ScriptTextEditorTextBox.KeyDown 'basic shortcut tests
         ' A multiline TextBox does not select all on Ctrl+A by itself.
         If e.KeyCode = Keys.A Then
             If e.Control Then

@@ -444,7 +444,7 @@ Public Class frmSensorProp
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub cbxComputers_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxComputer.SelectedIndexChanged
+    Private Sub cbxComputer_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxComputer.SelectedIndexChanged
         'Retrieves the Drives From the Defined Computer
         Try
             cbxDrives.Items.Clear()

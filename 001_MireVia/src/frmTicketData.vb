@@ -206,7 +206,7 @@ Public Class frmTicketData
     ' Arguments : sender as object
     '           : e as ToolBarButtonClickEventArgs
     '
-    Private Sub ToolBar1_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles tbControl.ButtonClick
+    Private Sub tbControl_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles tbControl.ButtonClick
 
         Try
             ' Dispatches on the button caption, not the button itself, so these strings must match
@@ -307,7 +307,7 @@ Public Class frmTicketData
             Case Keys.F6
                 If Not mViewOnly Then
                     ' F6 acts like clicking tbbSend, whose caption decides between Save and Send.
-                    ToolBar1_ButtonClick(Me.tbControl, New System.Windows.Forms.ToolBarButtonClickEventArgs(tbbSend))
+                    tbControl_ButtonClick(Me.tbControl, New System.Windows.Forms.ToolBarButtonClickEventArgs(tbbSend))
                 End If
             Case Keys.F12
                 Search(Me)

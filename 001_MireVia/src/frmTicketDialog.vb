@@ -53,7 +53,7 @@ Public Class frmTicketDialog
         Return String.Join(",", ids)
     End Function
 
-    Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
+    Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
         Try
             Dim safeTickets As String = SafeTicketList()
             ' Cleared first because the SET clause is built by appending to SQLString.

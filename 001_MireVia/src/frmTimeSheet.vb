@@ -378,7 +378,7 @@ Partial Public Class frmTimeSheet
         End Try
     End Sub
 
-    Private Sub txtDes_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxTimeCategory.SelectedIndexChanged
+    Private Sub cbxTimeCategory_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxTimeCategory.SelectedIndexChanged
         ' Changing the category enables Save only when a real ticket, not the placeholder, is
         ' selected.
         If Me.cbxClients.SelectedIndex > 0 Then

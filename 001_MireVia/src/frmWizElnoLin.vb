@@ -3,7 +3,7 @@ Public Class frmWizElnoLin
     ''' <summary>
     ''' The dialog opens at the current local path. The text box changes only when OK is chosen.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
+    Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
         fbdMain.SelectedPath = txtLocalLT.Text
         If fbdMain.ShowDialog() = Windows.Forms.DialogResult.OK Then
             txtLocalLT.Text = fbdMain.SelectedPath
