@@ -229,7 +229,7 @@ Public Class frmSensorProp
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Try
-            setObjectBounds(CType(Me, Form))
+            setObjectBounds(Me)
             ' Button2 already carries DialogResult.Cancel from the designer, so OK has to be set
             ' here. If setObjectBounds throws, the exception is swallowed and the dialog stays
             ' open.
@@ -241,7 +241,7 @@ Public Class frmSensorProp
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Try
-            setObjectBounds(CType(Me, Form))
+            setObjectBounds(Me)
             Me.Close()
         Catch
         End Try
