@@ -79,7 +79,7 @@ Module modRedirectorMenus
             If modTunnels.TunnelComputers.Contains(computerId) Then
                 modTunnels.StartTunnel(computerId, False)
             Else
-                sendCommand(computerId, 128, "1|1", -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
+                sendCommand(computerId, modEnums.RemoteCommandIDs.TunnelControl, "1|1", -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
                 MessageBox.Show("The agent has been told to clear its failed tunnel flags, when this command completes the Tunnel Only option will be available.", "Clear Failed Initiated", MessageBoxButtons.OK)
             End If
             Return

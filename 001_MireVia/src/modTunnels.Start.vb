@@ -13,7 +13,7 @@ Public Partial Module modTunnels
         Dim port As Integer = CInt(Val(objConfig.Prop("TunnelMediatorPort", objConfig.Main("RedirPort"))))
         Dim password As String = Guid.NewGuid().ToString("N").Substring(0, 16)
         Dim relay As String = CStr(objConfig.Prop("TunnelRelay", ""))
-        modCommands.sendCommand(computerId, 127, TunnelID & "|" & mediator & "|" & port & "|" & password & "|" & relay)
+        modCommands.sendCommand(computerId, modEnums.RemoteCommandIDs.CreateTunnel, TunnelID & "|" & mediator & "|" & port & "|" & password & "|" & relay)
         If CBool(objConfig.Prop("NewTunnels", "False")) Then
             StartNewTunnel(name, computerId, redir AndAlso Not keepOpen, If(reason, ""))
         Else

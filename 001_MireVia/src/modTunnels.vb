@@ -158,8 +158,8 @@ Partial Module modTunnels
             Dim RemoteIP As String = IP
             Dim Redir As Redirector = LoadRedirector(ID, LocalIp, RemoteIP, Console)
             Dim Flags As Integer = objdbCMD.GetValue("Select Flags From Computers Where ComputerID=" & ComputerID.ToString, "-9999")
-            If g_CommandSec.CheckCommand(127) AndAlso g_CommandSec.CheckCommand(35) Then
-                If g_Permissions.ComputerAccess(3, TargetComputerID) Then
+            If g_CommandSec.CheckCommand(modEnums.RemoteCommandIDs.CreateTunnel) AndAlso g_CommandSec.CheckCommand(modEnums.RemoteCommandIDs.FastTalk) Then
+                If g_Permissions.ComputerAccess(ComputerPermissions.Redirector, TargetComputerID) Then
                     If hidden AndAlso Not CBool(objConfig.Prop("DISABLETUNNELS", "False")) AndAlso g_Permissions.ComputerAccess(4, ComputerID) AndAlso Not LibWrap.GetAsyncKeyState(Keys.ControlKey) < 0 AndAlso TunnelAvailable AndAlso (Flags And 16384) = 16384 Then
                         If Redir.mBasic = 1 AndAlso CBool(objConfig.Prop("TunnelBasicBypass", "False")) AndAlso Not TunnelExists(ComputerID) Then
                             Dim Reason As String = ""
@@ -515,13 +515,13 @@ Partial Module modTunnels
         Try
             Dim HeartbeatEnabled As String = objdbCMD.GetValue("SELECT HeartbeatEnable FROM computerconfig WHERE ComputerID = " & ComputerID, "0")
             If CInt(HeartbeatEnabled) <> 1 OrElse objConfig.HBForceFasTalk Then
-                sendCommand(ComputerID, 35, "1", -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
+                sendCommand(ComputerID, modEnums.RemoteCommandIDs.FastTalk, "1", -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
             End If
             Dim CmdResult As Integer
             Dim RedirText As String
             If LTRedir.mRunBefore.ToLower.Trim = "labvnc" Then
                 RedirText = objConfig.Main("RedirHostName").ToString & "|" & objConfig.Main("RedirPassCode").ToString & IIf(Console > -1, "|" & Console, "|").ToString & IIf(objConfig.SlowLink And objConfig.Encrypt OrElse objConfig.ServerName.ToLower.StartsWith("http"), "|*", "").ToString
-                sendCommand(ComputerID, 209, RedirText, -3, False, 0, "", False, False, False, 0, 0, LTRedir.mName & "~" & TargetComputerID & "~" & LTRedir.mRunProgram & " ~" & LTRedir.mRunProgramArgs, reason, 0)
+                sendCommand(ComputerID, modEnums.RemoteCommandIDs.LabVNC, RedirText, -3, False, 0, "", False, False, False, 0, 0, LTRedir.mName & "~" & TargetComputerID & "~" & LTRedir.mRunProgram & " ~" & LTRedir.mRunProgramArgs, reason, 0)
                 CmdResult = objdbCMD.GetSQL("select CmdID from commands where commands.ComputerID='" & ComputerID & "' and commands.command= '209' and commands.`status`=0 and commands.parameters='" & CheckString(RedirText, "", True) & "' order by cmdid desc", "-9999")
                 Return CmdResult
             End If
@@ -565,10 +565,10 @@ Partial Module modTunnels
             RedirText = ""
             If LTRedir.mRunBefore.ToString.Length > 2 Then
                 RedirText = objConfig.Main("RedirHostName").ToString & "|" & objConfig.Main("RedirPassCode").ToString & "|" & LTRedir.mPorts(0).mRemoteIp & "|" & LTRedir.mPorts(0).mRemotePort & "|0|" & HttpUtility.UrlEncode(LTRedir.mRunBefore) & "|" & HttpUtility.UrlEncode(LTRedir.mRunAfter) & IIf(objConfig.SlowLink And objConfig.Encrypt OrElse objConfig.ServerName.ToLower.StartsWith("http"), "|*", "").ToString
-                sendCommand(ComputerID, 11, RedirText, -3, False, 0, "", False, False, False, 0, 0, LTRedir.mName & "~" & TargetComputerID & "~" & LTRedir.mRunProgram & " ~" & LTRedir.mRunProgramArgs, reason, 0)
+                sendCommand(ComputerID, modEnums.RemoteCommandIDs.Redirect, RedirText, -3, False, 0, "", False, False, False, 0, 0, LTRedir.mName & "~" & TargetComputerID & "~" & LTRedir.mRunProgram & " ~" & LTRedir.mRunProgramArgs, reason, 0)
             Else
                 RedirText = objConfig.Main("RedirHostName").ToString & "|" & objConfig.Main("RedirPassCode").ToString & "|" & LTRedir.mPorts(0).mRemoteIp & "|" & LTRedir.mPorts(0).mRemotePort & "|0" & IIf(objConfig.SlowLink And objConfig.Encrypt OrElse objConfig.ServerName.ToLower.StartsWith("http"), "|*", "").ToString
-                sendCommand(ComputerID, 11, RedirText, -3, False, 0, "", False, False, False, 0, 0, LTRedir.mName & "~" & TargetComputerID & "~" & LTRedir.mRunProgram & " ~" & LTRedir.mRunProgramArgs, reason, 0)
+                sendCommand(ComputerID, modEnums.RemoteCommandIDs.Redirect, RedirText, -3, False, 0, "", False, False, False, 0, 0, LTRedir.mName & "~" & TargetComputerID & "~" & LTRedir.mRunProgram & " ~" & LTRedir.mRunProgramArgs, reason, 0)
             End If
             CmdResult = objdbCMD.GetSQL("select CmdID from commands where commands.ComputerID='" & ComputerID & "' and commands.command= '11' and commands.`status`=0 and commands.parameters='" & CheckString(RedirText, "", True) & "' order by cmdid desc", "-9999")
             Return CmdResult
