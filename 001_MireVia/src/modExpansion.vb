@@ -1575,8 +1575,8 @@ Module modExpansion
 
                                 If xmlElement("Table")("ParentID").InnerText <> "0" Then
                                     'grab the parent id's list of parent ids, update this one from the parent first
-                                    Dim exsquls As String = objdbfrm.GetValue("Select Parents from MasterGroups Where GroupID=" & CheckString(xmlElement("Table")("ParentID").InnerText), "-9999")
-                                    updatesql = "Update MasterGroups Set Parents=CONCAT('," & xmlElement("Table")("ParentID").InnerText & "', '" & exsquls & "')  Where GroupID='" & NewID & "'"
+                                    Dim parentParents As String = objdbfrm.GetValue("Select Parents from MasterGroups Where GroupID=" & CheckString(xmlElement("Table")("ParentID").InnerText), "-9999")
+                                    updatesql = "Update MasterGroups Set Parents=CONCAT('," & xmlElement("Table")("ParentID").InnerText & "', '" & parentParents & "')  Where GroupID='" & NewID & "'"
 
 
                                     objdbfrm.Execute(updatesql)

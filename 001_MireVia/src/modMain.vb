@@ -283,13 +283,13 @@ Module modMain
 
     Private Function GetLatestMySqlOdbcDriver(versionKey As RegistryKey, driverKey As RegistryKey, Optional minVersion As Version = Nothing, Optional maxVersion As Version = Nothing) As Tuple(Of Version, String)
 
-        Dim returnity As Tuple(Of Version, String) = New Tuple(Of Version, String)(Nothing, String.Empty)
+        Dim latestDriver As Tuple(Of Version, String) = New Tuple(Of Version, String)(Nothing, String.Empty)
         'get the latest & allowed version from the local
         Dim availableMySqlOdbcVersions As List(Of Version) = checkRegistryKeyForMySqlOdbcVersions(versionKey, minVersion, maxVersion)
 
         If availableMySqlOdbcVersions.Count = 0 Then
             driverKey.Dispose()
-            Return returnity
+            Return latestDriver
         End If
         Dim ansiCutOff As New Version("5.2")
 
@@ -310,14 +310,14 @@ Module modMain
                             End If
                             setCurrentVersion = availableMySqlOdbcVersions.Any(Function(x) x.Major = driverVersion.Major AndAlso x.Minor = driverVersion.Minor)
 
-                            If returnity.Item1 IsNot Nothing AndAlso
+                            If latestDriver.Item1 IsNot Nothing AndAlso
                                setCurrentVersion AndAlso
-                               returnity.Item1 < driverVersion AndAlso
+                               latestDriver.Item1 < driverVersion AndAlso
                                (driverVersion < ansiCutOff OrElse (driverVersion >= ansiCutOff AndAlso subKey.ToUpperInvariant.Contains("ANSI"))) Then
-                                returnity = New Tuple(Of Version, String)(driverVersion, driverPath)
+                                latestDriver = New Tuple(Of Version, String)(driverVersion, driverPath)
                             Else
-                                If returnity.Item1 Is Nothing AndAlso setCurrentVersion Then
-                                    returnity = New Tuple(Of Version, String)(driverVersion, driverPath)
+                                If latestDriver.Item1 Is Nothing AndAlso setCurrentVersion Then
+                                    latestDriver = New Tuple(Of Version, String)(driverVersion, driverPath)
                                 End If
                             End If
                             LogEvent(driverPath)
@@ -331,7 +331,7 @@ Module modMain
                 End If
             Next
         End Using
-        Return returnity
+        Return latestDriver
     End Function
 
     Private Sub SetMySQLOdbc()

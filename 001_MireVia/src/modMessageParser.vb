@@ -83,7 +83,7 @@ Module modMessageParser
         Dim ExtraInd As String = ""
         Dim DR As DataRow
         Dim c As Integer
-        Dim Tx As String
+        Dim varName As String
         Select Case VType
             Case 1 'Computer
                 ' Username keeps only the text before the first comma. maintenancemode is 0
@@ -207,22 +207,22 @@ Module modMessageParser
                                 ' e.g. VType 11 with column Region gives %ecregion%. VType 14 puts
                                 ' an upper-case EP into the key; ReplaceVariables still matches it
                                 ' because the search ignores case.
-                                Tx = Indicator & ExtraInd & ds.Tables(0).Columns(c).ColumnName.ToLower & Indicator
+                                varName = Indicator & ExtraInd & ds.Tables(0).Columns(c).ColumnName.ToLower & Indicator
                                 ' An existing key is overwritten, so a later load replaces any
                                 ' token with the same column name. If a query returns no row,
                                 ' nothing is touched and values from earlier loads stay in
                                 ' VarList.
-                                If Not VarList.ContainsKey(Tx) Then
+                                If Not VarList.ContainsKey(varName) Then
                                     If Not DR.IsNull(c) Then
-                                        VarList.Add(Tx, DR.Item(c).ToString)
+                                        VarList.Add(varName, DR.Item(c).ToString)
                                     Else
-                                        VarList.Add(Tx, "")
+                                        VarList.Add(varName, "")
                                     End If
                                 Else
                                     If Not DR.IsNull(c) Then
-                                        VarList(Tx) = DR.Item(c).ToString
+                                        VarList(varName) = DR.Item(c).ToString
                                     Else
-                                        VarList(Tx) = ""
+                                        VarList(varName) = ""
                                     End If
                                 End If
                             Catch

@@ -145,7 +145,7 @@ Module modNavigation
     Public Function CopyUserMenu(ByVal fromUserID As Integer, ByVal toUserID As Integer) As Boolean
         ' Copying the global menu onto itself (both IDs 0) is refused before any SQL is built.
         If fromUserID = 0 AndAlso toUserID = 0 Then Return False
-        Dim _rs As String = ""
+        Dim menuData As String = ""
         objdbCMD.SQLString = "UPDATE "
         ' A target of -1 updates users_extend with no WHERE clause, so every user's menu is
         ' overwritten; 0 targets the single global menu in controlcenterconfig.
@@ -157,9 +157,9 @@ Module modNavigation
         If fromUserID > 0 Then
             ' The source menu is unzipped and zipped again so an empty stored menu can be
             ' detected; an empty source copies nothing and returns False.
-            _rs = Compression.GUnZip(objdbfrm.GetValue("select NavigationMenu from users_extend where UserID='" & fromUserID & "'", ""))
-            If _rs.Length > 0 Then
-                objdbCMD.SQLString &= CheckString(Compression.GZip(_rs), " ", True)
+            menuData = Compression.GUnZip(objdbfrm.GetValue("select NavigationMenu from users_extend where UserID='" & fromUserID & "'", ""))
+            If menuData.Length > 0 Then
+                objdbCMD.SQLString &= CheckString(Compression.GZip(menuData), " ", True)
             Else
                 Return False
             End If
@@ -169,7 +169,7 @@ Module modNavigation
             objdbCMD.SQLString &= "(Select NavigationMenu from controlcenterconfig limit 1)"
         End If
         If toUserID > 0 Then objdbCMD.SQLString &= " WHERE UserID=" & CheckString(toUserID.ToString, " ", True)
-        _rs = Nothing
+        menuData = Nothing
         ' True only when Execute reports at least one affected row.
         Return (objdbCMD.Execute(objdbCMD.SQLString) > 0)
     End Function

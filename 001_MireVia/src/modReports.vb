@@ -453,14 +453,14 @@ Module modReports
             If i > 0 And Not Trim(param) = "" Then
                 ' param has the form "name=value&name=value". Entries without "=" are skipped, and
                 ' only the text between the first and second "=" is used as the value.
-                Dim spams As String() = param.Split(CType("&", Char))
-                For i = 0 To UBound(spams)
-                    If InStr(spams(i), "=", CompareMethod.Binary) > 0 Then
-                        Dim spa As String() = spams(i).Split(CType("=", Char))
-                        myParam.Value = spa(1)
-                        l = myReportDocument.DataDefinition.ParameterFields(spa(0)).CurrentValues
+                Dim pairs As String() = param.Split(CType("&", Char))
+                For i = 0 To UBound(pairs)
+                    If InStr(pairs(i), "=", CompareMethod.Binary) > 0 Then
+                        Dim pair As String() = pairs(i).Split(CType("=", Char))
+                        myParam.Value = pair(1)
+                        l = myReportDocument.DataDefinition.ParameterFields(pair(0)).CurrentValues
                         l.Add(myParam)
-                        myReportDocument.DataDefinition.ParameterFields(spa(0)).ApplyCurrentValues(l)
+                        myReportDocument.DataDefinition.ParameterFields(pair(0)).ApplyCurrentValues(l)
                     End If
                 Next
             End If

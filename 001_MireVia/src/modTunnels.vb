@@ -332,11 +332,11 @@ Partial Module modTunnels
         End Sub
         Public Sub RunMainProcess()
             Dim runProgram As String
-            Dim bNewProcss As Boolean = True
+            Dim bNewProcess As Boolean = True
             runProgram = Me.mRunProgram
             If Me.mRunProgram.StartsWith("!") Then
                 runProgram = Me.mRunProgram.Substring(1)
-                bNewProcss = False
+                bNewProcess = False
             End If
             If Me.mRunProgram.StartsWith("MESSAGE:") Then 'Show Message Box instead of doing something
                 If TypeOf (mTunnel) Is frmTunnel Then
@@ -361,9 +361,9 @@ Partial Module modTunnels
 
                     If Not CBool(objConfig.Prop("NewTunnels", "False")) Then
                         Windows.Forms.Application.DoEvents()
-                        If bNewProcss Then Me.mPID.Add(PID)
+                        If bNewProcess Then Me.mPID.Add(PID)
                     Else
-                        If bNewProcss Then
+                        If bNewProcess Then
                             Me.mPID.Add(PID)
                             AddHandler PID.Exited, AddressOf DoRunAfterProcess
                         End If
@@ -380,7 +380,7 @@ Partial Module modTunnels
                 LogEvent("Bang Port2 " & NetMonitor.GetTCPString(Me.mPorts(0).mLocalPort, Net.IPAddress.Parse(Me.mPorts(0).mLocalIp), "", 0, 20, True))
             End If
         End Sub
-        Public Sub DoRunAfterProcess(ByVal sTATE As Object, ByVal e As System.EventArgs)
+        Public Sub DoRunAfterProcess(ByVal sender As Object, ByVal e As System.EventArgs)
             DoRunAfterProcess()
         End Sub
         Public Sub DoRunAfterProcess()

@@ -329,7 +329,7 @@ Public Class ucNewTunnel
 
             Try
 
-                Dim mper As Long
+                Dim percentDone As Long
                 Dim mToolTip As String
 
                 'look at the percentage and make sure it's changed... 
@@ -355,12 +355,12 @@ Public Class ucNewTunnel
 
                 ' Integer percent, for example 250,000 of 1,000,000 gives 25. pbBandwidth.Minimum
                 ' is 1, so a result of 0 throws inside the Try and that update is dropped.
-                mper = (Position * 100) \ Size
+                percentDone = (Position * 100) \ Size
 
-                pbBandwidth.Value = mper
+                pbBandwidth.Value = percentDone
                 pbBandwidth.Refresh()
 
-                mToolTip = "Progress " & Position.ToString & "/" & Size.ToString & " (" & mper.ToString & "%) bandwidth=" & Math.Round(Bandwidth, 2).ToString & " MB/sec"
+                mToolTip = "Progress " & Position.ToString & "/" & Size.ToString & " (" & percentDone.ToString & "%) bandwidth=" & Math.Round(Bandwidth, 2).ToString & " MB/sec"
 
                 ToolTip1.SetToolTip(pbBandwidth, mToolTip)
 
