@@ -192,8 +192,8 @@ Module modListView
                 LibWrap.GetScrollInfo(listview.Handle, SB_HORZ, lvsi)
                 Dim offset As Integer = 0
                 Dim ch As ColumnHeader = Nothing
-                For Each tch As ColumnHeader In listview.Columns
-                    ch = tch
+                For Each column As ColumnHeader In listview.Columns
+                    ch = column
                     offset += ch.Width
                     ' Example: widths 100 and 80, pointer at 150, no scroll. 150 is not below
                     ' 100 but is below 180, so column 1 is copied.

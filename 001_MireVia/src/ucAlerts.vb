@@ -117,9 +117,9 @@ Public Class ucAlerts
 
     Private Sub Alert_LeftClick(sender As Object, e As EventArgs)
         Try
-            Dim ltb As ltAlertItem = CType(sender, ltAlertItem)
-            Dim frm As New frmViewAlert(ltb.AlertInfo)
-            Dim hIcon As IntPtr = CType(ltb.pbxIcon.Image, System.Drawing.Bitmap).GetHicon
+            Dim clickedAlert As ltAlertItem = CType(sender, ltAlertItem)
+            Dim frm As New frmViewAlert(clickedAlert.AlertInfo)
+            Dim hIcon As IntPtr = CType(clickedAlert.pbxIcon.Image, System.Drawing.Bitmap).GetHicon
             frm.Icon = System.Drawing.Icon.FromHandle(hIcon)
 
             frm.ShowDialog()
@@ -128,7 +128,7 @@ Public Class ucAlerts
             End If
             frm.Dispose()
             LibWrap.DestroyIcon(hIcon)
-            ltb = Nothing
+            clickedAlert = Nothing
             frm = Nothing
         Catch ex As Exception
             Exit Sub

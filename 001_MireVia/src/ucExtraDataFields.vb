@@ -675,7 +675,7 @@ Public Class ucExtraDataFields
 
 
             'Add Data
-            Dim ptp As TabPage
+            Dim panelTab As TabPage
             Dim p As Panel
 
             FieldsToControlsDict.Clear()
@@ -729,18 +729,18 @@ Public Class ucExtraDataFields
                     End If
 
                     If tabMain.TabPages.ContainsKey(sPanelName) Then
-                        ptp = tabMain.TabPages(sPanelName)
+                        panelTab = tabMain.TabPages(sPanelName)
                     Else
-                        ptp = New TabPage(sPanelName) With {.Name = sPanelName, .Text = sPanelName}
-                        ptp.Padding = New Padding(2)
+                        panelTab = New TabPage(sPanelName) With {.Name = sPanelName, .Text = sPanelName}
+                        panelTab.Padding = New Padding(2)
                         ' The tab's Tag lists the field ids on that tab. btnClearTab_Click uses it
                         ' to drop their pending changes.
-                        ptp.Tag = New List(Of Integer)()
-                        ptp.AutoScroll = True
-                        tabMain.Controls.Add(ptp)
+                        panelTab.Tag = New List(Of Integer)()
+                        panelTab.AutoScroll = True
+                        tabMain.Controls.Add(panelTab)
                     End If
 
-                    CType(ptp.Tag, List(Of Integer)).Add(CInt(r("id")))
+                    CType(panelTab.Tag, List(Of Integer)).Add(CInt(r("id")))
                     ' Stored values are decrypted in the DataRow before the control is built, so
                     ' the controls show plain text. The id is recorded so btnSave_Click encrypts
                     ' the value again before writing it.
@@ -753,7 +753,7 @@ Public Class ucExtraDataFields
 
                     'Create Panel and docking
                     p = New Panel()
-                    ptp.Controls.Add(p)
+                    panelTab.Controls.Add(p)
 
                     With p
                         ' Each field gets its own 25 pixel row. BringToFront on a Top-docked panel

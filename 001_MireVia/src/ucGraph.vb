@@ -5,7 +5,7 @@ Imports System.Math
 ''' drive stats, 3 device interface, 4 sensor SQL) and mUnit.
 ''' </summary>
 Public Class ucGraph
-    Private mgID As String ' Set to ID of object being graphed
+    Private mObjectID As String ' Set to ID of object being graphed
     Private mValue As String
     Private mUnit As Integer
     Private mType As Integer
@@ -17,7 +17,7 @@ Public Class ucGraph
     ''' <summary>
     ''' This is the axis unit actually plotted, which can differ from mUnit for types 1 and 2.
     ''' </summary>
-    Private mu As DateTimeMeasurementUnit
+    Private mAxisUnit As DateTimeMeasurementUnit
     ''' <summary>
     ''' 0 lets the Y axis scale automatically; any other value fixes the axis maximum.
     ''' </summary>
@@ -25,13 +25,13 @@ Public Class ucGraph
     Public Sub New(ByVal ID As String)
         InitializeComponent()
 
-        mgID = ID
+        mObjectID = ID
         mColors = New ArrayList
         mColors.Add(Color.FromArgb(255, 45, 159, 28).ToArgb)
         mColors.Add(Color.FromArgb(255, 236, 205, 32).ToArgb)
         mColors.Add(Color.FromArgb(255, 238, 147, 45).ToArgb)
         mColors.Add(Color.FromArgb(255, 225, 74, 23).ToArgb)
-        mu = DateTimeMeasurementUnit.Minute
+        mAxisUnit = DateTimeMeasurementUnit.Minute
         mMaxYValue = 100
         mUnit = DateTimeMeasurementUnit.Minute
         mValue = ""
@@ -61,7 +61,7 @@ Public Class ucGraph
     End Property
     Public ReadOnly Property ID As String
         Get
-            Return mgID
+            Return mObjectID
         End Get
     End Property
     ''' <summary>
@@ -132,27 +132,27 @@ Public Class ucGraph
                 cfg.StartPosition = FormStartPosition.CenterParent
                 ' An ID of "0" means nothing is selected, so the selection combos keep their
                 ' defaults.
-                If mgID <> "0" Then
+                If mObjectID <> "0" Then
                     Select Case mType
                         Case 1
-                            cfg.cbxClients.SelectedIndex = FindInCombo(cfg.cbxClients, CInt(objdbfrm.GetValue("Select Computers.ClientID From Computers Join Agents Using (ComputerID) Where AgentID=" & SqlNum(mgID), "-9999")), -1)
-                            cfg.cbxLocations.SelectedIndex = FindInCombo(cfg.cbxLocations, CInt(objdbfrm.GetValue("Select Computers.LocationID From Computers Join Agents Using (ComputerID) Where AgentID=" & SqlNum(mgID), "-9999")), -1)
-                            cfg.cbxComputers.SelectedIndex = FindInCombo(cfg.cbxComputers, CInt(objdbfrm.GetValue("Select Computers.ComputerID From Computers Join Agents Using (ComputerID) Where AgentID=" & SqlNum(mgID), "-9999")), -1)
-                            cfg.cbxMonitor.SelectedIndex = FindInCombo(cfg.cbxMonitor, CInt(mgID), -1)
+                            cfg.cbxClients.SelectedIndex = FindInCombo(cfg.cbxClients, CInt(objdbfrm.GetValue("Select Computers.ClientID From Computers Join Agents Using (ComputerID) Where AgentID=" & SqlNum(mObjectID), "-9999")), -1)
+                            cfg.cbxLocations.SelectedIndex = FindInCombo(cfg.cbxLocations, CInt(objdbfrm.GetValue("Select Computers.LocationID From Computers Join Agents Using (ComputerID) Where AgentID=" & SqlNum(mObjectID), "-9999")), -1)
+                            cfg.cbxComputers.SelectedIndex = FindInCombo(cfg.cbxComputers, CInt(objdbfrm.GetValue("Select Computers.ComputerID From Computers Join Agents Using (ComputerID) Where AgentID=" & SqlNum(mObjectID), "-9999")), -1)
+                            cfg.cbxMonitor.SelectedIndex = FindInCombo(cfg.cbxMonitor, CInt(mObjectID), -1)
                         Case 2
-                            cfg.cbxClients.SelectedIndex = FindInCombo(cfg.cbxClients, CInt(objdbfrm.GetValue("Select ClientID From Computers Where ComputerID=" & SqlNum(mgID), "-9999")), -1)
-                            cfg.cbxLocations.SelectedIndex = FindInCombo(cfg.cbxLocations, CInt(objdbfrm.GetValue("Select LocationID From Computers Where ComputerID=" & SqlNum(mgID), "-9999")), -1)
-                            cfg.cbxComputers.SelectedIndex = FindInCombo(cfg.cbxComputers, CInt(mgID), -1)
+                            cfg.cbxClients.SelectedIndex = FindInCombo(cfg.cbxClients, CInt(objdbfrm.GetValue("Select ClientID From Computers Where ComputerID=" & SqlNum(mObjectID), "-9999")), -1)
+                            cfg.cbxLocations.SelectedIndex = FindInCombo(cfg.cbxLocations, CInt(objdbfrm.GetValue("Select LocationID From Computers Where ComputerID=" & SqlNum(mObjectID), "-9999")), -1)
+                            cfg.cbxComputers.SelectedIndex = FindInCombo(cfg.cbxComputers, CInt(mObjectID), -1)
                             ' mValue must hold a number here. CInt throws otherwise, and the Catch
                             ' ends setup before the dialog opens.
                             cfg.cbxData.SelectedIndex = CInt(mValue) - 1
                         Case 3
-                            cfg.cbxClients.SelectedIndex = FindInCombo(cfg.cbxClients, CInt(objdbfrm.GetValue("Select ClientID From NetworkDevices Join Locations Using (LocationID) Where DeviceID=" & SqlNum(mgID), "-9999")), -1)
-                            cfg.cbxLocations.SelectedIndex = FindInCombo(cfg.cbxLocations, CInt(objdbfrm.GetValue("Select LocationID From NetworkDevices Where DeviceID=" & SqlNum(mgID), "-9999")), -1)
-                            cfg.cbxDevice.SelectedIndex = FindInCombo(cfg.cbxDevice, CInt(mgID), -1)
+                            cfg.cbxClients.SelectedIndex = FindInCombo(cfg.cbxClients, CInt(objdbfrm.GetValue("Select ClientID From NetworkDevices Join Locations Using (LocationID) Where DeviceID=" & SqlNum(mObjectID), "-9999")), -1)
+                            cfg.cbxLocations.SelectedIndex = FindInCombo(cfg.cbxLocations, CInt(objdbfrm.GetValue("Select LocationID From NetworkDevices Where DeviceID=" & SqlNum(mObjectID), "-9999")), -1)
+                            cfg.cbxDevice.SelectedIndex = FindInCombo(cfg.cbxDevice, CInt(mObjectID), -1)
                             cfg.cbxInterface.SelectedIndex = CInt(mValue) - 1
                         Case 4
-                            cfg.cbxTrends.SelectedIndex = FindInCombo(cfg.cbxTrends, CInt(mgID), -1)
+                            cfg.cbxTrends.SelectedIndex = FindInCombo(cfg.cbxTrends, CInt(mObjectID), -1)
                     End Select
                 End If
                 If cfg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
@@ -162,15 +162,15 @@ Public Class ucGraph
                     mColors(1) = cfg.lColor2.FillColor.ToArgb
                     Select Case mType
                         Case 1
-                            mgID = GetIDFromCombo(cfg.cbxMonitor).ToString
+                            mObjectID = GetIDFromCombo(cfg.cbxMonitor).ToString
                         Case 2
-                            mgID = GetIDFromCombo(cfg.cbxComputers).ToString
+                            mObjectID = GetIDFromCombo(cfg.cbxComputers).ToString
                             mValue = (cfg.cbxData.SelectedIndex + 1).ToString
                         Case 3
-                            mgID = GetIDFromCombo(cfg.cbxDevice).ToString
+                            mObjectID = GetIDFromCombo(cfg.cbxDevice).ToString
                             mValue = (cfg.cbxInterface.SelectedIndex + 1).ToString
                         Case 4
-                            mgID = GetIDFromCombo(cfg.cbxTrends).ToString
+                            mObjectID = GetIDFromCombo(cfg.cbxTrends).ToString
                     End Select
                     ' The graph is redrawn only when the dialog is confirmed with OK.
                     DisplayData()
@@ -192,32 +192,32 @@ Public Class ucGraph
             Select Case mType
                 Case 1 ' Monitor
                     ' The value name becomes the column alias, and so the series and legend name.
-                    Dim fld As String = objdbfrm.GetValue("Select ValueName From Datacollectors Where AgentID=" & SqlNum(mgID), "-9999")
+                    Dim fld As String = objdbfrm.GetValue("Select ValueName From Datacollectors Where AgentID=" & SqlNum(mObjectID), "-9999")
                     ' A monitor caps the Y axis at its collector's MaxValue.
-                    mMaxYValue = CInt(objdbfrm.GetValue("Select `MaxValue` From Datacollectors Where AgentID=" & SqlNum(mgID), "-9999"))
-                    sql = "SELECT EventDate,VALUE as `" & fld & "` FROM H_AgentData WHERE AgentID=" & SqlNum(mgID) & " ORDER BY EventDate DESC"
-                    ' Only the units listed here set mu. Any other unit keeps the raw table and
+                    mMaxYValue = CInt(objdbfrm.GetValue("Select `MaxValue` From Datacollectors Where AgentID=" & SqlNum(mObjectID), "-9999"))
+                    sql = "SELECT EventDate,VALUE as `" & fld & "` FROM H_AgentData WHERE AgentID=" & SqlNum(mObjectID) & " ORDER BY EventDate DESC"
+                    ' Only the units listed here set mAxisUnit. Any other unit keeps the raw table and
                     ' the axis unit from the previous graph.
                     Select Case mUnit
                         Case DateTimeMeasurementUnit.Hour
-                            mu = DateTimeMeasurementUnit.Hour
+                            mAxisUnit = DateTimeMeasurementUnit.Hour
                         Case DateTimeMeasurementUnit.Minute
-                            mu = DateTimeMeasurementUnit.Minute
+                            mAxisUnit = DateTimeMeasurementUnit.Minute
                         Case DateTimeMeasurementUnit.Day
-                            sql = "SELECT EventDate,VALUE as `" & fld & "`  FROM H_AgentDataDaily WHERE AgentID=" & SqlNum(mgID) & " ORDER BY EventDate DESC"
-                            mu = DateTimeMeasurementUnit.Day
+                            sql = "SELECT EventDate,VALUE as `" & fld & "`  FROM H_AgentDataDaily WHERE AgentID=" & SqlNum(mObjectID) & " ORDER BY EventDate DESC"
+                            mAxisUnit = DateTimeMeasurementUnit.Day
                         Case DateTimeMeasurementUnit.Week
                             ' MAKEDATE turns a week into a day of the year, e.g. week 3 becomes
                             ' day 21, so weekly points are only approximate dates.
-                            sql = "SELECT MAKEDATE(YEAR,WEEK*7),VALUE as `" & fld & "`  FROM H_AgentDataWeekly WHERE AgentID=" & SqlNum(mgID) & " ORDER BY YEAR DESC,WEEK DESC"
-                            mu = DateTimeMeasurementUnit.Week
+                            sql = "SELECT MAKEDATE(YEAR,WEEK*7),VALUE as `" & fld & "`  FROM H_AgentDataWeekly WHERE AgentID=" & SqlNum(mObjectID) & " ORDER BY YEAR DESC,WEEK DESC"
+                            mAxisUnit = DateTimeMeasurementUnit.Week
                         Case DateTimeMeasurementUnit.Month
-                            sql = "SELECT STR_TO_DATE(CONCAT('01,',MONTH,',',YEAR),'%d,%m,%Y'),VALUE as `" & fld & "`  FROM H_AgentDataMonthly WHERE AgentID=" & SqlNum(mgID) & " ORDER BY YEAR DESC,MONTH DESC"
-                            mu = DateTimeMeasurementUnit.Month
+                            sql = "SELECT STR_TO_DATE(CONCAT('01,',MONTH,',',YEAR),'%d,%m,%Y'),VALUE as `" & fld & "`  FROM H_AgentDataMonthly WHERE AgentID=" & SqlNum(mObjectID) & " ORDER BY YEAR DESC,MONTH DESC"
+                            mAxisUnit = DateTimeMeasurementUnit.Month
                         Case DateTimeMeasurementUnit.Year
                             ' Yearly points are placed on 1 December of their year.
-                            sql = "SELECT STR_TO_DATE(CONCAT('01,12,',YEAR),'%d,%m,%Y'),VALUE as `" & fld & "`  FROM H_AgentDataYearly WHERE AgentID=" & SqlNum(mgID) & " ORDER BY YEAR DESC"
-                            mu = DateTimeMeasurementUnit.Year
+                            sql = "SELECT STR_TO_DATE(CONCAT('01,12,',YEAR),'%d,%m,%Y'),VALUE as `" & fld & "`  FROM H_AgentDataYearly WHERE AgentID=" & SqlNum(mObjectID) & " ORDER BY YEAR DESC"
+                            mAxisUnit = DateTimeMeasurementUnit.Year
                     End Select
                     mSQL = sql
                 Case 2
@@ -231,51 +231,51 @@ Public Class ucGraph
                         Case "1" ' Network Stats
                             Select Case mUnit
                                 Case DateTimeMeasurementUnit.Week
-                                    sql = "SELECT MAKEDATE(YEAR,WEEK*7),DataIn as `In Bytes`,DataOut as `Out Bytes` FROM H_ComputerStatsWeekly WHERE ComputerID=" & SqlNum(mgID) & " ORDER BY YEAR DESC,WEEK DESC"
-                                    mu = DateTimeMeasurementUnit.Week
+                                    sql = "SELECT MAKEDATE(YEAR,WEEK*7),DataIn as `In Bytes`,DataOut as `Out Bytes` FROM H_ComputerStatsWeekly WHERE ComputerID=" & SqlNum(mObjectID) & " ORDER BY YEAR DESC,WEEK DESC"
+                                    mAxisUnit = DateTimeMeasurementUnit.Week
                                 Case DateTimeMeasurementUnit.Month
-                                    sql = "SELECT STR_TO_DATE(CONCAT('01,',MONTH,',',YEAR),'%d,%m,%Y'),DataIn as `In Bytes`,DataOut as `Out Bytes` FROM H_ComputerStatsMonthly WHERE ComputerID=" & SqlNum(mgID) & " ORDER BY YEAR DESC,MONTH DESC"
-                                    mu = DateTimeMeasurementUnit.Month
+                                    sql = "SELECT STR_TO_DATE(CONCAT('01,',MONTH,',',YEAR),'%d,%m,%Y'),DataIn as `In Bytes`,DataOut as `Out Bytes` FROM H_ComputerStatsMonthly WHERE ComputerID=" & SqlNum(mObjectID) & " ORDER BY YEAR DESC,MONTH DESC"
+                                    mAxisUnit = DateTimeMeasurementUnit.Month
                                 Case DateTimeMeasurementUnit.Year
-                                    sql = "SELECT STR_TO_DATE(CONCAT('01,12,',YEAR),'%d,%m,%Y'),DataIn as `In Bytes`,DataOut as `Out Bytes` FROM H_ComputerStatsYearly WHERE ComputerID=" & SqlNum(mgID) & " ORDER BY YEAR DESC"
-                                    mu = DateTimeMeasurementUnit.Year
+                                    sql = "SELECT STR_TO_DATE(CONCAT('01,12,',YEAR),'%d,%m,%Y'),DataIn as `In Bytes`,DataOut as `Out Bytes` FROM H_ComputerStatsYearly WHERE ComputerID=" & SqlNum(mObjectID) & " ORDER BY YEAR DESC"
+                                    mAxisUnit = DateTimeMeasurementUnit.Year
                                 ' Minute, Hour and Day all read the daily table and plot by day.
                                 Case Else
-                                    sql = "SELECT EventDate,DataIn as `In Bytes`,DataOut as `Out Bytes` FROM H_ComputerStatsDaily WHERE ComputerID=" & SqlNum(mgID) & " ORDER BY EventDate DESC"
-                                    mu = DateTimeMeasurementUnit.Day
+                                    sql = "SELECT EventDate,DataIn as `In Bytes`,DataOut as `Out Bytes` FROM H_ComputerStatsDaily WHERE ComputerID=" & SqlNum(mObjectID) & " ORDER BY EventDate DESC"
+                                    mAxisUnit = DateTimeMeasurementUnit.Day
                             End Select
                         Case "2" 'Computer Stats
                             ' CPU, memory and drive figures are percentages.
                             mMaxYValue = 100
                             Select Case mUnit
                                 Case DateTimeMeasurementUnit.Week
-                                    sql = "SELECT MAKEDATE(YEAR,WEEK*7),CPU as `CPU Usage`,MEM as `Memory Usage` FROM H_ComputerStatsWeekly WHERE ComputerID=" & SqlNum(mgID) & " ORDER BY YEAR DESC,WEEK DESC"
-                                    mu = DateTimeMeasurementUnit.Week
+                                    sql = "SELECT MAKEDATE(YEAR,WEEK*7),CPU as `CPU Usage`,MEM as `Memory Usage` FROM H_ComputerStatsWeekly WHERE ComputerID=" & SqlNum(mObjectID) & " ORDER BY YEAR DESC,WEEK DESC"
+                                    mAxisUnit = DateTimeMeasurementUnit.Week
                                 Case DateTimeMeasurementUnit.Month
-                                    sql = "SELECT STR_TO_DATE(CONCAT('01,',MONTH,',',YEAR),'%d,%m,%Y'),CPU as `CPU Usage`,MEM as `Memory Usage` FROM H_ComputerStatsMonthly WHERE ComputerID=" & SqlNum(mgID) & " ORDER BY YEAR DESC,MONTH DESC"
-                                    mu = DateTimeMeasurementUnit.Month
+                                    sql = "SELECT STR_TO_DATE(CONCAT('01,',MONTH,',',YEAR),'%d,%m,%Y'),CPU as `CPU Usage`,MEM as `Memory Usage` FROM H_ComputerStatsMonthly WHERE ComputerID=" & SqlNum(mObjectID) & " ORDER BY YEAR DESC,MONTH DESC"
+                                    mAxisUnit = DateTimeMeasurementUnit.Month
                                 Case DateTimeMeasurementUnit.Year
-                                    sql = "SELECT STR_TO_DATE(CONCAT('01,12,',YEAR),'%d,%m,%Y'),CPU as `CPU Usage`,MEM as `Memory Usage` FROM H_ComputerStatsYearly WHERE ComputerID=" & SqlNum(mgID) & " ORDER BY YEAR DESC"
-                                    mu = DateTimeMeasurementUnit.Year
+                                    sql = "SELECT STR_TO_DATE(CONCAT('01,12,',YEAR),'%d,%m,%Y'),CPU as `CPU Usage`,MEM as `Memory Usage` FROM H_ComputerStatsYearly WHERE ComputerID=" & SqlNum(mObjectID) & " ORDER BY YEAR DESC"
+                                    mAxisUnit = DateTimeMeasurementUnit.Year
                                 Case Else
-                                    sql = "SELECT EventDate,CPU as `CPU Usage`,MEM as `Memory Usage` FROM H_ComputerStatsDaily WHERE ComputerID=" & SqlNum(mgID) & " ORDER BY EventDate DESC"
-                                    mu = DateTimeMeasurementUnit.Day
+                                    sql = "SELECT EventDate,CPU as `CPU Usage`,MEM as `Memory Usage` FROM H_ComputerStatsDaily WHERE ComputerID=" & SqlNum(mObjectID) & " ORDER BY EventDate DESC"
+                                    mAxisUnit = DateTimeMeasurementUnit.Day
                             End Select
                         Case "3" ' Drive Frag
                             mMaxYValue = 100
                             Select Case mUnit
                                 Case DateTimeMeasurementUnit.Week
-                                    sql = "SELECT MAKEDATE(YEAR,WEEK*7),Free as `Free Space`,Frag as `Fragmentation` FROM H_DriveStatsWeekly WHERE DriveID=" & SqlNum(mgID) & " ORDER BY YEAR DESC,WEEK DESC"
-                                    mu = DateTimeMeasurementUnit.Week
+                                    sql = "SELECT MAKEDATE(YEAR,WEEK*7),Free as `Free Space`,Frag as `Fragmentation` FROM H_DriveStatsWeekly WHERE DriveID=" & SqlNum(mObjectID) & " ORDER BY YEAR DESC,WEEK DESC"
+                                    mAxisUnit = DateTimeMeasurementUnit.Week
                                 Case DateTimeMeasurementUnit.Month
-                                    sql = "SELECT STR_TO_DATE(CONCAT('01,',MONTH,',',YEAR),'%d,%m,%Y'),Free as `Free Space`,Frag as `Fragmentation` FROM H_DriveStatsMonthly WHERE DriveID=" & SqlNum(mgID) & " ORDER BY YEAR DESC,MONTH DESC"
-                                    mu = DateTimeMeasurementUnit.Month
+                                    sql = "SELECT STR_TO_DATE(CONCAT('01,',MONTH,',',YEAR),'%d,%m,%Y'),Free as `Free Space`,Frag as `Fragmentation` FROM H_DriveStatsMonthly WHERE DriveID=" & SqlNum(mObjectID) & " ORDER BY YEAR DESC,MONTH DESC"
+                                    mAxisUnit = DateTimeMeasurementUnit.Month
                                 Case DateTimeMeasurementUnit.Year
-                                    sql = "SELECT STR_TO_DATE(CONCAT('01,12,',YEAR),'%d,%m,%Y'),Free as `Free Space`,Frag as `Fragmentation` FROM H_DriveStatsYearly WHERE DriveID=" & SqlNum(mgID) & " ORDER BY YEAR DESC"
-                                    mu = DateTimeMeasurementUnit.Year
+                                    sql = "SELECT STR_TO_DATE(CONCAT('01,12,',YEAR),'%d,%m,%Y'),Free as `Free Space`,Frag as `Fragmentation` FROM H_DriveStatsYearly WHERE DriveID=" & SqlNum(mObjectID) & " ORDER BY YEAR DESC"
+                                    mAxisUnit = DateTimeMeasurementUnit.Year
                                 Case Else
-                                    sql = "SELECT EventDate,Free as `Free Space`,Frag as `Fragmentation` FROM H_DriveStatsDaily WHERE DriveID=" & SqlNum(mgID) & " ORDER BY EventDate DESC"
-                                    mu = DateTimeMeasurementUnit.Day
+                                    sql = "SELECT EventDate,Free as `Free Space`,Frag as `Fragmentation` FROM H_DriveStatsDaily WHERE DriveID=" & SqlNum(mObjectID) & " ORDER BY EventDate DESC"
+                                    mAxisUnit = DateTimeMeasurementUnit.Day
                             End Select
                     End Select
                     mSQL = sql
@@ -284,14 +284,14 @@ Public Class ucGraph
                     mMaxYValue = 0
                     ' The raw samples are queried whatever the unit is. The unit only changes the
                     ' axis scale.
-                    mu = mUnit
+                    mAxisUnit = mUnit
                     ' InterfaceIndex is the 1-based combo position stored in mValue.
-                    mSQL = "SELECT LastUpdate,ifInOctects as `In Bytes`,ifOutOctects as `Out Bytes` FROM H_Probeinternal_sampledinterface WHERE DeviceID=" & SqlNum(mgID) & " AND InterfaceIndex=" & SqlNum(mValue) & " ORDER BY LastUpdate DESC "
+                    mSQL = "SELECT LastUpdate,ifInOctects as `In Bytes`,ifOutOctects as `Out Bytes` FROM H_Probeinternal_sampledinterface WHERE DeviceID=" & SqlNum(mObjectID) & " AND InterfaceIndex=" & SqlNum(mValue) & " ORDER BY LastUpdate DESC "
                 Case 4
                     mMaxYValue = 0
                     ColorCount = 1
-                    mu = mUnit
-                    mSQL = objdbfrm.GetValue("Select `SQL` From SensorChecks Where SensID=" & SqlNum(mgID), "-9999")
+                    mAxisUnit = mUnit
+                    mSQL = objdbfrm.GetValue("Select `SQL` From SensorChecks Where SensID=" & SqlNum(mObjectID), "-9999")
                     ' A query that joins UserSec is narrowed to the current user by inserting a
                     ' condition right after the first " where "; 7 is the length of " where ". For
                     ' example "... where a=1" becomes "... where UserSec.UserID=5 And a=1". Both
@@ -334,7 +334,7 @@ Public Class ucGraph
                         s.Label.ResolveOverlappingMode = ResolveOverlappingMode.HideOverlapped
                         ' Following the menu check keeps the label toggle across refreshes.
                         s.Label.Visible = ShowMarkersToolStripMenuItem.Checked
-                        CType(s.View, AreaSeriesView).AxisX.DateTimeMeasureUnit = mu
+                        CType(s.View, AreaSeriesView).AxisX.DateTimeMeasureUnit = mAxisUnit
                         CType(s.View, AreaSeriesView).AxisX.Label.ResolveOverlappingMode = AxisLabelResolveOverlappingMode.HideOverlapped
                         CType(s.View, AreaSeriesView).AxisY.Label.ResolveOverlappingMode = AxisLabelResolveOverlappingMode.HideOverlapped
                         ' Series i takes colour entry i-1, so mColors needs one entry per value

@@ -141,11 +141,11 @@ Public Class ucNavigationMenu
                     'Create the menu item
                     htItem = New Hashtable
                     If xmlEnum2.Attributes.Count > 0 Then
-                        For Each atb As XmlAttribute In xmlEnum2.Attributes
+                        For Each xmlAttr As XmlAttribute In xmlEnum2.Attributes
                             ' Every attribute is copied, so SaveMenus writes unknown attributes
                             ' back unchanged. XML forbids duplicate attribute names, so Add never
                             ' meets a duplicate key.
-                            htItem.Add(atb.Name, atb.Value)
+                            htItem.Add(xmlAttr.Name, xmlAttr.Value)
                         Next
                     End If
 

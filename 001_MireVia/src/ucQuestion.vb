@@ -15,7 +15,7 @@ Public Class ucQuestion
     ''' Joins multi-select values in Answer. It is also stripped from the end of the finished
     ''' answer.
     ''' </summary>
-    Private m_Seperator As Char = ","c
+    Private m_Separator As Char = ","c
 
     Public Event QuestionAnswered(ByVal sender As Object)
     Public Event NextQuestion(ByVal sender As Object, ByVal e As EventArgs)
@@ -229,19 +229,19 @@ Public Class ucQuestion
         For Each objItem As Control In Me.pnlOptions.Controls
             If TypeOf (objItem) Is RadioButton Then
                 If DirectCast(objItem, RadioButton).Checked Then
-                    m_Question.Answer &= objItem.Tag.ToString & m_Seperator
+                    m_Question.Answer &= objItem.Tag.ToString & m_Separator
                 End If
             ElseIf TypeOf (objItem) Is CheckBox Then
                 If DirectCast(objItem, CheckBox).Checked Then
-                    m_Question.Answer &= objItem.Tag.ToString & m_Seperator
+                    m_Question.Answer &= objItem.Tag.ToString & m_Separator
                 End If
             ElseIf TypeOf (objItem) Is ListBox Then
                 Dim lbx As ListBox = DirectCast(objItem, ListBox)
                 For Each SelectValue As Integer In lbx.SelectedIndices
                     If lbx.Items(SelectValue).ToString.Contains(vbNullChar) Then
-                        m_Question.Answer &= lbx.Items(SelectValue).ToString.Split(CChar(vbNullChar))(1) & m_Seperator
+                        m_Question.Answer &= lbx.Items(SelectValue).ToString.Split(CChar(vbNullChar))(1) & m_Separator
                     Else
-                        m_Question.Answer &= lbx.Items(SelectValue).ToString & m_Seperator
+                        m_Question.Answer &= lbx.Items(SelectValue).ToString & m_Separator
                     End If
 
                 Next
@@ -265,7 +265,7 @@ Public Class ucQuestion
             End If
         Next objItem
         'Trim the answer
-        m_Question.Answer = m_Question.Answer.TrimEnd(m_Seperator)
+        m_Question.Answer = m_Question.Answer.TrimEnd(m_Separator)
         RaiseEvent QuestionAnswered(m_Question)
     End Sub
     ''' <summary>
@@ -300,7 +300,7 @@ Public Class ucQuestion
         Return objReturn
     End Function
     Private Function answerHas(ByVal answer As String, ByVal value As String) As Boolean
-        Return Array.IndexOf(answer.Split(m_Seperator), value) >= 0
+        Return Array.IndexOf(answer.Split(m_Separator), value) >= 0
     End Function
     Private Function comboIndex(ByVal items As ComboBox.ObjectCollection, ByVal answer As String) As Integer
         For intIndex As Integer = 0 To items.Count - 1
