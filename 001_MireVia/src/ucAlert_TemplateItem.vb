@@ -246,12 +246,12 @@ Public Class ucAlert_TemplateItem
          'Clear and free any resources being used
          record = Nothing
       Else
-         'use a sub that simply loads all defualt values so that they can be used elsewhere
+         'use a sub that simply loads all default values so that they can be used elsewhere
          LoadDefaults()
       End If
 
       addToolTips()
-      'Fix to deal with 24 Hour Time
+      'A 24-hour short time pattern (no AM/PM designator) shows the times as HH:mm
       If Not Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern.EndsWith("t") Then
          dtpStart.CustomFormat = "HH:mm"
          dtpEndTime.CustomFormat = "HH:mm"
@@ -566,7 +566,7 @@ Public Class ucAlert_TemplateItem
 
    Private Sub AlertActionsCurrentSellDirtyStateChanged(sender As System.Object, e As System.EventArgs) _
               Handles DataGridViewActions.CurrentCellDirtyStateChanged
-      'This fixes the issue in the cell values. Without this handler, 
+      'Commits the cell edit at once. Without this handler, 
       'the cells value will change only if one clicks the check box cell
       If DirectCast(sender, DataGridView).IsCurrentCellDirty = True Then
          ' Committing at once makes CellValueChanged fire on the click itself, so the script panel

@@ -128,7 +128,7 @@ Public Class ucButtonPanel
         If e Is Nothing Then Exit Sub
 
         If TypeOf e Is OpenWindowEventArgs Then
-            'Check Icon Paramter
+            'Check Icon Parameter
             With CType(CType(e, OpenWindowEventArgs).Value, Hashtable)
                 If .Item("Icon") IsNot Nothing AndAlso .Item("Icon").ToString.Length > 0 Then
                     'Has an ICON

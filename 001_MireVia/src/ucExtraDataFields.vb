@@ -535,7 +535,7 @@ Public Class ucExtraDataFields
                 End If
                 ' This one query text is served from objCache.AlertTemplatelist instead of the
                 ' database. The comparison ignores case and surrounding whitespace.
-                If strVal(1).ToLower().Trim() = "Select Convert(Concat(Name,CHAR(0),AlertActionID) Using UTF8) From AlertTemplate".ToLower().Trim() Then ' Old Code
+                If strVal(1).ToLower().Trim() = "Select Convert(Concat(Name,CHAR(0),AlertActionID) Using UTF8) From AlertTemplate".ToLower().Trim() Then
                     t.Items.AddRange(objCache.AlertTemplatelist.ToArray)
                 Else
                     t.Items.AddRange(objDB.GetValues(strVal(1)).ToArray)
