@@ -564,7 +564,7 @@ Public Class ucAlert_TemplateItem
       End If
    End Sub
 
-   Private Sub AlertActionsCurrentSellDirtyStateChanged(sender As System.Object, e As System.EventArgs) _
+   Private Sub AlertActionsCurrentCellDirtyStateChanged(sender As System.Object, e As System.EventArgs) _
               Handles DataGridViewActions.CurrentCellDirtyStateChanged
       'Commits the cell edit at once. Without this handler, 
       'the cells value will change only if one clicks the check box cell
