@@ -225,7 +225,7 @@ Public Class ucAlert_TemplateItems
     ''' <summary>
     ''' This button is hidden in the designer. When shown, it closes the form hosting the panel.
     ''' </summary>
-    Private Sub ToolStripButton1_Click(sender As System.Object, e As System.EventArgs) Handles tspCloseButton.Click
+    Private Sub tspCloseButton_Click(sender As System.Object, e As System.EventArgs) Handles tspCloseButton.Click
         Me.FindForm.Close()
     End Sub
 

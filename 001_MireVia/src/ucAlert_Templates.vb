@@ -184,7 +184,7 @@ Public Class ucAlert_Templates
         UcAlert_TemplateItems1.Enabled = (value AndAlso g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.AlertAdmin))
     End Sub
 
-    Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles tspCloseButton.Click
+    Private Sub tspCloseButton_Click(sender As Object, e As EventArgs) Handles tspCloseButton.Click
         Me.FindForm().Close()
     End Sub
 

@@ -84,7 +84,7 @@ Public Class ucButtons
         Cursor = Cursors.Default
     End Sub
 
-    Private Sub ucButtons_MouseMove(sender As Object, e As MouseEventArgs) Handles lblSplitter.MouseMove
+    Private Sub lblSplitter_MouseMove(sender As Object, e As MouseEventArgs) Handles lblSplitter.MouseMove
         If m_Resizing = False Then Exit Sub
         ' Each drag of one button height moves one button and shifts the anchor by 30, so a longer
         ' drag moves more.

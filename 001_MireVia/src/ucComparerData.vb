@@ -221,7 +221,7 @@ Public Class ucComparerData
         End If
     End Sub
 
-    Private Sub ucStateBasedSelector_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub ucComparerData_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
     End Sub
 

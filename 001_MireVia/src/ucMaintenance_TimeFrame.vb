@@ -147,7 +147,7 @@ Public Class ucMaintenance_TimeFrame
 
     End Sub
 
-    Private Sub TextBox1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDuration.KeyPress, txtValue.KeyPress
+    Private Sub NumberBoxes_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDuration.KeyPress, txtValue.KeyPress
         Try
             ' And binds tighter than Or, so a digit passes only below 5 characters, while control
             ' keys such as Backspace always pass.

@@ -219,7 +219,7 @@ Public Class ucMaintenance_TimeFrames
         LoadList(m_WindowID)
     End Sub
 
-    Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbCloseButton.Click
+    Private Sub tsbCloseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbCloseButton.Click
         ' Closes the hosting form; this button is hidden by default.
         Me.FindForm().Close()
     End Sub

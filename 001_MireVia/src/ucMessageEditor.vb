@@ -16,7 +16,7 @@ Public Class ucMessageEditor
         End If
         m_ItemEdit = False
     End Sub
-    Private Sub ucMessage_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub ucMessageEditor_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         
     End Sub
 

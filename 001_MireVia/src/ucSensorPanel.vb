@@ -123,7 +123,7 @@ Public Class ucSensorPanel
 #End Region
 
 #Region "Form_load--------------------"
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ucSensorPanel_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         getObjectBounds(Me)
         If (m_FileName = "BIN") Then
 
@@ -139,7 +139,7 @@ Public Class ucSensorPanel
                             NewSensor.ContextMenu = Me.SensorMenu
                             AddHandler NewSensor.MouseDown, AddressOf SensorMouseDown
                             AddHandler NewSensor.MouseUp, AddressOf SensorMouseUp
-                            AddHandler NewSensor.MouseMove, AddressOf Form1_MouseMove
+                            AddHandler NewSensor.MouseMove, AddressOf ucSensorPanel_MouseMove
                             AddHandler NewSensor.DoubleClick, AddressOf Sensor_DoubleClick
                             Me.Controls.Add(NewSensor)
                             Me.Sensors.Add(NewSensor)
@@ -191,7 +191,7 @@ Public Class ucSensorPanel
                     NewSensor.ContextMenu = Me.SensorMenu
                     AddHandler NewSensor.MouseDown, AddressOf SensorMouseDown
                     AddHandler NewSensor.MouseUp, AddressOf SensorMouseUp
-                    AddHandler NewSensor.MouseMove, AddressOf Form1_MouseMove
+                    AddHandler NewSensor.MouseMove, AddressOf ucSensorPanel_MouseMove
                     AddHandler NewSensor.DoubleClick, AddressOf Sensor_DoubleClick
                     Me.Controls.Add(NewSensor)
                     Me.Sensors.Add(NewSensor)
@@ -229,7 +229,7 @@ Public Class ucSensorPanel
 #End Region
 
 #Region "Form_Resize"
-    Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ucSensorPanel_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         PositionSensors()
     End Sub
 
@@ -382,7 +382,7 @@ Public Class ucSensorPanel
             TempSensor.ContextMenu = Me.SensorMenu
             AddHandler TempSensor.MouseDown, AddressOf SensorMouseDown
             AddHandler TempSensor.MouseUp, AddressOf SensorMouseUp
-            AddHandler TempSensor.MouseMove, AddressOf Form1_MouseMove
+            AddHandler TempSensor.MouseMove, AddressOf ucSensorPanel_MouseMove
             AddHandler TempSensor.DoubleClick, AddressOf Sensor_DoubleClick
             Me.Controls.Add(TempSensor)
             Me.Sensors.Add(TempSensor)
@@ -610,7 +610,7 @@ Public Class ucSensorPanel
 
     End Sub
 
-    Private Sub Form1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub ucSensorPanel_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         If DisplayMoveSensorBox Then
             ' Set the position of the control.
             If TypeOf (sender) Is LTGauge Then

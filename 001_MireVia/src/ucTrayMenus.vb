@@ -106,7 +106,7 @@ Public Class ucTrayMenus
         End If
     End Sub
 
-    Private Sub btnUpDown_Click(sender As Object, e As System.EventArgs) Handles btnMenuUp.Click
+    Private Sub btnMenuUp_Click(sender As Object, e As System.EventArgs) Handles btnMenuUp.Click
         If lstMenus.SelectedItems.Count > 0 Then
             If lstMenus.SelectedIndex > 0 Then
                 Dim objMI

@@ -399,7 +399,7 @@ Public Class ucTrends
     Private Sub pbxGraph_Paint(sender As Object, e As PaintEventArgs)
     End Sub
 
-    Private Sub MenuItem1_Click(sender As Object, e As EventArgs) Handles DeleteToolStripMenuItem.Click
+    Private Sub DeleteToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DeleteToolStripMenuItem.Click
         Try
             If lstTrends.SelectedItems.Count > 0 Then
                 lstTrends.Items.RemoveAt(lstTrends.SelectedIndices(0))
@@ -408,7 +408,7 @@ Public Class ucTrends
         End Try
     End Sub
 
-    Private Sub MenuItem2_Click(sender As Object, e As EventArgs) Handles EditToolStripMenuItem.Click
+    Private Sub EditToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EditToolStripMenuItem.Click
         Try
             If lstTrends.SelectedItems.Count > 0 Then
                 If CBool(lstTrends.SelectedItems(0).SubItems(8).Text) Then
@@ -476,7 +476,7 @@ Public Class ucTrends
         End Try
     End Sub
 
-    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbxWhat.SelectedIndexChanged
+    Private Sub cbxWhat_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbxWhat.SelectedIndexChanged
         If objdbfrm Is Nothing Then Exit Sub
         Try
             txtTrendName.Text = ""
