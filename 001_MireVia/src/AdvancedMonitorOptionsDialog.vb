@@ -119,14 +119,14 @@ Public Class AdvancedMonitorOptionsDialog
 
         availableCodes = New List(Of String)()
 
-        Dim cultureNameTrimed As String
+        Dim specificCultureName As String
 
         For Each culture As CultureInfo In CultureInfo.GetCultures(CultureTypes.AllCultures)
             Try
                 ' CreateSpecificCulture maps a neutral culture to a specific one, so several
                 ' entries can share a name. Cultures for which it throws are skipped.
-                cultureNameTrimed = System.Globalization.CultureInfo.CreateSpecificCulture(culture.Name).Name
-                availableCodes.Add(String.Format("{0} : {1}", cultureNameTrimed, culture.DisplayName))
+                specificCultureName = System.Globalization.CultureInfo.CreateSpecificCulture(culture.Name).Name
+                availableCodes.Add(String.Format("{0} : {1}", specificCultureName, culture.DisplayName))
             Catch ex As Exception
                 ' do nothing
             End Try

@@ -28,7 +28,7 @@ Public Class AutoJoinSearchForm
         _computerSearchControl = New SearchControl(New ManagedSqlContext(New ManagedSQLRepo(), New ManagedSQLConnectionAsync(objConfig)), SearchControl.eControlContext.Computers) With {.Dock = System.Windows.Forms.DockStyle.Fill}
         PanelControlAdvancedSearch.Controls.Add(_computerSearchControl)
 
-        Dim lisSchFolders As New List(Of KeyValuePair(Of Integer, String))
+        Dim folderList As New List(Of KeyValuePair(Of Integer, String))
         Dim sSQL As String = "SELECT `FolderID`, `Name` FROM searchfolders ORDER BY `Name`"
         Using rsSearchFolders As DataSet = objdbCMD.ExecuteDataTable(sSQL, False)
             ' If the query returns nothing, the folder list stays empty and the lookup offers no
@@ -38,11 +38,11 @@ Public Class AutoJoinSearchForm
                     ' Key and Value must stay the names the lookup binds to through ValueMember
                     ' and DisplayMember, so EditValue yields the FolderID.
                     Dim kvp As KeyValuePair(Of Integer, String) = New KeyValuePair(Of Integer, String)(CInt(row("FolderID")), row("Name").ToString)
-                    lisSchFolders.Add(kvp)
+                    folderList.Add(kvp)
                 Next
             End If
         End Using
-        FolderBindingSource.DataSource = lisSchFolders
+        FolderBindingSource.DataSource = folderList
     End Sub
 
     Private Sub SimpleButtonTestSearch_Click(sender As Object, e As EventArgs) Handles SimpleButtonTestSearch.Click

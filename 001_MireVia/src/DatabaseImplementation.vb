@@ -5,18 +5,18 @@ Public Module DatabaseImplementation
     ''' </summary>
     Public Function GetSQL(ByVal SQL As String, ByVal db As Interfaces.IDb) As String
         Try
-            Dim tmp As Object = db.ExecuteScalar(SQL)
-            If TypeOf tmp Is DBNull Or tmp Is Nothing Then Return "-9999"
+            Dim value As Object = db.ExecuteScalar(SQL)
+            If TypeOf value Is DBNull Or value Is Nothing Then Return "-9999"
             ' ASCII decoding turns any byte above 127 into '?'.
-            If TypeOf tmp Is Byte() Then
-                Return System.Text.Encoding.ASCII.GetString(DirectCast(tmp, Byte()))
+            If TypeOf value Is Byte() Then
+                Return System.Text.Encoding.ASCII.GetString(DirectCast(value, Byte()))
             End If
             ' ULong and SByte are widened through Int64 before the implicit string conversion. A
             ' ULong above Int64.MaxValue overflows, is logged, and yields Nothing.
-            If TypeOf tmp Is ULong Or TypeOf tmp Is SByte Then
-                Return Convert.ToInt64(tmp)
+            If TypeOf value Is ULong Or TypeOf value Is SByte Then
+                Return Convert.ToInt64(value)
             End If
-            Return CType(tmp, String)
+            Return CType(value, String)
         Catch ex As Exception
             LogEvent(String.Format("Plugin Error {0}: GetSQL {1}", Reflection.Assembly.GetCallingAssembly.FullName, ex.Message))
         End Try

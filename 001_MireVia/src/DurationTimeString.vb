@@ -17,39 +17,39 @@ Public Class DurationTimeString
         End Get
     End Property
 
-    Public Sub New(ByVal durrString As String)
-        If Not DurationTimeString.IsDurationString(durrString) Then
-            Throw New System.Exception(String.Format("Value {0} is not a valid Duration String", durrString))
+    Public Sub New(ByVal durationString As String)
+        If Not DurationTimeString.IsDurationString(durationString) Then
+            Throw New System.Exception(String.Format("Value {0} is not a valid Duration String", durationString))
         End If
 
         Dim arrTimeChar() = TIME_CHARACTERS.ToCharArray()
 
         Dim startAtIndex As Integer = 0
-        If Not IsDurationStringWithDay(durrString) Then
+        If Not IsDurationStringWithDay(durationString) Then
             ' Without a day part, parsing starts at hours, skipping index 0.
             startAtIndex = 1
         End If
 
         For i As Integer = startAtIndex To 3 Step 1
-            Dim arrTimePart() = durrString.Split(arrTimeChar(i))
+            Dim arrTimePart() = durationString.Split(arrTimeChar(i))
             Me._totalSeconds += (CLng(arrTimePart(0).Trim()) * TIME_SECOND_MULTIPLIERS(i))
             ' The text after the unit letter becomes the input for the next unit.
-            durrString = arrTimePart(1).Trim()
+            durationString = arrTimePart(1).Trim()
         Next
     End Sub
 
-    Public Shared Function IsDurationString(ByVal durrString As String) As Boolean
-        If Not (DurationTimeString.IsDurationStringWithDay(durrString) OrElse DurationTimeString.IsDurationStringWithoutDay(durrString)) Then Return False
+    Public Shared Function IsDurationString(ByVal durationString As String) As Boolean
+        If Not (DurationTimeString.IsDurationStringWithDay(durationString) OrElse DurationTimeString.IsDurationStringWithoutDay(durationString)) Then Return False
         Return True
     End Function
 
-    Private Shared Function IsDurationStringWithDay(durrString As String) As Boolean
+    Private Shared Function IsDurationStringWithDay(durationString As String) As Boolean
         ' Units must be lower case, separated by exactly one space, and carry no sign or
         ' decimals.
-        Return Regex.IsMatch(durrString, "^[0-9]+d [0-9]+h [0-9]+m [0-9]+s$")
+        Return Regex.IsMatch(durationString, "^[0-9]+d [0-9]+h [0-9]+m [0-9]+s$")
     End Function
 
-    Private Shared Function IsDurationStringWithoutDay(durrString As String) As Boolean
-        Return Regex.IsMatch(durrString, "^[0-9]+h [0-9]+m [0-9]+s$")
+    Private Shared Function IsDurationStringWithoutDay(durationString As String) As Boolean
+        Return Regex.IsMatch(durationString, "^[0-9]+h [0-9]+m [0-9]+s$")
     End Function
 End Class

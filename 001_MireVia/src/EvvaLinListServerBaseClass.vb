@@ -32,12 +32,12 @@ Public MustInherit Class EvvaLinListServerBaseClass(Of T)
     Private _pdc As PropertyDescriptorCollection
     Friend _itemList As List(Of T)
 
-    Private _lastCritiera As String = Nothing
+    Private _lastCriteria As String = Nothing
     Private _lastSort As String = Nothing
 
 #Region "IListServer Methods"
 
-    Private _currentSnaphotKey As String
+    Private _currentSnapshotKey As String
     Private _currentCriteria As EvvaLinCriteria
     Private _currentSortOrder As EvvaLinCriteria
     Private _allKnownItems As Dictionary(Of Object, T)
@@ -112,9 +112,9 @@ Public MustInherit Class EvvaLinListServerBaseClass(Of T)
 
         ' Filters are compared by their converted expression text. The first call always counts as
         ' a change because nothing has been stored yet.
-        If _lastCritiera Is Nothing OrElse Not (filterCriteriaOperator.ConvertToExpression = _lastCritiera) Then
+        If _lastCriteria Is Nothing OrElse Not (filterCriteriaOperator.ConvertToExpression = _lastCriteria) Then
             criteriaOperatorHasChanged = True
-            _lastCritiera = filterCriteriaOperator.ConvertToExpression
+            _lastCriteria = filterCriteriaOperator.ConvertToExpression
         End If
 
         If _lastSort Is Nothing OrElse Not (sortOrderOperator.ConvertToExpression = _lastSort) Then

@@ -236,9 +236,9 @@ Public Class GroupDeviceMonitors
 
         Dim supportedActions() As Actions = New Actions() {Actions.NetworkPing, Actions.NetworkSnmp, Actions.NetworkTcp, Actions.NetworkUdp, Actions.NetworkWbem}
         CheckActionFilterCombo.Items.Add(New modUtil.SimpleDataHolder(-1, "All"))
-        For Each ntyAct As Actions In supportedActions
-            CheckActionCombo.Items.Add(New modUtil.SimpleDataHolder(CInt(ntyAct), GetDescription(ntyAct)))
-            CheckActionFilterCombo.Items.Add(New modUtil.SimpleDataHolder(CInt(ntyAct), GetDescription(ntyAct)))
+        For Each supportedAction As Actions In supportedActions
+            CheckActionCombo.Items.Add(New modUtil.SimpleDataHolder(CInt(supportedAction), GetDescription(supportedAction)))
+            CheckActionFilterCombo.Items.Add(New modUtil.SimpleDataHolder(CInt(supportedAction), GetDescription(supportedAction)))
         Next
 
         Dim comparorsDictionary = EvvaLinComparer.GetDictionaryOfOptions(Nothing)
@@ -296,28 +296,28 @@ Public Class GroupDeviceMonitors
         ' Intervals are in seconds, and only exact values get a name. For example, 3600 shows
         ' "Every Hour" and 2419200, which is 28 days, shows "Monthly". Any other value, such as
         ' 600, shows "600 secs".
-        Dim strIntt As String = "0"
+        Dim intervalText As String = "0"
 
         Select Case gm.Interval
             Case 300
-                strIntt = "Every 5 mins"
+                intervalText = "Every 5 mins"
             Case 3600
-                strIntt = "Every Hour"
+                intervalText = "Every Hour"
             Case 43200
-                strIntt = "Every 12 Hours"
+                intervalText = "Every 12 Hours"
             Case 86400
-                strIntt = "Daily"
+                intervalText = "Daily"
             Case 604800
-                strIntt = "Weekly"
+                intervalText = "Weekly"
             Case 1209600
-                strIntt = "Bi-Weekly"
+                intervalText = "Bi-Weekly"
             Case 2419200
-                strIntt = "Monthly"
+                intervalText = "Monthly"
             Case Else
-                strIntt = String.Concat(gm.Interval.ToString, " secs")
+                intervalText = String.Concat(gm.Interval.ToString, " secs")
         End Select
 
-        li.SubItems.Add(strIntt)
+        li.SubItems.Add(intervalText)
         li.SubItems.Add(gm.SearchName)
         li.SubItems.Add(gm.AlertTemplateName)
         li.SubItems.Add(gm.ScriptName)

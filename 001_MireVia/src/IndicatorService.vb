@@ -523,25 +523,25 @@ Public Module IndicatorService
                 serverIP = _connectionSettings.ServerName
             End If
 
-            Dim dodgyDNS As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(serverIP)
+            Dim hostEntry As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(serverIP)
 
-            If dodgyDNS.AddressList.Length > 0 Then
+            If hostEntry.AddressList.Length > 0 Then
                 ' IPv4 addresses are tried before IPv6. A failed connect moves on to the next
                 ' address.
-                For i As Int32 = 0 To dodgyDNS.AddressList.Length - 1
-                    If dodgyDNS.AddressList(i).AddressFamily = Sockets.AddressFamily.InterNetwork Then
+                For i As Int32 = 0 To hostEntry.AddressList.Length - 1
+                    If hostEntry.AddressList(i).AddressFamily = Sockets.AddressFamily.InterNetwork Then
                         Try
-                            Return VerifyIP(dodgyDNS.AddressList(i))
+                            Return VerifyIP(hostEntry.AddressList(i))
                         Catch ex As Exception
                             'try the next address in the list
                         End Try
                     End If
                 Next
 
-                For j As Int32 = 0 To dodgyDNS.AddressList.Length - 1
-                    If dodgyDNS.AddressList(j).AddressFamily = Sockets.AddressFamily.InterNetworkV6 Then
+                For j As Int32 = 0 To hostEntry.AddressList.Length - 1
+                    If hostEntry.AddressList(j).AddressFamily = Sockets.AddressFamily.InterNetworkV6 Then
                         Try
-                            Return VerifyIP(dodgyDNS.AddressList(j))
+                            Return VerifyIP(hostEntry.AddressList(j))
                         Catch ex As Exception
                             'try the next address in the list
                         End Try

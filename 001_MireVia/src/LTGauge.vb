@@ -918,8 +918,8 @@ Partial Public Class LTGauge
                                     m_SensorXColor = m_SensorAlarmColor
                                     Select Case m_AlarmAction
                                         Case AlertActions.FlashScreen, AlertActions.SendEmail
-                                            Dim func2 As New FlashMeDelegate(AddressOf FlashMe)
-                                            Me.ParentForm.Invoke(func2, Me.ParentForm)
+                                            Dim flashDelegate As New FlashMeDelegate(AddressOf FlashMe)
+                                            Me.ParentForm.Invoke(flashDelegate, Me.ParentForm)
                                         Case AlertActions.PlaySound
                                             LibWrap.Beep(750, 1000)
                                     End Select

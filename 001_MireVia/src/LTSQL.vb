@@ -2,10 +2,10 @@ Module LTSQL
     Public Function DoSQLQuery(UserName As String, Password As String, Server As String, Data As String) As System.Data.DataSet
         Dim post As New System.Collections.Specialized.NameValueCollection()
         post.Add("u", UserName)
-        Dim ssha = New System.Security.Cryptography.SHA1CryptoServiceProvider()
+        Dim sha1 = New System.Security.Cryptography.SHA1CryptoServiceProvider()
         Dim crypt As New EvvaLinSecurity(Password)
         Dim cdata = crypt.Encrypt(Data)
-        Dim verify = Convert.ToBase64String(ssha.ComputeHash(System.Text.Encoding.ASCII.GetBytes(cdata)))
+        Dim verify = Convert.ToBase64String(sha1.ComputeHash(System.Text.Encoding.ASCII.GetBytes(cdata)))
         post.Add("v", crypt.Encrypt(verify))
         post.Add("d", cdata)
         Try
@@ -17,10 +17,10 @@ Module LTSQL
                 Return Nothing
             End If
 
-            Dim issue = System.Text.Encoding.ASCII.GetString(response)
-            issue = crypt.Decrypt(issue)
+            Dim responseText = System.Text.Encoding.ASCII.GetString(response)
+            responseText = crypt.Decrypt(responseText)
             Dim ds As New System.Data.DataSet
-            ds.ReadXml(New IO.StringReader(issue))
+            ds.ReadXml(New IO.StringReader(responseText))
             Return ds
         Catch ex As Exception
 

@@ -129,17 +129,17 @@ Public Class ListSourceHelpers
         ElseIf fcType Is GetType(OperandValue) Then
             ' A Nothing value, as in a comparison with null, throws NullReferenceException at
             ' Value.GetType().
-            Dim asOpearndValue = DirectCast(fc, OperandValue)
+            Dim asOperandValue = DirectCast(fc, OperandValue)
             'test if this is a date operand value and if so convert it
-            If asOpearndValue.Value.GetType() Is GetType(DateTime) Then
+            If asOperandValue.Value.GetType() Is GetType(DateTime) Then
 
                 ' No culture is passed, so ':' becomes the current culture's time separator;
                 ' milliseconds and any time zone are dropped.
-                result = EvvaLinCriteria.CreateCriteriaConstant(DirectCast(asOpearndValue.Value, DateTime).ToString("yyyy-MM-dd HH:mm:ss"))
+                result = EvvaLinCriteria.CreateCriteriaConstant(DirectCast(asOperandValue.Value, DateTime).ToString("yyyy-MM-dd HH:mm:ss"))
             Else
                 ' Numbers and other values use invariant-culture formatting, so decimal separators
                 ' do not follow the user's regional settings.
-                result = EvvaLinCriteria.CreateCriteriaConstant(Convert.ToString(asOpearndValue.Value, System.Globalization.CultureInfo.InvariantCulture))
+                result = EvvaLinCriteria.CreateCriteriaConstant(Convert.ToString(asOperandValue.Value, System.Globalization.CultureInfo.InvariantCulture))
             End If
 
         ElseIf TypeOf fc Is BetweenOperator Then

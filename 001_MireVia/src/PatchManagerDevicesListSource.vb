@@ -14,25 +14,25 @@ Public Class PatchManagerDevicesListSource
 	Private _connectionFactory As IEvvaLinConnectionFactory
 	Private _connectionSettings As IEvvaLinConnectionSettings
 	Private _userId As Integer
-	Private _filterCritier As New EvvaLinCriteria(EvvaLinCriteria.CriteriaOperators.Empty, Nothing)
+	Private _filterCriteria As New EvvaLinCriteria(EvvaLinCriteria.CriteriaOperators.Empty, Nothing)
 
 	Private Function GetSummaryCriteria(ByVal criteria As EvvaLinCriteria) As EvvaLinCriteria
 		' An empty incoming criteria falls back to the stored filter, and two non-empty ones
 		' are combined with AND.
 		If (EvvaLinCriteria.IsNullOrEmpty(criteria)) Then
-			Return _filterCritier
+			Return _filterCriteria
 		Else
-			If (EvvaLinCriteria.IsNullOrEmpty(_filterCritier)) Then
+			If (EvvaLinCriteria.IsNullOrEmpty(_filterCriteria)) Then
 				Return criteria
 			Else
-				Return EvvaLinCriteria.CreateCriteriaCriteriaAnd(_filterCritier, criteria)
+				Return EvvaLinCriteria.CreateCriteriaCriteriaAnd(_filterCriteria, criteria)
 			End If
 		End If
 	End Function
 
 	Public ReadOnly Property ComputerCriteria() As EvvaLinCriteria
 		Get
-			Return _filterCritier
+			Return _filterCriteria
 		End Get
 	End Property
 

@@ -54,11 +54,11 @@ Public Class PermissionsDetailEdit
 
             ' Only the step from disabled to enabled selects the first set, so adding further
             ' classes keeps the current selection.
-            Dim orginalState As Boolean = PermGroupsTabControl.Enabled
+            Dim originalState As Boolean = PermGroupsTabControl.Enabled
 
             PermGroupsTabControl.Enabled = Not (viewModel.PermissionSets.Count = 0)
 
-            If Not orginalState AndAlso PermGroupsTabControl.Enabled Then
+            If Not originalState AndAlso PermGroupsTabControl.Enabled Then
                 viewModel.PermissionSets.SelectedIndex = 0
             End If
 

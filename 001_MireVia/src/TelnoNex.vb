@@ -18,15 +18,15 @@ End Enum
 Public Class TelnoNex
     Inherits System.Windows.Forms.RichTextBox
 
-    Private m_HiglightColor As RtfColorCodes = RtfColorCodes.White
+    Private m_HighlightColor As RtfColorCodes = RtfColorCodes.White
     Private m_TextColor As RtfColorCodes = RtfColorCodes.Black
 
     Public Property HiglightColor As RtfColorCodes
         Get
-            Return m_HiglightColor
+            Return m_HighlightColor
         End Get
         Set(value As RtfColorCodes)
-            m_HiglightColor = value
+            m_HighlightColor = value
         End Set
     End Property
 
@@ -50,7 +50,7 @@ Public Class TelnoNex
         Me.SelectionStart = Me.TextLength
         Me.SelectionLength = 0
         Me.SelectionColor = ToColor(m_TextColor)
-        Me.SelectionBackColor = ToColor(m_HiglightColor)
+        Me.SelectionBackColor = ToColor(m_HighlightColor)
         Me.SelectedText = text
     End Sub
 

@@ -487,34 +487,34 @@ NoData2:
                                         End If
                                     End If
 
-                                    Dim TEmpstr As String = Bodydata.Trim
+                                    Dim bodyText As String = Bodydata.Trim
 
                                     Dim messageBody As String = ""
                                     Try
-                                        If TEmpstr.LastIndexOf("<-Message Headers->") > -1 Then TEmpstr = TEmpstr.Substring(0, TEmpstr.LastIndexOf("<-Message Headers->"))
-                                        If TEmpstr.StartsWith(vbCrLf) Then TEmpstr = TEmpstr.Substring(2).Trim
-                                        TEmpstr = Regex.Replace(TEmpstr, "<style[^>]*>.*?<\/style>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
-                                        TEmpstr = Regex.Replace(TEmpstr, "<script[^>]*>.*?<\/script>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
-                                        TEmpstr = Regex.Replace(TEmpstr, "<[^>]*>", "")
+                                        If bodyText.LastIndexOf("<-Message Headers->") > -1 Then bodyText = bodyText.Substring(0, bodyText.LastIndexOf("<-Message Headers->"))
+                                        If bodyText.StartsWith(vbCrLf) Then bodyText = bodyText.Substring(2).Trim
+                                        bodyText = Regex.Replace(bodyText, "<style[^>]*>.*?<\/style>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+                                        bodyText = Regex.Replace(bodyText, "<script[^>]*>.*?<\/script>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+                                        bodyText = Regex.Replace(bodyText, "<[^>]*>", "")
 
 
-                                        TEmpstr = HtmlText(WebUtility.HtmlDecode(TEmpstr))
-                                        Dim repliedLabel As Match = Regex.Match(TEmpstr, "^ *(From\:|____|-----|\&gt\;|>|->|-\&gt\;)", System.Text.RegularExpressions.RegexOptions.Multiline)
+                                        bodyText = HtmlText(WebUtility.HtmlDecode(bodyText))
+                                        Dim repliedLabel As Match = Regex.Match(bodyText, "^ *(From\:|____|-----|\&gt\;|>|->|-\&gt\;)", System.Text.RegularExpressions.RegexOptions.Multiline)
 
                                         If repliedLabel.Success Then
-                                            messageBody &= TEmpstr.Substring(0, repliedLabel.Groups(1).Index)
+                                            messageBody &= bodyText.Substring(0, repliedLabel.Groups(1).Index)
                                             If messageBody.EndsWith(vbCrLf) Then messageBody = messageBody.Substring(0, messageBody.Length - 2)
                                             messageBody &= String.Format("<span onclick=""this.innerHTML=t{0}.innerHTML; ""><font color1=blue style='cursor:hand;'>...<u>quoted message</u>...</font></span><a id='t{1}' style='text-decoration:none;display:none;'>", dr("TicketDataID"), dr("TicketDataID"))
-                                            messageBody &= TEmpstr.Substring(repliedLabel.Groups(1).Index)
+                                            messageBody &= bodyText.Substring(repliedLabel.Groups(1).Index)
                                             messageBody &= "</a>"
-                                        ElseIf TEmpstr.IndexOf("you wrote:") > -1 Then
-                                            messageBody &= TEmpstr.Substring(0, TEmpstr.IndexOf("you wrote:") + 10)
+                                        ElseIf bodyText.IndexOf("you wrote:") > -1 Then
+                                            messageBody &= bodyText.Substring(0, bodyText.IndexOf("you wrote:") + 10)
                                             If messageBody.EndsWith(vbCrLf) Then messageBody = messageBody.Substring(0, messageBody.Length - 2)
                                             messageBody &= String.Format("<span onclick=""this.innerHTML=t{0}.innerHTML; ""><font color1=blue style='cursor:hand;'>...<u><b>quoted message</b></u>...</font></span><a id='t{1}' style='text-decoration:none;display:none;'>", dr("TicketDataID"), dr("TicketDataID"))
-                                            messageBody &= TEmpstr.Substring(TEmpstr.IndexOf("you wrote:") + 10)
+                                            messageBody &= bodyText.Substring(bodyText.IndexOf("you wrote:") + 10)
                                             messageBody &= "</a>"
                                         Else
-                                            messageBody = TEmpstr
+                                            messageBody = bodyText
                                         End If
                                     Catch
                                         messageBody = ""
@@ -559,22 +559,22 @@ NoData2:
                                 ViewMsg.AppendFormat("{0} on ", dr("Usersname"))
                             End If
                             ViewMsg.Append(dr("ticketdataDate").ToString & vbCrLf & vbCrLf)
-                            Dim TEmpstr As String = dr("Data").ToString.Trim
+                            Dim bodyText As String = dr("Data").ToString.Trim
                             Dim messageBody As String = ""
                             Try
-                                If TEmpstr.IndexOf("<-Message Headers->") > -1 Then TEmpstr = TEmpstr.Substring(0, TEmpstr.IndexOf("<-Message Headers->"))
-                                If TEmpstr.StartsWith(vbCrLf) Then TEmpstr = TEmpstr.Substring(2).Trim
-                                TEmpstr = Regex.Replace(TEmpstr, "<style[^>]*>.*?<\/style>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
-                                TEmpstr = Regex.Replace(TEmpstr, "<script[^>]*>.*?<\/script>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
-                                TEmpstr = Regex.Replace(TEmpstr, "<[^>]*>", "")
+                                If bodyText.IndexOf("<-Message Headers->") > -1 Then bodyText = bodyText.Substring(0, bodyText.IndexOf("<-Message Headers->"))
+                                If bodyText.StartsWith(vbCrLf) Then bodyText = bodyText.Substring(2).Trim
+                                bodyText = Regex.Replace(bodyText, "<style[^>]*>.*?<\/style>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+                                bodyText = Regex.Replace(bodyText, "<script[^>]*>.*?<\/script>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+                                bodyText = Regex.Replace(bodyText, "<[^>]*>", "")
 
-                                Dim repliedLabel As Match = Regex.Match(TEmpstr, "^ *(From\:|____|\&gt\;|>|->)", System.Text.RegularExpressions.RegexOptions.Multiline)
+                                Dim repliedLabel As Match = Regex.Match(bodyText, "^ *(From\:|____|\&gt\;|>|->)", System.Text.RegularExpressions.RegexOptions.Multiline)
                                 If repliedLabel.Success Then
 
-                                    messageBody &= TEmpstr.Substring(0, repliedLabel.Groups(1).Index)
+                                    messageBody &= bodyText.Substring(0, repliedLabel.Groups(1).Index)
                                     If messageBody.EndsWith(vbCrLf) Then messageBody = messageBody.Substring(0, messageBody.Length - 2)
                                 Else
-                                    messageBody = TEmpstr
+                                    messageBody = bodyText
                                 End If
                             Catch
                                 messageBody = ""

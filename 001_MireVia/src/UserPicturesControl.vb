@@ -75,11 +75,11 @@ Public Class UserPicturesControl
 					currentPic = CInt(ds.Tables(0).Rows(0)(0))
 				End If
 			End Using
-			For Each iii As UserImage In UserImageComboBox.Items
-				If iii.Id = currentPic Then
+			For Each listedImage As UserImage In UserImageComboBox.Items
+				If listedImage.Id = currentPic Then
 					' Selecting fires the handler, which shows the picture and writes the same
 					' ImageId back; with no match the box stays blank.
-					UserImageComboBox.SelectedItem = iii
+					UserImageComboBox.SelectedItem = listedImage
 					Return
 				End If
 			Next
@@ -113,9 +113,9 @@ Public Class UserPicturesControl
 		End Using
 	End Sub
 	Private Sub UserImageComboBox_SelectedIndexChanged(sender As Object, e As EventArgs)
-		Dim uiTmp As UserImage = DirectCast(UserImageComboBox.SelectedItem, UserImage)
-		UpdateUserImage(_userId, uiTmp.Id)
-		UserImagePictureBox.Image = uiTmp.Image
+		Dim selectedImage As UserImage = DirectCast(UserImageComboBox.SelectedItem, UserImage)
+		UpdateUserImage(_userId, selectedImage.Id)
+		UserImagePictureBox.Image = selectedImage.Image
 	End Sub
 	Private Sub SaveImageToDb(argFileName As String, argPath As String)
 		_lastSavedGuid = System.Guid.NewGuid().ToString()

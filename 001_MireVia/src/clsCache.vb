@@ -505,8 +505,8 @@ Public Class clsCache
             SetStatus("Loading Permissions")
 
             Dim m_dcManager As ManagedSqlContext = New ManagedSqlContext(New ManagedSQLConnection(objConfig))
-            Dim m_rPermissions As PermissionRepository = New PermissionRepository(objConfig, New EvvaLinConnectionFactory, m_dcManager)
-            g_Permissions = New PermissionsManager(objConfig.Username, m_rPermissions)
+            Dim permissionsRepo As PermissionRepository = New PermissionRepository(objConfig, New EvvaLinConnectionFactory, m_dcManager)
+            g_Permissions = New PermissionsManager(objConfig.Username, permissionsRepo)
             ' Cleared so the user class list is queried again near the end of this method.
             RSUserClasses = Nothing
             DataViewPermissionsUpdated = True

@@ -738,7 +738,7 @@ Public Class clsPlugin
                                 ' in InterfaceList. A class that implements several interfaces is
                                 ' the same object in each collection that stores it, and it adds
                                 ' to PluginCount once for each of them.
-                                Dim objOb2 As Object = testPlugin.CreateInstance(PluginType.FullName)
+                                Dim pluginInstance As Object = testPlugin.CreateInstance(PluginType.FullName)
                                 For Each t2 In InterfaceList
                                     Try
                                         ' Check for access
@@ -747,7 +747,7 @@ Public Class clsPlugin
                                         End If
 
                                         ' Might return NULL on CustomPermissionPlugins for undefined instances
-                                        If (t2.DoInterfaceCheckAndStore(objOb2)) Then PluginCount += 1
+                                        If (t2.DoInterfaceCheckAndStore(pluginInstance)) Then PluginCount += 1
 
                                     Catch ex As Exception
                                         LogEvent("Plugin Loading Error: " & ex.Message)

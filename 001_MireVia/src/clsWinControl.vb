@@ -59,14 +59,14 @@ Public Class clsWinControl
         Return False
     End Function
     Public Function GetListOfUnsavedWindows() As List(Of String)
-        Dim wnl As New List(Of String)
+        Dim windowNames As New List(Of String)
         Try
             ' On an error, the names gathered so far are returned. The result is never Nothing.
             For Each s As Object In m_WindowList.Values
                 If TypeOf s Is EvvaLin.Interfaces.IEvvaLinWindowInformation Then
                     Dim windowinfo As EvvaLin.Interfaces.IEvvaLinWindowInformation = DirectCast(s, EvvaLin.Interfaces.IEvvaLinWindowInformation)
                     If windowinfo.AttentionRequired Then
-                        wnl.Add(windowinfo.WindowName)
+                        windowNames.Add(windowinfo.WindowName)
                     End If
                 End If
 
@@ -74,7 +74,7 @@ Public Class clsWinControl
         Catch ex As Exception
             LogEvent("Error in GetListOfUnsavedWindows(): " & ex.Message)
         End Try
-        Return wnl
+        Return windowNames
     End Function
 
     ''' <summary>
