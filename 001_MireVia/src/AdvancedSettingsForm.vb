@@ -91,7 +91,7 @@ Public Class AdvancedSettingsForm
         ' The agent command is sent and DataChanged cleared only on success, so after a failed
         ' save the form stays open and closing still prompts.
         If returnValue <> -9999 Then
-            SendDBAgentCommand(1)
+            SendDBAgentCommand(DBAgentCommands.Restart)
             DataChanged = False
         Else
             MessageBox.Show("There was an error saving the advanced settings. Please try again.", "Error Saving", MessageBoxButtons.OK, MessageBoxIcon.Error)

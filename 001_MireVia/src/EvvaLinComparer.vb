@@ -78,24 +78,24 @@ Public Class EvvaLinComparer
     Public Shared Function GetDictionaryOfOptions(Optional passFilter As ComparersFilter = Nothing) As Dictionary(Of Integer, String)
         If _optionsDictionary Is Nothing Then
             _optionsDictionary = New Dictionary(Of Integer, String)
-            _optionsDictionary.Add(0, "Exists")
-            _optionsDictionary.Add(12, "Missing")
-            _optionsDictionary.Add(1, "Equals")
-            _optionsDictionary.Add(2, "Not Equals")
-            _optionsDictionary.Add(4, "Less Than")
-            _optionsDictionary.Add(13, "Less Than/Equal")
-            _optionsDictionary.Add(3, "Greater Than")
-            _optionsDictionary.Add(14, "Greater Than/Equal")
-            _optionsDictionary.Add(5, "Contains")
-            _optionsDictionary.Add(9, "Does Not Contain")
-            _optionsDictionary.Add(7, "In Set (aa,bb)")
-            _optionsDictionary.Add(15, "Not In Set (aa,bb)")
-            _optionsDictionary.Add(6, "Anything")
-            _optionsDictionary.Add(8, "Between xx and yy")
-            _optionsDictionary.Add(10, "Regex Match")
-            _optionsDictionary.Add(11, "Does Not Regex Match")
-            _optionsDictionary.Add(16, "State Based")
-            _optionsDictionary.Add(17, "Never Match (log only)")
+            _optionsDictionary.Add(Comparers.Exists, "Exists")
+            _optionsDictionary.Add(Comparers.Missing, "Missing")
+            _optionsDictionary.Add(Comparers.Equals, "Equals")
+            _optionsDictionary.Add(Comparers.NotEquals, "Not Equals")
+            _optionsDictionary.Add(Comparers.LessThan, "Less Than")
+            _optionsDictionary.Add(Comparers.LessThanOrEqual, "Less Than/Equal")
+            _optionsDictionary.Add(Comparers.GreaterThan, "Greater Than")
+            _optionsDictionary.Add(Comparers.GreaterThanOrEqual, "Greater Than/Equal")
+            _optionsDictionary.Add(Comparers.Contains, "Contains")
+            _optionsDictionary.Add(Comparers.NotContains, "Does Not Contain")
+            _optionsDictionary.Add(Comparers.InSet, "In Set (aa,bb)")
+            _optionsDictionary.Add(Comparers.NotInSet, "Not In Set (aa,bb)")
+            _optionsDictionary.Add(Comparers.Anything, "Anything")
+            _optionsDictionary.Add(Comparers.Between, "Between xx and yy")
+            _optionsDictionary.Add(Comparers.RegexLike, "Regex Match")
+            _optionsDictionary.Add(Comparers.NotRegexLike, "Does Not Regex Match")
+            _optionsDictionary.Add(Comparers.StateBased, "State Based")
+            _optionsDictionary.Add(Comparers.NeverMatch, "Never Match (log only)")
         End If
 
         ' The filtered result is a copy. The unfiltered call returns the shared dictionary, so
@@ -154,24 +154,24 @@ Public Class EvvaLinComparer
     Private Shared Function GetComparerLookupCodeDictionary() As Dictionary(Of Integer, String)
         If _comparerLookupDictionary Is Nothing Then
             _comparerLookupDictionary = New Dictionary(Of Integer, String)
-            _comparerLookupDictionary.Add(0, "ex")
-            _comparerLookupDictionary.Add(12, "mi")
-            _comparerLookupDictionary.Add(1, "eq")
-            _comparerLookupDictionary.Add(2, "ne")
-            _comparerLookupDictionary.Add(4, "lt")
-            _comparerLookupDictionary.Add(13, "le")
-            _comparerLookupDictionary.Add(3, "gt")
-            _comparerLookupDictionary.Add(14, "ge")
-            _comparerLookupDictionary.Add(5, "ct")
-            _comparerLookupDictionary.Add(9, "nc")
-            _comparerLookupDictionary.Add(7, "in")
-            _comparerLookupDictionary.Add(15, "ni")
-            _comparerLookupDictionary.Add(6, "at")
-            _comparerLookupDictionary.Add(8, "bt")
-            _comparerLookupDictionary.Add(10, "rl")
-            _comparerLookupDictionary.Add(11, "nr")
-            _comparerLookupDictionary.Add(16, "sb")
-            _comparerLookupDictionary.Add(17, "nx")
+            _comparerLookupDictionary.Add(Comparers.Exists, "ex")
+            _comparerLookupDictionary.Add(Comparers.Missing, "mi")
+            _comparerLookupDictionary.Add(Comparers.Equals, "eq")
+            _comparerLookupDictionary.Add(Comparers.NotEquals, "ne")
+            _comparerLookupDictionary.Add(Comparers.LessThan, "lt")
+            _comparerLookupDictionary.Add(Comparers.LessThanOrEqual, "le")
+            _comparerLookupDictionary.Add(Comparers.GreaterThan, "gt")
+            _comparerLookupDictionary.Add(Comparers.GreaterThanOrEqual, "ge")
+            _comparerLookupDictionary.Add(Comparers.Contains, "ct")
+            _comparerLookupDictionary.Add(Comparers.NotContains, "nc")
+            _comparerLookupDictionary.Add(Comparers.InSet, "in")
+            _comparerLookupDictionary.Add(Comparers.NotInSet, "ni")
+            _comparerLookupDictionary.Add(Comparers.Anything, "at")
+            _comparerLookupDictionary.Add(Comparers.Between, "bt")
+            _comparerLookupDictionary.Add(Comparers.RegexLike, "rl")
+            _comparerLookupDictionary.Add(Comparers.NotRegexLike, "nr")
+            _comparerLookupDictionary.Add(Comparers.StateBased, "sb")
+            _comparerLookupDictionary.Add(Comparers.NeverMatch, "nx")
         End If
         Return _comparerLookupDictionary
     End Function
@@ -214,7 +214,7 @@ Public Class EvvaLinComparer
         Try
             ' Ids outside these cases fall through to the final False.
             Select Case compareType
-                Case 0 ' exists
+                Case Comparers.Exists
                     ' With this flag, "-9999" marks a missing reading, and an empty string then
                     ' counts as existing.
                     If noBlankExistsCheck = True Then
@@ -223,14 +223,14 @@ Public Class EvvaLinComparer
                     Else  'check for an empty string
                         Return valueOne.Length > 0
                     End If
-                Case 12 ' missing
+                Case Comparers.Missing
                     If noBlankExistsCheck Then
                         'may be recieving a -9999 missing value
                         Return valueOne = "-9999"
                     Else 'check for an empty string
                         Return valueOne.Length = 0
                     End If
-                Case 1 ' equals
+                Case Comparers.Equals
                     ' The order of detection matters: numeric first, then version, then date, then
                     ' string. Where '.' is the decimal separator, "1.10" and "1.9" are both
                     ' numeric, so 1.10 < 1.9. "1.2.3" and "1.10.0" are not numeric, so they
@@ -252,7 +252,7 @@ Public Class EvvaLinComparer
                             Return valueOne = valueTwo
                         End If
                     End If
-                Case 2 ' not equals
+                Case Comparers.NotEquals
                     If IsNumeric(valueOne) AndAlso IsNumeric(valueTwo) Then
                         Return CDbl(valueOne) <> CDbl(valueTwo)
                     ElseIf IsStringVersion(valueOne) AndAlso IsStringVersion(valueTwo) Then
@@ -269,7 +269,7 @@ Public Class EvvaLinComparer
                             Return valueOne <> valueTwo
                         End If
                     End If
-                Case 4 'less than
+                Case Comparers.LessThan
                     If IsNumeric(valueOne) AndAlso IsNumeric(valueTwo) Then
                         Return CDbl(valueOne) < CDbl(valueTwo)
                     ElseIf IsStringVersion(valueOne) AndAlso IsStringVersion(valueTwo) Then
@@ -285,7 +285,7 @@ Public Class EvvaLinComparer
                         Return valueOne < valueTwo
                     End If
 
-                Case 13 'Less Than or Equal
+                Case Comparers.LessThanOrEqual
                     If IsNumeric(valueOne) AndAlso IsNumeric(valueTwo) Then
                         Return CDbl(valueOne) <= CDbl(valueTwo)
                     ElseIf IsStringVersion(valueOne) AndAlso IsStringVersion(valueTwo) Then
@@ -299,7 +299,7 @@ Public Class EvvaLinComparer
                         Return valueOne <= valueTwo
                     End If
 
-                Case 3 'greater than
+                Case Comparers.GreaterThan
                     If IsNumeric(valueOne) AndAlso IsNumeric(valueTwo) Then
                         Return CDbl(valueOne) > CDbl(valueTwo)
                     ElseIf IsStringVersion(valueOne) AndAlso IsStringVersion(valueTwo) Then
@@ -312,7 +312,7 @@ Public Class EvvaLinComparer
                     Else
                         Return valueOne > valueTwo
                     End If
-                Case 14 'Greater Than or Equal
+                Case Comparers.GreaterThanOrEqual
                     If IsNumeric(valueOne) AndAlso IsNumeric(valueTwo) Then
                         Return CDbl(valueOne) >= CDbl(valueTwo)
                     ElseIf IsStringVersion(valueOne) AndAlso IsStringVersion(valueTwo) Then
@@ -325,15 +325,15 @@ Public Class EvvaLinComparer
                     Else
                         Return valueOne >= valueTwo
                     End If
-                Case 5 'contains
+                Case Comparers.Contains
                     ' The comparison is ordinal on lowercased text. An empty second value gives
                     ' index 0, so it counts as contained.
                     If valueOne.IndexOf(valueTwo, StringComparison.Ordinal) > -1 Then Return True
-                Case 9 'does not contain
+                Case Comparers.NotContains
                     ' The values passed back in are already trimmed and lowercased, so trimming
                     ' again changes nothing.
                     Return Not DoComparison(valueOne, Comparers.Contains, valueTwo)
-                Case 7 'in set (aa,bb)
+                Case Comparers.InSet 'in set (aa,bb)
                     ' Each item is trimmed and empty items are skipped, so "aa,,bb" or a trailing
                     ' comma never matches an empty value. Items compare as plain strings, so "1.0"
                     ' does not match "1".
@@ -341,13 +341,13 @@ Public Class EvvaLinComparer
                     For Each s As String In set1
                         If s.Length > 0 AndAlso s.Trim = valueOne Then Return True
                     Next
-                Case 15 'not in set (aa,bb)
+                Case Comparers.NotInSet 'not in set (aa,bb)
                     ' This is a plain negation, so any value the set does not match, including an
                     ' empty one, returns True.
                     Return Not DoComparison(valueOne, Comparers.InSet, valueTwo)
-                Case 6 ' any - always matches
+                Case Comparers.Anything ' any - always matches
                     Return True
-                Case 8 ' between
+                Case Comparers.Between
                     ' The separator needs spaces around "and", and both bounds are inclusive with
                     ' the lower one first. Example: "10 and 20" matches 10 and 20 but not 20.5,
                     ' and "20 and 10" matches nothing. Only the first two parts are used.
@@ -355,18 +355,18 @@ Public Class EvvaLinComparer
                         Dim betweenvalues As String() = Split(valueTwo, " and ")
                         If betweenvalues.Length > 1 AndAlso IsNumeric(betweenvalues(0)) AndAlso IsNumeric(betweenvalues(1)) AndAlso CDbl(valueOne) >= CDbl(betweenvalues(0)) AndAlso CDbl(valueOne) <= CDbl(betweenvalues(1)) Then Return True
                     End If
-                Case 10 'REGEX Match
+                Case Comparers.RegexLike
                     ' This uses the untrimmed, original-case strings, with case ignored by the
                     ' option. An invalid pattern throws, and the catch then makes both RegexLike
                     ' and NotRegexLike return False.
                     If System.Text.RegularExpressions.Regex.IsMatch(valueOneOriginal, valueTwoOriginal, Text.RegularExpressions.RegexOptions.IgnoreCase) Then Return True
-                Case 11 'Not REGEX
+                Case Comparers.NotRegexLike
                     If Not System.Text.RegularExpressions.Regex.IsMatch(valueOneOriginal, valueTwoOriginal, Text.RegularExpressions.RegexOptions.IgnoreCase) Then Return True
                 ' State-based results come from DoStateBasedCheck, so this path always returns
                 ' False.
-                Case 16 'State Based (handled outside of here)
+                Case Comparers.StateBased 'State Based (handled outside of here)
                     Return False
-                Case 17 ' never match
+                Case Comparers.NeverMatch
                     Return False
             End Select
 
