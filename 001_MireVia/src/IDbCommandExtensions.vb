@@ -13,7 +13,6 @@ Public Module IDbCommandExtensions
     End Sub
 
     Public Function GetFetchAll(command As IDbCommand) As Boolean
-        Dim retval As Boolean = CType(command, MySqlCommand).FetchAll
-        Return retval
+        Return CType(command, MySqlCommand).FetchAll
     End Function
 End Module

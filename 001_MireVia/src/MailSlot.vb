@@ -20,14 +20,11 @@ Module MailSlot
     Private Declare Function ReadFileSimple Lib "kernel32" Alias "ReadFile" (ByVal hFile As Integer, ByVal lpBuffer As String, ByVal nNumberOfBytesToRead As Integer, ByRef lpNumberOfBytesRead As Integer, ByVal Zero As Integer) As Integer
 
     Public Function Create(Name As String) As Integer
-        Dim hSlot As Integer = CreateMailslot(Name, 0, 0, 0)
-        Return hSlot
+        Return CreateMailslot(Name, 0, 0, 0)
     End Function
 
     Public Function Open(Name As String) As Integer
-        Dim lfh As Integer
-        lfh = CreateFile(Name, GENERIC_WRITE, FILE_SHARE_READ, 0, OPEN_EXISTING, FILE_ATTRIBUTE_NORMAL, 0)
-        Return lfh
+        Return CreateFile(Name, GENERIC_WRITE, FILE_SHARE_READ, 0, OPEN_EXISTING, FILE_ATTRIBUTE_NORMAL, 0)
     End Function
 
     Public Sub Close(hSlot As Integer)

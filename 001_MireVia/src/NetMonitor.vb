@@ -253,8 +253,7 @@ Module NetMonitor
         End Function
 
         Public Function GetDataInText(ByVal argSampleValue As String) As String
-            Dim result As String = DataIn
-            Return result
+            Return DataIn
         End Function
 
         Public ReadOnly Property MonitorAddress As String Implements IRemoteMonitorConfiguration.MonitorAddress

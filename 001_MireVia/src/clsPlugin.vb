@@ -1423,7 +1423,7 @@ Public Class clsPlugin
                                     strSql = strSql & CheckString(objItem.Phone, ",", True)
                                     strSql = strSql & CheckString(objItem.Fax, ",", True)
                                     strSql = strSql & "0,0);"
-                                    Dim intXX As Integer = objdbtmr.ExecuteSQLL(strSql)
+                                    objdbtmr.ExecuteSQLL(strSql)
                                 End If
                             End If
 

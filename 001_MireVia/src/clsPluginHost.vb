@@ -529,8 +529,7 @@ Friend Class clsPluginHost
         Try
             If modMain.objConfig.ServerName.ToLower.StartsWith("http") Then
                 If modMain.objConfig.Prop("ALTSCREENSHOTURL", "") = "" Then
-                    Dim ScreenShot As Byte() = db.WebDB.GetScreenShot(modMain.objConfig.WebUsername, modMain.objConfig.WebPassword, computerID.ToString, userID.ToString)
-                    Return ScreenShot
+                    Return db.WebDB.GetScreenShot(modMain.objConfig.WebUsername, modMain.objConfig.WebPassword, computerID.ToString, userID.ToString)
                 Else
                     Dim objWebCC As WebControlCenter.WebControlCenter = Nothing
                     objWebCC = New WebControlCenter.WebControlCenter()
@@ -783,15 +782,13 @@ Friend Class clsPluginHost
     'CREATE TICKET
     Public Function CreateTicket(clientid As Integer, ComputerID As Integer, ProjectID As Integer, Email As String, CCEmails As String, Subject As String, Priority As Integer, Optional level As Integer = 0, Optional UserID As Integer = 0,
                 Optional Category As Integer = 0, Optional argMonitorId As Integer = 0, Optional argGroupId As Integer = 0) As Integer Implements IControlCenter6.CreateTicket
-        Dim TicketID As Integer = modTicket.CreateTicket(clientid, ComputerID, ProjectID, Email, CCEmails, Subject, Priority, modMain.objdbtmr.Conn, level, UserID, Category, argMonitorId, argGroupId)
-        Return TicketID
+        Return modTicket.CreateTicket(clientid, ComputerID, ProjectID, Email, CCEmails, Subject, Priority, modMain.objdbtmr.Conn, level, UserID, Category, argMonitorId, argGroupId)
     End Function
 
     Public Function CreateTicketDataItem(mTicketID As Integer, mType As Integer, mData As String, m_Filename As String, UserID As Integer,
                     mClientID As Integer, mMins As Integer, Optional attach() As Byte = Nothing, Optional Address As String = "", Optional Headers As String = "",
                     Optional TimeCategory As Integer = 1, Optional TimeWhen As String = "NOW()", Optional SENDEMAIL As Boolean = True) As Integer Implements IControlCenter6.CreateTicketDataItem
-        Dim nRes As Integer = modTicket.CreateTicketItem(mTicketID, mType, mData, m_Filename, UserID, mClientID, mMins, modMain.objdbtmr.Conn, attach, Address, Headers, TimeCategory, TimeWhen, SENDEMAIL, 0)
-        Return nRes
+        Return modTicket.CreateTicketItem(mTicketID, mType, mData, m_Filename, UserID, mClientID, mMins, modMain.objdbtmr.Conn, attach, Address, Headers, TimeCategory, TimeWhen, SENDEMAIL, 0)
     End Function
 
     Public Function OpenClientScreen(clientId As Integer, sectionName As String) As System.Windows.Forms.Form Implements IControlCenter6.OpenClientScreen

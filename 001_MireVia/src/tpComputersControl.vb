@@ -42,7 +42,7 @@ Public Class tpComputersControl
             .HiddenList = New ArrayList()
             .SQLBody = "FROM computers JOIN clients USING (clientid) JOIN locations USING (locationid)"
             ' The contact id is an Integer, so nothing but digits reaches the SQL.
-            .SQLWhere = "computers.contactid = " & CInt(_contactId)
+            .SQLWhere = "computers.contactid = " & _contactId
             .IDColumn = "computers.computerid"
             .SettingsName = "frmContacts Computers"
             .SortField = "Computer Name"
