@@ -42,7 +42,7 @@ Public Class AdvancedMonitorOptionsDialog
 
     End Sub
 
-    Private Sub SubstituteLanguageForm_OnLoad() Handles Me.Load
+    Private Sub AdvancedMonitorOptionsDialog_Load() Handles Me.Load
         loading = True
         SaveBtn.Enabled = False
         availableCodes = GetListOfCultureCodes()
@@ -238,7 +238,7 @@ Public Class AdvancedMonitorOptionsDialog
         End If
     End Sub
 
-    Private Sub DataGridView1_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles LanguageValuesDV.DragDrop
+    Private Sub LanguageValuesDV_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles LanguageValuesDV.DragDrop
         Const moveType As DragDropEffects = DragDropEffects.Move
 
         Dim clientPoint As System.Drawing.Point = LanguageValuesDV.PointToClient(New System.Drawing.Point(e.X, e.Y))
@@ -274,7 +274,7 @@ Public Class AdvancedMonitorOptionsDialog
         End If
     End Sub
 
-    Private Sub DataGridView1_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles LanguageValuesDV.DragOver
+    Private Sub LanguageValuesDV_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles LanguageValuesDV.DragOver
         e.Effect = DragDropEffects.Move
     End Sub
 
@@ -292,7 +292,7 @@ Public Class AdvancedMonitorOptionsDialog
         End If
     End Sub
 
-    Private Sub DataGridView1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LanguageValuesDV.MouseMove
+    Private Sub LanguageValuesDV_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LanguageValuesDV.MouseMove
 
         ' A drag starts only after the left button leaves dragRect. An empty rectangle means no
         ' drag is pending.

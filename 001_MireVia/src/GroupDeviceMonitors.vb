@@ -283,7 +283,7 @@ Public Class GroupDeviceMonitors
             col.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
         Next
         MonitorsListView.EndUpdate()
-        GroupNetMonitorsListView_SelectedIndexChanged(Nothing, Nothing)
+        MonitorsListView_SelectedIndexChanged(Nothing, Nothing)
         AddUpdateMode = ActionMode.Add
     End Sub
     Private Sub AddMonitorToList(gm As GroupMonitor)
@@ -499,7 +499,7 @@ Public Class GroupDeviceMonitors
     ''' editors without check boxes. Two or more rows show the check boxes, and each editor follows
     ''' its own box.
     ''' </summary>
-    Private Sub GroupNetMonitorsListView_SelectedIndexChanged(sender As Object, e As EventArgs) Handles MonitorsListView.SelectedIndexChanged
+    Private Sub MonitorsListView_SelectedIndexChanged(sender As Object, e As EventArgs) Handles MonitorsListView.SelectedIndexChanged
         If _loading Then Return
 
         If MonitorsListView.SelectedIndices.Count > 1 Then

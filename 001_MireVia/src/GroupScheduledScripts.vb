@@ -267,7 +267,7 @@ ORDER BY TIME(gs.RunTime), ls.FolderID, ls.ScriptName", MySqlHelper.EscapeString
         AddUpdateButton.Text = "Add"
     End Sub
 
-    Private Sub ScriptDeleteMenuItem_Click(sender As Object, e As EventArgs) Handles deleteMenuItem.Click
+    Private Sub deleteMenuItem_Click(sender As Object, e As EventArgs) Handles deleteMenuItem.Click
         Try
             If lstSScripts.SelectedItems.Count > 0 AndAlso MsgBox("Delete these items?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 For Each lvwItem As ListViewItem In lstSScripts.SelectedItems

@@ -770,7 +770,7 @@ Partial Public Class LTGauge
         End If
     End Sub
 
-    Private Sub HGasGauge_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+    Private Sub LTGauge_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Try
             DrawGauge()
         Catch
@@ -789,7 +789,7 @@ Partial Public Class LTGauge
         End Try
     End Sub
 
-    Private Sub HGasGauge_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub LTGauge_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         SetSize()
     End Sub
 

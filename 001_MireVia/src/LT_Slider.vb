@@ -81,14 +81,14 @@ Public Class LT_Slider
 #End Region
 
 #Region "   Events -> Cursor"
-    Private Sub LT_Slider_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles pbxCanvas.MouseDown
+    Private Sub pbxCanvas_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles pbxCanvas.MouseDown
         ' Maps the click to a step. Each step is Width / Maximum pixels wide and counts from the
         ' left edge, not from Minimum. With width 300 and Maximum 10, x = 45 gives 1.5, which CInt
         ' rounds to even, giving 2. The result is clamped to Minimum..Maximum.
         Value = Math.Min(Math.Max(CInt(e.X / (pbxCanvas.Width / m_MaxValue)), m_MinValue), m_MaxValue)
     End Sub
 
-    Private Sub LT_Slider_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles pbxCanvas.MouseMove
+    Private Sub pbxCanvas_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles pbxCanvas.MouseMove
         ' Same mapping as a click, but only for the hover preview. It leaves Value alone and
         ' raises no ValueChanged.
         m_CursorValue = Math.Min(Math.Max(CInt(e.X / (pbxCanvas.Width / m_MaxValue)), m_MinValue), m_MaxValue)
@@ -100,12 +100,12 @@ Public Class LT_Slider
         RaiseEvent ReDraw(sender, e)
     End Sub
 
-    Private Sub LT_Slider_MouseEnter(sender As Object, e As System.EventArgs) Handles pbxCanvas.MouseEnter
+    Private Sub pbxCanvas_MouseEnter(sender As Object, e As System.EventArgs) Handles pbxCanvas.MouseEnter
         m_ShowCursor = True
         RaiseEvent ReDraw(sender, e)
     End Sub
 
-    Private Sub LT_Slider_MouseLeave(sender As Object, e As System.EventArgs) Handles pbxCanvas.MouseLeave
+    Private Sub pbxCanvas_MouseLeave(sender As Object, e As System.EventArgs) Handles pbxCanvas.MouseLeave
         m_ShowCursor = False
         RaiseEvent ReDraw(sender, e)
     End Sub

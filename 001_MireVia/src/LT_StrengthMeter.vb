@@ -219,7 +219,7 @@ Partial Public Class LT_StrengthMeter
         Draw()
     End Sub
 
-    Private Sub LT_StrenghMeter_ColorChanged(ByVal value As Object) Handles Me.ColorChanged
+    Private Sub LT_StrengthMeter_ColorChanged(ByVal value As Object) Handles Me.ColorChanged
 
         ' ColorChanged fires for both FillColor and BorderColor, so the pen takes whichever colour
         ' was set last.

@@ -106,13 +106,13 @@ Public Class NewLocalizationResourceDialog
         comboBgColor = CategoryCombo.BackColor
     End Sub
 
-    Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OkDialogButton.Click
+    Private Sub OkDialogButton_Click(sender As Object, e As EventArgs) Handles OkDialogButton.Click
         ' Callers read the entry from the public properties after OK.
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
 
-    Private Sub Cancel_Button_Click(sender As Object, e As EventArgs) Handles CancelDialogButton.Click
+    Private Sub CancelDialogButton_Click(sender As Object, e As EventArgs) Handles CancelDialogButton.Click
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub

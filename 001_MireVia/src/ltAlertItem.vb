@@ -51,7 +51,7 @@ Partial Public Class ltAlertItem
     Private m_Caption As String
     Private m_ToolTip As ToolTip
 
-    Private Sub ltAlert_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ltAlertItem_Load(sender As Object, e As EventArgs) Handles MyBase.Load
     End Sub
     ''' <summary>
     ''' Replaces the whole record but raises no change events, so the icon, label and tooltip stay
@@ -94,7 +94,7 @@ Partial Public Class ltAlertItem
         m_Color = getAlertColor(CInt(value))
         DrawLabel(m_Color)
     End Sub
-    Private Sub ltAlert_MessageChaged(ByVal value As Object) Handles Me.MessageChaged
+    Private Sub ltAlertItem_MessageChanged(ByVal value As Object) Handles Me.MessageChaged
         If m_AlertInfo.Message IsNot Nothing Then
             ' Each time Message is set, the previous ToolTip is disposed and a new one made. A
             ' Nothing message leaves any existing tooltip in place.
