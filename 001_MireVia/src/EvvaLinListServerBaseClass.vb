@@ -235,10 +235,8 @@ Public MustInherit Class EvvaLinListServerBaseClass(Of T)
                                     searchUp As Boolean,
                                     ignoreStartRow As Boolean,
                                     allowLoop As Boolean) As Integer Implements IListServer.FindIncremental
-        'As of January 27th 2014 we are no longer using this.
-        '    Implement if we decide to.
-        'This is here because we have an interface that requires the implementation
-        '   for other data sources, but we are not dealing with them.
+        ' Not implemented: IListServer requires this member for other data sources, but these
+        ' list sources are never searched this way, so it throws.
         Throw New NotImplementedException
     End Function
 
@@ -342,10 +340,8 @@ Public MustInherit Class EvvaLinListServerBaseClass(Of T)
                                   value As Object,
                                   startIndex As Integer,
                                   searchUp As Boolean) As Integer Implements IListServer.LocateByValue
-        'As of January 27th 2014 we are no longer using this.
-        '    Implement if we decide to.
-        'This is here because we have an interface that requires the implementation
-        '   for other data sources, but we are not dealing with them.
+        ' Not implemented: IListServer requires this member for other data sources, but these
+        ' list sources are never searched this way, so it throws.
         Throw New NotImplementedException
     End Function
 

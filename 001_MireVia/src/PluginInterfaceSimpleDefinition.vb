@@ -10,10 +10,9 @@ Public Class PluginInterfaceSimpleDefinition(Of ConsumedEvvaLinInterface, Initia
     Public Property InstanceTracker As ArrayList
 
     ''' <summary>
-    ''' allows plugins to define a loading name of the plugin. Previously as much as possible "Plugin" wording was replaced 
-    ''' by usage of "Plugin Interface" - most notably in hte evvalin code. this aslo introduces the plugin exensions where generic
-    ''' plugins are not used but the plugin inteface definitions and implementations are extneded by the same dll as with plugin definitions
-    ''' this name is then used when usign the term by itself, as its descriptor
+    ''' allows plugins to define a loading name of the plugin, used as its descriptor when the term
+    ''' stands by itself. Plugin extensions use it where the plugin interface definitions and
+    ''' implementations are extended by the same dll as the plugin definitions.
     ''' </summary>
     ''' <remarks>if name is empty, empty is used or in current functionality the pluginname is taaken anyway.</remarks>
     Public Property LoadingName As String
@@ -21,9 +20,9 @@ Public Class PluginInterfaceSimpleDefinition(Of ConsumedEvvaLinInterface, Initia
     Private _CheckPermission As Boolean
 
     ''' <summary>
-    ''' checking the permission security of the plugin (to whether to enable or not). previously the plugin interface permissions were defined
-    ''' in the plugin definition. Here the plugin definition keeps plugin interface definitions and instances and plugin interface definitions
-    ''' hold the permissions.
+    ''' checking the permission security of the plugin (to whether to enable or not). The plugin
+    ''' definition keeps plugin interface definitions and instances, and the plugin interface
+    ''' definitions hold the permissions.
     ''' </summary>
     Public Property ChechPermission As Boolean Implements IPluginInterfaceDefinition(Of InitializationInterface).ChechPermission
         Get
