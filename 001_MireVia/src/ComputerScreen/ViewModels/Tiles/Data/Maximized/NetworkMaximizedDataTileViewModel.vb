@@ -559,7 +559,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
         Public ReadOnly Property CanAddShare As Boolean
             Get
                 ' Both the computer permission and the command check must pass.
-                If g_Permissions.ComputerAccess(PermissionsManager.ComputerPermissions.Modify_Network_Computer, ObjectId) AndAlso g_CommandSec.CheckCommand(93) Then
+                If g_Permissions.ComputerAccess(PermissionsManager.ComputerPermissions.Modify_Network_Computer, ObjectId) AndAlso g_CommandSec.CheckCommand(RemoteCommandIDs.Share_Directory) Then
                     Return True
                 Else
                     Return False
@@ -569,7 +569,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
 
         Public ReadOnly Property CanUnshare As Boolean
             Get
-                If g_Permissions.ComputerAccess(PermissionsManager.ComputerPermissions.Modify_Network_Computer, ObjectId) AndAlso g_CommandSec.CheckCommand(94) Then
+                If g_Permissions.ComputerAccess(PermissionsManager.ComputerPermissions.Modify_Network_Computer, ObjectId) AndAlso g_CommandSec.CheckCommand(RemoteCommandIDs.Unshare_Directory) Then
                     Return True
                 Else
                     Return False

@@ -678,7 +678,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             Get
                 ' Both the computer's Commands permission and the command-security check must
                 ' pass.
-                If g_Permissions.ComputerAccess(PermissionsManager.ComputerPermissions.Commands, ObjectId) AndAlso g_CommandSec.CheckCommand(101) Then
+                If g_Permissions.ComputerAccess(PermissionsManager.ComputerPermissions.Commands, ObjectId) AndAlso g_CommandSec.CheckCommand(RemoteCommandIDs.Inventory_Patches) Then
                     Return True
                 Else
                     Return False
@@ -689,7 +689,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
         Public ReadOnly Property CanInstallPatch As Boolean
             Get
                 ' Install and remove share the same command-security check.
-                If g_Permissions.ComputerAccess(PermissionsManager.ComputerPermissions.Commands, ObjectId) AndAlso g_CommandSec.CheckCommand(100) Then
+                If g_Permissions.ComputerAccess(PermissionsManager.ComputerPermissions.Commands, ObjectId) AndAlso g_CommandSec.CheckCommand(RemoteCommandIDs.InstallHotFix) Then
                     Return True
                 Else
                     Return False
@@ -699,7 +699,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
 
         Public ReadOnly Property CanRemovePatch As Boolean
             Get
-                If g_Permissions.ComputerAccess(PermissionsManager.ComputerPermissions.Commands, ObjectId) AndAlso g_CommandSec.CheckCommand(100) Then
+                If g_Permissions.ComputerAccess(PermissionsManager.ComputerPermissions.Commands, ObjectId) AndAlso g_CommandSec.CheckCommand(RemoteCommandIDs.InstallHotFix) Then
                     Return True
                 Else
                     Return False
