@@ -94,7 +94,7 @@ Public Class TicketsMaximizedDataTileViewModel
     ''' only the qualifying ones.
     ''' </summary>
     Private Function CanOpenTicket(param As Object) As Boolean
-        Return Selection.Any(Function(t) (t.TicketStatusId <> 2 OrElse t.TicketOwnerId <> g_Permissions.User.UserID) AndAlso UserHasTicketUpdatePermission(Nothing))
+        Return Selection.Any(Function(t) (t.TicketStatusId <> EvvaLinCommon.ManagedEnums.TicketStatuses.Open OrElse t.TicketOwnerId <> g_Permissions.User.UserID) AndAlso UserHasTicketUpdatePermission(Nothing))
     End Function
 
     Private Function CanElevateTicket(param As Object) As Boolean
@@ -102,11 +102,11 @@ Public Class TicketsMaximizedDataTileViewModel
     End Function
 
     Private Function CanStallTicket(param As Object) As Boolean
-        Return Selection.Any(Function(t) t.TicketStatusId <> 3 AndAlso UserHasTicketUpdatePermission(Nothing))
+        Return Selection.Any(Function(t) t.TicketStatusId <> EvvaLinCommon.ManagedEnums.TicketStatuses.Stalled AndAlso UserHasTicketUpdatePermission(Nothing))
     End Function
 
     Private Function CanFinishTicket(param As Object) As Boolean
-        Return Selection.Any(Function(t) t.TicketStatusId <> 4 AndAlso UserHasTicketUpdatePermission(Nothing))
+        Return Selection.Any(Function(t) t.TicketStatusId <> EvvaLinCommon.ManagedEnums.TicketStatuses.Resolved AndAlso UserHasTicketUpdatePermission(Nothing))
     End Function
 
     Private Function CanCombineTickets(param As Object) As Boolean
@@ -119,7 +119,7 @@ Public Class TicketsMaximizedDataTileViewModel
     Private Function CanToggleTimer(param As Object) As Boolean
         If Selection.Count <> 1 OrElse Not UserHasTicketUpdatePermission(Nothing) Then Return False
 
-        Return Selection.First().TicketStatusId = 2
+        Return Selection.First().TicketStatusId = EvvaLinCommon.ManagedEnums.TicketStatuses.Open
     End Function
 
 #End Region
@@ -287,7 +287,7 @@ Public Class TicketsMaximizedDataTileViewModel
 
         ' Skips only tickets that are already status 2 and owned by the current user. For example,
         ' a status-2 ticket owned by someone else is still sent.
-        For Each ticket In Selection.Where(Function(t) t.TicketStatusId <> 2 OrElse Not t.TicketOwnerId = g_Permissions.User.UserID)
+        For Each ticket In Selection.Where(Function(t) t.TicketStatusId <> EvvaLinCommon.ManagedEnums.TicketStatuses.Open OrElse Not t.TicketOwnerId = g_Permissions.User.UserID)
             Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyOpenTakeMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, modDBaseHelper.getClientName(ticket.ClientId, "Not Selected"), 0, "", ticket.Subject, DirectCast(ticket.TicketStatusId, Integer), ticket.TicketStatus, DirectCast(ticket.TicketPriorityId, Integer), ticket.TicketPriority, CStr(ticket.TicketOwner), CStr(ticket.TicketEmail), ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
             Me.MessagingService.Publish(message)
         Next
@@ -318,7 +318,7 @@ Public Class TicketsMaximizedDataTileViewModel
         If Selection.Count = 0 Then Exit Sub
 
         ' Tickets already at status 3 are left out of the stall.
-        For Each ticket In Selection.Where(Function(t) t.TicketStatusId <> 3)
+        For Each ticket In Selection.Where(Function(t) t.TicketStatusId <> EvvaLinCommon.ManagedEnums.TicketStatuses.Stalled)
             Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyStallMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, modDBaseHelper.getClientName(ticket.ClientId, "Not Selected"), 0, "", ticket.Subject, DirectCast(ticket.TicketStatusId, Integer), ticket.TicketStatus, DirectCast(ticket.TicketPriorityId, Integer), ticket.TicketPriority, CStr(ticket.TicketOwner), CStr(ticket.TicketEmail), ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
             Me.MessagingService.Publish(message)
         Next
@@ -334,7 +334,7 @@ Public Class TicketsMaximizedDataTileViewModel
 
         ' Tickets already at status 4, the status the closed filter uses, are left out of the
         ' finish.
-        For Each ticket In Selection.Where(Function(t) t.TicketStatusId <> 4)
+        For Each ticket In Selection.Where(Function(t) t.TicketStatusId <> EvvaLinCommon.ManagedEnums.TicketStatuses.Resolved)
             Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyFinishMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, modDBaseHelper.getClientName(ticket.ClientId, "Not Selected"), 0, "", ticket.Subject, DirectCast(ticket.TicketStatusId, Integer), ticket.TicketStatus, DirectCast(ticket.TicketPriorityId, Integer), ticket.TicketPriority, CStr(ticket.TicketOwner), CStr(ticket.TicketEmail), ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
             Me.MessagingService.Publish(message)
         Next
@@ -491,7 +491,7 @@ Public Class TicketsMaximizedDataTileViewModel
         End Get
     End Property
     Private Sub FilterNewTicketsAction(sender As Object)
-        Dim status As EvvaLinCommon.ManagedEnums.TicketStatuses = 1
+        Dim status As EvvaLinCommon.ManagedEnums.TicketStatuses = EvvaLinCommon.ManagedEnums.TicketStatuses.[New]
         FilterCriteria = New DevExpress.Data.Filtering.BinaryOperator("TicketStatus", EvvaLinCommon.AttributeHelpers.GetDisplayTextAttribute(status), DevExpress.Data.Filtering.BinaryOperatorType.Equal)
 
         NewTicketsInitialSelectState = True
@@ -506,7 +506,7 @@ Public Class TicketsMaximizedDataTileViewModel
         End Get
     End Property
     Private Sub FilterOpenTicketsAction(sender As Object)
-        Dim status As EvvaLinCommon.ManagedEnums.TicketStatuses = 2
+        Dim status As EvvaLinCommon.ManagedEnums.TicketStatuses = EvvaLinCommon.ManagedEnums.TicketStatuses.Open
         FilterCriteria = New DevExpress.Data.Filtering.BinaryOperator("TicketStatus", EvvaLinCommon.AttributeHelpers.GetDisplayTextAttribute(status), DevExpress.Data.Filtering.BinaryOperatorType.Equal)
 
         OpenTicketsInitialSelectState = True
@@ -521,7 +521,7 @@ Public Class TicketsMaximizedDataTileViewModel
         End Get
     End Property
     Private Sub FilterClosed7DaysAction(sender As Object)
-        Dim status As EvvaLinCommon.ManagedEnums.TicketStatuses = 4
+        Dim status As EvvaLinCommon.ManagedEnums.TicketStatuses = EvvaLinCommon.ManagedEnums.TicketStatuses.Resolved
         ' The seven-day bound is fixed when the command runs and does not roll forward. Run at
         ' 10:00, it keeps tickets updated since 10:00 seven days earlier.
         FilterCriteria = New DevExpress.Data.Filtering.BinaryOperator("UpdateDate", Now().AddDays(-7), DevExpress.Data.Filtering.BinaryOperatorType.GreaterOrEqual) And New DevExpress.Data.Filtering.BinaryOperator("TicketStatus", EvvaLinCommon.AttributeHelpers.GetDisplayTextAttribute(status), DevExpress.Data.Filtering.BinaryOperatorType.Equal)
@@ -538,7 +538,7 @@ Public Class TicketsMaximizedDataTileViewModel
         End Get
     End Property
     Private Sub FilterCreated7DaysAction(sender As Object)
-        Dim status As EvvaLinCommon.ManagedEnums.TicketStatuses = 1
+        Dim status As EvvaLinCommon.ManagedEnums.TicketStatuses = EvvaLinCommon.ManagedEnums.TicketStatuses.[New]
         ' No operator type is passed for the status comparison, and the flags below select "all"
         ' rather than "new".
         FilterCriteria = New DevExpress.Data.Filtering.BinaryOperator("StartedDate", Now().AddDays(-7), DevExpress.Data.Filtering.BinaryOperatorType.GreaterOrEqual) And New DevExpress.Data.Filtering.BinaryOperator("TicketStatus", EvvaLinCommon.AttributeHelpers.GetDisplayTextAttribute(status))
