@@ -236,8 +236,7 @@ Namespace ControlCenter.ViewModels.BrowserViewModels
 
             ' Convert.ToInt32 throws on a non-numeric Id, whereas PopulateSearches skips such
             ' folders.
-            Dim treeItem = New ManagedTreeItem(search_folder.Name, (Convert.ToInt32(search_folder.Id)), ManagedType.Search_Folder, True, True, Nothing, Nothing, False, True) With {.Tag = search_folder, .ShowKey = objConfig.globallyShowIds}
-            Return treeItem
+            Return New ManagedTreeItem(search_folder.Name, (Convert.ToInt32(search_folder.Id)), ManagedType.Search_Folder, True, True, Nothing, Nothing, False, True) With {.Tag = search_folder, .ShowKey = objConfig.globallyShowIds}
         End Function
 
         Public Overrides Async Function RenameCallback(item As ISearchableTreeItem) As Task

@@ -191,8 +191,7 @@ Namespace ControlCenter.ViewModels.Dataviews
         End Sub
 
         Public Overrides Async Function GetItems() As Task(Of IEnumerable(Of AgentTemplate))
-            Dim agentTemplates = Await _dal.GetAgentTemplatesAsync()
-            Return agentTemplates
+            Return Await _dal.GetAgentTemplatesAsync()
         End Function
 
         ''' <summary>

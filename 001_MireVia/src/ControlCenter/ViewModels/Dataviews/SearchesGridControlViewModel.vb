@@ -168,8 +168,7 @@ Namespace ControlCenter.ViewModels.Dataviews
 
         Private Function DeleteCommandMayExecute(param As Object) As Boolean
             ' Always allows. Availability is decided by DeleteCommandCanExecute.
-            Dim mayExecute = True
-            Return mayExecute
+            Return True
         End Function
 
         Public ReadOnly Property AddCommand As IPermissionCommand
@@ -308,12 +307,10 @@ Namespace ControlCenter.ViewModels.Dataviews
                 ' Keys below 1 mean all searches. Any exception, including a missing Target, is
                 ' logged and yields a count of 0.
                 If Target.Key < 1 Then
-                    Dim count As Integer = Await _restDal.GetAllSearchesCountAsync()
-                    Return count
+                    Return Await _restDal.GetAllSearchesCountAsync()
                 End If
 
-                Dim count2 As Integer = Await _restDal.GetSearchCountForFolderAsync(Target.Key)
-                Return count2
+                Return Await _restDal.GetSearchCountForFolderAsync(Target.Key)
 
 
             Catch ex As Exception

@@ -141,8 +141,7 @@ Public MustInherit Class ComputerScreenNormalDataTileViewModelBase
     ''' </summary>
     Protected Function QueryAppensionFieldAsSpecifier(PropertyName As String, guid As Guid, ColumnName As String) As String
         Dim fullColumn = FullColumnName(PropertyName, guid, ColumnName)
-        Dim specifier = $"`{ColumnName}` AS `{fullColumn}`"
-        Return specifier
+        Return $"`{ColumnName}` AS `{fullColumn}`"
     End Function
 
     Protected Function GetColumnValue(Row As DataRow, PropertyName As String, ColumnName As String, DataTileGuid As Guid) As Object

@@ -123,8 +123,7 @@ Public Class AlertsNormalDataTileViewModel
     Private Async Function GetTotalAlertsCount(unitOfWork As IUnitOfWork) As Task(Of Integer)
         ' Copying ObjectId to a local fixes the value the query lambda captures.
         Dim computerId = ObjectId
-        Dim totalCt = Await unitOfWork.Alerts.GetAll().Where(Function(a) a.ComputerID = computerId).CountAsync()
-        Return totalCt
+        Return Await unitOfWork.Alerts.GetAll().Where(Function(a) a.ComputerID = computerId).CountAsync()
     End Function
 
     Private Async Function GetRecentAlerts(unitOfWork As IUnitOfWork) As Task(Of ObservableCollection(Of AlertViewModel))

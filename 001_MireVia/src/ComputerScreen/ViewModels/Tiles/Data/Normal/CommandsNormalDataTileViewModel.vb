@@ -196,8 +196,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
 
 #Region "Private Methods"
         Private Async Function GetRunningRemoteCommandsCount(unitOfWork As IUnitOfWork) As Task(Of Integer)
-            Dim count = Await unitOfWork.Commands.GetAll().Where(Function(rc) rc.ComputerID.Value = ObjectId AndAlso (rc.Status = 2 OrElse rc.Status = 1 OrElse rc.Status = 0)).CountAsync()
-            Return count
+            Return Await unitOfWork.Commands.GetAll().Where(Function(rc) rc.ComputerID.Value = ObjectId AndAlso (rc.Status = 2 OrElse rc.Status = 1 OrElse rc.Status = 0)).CountAsync()
         End Function
 
         Private Async Function GetRecentRemoteCommands(unitOfWork As IUnitOfWork) As Task(Of ObservableCollection(Of RemoteCommandViewModel))
@@ -216,8 +215,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
         End Function
 
         Private Async Function GetFailedCommandsCount(UnitOfWork As IUnitOfWork) As Task(Of Integer)
-            Dim count = Await UnitOfWork.Commands.GetAll.Where(Function(rC) rC.ComputerID.Value = ObjectId AndAlso (rC.Status = 4 OrElse rC.Status = -1)).CountAsync()
-            Return count
+            Return Await UnitOfWork.Commands.GetAll.Where(Function(rC) rC.ComputerID.Value = ObjectId AndAlso (rC.Status = 4 OrElse rC.Status = -1)).CountAsync()
         End Function
 #End Region
     End Class
