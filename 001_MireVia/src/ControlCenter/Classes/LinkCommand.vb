@@ -11,7 +11,7 @@ Public Class LinkCommand
     Private Shared Sub LaunchLinkDefaultBrowserAction(param As Object)
         g_WindowOpener.WebsiteInDefaultBrowser(CStr(param))
         ' The audit call uses LinksGuid and fixed values; the URL in param is not passed to it.
-        g_Audit.AuditAction("Open Legacy Link", 182, 3, Nothing, "", Constants.LinksGuid.ToString(), "Link URL")
+        g_Audit.AuditAction("Open Legacy Link", LTAuditingLib.AUDIT_EVENTS.Dataview_Opened, 3, Nothing, "", Constants.LinksGuid.ToString(), "Link URL")
     End Sub
 End Class
 End Namespace
