@@ -761,20 +761,20 @@ Public Class GeneralComputerInfo
     ''' where it would throw ArgumentOutOfRangeException.
     ''' </summary>
     Private ReadOnly minimumHeartbeat As DateTime = DateTime.MinValue.AddSeconds(3)
-    Private _lastHearbeatTime As DateTime?
+    Private _lastHeartbeatTime As DateTime?
 
     Public Property LastHeartbeatTime As DateTime?
         Get
             ' The shifted value is written back to the field, so every read while HeartbeatRunning
             ' moves the time another 3 seconds earlier. This raises no change notification.
-            If _lastHearbeatTime.HasValue AndAlso HeartbeatRunning AndAlso _lastHearbeatTime.Value > minimumHeartbeat Then
-                _lastHearbeatTime = _lastHearbeatTime.Value.AddSeconds(-3)
+            If _lastHeartbeatTime.HasValue AndAlso HeartbeatRunning AndAlso _lastHeartbeatTime.Value > minimumHeartbeat Then
+                _lastHeartbeatTime = _lastHeartbeatTime.Value.AddSeconds(-3)
             End If
-            Return _lastHearbeatTime
+            Return _lastHeartbeatTime
         End Get
 
         Set(value As DateTime?)
-            SetProperty(_lastHearbeatTime, value)
+            SetProperty(_lastHeartbeatTime, value)
         End Set
     End Property
 

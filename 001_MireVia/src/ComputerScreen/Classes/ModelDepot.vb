@@ -329,11 +329,11 @@ Namespace ComputerScreen.Classes
             End Set
         End Property
 
-        Private ReadOnly _ticketStautsesSyncObject As New Object()
+        Private ReadOnly _ticketStatusesSyncObject As New Object()
         Private _ticketStatuses As IDictionary(Of Integer, EvvaLin.Data.Models.TicketStatus)
         Public ReadOnly Property TicketStatuses() As IDictionary(Of Integer, EvvaLin.Data.Models.TicketStatus)
             Get
-                SyncLock _ticketStautsesSyncObject
+                SyncLock _ticketStatusesSyncObject
                     If _ticketStatuses Is Nothing Then
                         _ticketStatuses = GetUnitOfWork().TicketStatuses.GetAll().ToDictionary(Function(tS) tS.TicketStatusID, Function(tS) tS)
                     End If

@@ -287,10 +287,10 @@ Namespace ComputerScreen.Controls
 #End Region
 
 #Region "Commands"
-	Private ReadOnly _saveCurrentWorskspaceCommand As ICommand = New RelayCommand(AddressOf SaveCurrentWorkspaceAction, AddressOf CanSaveCurrentWorkspace)
+	Private ReadOnly _saveCurrentWorkspaceCommand As ICommand = New RelayCommand(AddressOf SaveCurrentWorkspaceAction, AddressOf CanSaveCurrentWorkspace)
 	Public ReadOnly Property SaveCurrentWorkspaceCommand As ICommand
 		Get
-			Return _saveCurrentWorskspaceCommand
+			Return _saveCurrentWorkspaceCommand
 		End Get
 	End Property
 
@@ -322,10 +322,10 @@ Namespace ComputerScreen.Controls
 		End Get
 	End Property
 
-	Private ReadOnly _pinDataTileCommmand As ICommand = New RelayCommand(AddressOf PinDataTileAction)
+	Private ReadOnly _pinDataTileCommand As ICommand = New RelayCommand(AddressOf PinDataTileAction)
 	Public ReadOnly Property PinDataTileCommand As ICommand
 		Get
-			Return _pinDataTileCommmand
+			Return _pinDataTileCommand
 		End Get
 	End Property
 

@@ -141,7 +141,7 @@ Namespace ComputerScreen.Repos
         }
 
         ' Sensor Check Action to Service Mappings
-        Private Shared _sensorCheckActionToSerice As New Dictionary(Of Int32, String) From {
+        Private Shared _sensorCheckActionToService As New Dictionary(Of Int32, String) From {
             {2048, "CURRENT"},
             {1024, "FAN"},
             {4096, "POWER"},
@@ -384,7 +384,7 @@ Namespace ComputerScreen.Repos
                                                         monitorGroup = dr(DataOutOrdinal).ToString()
                                                     End If
                                                 Case 8
-                                                    If _sensorCheckActionToSerice.ContainsKey(serviceID) Then monitorGroup = _sensorCheckActionToSerice(serviceID)
+                                                    If _sensorCheckActionToService.ContainsKey(serviceID) Then monitorGroup = _sensorCheckActionToService(serviceID)
 
                                             End Select
                                             ' An empty or one-character group shows the serviceID

@@ -5,9 +5,9 @@ Public Class FavoriteCategoryItem
     ''' AdditionalIdentifier defaults to "" when only a Guid is given. Both properties can be
     ''' reassigned after construction.
     ''' </summary>
-    Public Sub New(ByVal guid As Guid, Optional ByVal additionalIndentifier As String = "")
+    Public Sub New(ByVal guid As Guid, Optional ByVal additionalIdentifier As String = "")
         Me.Guid = guid
-        Me.AdditionalIdentifier = additionalIndentifier
+        Me.AdditionalIdentifier = additionalIdentifier
     End Sub
 
     Private _Guid As Guid

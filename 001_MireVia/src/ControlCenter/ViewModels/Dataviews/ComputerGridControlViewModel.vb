@@ -907,7 +907,7 @@ Namespace ControlCenter.ViewModels.Dataviews
             End If
         End Sub
 
-        Private Sub OpenNotImplimentedDialog(ByVal param As Object)
+        Private Sub OpenNotImplementedDialog(ByVal param As Object)
             g_WindowOpener.ShowNotImplementedDialog()
         End Sub
 

@@ -28,7 +28,7 @@ Public Class UserPreferencesViewModel
     Private _EnableContextSwitching As Boolean
     Private _AutoLaunchCommandConsole As Boolean
     Private _profilePicture As Byte()
-    Private Property _isDefaultAvater As Boolean = False
+    Private Property _isDefaultAvatar As Boolean = False
     Private _canChangeAvatar As Boolean = True
     Private _uploadProfilePictureCommand As ICommand = New RelayCommand(AddressOf UploadProfilePictureAction)
     Private _clearProfilePictureCommand As ICommand = New RelayCommand(AddressOf ClearProfilePictureAction, AddressOf CanClearProfilePictureExecute)
@@ -87,10 +87,10 @@ Public Class UserPreferencesViewModel
 
     Public Property IsDefaultAvatar As Boolean
         Get
-            Return Me._isDefaultAvater
+            Return Me._isDefaultAvatar
         End Get
         Set(value As Boolean)
-            Me._isDefaultAvater = value
+            Me._isDefaultAvatar = value
             NotifyPropertyChanged("IsDefaultAvatar")
         End Set
     End Property
@@ -379,7 +379,7 @@ Public Class UserPreferencesViewModel
                     If profilePicture.SequenceEqual(stream.ToArray()) Then
                         ' user is using default avater, disable delete button
 
-                        _isDefaultAvater = True
+                        _isDefaultAvatar = True
                     End If
                 End Using
             End If
