@@ -79,18 +79,18 @@ Namespace ComputerScreen.Controls
                                 'We're opening this from the computer screen to there's no need to filter down to only computers
                             Case EvvaLinCommon.ManagedEnums.AutoStartupCrossReferenceType.Location
                                 'Filter client rows based on location
-                                Dim clientIds = (From c In uow.Computers.GetAll() Where c.LocationID = _id Select c.ComputerID).ToList
+                                Dim computerIds = (From c In uow.Computers.GetAll() Where c.LocationID = _id Select c.ComputerID).ToList
 
                                 ' This filter runs in memory, after every startup for the
                                 ' definition has been loaded.
-                                _autoStartups = _autoStartups.Where(Function(a) clientIds.Contains(a.ComputerId)).ToList
+                                _autoStartups = _autoStartups.Where(Function(a) computerIds.Contains(a.ComputerId)).ToList
 
                             Case EvvaLinCommon.ManagedEnums.AutoStartupCrossReferenceType.Global
                                 'Filter client rows based on global/customer level
-                                Dim clientIds = (From c In uow.Computers.GetAll() Where c.ClientID = _id Select c.ComputerID).ToList
+                                Dim computerIds = (From c In uow.Computers.GetAll() Where c.ClientID = _id Select c.ComputerID).ToList
 
                                 ' Global matches computers on ClientID, not LocationID.
-                                _autoStartups = _autoStartups.Where(Function(a) clientIds.Contains(a.ComputerId)).ToList
+                                _autoStartups = _autoStartups.Where(Function(a) computerIds.Contains(a.ComputerId)).ToList
                             ' Any other type keeps every startup for the definition.
                             Case Else 'we're opening the cross reference screen from somewhere else (like Definitions)
                         End Select
