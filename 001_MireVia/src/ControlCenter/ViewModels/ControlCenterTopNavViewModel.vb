@@ -561,12 +561,12 @@ Namespace ControlCenter.ViewModels
                 ' alphabetically.
                 Dim orderedLocations = (Await _restDal.GetAllLocationsAsync).OrderBy(Function(order) order.Name).ThenBy(Function(secondOrder) secondOrder.Id)
                 For Each loc As EvvaLin.Models.Location In orderedLocations
-                    Dim cId = Convert.ToInt32(loc.Id)
-                    Dim lId = Convert.ToInt32(loc.Client.Id)
+                    Dim locationId = Convert.ToInt32(loc.Id)
+                    Dim clientId = Convert.ToInt32(loc.Client.Id)
                     ' Locations whose client is not in the client list are left out.
-                    If clientTreeItemsKV.ContainsKey(lId) Then
-                        Dim parent = clientTreeItemsKV(lId)
-                        parent.Children.Add(New SearchableTreeItem(loc.Name, cId, False, False, Nothing, Nothing, False, True) With {.ParentKey = lId, .Parent = parent})
+                    If clientTreeItemsKV.ContainsKey(clientId) Then
+                        Dim parent = clientTreeItemsKV(clientId)
+                        parent.Children.Add(New SearchableTreeItem(loc.Name, locationId, False, False, Nothing, Nothing, False, True) With {.ParentKey = clientId, .Parent = parent})
                     End If
                 Next
 
