@@ -54,17 +54,17 @@ Public Class ScheduledTaskViewModel
             frm.txtTaskName.Text = If(task Is Nothing, String.Empty, task.TaskName)
             frm.txtCommand.Text = If(task Is Nothing, String.Empty, task.Command)
             frm.dtpNextRun.Value = If(task Is Nothing, New DateTime(1972, 1, 1), task.StartTime)
-            frm.chkRepeat.Checked = CBool(task IsNot Nothing AndAlso task.Repeat)
-            frm.chkDesktop.Checked = CBool(task IsNot Nothing AndAlso task.Interactive)
+            frm.chkRepeat.Checked = task IsNot Nothing AndAlso task.Repeat
+            frm.chkDesktop.Checked = task IsNot Nothing AndAlso task.Interactive
             ' A box is checked only when its day's flag is set in DaysOfWeek; the other flags do
             ' not affect it.
-            frm.chkSun.Checked = CBool(task IsNot Nothing AndAlso (task.DaysOfWeek And EvvaLinCommon.CommonEnums.DaysOfWeek.Sun) = EvvaLinCommon.CommonEnums.DaysOfWeek.Sun)
-            frm.chkMon.Checked = CBool(task IsNot Nothing AndAlso (task.DaysOfWeek And EvvaLinCommon.CommonEnums.DaysOfWeek.Mon) = EvvaLinCommon.CommonEnums.DaysOfWeek.Mon)
-            frm.chkTue.Checked = CBool(task IsNot Nothing AndAlso (task.DaysOfWeek And EvvaLinCommon.CommonEnums.DaysOfWeek.Tue) = EvvaLinCommon.CommonEnums.DaysOfWeek.Tue)
-            frm.chkWed.Checked = CBool(task IsNot Nothing AndAlso (task.DaysOfWeek And EvvaLinCommon.CommonEnums.DaysOfWeek.Wed) = EvvaLinCommon.CommonEnums.DaysOfWeek.Wed)
-            frm.chkThr.Checked = CBool(task IsNot Nothing AndAlso (task.DaysOfWeek And EvvaLinCommon.CommonEnums.DaysOfWeek.Thu) = EvvaLinCommon.CommonEnums.DaysOfWeek.Thu)
-            frm.chkFri.Checked = CBool(task IsNot Nothing AndAlso (task.DaysOfWeek And EvvaLinCommon.CommonEnums.DaysOfWeek.Fri) = EvvaLinCommon.CommonEnums.DaysOfWeek.Fri)
-            frm.chkSat.Checked = CBool(task IsNot Nothing AndAlso (task.DaysOfWeek And EvvaLinCommon.CommonEnums.DaysOfWeek.Sat) = EvvaLinCommon.CommonEnums.DaysOfWeek.Sat)
+            frm.chkSun.Checked = task IsNot Nothing AndAlso (task.DaysOfWeek And EvvaLinCommon.CommonEnums.DaysOfWeek.Sun) = EvvaLinCommon.CommonEnums.DaysOfWeek.Sun
+            frm.chkMon.Checked = task IsNot Nothing AndAlso (task.DaysOfWeek And EvvaLinCommon.CommonEnums.DaysOfWeek.Mon) = EvvaLinCommon.CommonEnums.DaysOfWeek.Mon
+            frm.chkTue.Checked = task IsNot Nothing AndAlso (task.DaysOfWeek And EvvaLinCommon.CommonEnums.DaysOfWeek.Tue) = EvvaLinCommon.CommonEnums.DaysOfWeek.Tue
+            frm.chkWed.Checked = task IsNot Nothing AndAlso (task.DaysOfWeek And EvvaLinCommon.CommonEnums.DaysOfWeek.Wed) = EvvaLinCommon.CommonEnums.DaysOfWeek.Wed
+            frm.chkThr.Checked = task IsNot Nothing AndAlso (task.DaysOfWeek And EvvaLinCommon.CommonEnums.DaysOfWeek.Thu) = EvvaLinCommon.CommonEnums.DaysOfWeek.Thu
+            frm.chkFri.Checked = task IsNot Nothing AndAlso (task.DaysOfWeek And EvvaLinCommon.CommonEnums.DaysOfWeek.Fri) = EvvaLinCommon.CommonEnums.DaysOfWeek.Fri
+            frm.chkSat.Checked = task IsNot Nothing AndAlso (task.DaysOfWeek And EvvaLinCommon.CommonEnums.DaysOfWeek.Sat) = EvvaLinCommon.CommonEnums.DaysOfWeek.Sat
 
             ' Any result other than Cancel carries on and reads the form.
             If frm.ShowDialog() = DialogResult.Cancel Then Return Nothing
