@@ -133,8 +133,8 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Normal
                 Return
             End If
 
-            'This is a quick fix to get around an throttle issue we were seeing. Since, monitor states generally do not change super rapidly we will 
-            'only get a monitor state once for each connected control station
+            ' Monitor states seldom change quickly, so each computer's counts are fetched once into
+            ' this tile's cache, and again only when getNewData asks for fresh data.
             If Not _monitorStateCounts.ContainsKey(computerObjectId) Then
                 ' GetOrAdd keeps any entry added by another call during the await, and the fetched
                 ' counts are then discarded.
