@@ -24,13 +24,13 @@ Namespace ComputerScreen.Controls
             Me.DragMove()
         End Sub
 
-        Private Sub IsClosed() Handles Me.Closing
+        Private Sub MaintenanceModeWindow_Closing() Handles Me.Closing
             If g_OpenWindows.List.ContainsKey(nodeKey) Then
                 g_OpenWindows.List.Remove(nodeKey)
             End If
         End Sub
 
-        Private Sub ISOpened() Handles Me.Loaded
+        Private Sub MaintenanceModeWindow_Loaded() Handles Me.Loaded
             ' If the key is already taken, the earlier window stays registered and this one is not
             ' added.
             If Not g_OpenWindows.List.ContainsKey(nodeKey) Then
