@@ -133,10 +133,10 @@ Public Class CommandsComboButtonViewModel
     Private Function ButtonCanExecute(param As Object) As Boolean
         ' A null parameter, a parameter of another type, or zero or several devices all disable
         ' the button.
-        Dim pxndeviceModel = TryCast(param, IEnumerable (Of NetworkDeviceModel))
+        Dim deviceModels = TryCast(param, IEnumerable (Of NetworkDeviceModel))
 
-        If pxndeviceModel IsNot Nothing AndAlso pxndeviceModel.Count = 1 AndAlso BackingCommand IsNot Nothing Then
-            Dim device = pxndeviceModel.ElementAt(0)
+        If deviceModels IsNot Nothing AndAlso deviceModels.Count = 1 AndAlso BackingCommand IsNot Nothing Then
+            Dim device = deviceModels.ElementAt(0)
 
             Dim clientId As Integer = -1
             ' Client.Id is a string and must parse to a value of 1 or more, so a missing client,
