@@ -81,13 +81,13 @@ Namespace ControlCenter.DAL.InfiniteScrolling
 
             ' Every key must be a String; Cast throws InvalidCastException when the sequence is
             ' read otherwise.
-            Dim CurrentTickets = _contactRepo.GetByIds(keys.Cast(Of String), repoquery)
+            Dim contacts = _contactRepo.GetByIds(keys.Cast(Of String), repoquery)
             ' A Nothing or empty result yields an empty dictionary, never Nothing.
-            If CurrentTickets Is Nothing OrElse CurrentTickets.Count = 0 Then
+            If contacts Is Nothing OrElse contacts.Count = 0 Then
                 Return New Dictionary(Of Object, MireVia.ControlCenter.ViewModels.Dataviews.SystemContactModel)
             Else
                 With New Dictionary(Of Object, MireVia.ControlCenter.ViewModels.Dataviews.SystemContactModel)
-                    For Each contact In CurrentTickets
+                    For Each contact In contacts
                         ' Null entries are skipped; a repeated Id would make Add throw
                         ' ArgumentException.
                         If contact Is Nothing Then Continue For
