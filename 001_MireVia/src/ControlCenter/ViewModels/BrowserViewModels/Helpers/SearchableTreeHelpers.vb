@@ -129,7 +129,7 @@ Friend Module SearchableTreeHelpers
         End If
 
         'recursively add children
-        For Each child In CType(tree, ISearchableTreeItem).Children
+        For Each child In tree.Children
             RecursivelyAddItemsToList(child, itemList)
         Next
     End Sub
