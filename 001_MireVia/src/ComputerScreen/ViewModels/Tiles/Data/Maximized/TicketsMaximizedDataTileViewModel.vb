@@ -243,7 +243,7 @@ Public Class TicketsMaximizedDataTileViewModel
             ' Each ticket opens its own legacy form. The callback refreshes the tile when that
             ' form closes. Unlike the other messages, this one passes the ticket's ClientName as
             ' it stands rather than looking it up.
-            Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyReplyMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, ticket.ClientName, 0, "", ticket.Subject, DirectCast(ticket.TicketStatusId, Integer), ticket.TicketStatus, DirectCast(ticket.TicketPriorityId, Integer), ticket.TicketPriority, CStr(ticket.TicketOwner), CStr(ticket.TicketEmail), ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
+            Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyReplyMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, ticket.ClientName, 0, "", ticket.Subject, ticket.TicketStatusId, ticket.TicketStatus, ticket.TicketPriorityId, ticket.TicketPriority, ticket.TicketOwner, ticket.TicketEmail, ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
             Me.MessagingService.Publish(message)
         Next
     End Sub
@@ -258,7 +258,7 @@ Public Class TicketsMaximizedDataTileViewModel
 
         For Each ticket In Selection
             ' The client name is looked up by id, and "Not Selected" is used when there is none.
-            Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyCommentMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, modDBaseHelper.getClientName(ticket.ClientId, "Not Selected"), 0, "", ticket.Subject, DirectCast(ticket.TicketStatusId, Integer), ticket.TicketStatus, DirectCast(ticket.TicketPriorityId, Integer), ticket.TicketPriority, CStr(ticket.TicketOwner), CStr(ticket.TicketEmail), ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
+            Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyCommentMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, modDBaseHelper.getClientName(ticket.ClientId, "Not Selected"), 0, "", ticket.Subject, ticket.TicketStatusId, ticket.TicketStatus, ticket.TicketPriorityId, ticket.TicketPriority, ticket.TicketOwner, ticket.TicketEmail, ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
             Me.MessagingService.Publish(message)
         Next
     End Sub
@@ -272,7 +272,7 @@ Public Class TicketsMaximizedDataTileViewModel
         If Selection.Count = 0 Then Exit Sub
 
         For Each ticket In Selection
-            Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyViewMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, modDBaseHelper.getClientName(ticket.ClientId, "Not Selected"), 0, "", ticket.Subject, DirectCast(ticket.TicketStatusId, Integer), ticket.TicketStatus, DirectCast(ticket.TicketPriorityId, Integer), ticket.TicketPriority, CStr(ticket.TicketOwner), CStr(ticket.TicketEmail), ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
+            Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyViewMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, modDBaseHelper.getClientName(ticket.ClientId, "Not Selected"), 0, "", ticket.Subject, ticket.TicketStatusId, ticket.TicketStatus, ticket.TicketPriorityId, ticket.TicketPriority, ticket.TicketOwner, ticket.TicketEmail, ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
             Me.MessagingService.Publish(message)
         Next
     End Sub
@@ -288,7 +288,7 @@ Public Class TicketsMaximizedDataTileViewModel
         ' Skips only tickets that are already status 2 and owned by the current user. For example,
         ' a status-2 ticket owned by someone else is still sent.
         For Each ticket In Selection.Where(Function(t) t.TicketStatusId <> EvvaLinCommon.ManagedEnums.TicketStatuses.Open OrElse Not t.TicketOwnerId = g_Permissions.User.UserID)
-            Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyOpenTakeMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, modDBaseHelper.getClientName(ticket.ClientId, "Not Selected"), 0, "", ticket.Subject, DirectCast(ticket.TicketStatusId, Integer), ticket.TicketStatus, DirectCast(ticket.TicketPriorityId, Integer), ticket.TicketPriority, CStr(ticket.TicketOwner), CStr(ticket.TicketEmail), ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
+            Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyOpenTakeMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, modDBaseHelper.getClientName(ticket.ClientId, "Not Selected"), 0, "", ticket.Subject, ticket.TicketStatusId, ticket.TicketStatus, ticket.TicketPriorityId, ticket.TicketPriority, ticket.TicketOwner, ticket.TicketEmail, ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
             Me.MessagingService.Publish(message)
         Next
     End Sub
@@ -304,7 +304,7 @@ Public Class TicketsMaximizedDataTileViewModel
         ' Only tickets below level 5 are sent. Tickets already at 5 in a mixed selection are left
         ' out.
         For Each ticket In Selection.Where(Function(t) t.TicketLevel < 5)
-            Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyElevateMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, modDBaseHelper.getClientName(ticket.ClientId, "Not Selected"), 0, "", ticket.Subject, DirectCast(ticket.TicketStatusId, Integer), ticket.TicketStatus, DirectCast(ticket.TicketPriorityId, Integer), ticket.TicketPriority, CStr(ticket.TicketOwner), CStr(ticket.TicketEmail), ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
+            Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyElevateMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, modDBaseHelper.getClientName(ticket.ClientId, "Not Selected"), 0, "", ticket.Subject, ticket.TicketStatusId, ticket.TicketStatus, ticket.TicketPriorityId, ticket.TicketPriority, ticket.TicketOwner, ticket.TicketEmail, ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
             Me.MessagingService.Publish(message)
         Next
     End Sub
@@ -319,7 +319,7 @@ Public Class TicketsMaximizedDataTileViewModel
 
         ' Tickets already at status 3 are left out of the stall.
         For Each ticket In Selection.Where(Function(t) t.TicketStatusId <> EvvaLinCommon.ManagedEnums.TicketStatuses.Stalled)
-            Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyStallMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, modDBaseHelper.getClientName(ticket.ClientId, "Not Selected"), 0, "", ticket.Subject, DirectCast(ticket.TicketStatusId, Integer), ticket.TicketStatus, DirectCast(ticket.TicketPriorityId, Integer), ticket.TicketPriority, CStr(ticket.TicketOwner), CStr(ticket.TicketEmail), ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
+            Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyStallMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, modDBaseHelper.getClientName(ticket.ClientId, "Not Selected"), 0, "", ticket.Subject, ticket.TicketStatusId, ticket.TicketStatus, ticket.TicketPriorityId, ticket.TicketPriority, ticket.TicketOwner, ticket.TicketEmail, ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
             Me.MessagingService.Publish(message)
         Next
     End Sub
@@ -335,7 +335,7 @@ Public Class TicketsMaximizedDataTileViewModel
         ' Tickets already at status 4, the status the closed filter uses, are left out of the
         ' finish.
         For Each ticket In Selection.Where(Function(t) t.TicketStatusId <> EvvaLinCommon.ManagedEnums.TicketStatuses.Resolved)
-            Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyFinishMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, modDBaseHelper.getClientName(ticket.ClientId, "Not Selected"), 0, "", ticket.Subject, DirectCast(ticket.TicketStatusId, Integer), ticket.TicketStatus, DirectCast(ticket.TicketPriorityId, Integer), ticket.TicketPriority, CStr(ticket.TicketOwner), CStr(ticket.TicketEmail), ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
+            Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyFinishMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, modDBaseHelper.getClientName(ticket.ClientId, "Not Selected"), 0, "", ticket.Subject, ticket.TicketStatusId, ticket.TicketStatus, ticket.TicketPriorityId, ticket.TicketPriority, ticket.TicketOwner, ticket.TicketEmail, ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
             Me.MessagingService.Publish(message)
         Next
     End Sub
@@ -374,7 +374,7 @@ Public Class TicketsMaximizedDataTileViewModel
         If Selection.Count = 0 Then Exit Sub
 
         For Each ticket In Selection
-            Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyAssignMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, modDBaseHelper.getClientName(ticket.ClientId, "Not Selected"), 0, "", ticket.Subject, DirectCast(ticket.TicketStatusId, Integer), ticket.TicketStatus, DirectCast(ticket.TicketPriorityId, Integer), ticket.TicketPriority, CStr(ticket.TicketOwner), CStr(ticket.TicketEmail), ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
+            Dim message As MireVia.MessagingService.InternalCommands.IInternalCommandMessage = New MireVia.MessagingService.InternalCommands.Ticket.LegacyAssignMessage(ticket.TicketId, ObjectId, modDBaseHelper.getComputerName(ObjectId), ticket.ClientId, modDBaseHelper.getClientName(ticket.ClientId, "Not Selected"), 0, "", ticket.Subject, ticket.TicketStatusId, ticket.TicketStatus, ticket.TicketPriorityId, ticket.TicketPriority, ticket.TicketOwner, ticket.TicketEmail, ticket.StartedDate.DateTime, ticket.TicketDueDate.GetValueOrDefault().DateTime, ticket.UpdateDate.DateTime, 0, 0, g_Permissions.User.UserID) With {.Callback = AddressOf LegacyTicketFormClosingHandler}
             Me.MessagingService.Publish(message)
         Next
     End Sub
