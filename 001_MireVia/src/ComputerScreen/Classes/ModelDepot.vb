@@ -27,7 +27,7 @@ Namespace ComputerScreen.Classes
         Private Sub New()
             ' The shared factory is assigned only here, so GetUnitOfWork works only once Instance
             ' has been created.
-            _unitOfWorkFactory = New UnitOfWorkFactory(CType(objConfig.WebServerAddress, String), CType(objConfig.Username, String), CType(objConfig.Password, String))
+            _unitOfWorkFactory = New UnitOfWorkFactory(objConfig.WebServerAddress, objConfig.Username, objConfig.Password)
             ' These subscriptions keep the password and alert template caches in step with changes
             ' published elsewhere.
             MessagingService.Register(Of ModelModifiedEventMessage(Of EvvaLin.Data.Models.Password))(Me, Nothing, AddressOf PasswordsModifiedHandler)
