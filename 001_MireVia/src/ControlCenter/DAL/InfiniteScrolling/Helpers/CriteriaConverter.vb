@@ -86,7 +86,7 @@ Namespace ControlCenter.DAL.InfiniteScrolling.Helpers
         ''' in its own Values(0). An operator value of 0 means no sort and returns Nothing.
         ''' </summary>
         Public Shared Function ConvertSortOrder(ByVal sortOrder As EvvaLinCriteria) As EvvaLin.Repositories.OptionOrderBy
-            If sortOrder Is Nothing OrElse CInt(sortOrder.CriteriaOperator) = 0 Then
+            If sortOrder Is Nothing OrElse sortOrder.CriteriaOperator = EvvaLinCriteria.CriteriaOperators.Empty Then
                 Return Nothing
             End If
             Dim field = ""
