@@ -521,19 +521,19 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
                         FilterCriteria = Nothing
                     End If
                 Else
-                    Dim prop_int As Integer
+                    Dim filterPage As Integer
                     ' A filtered tile choice wins over the argument. For example, after
                     ' NormalTileSortAction(1) sets 3, PatchLoadAction(5) still applies the Failed
                     ' filter until PatchesPageChecked is set True again.
                     If _filteredPageSelected = -1 Then
                         ' prop must convert to Integer. Values outside 1 to 5 match no case and
                         ' leave FilterCriteria as it was.
-                        prop_int = CInt(prop)
+                        filterPage = CInt(prop)
                     Else
-                        prop_int = _filteredPageSelected
+                        filterPage = _filteredPageSelected
                     End If
 
-                    Select Case prop_int
+                    Select Case filterPage
                         Case 1
                             ' The value 2 is the same constant substituted for {0} in the Approved
                             ' and Missing sums of SetPatchCounts. Keep the two in step.
