@@ -215,12 +215,12 @@ Public Class UsersBrowserViewModel
 
 				' Blank names are shown as "Unset Name Value". A non-numeric Id makes
 				' Convert.ToInt32 throw, which aborts the whole rebuild into the Catch below.
-				Dim tempMana As New ManagedTreeItem(If(String.IsNullOrWhiteSpace(folder.Name), "Unset Name Value", folder.Name), Convert.ToInt32(folder.Id), ManagedType.Client, True, _
+				Dim folderItem As New ManagedTreeItem(If(String.IsNullOrWhiteSpace(folder.Name), "Unset Name Value", folder.Name), Convert.ToInt32(folder.Id), ManagedType.Client, True, _
 												 g_Permissions.SystemAccess(PermissionsManager.UserPermissions.UsersView) AndAlso g_Permissions.SystemAccess(PermissionsManager.UserPermissions.UsersEdit), Nothing, Nothing, False, True) With {.ShowKey = objConfig.globallyShowIds}
-				tempMana.Tag = folder
+				folderItem.Tag = folder
 				'Adding Child to Parent
-				MyTree.Children.Add(tempMana, False)
-				tempMana.Parent = MyTree
+				MyTree.Children.Add(folderItem, False)
+				folderItem.Parent = MyTree
 			Next
 
 			' The previous selection is mapped onto the new tree. A match with Key 0 selects the
