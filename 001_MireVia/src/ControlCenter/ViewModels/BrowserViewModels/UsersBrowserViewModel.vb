@@ -274,9 +274,7 @@ Public Class UsersBrowserViewModel
 		' The name is trimmed, so leading and trailing spaces are never stored.
 		Dim createdFolder = Await _dal.CreateUserFolderAsync(New UserFolder With {.Name = newItem.Header.Trim()})
 
-		Dim tempMana As New ManagedTreeItem(createdFolder.Name, Convert.ToInt32(createdFolder.Id), ManagedType.Client, True, True, Nothing, Nothing, False, True) With {.Tag = createdFolder, .ShowKey = objConfig.globallyShowIds}
-
-		Return tempMana
+		Return New ManagedTreeItem(createdFolder.Name, Convert.ToInt32(createdFolder.Id), ManagedType.Client, True, True, Nothing, Nothing, False, True) With {.Tag = createdFolder, .ShowKey = objConfig.globallyShowIds}
     End Function
 #End Region
 
