@@ -148,9 +148,7 @@ Public MustInherit Class ComputerScreenNormalDataTileViewModelBase
         Dim fullColumn = FullColumnName(PropertyName, DataTileGuid, ColumnName)
         ' The DataRow indexer throws if the table has no such column. A null cell comes back as
         ' DBNull.Value, not Nothing.
-        Dim columnValue = Row(fullColumn)
-
-        Return columnValue
+        Return Row(fullColumn)
     End Function
 
 End Class
