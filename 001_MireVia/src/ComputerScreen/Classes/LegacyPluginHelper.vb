@@ -64,7 +64,7 @@ Namespace ComputerScreen.Classes
 
             Private Shared Async Function InitTabPage(tab As ITabs, computerId As Integer) As Task(Of TabPage)
 
-                Dim theTab2 As TabPage
+                Dim dispatcherPage As TabPage
 
                 Try
                     ' A plugin that throws off the UI thread is retried on the WPF dispatcher
@@ -73,10 +73,10 @@ Namespace ComputerScreen.Classes
                 Catch
                 End Try
 
-                theTab2 = Nothing
-                Await System.Windows.Application.Current.Dispatcher.BeginInvoke(Sub() theTab2 = tab.ComputerInit(computerId))
+                dispatcherPage = Nothing
+                Await System.Windows.Application.Current.Dispatcher.BeginInvoke(Sub() dispatcherPage = tab.ComputerInit(computerId))
 
-                Return theTab2
+                Return dispatcherPage
             End Function
 
         End Class
