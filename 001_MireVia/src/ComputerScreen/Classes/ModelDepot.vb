@@ -287,22 +287,22 @@ Namespace ComputerScreen.Classes
                 ' Location 0 holds a client's passwords that apply to every location. The result
                 ' is those plus the ones for the requested location. When locationId is 0, only
                 ' the client-wide list is returned.
-                Dim allClients As Integer = 0
+                Dim allLocations As Integer = 0
                 If Not _passwords.ContainsKey(clientId) Then
                     _passwords.Add(clientId, New Dictionary(Of Integer, IEnumerable(Of EvvaLin.Data.Models.Password)))
                 End If
-                If Not _passwords(clientId).ContainsKey(allClients) Then
-                    _passwords(clientId).Add(allClients, GetLocationPasswords(clientId, allClients))
+                If Not _passwords(clientId).ContainsKey(allLocations) Then
+                    _passwords(clientId).Add(allLocations, GetLocationPasswords(clientId, allLocations))
                 End If
                 If Not _passwords(clientId).ContainsKey(locationId) Then
                     _passwords(clientId).Add(locationId, GetLocationPasswords(clientId, locationId))
                 End If
                 ' Concat is lazy, but both parts are lists built by ToList, so enumerating after
                 ' the lock is released reads fixed lists.
-                If locationId = allClients Then
-                    Return _passwords(clientId)(allClients)
+                If locationId = allLocations Then
+                    Return _passwords(clientId)(allLocations)
                 End If
-                Return _passwords(clientId)(allClients).Concat(_passwords(clientId)(locationId))
+                Return _passwords(clientId)(allLocations).Concat(_passwords(clientId)(locationId))
             End SyncLock
         End Function
 
