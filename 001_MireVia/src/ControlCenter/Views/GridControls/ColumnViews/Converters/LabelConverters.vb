@@ -13,21 +13,21 @@ Namespace ControlCenter.Views.GridControls.ColumnViews.Converters
         Public Function Convert(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.Convert
             ' Expects the whole model; anything else leaves the cell unset.
             If value Is Nothing OrElse Not TypeOf value Is MireVia.ControlCenter.ViewModels.Dataviews.ComputerModel Then Return DependencyProperty.UnsetValue
-            Dim MinuteConverter As Integer = 0
-            Dim temp As Long = 0
+            Dim minutes As Integer = 0
+            Dim uptimeMinutes As Long = 0
             Try
                 ' A null uptime counts as 0 and shows "0m".
-                temp = CType(value, MireVia.ControlCenter.ViewModels.Dataviews.ComputerModel).SystemUptime.GetValueOrDefault()
-                MinuteConverter = System.Convert.ToInt32(temp)
+                uptimeMinutes = CType(value, MireVia.ControlCenter.ViewModels.Dataviews.ComputerModel).SystemUptime.GetValueOrDefault()
+                minutes = System.Convert.ToInt32(uptimeMinutes)
             Catch ex As OverflowException
-                g_Logger.LogException(ex, $"MINUTES={temp}")
-                MinuteConverter = Integer.MaxValue
+                g_Logger.LogException(ex, $"MINUTES={uptimeMinutes}")
+                minutes = Integer.MaxValue
             Catch ex As Exception
-                g_Logger.LogException(ex, $"MINUTES={temp}")
+                g_Logger.LogException(ex, $"MINUTES={uptimeMinutes}")
             End Try
-            If MinuteConverter = 0 Then Return "0m"
+            If minutes = 0 Then Return "0m"
             Dim Output As String = ""
-            Dim t As New TimeSpan(0, MinuteConverter, 0)
+            Dim t As New TimeSpan(0, minutes, 0)
             ' Zero parts are dropped, e.g. 1440 gives "1d " and 61 gives "1h 1m". A negative count
             ' passes no check and yields an empty string.
             If t.Days > 0 Then Output += CType(t.Days, String) + "d "
