@@ -508,13 +508,13 @@ Public Class MembershipModalViewModel
 
                      End Sub).ContinueWith(Sub(t) DialogService.ShowDialog(t.Exception.GetBaseException().Message, "Error", 0), System.Threading.CancellationToken.None, TaskContinuationOptions.OnlyOnFaulted, TaskScheduler.FromCurrentSynchronizationContext())
 
-            ' Asks about group evaluation only when membership rows actually changed. A result of
-            ' 2 sends agent command 16.
+            ' Asks about group evaluation only when membership rows actually changed. A Yes sends
+            ' the RebuildSubgroups agent command.
             If removeSGQuery.Count > 0 OrElse removeSGWCQuery.Count > 0 OrElse addSGQuery.Count > 0 Then
                 Dim message As String = "Applying patch policy settings. Please wait 60 seconds for the command to execute." & Environment.NewLine & Environment.NewLine & "Group assignment will also need to be evaluated, which can take a few minutes." & Environment.NewLine & "Would you like to evaluate groups now?"
                 Dim result As Integer = DialogService.ShowDialog(message, "Group Settings Changed", 2)
-                If result = 2 Then
-                    SendDBAgentCommand(16, New String() {})
+                If result = IDialogService.DialogResult.Yes Then
+                    SendDBAgentCommand(DBAgentCommands.RebuildSubgroups, New String() {})
                 End If
             Else
                 DialogService.ShowDialog("Applying patch policy settings. Please wait 60 seconds for the command to execute.", "Sent Command", 0)
@@ -596,9 +596,9 @@ Public Class MembershipModalViewModel
         OverlayVisibility = Visibility.Visible
         If Not CurrentComputersCollection Is Nothing AndAlso CurrentComputersCollection.Count > 0 Then
             Dim result As Integer = DialogService.ShowDialog("Would you like to keep Autojoined devices?", "Membership change", 2)
-            ' Only result 3 clears the list. Any other answer keeps the auto-joined devices as
+            ' Only No clears the list. Any other answer keeps the auto-joined devices as
             ' manual members.
-            If result = 3 Then
+            If result = IDialogService.DialogResult.No Then
                 CurrentComputersCollection.Clear()
             End If
         End If
@@ -617,7 +617,7 @@ Public Class MembershipModalViewModel
         OverlayVisibility = Visibility.Visible
         Dim result As Integer = DialogService.ShowDialog("Changing membership type will remove the current members of the group. Continue?", "Warning", 2)
 
-        If result = 2 Then
+        If result = IDialogService.DialogResult.Yes Then
             ShowAutoPopulation()
         Else
             ' Reverting to manual goes through the setter, so PopulationType returns to 1 and

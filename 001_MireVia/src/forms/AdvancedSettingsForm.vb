@@ -154,7 +154,7 @@ Public Class AdvancedSettingsForm
             _advancedConfig.Heartbeat = GetHeartbeatSettings()
             _advancedConfig.Replication = GetReplicationSettings()
             _advancedConfigRepo.Set(_advancedConfig)
-            SendDBAgentCommand(1)
+            SendDBAgentCommand(DBAgentCommands.Restart)
             ' This is reached only after Set and the agent command both succeed.
             _dataChanged = False
         Catch ex As Exception
