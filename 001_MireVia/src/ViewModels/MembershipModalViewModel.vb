@@ -703,8 +703,7 @@ Public Class MembershipModalViewModel
     ''' Every call creates a separate unit of work from the factory.
     ''' </summary>
     Private Function GetUnitOfWork() As EvvaLin.Data.Access.Interfaces.IUnitOfWork
-        Dim unitOfWork = _unitOfWorkFactory.CreateUnitOfWork
-        Return unitOfWork
+        Return _unitOfWorkFactory.CreateUnitOfWork
     End Function
 
 End Class

@@ -1117,8 +1117,7 @@ Public Class PatchDashboardPatchesViewModel
 
     Public ReadOnly Property OpenComputerScreenCommand As ICommand
         Get
-            Dim ResultCommand As ICommand = _openComputerScreen
-            Return ResultCommand
+            Return _openComputerScreen
         End Get
     End Property
 

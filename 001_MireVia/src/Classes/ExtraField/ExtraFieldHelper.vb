@@ -149,8 +149,7 @@ Public Class ExtraFieldHelper
       old_id = fieldData.ExtraFieldID
     Next
 
-    Dim result = extraFields.Values.OrderBy(Function(ef) ef.Sort).ThenBy(Function(ef) ef.Name).ToList()
-    Return result
+    Return extraFields.Values.OrderBy(Function(ef) ef.Sort).ThenBy(Function(ef) ef.Name).ToList()
   End Function
 
 End Class
