@@ -423,8 +423,8 @@ Public Class PatchDashboardPatchesViewModel
 
                 _myContextMenuHelper.HideSomeMenus = True
 
-                Dim RemoteCommadsSubMenu As IContextSubMenu = ContextSubMenu.CreateLocalizedSubMenu("Global", "Commands")
-                RemoteCommadsSubMenu.AppendCollection(_myContextMenuHelper.BuildRemoteCommandsMenuForPatching)
+                Dim RemoteCommandsSubMenu As IContextSubMenu = ContextSubMenu.CreateLocalizedSubMenu("Global", "Commands")
+                RemoteCommandsSubMenu.AppendCollection(_myContextMenuHelper.BuildRemoteCommandsMenuForPatching)
 
                 Dim LTScriptsSubMenu As IContextSubMenu = ContextSubMenu.CreateLocalizedSubMenu("Global", "Scripts")
                 LTScriptsSubMenu.AppendCollection(_myContextMenuHelper.BuildScriptsMenuForComputer)
@@ -443,7 +443,7 @@ Public Class PatchDashboardPatchesViewModel
                 Dim CreateTicketMenuItem As IContextMenuItem = New ContextMenuItem() With {.Command = _myContextMenuHelper.CreateTicketCommand, .DisplayText = Localization.LocalizationService.Instance.GetString("Global", "CreateTicket", True)}
 
                 ' Fixed items come first, in this order, and plugin items are appended after them.
-                For Each myMenu As IContextMenuBaseItem In New IContextMenuBaseItem() {RemoteCommadsSubMenu, LTScriptsSubMenu, DataviewsSubMenu, RedirectorsSubMenu, FasTalkMenuItem, SetMaintenanceModelMenuItem, ClearMaintenanceModeMenuItem, CreateTicketMenuItem}
+                For Each myMenu As IContextMenuBaseItem In New IContextMenuBaseItem() {RemoteCommandsSubMenu, LTScriptsSubMenu, DataviewsSubMenu, RedirectorsSubMenu, FasTalkMenuItem, SetMaintenanceModelMenuItem, ClearMaintenanceModeMenuItem, CreateTicketMenuItem}
                     myOnDemandMenuItems.Add(myMenu)
                 Next
 

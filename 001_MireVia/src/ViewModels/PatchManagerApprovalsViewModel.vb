@@ -140,13 +140,13 @@ Namespace ViewModels
             End Set
         End Property
 
-        Private _apprrovalPolicyCollection As ObservableCollection(Of String)
+        Private _approvalPolicyCollection As ObservableCollection(Of String)
         Public Property ApprovalPolicyCollection As ObservableCollection(Of String)
             Get
-                Return _apprrovalPolicyCollection
+                Return _approvalPolicyCollection
             End Get
             Set(ByVal value As ObservableCollection(Of String))
-                SetProperty(_apprrovalPolicyCollection, value, "ApprovalPolicyCollection")
+                SetProperty(_approvalPolicyCollection, value, "ApprovalPolicyCollection")
             End Set
         End Property
 

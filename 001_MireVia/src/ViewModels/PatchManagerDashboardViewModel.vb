@@ -71,7 +71,7 @@ Public Class PatchManagerDashboardViewModel
         End Set
     End Property
 
-    Sub New(showOverlay As Action, hideOverlay As Action, showLoad As Action, hideLoad As Action, initalOpen As Boolean, unitOfWorkFactory As IUnitOfWorkFactory)
+    Sub New(showOverlay As Action, hideOverlay As Action, showLoad As Action, hideLoad As Action, initialOpen As Boolean, unitOfWorkFactory As IUnitOfWorkFactory)
         'when this is constructed for the first time on the client screen, set the current repo and add watch bindings on success, this will work for admins too
         _unitOfWorkFactory = unitOfWorkFactory
         HideOverlayAction = hideOverlay

@@ -1339,7 +1339,7 @@ Namespace ViewModels
         Public Sub SavePolicyWOrk(ByVal NoRefresh As Boolean, savePolicy As InstallSoftwarePolicy)
             With savePolicy
                 Dim _repo = GetUnitOfWork()
-                Dim nonexistentPolicymID As Integer = savePolicy.ID
+                Dim savedPolicyID As Integer = savePolicy.ID
 
                 _repo.InstallSoftwarePolicies.Update(savePolicy)
                 _repo.CommitChanges()
@@ -1351,7 +1351,7 @@ Namespace ViewModels
                     ' renaming the last of three policies so it sorts first moves it from index 2
                     ' to 0, so it is found again by ID. With NoRefresh, the index restored by
                     ' RefreshPolicyList is kept and the user's new selection stands.
-                    SelectedPolicy = _softwarePoliciesID.FindIndex(Function(c As Integer) c = nonexistentPolicymID)
+                    SelectedPolicy = _softwarePoliciesID.FindIndex(Function(c As Integer) c = savedPolicyID)
                 End If
                 ' This runs while saveThreadActive is still True, which keeps ShowPolicy from
                 ' prompting to save the changes being saved now. The flag is cleared only

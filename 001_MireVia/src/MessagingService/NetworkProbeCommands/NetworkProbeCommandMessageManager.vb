@@ -195,12 +195,12 @@ Namespace MessagingService.NetworkProbeCommands
 
             ' The title is the localized "NetworkProbeCommand" text followed by the command name
             ' in double quotes.
-            Dim n_m As NotificationMessage = New NotificationMessage($"{LocalizationService.Instance.GetString("Global", "NetworkProbeCommand")} ""{message.CommandName}""", message_detail, target_name, DateTime.Now)
-            n_m.Type = NotificationMessageType.NetworkProbeCommand
-            n_m.Severity = NotificationMessageSeverity.Notification
-            n_m.Tag = New ComputerScreen.Classes.ComputerScreenNotificationTag(message.ProbeId)
-            SetNotificationGrade(n_m, message.NetworkProbeCommandStatus)
-            _messagingService.Publish(n_m)
+            Dim notification As NotificationMessage = New NotificationMessage($"{LocalizationService.Instance.GetString("Global", "NetworkProbeCommand")} ""{message.CommandName}""", message_detail, target_name, DateTime.Now)
+            notification.Type = NotificationMessageType.NetworkProbeCommand
+            notification.Severity = NotificationMessageSeverity.Notification
+            notification.Tag = New ComputerScreen.Classes.ComputerScreenNotificationTag(message.ProbeId)
+            SetNotificationGrade(notification, message.NetworkProbeCommandStatus)
+            _messagingService.Publish(notification)
         End Sub
 #End Region
 

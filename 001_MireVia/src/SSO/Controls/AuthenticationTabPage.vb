@@ -117,9 +117,9 @@ Public Class AuthenticationTabPage
 
         Try
             KillChildren()
-            Dim Da As New DatabaseAccess()
-            Dim config As SsoConfig = Await Da.GetSsoConfigAsync
-            Dim Ha As New HttpHelper(config.FQDN)
+            Dim access As New DatabaseAccess()
+            Dim config As SsoConfig = Await access.GetSsoConfigAsync
+            Dim httpHelper As New HttpHelper(config.FQDN)
             Dim control As ISsoConfigControl = Nothing
             ' The UseSso setting chooses the child: maintaining an existing setup or creating the
             ' initial one.
@@ -128,7 +128,7 @@ Public Class AuthenticationTabPage
             Else
                 control = New InitialConfig
             End If
-            control.Init(config, Da, Ha)
+            control.Init(config, access, httpHelper)
             AddHandler control.ReloadRequested, AddressOf ChildControl_ReloadRequested
             Controls.Add(control)
             Me.Enabled = True

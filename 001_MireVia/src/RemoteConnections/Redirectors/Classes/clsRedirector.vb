@@ -128,7 +128,7 @@ Public Class Redirector
     ''' This overload matches the Process.Exited signature, so it runs on the thread that raises the
     ''' event.
     ''' </summary>
-    Public Sub DoRunAfterProcess(ByVal sTATE As Object, ByVal e As EventArgs)
+    Public Sub DoRunAfterProcess(ByVal sender As Object, ByVal e As EventArgs)
         DoRunAfterProcess()
     End Sub
     Public Sub DoRunAfterProcess()

@@ -172,7 +172,7 @@ Namespace RemoteConnections.Tunnels.Controls.ViewModels
         ''' Runs on a thread-pool thread. Errors are logged and not rethrown, so one failed refresh
         ''' does not affect the next tick.
         ''' </summary>
-        Private Sub HandleRefreshTimerAction(sedner As Object, e As ElapsedEventArgs)
+        Private Sub HandleRefreshTimerAction(sender As Object, e As ElapsedEventArgs)
             Try
                 UpdateDataPoints()
             Catch ex As Exception
