@@ -41,7 +41,7 @@ Namespace ViewModels
         Private _showLoadAction As Action
         Private _initialSetupNeeded As Boolean
         Private saveThreadActive As Boolean
-        Private Const NO_GROUPS As String = "This policy isn't applied to any patching groups" 'Don't change this without checking for it first (#2837)
+        Private Const NO_GROUPS As String = "This policy isn't applied to any patching groups" 'AppliedTo is compared with this text to tell whether the policy has any groups
 
 
 #End Region
