@@ -23,7 +23,7 @@ Namespace ViewModels
         ' will hold the edited data before it is applied back to the titles collection
         Private _editTitle As String
         ' allows the action to cancel an edit by showing the cancel button
-        Private _cancelTitleVisiblility As Visibility = Visibility.Hidden
+        Private _cancelTitleVisibility As Visibility = Visibility.Hidden
         ' allows of a save of an update to the title collection or adding a new title to the title collection
         Private _titleButton As String = "ADD"
         'Actions
@@ -87,10 +87,10 @@ Namespace ViewModels
         ' allows the action to cancel an edit by showing the cancel button
         Public Property CancelTitleVisibility As Visibility
             Get
-                Return _cancelTitleVisiblility
+                Return _cancelTitleVisibility
             End Get
             Set(value As Visibility)
-                SetProperty(Of Visibility)(_cancelTitleVisiblility, value, "CancelTitleVisibility")
+                SetProperty(Of Visibility)(_cancelTitleVisibility, value, "CancelTitleVisibility")
             End Set
         End Property
 

@@ -1186,7 +1186,7 @@ Public Class PatchDashboardPatchesViewModel
                     If TypeOf _menuItem Is ContextMenuItem Then
 
                         Dim cmi As ContextMenuItem = CType(_menuItem, ContextMenuItem)
-                        CType(DXMenu.MenuInfo.Menu, PopupMenu).Items.Add(ConvertContextMenutItemToBarButton(cmi))
+                        CType(DXMenu.MenuInfo.Menu, PopupMenu).Items.Add(ConvertContextMenuItemToBarButton(cmi))
 
                     Else
 
@@ -1581,7 +1581,7 @@ Public Class PatchDashboardPatchesViewModel
     ''' <summary>
     ''' The item's Tag becomes the button's CommandParameter.
     ''' </summary>
-    Private Function ConvertContextMenutItemToBarButton(cmi As ContextMenuItem) As BarButtonItem
+    Private Function ConvertContextMenuItemToBarButton(cmi As ContextMenuItem) As BarButtonItem
         Dim result As New BarButtonItem
         result.Content = cmi.DisplayText
         result.Command = cmi.Command
@@ -1600,7 +1600,7 @@ Public Class PatchDashboardPatchesViewModel
         For Each child As IContextMenuBaseItem In parentCsm.Children
             If TypeOf child Is ContextMenuItem Then
                 Dim cmi As ContextMenuItem = CType(child, ContextMenuItem)
-                result.Items.Add(ConvertContextMenutItemToBarButton(cmi))
+                result.Items.Add(ConvertContextMenuItemToBarButton(cmi))
             Else
                 Dim csm As ContextSubMenu = CType(child, ContextSubMenu)
                 result.Items.Add(ConvertContextSubMenuToBarSubItem(csm))

@@ -291,40 +291,40 @@ Public Class PatchManagerGroupsViewModel
         End Set
     End Property
 
-    Private _groupDetailsVisiblility As Windows.Visibility
+    Private _groupDetailsVisibility As Windows.Visibility
     Property GroupDetailsVisibility As Windows.Visibility
         Get
-            Return _groupDetailsVisiblility
+            Return _groupDetailsVisibility
         End Get
         Set(value As Windows.Visibility)
-            SetProperty(_groupDetailsVisiblility, value, "GroupDetailsVisibility")
+            SetProperty(_groupDetailsVisibility, value, "GroupDetailsVisibility")
         End Set
     End Property
-    Private _installDetailsVisiblility As Windows.Visibility
+    Private _installDetailsVisibility As Windows.Visibility
     Property InstallDetailsVisibility As Windows.Visibility
         Get
-            Return _installDetailsVisiblility
+            Return _installDetailsVisibility
         End Get
         Set(value As Windows.Visibility)
-            SetProperty(_installDetailsVisiblility, value, "InstallDetailsVisibility")
+            SetProperty(_installDetailsVisibility, value, "InstallDetailsVisibility")
         End Set
     End Property
-    Private _installScheduleCustomInfoVisiblility As Windows.Visibility
+    Private _installScheduleCustomInfoVisibility As Windows.Visibility
     Property InstallScheduleCustomInfoVisibility As Windows.Visibility
         Get
-            Return _installScheduleCustomInfoVisiblility
+            Return _installScheduleCustomInfoVisibility
         End Get
         Set(value As Windows.Visibility)
-            SetProperty(_installScheduleCustomInfoVisiblility, value, "InstallScheduleCustomInfoVisibility")
+            SetProperty(_installScheduleCustomInfoVisibility, value, "InstallScheduleCustomInfoVisibility")
         End Set
     End Property
-    Private _softwareDetailsVisiblility As Windows.Visibility
+    Private _softwareDetailsVisibility As Windows.Visibility
     Property SoftwareDetailsVisibility As Windows.Visibility
         Get
-            Return _softwareDetailsVisiblility
+            Return _softwareDetailsVisibility
         End Get
         Set(value As Windows.Visibility)
-            SetProperty(_softwareDetailsVisiblility, value, "SoftwareDetailsVisibility")
+            SetProperty(_softwareDetailsVisibility, value, "SoftwareDetailsVisibility")
         End Set
     End Property
     Private _softwareManualScheduleTextVisibility As Windows.Visibility = Windows.Visibility.Collapsed
@@ -336,71 +336,71 @@ Public Class PatchManagerGroupsViewModel
             SetProperty(_softwareManualScheduleTextVisibility, value, "SoftwareManualScheduleTextVisibility")
         End Set
     End Property
-    Private _softwareScheduleCustomInfoVisiblility As Windows.Visibility
+    Private _softwareScheduleCustomInfoVisibility As Windows.Visibility
     Property SoftwareScheduleCustomInfoVisibility As Windows.Visibility
         Get
-            Return _softwareScheduleCustomInfoVisiblility
+            Return _softwareScheduleCustomInfoVisibility
         End Get
         Set(value As Windows.Visibility)
-            SetProperty(_softwareScheduleCustomInfoVisiblility, value, "SoftwareScheduleCustomInfoVisibility")
+            SetProperty(_softwareScheduleCustomInfoVisibility, value, "SoftwareScheduleCustomInfoVisibility")
         End Set
     End Property
-    Private _rebootDetailsVisiblility As Windows.Visibility
+    Private _rebootDetailsVisibility As Windows.Visibility
     Property RebootDetailsVisibility As Windows.Visibility
         Get
-            Return _rebootDetailsVisiblility
+            Return _rebootDetailsVisibility
         End Get
         Set(value As Windows.Visibility)
-            SetProperty(_rebootDetailsVisiblility, value, "RebootDetailsVisibility")
+            SetProperty(_rebootDetailsVisibility, value, "RebootDetailsVisibility")
         End Set
     End Property
 
-    Private _rebootScheduleVisiblility As Windows.Visibility
+    Private _rebootScheduleVisibility As Windows.Visibility
     Property RebootScheduleVisibility As Windows.Visibility
         Get
-            Return _rebootScheduleVisiblility
+            Return _rebootScheduleVisibility
         End Get
         Set(value As Windows.Visibility)
-            SetProperty(_rebootScheduleVisiblility, value, "RebootScheduleVisibility")
+            SetProperty(_rebootScheduleVisibility, value, "RebootScheduleVisibility")
         End Set
     End Property
 
-    Private _rebootScheduleCustomInfoVisiblility As Windows.Visibility
+    Private _rebootScheduleCustomInfoVisibility As Windows.Visibility
     Property RebootScheduleCustomInfoVisibility As Windows.Visibility
         Get
-            Return _rebootScheduleCustomInfoVisiblility
+            Return _rebootScheduleCustomInfoVisibility
         End Get
         Set(value As Windows.Visibility)
-            SetProperty(_rebootScheduleCustomInfoVisiblility, value, "RebootScheduleCustomInfoVisibility")
+            SetProperty(_rebootScheduleCustomInfoVisibility, value, "RebootScheduleCustomInfoVisibility")
         End Set
     End Property
 
-    Private _approvalDetailsVisiblility As Windows.Visibility
+    Private _approvalDetailsVisibility As Windows.Visibility
     Property ApprovalDetailsVisibility As Windows.Visibility
         Get
-            Return _approvalDetailsVisiblility
+            Return _approvalDetailsVisibility
         End Get
         Set(value As Windows.Visibility)
-            SetProperty(_approvalDetailsVisiblility, value, "ApprovalDetailsVisibility")
+            SetProperty(_approvalDetailsVisibility, value, "ApprovalDetailsVisibility")
         End Set
     End Property
-    Private _emptyApprovalDetailsVisiblility As Windows.Visibility
+    Private _emptyApprovalDetailsVisibility As Windows.Visibility
     Property EmptyApprovalDetailsVisibility As Windows.Visibility
         Get
-            Return _emptyApprovalDetailsVisiblility
+            Return _emptyApprovalDetailsVisibility
         End Get
         Set(value As Windows.Visibility)
-            SetProperty(_emptyApprovalDetailsVisiblility, value, "EmptyApprovalDetailsVisibility")
+            SetProperty(_emptyApprovalDetailsVisibility, value, "EmptyApprovalDetailsVisibility")
         End Set
     End Property
 
-    Private _linkedLabelVisiblility As Windows.Visibility = Windows.Visibility.Hidden
+    Private _linkedLabelVisibility As Windows.Visibility = Windows.Visibility.Hidden
     Property LinkedLabelVisibility As Windows.Visibility
         Get
-            Return _linkedLabelVisiblility
+            Return _linkedLabelVisibility
         End Get
         Set(value As Windows.Visibility)
-            SetProperty(_linkedLabelVisiblility, value, "LinkedLabelVisibility")
+            SetProperty(_linkedLabelVisibility, value, "LinkedLabelVisibility")
         End Set
     End Property
 

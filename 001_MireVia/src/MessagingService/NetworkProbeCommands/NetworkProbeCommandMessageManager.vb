@@ -217,7 +217,7 @@ Namespace MessagingService.NetworkProbeCommands
 
             _cacheRepo = IoC.Instance.GetInstance(Of IRepositoryAccessCached)()
 
-            _messagingService.Register(Of INetworkProbeCommandMessage)(Me, Nothing, AddressOf RecieveNetworkProbeCommandMessage)
+            _messagingService.Register(Of INetworkProbeCommandMessage)(Me, Nothing, AddressOf ReceiveNetworkProbeCommandMessage)
 
             BuildNetworkProbeCommandMessageHandlersJumpTable()
 
@@ -228,7 +228,7 @@ Namespace MessagingService.NetworkProbeCommands
 
         End Sub
 
-        Private Sub RecieveNetworkProbeCommandMessage(ByVal message As INetworkProbeCommandMessage)
+        Private Sub ReceiveNetworkProbeCommandMessage(ByVal message As INetworkProbeCommandMessage)
             Dim probeClientName As String = GetProbeClientName(message.ProbeId)
             Dim CommandRecId As Integer
 
