@@ -47,7 +47,7 @@ Namespace ActionService.Services
                             ' Each client is updated and then audited separately.
                             ' GenerateUpdateBackup runs after that row's update statement.
                             _db.Execute(String.Format("Update Clients Set Permissions=0 Where ClientID={0}", row("ClientID")), False)
-                            g_Audit.AuditAction("Cleared", 98, CInt(row("ClientID")), _db, GenerateUpdateBackup(LocalizationService.GetString("Global", "Clients", True), CInt(row("ClientID")), "ClientID", _db), "", "")
+                            g_Audit.AuditAction("Cleared", frmMain.gObjectType.Action, CInt(row("ClientID")), _db, GenerateUpdateBackup(LocalizationService.GetString("Global", "Clients", True), CInt(row("ClientID")), "ClientID", _db), "", "")
                         Next
                     End Using
                 End If
@@ -67,7 +67,7 @@ Namespace ActionService.Services
                     ' Permissions=0 is the value CopyPermissions looks for when choosing which
                     ' clients to copy to.
                     _db.Execute(String.Format("Update Clients Set Permissions=0 Where ClientID={0};", targetId), False)
-                    g_Audit.AuditAction("Cleared", 98, CInt(targetId), _db, GenerateUpdateBackup(LocalizationService.GetString("Global", "Clients", True), CInt(targetId), "ClientID", _db), "", "")
+                    g_Audit.AuditAction("Cleared", frmMain.gObjectType.Action, CInt(targetId), _db, GenerateUpdateBackup(LocalizationService.GetString("Global", "Clients", True), CInt(targetId), "ClientID", _db), "", "")
                 End If
             Catch ex As Exception
                 g_Logger.LogException(ex, Nothing)
@@ -103,7 +103,7 @@ Namespace ActionService.Services
                             _db.Execute("Insert Into Permissions (PermID,ClassID,Permission) Values " & permData, False)
                             Dim backup As String = GenerateUpdateBackup(LocalizationService.GetString("Global", "Clients", True), CInt(row("ClientID")), "ClientID", _db)
                             _db.Execute("Update Clients Set Permissions=" & newPermID & " Where ClientID=" & row("ClientID").ToString, False)
-                            g_Audit.AuditAction("Set", 98, CInt(row("ClientID")), _db, backup, "", "")
+                            g_Audit.AuditAction("Set", frmMain.gObjectType.Action, CInt(row("ClientID")), _db, backup, "", "")
                         End If
                     Next
                 End Using
