@@ -67,7 +67,7 @@ Namespace ActionService.Services
                     ' Permissions=0 is the value CopyPermissions looks for when choosing which
                     ' clients to copy to.
                     _db.Execute(String.Format("Update Clients Set Permissions=0 Where ClientID={0};", targetId), False)
-                    g_Audit.AuditAction("Cleared", frmMain.gObjectType.Action, CInt(targetId), _db, GenerateUpdateBackup(LocalizationService.GetString("Global", "Clients", True), CInt(targetId), "ClientID", _db), "", "")
+                    g_Audit.AuditAction("Cleared", frmMain.gObjectType.Action, targetId, _db, GenerateUpdateBackup(LocalizationService.GetString("Global", "Clients", True), targetId, "ClientID", _db), "", "")
                 End If
             Catch ex As Exception
                 g_Logger.LogException(ex, Nothing)
