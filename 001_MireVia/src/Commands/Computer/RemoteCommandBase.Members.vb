@@ -11,8 +11,7 @@ Namespace Commands.Computer
         Protected dal As IControlCenterDAL
 
         ''' <summary>
-        ''' The same data access under the names some commands use (ProcedureResults from the days
-        ''' the helpers took the procedure results form).
+        ''' The same data access under the other names some commands use.
         ''' </summary>
         Protected ReadOnly Property ProcedureResults As IControlCenterDAL
             Get

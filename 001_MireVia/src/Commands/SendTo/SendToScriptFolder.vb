@@ -175,7 +175,7 @@ Public Class SendToScriptFolder
                 Return
             End If
 
-            'Change of plan now, use the restdal
+            ' Each script is moved by a patch through the REST data access.
             Dim tasks As New List(Of Task(Of EvvaLin.Models.Script))
             ' One operation list is shared by every patch call. Each script gets the same replace
             ' of its folder id with the selected folder's key.
