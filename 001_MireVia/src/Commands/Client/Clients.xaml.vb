@@ -286,7 +286,7 @@ Namespace Commands.Client
 
             ' Only this TargetedObject path writes an audit entry. The model-typed overloads below
             ' do not audit.
-            g_Audit.AuditAction("Send Web Password Email Command Accomplished", 3, 0, Nothing, "", "", "")
+            g_Audit.AuditAction("Send Web Password Email Command Accomplished", AuditActionType.ControlCenter, 0, Nothing, "", "", "")
         End Sub
 
         Private Sub SendWebPasswordEmail(clientModel As EvvaLin.Models.Client)

@@ -352,14 +352,14 @@ Module HelperMethods
         ' target. Unsupported types are ignored without logging.
         If TypeOf parameter Is Integer Then
             Dim cid As Integer = DirectCast(parameter, Integer)
-            dal.AuditAction(String.Format("{0} command accomplished on computer", name), 3, cid)
+            dal.AuditAction(String.Format("{0} command accomplished on computer", name), AuditActionType.ControlCenter, cid)
             ControlCenter.Classes.LegacyConsole.WriteSentCommand(name, cid, ManagedType.Computer)
         ElseIf TypeOf parameter Is IEnumerable(Of Integer) Then
             Dim str As String = String.Join(",", DirectCast(parameter, IEnumerable(Of Integer)))
             If Not String.IsNullOrEmpty(str) Then
                 ' A list is audited as one row with id 0 and the joined ids in the text. Legacy
                 ' entries are then written one per computer.
-                dal.AuditAction(String.Format("{0} command accomplished on list of computers: {1}", name, str), 3, 0)
+                dal.AuditAction(String.Format("{0} command accomplished on list of computers: {1}", name, str), AuditActionType.ControlCenter, 0)
                 For Each id As Integer In DirectCast(parameter, IEnumerable(Of Integer))
                     ControlCenter.Classes.LegacyConsole.WriteSentCommand(name, id, ManagedType.Computer)
                 Next
@@ -368,14 +368,14 @@ Module HelperMethods
             Dim targetedObject As IxbeDor.Classes.TargetedObject = DirectCast(parameter, IxbeDor.Classes.TargetedObject)
             ' The target type is written into the text, and TargetId is cast with DirectCast, so a
             ' non-Integer TargetId throws here.
-            dal.AuditAction(String.Format("{0} command accomplished: ManagedTypeFlag = {1}", name, [Enum].GetName(GetType(ManagedType), targetedObject.TargetType)), 3, DirectCast(targetedObject.TargetId, Integer))
+            dal.AuditAction(String.Format("{0} command accomplished: ManagedTypeFlag = {1}", name, [Enum].GetName(GetType(ManagedType), targetedObject.TargetType)), AuditActionType.ControlCenter, DirectCast(targetedObject.TargetId, Integer))
             ControlCenter.Classes.LegacyConsole.WriteSentCommand(name, DirectCast(targetedObject.TargetId, Integer), targetedObject.TargetType)
         ElseIf TypeOf parameter Is EvvaLin.Models.Computer Then
             Dim cid As Integer = 0
             ' A Computer model whose Id does not parse is neither audited nor written to the
             ' legacy console.
             If Integer.TryParse(CType(parameter, EvvaLin.Models.Computer).Id, cid) Then
-                dal.AuditAction(String.Format("{0} command accomplished on computer", name), 3, cid)
+                dal.AuditAction(String.Format("{0} command accomplished on computer", name), AuditActionType.ControlCenter, cid)
                 ControlCenter.Classes.LegacyConsole.WriteSentCommand(name, cid, ManagedType.Computer)
             End If
         ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) Then
@@ -384,7 +384,7 @@ Module HelperMethods
                 ' Convert.ToInt32 in the loop below throws for a non-numeric Id. By then the
                 ' combined audit row has already been written.
                 Dim str As String = String.Join(", ", c.Select(Function(c1 As EvvaLin.Models.Computer) c1.Id))
-                dal.AuditAction(String.Format("{0} command accomplished on list of computers: {1}", name, str), 3, 0)
+                dal.AuditAction(String.Format("{0} command accomplished on list of computers: {1}", name, str), AuditActionType.ControlCenter, 0)
                 For Each computer As EvvaLin.Models.Computer In c
                     ControlCenter.Classes.LegacyConsole.WriteSentCommand(name, Convert.ToInt32(computer.Id), ManagedType.Computer)
                 Next
@@ -392,22 +392,22 @@ Module HelperMethods
         ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Search) Then
             Dim c As IEnumerable(Of EvvaLin.Models.Search) = DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Search))
             If c.Count() <> 0 Then
-                dal.AuditAction(String.Format("{0} command accomplished on search(es): {1}", name, String.Join(", ", c.Select(Function(c1 As EvvaLin.Models.Search) c1.Id))), 3, 0)
+                dal.AuditAction(String.Format("{0} command accomplished on search(es): {1}", name, String.Join(", ", c.Select(Function(c1 As EvvaLin.Models.Search) c1.Id))), AuditActionType.ControlCenter, 0)
                 For Each search As EvvaLin.Models.Search In c
                     ControlCenter.Classes.LegacyConsole.WriteSentCommand(name, Convert.ToInt32(search.Id), ManagedType.Search)
                 Next
             End If
         ElseIf TypeOf parameter Is EvvaLin.Models.Client Then
             Dim c As EvvaLin.Models.Client = DirectCast(parameter, EvvaLin.Models.Client)
-            dal.AuditAction(String.Format("{0} command accomplished on Client: {1} ({2})", name, c.Name, c.Id), 3, 0)
+            dal.AuditAction(String.Format("{0} command accomplished on Client: {1} ({2})", name, c.Name, c.Id), AuditActionType.ControlCenter, 0)
             ControlCenter.Classes.LegacyConsole.WriteSentCommand(name, Convert.ToInt32(c.Id), ManagedType.Client)
         ElseIf TypeOf parameter Is EvvaLin.Models.Location Then
             Dim l As EvvaLin.Models.Location = DirectCast(parameter, EvvaLin.Models.Location)
-            dal.AuditAction(String.Format("{0} command accomplished on Location: {1} ({2})", name, l.Name, l.Id), 3, 0)
+            dal.AuditAction(String.Format("{0} command accomplished on Location: {1} ({2})", name, l.Name, l.Id), AuditActionType.ControlCenter, 0)
             ControlCenter.Classes.LegacyConsole.WriteSentCommand(name, Convert.ToInt32(l.Id), ManagedType.Location)
         ElseIf TypeOf parameter Is EvvaLin.Models.Group Then
             Dim g As EvvaLin.Models.Group = DirectCast(parameter, EvvaLin.Models.Group)
-            dal.AuditAction(String.Format("{0} command accomplished on Group: {1} ({2})", name, g.Name, g.Id), 3, 0)
+            dal.AuditAction(String.Format("{0} command accomplished on Group: {1} ({2})", name, g.Name, g.Id), AuditActionType.ControlCenter, 0)
             ControlCenter.Classes.LegacyConsole.WriteSentCommand(name, Convert.ToInt32(g.Id), ManagedType.Group)
         End If
     End Sub

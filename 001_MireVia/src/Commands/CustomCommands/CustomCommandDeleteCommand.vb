@@ -100,7 +100,7 @@ Namespace Commands.CustomCommands
                     ' The audit entry and its backup SQL are produced before the delete, while the
                     ' row still exists.
                     _dal.AuditAction(String.Format("Delete Custom Command Id:{0} Name:{1}", selectedCustomCommand.Id, selectedCustomCommand.Name),
-                        16,
+                        AuditActions.Delete,
                         selectedCustomCommand.Id,
                         _dal.GenerateBackupSql("customcommands", selectedCustomCommand.Id, "ID"))
                     ' Deletions run one at a time. An exception here leaves earlier ones deleted,

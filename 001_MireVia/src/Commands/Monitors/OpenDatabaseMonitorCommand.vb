@@ -106,7 +106,7 @@ Public Class OpenDatabaseMonitorCommand
                             True,
                             False)
                 g_Audit.AuditAction(WindowKey & "-" & frmWindow.Text,
-                                    17,
+                                    AuditActions.OpenWindow,
                                     monitorId,
                                     Nothing)
             End If

@@ -107,7 +107,7 @@ Partial Public Class OpenSearchWindowCommand
             SetupWindow(frmS, s, CBool(objConfig.Windows("Search")), True, False)
             ' The audit entry is written only when a new window is created, not when an open one
             ' is reused.
-            _dal.AuditAction(String.Concat(s, "-", frmS.Text), 17, searchId, "")
+            _dal.AuditAction(String.Concat(s, "-", frmS.Text), AuditActions.OpenWindow, searchId, "")
         End If
     End Sub
 
@@ -126,7 +126,7 @@ Partial Public Class OpenSearchWindowCommand
             SetupWindow(frmS, s, CBool(objConfig.Windows("Search")), True, False)
             frmS.TabControl1.SelectTab(frmS.TabAdvancedSearch)
             ' A text search has no id, so 0 is recorded as the audit target.
-            _dal.AuditAction(String.Concat(s, "-", frmS.Text), 17, 0, "")
+            _dal.AuditAction(String.Concat(s, "-", frmS.Text), AuditActions.OpenWindow, 0, "")
         End If
     End Sub
 

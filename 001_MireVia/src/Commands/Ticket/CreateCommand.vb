@@ -146,7 +146,7 @@ Partial Public Class CreateCommand
                 SetupWindow(frmT, s, CBool(objConfig.Windows("Ticket")), False, False)
                 ' The audit entry is written only for a new window, and its target may be a
                 ' computer id or a client id.
-                g_Audit.AuditAction(String.Concat(s, "-", frmT.Text), 17, targetId, _db, "", "", "")
+                g_Audit.AuditAction(String.Concat(s, "-", frmT.Text), AuditActions.OpenWindow, targetId, _db, "", "", "")
             End If
 
         Catch ex As Exception

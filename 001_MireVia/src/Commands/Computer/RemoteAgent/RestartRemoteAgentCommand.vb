@@ -13,7 +13,7 @@ Namespace Commands.Computer.RemoteAgent
 #Region "Overrides"
         Public Overrides ReadOnly Property CommandName As String = "Restart Remote Agent"
         Public Overrides ReadOnly Property CommandKey() As Guid = Constants.ComputerRestartRemoteAgentCommandGuid
-        Public Overrides ReadOnly Property CommandId() As EvvaLinCommon.ManagedEnums.RemoteCommandIDs = 58
+        Public Overrides ReadOnly Property CommandId() As EvvaLinCommon.ManagedEnums.RemoteCommandIDs = EvvaLinCommon.ManagedEnums.RemoteCommandIDs.StartService
 
         ''' <summary>
         ''' Runs the base execution with the fixed argument string "LTService|1" instead of the

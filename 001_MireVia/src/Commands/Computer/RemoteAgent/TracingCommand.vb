@@ -14,7 +14,7 @@ Namespace Commands.Computer.RemoteAgent
 #Region "Overrides"
         Public Overrides ReadOnly Property CommandName As String = "Tracing"
         Public Overrides ReadOnly Property CommandKey() As Guid = Constants.ComputerTracingCommandGuid
-        Public Overrides ReadOnly Property CommandId() As ManagedEnums.RemoteCommandIDs = 214
+        Public Overrides ReadOnly Property CommandId() As ManagedEnums.RemoteCommandIDs = ManagedEnums.RemoteCommandIDs.EnableAgentTracing
 
         ''' <summary>
         ''' The tracing dialog is shown first, and cancelling it sends nothing. Computer targets

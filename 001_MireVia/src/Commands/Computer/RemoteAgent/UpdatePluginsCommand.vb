@@ -16,7 +16,7 @@ Namespace Commands.Computer.RemoteAgent
 #Region " Overrides "
         Public Overrides ReadOnly Property CommandName As String = "Update Plugins"
         Public Overrides ReadOnly Property CommandKey() As Guid = Constants.ComputerUpdatePluginsCommandGuid
-        Public Overrides ReadOnly Property CommandId() As EvvaLinCommon.ManagedEnums.RemoteCommandIDs = 129
+        Public Overrides ReadOnly Property CommandId() As EvvaLinCommon.ManagedEnums.RemoteCommandIDs = EvvaLinCommon.ManagedEnums.RemoteCommandIDs.UpdatePlugins
 
 
         Protected Overrides Sub ComputerPerformCommand(targetId As Integer)
