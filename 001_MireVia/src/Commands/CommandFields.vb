@@ -8,7 +8,7 @@ End Namespace
 Namespace Commands.User
     Partial Public Class CopyUserCommand
         ''' <summary>The models CanExecute accepts, by model type.</summary>
-        Private _accpetableModels As Dictionary(Of CommandHelpers.ModelType, Boolean)
+        Private _acceptableUserModels As Dictionary(Of CommandHelpers.ModelType, Boolean)
     End Class
 End Namespace
 

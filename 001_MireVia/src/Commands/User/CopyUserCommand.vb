@@ -10,7 +10,7 @@ Partial Public Class CopyUserCommand
 
     Public Sub New(dal As IControlCenterDAL)
         ' Besides positive integer ids, only User models are accepted.
-        _accpetableModels = New Dictionary(Of CommandHelpers.ModelType, Boolean) From {
+        _acceptableUserModels = New Dictionary(Of CommandHelpers.ModelType, Boolean) From {
         {CommandHelpers.ModelType.User, False}
         }
         _dal = dal
@@ -45,7 +45,7 @@ Partial Public Class CopyUserCommand
         If TypeOf (parameter) Is Integer Then
             Return CType(parameter, Integer) > 0
         Else
-            Return CommandHelpers.IsParameterAnAcceptableModel(parameter, CommandName, _accpetableModels)
+            Return CommandHelpers.IsParameterAnAcceptableModel(parameter, CommandName, _acceptableUserModels)
         End If
     End Function
 

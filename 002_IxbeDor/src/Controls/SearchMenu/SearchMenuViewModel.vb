@@ -122,10 +122,10 @@ Public Class SearchMenuViewModel
 
     Public Property PerserveRootFamilies As Boolean Implements ISearchMenuViewModel.PerserveRootFamilies
         Get
-            Return _perserveRootFamilies
+            Return _preserveRootFamilies
         End Get
         Set(value As Boolean)
-            _perserveRootFamilies = value
+            _preserveRootFamilies = value
         End Set
     End Property
 
@@ -224,7 +224,7 @@ Public Class SearchMenuViewModel
     ''' Default pushed to each family as LimitCount once LimitedMax is set.
     ''' </summary>
     Private _limitedMax As Integer = 3
-    Private _perserveRootFamilies As Boolean = True
+    Private _preserveRootFamilies As Boolean = True
     Private _limited As Boolean = False
     Private _searchResultsShown As Boolean = False
 
