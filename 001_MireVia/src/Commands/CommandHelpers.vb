@@ -65,14 +65,14 @@ Friend Module CommandHelpers
         ' The separator is added only when the category has commands, so an empty category leaves
         ' the menu unchanged.
         If commands.Count > 0 Then parent.Children.Add(New ContextMenuSeparator)
-        For Each commnd In commands
+        For Each commandRow In commands
             ' The record ID becomes the wrapper's id, and every wrapper shares the same cached
             ' command and dal.
-            Dim customCommandId = Convert.ToInt32(commnd("ID"))
+            Dim customCommandId = Convert.ToInt32(commandRow("ID"))
             ' Convert.ToString turns a Nothing or DBNull name into an empty caption rather than
             ' throwing.
             parent.Children.Add(New ContextMenuItem(
-                                Convert.ToString(commnd("Name")),
+                                Convert.ToString(commandRow("Name")),
                                     New CustomCommandCommandWrapper(customCommandId, dal, customCommandCommand)))
         Next
     End Sub

@@ -380,11 +380,11 @@ Namespace Commands.Client
                     Dim newPermID As String = _db.GetValue("Select MAX(PermID)+1 from Permissions;", "-9999", False)
                     ' This builds the tuples that follow VALUES. With newPermID 42 and two source
                     ' rows it yields "(42,3,1),(42,7,0)".
-                    Dim LL As String = _db.GetValue("Select GROUP_CONCAT(concat('(" & newPermID & ",',ClassID,',',Permission,')')) From Permissions Where PermID=" & PermID, "-9999", False)
+                    Dim permissionValues As String = _db.GetValue("Select GROUP_CONCAT(concat('(" & newPermID & ",',ClassID,',',Permission,')')) From Permissions Where PermID=" & PermID, "-9999", False)
                     ' When the lookup returns the default, that client is skipped and keeps
                     ' Permissions=0.
-                    If LL <> "-9999" Then
-                        _db.Execute("Insert Into Permissions (PermID,ClassID,Permission) Values " & LL, False)
+                    If permissionValues <> "-9999" Then
+                        _db.Execute("Insert Into Permissions (PermID,ClassID,Permission) Values " & permissionValues, False)
                         ' The client is repointed only after its rows have been inserted. Each
                         ' statement runs on its own, with no transaction around the loop.
                         Dim backup As String = modUtil.GenerateUpdateBackup(LocalizationService.GetString("Global", "Clients", True), CInt(dr("ClientID")), "ClientID", CType(_db, db))

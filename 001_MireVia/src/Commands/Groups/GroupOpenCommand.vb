@@ -58,14 +58,14 @@ Namespace Commands.Groups
                 ' unavailable instead of throwing.
                 result = Integer.TryParse(DirectCast(parameter, EvvaLin.Models.Group).Id, groupIdInt) AndAlso groupIdInt > 0
             ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Group) Then
-                Dim isIdInt As Integer = -1
-                Dim gp As IEnumerable(Of EvvaLin.Models.Group) = DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Group))
+                Dim groupIdInt As Integer = -1
+                Dim selectedGroups As IEnumerable(Of EvvaLin.Models.Group) = DirectCast(parameter, IEnumerable(Of EvvaLin.Models.Group))
                 ' Only a selection of exactly one group qualifies. An empty or multi-item list
                 ' returns False.
-                result = gp.Count = 1 AndAlso Integer.TryParse(gp.First.Id, isIdInt) AndAlso isIdInt > 0
+                result = selectedGroups.Count = 1 AndAlso Integer.TryParse(selectedGroups.First.Id, groupIdInt) AndAlso groupIdInt > 0
             ElseIf TypeOf parameter Is IxbeDor.Controls.SearchableTree.Interfaces.IManagedSearchableTreeItem Then
-                Dim gp As IxbeDor.Controls.SearchableTree.Interfaces.IManagedSearchableTreeItem = DirectCast(parameter, IxbeDor.Controls.SearchableTree.Interfaces.IManagedSearchableTreeItem)
-                Return (gp.Type = EvvaLin.Interfaces.ManagedType.Group) AndAlso (gp.Key > 0)
+                Dim treeItem As IxbeDor.Controls.SearchableTree.Interfaces.IManagedSearchableTreeItem = DirectCast(parameter, IxbeDor.Controls.SearchableTree.Interfaces.IManagedSearchableTreeItem)
+                Return (treeItem.Type = EvvaLin.Interfaces.ManagedType.Group) AndAlso (treeItem.Key > 0)
             Else
                 Return False
             End If

@@ -21,7 +21,7 @@ Public Class OpenHistoryCommand
     End Property
 
     Public Overrides Function CanExecute(parameter As Object) As Boolean
-        Dim testInt As Integer = -1
+        Dim parsedId As Integer = -1
         If TypeOf parameter Is IxbeDor.Classes.TargetedObject Then
             Dim [to] As IxbeDor.Classes.TargetedObject = DirectCast(parameter, IxbeDor.Classes.TargetedObject)
             ' TargetId is type-checked here, so the DirectCast in Execute cannot fail for an
@@ -35,7 +35,7 @@ Public Class OpenHistoryCommand
 
         ElseIf TypeOf parameter Is EvvaLin.Models.Client Then
             With DirectCast(parameter, EvvaLin.Models.Client)
-                Return Integer.TryParse(.Id, testInt) AndAlso testInt > 0 AndAlso Not String.IsNullOrEmpty(.Name)
+                Return Integer.TryParse(.Id, parsedId) AndAlso parsedId > 0 AndAlso Not String.IsNullOrEmpty(.Name)
             End With
         ElseIf TypeOf parameter Is EvvaLin.Models.Location Then
             With DirectCast(parameter, EvvaLin.Models.Location)
@@ -45,7 +45,7 @@ Public Class OpenHistoryCommand
             End With
         ElseIf TypeOf parameter Is EvvaLin.Models.Computer Then
             With DirectCast(parameter, EvvaLin.Models.Computer)
-                Return Integer.TryParse(.Id, testInt) AndAlso testInt > 0 AndAlso Not String.IsNullOrEmpty(.ComputerName)
+                Return Integer.TryParse(.Id, parsedId) AndAlso parsedId > 0 AndAlso Not String.IsNullOrEmpty(.ComputerName)
             End With
 
         End If

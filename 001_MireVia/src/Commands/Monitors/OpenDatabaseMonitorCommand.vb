@@ -37,10 +37,10 @@ Public Class OpenDatabaseMonitorCommand
 
     Private Sub OpenDatabaseMonitor(monitorId As Integer)
         Try
-            Dim CFact As New MireVia.EvvaLinConnection.EvvaLinConnectionFactory
+            Dim connectionFactory As New MireVia.EvvaLinConnection.EvvaLinConnectionFactory
             ' The connection is disposed when the Using block ends, including on the early
             ' returns.
-            Using lt = CFact.CreateConnection(objConfig)
+            Using lt = connectionFactory.CreateConnection(objConfig)
                 If monitorId = 0 Then
                     OpenMonitor(0,
                                 String.Empty)

@@ -109,7 +109,7 @@ Namespace Commands.NetworkDevices
 
         Private Async Function DeleteNetworkDevices(devices As IEnumerable(Of NetworkDevice)) As Task(Of Boolean)
             Dim errors = New Text.StringBuilder()
-            Dim successFullyDeleted = New List(Of NetworkDevice)
+            Dim successfullyDeleted = New List(Of NetworkDevice)
             For Each c As NetworkDevice In devices
                 Dim id = Convert.ToInt32(c.Id)
                 Dim name = $" {c.Name} ({c.Id})"
@@ -121,7 +121,7 @@ Namespace Commands.NetworkDevices
                     ' Each device is deleted in its own call, so one failure is reported for that
                     ' device and the rest still go ahead.
                     Await _dal.DeleteNetworkDevicesAsync({id})
-                    successFullyDeleted.Add(c)
+                    successfullyDeleted.Add(c)
                     ' An audit entry is written only after the delete succeeds.
                     _dal.AuditAction("Deleted Network Device " & name, AuditActions.Delete, id, backupName)
                 Catch ex As Exception
@@ -140,12 +140,12 @@ Namespace Commands.NetworkDevices
             End If
 
             ' Refresh the tree since the delete happens separately from everything else.
-            If successFullyDeleted.Count > 0 Then
+            If successfullyDeleted.Count > 0 Then
                 ' The tree is refreshed once for the whole batch, not once per device.
                 FullTreeRefresh(Nothing)
 
                 ' Alert the system of the object deletion.
-                For Each device In successFullyDeleted
+                For Each device In successfullyDeleted
                     ' Each publish has its own Try, so a listener that throws does not stop
                     ' notices for the remaining devices.
                     Try

@@ -288,7 +288,7 @@ Namespace Commands.Redirectors
             Dim PrintOut = 1
             ' An entered address equal to this loopback value or to the stored local address
             ' counts as no custom address.
-            Dim PerformNetTest = "127.0.0.1"
+            Dim loopbackAddress = "127.0.0.1"
             Dim LocationId As Integer
             Dim ProbeId As Integer
             Dim managedTargetAddress As String
@@ -377,7 +377,7 @@ Namespace Commands.Redirectors
                         If redirector.UseProbe = 1 Then
                             ' A custom address is used as given with no second computer, except
                             ' for the listed ids, which refuse it.
-                            If managedTargetAddress.Trim() <> PerformNetTest AndAlso managedTargetAddress.Trim() <> localAddress Then
+                            If managedTargetAddress.Trim() <> loopbackAddress AndAlso managedTargetAddress.Trim() <> localAddress Then
                                 'custom IP address
                                 If {2, 5, 8, 10}.Contains(RedirectorID) Then
                                     Dim notice As String = "Specifying an IP address is not avilable for this option, because the target machine must have the EvvaLin agent installed."

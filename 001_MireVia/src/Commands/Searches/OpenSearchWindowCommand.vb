@@ -97,10 +97,10 @@ Partial Public Class OpenSearchWindowCommand
         ' Only one search window is kept under this key, so a second request reuses it and reruns
         ' the search there.
         If g_OpenWindows.List.ContainsKey(s) = True Then
-            Dim frmS2 = CType(g_OpenWindows.List(s), frmDataMine)
-            BringFormToFront(frmS2)
+            Dim existingWindow = CType(g_OpenWindows.List(s), frmDataMine)
+            BringFormToFront(existingWindow)
             ' The window gets the id as text with a leading asterisk, e.g. id 42 becomes "*42".
-            frmS2.DoSearch(String.Format("*{0}", searchId), category)
+            existingWindow.DoSearch(String.Format("*{0}", searchId), category)
         Else
             Dim frmS = New frmDataMine(String.Format("*{0}", searchId), category)
             g_OpenWindows.List.Add(s, frmS)
@@ -114,12 +114,12 @@ Partial Public Class OpenSearchWindowCommand
     Private Sub OpenSearchWindowAction(searchString As String, Optional category As SearchCategory = SearchCategory.All)
         Dim s = "TicketSearch\Search"
         If g_OpenWindows.List.ContainsKey(s) = True Then
-            Dim frmS2 = CType(g_OpenWindows.List(s), frmDataMine)
+            Dim existingWindow = CType(g_OpenWindows.List(s), frmDataMine)
             ' Free-text searches show the advanced search tab, whether the window is reused or
             ' new.
-            frmS2.TabControl1.SelectTab(frmS2.TabAdvancedSearch)
-            frmS2.DoSearch(searchString, category)
-            BringFormToFront(frmS2)
+            existingWindow.TabControl1.SelectTab(existingWindow.TabAdvancedSearch)
+            existingWindow.DoSearch(searchString, category)
+            BringFormToFront(existingWindow)
         Else
             Dim frmS = New frmDataMine(searchString, category)
             g_OpenWindows.List.Add(s, frmS)

@@ -62,11 +62,11 @@ Public Class SendToScriptFolder
         If g_Permissions.SuperAdmin Then
             Return True
         Else
-            Dim haveSoEdit As Boolean = g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.View_Scripts) AndAlso g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.Edit_Scripts)
+            Dim canViewAndEditScripts As Boolean = g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.View_Scripts) AndAlso g_Permissions.SystemAccess(EvvaLinCommon.PermissionsManager.UserPermissions.Edit_Scripts)
             Dim userClasses As New HashSet(Of Integer)(g_Permissions.User.UserClasses)
 
             For Each item In scripts
-                If haveSoEdit Then
+                If canViewAndEditScripts Then
                     ' One script the user may not edit rejects the whole selection. A script with
                     ' no edit classes only needs the view and edit system rights.
                     If item.EditPermission IsNot Nothing AndAlso item.EditPermission.Count > 0 Then

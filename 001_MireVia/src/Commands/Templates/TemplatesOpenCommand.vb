@@ -86,9 +86,9 @@ Partial Public Class TemplatesOpenCommand
             Return
         End If
 
-        Dim targetted As TargetedObject = TryCast(parameter, TargetedObject)
-        If targetted IsNot Nothing AndAlso targetted.TargetType = ManagedType.Group Then
-            OpenTemplateForGroup(DirectCast(targetted.TargetId, Integer))
+        Dim targeted As TargetedObject = TryCast(parameter, TargetedObject)
+        If targeted IsNot Nothing AndAlso targeted.TargetType = ManagedType.Group Then
+            OpenTemplateForGroup(DirectCast(targeted.TargetId, Integer))
         End If
     End Sub
 

@@ -47,8 +47,8 @@ Namespace Commands.Computer.Open
 			If TypeOf parameter Is EvvaLin.Models.Computer Then
 				Return Convert.ToInt32(CType(parameter, EvvaLin.Models.Computer).Id) > 0
 			ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) Then
-				Dim enumComp As IEnumerable(Of EvvaLin.Models.Computer) = CType(parameter, IEnumerable(Of EvvaLin.Models.Computer))
-				Return enumComp.Count = 1 AndAlso Convert.ToInt32(enumComp.First().Id) > 0
+				Dim computers As IEnumerable(Of EvvaLin.Models.Computer) = CType(parameter, IEnumerable(Of EvvaLin.Models.Computer))
+				Return computers.Count = 1 AndAlso Convert.ToInt32(computers.First().Id) > 0
 			Else
 				Return False
 			End If
@@ -62,8 +62,8 @@ Namespace Commands.Computer.Open
 			If TypeOf parameter Is EvvaLin.Models.Computer AndAlso Integer.TryParse(CType(parameter, EvvaLin.Models.Computer).Id, computerId) AndAlso computerId > 0 Then
 				ComputerPerformCommand(computerId)
 			ElseIf TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) Then
-				Dim enumComp As IEnumerable(Of EvvaLin.Models.Computer) = CType(parameter, IEnumerable(Of EvvaLin.Models.Computer))
-				If enumComp.Count = 1 AndAlso Integer.TryParse(enumComp.First().Id, computerId) AndAlso computerId > 0 Then
+				Dim computers As IEnumerable(Of EvvaLin.Models.Computer) = CType(parameter, IEnumerable(Of EvvaLin.Models.Computer))
+				If computers.Count = 1 AndAlso Integer.TryParse(computers.First().Id, computerId) AndAlso computerId > 0 Then
 					ComputerPerformCommand(computerId)
 				End If
 			End If

@@ -83,11 +83,11 @@ Namespace Commands.Computer.Probe
         ''' <remarks>In support of <see cref="RemoteCommandBase"/> implementation.</remarks>
         Protected Overrides Sub ComputerPerformCommand(targetId As Integer)
             ' The SQL reduces StatusFlags to 1 when bit 0 is set and to 0 otherwise.
-            Dim instr As String = _db.GetValue($"SELECT IF(`StatusFlags` & 1, 1, 0) FROM `probeconfig` WHERE `ProbeID` = {targetId};", "-9999", False)
+            Dim statusFlagText As String = _db.GetValue($"SELECT IF(`StatusFlags` & 1, 1, 0) FROM `probeconfig` WHERE `ProbeID` = {targetId};", "-9999", False)
             Dim flag As Integer = 0
             ' A non-numeric result is logged and nothing is sent. The fallback "-9999" does parse,
             ' so when GetValue returns it the command is sent with tracing off.
-            If Not Int32.TryParse(instr, flag) Then
+            If Not Int32.TryParse(statusFlagText, flag) Then
                 LogEvent($"Couldn't get probe status flags from ProbeID: {targetId}")
                 Return
             End If
