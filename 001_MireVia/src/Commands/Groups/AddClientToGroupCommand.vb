@@ -106,7 +106,7 @@ Public Class AddClientToGroupCommand
                     frm.chkSearch.Checked = False
                 End If
             End If
-            ' Raises the session GROUP_CONCAT limit so the permission row list built at 451 is not
+            ' Raises the session GROUP_CONCAT limit so the permission row list built below is not
             ' cut short.
             _db.Execute("SET group_concat_max_len=10000;", False)
             For Each masterLine As String In frm.lstSelections.SelectedItems
@@ -142,7 +142,7 @@ Public Class AddClientToGroupCommand
                         End If
                     End If
                     ' With location groups chosen, search groups are created under each location
-                    ' group (484) instead of directly under the client group.
+                    ' group instead of directly under the client group.
                     If (frm.chkSearch.Checked And (Not frm.chkLocation.Checked)) Then
                         For Each smLine As String In frmSearch.lstSelections.SelectedItems
                             Dim smGroupName As String = smLine.Substring(0, smLine.IndexOf(ChrW(0)))
@@ -184,7 +184,8 @@ Public Class AddClientToGroupCommand
                                             If (newSmgroupID > 0) Then
                                                 ' Search groups under a location are always Master=0
                                                 ' and use Checked with a parent limit. The search
-                                                ' form's master and limit boxes apply only at 467.
+                                                ' form's master and limit boxes apply only to search
+                                                ' groups directly under the client group.
                                                 _db.Execute($"Update MasterGroups Set AutoJoinScript={smClientId},LimitToParent=1,Master=0 Where GroupID={newSmgroupID};", False)
                                                 _db.Execute($"Update MasterGroups Set Children=CONCAT(Children,'{newSmgroupID},')  Where FIND_IN_SET(GroupID,'{_db.GetValue($"Select Parents from MasterGroups where groupID={newSmgroupID};", "-9999", False).TrimStart(Chr(44)).TrimEnd(Chr(44))}');", False)
                                                 Call SearchGroupAdd(CInt(smClientId), newSmgroupID,
