@@ -146,13 +146,13 @@ Public Class AddClientToGroupCommand
                     If (frm.chkSearch.Checked And (Not frm.chkLocation.Checked)) Then
                         For Each smLine As String In frmSearch.lstSelections.SelectedItems
                             Dim smGroupName As String = smLine.Substring(0, smLine.IndexOf(ChrW(0)))
-                            Dim smClientId As String = CLng(Val(smLine.Substring(smLine.IndexOf(ChrW(0)) + 1))).ToString()
+                            Dim searchId As String = CLng(Val(smLine.Substring(smLine.IndexOf(ChrW(0)) + 1))).ToString()
 
                             Dim newSmgroupID As Int32 = CreateNewMasterGroup(smGroupName, DepthExclusion, newgroupId, 0)
                             If (newSmgroupID > 0) Then
-                                _db.Execute($"Update MasterGroups Set AutoJoinScript={smClientId},LimitToParent=1,Master=1 Where GroupID={newSmgroupID};", False)
+                                _db.Execute($"Update MasterGroups Set AutoJoinScript={searchId},LimitToParent=1,Master=1 Where GroupID={newSmgroupID};", False)
                                 _db.Execute($"Update MasterGroups Set Children=CONCAT(Children,'{newSmgroupID},')  Where FIND_IN_SET(GroupID,'{_db.GetValue($"Select Parents from MasterGroups where groupID={newSmgroupID};", "-9999", False).TrimStart(Chr(44)).TrimEnd(Chr(44))}');", False)
-                                Call SearchGroupAdd(CInt(smClientId), newSmgroupID, CInt(frmSearch.chkMaster.CheckState),
+                                Call SearchGroupAdd(CInt(searchId), newSmgroupID, CInt(frmSearch.chkMaster.CheckState),
                                                     frmSearch.chkLimit.Checked, modMain.objdbCMD)
                             End If
                         Next
@@ -179,16 +179,16 @@ Public Class AddClientToGroupCommand
                                     If (frm.chkSearch.Checked) Then
                                         For Each smLine As String In frmSearch.lstSelections.SelectedItems
                                             Dim smGroupName As String = smLine.Substring(0, smLine.IndexOf(ChrW(0)))
-                                            Dim smClientId As String = CLng(Val(smLine.Substring(smLine.IndexOf(ChrW(0)) + 1))).ToString()
+                                            Dim searchId As String = CLng(Val(smLine.Substring(smLine.IndexOf(ChrW(0)) + 1))).ToString()
                                             Dim newSmgroupID As Int32 = CreateNewMasterGroup(smGroupName, DepthExclusion + 1, newLocationGroupId, 0)
                                             If (newSmgroupID > 0) Then
                                                 ' Search groups under a location are always Master=0
                                                 ' and use Checked with a parent limit. The search
                                                 ' form's master and limit boxes apply only to search
                                                 ' groups directly under the client group.
-                                                _db.Execute($"Update MasterGroups Set AutoJoinScript={smClientId},LimitToParent=1,Master=0 Where GroupID={newSmgroupID};", False)
+                                                _db.Execute($"Update MasterGroups Set AutoJoinScript={searchId},LimitToParent=1,Master=0 Where GroupID={newSmgroupID};", False)
                                                 _db.Execute($"Update MasterGroups Set Children=CONCAT(Children,'{newSmgroupID},')  Where FIND_IN_SET(GroupID,'{_db.GetValue($"Select Parents from MasterGroups where groupID={newSmgroupID};", "-9999", False).TrimStart(Chr(44)).TrimEnd(Chr(44))}');", False)
-                                                Call SearchGroupAdd(CInt(smClientId), newSmgroupID,
+                                                Call SearchGroupAdd(CInt(searchId), newSmgroupID,
                                                                     CInt(System.Windows.Forms.CheckState.Checked),
                                                                     True, modMain.objdbCMD)
                                             End If
