@@ -54,8 +54,7 @@ Class DBWrapperProviderServices
 
         Dim providerServices As DbProviderServices = Me.GetProviderServicesByName(wrappedProviderInvariantName)
         Dim wrappedProviderManifest As DbProviderManifest = providerServices.GetProviderManifest(wrappedProviderManifestToken)
-        Dim providerManifest As DbProviderManifest = Me.CreateProviderManifest(wrappedProviderInvariantName, wrappedProviderManifest)
-        Return providerManifest
+        Return Me.CreateProviderManifest(wrappedProviderInvariantName, wrappedProviderManifest)
     End Function
 
     Protected Overrides Function GetDbProviderManifestToken(connection As DbConnection) As String
