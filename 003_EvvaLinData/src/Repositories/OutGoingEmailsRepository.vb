@@ -312,38 +312,38 @@ Namespace Repositories
                                             msg &= "<td colspan=2 Align=left Style='Color:Blue;'><font><font size=+3><b>←</b></font>&nbsp;"
                                         End If
                                     End If
-                                    Dim sj As String = dr("Data").ToString.Trim
-                                    Dim sj2 As String = ""
+                                    Dim messageText As String = dr("Data").ToString.Trim
+                                    Dim formattedMessage As String = ""
                                     Try
-                                        If sj.LastIndexOf("<-Message Headers->") > -1 Then
-                                            sj = sj.Substring(0, sj.LastIndexOf("<-Message Headers->"))
+                                        If messageText.LastIndexOf("<-Message Headers->") > -1 Then
+                                            messageText = messageText.Substring(0, messageText.LastIndexOf("<-Message Headers->"))
                                         End If
-                                        If sj.StartsWith(vbCrLf) Then sj = sj.Substring(2).Trim
-                                        sj = Regex.Replace(sj, "<style[^>]*>.*?<\/style>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
-                                        sj = Regex.Replace(sj, "<script[^>]*>.*?<\/script>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
-                                        sj = Regex.Replace(sj, "<[^>]*>", "")
-                                        sj = HtmlText(WebUtility.HtmlDecode(sj))
-                                        Dim sji = Regex.Match(sj, "^ *(From\:|____|-----|\&gt\;|>|->|-\&gt\;)", RegexOptions.Multiline)
-                                        If sji.Success Then
-                                            sj2 &= sj.Substring(0, sji.Groups(1).Index)
-                                            If sj2.EndsWith(vbCrLf) Then sj2 = sj2.Substring(0, sj2.Length - 2)
-                                            sj2 &= "<span onclick=""this.innerHTML=t" & dr("TicketDataID").ToString & ".innerHTML; ""><font color1=blue style='cursor:hand;'>...<u>quoted message</u>...</font></span><a id='t" & dr("TicketDataID").ToString & "' style='text-decoration:none;display:none;'>"
-                                            sj2 &= sj.Substring(sji.Groups(1).Index)
-                                            sj2 &= "</a>"
-                                        ElseIf sj.IndexOf("you wrote:") > -1 Then
-                                            sj2 &= sj.Substring(0, sj.IndexOf("you wrote:") + 10)
-                                            If sj2.EndsWith(vbCrLf) Then sj2 = sj2.Substring(0, sj2.Length - 2)
-                                            sj2 &= "<span onclick=""this.innerHTML=t" & dr("TicketDataID").ToString & ".innerHTML; ""><font color1=blue style='cursor:hand;'>...<u><b>quoted message</b></u>...</font></span><a id='t" & dr("TicketDataID").ToString & "' style='text-decoration:none;display:none;'>"
-                                            sj2 &= sj.Substring(sj.IndexOf("you wrote:") + 10)
-                                            sj2 &= "</a>"
+                                        If messageText.StartsWith(vbCrLf) Then messageText = messageText.Substring(2).Trim
+                                        messageText = Regex.Replace(messageText, "<style[^>]*>.*?<\/style>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+                                        messageText = Regex.Replace(messageText, "<script[^>]*>.*?<\/script>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+                                        messageText = Regex.Replace(messageText, "<[^>]*>", "")
+                                        messageText = HtmlText(WebUtility.HtmlDecode(messageText))
+                                        Dim quoteMatch = Regex.Match(messageText, "^ *(From\:|____|-----|\&gt\;|>|->|-\&gt\;)", RegexOptions.Multiline)
+                                        If quoteMatch.Success Then
+                                            formattedMessage &= messageText.Substring(0, quoteMatch.Groups(1).Index)
+                                            If formattedMessage.EndsWith(vbCrLf) Then formattedMessage = formattedMessage.Substring(0, formattedMessage.Length - 2)
+                                            formattedMessage &= "<span onclick=""this.innerHTML=t" & dr("TicketDataID").ToString & ".innerHTML; ""><font color1=blue style='cursor:hand;'>...<u>quoted message</u>...</font></span><a id='t" & dr("TicketDataID").ToString & "' style='text-decoration:none;display:none;'>"
+                                            formattedMessage &= messageText.Substring(quoteMatch.Groups(1).Index)
+                                            formattedMessage &= "</a>"
+                                        ElseIf messageText.IndexOf("you wrote:") > -1 Then
+                                            formattedMessage &= messageText.Substring(0, messageText.IndexOf("you wrote:") + 10)
+                                            If formattedMessage.EndsWith(vbCrLf) Then formattedMessage = formattedMessage.Substring(0, formattedMessage.Length - 2)
+                                            formattedMessage &= "<span onclick=""this.innerHTML=t" & dr("TicketDataID").ToString & ".innerHTML; ""><font color1=blue style='cursor:hand;'>...<u><b>quoted message</b></u>...</font></span><a id='t" & dr("TicketDataID").ToString & "' style='text-decoration:none;display:none;'>"
+                                            formattedMessage &= messageText.Substring(messageText.IndexOf("you wrote:") + 10)
+                                            formattedMessage &= "</a>"
                                         Else
-                                            sj2 = sj
+                                            formattedMessage = messageText
                                         End If
                                     Catch
-                                        sj2 = ""
+                                        formattedMessage = ""
                                     End Try
-                                    sj2 = sj2.Replace("   ", " ").Replace("  ", " ").Replace("  ", " ").Replace("<p><br></p>", "").Replace(vbCrLf & " ", vbCrLf).Replace(";" & vbCrLf, ";").Replace(">" & vbCrLf, ">").Replace(" " & vbCrLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf).Replace(vbCrLf, "<br>").Replace("<br><br><br>", "<br>").Replace("<br><br>", "<br>").Replace("<br><br>", "<br>").Replace("<br><br>", "<br>")
-                                    msg &= sj2 & "</font></td></tr>"
+                                    formattedMessage = formattedMessage.Replace("   ", " ").Replace("  ", " ").Replace("  ", " ").Replace("<p><br></p>", "").Replace(vbCrLf & " ", vbCrLf).Replace(";" & vbCrLf, ";").Replace(">" & vbCrLf, ">").Replace(" " & vbCrLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf).Replace(vbCrLf, "<br>").Replace("<br><br><br>", "<br>").Replace("<br><br>", "<br>").Replace("<br><br>", "<br>").Replace("<br><br>", "<br>")
+                                    msg &= formattedMessage & "</font></td></tr>"
                                 End If
                                 msg &= "<tr><td colspan=2 >&nbsp;</td></tr>"
                                 msg &= "<tr><td colspan=2>&nbsp;</td></tr>"
@@ -367,28 +367,28 @@ Namespace Repositories
                                 msg &= "" & dr("Usersname").ToString & " on "
                             End If
                             msg &= dr("ticketdataDate").ToString & vbCrLf
-                            Dim sj As String = dr("Data").ToString.Trim
-                            Dim sj2 As String = ""
+                            Dim messageText As String = dr("Data").ToString.Trim
+                            Dim formattedMessage As String = ""
                             Try
-                                If sj.IndexOf("<-Message Headers->") > -1 Then
-                                    sj = sj.Substring(0, sj.IndexOf("<-Message Headers->"))
+                                If messageText.IndexOf("<-Message Headers->") > -1 Then
+                                    messageText = messageText.Substring(0, messageText.IndexOf("<-Message Headers->"))
                                 End If
-                                If sj.StartsWith(vbCrLf) Then sj = sj.Substring(2).Trim
-                                sj = Regex.Replace(sj, "<style[^>]*>.*?<\/style>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
-                                sj = Regex.Replace(sj, "<script[^>]*>.*?<\/script>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
-                                sj = Regex.Replace(sj, "<[^>]*>", "")
-                                Dim sji = Regex.Match(sj, "^ *(From\:|____|\&gt\;|>|->)", RegexOptions.Multiline)
-                                If sji.Success Then
-                                    sj2 &= sj.Substring(0, sji.Groups(1).Index)
-                                    If sj2.EndsWith(vbCrLf) Then sj2 = sj2.Substring(0, sj2.Length - 2)
+                                If messageText.StartsWith(vbCrLf) Then messageText = messageText.Substring(2).Trim
+                                messageText = Regex.Replace(messageText, "<style[^>]*>.*?<\/style>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+                                messageText = Regex.Replace(messageText, "<script[^>]*>.*?<\/script>", "", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+                                messageText = Regex.Replace(messageText, "<[^>]*>", "")
+                                Dim quoteMatch = Regex.Match(messageText, "^ *(From\:|____|\&gt\;|>|->)", RegexOptions.Multiline)
+                                If quoteMatch.Success Then
+                                    formattedMessage &= messageText.Substring(0, quoteMatch.Groups(1).Index)
+                                    If formattedMessage.EndsWith(vbCrLf) Then formattedMessage = formattedMessage.Substring(0, formattedMessage.Length - 2)
                                 Else
-                                    sj2 = sj
+                                    formattedMessage = messageText
                                 End If
                             Catch
-                                sj2 = ""
+                                formattedMessage = ""
                             End Try
-                            sj2 = sj2.Replace("   ", " ").Replace("  ", " ").Replace("  ", " ").Replace("<p><br></p>", "").Replace(vbCrLf & " ", vbCrLf).Replace(";" & vbCrLf, ";").Replace(">" & vbCrLf, ">").Replace(" " & vbCrLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf)
-                            msg &= sj2 & vbCrLf & vbCrLf
+                            formattedMessage = formattedMessage.Replace("   ", " ").Replace("  ", " ").Replace("  ", " ").Replace("<p><br></p>", "").Replace(vbCrLf & " ", vbCrLf).Replace(";" & vbCrLf, ";").Replace(">" & vbCrLf, ">").Replace(" " & vbCrLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf).Replace(vbCrLf & vbCrLf, vbCrLf)
+                            msg &= formattedMessage & vbCrLf & vbCrLf
                         End If
                     Next
                 End If
