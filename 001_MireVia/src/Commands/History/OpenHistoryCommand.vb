@@ -23,15 +23,15 @@ Public Class OpenHistoryCommand
     Public Overrides Function CanExecute(parameter As Object) As Boolean
         Dim parsedId As Integer = -1
         If TypeOf parameter Is IxbeDor.Classes.TargetedObject Then
-            Dim [to] As IxbeDor.Classes.TargetedObject = DirectCast(parameter, IxbeDor.Classes.TargetedObject)
+            Dim targeted As IxbeDor.Classes.TargetedObject = DirectCast(parameter, IxbeDor.Classes.TargetedObject)
             ' TargetId is type-checked here, so the DirectCast in Execute cannot fail for an
             ' accepted targeted object.
-            If Not TypeOf [to].TargetId Is Integer Then Return False
+            If Not TypeOf targeted.TargetId Is Integer Then Return False
             ' Targeted objects of these types are accepted without a positive id check, unlike the
             ' model branches below.
-            If ([to].TargetType = EvvaLin.Interfaces.ManagedType.Client) OrElse
-                    ([to].TargetType = EvvaLin.Interfaces.ManagedType.Location) OrElse
-                     ([to].TargetType = EvvaLin.Interfaces.ManagedType.Computer) Then Return True
+            If (targeted.TargetType = EvvaLin.Interfaces.ManagedType.Client) OrElse
+                    (targeted.TargetType = EvvaLin.Interfaces.ManagedType.Location) OrElse
+                     (targeted.TargetType = EvvaLin.Interfaces.ManagedType.Computer) Then Return True
 
         ElseIf TypeOf parameter Is EvvaLin.Models.Client Then
             With DirectCast(parameter, EvvaLin.Models.Client)
@@ -55,10 +55,10 @@ Public Class OpenHistoryCommand
 
     Public Overrides Sub Execute(parameter As Object)
         If TypeOf parameter Is IxbeDor.Classes.TargetedObject Then
-            Dim [to] As IxbeDor.Classes.TargetedObject = DirectCast(parameter, IxbeDor.Classes.TargetedObject)
+            Dim targeted As IxbeDor.Classes.TargetedObject = DirectCast(parameter, IxbeDor.Classes.TargetedObject)
 
-            Dim id As Integer = DirectCast([to].TargetId, Integer)
-            Select Case [to].TargetType
+            Dim id As Integer = DirectCast(targeted.TargetId, Integer)
+            Select Case targeted.TargetType
                 Case EvvaLin.Interfaces.ManagedType.Client
                     ' The window key is built from the name, not the id. Items with the same name
                     ' map to the same key and share one window.

@@ -28,10 +28,10 @@ Public Class ConfigureRouterCommand
 
     Public Overrides Function CanExecute(parameter As Object) As Boolean
         If TypeOf parameter Is IxbeDor.Classes.TargetedObject Then
-            Dim [to] As IxbeDor.Classes.TargetedObject = DirectCast(parameter, IxbeDor.Classes.TargetedObject)
+            Dim targeted As IxbeDor.Classes.TargetedObject = DirectCast(parameter, IxbeDor.Classes.TargetedObject)
 
-            If ([to].TargetType = EvvaLin.Interfaces.ManagedType.Computer OrElse
-                    [to].TargetType = EvvaLin.Interfaces.ManagedType.Location) AndAlso TypeOf [to].TargetId Is Integer Then
+            If (targeted.TargetType = EvvaLin.Interfaces.ManagedType.Computer OrElse
+                    targeted.TargetType = EvvaLin.Interfaces.ManagedType.Location) AndAlso TypeOf targeted.TargetId Is Integer Then
                 Return True
 
             Else
