@@ -62,7 +62,7 @@ Public Class EnableLoggingCommand
             ' logging an error.
             If TunnelsManager.DoesTunnelExist(tunnelTag) Then
                 ' This command sets level 2; EnableVerboseLoggingCommand sets 5 instead.
-                DirectCast(TunnelsManager.Tunnels(tunnelTag), clsTunnel).LogLevel = 2
+                DirectCast(TunnelsManager.Tunnels(tunnelTag), clsTunnel).LogLevel = Global.MireVia.RemoteConnections.Tunnels.TunnelLoggingLevel.Enabled
             End If
         Catch exception As Exception
             g_Logger.LogEvent($"An error occured while attempting to enable tunnel logging. Exception Message: {exception.Message}", EventLogEntryType.Error, 1, False)

@@ -60,7 +60,7 @@ Public Class EnableVerboseLoggingCommand
             ' Checked first so a missing tunnel is skipped instead of producing a logged error.
             If TunnelsManager.DoesTunnelExist(tunnelTag) Then
                 ' This command sets level 5; EnableLoggingCommand sets 2 instead.
-                DirectCast(TunnelsManager.Tunnels(tunnelTag), clsTunnel).LogLevel = 5
+                DirectCast(TunnelsManager.Tunnels(tunnelTag), clsTunnel).LogLevel = Global.MireVia.RemoteConnections.Tunnels.TunnelLoggingLevel.Verbose
             End If
         Catch exception As Exception
             g_Logger.LogEvent($"An error occured while attempting to enable verbose tunnel logging. Exception Message: {exception.Message}", EventLogEntryType.Error, 1, False)
