@@ -333,7 +333,7 @@ Namespace Commands.Redirectors
                             modTunnels.StartTunnel(ComputerID, False, False, reason)
                         Else
                             'If basic tunnel fails for reasons other than an anavailable computer...  then Send a Clear Failed Request to the Failed Computer...
-                            sendCommand(ComputerID, 128, "1|1", -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
+                            sendCommand(ComputerID, modEnums.RemoteCommandIDs.TunnelControl, "1|1", -1, False, 0, "", False, False, False, 0, 0, "", "", 0)
 
                             WindowService.ShowDialog("The agent has been told to clear its failed tunnel flags, when this command completes the Tunnel Only option will be available.", "Clear Failed Initiated", DialogButtons.OK)
                         End If
