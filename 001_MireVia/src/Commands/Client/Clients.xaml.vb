@@ -390,7 +390,7 @@ Namespace Commands.Client
                         Dim backup As String = modUtil.GenerateUpdateBackup(LocalizationService.GetString("Global", "Clients", True), CInt(dr("ClientID")), "ClientID", CType(_db, db))
                         _db.Execute("Update Clients Set Permissions=" & newPermID & " Where ClientID=" & dr("ClientID").ToString(), False)
                         g_Audit.AuditAction("Set",
-                                            98,
+                                            frmMain.gObjectType.Action,
                                             CInt(dr("ClientID")),
                                             _db,
                                             backup,
@@ -497,7 +497,7 @@ Namespace Commands.Client
                     Dim backup As String = modUtil.GenerateUpdateBackup("Clients", clientId, "ClientID", CType(_db, db))
                     _db.Execute("Update Clients Set Permissions=0 Where ClientID=" & clientId.ToString, False)
                     g_Audit.AuditAction("Cleared",
-                                        98,
+                                        frmMain.gObjectType.Action,
                                         clientId,
                                         _db,
                                         backup,
@@ -615,7 +615,7 @@ Namespace Commands.Client
                             _db.Execute($"UPDATE `Clients` SET `Permissions` = 0 WHERE `ClientID` = {dr("ClientID")}", False)
 
                             g_Audit.AuditAction("Cleared",
-                                                98,
+                                                frmMain.gObjectType.Action,
                                                 CInt(dr("ClientID")),
                                                 _db,
                                                 backup,
