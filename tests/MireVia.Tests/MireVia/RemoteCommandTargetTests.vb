@@ -44,7 +44,7 @@ Public Class RemoteCommandTargetTests
     <Fact>
     Public Sub CommandForOneComputer_IsQueuedForItAlone_AndItsAnswerIsPublished()
         Dim cmdId As Integer
-        Assert.True(modCommands.sendCommand(PcA, 15, "all", -1, False, 0, "", False, False, False, 0, 0, "", "", cmdId))
+        Assert.True(modCommands.sendCommand(PcA, modEnums.RemoteCommandIDs.ipConfig, "all", -1, False, 0, "", False, False, False, 0, 0, "", "", cmdId))
         Assert.Equal("15:all", Queued(PcA))
         Assert.Equal("", Queued(PcB))
 
@@ -61,10 +61,10 @@ Public Class RemoteCommandTargetTests
 
     <Fact>
     Public Sub CommandForALocationOrAClient_IsQueuedForTheirComputersOnly()
-        modCommands.sendCommand(Nothing, New modCommands.EvvaLinCommandArgs With {.CommandID = 15, .bAllComputers = True, .LocationID = 990701})
+        modCommands.sendCommand(Nothing, New modCommands.EvvaLinCommandArgs With {.CommandID = modEnums.RemoteCommandIDs.ipConfig, .bAllComputers = True, .LocationID = 990701})
         Assert.Equal("15:", Queued(PcA))
         Assert.Equal("", Queued(PcB))
-        modCommands.sendCommand(Nothing, New modCommands.EvvaLinCommandArgs With {.CommandID = 14, .bAllLocations = True, .ClientID = 990802})
+        modCommands.sendCommand(Nothing, New modCommands.EvvaLinCommandArgs With {.CommandID = modEnums.RemoteCommandIDs.ipRenew, .bAllLocations = True, .ClientID = 990802})
         Assert.Equal("15:", Queued(PcA))
         Assert.Equal("14:", Queued(PcB))
     End Sub
