@@ -77,7 +77,7 @@ Namespace EvvaLin.Repositories.REST
         ''' One list query with "id in (...)" added to the condition of the options.
         ''' </summary>
         Public Async Function GetByIdsAsync(ids As IEnumerable(Of String), Optional options As RepositoryQueryOptions = Nothing, Optional cancellationToken As CancellationToken = Nothing) As Task(Of IEnumerable(Of T)) Implements IRepository(Of T).GetByIdsAsync
-            Dim list As List(Of String) = If(ids, Enumerable.Empty(Of String)()).Select(Function(i) CStr(i)).ToList()
+            Dim list As List(Of String) = If(ids, Enumerable.Empty(Of String)()).ToList()
             If list.Count = 0 Then Return New List(Of T)
             Dim byIds As Expression = Expression.Create("id in (" & String.Join(",", list) & ")")
             Dim query As New RepositoryQueryOptions With {.PageSize = -1}
