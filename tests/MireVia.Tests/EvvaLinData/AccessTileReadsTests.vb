@@ -74,12 +74,12 @@ Namespace EvvaLinData
         Public Sub MonitorsTile_ListsAPassingMonitorWithAZeroInterval()
             ' Rows of helper range 943xxx: a passing ping monitor of computer 943001 with interval 0.
             Try
-                TestDatabase.Scalar("INSERT INTO agents (AgentID, ComputerID, Name, CheckAction, AlertAction, `Where`, `interval`) VALUES (943001, 943001, 'm40c ping', 1, 1, '127.0.0.1', 0)")
+                TestDatabase.Scalar("INSERT INTO agents (AgentID, ComputerID, Name, CheckAction, AlertAction, `Where`, `interval`) VALUES (943001, 943001, 'tiles test ping', 1, 1, '127.0.0.1', 0)")
                 TestDatabase.Scalar("INSERT INTO h_agents (AgentID, Checks, LastSuccessDate, LastFailDate, LastWarningDate) VALUES (943001, 5, NOW(), NOW() - INTERVAL 1 DAY, NOW() - INTERVAL 2 DAY)")
 
                 Dim repo As New Global.MireVia.ComputerScreen.Repos.MonitorMaxTileRepo(New Global.MireVia.EvvaLinConnection.EvvaLinConnectionFactory(), TestSession.NewConfig())
                 Dim monitor = repo.GetMonitors(943001).Single()
-                Assert.Equal("m40c ping", monitor.Name)
+                Assert.Equal("tiles test ping", monitor.Name)
                 Assert.Equal(Global.EvvaLinCommon.ManagedEnums.MonitorState.Pass, monitor.State)
             Finally
                 TestDatabase.Scalar("DELETE FROM agents WHERE AgentID = 943001")

@@ -49,7 +49,7 @@ Public Class DatabaseJobsTests
                                    "DELETE FROM scheduledscripts WHERE ComputerID=990881 OR ScriptID=990882", "DELETE FROM computers WHERE ComputerID=990881",
                                    "DELETE FROM probeconfig WHERE ProbeID=990881", "DELETE FROM lt_scripts WHERE ScriptID=990882",
                                    "DELETE FROM links WHERE Name LIKE 'dbj%'", "DELETE FROM templates WHERE Name LIKE 'dbj%'", "DELETE FROM antivirustemplatepolicy WHERE Name LIKE 'dbj%'",
-                                   "DELETE FROM mastergroups WHERE Name LIKE 'm40b%'"}
+                                   "DELETE FROM mastergroups WHERE Name LIKE 'dbj searchgroup%'"}
             Run(sql)
         Next
     End Sub
@@ -152,8 +152,8 @@ Public Class DatabaseJobsTests
 
     <Fact>
     Public Sub AddSearchToGroup_SavesTheSearchGroupOneLevelBelowTheGroup()
-        Run("INSERT INTO mastergroups (GroupID, Name, FullName, Parents, Children, Depth, GUID) VALUES (942001, 'm40b parent', 'm40b parent', ',', ',', 3, UUID())")
-        Dim search As String = "m40b search" & ChrW(0) & "942002"
+        Run("INSERT INTO mastergroups (GroupID, Name, FullName, Parents, Children, Depth, GUID) VALUES (942001, 'dbj searchgroup parent', 'dbj searchgroup parent', ',', ',', 3, UUID())")
+        Dim search As String = "dbj searchgroup search" & ChrW(0) & "942002"
         modMain.objCache.SearchList.Add(search)
         Try
             Using answerer As New Answerer()
@@ -166,7 +166,7 @@ Public Class DatabaseJobsTests
         Finally
             modMain.objCache.SearchList.Remove(search)
         End Try
-        Assert.Equal(4L, CLng(Run("SELECT Depth FROM mastergroups WHERE ParentID=942001 AND Name='m40b search' AND AutoJoinScript=942002")))
+        Assert.Equal(4L, CLng(Run("SELECT Depth FROM mastergroups WHERE ParentID=942001 AND Name='dbj searchgroup search' AND AutoJoinScript=942002")))
     End Sub
 
     <Fact>

@@ -21,22 +21,22 @@ Public Class LocationGroupFormsTests
     Public Sub Dispose() Implements IDisposable.Dispose
         modMain.objCache.Clients.Remove(m_ClientId)
         modMain.objCache.Locations.Remove(m_LocationId)
-        Run("DELETE FROM locations WHERE Name LIKE 'v22test%'")
-        Run("DELETE FROM clients WHERE Name LIKE 'v22test%'")
+        Run("DELETE FROM locations WHERE Name LIKE 'locgroup test%'")
+        Run("DELETE FROM clients WHERE Name LIKE 'locgroup test%'")
         Run("DELETE FROM maintenancewindow WHERE MaintenanceID=@p0", WindowId)
-        Run("DELETE FROM mastergroups WHERE Name LIKE 'v22test%'")
+        Run("DELETE FROM mastergroups WHERE Name LIKE 'locgroup test%'")
     End Sub
 
     <Fact>
     Public Sub Location_MaintenanceWindowPickedIsSaved()
-        Dim clientId As Integer = CInt(Run("INSERT INTO clients (Name) VALUES ('v22test client'); SELECT LAST_INSERT_ID();"))
-        Dim locationId As Integer = CInt(Run("INSERT INTO locations (ClientID, Name) VALUES (@p0, 'v22test site'); SELECT LAST_INSERT_ID();", clientId))
-        Run("INSERT INTO maintenancewindow (MaintenanceID, Name, Permission) VALUES (@p0, 'v22test nights', '')", WindowId)
+        Dim clientId As Integer = CInt(Run("INSERT INTO clients (Name) VALUES ('locgroup test client'); SELECT LAST_INSERT_ID();"))
+        Dim locationId As Integer = CInt(Run("INSERT INTO locations (ClientID, Name) VALUES (@p0, 'locgroup test site'); SELECT LAST_INSERT_ID();", clientId))
+        Run("INSERT INTO maintenancewindow (MaintenanceID, Name, Permission) VALUES (@p0, 'locgroup test nights', '')", WindowId)
         ' The session's cache as sign-in loads it with these rows.
         m_ClientId = clientId : m_LocationId = locationId
-        modMain.objCache.Clients(clientId) = "v22test client"
-        modMain.objCache.Locations(locationId) = "v22test site"
-        Dim item As String = "v22test nights" & vbNullChar & WindowId
+        modMain.objCache.Clients(clientId) = "locgroup test client"
+        modMain.objCache.Locations(locationId) = "locgroup test site"
+        Dim item As String = "locgroup test nights" & vbNullChar & WindowId
         If Not modMain.objCache.MaintWindowslist.Contains(item) Then modMain.objCache.MaintWindowslist.Add(item)
 
         Using frm As New frmLocation(modMain.objFrmMain, clientId, locationId), closer As New DialogCloser()
@@ -56,7 +56,7 @@ Public Class LocationGroupFormsTests
 
     <Fact>
     Public Sub MaintenanceWindow_RenamedThenAddTimeFrames_SavesTheNewName()
-        Run("INSERT INTO maintenancewindow (MaintenanceID, Name, Permission) VALUES (@p0, 'v22test nights', '')", WindowId)
+        Run("INSERT INTO maintenancewindow (MaintenanceID, Name, Permission) VALUES (@p0, 'locgroup test nights', '')", WindowId)
         Using host As Form = getMaintenanceWindowForm(WindowId), frames As New Timer With {.Interval = 200}
             ' The time frames dialog that Add Time Frames opens is closed unchanged.
             AddHandler frames.Tick, Sub()
@@ -66,24 +66,24 @@ Public Class LocationGroupFormsTests
                                     End Sub
             ShowWindow(host)
             Dim window As ucMaintenance_Window = host.Controls.OfType(Of ucMaintenance_Window)().Single()
-            window.txtName.Text = "v22test weekends"
+            window.txtName.Text = "locgroup test weekends"
             GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(window.txtName, {New KeyEventArgs(Keys.S)})
             frames.Start()
             window.btnAddFrames.PerformClick()
         End Using
-        Assert.Equal("v22test weekends", CStr(Run("SELECT Name FROM maintenancewindow WHERE MaintenanceID=@p0", WindowId)))
+        Assert.Equal("locgroup test weekends", CStr(Run("SELECT Name FROM maintenancewindow WHERE MaintenanceID=@p0", WindowId)))
     End Sub
 
     <Fact>
     Public Sub LocationInfo_CheckBoxStoredAsCheckedText_ShowsTicked()
         Const instanceId As Integer = 990222
-        Dim fieldId As Integer = CInt(Run("INSERT INTO extrafield (Form, FType, Name, Section) VALUES (2, 1, 'v22test seen', 'v22test'); SELECT LAST_INSERT_ID();"))
+        Dim fieldId As Integer = CInt(Run("INSERT INTO extrafield (Form, FType, Name, Section) VALUES (2, 1, 'locgroup test seen', 'locgroup test'); SELECT LAST_INSERT_ID();"))
         Try
             Run("INSERT INTO extrafielddata (ExtraFieldID, ID, `Value`) VALUES (@p0, @p1, 'Checked')", fieldId, instanceId)
             Using host As New Form, info As New ucExtraDataFields(instanceId, 2)
                 host.Controls.Add(info)
                 ShowWindow(host)
-                Assert.True(info.tcMain.TabPages("v22test").Controls(0).Controls.OfType(Of CheckBox)().Single().Checked)
+                Assert.True(info.tcMain.TabPages("locgroup test").Controls(0).Controls.OfType(Of CheckBox)().Single().Checked)
             End Using
         Finally
             Run("DELETE FROM extrafielddata WHERE ExtraFieldID=@p0", fieldId)
@@ -93,10 +93,10 @@ Public Class LocationGroupFormsTests
 
     <Fact>
     Public Sub Location_WithNoBackupScheduled_ShowsTheBackupUnticked()
-        m_ClientId = CInt(Run("INSERT INTO clients (Name) VALUES ('v22test client'); SELECT LAST_INSERT_ID();"))
-        m_LocationId = CInt(Run("INSERT INTO locations (ClientID, Name) VALUES (@p0, 'v22test site'); SELECT LAST_INSERT_ID();", m_ClientId))
-        modMain.objCache.Clients(m_ClientId) = "v22test client"
-        modMain.objCache.Locations(m_LocationId) = "v22test site"
+        m_ClientId = CInt(Run("INSERT INTO clients (Name) VALUES ('locgroup test client'); SELECT LAST_INSERT_ID();"))
+        m_LocationId = CInt(Run("INSERT INTO locations (ClientID, Name) VALUES (@p0, 'locgroup test site'); SELECT LAST_INSERT_ID();", m_ClientId))
+        modMain.objCache.Clients(m_ClientId) = "locgroup test client"
+        modMain.objCache.Locations(m_LocationId) = "locgroup test site"
         modMain.objPlugin = LoaderWithoutAddOns()
 
         Using frm As New frmLocation(modMain.objFrmMain, m_ClientId, m_LocationId) With {.Tag = "Locations\Location - " & m_LocationId}, closer As New DialogCloser()
@@ -109,7 +109,7 @@ Public Class LocationGroupFormsTests
 
     <Fact>
     Public Sub Group_DeviceMonitorTabStartsTheNewMonitorWizard()
-        Dim groupId As Integer = CInt(Run("INSERT INTO mastergroups (Name, FullName, Parents, Children, GUID) VALUES ('v22test group', 'v22test group', ',', ',', UUID()); SELECT LAST_INSERT_ID();"))
+        Dim groupId As Integer = CInt(Run("INSERT INTO mastergroups (Name, FullName, Parents, Children, GUID) VALUES ('locgroup test group', 'locgroup test group', ',', ',', UUID()); SELECT LAST_INSERT_ID();"))
 
         Using frm As New frmGroup(groupId), closer As New DialogCloser()
             ShowWindow(frm)
@@ -127,9 +127,9 @@ Public Class LocationGroupFormsTests
 
     <Fact>
     Public Sub Group_NewDeviceMonitorKeepsItsScript()
-        Dim groupId As Integer = CInt(Run("INSERT INTO mastergroups (Name, FullName, Parents, Children, GUID) VALUES ('v22test group', 'v22test group', ',', ',', UUID()); SELECT LAST_INSERT_ID();"))
+        Dim groupId As Integer = CInt(Run("INSERT INTO mastergroups (Name, FullName, Parents, Children, GUID) VALUES ('locgroup test group', 'locgroup test group', ',', ',', UUID()); SELECT LAST_INSERT_ID();"))
         Dim data As New GroupMonitorData(New EvvaLinConnection.EvvaLinConnectionFactory().CreateConnection(modMain.objConfig))
-        Dim monitor As New GroupMonitor With {.GroupID = groupId, .Name = "v22test ping", .CheckAction = modEnums.Actions.NetworkPing, .Interval = 300,
+        Dim monitor As New GroupMonitor With {.GroupID = groupId, .Name = "locgroup test ping", .CheckAction = modEnums.Actions.NetworkPing, .Interval = 300,
                                               .What = "", .DataOut = "", .DataIn = "", .ScriptID = 4711}
         Try
             data.CreateMonitor(monitor)

@@ -13,7 +13,7 @@ Public Class StatusGaugeTests
     Public Sub New()
         SignInForForms()
         Dispose()
-        Run("INSERT INTO computers (ComputerID, ClientID, Name) VALUES (@p0, @p0, 'g7 gauge pc')", ClientId)
+        Run("INSERT INTO computers (ComputerID, ClientID, Name) VALUES (@p0, @p0, 'statusgauge test pc')", ClientId)
         Run("INSERT INTO usersec (UserID, ClientID, ComputerID, Permission) VALUES (@p0, 0, @p1, 0)", modMain.g_Permissions.User.UserID, ClientId)
     End Sub
 
@@ -24,7 +24,7 @@ Public Class StatusGaugeTests
 
     <Fact>
     Public Sub ClientGauge_WithAUserSecQuery_ShowsTheClientsCount()
-        Using item As New ucStatusItem("g7 gauge", 0, "Select Count(*) From Computers Join UserSec Using (ComputerID)", "Computers.ComputerID", "", Nothing, 0, 0, 1, 0, 0, 0, 0, 0)
+        Using item As New ucStatusItem("statusgauge test", 0, "Select Count(*) From Computers Join UserSec Using (ComputerID)", "Computers.ComputerID", "", Nothing, 0, 0, 1, 0, 0, 0, 0, 0)
             item.RefreshData(modMain.objdbfrm, ClientId, 1)
             Assert.Equal("1", CType(item.gcMain.Gauges(0), DevExpress.XtraGauges.Win.Gauges.Digital.DigitalGauge).Text)
         End Using

@@ -25,14 +25,14 @@ Public Class SendToRetireTests
         Run("DELETE FROM usersec WHERE ComputerID IN (@p0, @p1)", FirstComputer, SecondComputer)
         Run("DELETE FROM computers WHERE ComputerID IN (@p0, @p1)", FirstComputer, SecondComputer)
         Run("DELETE FROM retiredassets WHERE ComputerID IN (@p0, @p1)", FirstComputer, SecondComputer)
-        Run("DELETE FROM mastergroups WHERE Name LIKE 'v22test%'")
-        Run("DELETE FROM locations WHERE Name LIKE 'v22test%'")
-        Run("DELETE FROM clients WHERE Name LIKE 'v22test%'")
+        Run("DELETE FROM mastergroups WHERE Name LIKE 'retiretest%'")
+        Run("DELETE FROM locations WHERE Name LIKE 'retiretest%'")
+        Run("DELETE FROM clients WHERE Name LIKE 'retiretest%'")
     End Sub
 
     Private Shared Function AddClient(Optional locationName As String = Nothing) As Integer
-        Dim clientId As Integer = CInt(Run("INSERT INTO clients (Name) VALUES ('v22test client'); SELECT LAST_INSERT_ID();"))
-        Run("INSERT INTO computers (ComputerID, ClientID, Name, OS, AssetTag) VALUES (@p0, @p1, 'v22test-pc', 'Windows 10', 'v22tag')", FirstComputer, clientId)
+        Dim clientId As Integer = CInt(Run("INSERT INTO clients (Name) VALUES ('retiretest client'); SELECT LAST_INSERT_ID();"))
+        Run("INSERT INTO computers (ComputerID, ClientID, Name, OS, AssetTag) VALUES (@p0, @p1, 'retiretest-pc', 'Windows 10', 'retiretag')", FirstComputer, clientId)
         Return clientId
     End Function
 
@@ -58,17 +58,17 @@ Public Class SendToRetireTests
     <Fact>
     Public Sub ClientSentToAGroupFromTheClientMenu_BecomesItsSubgroupWithTheClientsComputers()
         Dim clientId As Integer = AddClient()
-        Dim groupId As Integer = CInt(Run("INSERT INTO mastergroups (Name, FullName, Parents, Children, GUID) VALUES ('v22test servers', 'v22test servers', ',', ',', UUID()); SELECT LAST_INSERT_ID();"))
+        Dim groupId As Integer = CInt(Run("INSERT INTO mastergroups (Name, FullName, Parents, Children, GUID) VALUES ('retiretest servers', 'retiretest servers', ',', ',', UUID()); SELECT LAST_INSERT_ID();"))
         ' The session's cache as sign-in loads it with this client.
         m_ClientId = clientId
-        modMain.objCache.Clients(clientId) = "v22test client"
+        modMain.objCache.Clients(clientId) = "retiretest client"
         Dim sendTo As New Commands.SendTo.SendToGroup(modMain.objdbfrm, Nothing, Nothing, Nothing)
 
         ' The client menu names its client as a tree group (ClientContextMenuService).
         Assert.True(sendTo.CanExecute(New Global.IxbeDor.Classes.TargetedObject(clientId, EvvaLin.Interfaces.ManagedType.TreeGroup, Nothing)))
         Assert.True(sendTo.SendClientToGroup(clientId, groupId))
 
-        Dim subgroup As Integer = CInt(Run("SELECT GroupID FROM mastergroups WHERE ParentID=@p0 AND Control=1 AND ControlID=@p1 AND FullName='v22test servers.v22test client'", groupId, clientId))
+        Dim subgroup As Integer = CInt(Run("SELECT GroupID FROM mastergroups WHERE ParentID=@p0 AND Control=1 AND ControlID=@p1 AND FullName='retiretest servers.retiretest client'", groupId, clientId))
         Assert.Equal(1L, CLng(Run("SELECT COUNT(*) FROM subgroups WHERE GroupID=@p0 AND ComputerID=@p1", subgroup, FirstComputer)))
         Assert.Equal("," & subgroup & ",", CStr(Run("SELECT Children FROM mastergroups WHERE GroupID=@p0", groupId)))
     End Sub
@@ -87,17 +87,17 @@ Public Class SendToRetireTests
         Assert.Equal(1L, CLng(Run("SELECT COUNT(*) FROM computers WHERE ComputerID=@p0", FirstComputer)))
         Assert.Equal(0L, CLng(Run("SELECT COUNT(*) FROM retiredassets WHERE ComputerID=@p0", FirstComputer)))
 
-        Using answerer As Timer = ReasonAnswerer("v22test replaced")
+        Using answerer As Timer = ReasonAnswerer("retiretest replaced")
             retire.Execute(computers)
         End Using
-        Assert.Equal("v22test-pc|v22test replaced|v22tag", CStr(Run("SELECT CONCAT_WS('|', Name, Comment, AssetTag) FROM retiredassets WHERE ComputerID=@p0 AND RetiredDate > NOW() - INTERVAL 1 HOUR", FirstComputer)))
+        Assert.Equal("retiretest-pc|retiretest replaced|retiretag", CStr(Run("SELECT CONCAT_WS('|', Name, Comment, AssetTag) FROM retiredassets WHERE ComputerID=@p0 AND RetiredDate > NOW() - INTERVAL 1 HOUR", FirstComputer)))
         Assert.Equal(0L, CLng(Run("SELECT COUNT(*) FROM computers WHERE ComputerID=@p0", FirstComputer)))
         Assert.Equal(0L, CLng(Run("SELECT COUNT(*) FROM subgroups WHERE ComputerID=@p0", FirstComputer)))
     End Sub
 
     <Fact>
     Public Sub RetiredAsset_OpensInOneListedWindow()
-        Dim assetId As Integer = CInt(Run("INSERT INTO retiredassets (ComputerID, Name, OS) VALUES (@p0, 'v22test-pc', 'Windows 10'); SELECT LAST_INSERT_ID();", FirstComputer))
+        Dim assetId As Integer = CInt(Run("INSERT INTO retiredassets (ComputerID, Name, OS) VALUES (@p0, 'retiretest-pc', 'Windows 10'); SELECT LAST_INSERT_ID();", FirstComputer))
         Dim open As New Commands.RetiredAssets.RetiredAssetsOpenCommand(New ControlCenterDAL(modMain.objdbfrm))
         Dim key As String = "RetiredAssets\Asset-" & assetId
 
@@ -112,11 +112,11 @@ Public Class SendToRetireTests
     <Fact>
     Public Sub NetworkMap_ListsTheComputersOfEachLocation()
         Dim clientId As Integer = AddClient()
-        Dim locationId As Integer = CInt(Run("INSERT INTO locations (ClientID, Name, City) VALUES (@p0, 'v22test site', 'v22town'); SELECT LAST_INSERT_ID();", clientId))
-        Run("INSERT INTO computers (ComputerID, ClientID, Name, OS) VALUES (@p0, @p1, 'v22test-srv', 'Windows Server')", SecondComputer, clientId)
+        Dim locationId As Integer = CInt(Run("INSERT INTO locations (ClientID, Name, City) VALUES (@p0, 'retiretest site', 'retiretown'); SELECT LAST_INSERT_ID();", clientId))
+        Run("INSERT INTO computers (ComputerID, ClientID, Name, OS) VALUES (@p0, @p1, 'retiretest-srv', 'Windows Server')", SecondComputer, clientId)
         Run("UPDATE computers SET LocationID=@p0 WHERE ComputerID IN (@p1, @p2)", locationId, FirstComputer, SecondComputer)
         Run("INSERT INTO usersec (UserID, ClientID, ComputerID, Permission) VALUES (@p0, @p1, @p2, 0), (@p0, @p1, @p3, 0)", modMain.g_Permissions.User.UserID, clientId, FirstComputer, SecondComputer)
-        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "v22test-map")
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "retiretest-map")
         IO.Directory.CreateDirectory(folder)
         ' The map goes to %temp% and is opened from %Temp% (one variable on Windows).
         Dim names As String() = {"temp", "Temp"}
@@ -139,9 +139,9 @@ Public Class SendToRetireTests
         End Try
 
         Dim map = XDocument.Load(IO.Path.Combine(folder, "NetworkMap.KML"))
-        Dim site = map.Descendants().Single(Function(e) e.Name.LocalName = "Placemark" AndAlso e.Elements().Any(Function(n) n.Name.LocalName = "name" AndAlso n.Value.EndsWith(" - v22test site")))
+        Dim site = map.Descendants().Single(Function(e) e.Name.LocalName = "Placemark" AndAlso e.Elements().Any(Function(n) n.Name.LocalName = "name" AndAlso n.Value.EndsWith(" - retiretest site")))
         Dim description As String = site.Elements().Single(Function(n) n.Name.LocalName = "description").Value
-        Assert.Contains("computerid=" & FirstComputer & "' >v22test-pc</a>", description)
-        Assert.Contains("computerid=" & SecondComputer & "' >v22test-srv</a>", description)
+        Assert.Contains("computerid=" & FirstComputer & "' >retiretest-pc</a>", description)
+        Assert.Contains("computerid=" & SecondComputer & "' >retiretest-srv</a>", description)
     End Sub
 End Class

@@ -18,7 +18,7 @@ Namespace Server
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            ServerStandIn.Execute("DELETE FROM mastergroups WHERE Name LIKE 'v22test%'")
+            ServerStandIn.Execute("DELETE FROM mastergroups WHERE Name LIKE 'movegroup test%'")
         End Sub
 
         Private Shared Function AddGroup(name As String, parentId As Integer, parents As String) As Integer
@@ -32,18 +32,18 @@ Namespace Server
 
         <Fact>
         Public Sub GroupSentToAnotherGroup_GoesBelowItWithItsSubgroups()
-            Dim top As Integer = AddGroup("v22test top", 0, ",")
-            Dim moved As Integer = AddGroup("v22test moved", 0, ",")
-            Dim below As Integer = AddGroup("v22test below", moved, "," & moved & ",")
+            Dim top As Integer = AddGroup("movegroup test top", 0, ",")
+            Dim moved As Integer = AddGroup("movegroup test moved", 0, ",")
+            Dim below As Integer = AddGroup("movegroup test below", moved, "," & moved & ",")
             ServerStandIn.Execute("UPDATE mastergroups SET Children=@c WHERE GroupID=@id", New MySqlParameter("@c", "," & below & ","), New MySqlParameter("@id", moved))
             Dim http As New HttpClients.AutomateHttpClient(_server.Address, _server.Address & "/token", "admin", "admin")
             Dim sendTo As New MireVia.Commands.SendTo.SendToGroup(Nothing, Nothing, Nothing, New EvvaLin.Repositories.REST.GroupRepository(http))
 
             Assert.True(sendTo.SendGroupToGroup(moved, top).Result)
 
-            Assert.Equal("0|,|0|v22test top|," & moved & "," & below & ",", Row(top))
-            Assert.Equal(top & "|," & top & ",|1|v22test top.v22test moved|," & below & ",", Row(moved))
-            Assert.Equal(moved & "|," & top & "," & moved & ",|2|v22test top.v22test moved.v22test below|,", Row(below))
+            Assert.Equal("0|,|0|movegroup test top|," & moved & "," & below & ",", Row(top))
+            Assert.Equal(top & "|," & top & ",|1|movegroup test top.movegroup test moved|," & below & ",", Row(moved))
+            Assert.Equal(moved & "|," & top & "," & moved & ",|2|movegroup test top.movegroup test moved.movegroup test below|,", Row(below))
         End Sub
     End Class
 End Namespace
