@@ -72,7 +72,7 @@ Namespace EvvaLinData
 
         <Fact>
         Public Sub MonitorsTile_ListsAPassingMonitorWithAZeroInterval()
-            ' Rows of helper range 943xxx: a passing ping monitor of computer 943001 with interval 0.
+            ' Rows with ids 943xxx: a passing ping monitor of computer 943001 with interval 0.
             Try
                 TestDatabase.Scalar("INSERT INTO agents (AgentID, ComputerID, Name, CheckAction, AlertAction, `Where`, `interval`) VALUES (943001, 943001, 'tiles test ping', 1, 1, '127.0.0.1', 0)")
                 TestDatabase.Scalar("INSERT INTO h_agents (AgentID, Checks, LastSuccessDate, LastFailDate, LastWarningDate) VALUES (943001, 5, NOW(), NOW() - INTERVAL 1 DAY, NOW() - INTERVAL 2 DAY)")
