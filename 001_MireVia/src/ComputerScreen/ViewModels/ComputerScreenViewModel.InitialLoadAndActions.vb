@@ -408,10 +408,10 @@ Namespace ComputerScreen.ViewModels
                 If info.HeartbeatRunning AndAlso Val(objConfig.HBForceFasTalk) = 0 Then Return
 
                 If CBool(objConfig.Windows("AutoFastTalk")) Then
-                    sendCommand(info.ComputerId, CInt(modEnums.RemoteCommandIDs.FastTalk), "1")
+                    sendCommand(info.ComputerId, modEnums.RemoteCommandIDs.FastTalk, "1")
                 ElseIf CBool(objConfig.Windows("ShowFastTalk")) Then
                     If DialogService.ShowDialog(FasTalkPrompt, "Enable FasTalk?", IDialogService.DialogButtons.YesNo) = IDialogService.DialogResult.Yes Then
-                        sendCommand(info.ComputerId, CInt(modEnums.RemoteCommandIDs.FastTalk), "1")
+                        sendCommand(info.ComputerId, modEnums.RemoteCommandIDs.FastTalk, "1")
                     End If
                 End If
             Catch ex As Exception
@@ -422,7 +422,7 @@ Namespace ComputerScreen.ViewModels
         Private Sub ToggleFasTalkAction(ByVal param As Object)
             If Not g_Permissions.ComputerAccess(ComputerPermissions.SendCommands, _computerId) Then Return
             ' FastTalk with "1" turns FasTalk on and with "0" off, as in the legacy computer window.
-            sendCommand(_computerId, CInt(modEnums.RemoteCommandIDs.FastTalk), If(GeneralComputerInfo.InFasTalk, "0", "1"))
+            sendCommand(_computerId, modEnums.RemoteCommandIDs.FastTalk, If(GeneralComputerInfo.InFasTalk, "0", "1"))
         End Sub
 
         Private Sub RunAction(ByVal param As Object)
