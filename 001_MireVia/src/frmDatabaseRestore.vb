@@ -79,7 +79,7 @@ Public Class frmDatabaseRestore
             GroupBox1.Enabled = False
         End If
 
-        MysqlArgs = String.Format(" --user={0} --password={1} -h {2} -B ", objConfig.Username, objConfig.Password, objConfig.ServerName)
+        MysqlArgs = String.Format(" --user={0} -h {1} -B ", objConfig.Username, objConfig.ServerName)
         Dim restoreConn As New MySqlConnectionStringBuilder(String.Format("Database=evvalinrestore;Data Source={0};Allow User Variables=True;Convert Zero Datetime=True;character set=utf8;old guids = true;default command timeout=3600;Pooling=False",
                                     objConfig.ServerName))
         restoreConn.UserID = If(objConfig.Username, String.Empty)
@@ -499,6 +499,7 @@ Public Class frmDatabaseRestore
             processInfo.RedirectStandardError = True
             processInfo.UseShellExecute = False
             processInfo.CreateNoWindow = True
+            processInfo.EnvironmentVariables("MYSQL_PWD") = objConfig.Password
             theProcess = Process.Start(processInfo)
             Using theProcess
                 Dim result As String = theProcess.StandardError.ReadToEnd()

@@ -255,11 +255,11 @@ Partial Public Class frmMain
 
             Else
                 Dim s As Process = New Process
-                s.StartInfo.UseShellExecute = True
+                s.StartInfo.UseShellExecute = False
                 s.StartInfo.FileName = System.Environment.ExpandEnvironmentVariables(MySqlClientPath)
-                ' Embedded double quotes are escaped, so the name and password each stay one
-                ' quoted argument.
-                s.StartInfo.Arguments = String.Format(" -h {0} -u ""{1}"" -p --password=""{2}"" Evvalin", objConfig.ServerName.ToLower().Replace("https://", "").Replace("http://", "").Replace("/", "").Replace(":", ""), CStr(objConfig.Username).Replace("""", "\"""), CStr(objConfig.Password).Replace("""", "\"""))
+                s.StartInfo.EnvironmentVariables("MYSQL_PWD") = objConfig.Password
+                ' Embedded double quotes are escaped, so the name stays one quoted argument.
+                s.StartInfo.Arguments = String.Format(" -h {0} -u ""{1}"" Evvalin", objConfig.ServerName.ToLower().Replace("https://", "").Replace("http://", "").Replace("/", "").Replace(":", ""), CStr(objConfig.Username).Replace("""", "\"""))
                 s.Start()
             End If
 

@@ -314,7 +314,9 @@ Namespace ControlCenter
                         End If
                         c = Nothing
                     Else
-                        System.Diagnostics.Process.Start(System.Environment.ExpandEnvironmentVariables(mysqlClientPath), String.Format(" -h {0} -u ""{1}"" -p --password=""{2}"" Evvalin", objConfig.ServerName.ToLower().Replace("https://", "").Replace("http://", "").Replace("/", "").Replace(":", ""), objConfig.Username, objConfig.Password))
+                        Dim psi As New ProcessStartInfo(System.Environment.ExpandEnvironmentVariables(mysqlClientPath), String.Format(" -h {0} -u ""{1}"" Evvalin", objConfig.ServerName.ToLower().Replace("https://", "").Replace("http://", "").Replace("/", "").Replace(":", ""), objConfig.Username)) With {.UseShellExecute = False}
+                        psi.EnvironmentVariables("MYSQL_PWD") = objConfig.Password
+                        System.Diagnostics.Process.Start(psi)
                     End If
                 End If
 
