@@ -78,13 +78,15 @@ Namespace EvvaLinConnection
 
         ''' <summary>
         ''' Overridable so a subclass can build a different string. Only server, port, database,
-        ''' user and password come from the settings; every other option is fixed text.
+        ''' user, password and Encrypt (SslMode Required, else None) come from the settings; every
+        ''' other option is fixed text.
         ''' </summary>
         Protected Overridable Function CreateConnectionString(connectionInformation As IEvvaLinConnectionSettings) As String
             Dim constr As String = "Data Source={0};max pool size=5;old guids = true;Convert Zero Datetime=True;Port={1};Database={2};User Id={3};Password={4};SslMode=None;Allow User Variables=True;character set=utf8;Pooling=True;"
             Dim builder As New MySqlConnectionStringBuilder(String.Format(constr, connectionInformation.ServerName, connectionInformation.Port, connectionInformation.Database, String.Empty, String.Empty))
             builder.UserID = If(connectionInformation.Username, String.Empty)
             builder.Password = If(connectionInformation.Password, String.Empty)
+            If connectionInformation.Encrypt Then builder.SslMode = MySqlSslMode.Required
             Return builder.ConnectionString
         End Function
 

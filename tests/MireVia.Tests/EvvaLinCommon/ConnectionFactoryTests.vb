@@ -35,6 +35,13 @@ Namespace EvvaLinCommon
             Assert.Equal("Spring;2024", New MySql.Data.MySqlClient.MySqlConnectionStringBuilder(built).Password)
         End Sub
 
+        <Fact>
+        Public Sub CreateConnectionString_AsksForSslWhenTheSettingsAskForEncryption()
+            Dim built As String = New StringFactory().Build(New Settings With {.ServerName = "127.0.0.1", .Encrypt = True})
+
+            Assert.Equal(MySql.Data.MySqlClient.MySqlSslMode.Required, New MySql.Data.MySqlClient.MySqlConnectionStringBuilder(built).SslMode)
+        End Sub
+
         Private Class StringFactory
             Inherits Global.MireVia.EvvaLinConnection.EvvaLinConnectionFactory
             Public Function Build(settings As Global.EvvaLinCommon.IEvvaLinConnectionSettings) As String
