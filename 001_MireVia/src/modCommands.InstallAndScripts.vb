@@ -290,6 +290,10 @@ Partial Module modCommands
                     tmpfrm.UcScriptSchedule1.Load(Nothing, 5, LTArgs(0).NetDeviceID, True, 0, CInt(ScriptID), LTArgs.Length > 1, -1)
                     tmpfrm.Height = tmpfrm.Height - 25
                 ElseIf LTArgs(0).ContactID > 0 Then
+                    If Not g_Permissions.ClientAccess(PermissionsManager.ClientPermissions.ScheduleScripts, CInt(Val(objdbCMD.ParameterizedScalar(ComputerScreen.AsyncHelpers.FormattedStringToParameterizedQuery("SELECT ClientID FROM contacts WHERE ContactID={0}", LTArgs(0).ContactID), "0")))) Then
+                        ConsoleAddLine("Access Level to low to execute this script. Needed level is: Schedule Scripts")
+                        Return
+                    End If
                     ItemName = objdbCMD.GetSQL(String.Format("SELECT CONCAT(Firstname, ' ', LastName) FROM contacts WHERE ContactID = {0};", LTArgs(0).ContactID), "-9999")
                     auditMessage = String.Format("Script ""{0}"" (ID: {1}) run on contact ""{2}"" (ID: {3})", ScriptName, ScriptID, ItemName, LTArgs(0).ContactID)
                     tmpfrm.UcScriptSchedule1.Load(Nothing, 6, LTArgs(0).ContactID, True, 0, CInt(ScriptID), LTArgs.Length > 1, -1)

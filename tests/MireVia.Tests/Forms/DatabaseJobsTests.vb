@@ -40,7 +40,7 @@ Public Class DatabaseJobsTests
     End Sub
 
     Private Shared Sub CleanUp()
-        For Each sql As String In {"DELETE FROM usersec WHERE ClientID IN (SELECT ClientID FROM clients WHERE Name LIKE 'dbj%')",
+        For Each sql As String In {"DELETE FROM usersec WHERE ClientID IN (SELECT ClientID FROM clients WHERE Name LIKE 'dbj%')", "DELETE FROM users WHERE Name LIKE 'dbj%'",
                                    "DELETE FROM locations WHERE Name LIKE 'dbj%'", "DELETE FROM clients WHERE Name LIKE 'dbj%'",
                                    "DELETE FROM mastergroups WHERE Name LIKE 'dbj%' OR FullName LIKE 'dbj%'", "DELETE FROM routers WHERE MFG LIKE 'dbj%'",
                                    "DELETE FROM customcommands WHERE Name LIKE 'dbj%'", "DELETE FROM dataviews WHERE Name LIKE 'dbj%'",
@@ -325,6 +325,30 @@ Public Class DatabaseJobsTests
             modCommands.ScriptMenuClick(targets, EventArgs.Empty)
         End Using
         Assert.Equal(first & "," & second, Run("SELECT GROUP_CONCAT(LocationID ORDER BY LocationID) FROM scheduledscripts WHERE ScriptID=990882").ToString())
+    End Sub
+
+    <Fact>
+    Public Sub ScriptSchedule_ForAContactOfAClientWithoutScheduleRights_IsRefused()
+        Dim clientId As Integer = NewClient("dbj Contact client")
+        Dim contactId As Integer = CInt(Run("INSERT INTO contacts (ClientID, FirstName, LastName) VALUES (@p0, 'dbj', 'contact'); SELECT LAST_INSERT_ID();", clientId))
+        Run("INSERT INTO lt_scripts (ScriptID, ScriptName, Permission, EditPermission, Parameters, ScriptGuid) VALUES (990882, 'dbj script', '', '', '', UUID())")
+        ' a user who sees the client but holds no rights on it
+        Run("INSERT INTO users (Name, ClientID, Email) VALUES ('dbj limited', '', ''); INSERT INTO usersec (UserID, ClientID, ComputerID, Permission) VALUES (LAST_INSERT_ID(), @p0, 0, 0)", clientId)
+        modMain.objCache.ReloadCache(modMain.objdbfrm)
+        modMain.g_Permissions = New PermissionsManager("dbj limited", Nothing, modMain.objdbfrm)
+        Dim lines As New IO.StringWriter
+        Dim listener As New Diagnostics.TextWriterTraceListener(lines)
+        Diagnostics.Trace.Listeners.Add(listener)
+        Try
+            Using answerer As New Answerer()
+                answerer.WhenShown(Of frmScriptScheduler)(Sub(d) d.btnOk.PerformClick())
+                modCommands.ScriptMenuClick(New modCommands.EvvaLinCommandArgs() {New modCommands.EvvaLinCommandArgs With {.CommandID = 990882, .CommandName = "dbj script", .ContactID = contactId}}, EventArgs.Empty)
+            End Using
+        Finally
+            Diagnostics.Trace.Listeners.Remove(listener)
+        End Try
+        Assert.Contains("Access Level to low to execute this script. Needed level is: Schedule Scripts", lines.ToString())
+        Assert.Equal(0L, CLng(Run("SELECT COUNT(*) FROM scheduledscripts WHERE ScriptID=990882")))
     End Sub
 
     <Fact>
