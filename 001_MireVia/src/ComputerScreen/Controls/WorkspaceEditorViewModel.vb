@@ -410,7 +410,7 @@ Namespace ComputerScreen.Controls
 				WorkspaceSettings.First().IsDefault = True
 
 				'Publish the change
-				Dim modifyMsg As New ModifyWorkspaceMessage(WorkspaceSettings.First().WorkspaceGUID, WorkspaceSettings.First().WorkspaceName, WorkspaceSettings.First().Icon, WorkspaceSettings.First().DataTileGUIDS, True, False)
+				Dim modifyMsg As New ModifyWorkspaceMessage(WorkspaceSettings.First().WorkspaceGUID, WorkspaceSettings.First().WorkspaceName, WorkspaceSettings.First().Icon, WorkspaceSettings.First().DataTileGUIDS, True, WorkspaceSettings.First().IsGlobal)
 				_messagingService.Publish(modifyMsg)
 			End If
 
