@@ -26,6 +26,7 @@ Namespace MessagingService.ScriptSchedules
         x.WakeOffline <> y.WakeOffline OrElse
         x.WakeScriptId <> y.WakeScriptId OrElse
         x.DisableTimeZone <> y.DisableTimeZone OrElse
+        x.TimeZoneAdd <> y.TimeZoneAdd OrElse
         x.RunScriptOnProbe <> y.RunScriptOnProbe OrElse
         x.Disabled <> y.Disabled Then
         Return False
@@ -51,6 +52,7 @@ Namespace MessagingService.ScriptSchedules
               obj.WakeOffline.GetHashCode Xor
               obj.WakeScriptId.GetHashCode Xor
               obj.DisableTimeZone.GetHashCode Xor
+              obj.TimeZoneAdd.GetHashCode Xor
               obj.RunScriptOnProbe.GetHashCode Xor
               obj.Disabled.GetHashCode()
     End Function
