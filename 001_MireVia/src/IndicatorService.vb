@@ -92,6 +92,8 @@ Public Module IndicatorService
     Private Sub InternalInit(state As Object)
         Try
             Dim config As IndicatorConfig = New IndicatorConfig()
+            ' Keep the computer id that Initialize read, since this config replaces _indicatorConfig.
+            config.ComputerId = _indicatorConfig.ComputerId
             Dim connection As IndicatorConnection = New IndicatorConnection()
 
             'BEGIN LOADING NON-DB DATA
