@@ -332,7 +332,7 @@ Public Class PatchManagerDevicesListSource
 						newRecord.WOL = dr(8).ToString()
 						newRecord.Connected = dr(9).ToString()
 						newRecord.IdleTime = CType(dr(10), Integer)
-						newRecord.Connected = dr(11).ToString()
+						newRecord.Idle = dr(11).ToString()
 						newRecord.DaytimePatching = dr(12).ToString()
 						newRecord.PatchJobRunning = dr(13).ToString()
 						newRecord.PendingReboot = dr(14).ToString()

@@ -176,6 +176,7 @@ Namespace Access.ViewModels
         Public Property WOL As String
         Public Property Connected As String
         Public Property IdleTime As Integer
+        Public Property Idle As String
         Public Property DaytimePatching As String
         Public Property PatchJobRunning As String
         Public Property PendingReboot As String
