@@ -18,6 +18,7 @@ Namespace EvvaLinData
             Dim id As New MySqlParameter("@id", _computerId)
             TestDatabase.Scalar("DELETE FROM hotfix WHERE ComputerID = @id", id)
             TestDatabase.Scalar("DELETE FROM computerpatchingstats WHERE computerid = @id", New MySqlParameter("@id", _computerId))
+            TestDatabase.Scalar("DELETE FROM usersec WHERE ComputerID = @id", New MySqlParameter("@id", _computerId))
             TestDatabase.Scalar("DELETE FROM computers WHERE ComputerID = @id", New MySqlParameter("@id", _computerId))
             TestDatabase.Scalar("DELETE FROM hotfixdata WHERE HotFixID IN (@a, @b)", New MySqlParameter("@a", _installed.ToString()), New MySqlParameter("@b", _failed.ToString()))
         End Sub
@@ -51,6 +52,19 @@ Namespace EvvaLinData
                 Assert.True(patch.Failed)
                 Assert.Equal(_failed, patch.PatchGUID)
             End Using
+        End Sub
+
+        <Fact>
+        Public Sub DevicesListSource_OnlineDeviceThatIsNotIdle_ReadsAsConnected()
+            TestSession.SignIn()
+            TestDatabase.Scalar("INSERT INTO computers (ComputerID, Name, OS, LastContact, IdleTime) VALUES (@id, 'pm-test', 'Microsoft Windows 10', NOW(), 10)", New MySqlParameter("@id", _computerId))
+            TestDatabase.Scalar("INSERT INTO computerpatchingstats (computerid) VALUES (@id)", New MySqlParameter("@id", _computerId))
+            TestDatabase.Scalar("INSERT INTO usersec (UserID, ComputerID) VALUES (@id, @id)", New MySqlParameter("@id", _computerId))
+
+            Dim source As New MireVia.PatchManagerDevicesListSource(_computerId) With {.Filters = New List(Of Models.PatchingFilterItem)}
+            Dim device = source.GetPageRowsByKeys(Nothing, New List(Of Object) From {_computerId})(_computerId)
+            Assert.Equal("true", device.Connected)
+            Assert.Equal("false", device.Idle)
         End Sub
     End Class
 End Namespace
