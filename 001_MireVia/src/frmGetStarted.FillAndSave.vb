@@ -459,7 +459,7 @@ Partial Public Class frmGetStarted
             Dim SQLString = "Insert into users (ClientID,Name,Password,Email,Flags,Permissions,TicketLevel,OpenTickets,NewTickets,Secondary,MapiProfile,CommandLevel,Manager,LoginReport,LogoutReport,AuditLevel,TicketRouter,RegionID,GroupSecurity) Values("
             SQLString &= CheckString("1,2,4,9", ",", True)
             SQLString &= CheckString(txtUserName.Text, ",", True)
-            SQLString &= CheckString("", ",", True)
+            SQLString &= "'',"
             SQLString &= CheckString(txtUEmail.Text, ",", True)
             SQLString &= "1,"
             SQLString &= "'',"

@@ -269,7 +269,7 @@ Partial Public Class frmUsers
                         sqlStr = "Insert into users (ClientID,Name,Password,Email,Flags,Permissions,TicketLevel,OpenTickets,NewTickets,Secondary,MapiProfile,CommandLevel,Manager,LoginReport,LogoutReport,AuditLevel,TicketRouter,RegionID,GroupSecurity) Values("
                         sqlStr += modDBaseHelper.CheckString(GetUserGroups(), ",", True)
                         sqlStr += modDBaseHelper.CheckString(txtUserName.Text, ",", True)
-                        sqlStr += modDBaseHelper.CheckString("", ",", True)
+                        sqlStr += "'',"
                         sqlStr += modDBaseHelper.CheckString(txtEmail.Text, ",", True)
                         sqlStr += UserFlags.ToString & ","
                         sqlStr += modDBaseHelper.CheckString(GetPrimaryClients, ",", True)
