@@ -3423,7 +3423,7 @@ CREATE TABLE IF NOT EXISTS `scriptstats` (
   `ComputerID` INT NOT NULL DEFAULT 0,
   `Count` INT NOT NULL DEFAULT 0,
   `Name` VARCHAR(255) NOT NULL DEFAULT '',
-  `Variable` VARCHAR(255) NOT NULL DEFAULT ''
+  PRIMARY KEY (`ComputerID`, `Name`)
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8;
 
 -- scriptsteps: 001_MireVia/src/modExpansion.vb (R/W, 15 SQL refs in 6 files)

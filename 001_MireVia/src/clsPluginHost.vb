@@ -74,7 +74,7 @@ Friend Class clsPluginHost
         Try
             Stat.Count = objdbtmr.GetSQL("Select `Count` From ScriptStats Where " & _
                                          " ComputerID=" & Stat.ComputerID & _
-                                         " and Variable=" & CheckString(Stat.Name, ";", True), Stat.Count.ToString)
+                                         " and Name=" & CheckString(Stat.Name, ";", True), Stat.Count.ToString)
         Catch ex As Exception
 
         End Try
@@ -90,7 +90,7 @@ Friend Class clsPluginHost
             objdbtmr.Execute("Insert Into ScriptStats (ComputerID,Name,Count)" & _
                              " Values(" & _
                              Stat.ComputerID & "," & _
-                             CheckString(Stat.Name, ",", True) & "," & _
+                             CheckString(Stat.Name, ",", True) & _
                              Stat.Count & ") On Duplicate Key update Count=VALUE(Count)")
         Catch ex As Exception
         End Try

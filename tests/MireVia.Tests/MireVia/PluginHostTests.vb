@@ -70,7 +70,20 @@ Public Class PluginHostTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub WriteStatTwice_ReadStatGivesTheLastCount()
+        Dim host As IControlCenter6 = New clsPluginHost()
+        Dim stat As New EvvaLinStat With {.ComputerID = 992613, .Name = "ftest backups", .Count = 3}
+        host.WriteStat(stat)
+        stat.Count = 5
+        host.WriteStat(stat)
+        Dim read As New EvvaLinStat With {.ComputerID = 992613, .Name = "ftest backups"}
+        host.ReadStat(read)
+        Assert.Equal(5, read.Count)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
+        Run("DELETE FROM scriptstats WHERE ComputerID=992613")
         Run("DELETE FROM networkdevices WHERE DeviceID=992615")
         Run("DELETE FROM mastergroups WHERE GroupID=992614")
         Run("DELETE FROM computers WHERE ComputerID=992613")
