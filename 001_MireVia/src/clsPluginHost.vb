@@ -775,7 +775,7 @@ Friend Class clsPluginHost
 
     'ALERT TEMPLATE
     Public Function RaiseAlertTemplate(templateId As Integer, deviceType As Integer, deviceId As Integer, message As String, replacements As String, Optional clientId As Integer = 0, Optional contactId As Integer = 0, Optional locId As Integer = 0) As String Implements IControlCenter6.RaiseAlertTemplate
-        objdbtmr.Execute(String.Format("INSERT INTO pluginalerts(TemplateId, DeviceType, DeviceId, message, replacements, clientid, contactid, locationid) VALUES({0},{1},{2},'{3}','{4}',{5},{6},{7})", templateId, deviceType, deviceId, StringUtilities.CheckString(message, ""), StringUtilities.CheckString(replacements, ""), clientId, locId, contactId))
+        objdbtmr.Execute(String.Format("INSERT INTO pluginalerts(TemplateId, DeviceType, DeviceId, message, replacements, clientid, contactid, locationid) VALUES({0},{1},{2},'{3}','{4}',{5},{6},{7})", templateId, deviceType, deviceId, StringUtilities.CheckString(message, ""), StringUtilities.CheckString(replacements, ""), clientId, contactId, locId))
         Return "SUCCESS"
     End Function
 

@@ -82,7 +82,15 @@ Public Class PluginHostTests
         Assert.Equal(5, read.Count)
     End Sub
 
+    <Fact>
+    Public Sub RaiseAlertTemplate_KeepsTheContactAndTheLocation()
+        Dim host As IControlCenter6 = New clsPluginHost()
+        Assert.Equal("SUCCESS", host.RaiseAlertTemplate(7, 1, 992613, "ftest disk full", "", 992611, 22, 992612))
+        Assert.Equal("992611|22|992612", Run("SELECT CONCAT_WS('|', clientid, contactid, locationid) FROM pluginalerts WHERE DeviceId=992613").ToString())
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
+        Run("DELETE FROM pluginalerts WHERE DeviceId=992613")
         Run("DELETE FROM scriptstats WHERE ComputerID=992613")
         Run("DELETE FROM networkdevices WHERE DeviceID=992615")
         Run("DELETE FROM mastergroups WHERE GroupID=992614")
