@@ -27,7 +27,7 @@ Namespace Access
             modelBuilder.Entity(Of Global.EvvaLin.Data.Models.Password)().Ignore(Function(p) p.Location)
             modelBuilder.Entity(Of Global.EvvaLin.Data.Models.Password)().Ignore(Function(p) p.Client)
             modelBuilder.Entity(Of Global.EvvaLin.Data.Models.User)().Ignore(Function(u) u.UserSecs)
-            modelBuilder.Entity(Of Global.EvvaLin.Data.Models.ComputerRoleDefinition)().Ignore(Function(r) r.Client)
+            modelBuilder.Entity(Of Global.EvvaLin.Data.Models.ComputerRoleDefinition)().Ignore(Function(r) r.Computer)
             ' A device's patching state shares the device's ID.
             modelBuilder.Entity(Of Computer).HasOptional(Function(c) c.PatchingStats).WithRequired(Function(s) s.Computer)
             ' A computer's group memberships and the searches that found it, by its ComputerID.

@@ -357,7 +357,7 @@ Namespace Models
         Public Property [Type]() As Integer
 
         <ForeignKey("ComputerId")>
-        Public Overridable Property Client() As Client
+        Public Overridable Property Computer() As Computer
 
         ''' <summary>
         ''' Joins on RoleDefinitionId, the second key column.

@@ -84,5 +84,20 @@ Namespace EvvaLinData
             Assert.Equal("Denied", CStr(TestDatabase.Scalar("SELECT Company FROM clients WHERE ClientID = @id", New MySqlParameter("@id", deniedId))))
             Assert.Equal("Other", CStr(TestDatabase.Scalar("SELECT Company FROM clients WHERE ClientID = @id", New MySqlParameter("@id", otherId))))
         End Sub
+
+        <Fact>
+        Public Sub ComputerRoleDefinition_LoadsItsComputer()
+            Dim id As Integer = New Random().Next(900000000, 999999999)
+            Try
+                TestDatabase.Scalar("INSERT INTO computers (ComputerID, Name) VALUES (@id, 'B-test pc')", New MySqlParameter("@id", id))
+                TestDatabase.Scalar("INSERT INTO computerroledefinitions (ComputerID, RoleDefinitionId, CurrentlyDetected) VALUES (@id, 7, 1)", New MySqlParameter("@id", id))
+                Using uow = TestDatabase.CreateFactory().CreateUnitOfWork(New TestPermissions)
+                    Assert.Equal("B-test pc", uow.ComputerRoleDefinitions.GetAll().Where(Function(r) r.ComputerId = id).ToList().Single().Computer.Name)
+                End Using
+            Finally
+                TestDatabase.Scalar("DELETE FROM computerroledefinitions WHERE ComputerID = @id", New MySqlParameter("@id", id))
+                TestDatabase.Scalar("DELETE FROM computers WHERE ComputerID = @id", New MySqlParameter("@id", id))
+            End Try
+        End Sub
     End Class
 End Namespace
