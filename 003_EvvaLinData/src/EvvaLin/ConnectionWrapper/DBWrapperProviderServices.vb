@@ -31,7 +31,7 @@ Class DBWrapperProviderServices
         Dim wrappedProviderManifest As DbProviderManifestWrapper = CType(providerManifest, DbProviderManifestWrapper)
 
         Dim wrappedCommandDefinition As DbCommandDefinition
-        wrappedCommandDefinition = Me.GetProviderServicesByName(wrappedProviderManifest.WrappedProviderManifestInvariantName).CreateCommandDefinition(providerManifest, commandTree)
+        wrappedCommandDefinition = Me.GetProviderServicesByName(wrappedProviderManifest.WrappedProviderManifestInvariantName).CreateCommandDefinition(wrappedProviderManifest.WrappedProviderManifest, commandTree)
         Return Me.CreateCommandDefinitionWrapper(wrappedCommandDefinition, commandTree)
     End Function
 

@@ -21,6 +21,12 @@ Public Class DbProviderManifestWrapper
     Public ReadOnly Property ProviderInvariantName As String
     Public ReadOnly Property WrappedProviderManifestInvariantName As String
 
+    Public ReadOnly Property WrappedProviderManifest As DbProviderManifest
+        Get
+            Return _wrappedProviderManifest
+        End Get
+    End Property
+
     Public Overrides ReadOnly Property NamespaceName As String
         Get
             Return _wrappedProviderManifest.NamespaceName
