@@ -266,7 +266,7 @@ Friend Class clsPluginHost
                 objdbtmr.SQLString &= "," & If(runNow, "10", "8") & "," & CheckString(Parameters, ");", True)
                 objdbtmr.Execute(objdbtmr.SQLString)
             Case IDDataTypes.SensorID
-                Dim SensSQL As String = objdbtmr.GetSQL("Select SQL FROM SensorChecks where SensId=" & ID.ToString, "")
+                Dim SensSQL As String = objdbtmr.GetSQL("Select `SQL` FROM SensorChecks where SensId=" & ID.ToString, "")
                 If SensSQL.Length < 1 Then
                     LogEvent("QueueScript Error - invalid sensor id:" & ID.ToString())
                     Return
@@ -279,13 +279,13 @@ Friend Class clsPluginHost
                     End If
                 End If
                 objdbtmr.SQLString = "Insert Into scheduledscripts (ComputerID,ScriptID,NextRun,`Interval`,`Repeat`,`Priority`,Parameters) "
-                objdbtmr.SQLString &= " Values( Select computerid, "
+                objdbtmr.SQLString &= " Select computerid, "
                 objdbtmr.SQLString &= CheckString(ScriptID.ToString, ",", True)
                 objdbtmr.SQLString &= CheckString(ToServerDate(RunTime).ToString("yyyy-MM-dd HH:mm:ss"), ",", True)
                 objdbtmr.SQLString &= "0,false"
                 objdbtmr.SQLString &= "," & If(runNow, "10", "8") & "," & CheckString(Parameters)
                 objdbtmr.SQLString &= SensSQL
-                objdbtmr.SQLString &= ");"
+                objdbtmr.SQLString &= ";"
                 LogEvent("QueueScript Information - search constructed SQL:" & objdbtmr.SQLString)
                 objdbtmr.Execute(objdbtmr.SQLString)
             Case IDDataTypes.GroupID

@@ -89,7 +89,17 @@ Public Class PluginHostTests
         Assert.Equal("992611|22|992612", Run("SELECT CONCAT_WS('|', clientid, contactid, locationid) FROM pluginalerts WHERE DeviceId=992613").ToString())
     End Sub
 
+    <Fact>
+    Public Sub QueueScript_OnASearchSchedulesTheScriptForItsComputers()
+        Run("INSERT INTO sensorchecks (SensID, Name, `SQL`) VALUES (992617, 'ftest search', 'SELECT Computers.ComputerID FROM Computers WHERE Computers.ComputerID=992613')")
+        Dim host As IControlCenter6 = New clsPluginHost()
+        host.QueueScript(992617, IDDataTypes.SensorID, 992618, "ftest", Now, True)
+        Assert.Equal("992613|10|ftest", Convert.ToString(Run("SELECT CONCAT_WS('|', ComputerID, Priority, Parameters) FROM scheduledscripts WHERE ScriptID=992618")))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
+        Run("DELETE FROM scheduledscripts WHERE ScriptID=992618")
+        Run("DELETE FROM sensorchecks WHERE SensID=992617")
         Run("DELETE FROM pluginalerts WHERE DeviceId=992613")
         Run("DELETE FROM scriptstats WHERE ComputerID=992613")
         Run("DELETE FROM networkdevices WHERE DeviceID=992615")
