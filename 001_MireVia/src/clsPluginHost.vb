@@ -1045,6 +1045,7 @@ Friend Class clsPluginHost
 
             Dim implementation As New AuditActionImplementation(maxId, auditActionLevel, auditActionName)
             _auditActionByName.Add(auditActionName, implementation)
+            _auditActionsById.Add(maxId, implementation)
 
             Return implementation
         End SyncLock

@@ -97,7 +97,18 @@ Public Class PluginHostTests
         Assert.Equal("992613|10|ftest", Convert.ToString(Run("SELECT CONCAT_WS('|', ComputerID, Priority, Parameters) FROM scheduledscripts WHERE ScriptID=992618")))
     End Sub
 
+    <Fact>
+    Public Sub RegisterAuditAction_IsFoundByItsId()
+        modMain.objPlugin = LoaderWithoutAddOns()
+        Dim host As IControlCenter6 = New clsPluginHost()
+        Dim action As IAuditAction = host.RegisterAuditAction("ftest host action", AuditActionLevel.Medium)
+        Assert.Equal("ftest host action", host.GetAuditAction(action.ActionId).Name)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
+        Run("DELETE FROM auditactions_plugins WHERE Name='ftest host action'")
+        Run("DELETE FROM auditactions WHERE Name='ftest host action'")
+        modMain.objPlugin = Nothing
         Run("DELETE FROM scheduledscripts WHERE ScriptID=992618")
         Run("DELETE FROM sensorchecks WHERE SensID=992617")
         Run("DELETE FROM pluginalerts WHERE DeviceId=992613")
