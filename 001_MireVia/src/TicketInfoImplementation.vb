@@ -141,7 +141,7 @@ Public Module TicketInfoImplementation
 		' Each field adds a trailing comma, and the last one is trimmed here. For example, setting
 		' Priority 3 and Status 2 gives "UPDATE Tickets SET Priority=3,Status=2 where TicketID=…".
 		If Query.ToString() <> "UPDATE Tickets SET " Then
-			db.ExecuteNonQuery(String.Format("{0} where TicketID={1}", Query.ToString().TrimEnd(","c), Ticket.TicketID), False)
+			Return db.ExecuteNonQuery(String.Format("{0} where TicketID={1}", Query.ToString().TrimEnd(","c), Ticket.TicketID), False) >= 0
 		End If
 
 

@@ -55,6 +55,17 @@ Public Class PluginHostTests
     End Sub
 
     <Fact>
+    Public Sub SetTicketInfo_SaysTrueWhenTheTicketIsSaved()
+        Dim ticketId As Integer = CInt(Run("INSERT INTO tickets (ClientID, Subject, Priority) VALUES (992611, 'ftest info ticket', 1); SELECT LAST_INSERT_ID()"))
+        Try
+            Assert.True(TicketInfoImplementation.SetTicketInfo(New TicketInfo With {.TicketID = ticketId, .Subject = "ftest info saved"}, modMain.objdbfrm))
+            Assert.Equal("ftest info saved", Run("SELECT Subject FROM tickets WHERE TicketID=@p0", ticketId).ToString())
+        Finally
+            Run("DELETE FROM tickets WHERE TicketID=@p0", ticketId)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ReplacementVariables_TicketItemKeepsItsTextBeforeTheMailHeaders()
         Dim host As IControlCenter6 = New clsPluginHost()
         Dim plain As Integer = CInt(Run("INSERT INTO ticketdata (TicketID, DataType, Data) VALUES (992616, 1, 'ftest the printer jams'); SELECT LAST_INSERT_ID()"))
