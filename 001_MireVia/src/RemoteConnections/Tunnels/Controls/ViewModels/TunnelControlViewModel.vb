@@ -130,8 +130,8 @@ Namespace RemoteConnections.Tunnels.Controls.ViewModels
 
 #Region " Control Methods "
         ''' <summary>
-        ''' commandState starts as Disabled. A message for another computer, or an action type not
-        ''' listed below, still reaches the dispatcher step and sets ControlState to Disabled.
+        ''' A message for another computer, or an action type not listed below, returns without
+        ''' touching ControlState or the timer.
         ''' </summary>
         Private Async Sub TunnelManagerReceivedMessageEventHandler(sender As Object, e As MessageReceivedEventArgs)
             Dim commandState As TunnelState = TunnelState.Disabled
@@ -160,7 +160,11 @@ Namespace RemoteConnections.Tunnels.Controls.ViewModels
                         Case MessageReceivedEventArgs.MessageActionType.RedirectorStarted
                             commandState = TunnelState.Open
                             _refreshTimer.Start()
+                        Case Else
+                            Return
                     End Select
+                Else
+                    Return
                 End If
             End SyncLock
             ' Runs outside the lock, so the calling thread does not hold _timerLock while it waits
