@@ -32,14 +32,15 @@ Partial Public Class PatchDashboardStatsViewModel
             ' Task.Run moves the synchronous loader onto the thread pool. The lines after the
             ' Await resume on the context the call started from.
             Await Task.Run(AddressOf LoadDeploymentStats)
-            AreDeploymentStatsLoading = False
-            _asyncDeploymentStatsLoadingCount -= 1
-            UpdateIsAnythingAsyncLoadingProperty()
 
         Catch ex As Exception
             modPatch.LogExceptionAndShowMessage("LoadDeploymentStatsAsync", ex, _showOverlayAction, _hideOverlayAction, DialogService)
 
 
+        Finally
+            AreDeploymentStatsLoading = False
+            _asyncDeploymentStatsLoadingCount -= 1
+            UpdateIsAnythingAsyncLoadingProperty()
         End Try
     End Function
 
