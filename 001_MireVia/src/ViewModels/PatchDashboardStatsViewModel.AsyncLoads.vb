@@ -53,13 +53,14 @@ Partial Public Class PatchDashboardStatsViewModel
             _asyncSeverityGridLoadingCount += 1
             UpdateIsAnythingAsyncLoadingProperty()
             Await Task.Run(AddressOf LoadSeverityBarGraphs)
-            IsSeverityGridLoading = False
-            _asyncSeverityGridLoadingCount -= 1
-            UpdateIsAnythingAsyncLoadingProperty()
 
         Catch ex As Exception
             modPatch.LogExceptionAndShowMessage("LoadSeverityBarGraphsAsync", ex, _showOverlayAction, _hideOverlayAction, DialogService)
 
+        Finally
+            IsSeverityGridLoading = False
+            _asyncSeverityGridLoadingCount -= 1
+            UpdateIsAnythingAsyncLoadingProperty()
         End Try
     End Function
 
@@ -103,13 +104,14 @@ Partial Public Class PatchDashboardStatsViewModel
             _asyncPatchComplianceCount += 1
             UpdateIsAnythingAsyncLoadingProperty()
             Await Task.Run(AddressOf LoadGlobalPatchComplianceListView)
-            _asyncPatchComplianceCount -= 1
-            UpdateIsAnythingAsyncLoadingProperty()
 
 
         Catch ex As Exception
             modPatch.LogExceptionAndShowMessage("LoadPatchComplianceListAsync", ex, _showOverlayAction, _hideOverlayAction, DialogService)
 
+        Finally
+            _asyncPatchComplianceCount -= 1
+            UpdateIsAnythingAsyncLoadingProperty()
         End Try
     End Function
 
@@ -119,11 +121,12 @@ Partial Public Class PatchDashboardStatsViewModel
             _asyncPatchLoadingCount += 1
             UpdateIsAnythingAsyncLoadingProperty()
             Await Task.Run(AddressOf DoPatchPageCountWork)
-            _asyncPatchLoadingCount -= 1
-            UpdateIsAnythingAsyncLoadingProperty()
 
         Catch ex As Exception
             modPatch.LogExceptionAndShowMessage("LoadPatchPageCountAsync", ex, _showOverlayAction, _hideOverlayAction, DialogService)
+        Finally
+            _asyncPatchLoadingCount -= 1
+            UpdateIsAnythingAsyncLoadingProperty()
         End Try
     End Function
 
