@@ -125,6 +125,9 @@ Public Module IndicatorService
                 Throw New Exception("Indicator Service could not find or create a configId")
             End If
 
+            ' GetConnectionId reads the new config and connection from the module fields.
+            _indicatorConfig = config
+            _indicatorConnection = connection
             _connectionID = GetConnectionId()
             ' The first id handed out is the stored maximum plus 2, because this adds 1 and every
             ' use increments before returning.
@@ -133,9 +136,6 @@ Public Module IndicatorService
 
             'BEGIN LOADING GLOBAL VALUES FROM NON-DB AND DB SOURCES
             SyncLock _dataLock
-                _indicatorConfig = config
-                _indicatorConnection = connection
-
                 _serviceInitialized = True
 
                 ' Activity 1 is the Control Center load that CompleteControlCenterLoad logged
