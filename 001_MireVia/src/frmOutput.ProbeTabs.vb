@@ -296,14 +296,16 @@ Partial Public Class frmOutput
             If (Not _dsProbeCommands Is Nothing AndAlso _dsProbeCommands.Tables(0).Rows.Count > 0) Then
                 For Each _dr As DataRow In _dsProbeCommands.Tables(0).Rows
                     _itmEvent = New ListViewItem(_dr("CommandName").ToString())
-                    ' Statuses -1 to 5 each pick an image. Any other status leaves the item
-                    ' without one.
-                    Select Case CType(_dr("Status"), Integer)
-                        Case -1, 0, 1 : _itmEvent.ImageIndex = 37
-                        Case 2, 3 : _itmEvent.ImageIndex = 36
-                        Case 4 : _itmEvent.ImageIndex = 34
-                        Case 5 : _itmEvent.ImageIndex = 35
-                    End Select
+                    ' Statuses -1 to 5 each pick an image. Any other status, or none (NULL),
+                    ' leaves the item without one.
+                    If Not _dr.IsNull("Status") Then
+                        Select Case CType(_dr("Status"), Integer)
+                            Case -1, 0, 1 : _itmEvent.ImageIndex = 37
+                            Case 2, 3 : _itmEvent.ImageIndex = 36
+                            Case 4 : _itmEvent.ImageIndex = 34
+                            Case 5 : _itmEvent.ImageIndex = 35
+                        End Select
+                    End If
                     If _dr.IsNull("Status") Then
                         _itmEvent.SubItems.Add("")
                     Else
