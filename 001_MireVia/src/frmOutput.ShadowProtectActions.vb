@@ -294,6 +294,7 @@ Partial Public Class frmOutput
                 sendCommand(Me.m_intComputerID, RemoteCommandIDs.ShadowProtectControl, "0|0|0", , , , Me.Tag.ToString)
             End If
         Catch ex As Exception
+            MsgBox("Error creating the backup job: " & ex.Message, MsgBoxStyle.Critical)
         Finally
             If sdfrmWizShadowProtect IsNot Nothing Then sdfrmWizShadowProtect.Dispose()
         End Try
