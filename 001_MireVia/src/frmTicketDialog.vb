@@ -98,7 +98,8 @@ Public Class frmTicketDialog
             End Try
             ' Reached only if nothing above threw; otherwise DialogResult is left unchanged.
             Me.DialogResult = Windows.Forms.DialogResult.OK
-        Catch
+        Catch ex As Exception
+            MsgBox("Error updating tickets, some changes may already be saved: " & ex.Message, MsgBoxStyle.Critical)
         End Try
         Close()
         btnUpdate.Enabled = True
