@@ -262,12 +262,12 @@ Partial Public Class frmMain
                                 If treeClients IsNot Nothing AndAlso newnode IsNot Nothing Then
                                     ' A preferred-client list of "0" shows every client. Those
                                     ' clients expand only when they have more than one child.
-                                    ' Otherwise a client is kept only if the list text contains
-                                    ' its Tag, and kept clients are always expanded.
+                                    ' Otherwise a client is kept only if its Tag is one of the
+                                    ' ids in the list, and kept clients are always expanded.
                                     If SqlHelper.IntegerListToCSV(g_Permissions.User.PreferredClients) = "0" Then
                                         treeClients.Nodes("node_Clients").Nodes.Add(newnode)
                                         If newnode.Nodes.Count > 1 Then newnode.Expand()
-                                    ElseIf SqlHelper.IntegerListToCSV(g_Permissions.User.PreferredClients).Contains(CStr(node.Tag)) Then
+                                    ElseIf ("," & SqlHelper.IntegerListToCSV(g_Permissions.User.PreferredClients) & ",").Contains("," & CStr(node.Tag) & ",") Then
                                         treeClients.Nodes("node_Clients").Nodes.Add(newnode)
                                         newnode.Expand()
                                     End If

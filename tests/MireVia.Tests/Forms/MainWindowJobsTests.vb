@@ -5,8 +5,8 @@ Imports Xunit
 
 ''' <summary>
 ''' The main window's jobs as the user reaches them: a second instance's link, Log off answered No, the tree's
-''' right-click menus, Show IDs, the NOC button, the navigation panes, the captions, Add Timer and
-''' a computer's monitors.
+''' right-click menus, Show IDs, the NOC button, the navigation panes, the captions, Add Timer,
+''' a computer's monitors and the clients pane.
 ''' </summary>
 <Collection("Forms")>
 Public Class MainWindowJobsTests
@@ -315,6 +315,25 @@ Public Class MainWindowJobsTests
                 Assert.Contains("mwj ping", names(0))
             Finally
                 list.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClientsPane_ShowsOnlyThePreferredClients()
+        Dim saved As List(Of Integer) = modMain.g_Permissions.User.PreferredClients
+        Using main As frmMain = NewMain()
+            Dim clients As TreeNode = main.treeMain.Nodes.Add("node_Clients", "Clients")
+            clients.Nodes.Add("mwj client").Tag = ClientId
+            clients.Nodes.Add("mwj short client").Tag = ClientId \ 10
+            modMain.g_Permissions.User.PreferredClients = New List(Of Integer) From {ClientId}
+            Try
+                Dim btn As ToolStripItem = main.navMain.navButtons.btnClients
+                GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(btn.Owner, {New ToolStripItemClickedEventArgs(btn)})
+                Dim pane As TreeView = CType(main.navMain.Panel_Clients.Controls(0), TreeView)
+                Assert.Equal({CStr(ClientId)}, pane.Nodes("node_Clients").Nodes.Cast(Of TreeNode)().Select(Function(n) CStr(n.Tag)).ToArray())
+            Finally
+                modMain.g_Permissions.User.PreferredClients = saved
             End Try
         End Using
     End Sub
