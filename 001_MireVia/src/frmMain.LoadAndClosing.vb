@@ -232,9 +232,9 @@ Partial Public Class frmMain
                     ' here.
                     request.Timeout = 10000
                     response = request.GetResponse()
-                    ' Dots are stripped before comparing, e.g. header "12.0.5" becomes 1205 and is
-                    ' compared as an integer with ClientVersion.
-                    If CInt((response.Headers("WKSVersion3").ToString.Replace(".", ""))) > CInt((objConfig.Main("ClientVersion"))) Then
+                    ' The header and ClientVersion are compared as versions; ClientVersion's
+                    ' digits are read as StartMe reads them, e.g. "110245" is 110.245.
+                    If New Version(response.Headers("WKSVersion3").ToString) > New Version(objConfig.Main("ClientVersion").ToString.Insert(3, ".")) Then
                         MsgBox("An Update is available for your system, please download it at support.vendor.example", vbExclamation)
                     End If
                     response.Close()

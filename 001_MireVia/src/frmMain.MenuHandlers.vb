@@ -490,10 +490,11 @@ Partial Public Class frmMain
             wr.Timeout = 10000
             Dim resp As WebResponse = wr.GetResponse()
             Try
-                ' The version header is compared by stripping dots and reading the digits as one
-                ' integer, so "3.1.25" becomes 3125. A missing header throws, and the outer Catch
-                ' reports that the check could not be completed.
-                If CInt(resp.Headers("WKSVersion3").ToString().Replace(".", "")) > CInt(objConfig.Main("ClientVersion")) Then
+                ' The version header and ClientVersion are compared as versions. ClientVersion
+                ' holds its digits without dots, the first three being the major version, and is
+                ' read as StartMe reads it, so "110245" is 110.245. A missing header throws, and
+                ' the outer Catch reports that the check could not be completed.
+                If New Version(resp.Headers("WKSVersion3").ToString()) > New Version(objConfig.Main("ClientVersion").ToString().Insert(3, ".")) Then
                     MsgBox(
                         "An Update is available for your system, please download it at support.vendor.example",
                         MsgBoxStyle.Exclamation)
