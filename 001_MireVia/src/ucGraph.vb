@@ -226,9 +226,9 @@ Public Class ucGraph
                     ' An mValue not listed here leaves sql empty, and RefreshData then clears the
                     ' chart and stops.
                     Select Case mValue
-                        ' This branch leaves mMaxYValue unchanged, so the Y range of the
-                        ' previously shown graph still applies.
                         Case "1" ' Network Stats
+                            ' Byte counts have no fixed top, so the Y axis scales to them.
+                            mMaxYValue = 0
                             Select Case mUnit
                                 Case DateTimeMeasurementUnit.Week
                                     sql = "SELECT MAKEDATE(YEAR,WEEK*7),DataIn as `In Bytes`,DataOut as `Out Bytes` FROM H_ComputerStatsWeekly WHERE ComputerID=" & SqlNum(mObjectID) & " ORDER BY YEAR DESC,WEEK DESC"
