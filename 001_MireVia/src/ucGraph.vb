@@ -263,18 +263,19 @@ Public Class ucGraph
                             End Select
                         Case "3" ' Drive Frag
                             mMaxYValue = 100
+                            ' The history rows are per drive, so the computer's drives are read.
                             Select Case mUnit
                                 Case DateTimeMeasurementUnit.Week
-                                    sql = "SELECT MAKEDATE(YEAR,WEEK*7),Free as `Free Space`,Frag as `Fragmentation` FROM H_DriveStatsWeekly WHERE DriveID=" & SqlNum(mObjectID) & " ORDER BY YEAR DESC,WEEK DESC"
+                                    sql = "SELECT MAKEDATE(YEAR,WEEK*7),Free as `Free Space`,Frag as `Fragmentation` FROM H_DriveStatsWeekly WHERE DriveID IN (SELECT DriveID FROM Drives WHERE ComputerID=" & SqlNum(mObjectID) & ") ORDER BY YEAR DESC,WEEK DESC"
                                     mAxisUnit = DateTimeMeasurementUnit.Week
                                 Case DateTimeMeasurementUnit.Month
-                                    sql = "SELECT STR_TO_DATE(CONCAT('01,',MONTH,',',YEAR),'%d,%m,%Y'),Free as `Free Space`,Frag as `Fragmentation` FROM H_DriveStatsMonthly WHERE DriveID=" & SqlNum(mObjectID) & " ORDER BY YEAR DESC,MONTH DESC"
+                                    sql = "SELECT STR_TO_DATE(CONCAT('01,',MONTH,',',YEAR),'%d,%m,%Y'),Free as `Free Space`,Frag as `Fragmentation` FROM H_DriveStatsMonthly WHERE DriveID IN (SELECT DriveID FROM Drives WHERE ComputerID=" & SqlNum(mObjectID) & ") ORDER BY YEAR DESC,MONTH DESC"
                                     mAxisUnit = DateTimeMeasurementUnit.Month
                                 Case DateTimeMeasurementUnit.Year
-                                    sql = "SELECT STR_TO_DATE(CONCAT('01,12,',YEAR),'%d,%m,%Y'),Free as `Free Space`,Frag as `Fragmentation` FROM H_DriveStatsYearly WHERE DriveID=" & SqlNum(mObjectID) & " ORDER BY YEAR DESC"
+                                    sql = "SELECT STR_TO_DATE(CONCAT('01,12,',YEAR),'%d,%m,%Y'),Free as `Free Space`,Frag as `Fragmentation` FROM H_DriveStatsYearly WHERE DriveID IN (SELECT DriveID FROM Drives WHERE ComputerID=" & SqlNum(mObjectID) & ") ORDER BY YEAR DESC"
                                     mAxisUnit = DateTimeMeasurementUnit.Year
                                 Case Else
-                                    sql = "SELECT EventDate,Free as `Free Space`,Frag as `Fragmentation` FROM H_DriveStatsDaily WHERE DriveID=" & SqlNum(mObjectID) & " ORDER BY EventDate DESC"
+                                    sql = "SELECT EventDate,Free as `Free Space`,Frag as `Fragmentation` FROM H_DriveStatsDaily WHERE DriveID IN (SELECT DriveID FROM Drives WHERE ComputerID=" & SqlNum(mObjectID) & ") ORDER BY EventDate DESC"
                                     mAxisUnit = DateTimeMeasurementUnit.Day
                             End Select
                     End Select
