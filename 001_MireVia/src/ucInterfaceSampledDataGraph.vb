@@ -372,6 +372,8 @@ Public Class ucInterfaceSampledDataGraph
 
                     'Only add the bookmark if its valid (valid bar data will have a label index that's > 0)
                     If labelIndex > 0 Then
+                        ' The interface index is the label of the clicked bar, at position 1..n.
+                        Dim interfaceIndex As String = .XAxis.Scale.TextLabels(CInt(labelIndex) - 1)
                         ' The bookmark menu item
                         Dim bookmarkMenuItem As New ToolStripMenuItem("Add to Bookmarks")
 
@@ -380,9 +382,9 @@ Public Class ucInterfaceSampledDataGraph
                         AddHandler bookmarkMenuItem.Click, _
                         Sub()
                             ' First check if a bookmark already exists
-                            Dim bmtext As String = _dbObject.GetValue("SELECT BookmarkId FROM locationbookmarks WHERE LocationID = " & LocationID & " AND BookmarkType = 1 AND BookmarkData = '" & Me.DeviceID & "|" & CInt(labelIndex).ToString & "'", String.Empty)
+                            Dim bmtext As String = _dbObject.GetValue("SELECT BookmarkId FROM locationbookmarks WHERE LocationID = " & LocationID & " AND BookmarkType = 1 AND BookmarkData = '" & Me.DeviceID & "|" & interfaceIndex & "'", String.Empty)
 
-                            ' Any value read back means a bookmark for this device and position
+                            ' Any value read back means a bookmark for this device and interface
                             ' already exists. The code treats String.Empty as none found.
                             If bmtext.Length > 0 Then
                                 Dim result As DialogResult = MessageBox.Show("There already exists a bookmark for this device's interface index." & vbNewLine & vbNewLine & "Do you want to rename the current bookmark?", "Rename Existing Bookmark", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
@@ -393,16 +395,16 @@ Public Class ucInterfaceSampledDataGraph
                             End If
 
                             'Get the name from the user
-                            Dim BookmarkName As String = modMainHelper.InputBox("Enter a name for the bookmark.", "Bookmark Name", Me.DeviceName.Trim & " - Port: " & CInt(labelIndex).ToString, " "c, Nothing)
+                            Dim BookmarkName As String = modMainHelper.InputBox("Enter a name for the bookmark.", "Bookmark Name", Me.DeviceName.Trim & " - Port: " & interfaceIndex, " "c, Nothing)
                             ' An empty name saves nothing.
                             If BookmarkName.Length > 0 Then
                                 If bmtext = String.Empty Then
                                     _dbObject.Execute("INSERT INTO locationbookmarks (LocationId,BookmarkName,BookmarkType,BookmarkData) VALUES (" & LocationID & _
                                                                                                                    "," & CheckString(BookmarkName, ",", True) & _
                                                                                                                    "1,'" & _
-                                                                                                                   Me.DeviceID & "|" & CInt(labelIndex).ToString & "')")
+                                                                                                                   Me.DeviceID & "|" & interfaceIndex & "')")
                                 Else
-                                    _dbObject.Execute("UPDATE locationbookmarks SET BookmarkName = " & CheckString(BookmarkName, ",", True) & " BookmarkData = '" & Me.DeviceID & "|" & CInt(labelIndex).ToString & "' WHERE BookmarkId = " & bmtext)
+                                    _dbObject.Execute("UPDATE locationbookmarks SET BookmarkName = " & CheckString(BookmarkName, ",", True) & " BookmarkData = '" & Me.DeviceID & "|" & interfaceIndex & "' WHERE BookmarkId = " & bmtext)
                                 End If
                             End If
                         End Sub

@@ -5,14 +5,17 @@ Imports Xunit
 ''' <summary>
 ''' Device and computer windows, search, quick connect and the script manager: the SNMPv3
 ''' "show passwords" boxes unmask the passwords, a quick-connect request is taken, the type of
-''' an advanced search is chosen, a selected script enables its tools, and a new registry value
-''' may not take an existing value's name in other case.
+''' an advanced search is chosen, a selected script enables its tools, a new registry value
+''' may not take an existing value's name in other case, and a bookmark added on a bar of a
+''' device's interface graph holds that bar's interface index.
 ''' </summary>
 <Collection("Forms")>
 Public Class DeviceFormsTests
     Public Sub New()
         SignInForForms()
         Run("DELETE FROM quickconnect WHERE FromID=990777")
+        Run("DELETE FROM probeinternal_sampledinterface WHERE DeviceId=990778")
+        Run("DELETE FROM locationbookmarks WHERE LocationID=990778")
     End Sub
 
     <Fact>
@@ -74,5 +77,32 @@ Public Class DeviceFormsTests
             frm.txtName.Text = "PATH"
             Assert.False(frm.btnOK.Enabled)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub InterfaceGraph_BookmarkOnABar_HoldsItsInterfaceIndex()
+        Run("INSERT INTO probeinternal_sampledinterface (DeviceId, InterfaceIndex, ifInOctects, ifOutOctects) VALUES (990778, 5, 1000, 500), (990778, 9, 2000, 800)")
+        Using host As New Form With {.Size = New System.Drawing.Size(900, 600)}, graph As New ucInterfaceSampledDataGraph(990778, "switch", 990778) With {.Dock = DockStyle.Fill}, okInput As New Timer With {.Interval = 100}
+            host.Controls.Add(graph)
+            ShowWindow(host)
+            RaiseClick(graph.btnRefreshGraph)
+            ' A right click on the second bar (interface 9), then Add to Bookmarks with the name offered.
+            Dim zg = graph.zgMainGraph
+            Dim pt = Drawing.Point.Round(zg.GraphPane.GeneralTransform(2, 1000, ZedGraph.CoordType.AxisXYScale))
+            Cursor.Position = zg.PointToScreen(pt)
+            zg.ContextMenuStrip.Show(zg, pt)
+            Dim item = zg.ContextMenuStrip.Items.OfType(Of ToolStripMenuItem)().First(Function(i) i.Text = "Add to Bookmarks")
+            zg.ContextMenuStrip.Close()
+            AddHandler okInput.Tick, Sub()
+                                         For Each f In Application.OpenForms.OfType(Of frmInputBox)().ToList()
+                                             f.DialogResult = DialogResult.OK
+                                         Next
+                                     End Sub
+            okInput.Start()
+            item.PerformClick()
+        End Using
+        Assert.Equal("990778|9", Run("SELECT BookmarkData FROM locationbookmarks WHERE LocationID=990778").ToString())
+        Run("DELETE FROM locationbookmarks WHERE LocationID=990778")
+        Run("DELETE FROM probeinternal_sampledinterface WHERE DeviceId=990778")
     End Sub
 End Class
