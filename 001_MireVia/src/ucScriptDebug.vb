@@ -105,7 +105,7 @@ Public Class ucScriptDebug
 
         Try
             If where.Length > 0 Then where = " WHERE " & where
-            If CInt(m_objDB.GetValue("select count(scriptID) from runningscripts " & where, "-9999")) > 0 Then
+            If CInt(m_objDB.GetValue("select count(scriptID) from (runningscripts JOIN Computers on Computers.ComputerID=RunningScripts.ComputerID) " & where, "-9999")) > 0 Then
                 Dim newData As DataSet = m_objDB.ExecuteDataTable(m_sqlRunningSelect & where & " GROUP BY ScriptID")
                 If newData IsNot Nothing Then
                     If newData.Tables.Count > 0 AndAlso newData.Tables(0).Rows.Count > 0 Then
