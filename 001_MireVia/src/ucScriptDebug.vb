@@ -144,7 +144,7 @@ Public Class ucScriptDebug
 
         If where.Length > 0 Then where = " WHERE " & where
         Try
-            If CInt(m_objDB.GetValue("select count(scriptID) from h_scripts " & where, "-9999")) > 0 Then
+            If CInt(m_objDB.GetValue("select count(scriptID) from (h_scripts JOIN Computers on Computers.ComputerID=h_scripts.ComputerID) " & where, "-9999")) > 0 Then
                 ' Rows come oldest first and each is inserted at the top, so the newest ends up
                 ' first.
                 Dim newData As DataSet = m_objDB.ExecuteDataTable(m_sqlRecentSelect & where & " order by h_scripts.HisID ASC")
