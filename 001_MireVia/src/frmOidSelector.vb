@@ -953,6 +953,9 @@ Public Class frmOidSelector
 
                             'Add the Dictionary Item
                             newNodeDictionary.Add(drCurrentTableRow("NodeOid").ToString(), nodesDictionary(drCurrentTableRow("NodeOid").ToString()))
+                            ' The reused node keeps none of its children from the full tree; the
+                            ' view's own are linked under it below.
+                            newNodeDictionary(drCurrentTableRow("NodeOid").ToString()).Node.Nodes.Clear()
 
                             'Add the row.
                             dtSpecificMIBTable.Rows.Add(drCurrentTableRow.ItemArray)
@@ -963,6 +966,7 @@ Public Class frmOidSelector
 
                     'Add the special root node
                     newNodeDictionary.Add("__SpecialRootNode__", nodesDictionary("__SpecialRootNode__"))
+                    newNodeDictionary("__SpecialRootNode__").Node.Nodes.Clear()
 
                     Dim nodeParentList As String
                     For Each key As String In newNodeDictionary.Keys.ToList()
@@ -972,18 +976,26 @@ Public Class frmOidSelector
                             If Not newNodeDictionary.ContainsKey(nodeParentList) Then
                                 If nodesDictionary.ContainsKey(nodeParentList) Then
                                     newNodeDictionary.Add(nodeParentList, nodesDictionary(nodeParentList))
+                                    newNodeDictionary(nodeParentList).Node.Nodes.Clear()
                                     nodeParentList = nodesDictionary(nodeParentList).Parent
                                     'We have a current parent in the Dictionary, now we have to handle the parent of that parent
                                     'We have to make sure we don't add root level items
                                     If (newNodeDictionary(key).Parent IsNot Nothing) AndAlso (newNodeDictionary(key).Parent <> "") Then
                                         newNodeDictionary(newNodeDictionary(key).Parent).Node.Nodes.Add(newNodeDictionary(key).Node)
-                                        tvMIBTree.Nodes.Add(newNodeDictionary(key).Parent).Nodes.Add(newNodeDictionary(key).Node)
+                                        tvMIBTree.Nodes.Add(newNodeDictionary(key).Parent).Nodes.Add(DirectCast(newNodeDictionary(key).Node.Clone(), TreeNode))
+                                        ' The walk goes on from the parent, which is linked under
+                                        ' its own parent next.
+                                        key = newNodeDictionary(key).Parent
                                     End If
                                     tvMIBTree.Refresh()
                                 Else
                                     'We were unable to find the parent in the Main Dictionary, exit, we have a problem...
                                     nodeParentList = ""
                                 End If
+                            Else
+                                ' A parent already in the view only needs this node linked under it.
+                                newNodeDictionary(nodeParentList).Node.Nodes.Add(newNodeDictionary(key).Node)
+                                nodeParentList = ""
                             End If
                         End While
 
