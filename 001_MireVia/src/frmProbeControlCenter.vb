@@ -777,10 +777,12 @@ Public Class frmProbeControlCenter
             End If
 
             If ucCTCollectionTemplates.selectedTemplate.isSub Then
-                ' Check our entire list for references to this template ID then.
+                ' Check our entire list for references to this template ID then. A sub-procedure
+                ' rule names the template it calls by the template's GUID (Arg1).
+                Dim drSelectedTemplates() As DataRow = dsProbeData.Tables("ProbeCollectionTemplates").Select("Id = " & ucCTCollectionTemplates.selectedTemplate.id)
                 For Each ctTemplate As collectionTemplate In ucCTCollectionTemplates.templateList
                     For Each crRule As collectionRule In ctTemplate.collectionRules
-                        If crRule.collectionType = 3 Then
+                        If crRule.collectionType = 3 AndAlso drSelectedTemplates.Length > 0 AndAlso crRule.arg1 = drSelectedTemplates(0)("GUID").ToString Then
                             MessageBox.Show("This template is referenced as a sub-procedure in the rule of another template.  It cannot be deleted until all references are either changed or removed.", _
                                             "Cannot Delete Template", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Exit Sub
