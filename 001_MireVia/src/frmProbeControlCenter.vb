@@ -1576,12 +1576,13 @@ Public Class frmProbeControlCenter
 
                 FillKnownDevicesTreeView()
                 FillDetectionTemplates()
-                FillCollectionTemplates()
 
                 ucDTLibraryDetection.RefreshAllControls()
                 ucCTLibraryCollection.RefreshAllControls()
                 ucDTDetectionTemplates.RefreshAllControls()
                 ucCTCollectionTemplates.RefreshAllControls()
+                ' Listed from the template control's list, which RefreshAllControls has just filled.
+                FillCollectionTemplates()
 
                 ucDILibraryInventory.RefreshAllControls()
             End If
