@@ -233,10 +233,15 @@ Partial Public Class frmScripts
                             If FID = 223 Then
                                 AddHandler cbx.SelectedIndexChanged, AddressOf ServerFunctionFieldChange
                             End If
-                        ElseIf cp = 0 AndAlso (FID = 221 OrElse FID = 224 OrElse FID = 226) Then
-                            For Each k As Integer In objPlugin.SvcCommandsList.Keys
-                                cbx.Items.Add(objPlugin.SvcCommandsList.Item(k).ToString & vbNullChar & k.ToString)
-                            Next
+                        ElseIf cp = 0 AndAlso (FID = 221 OrElse FID = 224 OrElse FID = 225 OrElse FID = 226) Then
+                            If FID = 225 Then
+                                ' The plugins, each with the GUID that the step looks its plugin up by.
+                                cbx.Items.AddRange(objDB.GetValues("SELECT CONCAT(Name, CHAR(0 USING utf8), GUID) FROM plugins ORDER BY Name").ToArray)
+                            Else
+                                For Each k As Integer In objPlugin.SvcCommandsList.Keys
+                                    cbx.Items.Add(objPlugin.SvcCommandsList.Item(k).ToString & vbNullChar & k.ToString)
+                                Next
+                            End If
                             cbx.Tag = 1
                             If Vdata.Count > cp AndAlso Vdata.Item(cp).ToString.Contains(":") Then
                                 Dim lst() As String = Vdata.Item(cp).ToString.Split(Chr(58))
