@@ -5,7 +5,9 @@ Imports Xunit
 ''' <summary>
 ''' Scripts, schedules, templates and role overrides as the user makes them: a script saved in the
 ''' editor is the one the tree renames, two Add Schedule and two Add Template windows save two
-''' rows that reopen, and a role picked in Add Role Override is applied to the computer.
+''' rows that reopen, a role picked in Add Role Override is applied to the computer, the debug
+''' panel filtered by a client or a location lists that computer's scripts, and the If Plugin
+''' Enabled condition offers the plugins.
 ''' </summary>
 <Collection("Forms")>
 Public Class ScriptFormsTests
@@ -18,6 +20,80 @@ Public Class ScriptFormsTests
         Run("DELETE FROM templates WHERE Name LIKE 'ftest template%'")
         Run("DELETE FROM computerroledefinitions WHERE ComputerID=@p0", ComputerID)
         Run("DELETE FROM roledefinitions WHERE RoleName='ftest override role'")
+        CleanUpDebugRows()
+        Run("DELETE FROM plugins WHERE Name='ftest plugin'")
+    End Sub
+
+    Private Const DebugID As Integer = 990525
+
+    Private Sub CleanUpDebugRows()
+        For Each table In {"h_scripts", "runningscripts", "scripts"}
+            Run("DELETE FROM " & table & " WHERE ScriptID=@p0", DebugID)
+        Next
+        Run("DELETE FROM scriptfolders WHERE FolderID=@p0", DebugID)
+        Run("DELETE FROM computers WHERE ComputerID=@p0", DebugID)
+        Run("DELETE FROM locations WHERE LocationID=@p0", DebugID)
+        Run("DELETE FROM clients WHERE ClientID=@p0", DebugID)
+    End Sub
+
+    ''' <summary>
+    ''' A script of a computer of client and location DebugID, running and finished a minute ago;
+    ''' the debug panel filtered by itemType runs until the list has a row (8 s at most).
+    ''' </summary>
+    Private Function DebugPanelRows(itemType As String, recent As Boolean) As Integer
+        Run("INSERT INTO clients (ClientID, Name) VALUES (@p0, 'ftest debug client')", DebugID)
+        Run("INSERT INTO locations (LocationID, ClientID, Name) VALUES (@p0, @p0, 'ftest debug location')", DebugID)
+        Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID, LastContact) VALUES (@p0, 'ftest debug pc', @p0, @p0, NOW())", DebugID)
+        Run("INSERT INTO scriptfolders (FolderID, Name) VALUES (@p0, 'ftest debug folder')", DebugID)
+        Run("INSERT INTO scripts (ScriptID, FolderID, Name) VALUES (@p0, @p0, 'ftest debug script')", DebugID)
+        Run("INSERT INTO runningscripts (ScriptID, ComputerID, Running) VALUES (@p0, @p0, 1)", DebugID)
+        Run("INSERT INTO h_scripts (ScriptID, ComputerID, HistoryDate, ScriptStatus) VALUES (@p0, @p0, NOW() - INTERVAL 1 MINUTE, 3)", DebugID)
+        Using host As New Form(), uc As New ucScriptDebug()
+            host.Controls.Add(uc)
+            ShowWindow(host)
+            uc.loadScripts(DebugID, itemType, "")
+            Dim list As ListView = If(recent, uc.lstRecentScripts, uc.lstScripts)
+            Dim sw As Stopwatch = Stopwatch.StartNew()
+            Do Until list.Items.Count > 0 OrElse sw.ElapsedMilliseconds > 8000
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+            CleanUpDebugRows()
+            Return list.Items.Count
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub ScriptDebug_ClientFilterListsTheClientsRunningScript()
+        Assert.Equal(1, DebugPanelRows("Client", False))
+    End Sub
+
+    <Fact>
+    Public Sub ScriptDebug_LocationFilterListsTheLocationsRecentScript()
+        Assert.Equal(1, DebugPanelRows("Location", True))
+    End Sub
+
+    <Fact>
+    Public Sub ScriptEditor_PluginEnabledConditionListsThePlugins()
+        ' Function 225 (If Plugin Enabled) as the cache holds its row: the plugin, then where to jump.
+        Dim row As New Hashtable From {{"FunctionID", "225"}, {"Name", "If Plugin Enabled"}, {"Parameters", "2"}, {"FunctionType", "1"},
+                                       {"ParamNames", "Plugin|Jump to"}, {"Description", "Checks a plugin|The plugin|Line or label to jump to"}}
+        Dim cached As Boolean = modMain.objCache.Functions.ContainsKey(225)
+        If Not cached Then modMain.objCache.Functions.Add(225, row)
+        Run("INSERT INTO plugins (Name, GUID) VALUES ('ftest plugin', 'ftest-plugin-guid')")
+        Try
+            Using frm As New frmScripts(0, 0), closer As New DialogCloser()
+                ShowWindow(frm)
+                frm.BuildFunctionPanel(frm.pnlIF, 225, frm.lblIF, New ArrayList, True)
+                Assert.Equal(0, closer.Closed)
+                Assert.Equal(1, frm.pnlIF.Controls.Find("IFParam1", True).Length)
+                Dim plugin As ComboBox = frm.pnlIF.Controls.Find("IFParam0", True).OfType(Of ComboBox)().Single()
+                Assert.Equal("ftest-plugin-guid", frm.GetStringIDFromCombo(plugin))
+            End Using
+        Finally
+            If Not cached Then modMain.objCache.Functions.Remove(225)
+            Run("DELETE FROM plugins WHERE Name='ftest plugin'")
+        End Try
     End Sub
 
     ''' <summary>The first item of a tree menu such as Schedules > Add Schedule.</summary>
