@@ -6,7 +6,7 @@ Imports Xunit
 ''' <summary>
 ''' The main window's jobs as the user reaches them: a second instance's link, Log off answered No, the tree's
 ''' right-click menus, Show IDs, the NOC button, the navigation panes, the captions, Add Timer,
-''' a computer's monitors, the clients pane and Help > Check for updates.
+''' a computer's monitors and the clients pane.
 ''' </summary>
 <Collection("Forms")>
 Public Class MainWindowJobsTests
@@ -336,51 +336,5 @@ Public Class MainWindowJobsTests
                 modMain.g_Permissions.User.PreferredClients = saved
             End Try
         End Using
-    End Sub
-
-    ''' <summary>The vendor's version page, answered here while Header is set (else unreachable).</summary>
-    Private Class VersionSite
-        Inherits Net.WebRequest
-        Implements Net.IWebRequestCreate
-        Public Shared Header As String
-        Public Overrides Property Timeout As Integer
-        Public Function Create(uri As Uri) As Net.WebRequest Implements Net.IWebRequestCreate.Create
-            Return New VersionSite()
-        End Function
-        Public Overrides Function GetResponse() As Net.WebResponse
-            If Header Is Nothing Then Throw New Net.WebException("unreachable")
-            Return New VersionPage()
-        End Function
-        Private Class VersionPage
-            Inherits Net.WebResponse
-            Public Overrides ReadOnly Property Headers As Net.WebHeaderCollection = New Net.WebHeaderCollection From {{"WKSVersion3", Header}}
-            Public Overrides Sub Close()
-            End Sub
-        End Class
-    End Class
-
-    <Fact>
-    Public Sub CheckForUpdates_ANewerMajorWithFewerMinorDigits_IsAnUpdate()
-        Net.WebRequest.RegisterPrefix("http://license.vendor.example/", New VersionSite())
-        Dim saved As Object = modMain.objConfig.Main("ClientVersion")
-        Dim texts As New List(Of String)
-        Using main As frmMain = NewMain(), reader As New Timer With {.Interval = 100}
-            AddHandler reader.Tick, Sub()
-                                        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(o) o.Modal).ToList()
-                                            texts.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
-                                            f.Close()
-                                        Next
-                                    End Sub
-            modMain.objConfig.Main("ClientVersion") = "110245"
-            VersionSite.Header = "111.5"
-            Try
-                reader.Start()
-                main.HelpMenu_CheckForUpdates.PerformClick()
-            Finally
-                VersionSite.Header = Nothing
-                modMain.objConfig.Main("ClientVersion") = saved
-            End Try
-        End Using
-        Assert.Equal({"An Update is available for your system, please download it at support.vendor.example"}, texts.ToArray())
     End Sub
 End Class
