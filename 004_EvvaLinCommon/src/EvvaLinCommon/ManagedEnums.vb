@@ -148,12 +148,12 @@ Namespace EvvaLinCommon.ManagedEnums
 
     <Flags>
     Public Enum FeatureFlags
-        HPiLOEnabled = 1
-        ILO_SUPPORT = 1
+        HPiLOEnabled = 4
+        ILO_SUPPORT = 4
         AMT_SUPPORT = 2
         IntelAMTEnabled = 2
-        VPRO_SUPPORT = 4
-        vProEnabled = 4
+        VPRO_SUPPORT = 16
+        vProEnabled = 16
         CLIENT_HEARTBEAT_SUPPORT = 8
         Heartbeat = 8
     End Enum
