@@ -254,34 +254,34 @@ Namespace EvvaLinCommon.ManagedEnums
     End Enum
 
     Public Enum InventoryTypes
-        AutoStartup = 0
+        AutoStartup = 26
         BIOS = 1
         Chassis = 2
         ComputerInformation = 3
-        DiskDrive = 4
+        DiskDrive = 5
         DiskInfo = 5
         Drives = 6
-        [Event] = 7
-        EventLogs = 8
+        [Event] = 9
+        EventLogs = 9
         Events = 9
         Executables = 10
         General = 11
         Hardware = 12
         HotFixes = 13
         Network = 14
-        Networks = 15
+        Networks = 14
         Patch = 16
         PatchManagement = 17
         Patches = 18
-        Printer = 19
+        Printer = 20
         Printers = 20
         Process = 21
         Roles = 22
         Service = 23
-        Services = 24
+        Services = 23
         Software = 25
         Startup = 26
-        System = 27
+        System = 28
         SystemInfo = 28
         Ups = 29
         WindowsUpdate = 30

@@ -30,4 +30,15 @@ Public Class RemoteCommandDispatcherTests
             Run("DELETE FROM commands WHERE ComputerID=@p0", ComputerId)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub PublishedEventsResend_IsQueuedAsTheEventsInventoryResend()
+        Dim bus As New MireVia.MessagingService.MessagingService()
+        Try
+            bus.Publish(RemoteCommandMessageEncoder.CreateResendInventoryRemoteCommandMessage(ComputerId, TargetTypes.Computer, Global.EvvaLinCommon.ManagedEnums.InventoryTypes.Event))
+            Assert.Equal(1L, Convert.ToInt64(Run("SELECT COUNT(*) FROM commands WHERE ComputerID=@p0 AND Command=@p1", ComputerId, CInt(Global.EvvaLinCommon.ManagedEnums.RemoteCommandIDs.ReSendEventsInventory))))
+        Finally
+            Run("DELETE FROM commands WHERE ComputerID=@p0", ComputerId)
+        End Try
+    End Sub
 End Class
