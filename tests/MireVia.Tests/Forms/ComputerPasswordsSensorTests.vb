@@ -33,15 +33,6 @@ Public Class ComputerPasswordsSensorTests
         modMain.objPlugin = Nothing
     End Sub
 
-    ''' <summary>Lets the window load (it refreshes on its own) until the condition holds, 8 s at most.</summary>
-    Private Shared Sub WaitFor(condition As Func(Of Boolean))
-        Dim sw As Stopwatch = Stopwatch.StartNew()
-        Do Until condition() OrElse sw.ElapsedMilliseconds > 8000
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-    End Sub
-
     <Fact>
     Public Sub ComputerWindow_ChecksTheDefaultRedirector()
         Run("INSERT INTO redirectors (Name, Computer, Device) VALUES ('redirect test rdp', 1, 0), ('redirect test vnc', 1, 0)")

@@ -73,6 +73,15 @@ Friend Module FormsSession
         End Sub
     End Class
 
+    ''' <summary>Lets the windows work until the condition holds, 8 s at most.</summary>
+    Friend Sub WaitFor(condition As Func(Of Boolean))
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do Until condition() OrElse sw.ElapsedMilliseconds > 8000
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
     ''' <summary>
     ''' Raises a control's Click as a click of the user does (also on a wizard page not shown yet).
     ''' </summary>

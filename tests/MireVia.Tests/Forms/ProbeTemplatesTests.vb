@@ -25,15 +25,6 @@ Public Class ProbeTemplatesTests
         Run("DELETE FROM probecollectiontemplates WHERE TemplateName LIKE 'ftest %'")
     End Sub
 
-    ''' <summary>Lets the window work until the condition holds, 8 s at most.</summary>
-    Private Shared Sub WaitFor(condition As Func(Of Boolean))
-        Dim sw As Stopwatch = Stopwatch.StartNew()
-        Do Until condition() OrElse sw.ElapsedMilliseconds > 8000
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-    End Sub
-
     ''' <summary>Sub templates A and C, and template B whose rule calls C.</summary>
     Private Shared Sub AddTemplates()
         Run("INSERT INTO probecollectiontemplates (TemplateName, GUID, IsSubLevel) VALUES ('ftest sub A', 'ftest-guid-a', 1), ('ftest sub C', 'ftest-guid-c', 1), ('ftest main B', 'ftest-guid-b', 0)")
