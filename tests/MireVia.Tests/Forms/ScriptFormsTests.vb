@@ -53,11 +53,7 @@ Public Class ScriptFormsTests
             ShowWindow(host)
             uc.loadScripts(DebugID, itemType, "")
             Dim list As ListView = If(recent, uc.lstRecentScripts, uc.lstScripts)
-            Dim sw As Stopwatch = Stopwatch.StartNew()
-            Do Until list.Items.Count > 0 OrElse sw.ElapsedMilliseconds > 8000
-                Application.DoEvents()
-                Threading.Thread.Sleep(20)
-            Loop
+            WaitFor(Function() list.Items.Count > 0)
             CleanUpDebugRows()
             Return list.Items.Count
         End Using
