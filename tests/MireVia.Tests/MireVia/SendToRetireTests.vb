@@ -3,8 +3,9 @@ Imports MireVia
 Imports Xunit
 
 ''' <summary>
-''' A client sent to a group from the client menu, a computer retired (and the reason asked for),
-''' a retired asset opened, and the network map of a location with its computers.
+''' A client sent to a group from the client menu, computers, devices or contacts that may be sent
+''' to a group, a computer retired (and the reason asked for), a retired asset opened, and the
+''' network map of a location with its computers.
 ''' </summary>
 <Collection("Forms")>
 Public Class SendToRetireTests
@@ -71,6 +72,15 @@ Public Class SendToRetireTests
         Dim subgroup As Integer = CInt(Run("SELECT GroupID FROM mastergroups WHERE ParentID=@p0 AND Control=1 AND ControlID=@p1 AND FullName='retiretest servers.retiretest client'", groupId, clientId))
         Assert.Equal(1L, CLng(Run("SELECT COUNT(*) FROM subgroups WHERE GroupID=@p0 AND ComputerID=@p1", subgroup, FirstComputer)))
         Assert.Equal("," & subgroup & ",", CStr(Run("SELECT Children FROM mastergroups WHERE GroupID=@p0", groupId)))
+    End Sub
+
+    <Fact>
+    Public Sub ComputersDevicesOrContactsSelected_CanBeSentToAGroup()
+        Dim sendTo As New Commands.SendTo.SendToGroup(modMain.objdbfrm, Nothing, Nothing, Nothing)
+
+        Assert.True(sendTo.CanExecute(New List(Of EvvaLin.Models.Computer) From {New EvvaLin.Models.Computer With {.Id = FirstComputer.ToString()}}))
+        Assert.True(sendTo.CanExecute(New List(Of EvvaLin.Models.NetworkDevice) From {New EvvaLin.Models.NetworkDevice With {.Id = "5"}}))
+        Assert.True(sendTo.CanExecute(New List(Of EvvaLin.Models.Contact) From {New EvvaLin.Models.Contact With {.Id = "5"}}))
     End Sub
 
     <Fact>

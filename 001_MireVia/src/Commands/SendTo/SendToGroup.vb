@@ -170,7 +170,7 @@ Namespace Commands.SendTo
                 ' Convert.ToInt32 maps a Nothing string Id to 0, which gives False. Non-numeric
                 ' text throws FormatException instead.
                 Return Convert.ToInt32(groupModel.Id) > 0
-            ElseIf TypeOf parameter Is IEnumerable(Of Object) Then
+            ElseIf TypeOf parameter Is IEnumerable(Of Object) AndAlso Not (TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Computer) OrElse TypeOf parameter Is IEnumerable(Of EvvaLin.Models.NetworkDevice) OrElse TypeOf parameter Is IEnumerable(Of EvvaLin.Models.Contact)) Then
                 Dim monitorsList As List(Of IMonitor) = New List(Of IMonitor)()
 
                 For Each item As Object In CType(parameter, IEnumerable(Of Object))
@@ -185,8 +185,8 @@ Namespace Commands.SendTo
                 Return If(monitorsList.Count > 0, monitorsList.All(Function(x) x.MonitorId > 0), False)
             End If
 
-            ' Fallback for single models and any other parameter. The decision is left to
-            ' CommandHelpers with the _acceptableModels table.
+            ' Fallback for single models, lists of computer, device or contact models and any other
+            ' parameter. The decision is left to CommandHelpers with the _acceptableModels table.
             Return CommandHelpers.IsParameterAnAcceptableModel(parameter, CommandName, _acceptableModels)
         End Function
 
