@@ -4,7 +4,7 @@ Imports Xunit
 
 ''' <summary>
 ''' A client sent to a group from the client menu, computers, devices or contacts that may be sent
-''' to a group, a computer retired (and the reason asked for), a retired asset opened, and the
+''' to a group, monitors that the database refuses to add, a computer retired (and the reason asked for), a retired asset opened, and the
 ''' network map of a location with its computers.
 ''' </summary>
 <Collection("Forms")>
@@ -81,6 +81,15 @@ Public Class SendToRetireTests
         Assert.True(sendTo.CanExecute(New List(Of EvvaLin.Models.Computer) From {New EvvaLin.Models.Computer With {.Id = FirstComputer.ToString()}}))
         Assert.True(sendTo.CanExecute(New List(Of EvvaLin.Models.NetworkDevice) From {New EvvaLin.Models.NetworkDevice With {.Id = "5"}}))
         Assert.True(sendTo.CanExecute(New List(Of EvvaLin.Models.Contact) From {New EvvaLin.Models.Contact With {.Id = "5"}}))
+    End Sub
+
+    <Fact>
+    Public Sub MonitorsSentToAGroup_TheDatabaseRefusing_IsAFailure()
+        Using refusing As New db(NewConfig("not the password"))
+            Dim sendTo As New Commands.SendTo.SendToGroup(refusing, Nothing, Nothing, Nothing)
+
+            Assert.False(sendTo.SendRemoteMonitorsToGroups({5}, {6}))
+        End Using
     End Sub
 
     <Fact>

@@ -362,8 +362,10 @@ Namespace Commands.SendTo
                         Return
                     End If
 
-                    ' The result is ignored, and no message is published for monitors.
-                    SendRemoteMonitorsToGroups(monitorIds, groupIds)
+                    ' No message is published for monitors.
+                    If Not SendRemoteMonitorsToGroups(monitorIds, groupIds) Then
+                        g_WindowService.ShowDialog("There was an error adding the monitors to the group. Please see the logs for more info.", "Error", DialogButtons.OK)
+                    End If
                 Else
                     ' Thrown inside the Try, so an unhandled type ends only in the log.
                     Throw New ArgumentException("Unhandled argument type", "parameter")
@@ -606,11 +608,11 @@ Namespace Commands.SendTo
                     command.Append(";")
                 Next
 
-                _db.ExecuteNonQuery(command.ToString, False)
+                If _db.ExecuteNonQuery(command.ToString) < 0 Then Return False
 
                 Return True
             Catch ex As Exception
-                ' The exception is dropped without logging; callers only see False.
+                LogEvent($"SendRemoteMonitorsToGroups: Exception thrown: {ex.Message}")
                 Return False
             End Try
         End Function
