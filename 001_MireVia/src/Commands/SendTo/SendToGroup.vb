@@ -446,9 +446,8 @@ Namespace Commands.SendTo
                     _db.Execute("INSERT IGNORE INTO `dbaseagentcontrol`(`Command`,`Parameters`) VALUES(16, '');", False)
                 End If
             End If
-            ' Runs even when no group was inserted. It passes the parent groupId, not the new
-            ' GroupID held in result.
-            PublishGroupCreatedEventMessage(groupId.ToString())
+            ' Runs even when no group was inserted. It passes the new GroupID held in result.
+            PublishGroupCreatedEventMessage(result.ToString())
 
             ' Always True. Failures surface as exceptions, not as a False result.
             Return True
