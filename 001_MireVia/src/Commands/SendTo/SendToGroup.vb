@@ -482,7 +482,7 @@ Namespace Commands.SendTo
                     _db.Execute("INSERT IGNORE INTO `dbaseagentcontrol`(`Command`,`Parameters`) VALUES(16, '');", False)
                 End If
             End If
-            PublishGroupCreatedEventMessage(groupId.ToString())
+            PublishGroupCreatedEventMessage(result.ToString())
 
             Return True
         End Function
