@@ -127,7 +127,7 @@ Partial Module modCommands
                         End If
                     ElseIf TypeOf (c.Sender) Is TreeView Then
                         theQuery.Add("%treetext%", CType(c.Sender, System.Windows.Forms.TreeView).SelectedNode.Text)
-                        theQuery.Add("%treeparenttext%", CType(c.Sender, System.Windows.Forms.TreeView).SelectedNode.Parent.Text)
+                        If CType(c.Sender, TreeView).SelectedNode.Parent IsNot Nothing Then theQuery.Add("%treeparenttext%", CType(c.Sender, System.Windows.Forms.TreeView).SelectedNode.Parent.Text)
                         If CType(c.Sender, TreeView).SelectedNode.Tag IsNot Nothing Then
                             theQuery.Add("%treetag%", CType(c.Sender, TreeView).SelectedNode.Tag)
                         End If

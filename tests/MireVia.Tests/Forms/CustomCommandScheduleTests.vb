@@ -3,9 +3,9 @@ Imports MireVia
 Imports Xunit
 
 ''' <summary>
-''' A custom command run from a location node and a search node of the main tree, a disabled
-''' schedule edited in the scheduled scripts window, and a custom command exported as an expansion
-''' and imported back (rows 9305xx).
+''' A custom command run from a location node, a search node and the Clients root of the main tree,
+''' a disabled schedule edited in the scheduled scripts window, and a custom command exported as an
+''' expansion and imported back (rows 9305xx).
 ''' </summary>
 <Collection("Forms")>
 Public Class CustomCommandScheduleTests
@@ -68,6 +68,29 @@ Public Class CustomCommandScheduleTests
         End Try
         ' each computer gets its own %ComputerName%
         Assert.Equal("930531 cmd.exe!!!/c echo ccsched test pc a,930532 cmd.exe!!!/c echo ccsched test pc b", Convert.ToString(Run("SELECT GROUP_CONCAT(ComputerID, ' ', Parameters ORDER BY ComputerID) FROM commands WHERE Command=@p0", id)))
+    End Sub
+
+    <Fact>
+    Public Sub CustomCommand_RunFromTheTopClientsNode_QueuesItForAllComputersOnceConfirmed()
+        Dim id As Integer = CInt(Run("INSERT INTO customcommands (Name, Command, Parameters, Local, ExtraField) VALUES ('ccsched test all', 'cmd.exe', '/c echo %treetext%', 10, '0'); SELECT LAST_INSERT_ID();"))
+        Dim main As frmMain = modMain.objFrmMain
+        Dim clients As New TreeNode(EvvaLin.Interfaces.Localization.FormLocalizer.GetString("Global.Clients"))
+        main.treeMain.Nodes.Add(clients)
+        If main.treeMain.FindForm() Is Nothing Then main.navMain.Panel_ViewAll.Controls.Add(main.treeMain)
+        Try
+            ' The command on the root's menu, as fillCCommands adds one ("name" & Chr(0) & "id").
+            Dim menu As ContextMenu = TreeMenuOf(clients)
+            Dim item As MenuItem = menu.MenuItems.Add("ccsched test all" & ChrW(0) & id, New EventHandler(AddressOf modCommands.SendCustomCommand))
+            Using closer As New DialogCloser(DialogResult.Yes)
+                item.PerformClick()
+                Assert.Equal(1, closer.Closed)
+            End Using
+            menu.MenuItems.Remove(item)
+            Assert.Equal("930531 cmd.exe!!!/c echo " & clients.Text & ",930532 cmd.exe!!!/c echo " & clients.Text, Convert.ToString(Run("SELECT GROUP_CONCAT(ComputerID, ' ', Parameters ORDER BY ComputerID) FROM commands WHERE Command=@p0 AND ComputerID IN (930531, 930532)", id)))
+        Finally
+            clients.Remove()
+            Run("DELETE FROM commands WHERE Command=@p0", id)
+        End Try
     End Sub
 
     <Fact>
