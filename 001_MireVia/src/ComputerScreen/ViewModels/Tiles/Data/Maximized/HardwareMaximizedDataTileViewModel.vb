@@ -935,7 +935,7 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
         Private Sub ResendInventoryAction(sender As Object)
             If g_CommandSec.CheckCommand(RemoteCommandIDs.DriveInfo) Then Me.MessagingService.Publish(RemoteCommandMessageEncoder.CreateResendInventoryRemoteCommandMessage(ObjectId, MireVia.MessagingService.Constants.TargetTypes.Computer, ManagedEnums.InventoryTypes.Drives))
             If g_CommandSec.CheckCommand(RemoteCommandIDs.BIOSInfo) Then Me.MessagingService.Publish(RemoteCommandMessageEncoder.CreateResendInventoryRemoteCommandMessage(ObjectId, MireVia.MessagingService.Constants.TargetTypes.Computer, ManagedEnums.InventoryTypes.BIOS))
-            If g_CommandSec.CheckCommand(RemoteCommandIDs.PrinterInfo) Then Me.MessagingService.Publish(RemoteCommandMessageEncoder.CreateResendInventoryRemoteCommandMessage(ObjectId, MireVia.MessagingService.Constants.TargetTypes.Computer, ManagedEnums.InventoryTypes.Chassis))
+            If g_CommandSec.CheckCommand(RemoteCommandIDs.PrinterInfo) Then Me.MessagingService.Publish(RemoteCommandMessageEncoder.CreateResendInventoryRemoteCommandMessage(ObjectId, MireVia.MessagingService.Constants.TargetTypes.Computer, ManagedEnums.InventoryTypes.Printers))
             If g_CommandSec.CheckCommand(RemoteCommandIDs.UpsInfo) Then Me.MessagingService.Publish(RemoteCommandMessageEncoder.CreateResendInventoryRemoteCommandMessage(ObjectId, MireVia.MessagingService.Constants.TargetTypes.Computer, ManagedEnums.InventoryTypes.Ups))
         End Sub
 
