@@ -194,6 +194,7 @@ Namespace RemoteConnections.Tunnels.Controls.ViewModels
         Protected Overridable Sub Dispose(disposing As Boolean)
             If Not Me.disposedValue Then
                 If disposing Then
+                    RemoveHandler _tunnelManager.MessageReceived, AddressOf TunnelManagerReceivedMessageEventHandler
                     SyncLock _timerLock
                         _refreshTimer.Stop()
                         RemoveHandler _refreshTimer.Elapsed, AddressOf HandleRefreshTimerAction
