@@ -74,4 +74,23 @@ Public Class TunnelControlViewModelTests
         control.Dispose()
         Assert.Equal(0, _manager.Listeners)
     End Sub
+
+    <Fact>
+    Public Sub ControlForAnAlreadyOpenTunnel_ShowsItsConnectionTypeAndPing()
+        ' The manager's entry for computer 6 is open (its menu items need WPF, so it is made bare).
+        Dim entry = DirectCast(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(TunnelContextMenuItemViewModel)), TunnelContextMenuItemViewModel)
+        GetType(TunnelContextMenuItemViewModel).GetField("_tunnelState", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(entry, Global.EvvaLinCommon.ManagedEnums.TunnelState.Open)
+        _manager.ActiveTunnels(6) = entry
+        modTunnels.Tunnels(RemoteConnections.Tunnels.TunnelTools.GetTunnelTag(modTunnels.TunnelID, "admin", "pc six", 6)) = New clsTunnel() With {.ConnectionType = "Relay", .PingTimeAvg = 42}
+
+        Dim control As New TunnelControlViewModel(6, "pc six")
+        Try
+            ' The control refreshes every five seconds.
+            Threading.Thread.Sleep(5600)
+            Assert.Equal("Relay: ", control.ConnectionType)
+            Assert.Equal("42ms", control.AverageConnectionSpeed)
+        Finally
+            control.Dispose()
+        End Try
+    End Sub
 End Class

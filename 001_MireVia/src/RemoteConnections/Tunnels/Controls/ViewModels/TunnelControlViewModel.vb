@@ -90,14 +90,14 @@ Namespace RemoteConnections.Tunnels.Controls.ViewModels
             _tunnelManager = objConfig.TunnelManager
             _tunnelTag = TunnelTools.GetTunnelTag(TunnelID, objConfig.Username, computerName, computerId)
             _refreshTimer = New Timers.Timer(5000)
-            ' ActiveTunnels is keyed by computer id. The timer is not started here even when the
-            ' state is Open; refreshing begins only after a TunnelOpened or RedirectorStarted
-            ' message.
+            ' ActiveTunnels is keyed by computer id. A tunnel that is already open starts the
+            ' refresh here, as a TunnelOpened or RedirectorStarted message does.
             If _tunnelManager.ActiveTunnels.ContainsKey(_computerId) Then
                 ControlState = _tunnelManager.ActiveTunnels(_computerId).TunnelState
             End If
             AddHandler _tunnelManager.MessageReceived, AddressOf TunnelManagerReceivedMessageEventHandler
             AddHandler _refreshTimer.Elapsed, AddressOf HandleRefreshTimerAction
+            If ControlState = TunnelState.Open Then _refreshTimer.Start()
         End Sub
 
 #Region " Information "
