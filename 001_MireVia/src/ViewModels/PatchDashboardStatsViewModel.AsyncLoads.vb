@@ -66,7 +66,7 @@ Partial Public Class PatchDashboardStatsViewModel
 
     ''' <summary>
     ''' The counter goes up before the query and comes down after the Try block, so it is lowered
-    ''' whether the query succeeds or fails, because the Catch only logs and does not rethrow.
+    ''' whether the query succeeds or fails, because the Catch shows the error and does not rethrow.
     ''' </summary>
     Protected Async Function LoadCVSSBarGraphsAsync() As Task
 
@@ -89,7 +89,8 @@ Partial Public Class PatchDashboardStatsViewModel
             IsCVSSGridLoading = False
 
         Catch ex As Exception
-            modUtil.LogBackgroundEvent($"LoadCVSSBarGraphsAsync - exception in processing: {ex.Message}")
+            IsCVSSGridLoading = False
+            modPatch.LogExceptionAndShowMessage("LoadCVSSBarGraphsAsync", ex, _showOverlayAction, _hideOverlayAction, DialogService)
         End Try
 
         _asyncCvssGridLoadingCount -= 1
