@@ -765,10 +765,10 @@ Public Class GeneralComputerInfo
 
     Public Property LastHeartbeatTime As DateTime?
         Get
-            ' The shifted value is written back to the field, so every read while HeartbeatRunning
-            ' moves the time another 3 seconds earlier. This raises no change notification.
+            ' While HeartbeatRunning the time is returned 3 seconds earlier; the stored value is
+            ' left as it is, so every read gives the same time.
             If _lastHeartbeatTime.HasValue AndAlso HeartbeatRunning AndAlso _lastHeartbeatTime.Value > minimumHeartbeat Then
-                _lastHeartbeatTime = _lastHeartbeatTime.Value.AddSeconds(-3)
+                Return _lastHeartbeatTime.Value.AddSeconds(-3)
             End If
             Return _lastHeartbeatTime
         End Get
