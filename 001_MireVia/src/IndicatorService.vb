@@ -129,6 +129,7 @@ Public Module IndicatorService
             _indicatorConfig = config
             _indicatorConnection = connection
             _connectionID = GetConnectionId()
+            _indicatorConnection.ConnectionId = _connectionID
             ' The first id handed out is the stored maximum plus 2, because this adds 1 and every
             ' use increments before returning.
             _lastActivityId = GetLatestActivityId()
