@@ -16,7 +16,8 @@ Public Module IndicatorService
     Private _connectionID As Int32
     Private _dataLock As New Object()
     Private _activityDict As New Dictionary(Of Long, ActivityData)()
-    Private _lastActivityId As Long = 0
+    ' Id 1 is kept for the Control Center load, so handed-out ids start at 2.
+    Private _lastActivityId As Long = 1
     Private _flushTimer As System.Timers.Timer
 
     Public Const MYSQL_DATEFORMAT_MS_RES As String = "yyyy-MM-dd HH:mm:ss.fff"
@@ -131,12 +132,14 @@ Public Module IndicatorService
             _connectionID = GetConnectionId()
             _indicatorConnection.ConnectionId = _connectionID
             ' The first id handed out is the stored maximum plus 2, because this adds 1 and every
-            ' use increments before returning.
-            _lastActivityId = GetLatestActivityId()
+            ' use increments before returning. Ids already handed out before this point are not
+            ' handed out again.
+            Dim latestActivityId As Long = GetLatestActivityId()
             'END LOADING DB DATA
 
             'BEGIN LOADING GLOBAL VALUES FROM NON-DB AND DB SOURCES
             SyncLock _dataLock
+                _lastActivityId = Math.Max(_lastActivityId, latestActivityId)
                 _serviceInitialized = True
 
                 ' Activity 1 is the Control Center load that CompleteControlCenterLoad logged
