@@ -933,8 +933,8 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
         End Property
 
         Private Sub ResendInventoryAction(sender As Object)
-            If g_CommandSec.CheckCommand(RemoteCommandIDs.DriveInfo) Then Me.MessagingService.Publish(RemoteCommandMessageEncoder.CreateResendInventoryRemoteCommandMessage(ObjectId, MireVia.MessagingService.Constants.TargetTypes.Computer, ManagedEnums.InventoryTypes.Drives))
-            If g_CommandSec.CheckCommand(RemoteCommandIDs.BIOSInfo) Then Me.MessagingService.Publish(RemoteCommandMessageEncoder.CreateResendInventoryRemoteCommandMessage(ObjectId, MireVia.MessagingService.Constants.TargetTypes.Computer, ManagedEnums.InventoryTypes.BIOS))
+            If g_CommandSec.CheckCommand(RemoteCommandIDs.DriveInfo) Then Me.MessagingService.Publish(RemoteCommandMessageEncoder.CreateResendInventoryRemoteCommandMessage(ObjectId, MireVia.MessagingService.Constants.TargetTypes.Computer, ManagedEnums.InventoryTypes.DiskInfo))
+            If g_CommandSec.CheckCommand(RemoteCommandIDs.BIOSInfo) Then Me.MessagingService.Publish(RemoteCommandMessageEncoder.CreateResendInventoryRemoteCommandMessage(ObjectId, MireVia.MessagingService.Constants.TargetTypes.Computer, ManagedEnums.InventoryTypes.Hardware))
             If g_CommandSec.CheckCommand(RemoteCommandIDs.PrinterInfo) Then Me.MessagingService.Publish(RemoteCommandMessageEncoder.CreateResendInventoryRemoteCommandMessage(ObjectId, MireVia.MessagingService.Constants.TargetTypes.Computer, ManagedEnums.InventoryTypes.Printers))
             If g_CommandSec.CheckCommand(RemoteCommandIDs.UpsInfo) Then Me.MessagingService.Publish(RemoteCommandMessageEncoder.CreateResendInventoryRemoteCommandMessage(ObjectId, MireVia.MessagingService.Constants.TargetTypes.Computer, ManagedEnums.InventoryTypes.Ups))
         End Sub
