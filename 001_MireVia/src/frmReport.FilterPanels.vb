@@ -404,6 +404,9 @@ Partial Public Class frmReport
             End If
 
             If cbxMobile.Visible Then
+                cbxMobile.Items.Clear()
+                cbxMobile.Items.Add("Not Specified" & Chr(0) & 0)
+                cbxMobile.SelectedIndex = 0
                 cbxMobile.Items.AddRange(objDB.GetValues(String.Format("SELECT CONVERT(CONCAT(DeviceName, CHAR(0), mobileid) USING UTF8) FROM v_mobiledevices WHERE locationID = {0} ORDER BY DeviceName", GetIDFromCombo(cbxLocationID))).ToArray())
             End If
         Catch ex As Exception

@@ -17,6 +17,12 @@ Public Class ReportHudFormsTests
     Private Shared Sub RemoveRows()
         Run("DELETE u FROM huduser u JOIN hudmain h ON h.HudID = u.HUDID WHERE h.Name = 'htest hud'")
         Run("DELETE FROM hudmain WHERE Name = 'htest hud'")
+        Run("DELETE m FROM mobiledevices m JOIN mobiledeviceinfo i ON i.mobileid = m.MobileId WHERE i.deviceName LIKE 'htest %'")
+        Run("DELETE FROM mobiledeviceinfo WHERE deviceName LIKE 'htest %'")
+        Run("DELETE f FROM reportfilters f JOIN reports r ON r.ReportID = f.ReportID WHERE r.Name = 'htest report'")
+        Run("DELETE FROM reports WHERE Name = 'htest report'")
+        Run("DELETE l FROM locations l JOIN clients c ON c.ClientID = l.ClientID WHERE c.Name = 'htest client'")
+        Run("DELETE FROM clients WHERE Name = 'htest client'")
     End Sub
 
     <Fact>
@@ -60,6 +66,32 @@ Public Class ReportHudFormsTests
         Finally
             modMain.objConfig.Main("ElnoLin") = elnoLin
             IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ReportManager_MobileListHoldsTheDevicesOfTheChosenLocationOnly()
+        Dim clientId As Integer = CInt(Run("INSERT INTO clients (Name) VALUES ('htest client'); SELECT LAST_INSERT_ID()"))
+        Dim clientEntry As String = "htest client" & Chr(0) & clientId
+        modMain.objCache.ClientList.Add(clientEntry)
+        For Each place In {"north", "south"}
+            Dim locationId As Integer = CInt(Run("INSERT INTO locations (ClientID, Name) VALUES (@p0, @p1); SELECT LAST_INSERT_ID()", clientId, "htest " & place))
+            Dim mobileId As Integer = CInt(Run("INSERT INTO mobiledevices (ClientId, LocationId) VALUES (@p0, @p1); SELECT LAST_INSERT_ID()", clientId, locationId))
+            Run("INSERT INTO mobiledeviceinfo (mobileid, deviceName) VALUES (@p0, @p1)", mobileId, "htest phone " & place)
+        Next
+        Dim reportId As Integer = CInt(Run("INSERT INTO reports (Name) VALUES ('htest report'); SELECT LAST_INSERT_ID()"))
+        Run("INSERT INTO reportfilters (ReportID, MainFilter, FormulaFilter, AdvancedFilter) VALUES (@p0, 'clients|locations|mobiledevices', '', '')", reportId)
+        Try
+            Using frm As New frmReport(reportId), closer As New DialogCloser()
+                ShowWindow(frm)
+                frm.cbxClientID.SelectedIndex = frm.cbxClientID.Items.IndexOf(clientEntry)
+                For Each place In {"north", "south"}
+                    frm.cbxLocationID.SelectedIndex = frm.cbxLocationID.Items.Cast(Of String)().ToList().FindIndex(Function(i) i.StartsWith("htest " & place))
+                Next
+                Assert.Equal({"Not Specified", "htest phone south"}, frm.cbxMobile.Items.Cast(Of String)().Select(Function(i) i.Split(Chr(0))(0)).ToArray())
+            End Using
+        Finally
+            modMain.objCache.ClientList.Remove(clientEntry)
         End Try
     End Sub
 
