@@ -419,16 +419,16 @@ Partial Public Class frmTicket
                 If objdb.GetValue("Select TicketID from Tickets where TicketID=" & mTicket, "-9999") = mTicket Then
                     If MsgBox("Combine Tickets " & mTicketID & " into Ticket #" & mTicket & "?", MsgBoxStyle.YesNo, "Combine") = MsgBoxResult.Yes Then
                         'MOVE TICKETDATA TO THE NEW MAIN TICKET
-                        objdb.Execute("Update TicketData Set TicketID=" & mTicket & " Where TicketID =" & mTicketID & ";")
+                        If objdb.Execute("Update TicketData Set TicketID=" & mTicket & " Where TicketID =" & mTicketID & ";") < 0 Then Throw New Exception("The ticket items could not be moved.")
                         'MOVE PROJECT
-                        objdb.Execute("Update Projects Set TicketID=" & mTicket & " Where TicketID =" & mTicketID & ";")
+                        If objdb.Execute("Update Projects Set TicketID=" & mTicket & " Where TicketID =" & mTicketID & ";") < 0 Then Throw New Exception("The project could not be moved.")
 
                         'MOVE NOTES ALL OF
-                        objdb.Execute("Update Timeslips Set TicketID=" & mTicket & " Where TicketID =" & mTicketID & ";")
+                        If objdb.Execute("Update Timeslips Set TicketID=" & mTicket & " Where TicketID =" & mTicketID & ";") < 0 Then Throw New Exception("The time slips could not be moved.")
                         ' The ticketid<> guard stops a ticket combined into itself from being
                         ' closed. The moves above it would then just reassign rows to the same
                         ' ticket.
-                        objdb.Execute("Update Tickets Set Status=6,Subject='Combined into Ticket #" & mTicket & "' where TicketID =" & mTicketID & " and ticketid<>" & mTicket & ";")
+                        If objdb.Execute("Update Tickets Set Status=6,Subject='Combined into Ticket #" & mTicket & "' where TicketID =" & mTicketID & " and ticketid<>" & mTicket & ";") < 0 Then Throw New Exception("The ticket could not be closed as combined.")
                         g_Audit.AuditAction(mTicket, AuditAction.TicketComment, mTicketID, objdb, "")
                     End If
                 Else
@@ -438,9 +438,10 @@ Partial Public Class frmTicket
         Catch ex As Exception
             modUtil.LogEvent("Exception combining tickets: " & ex.Message)
             MsgBox("Error combining tickets: " & ex.Message, MsgBoxStyle.Critical, "Combine")
+            Exit Sub
         End Try
-        ' The window closes on every path, including a cancelled prompt, a non-numeric entry and
-        ' an error.
+        ' The window closes on every path but an error, including a cancelled prompt and a
+        ' non-numeric entry.
         Me.Close()
     End Sub
 

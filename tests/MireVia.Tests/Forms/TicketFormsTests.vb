@@ -21,6 +21,8 @@ Public Class TicketFormsTests
         Run("DELETE d FROM ticketdata d JOIN tickets t ON t.TicketID = d.TicketID WHERE t.Subject = 'ttest printer jams'")
         Run("DELETE FROM timeslips WHERE Description IN ('ttest roller replaced', 'ttest roller cleaned')")
         Run("DELETE i FROM informationbase i JOIN tickets t ON t.TicketID = i.ID WHERE t.Subject = 'ttest printer jams'")
+        Run("DROP TRIGGER IF EXISTS ttest_project_move_refused")
+        Run("DELETE FROM projects WHERE Name = 'ttest project'")
         Run("DELETE FROM tickets WHERE Subject = 'ttest printer jams'")
         Run("DELETE r FROM msg_responses r JOIN msg_messages m ON m.MessageID = r.MessageID WHERE m.Name = 'ttest notice'")
         Run("DELETE FROM msg_messages WHERE Name = 'ttest notice'")
@@ -138,6 +140,37 @@ Public Class TicketFormsTests
             modMain.objPlugin = Nothing
             ReleaseConnections()
             modMain.objConfig.Windows("SaveWarning") = saveWarning
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LegacyTicketWindow_CombineWhoseProjectMoveFailsSaysSoAndStaysOpen()
+        Dim clientId As Integer = NewClient("ttest client a")
+        Dim fromId As Integer = modTicket.CreateTicket(clientId, 0, 0, "ann@ttest.example", "", "ttest printer jams", 10, modMain.objdbTik.Conn)
+        Dim intoId As Integer = modTicket.CreateTicket(clientId, 0, 0, "ann@ttest.example", "", "ttest printer jams", 10, modMain.objdbTik.Conn)
+        Run("INSERT INTO projects (Name, TicketID) VALUES ('ttest project', @p0)", fromId)
+        ' The database refuses to move the project, as a lost connection or a lock timeout would.
+        Run("CREATE TRIGGER ttest_project_move_refused BEFORE UPDATE ON projects FOR EACH ROW BEGIN IF NEW.TicketID = " & intoId & " THEN SIGNAL SQLSTATE '45000'; END IF; END")
+        modMain.objPlugin = LoaderWithoutAddOns()
+        Try
+            Using frm As New frmTicket(fromId, modMain.g_Permissions.User.UserID), closer As New DialogCloser(DialogResult.Yes), answer As New Timer With {.Interval = 100}
+                AddHandler answer.Tick, Sub()
+                                            For Each f In Application.OpenForms.OfType(Of frmInputBox)().ToList()
+                                                f.txtInput.Text = CStr(intoId)
+                                                f.DialogResult = DialogResult.OK
+                                            Next
+                                        End Sub
+                answer.Start()
+                ShowWindow(frm)
+                frm.MenuItem13.PerformClick()
+                ' The question and then the error were shown; the ticket stays open and is not closed as combined.
+                Assert.Equal({2, 0}, {closer.Closed, If(frm.IsDisposed, 1, 0)})
+                Assert.NotEqual(6, CInt(Run("SELECT Status FROM tickets WHERE TicketID = @p0", fromId)))
+            End Using
+        Finally
+            Run("DROP TRIGGER IF EXISTS ttest_project_move_refused")
+            modMain.objPlugin = Nothing
+            ReleaseConnections()
         End Try
     End Sub
 
