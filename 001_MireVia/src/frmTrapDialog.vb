@@ -153,7 +153,7 @@ Public Class frmTrapDialog
                     Else
                         sSQL = "INSERT into SNMPTraps (ComputerID,IPAddress,Comparor,Result,Name,OID,AlertActionID,AlertMessage) Values(" & m_ComputerID & "," & modDBaseHelper.CheckString(txtIPAddress.Text.Replace("*", "\d+").Replace(".", "\."), ",", True) & cbxComparor.SelectedIndex + 1 & "," & modDBaseHelper.CheckString(txtResult.Text, ",", True) & modDBaseHelper.CheckString(txtName.Text, ",", True) & modDBaseHelper.CheckString(txtOID.Text, ",", True) & UcAlertTemplateSelector1.AlertTemplateID & "," & modDBaseHelper.CheckString(txtAlertMessage.Text, ");", True)
                     End If
-                    objdb.Execute(sSQL)
+                    If objdb.Execute(sSQL) < 0 Then Throw New Exception("The database did not accept the change.")
                 Case 2
                     ' Syslog Event
                     If m_TrapID > 0 Then
@@ -162,13 +162,14 @@ Public Class frmTrapDialog
                     Else
                         sSQL = "INSERT into syslogtraps (ComputerID,IPAddress,Comparor,Result,Facility,Severity,Name,AlertActionID,AlertMessage) Values(" & m_ComputerID & "," & modDBaseHelper.CheckString(txtIPAddress.Text.Replace("*", "\d+").Replace(".", "\."), ",", True) & cbxComparor.SelectedIndex + 1 & "," & modDBaseHelper.CheckString(txtResult.Text, ",", True) & cbxFacility.SelectedIndex - 1 & "," & cbxSeverity.SelectedIndex - 1 & "," & modDBaseHelper.CheckString(txtName.Text, ",", True) & UcAlertTemplateSelector1.AlertTemplateID & "," & modDBaseHelper.CheckString(txtAlertMessage.Text, ");", True)
                     End If
-                    objdb.Execute(sSQL)
+                    If objdb.Execute(sSQL) < 0 Then Throw New Exception("The database did not accept the change.")
             End Select
             sSQL = Nothing
-            ' Reached only when no exception occurs, so callers can test for Yes to know the
-            ' statement ran.
+            ' Reached only when the statement ran, so callers can test for Yes to know it did.
             Me.DialogResult = Windows.Forms.DialogResult.Yes
-        Catch
+        Catch ex As Exception
+            MsgBox("Error saving the trap: " & ex.Message, MsgBoxStyle.Critical)
+            Exit Sub
         End Try
 
         Me.Close()

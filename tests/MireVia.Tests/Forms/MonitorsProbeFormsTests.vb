@@ -34,6 +34,8 @@ Public Class MonitorsProbeFormsTests
         Run("DELETE FROM autostartupdefs WHERE AUTODEFID=@p0", ComputerID)
         Run("DELETE FROM agents WHERE Name LIKE 'ftest %'")
         Run("DELETE FROM snmptraps WHERE ComputerID=@p0", ComputerID)
+        Run("DROP TRIGGER IF EXISTS ftest_trap_refused")
+        Run("DELETE FROM syslogtraps WHERE ComputerID=@p0", ComputerID)
         Run("DELETE FROM networkdevices WHERE DeviceID=@p0", DeviceID)
         Run("DELETE FROM commands WHERE ComputerID=@p0", ComputerID)
         Run("DELETE FROM clients WHERE ClientID=@p0", ComputerID)
@@ -131,6 +133,19 @@ Public Class MonitorsProbeFormsTests
             Dim item As ListViewItem = frm.lstSNMPTraps.Items(0)
             Assert.Equal("ftest link down", item.Text)
             Assert.Equal("1.3.6.1.6.3.1.1.5.3", item.SubItems(2).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SyslogTrap_SaveTheDatabaseRefusesSaysSoAndKeepsTheDialog()
+        ' The database refuses the new trap, as a lost connection would.
+        Run("CREATE TRIGGER ftest_trap_refused BEFORE INSERT ON syslogtraps FOR EACH ROW BEGIN IF NEW.ComputerID = " & ComputerID & " THEN SIGNAL SQLSTATE '45000'; END IF; END")
+        Using dlg As New frmTrapDialog(0, ComputerID, 2), closer As New DialogCloser()
+            ShowWindow(dlg)
+            dlg.txtName.Text = "ftest disk full"
+            RaiseClick(dlg.btnSave)
+            Assert.Equal({1, 0}, {closer.Closed, If(dlg.IsDisposed, 1, 0)})
+            Assert.NotEqual(DialogResult.Yes, dlg.DialogResult)
         End Using
     End Sub
 
