@@ -390,7 +390,9 @@ Partial Public Class frmDataMine
             End If
 
             lblResults.Text = "Search Totals: " & lvMain.Items.Count
-            lblResults.Visible = True
+            ' The plain list's count is shown only while it holds the results; the lab list shows
+            ' its own total.
+            lblResults.Visible = lvMain.Visible
         Catch ex As Exception
             LogException(ex, "Error in btnSearch_Click: ")
         End Try

@@ -6,6 +6,7 @@ Imports Xunit
 ''' The search window and the dataview creator: a keyword search lists a hit under its category's
 ''' heading (Computers Fast, the quick search's) and a keyword without hits ends; the Advanced tab's
 ''' Search runs the search table and a computer search saved there is loaded for the Searches tree;
+''' the advanced search control's results, in the lab list, show no count of the hidden plain list;
 ''' the dataview creator lists each right once.
 ''' </summary>
 <Collection("Forms")>
@@ -96,6 +97,20 @@ Public Class SearchFormsTests
         Dim saved = cache.RSSearches.Tables(0).Select("SensID = " & sensId)
         Assert.Single(saved)
         Assert.Equal(4, CInt(saved(0)("queryType")))
+    End Sub
+
+    <Fact>
+    Public Sub AdvancedSearch_ResultsInTheLabListShowNoCountOfTheHiddenPlainList()
+        Using frm As New frmDataMine("", modEnums.SearchCategory.Computers_Fast), closer As New DialogCloser()
+            ShowWindow(frm)
+            frm.TabControl1.SelectedTab = frm.TabAdvancedSearch
+            ' The advanced search control is shown in the place of the search table.
+            GetType(frmDataMine).GetMethod("SwitchToAdvancedSearchControl", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, {Nothing, Nothing})
+            LogOnDebug(Sub() RaiseClick(frm.btnHardSearch))
+            WaitFor(Function() frm.resultsLabListView.Items.Count > 0)
+            Assert.True(frm.resultsLabListView.Visible)
+            Assert.False(frm.lblResults.Visible, frm.lblResults.Text)
+        End Using
     End Sub
 
     <Fact>
