@@ -69,13 +69,13 @@ Partial Public Class frmGetStarted
                         Try ' тут я сделал отвратно но в голове в ту секунду больше не родилось. 
                             Do While DirectCast(objworksheet.cells(i + 2, 1), Object).value.ToString <> ""
                                 sql = "Insert into clients (Address1,Address2,City,Company,Country,Comment,Fax,FirstName,LastName,Phone,State,Name,Zip) Values("
-                                sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxAddress1.SelectedIndex), Object).value.ToString(), ",", True)
+                                If cbxAddress1.SelectedIndex = 0 Then sql &= "''," Else sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxAddress1.SelectedIndex), Object).value.ToString(), ",", True)
                                 If cbxAddress2.SelectedIndex = 0 Then
                                     sql &= "'',"
                                 Else
                                     sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxAddress2.SelectedIndex), Object).value.ToString(), ",", True)
                                 End If
-                                sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxCity.SelectedIndex), Object).value.ToString(), ",", True)
+                                If cbxCity.SelectedIndex = 0 Then sql &= "''," Else sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxCity.SelectedIndex), Object).value.ToString(), ",", True)
                                 sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxCompany.SelectedIndex), Object).value.ToString(), ",", True)
                                 If cbxCountry.SelectedIndex = 0 Then
                                     sql &= "'',"
@@ -90,10 +90,10 @@ Partial Public Class frmGetStarted
                                 End If
                                 sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxFirstName.SelectedIndex), Object).value.ToString(), ",", True)
                                 sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxLastName.SelectedIndex), Object).value.ToString(), ",", True)
-                                sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxPhone.SelectedIndex), Object).value.ToString(), ",", True)
-                                sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxState.SelectedIndex), Object).value.ToString(), ",", True)
+                                If cbxPhone.SelectedIndex = 0 Then sql &= "''," Else sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxPhone.SelectedIndex), Object).value.ToString(), ",", True)
+                                If cbxState.SelectedIndex = 0 Then sql &= "''," Else sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxState.SelectedIndex), Object).value.ToString(), ",", True)
                                 sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxCompany.SelectedIndex), Object).value.ToString(), ",", True)
-                                sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxZip.SelectedIndex), Object).value.ToString(), ")", True)
+                                If cbxZip.SelectedIndex = 0 Then sql &= "'')" Else sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxZip.SelectedIndex), Object).value.ToString(), ")", True)
                                 objdb.Execute(sql)
                                 i += 1
                             Loop
