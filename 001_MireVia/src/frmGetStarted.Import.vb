@@ -66,39 +66,39 @@ Partial Public Class frmGetStarted
                         Dim sql As String = Nothing
                         Dim index As Integer = 1
                         Dim i As Integer = 0
-                        Try ' тут я сделал отвратно но в голове в ту секунду больше не родилось. 
-                            Do While DirectCast(objworksheet.cells(i + 2, 1), Object).value.ToString <> ""
+                        Try
+                            Do While Convert.ToString(DirectCast(objworksheet.cells(i + 2, 1), Object).value) <> ""
                                 sql = "Insert into clients (Address1,Address2,City,Company,Country,Comment,Fax,FirstName,LastName,Phone,State,Name,Zip) Values("
-                                If cbxAddress1.SelectedIndex = 0 Then sql &= "''," Else sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxAddress1.SelectedIndex), Object).value.ToString(), ",", True)
+                                If cbxAddress1.SelectedIndex = 0 Then sql &= "''," Else sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxAddress1.SelectedIndex), Object).value, ",", True)
                                 If cbxAddress2.SelectedIndex = 0 Then
                                     sql &= "'',"
                                 Else
-                                    sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxAddress2.SelectedIndex), Object).value.ToString(), ",", True)
+                                    sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxAddress2.SelectedIndex), Object).value, ",", True)
                                 End If
-                                If cbxCity.SelectedIndex = 0 Then sql &= "''," Else sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxCity.SelectedIndex), Object).value.ToString(), ",", True)
-                                sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxCompany.SelectedIndex), Object).value.ToString(), ",", True)
+                                If cbxCity.SelectedIndex = 0 Then sql &= "''," Else sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxCity.SelectedIndex), Object).value, ",", True)
+                                sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxCompany.SelectedIndex), Object).value, ",", True)
                                 If cbxCountry.SelectedIndex = 0 Then
                                     sql &= "'',"
                                 Else
-                                    sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxCountry.SelectedIndex), Object).value.ToString(), ",", True)
+                                    sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxCountry.SelectedIndex), Object).value, ",", True)
                                 End If
-                                sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxEmail.SelectedIndex), Object).value.ToString(), ",", True)
+                                sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxEmail.SelectedIndex), Object).value, ",", True)
                                 If cbxFax.SelectedIndex = 0 Then
                                     sql &= "'',"
                                 Else
-                                    sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxFax.SelectedIndex), Object).value.ToString(), ",", True)
+                                    sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxFax.SelectedIndex), Object).value, ",", True)
                                 End If
-                                sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxFirstName.SelectedIndex), Object).value.ToString(), ",", True)
-                                sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxLastName.SelectedIndex), Object).value.ToString(), ",", True)
-                                If cbxPhone.SelectedIndex = 0 Then sql &= "''," Else sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxPhone.SelectedIndex), Object).value.ToString(), ",", True)
-                                If cbxState.SelectedIndex = 0 Then sql &= "''," Else sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxState.SelectedIndex), Object).value.ToString(), ",", True)
-                                sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxCompany.SelectedIndex), Object).value.ToString(), ",", True)
-                                If cbxZip.SelectedIndex = 0 Then sql &= "'')" Else sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxZip.SelectedIndex), Object).value.ToString(), ")", True)
+                                sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxFirstName.SelectedIndex), Object).value, ",", True)
+                                sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxLastName.SelectedIndex), Object).value, ",", True)
+                                If cbxPhone.SelectedIndex = 0 Then sql &= "''," Else sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxPhone.SelectedIndex), Object).value, ",", True)
+                                If cbxState.SelectedIndex = 0 Then sql &= "''," Else sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxState.SelectedIndex), Object).value, ",", True)
+                                sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxCompany.SelectedIndex), Object).value, ",", True)
+                                If cbxZip.SelectedIndex = 0 Then sql &= "'')" Else sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxZip.SelectedIndex), Object).value, ")", True)
                                 objdb.Execute(sql)
                                 i += 1
                             Loop
                         Catch X As Exception
-                            'Здесь выйдем по пустой строке
+                            MessageBox.Show("The import stopped at row " & (i + 2) & " of the sheet: " & X.Message, Me.Text)
                         End Try
 
                         objWb = Nothing

@@ -7,7 +7,8 @@ Imports Xunit
 ''' The search window's Information Base tab finds an entry by a word of it and nothing for a word
 ''' in none; the getting-started wizard's company and contact steps change client 1, its locations
 ''' and contacts 1 and 2 (rows the seed holds); its client import, with a column of the file left
-''' unmapped in the middle and one at the end, gives an imported client's contact the file's phone and fax.
+''' unmapped in the middle and one at the end, gives an imported client's contact the file's phone and fax;
+''' its import of an Excel sheet takes every row, past an empty cell, with fields left unmapped.
 ''' </summary>
 <Collection("Forms")>
 Public Class InfoBaseGetStartedTests
@@ -74,43 +75,77 @@ Public Class InfoBaseGetStartedTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub GetStarted_ClientImportWithUnmappedColumnsPutsTheContactsPhoneInPhoneAndFaxInFax()
-        Dim csv = IO.Path.Combine(IO.Path.GetTempPath(), "getstart-import.csv")
-        IO.File.WriteAllText(csv, "Company,First,Last,Notes,Email,Phone,Fax,Country,Extra" & vbLf & "getstart test alpha,Ann,Alpha,no note,ann@getstart.example,555-0101,555-0191,Norway,spare" & vbLf)
-        ' The import gives every client without a location one, with a contact and permissions: the
-        ' clients that had none (other tests' rows) are put back afterwards.
+    ''' <summary>
+    ''' Runs an import of the wizard on the shown window. The import gives every client without a
+    ''' location one, with a contact and permissions: the clients that had none (other tests' rows)
+    ''' are put back afterwards, and the clients named "getstart test ..." removed.
+    ''' </summary>
+    Private Shared Sub Import(run As Action(Of frmGetStarted))
         Using keep As New MySqlConnection(ConnectionString)
             Dim sql = OnConnection(keep)
             sql("CREATE TEMPORARY TABLE k4 AS SELECT ClientID, Permissions FROM clients c WHERE (SELECT COUNT(*) FROM locations l WHERE l.ClientID=c.ClientID)=0")
             modMain.objPlugin = LoaderWithoutAddOns()
             Try
-                ' The file dialog is modal: a timer types the file's name into it and presses Open.
-                Using frm As New frmGetStarted(), picker As New Timer With {.Interval = 200}
-                    AddHandler picker.Tick, Sub()
-                                                Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
-                                                If dlg Is Nothing Then Return
-                                                picker.Stop()
-                                                dlg.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = csv
-                                                dlg.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
-                                            End Sub
+                Using frm As New frmGetStarted()
                     ShowWindow(frm)
-                    picker.Start()
-                    RaiseClick(frm.btnDatasource)
-                    Dim boxes = {frm.cbxCompany, frm.cbxFirstName, frm.cbxLastName, frm.cbxEmail, frm.cbxPhone, frm.cbxFax, frm.cbxCountry}
-                    ' The file's fourth column (Notes) and its last (Extra) are left unmapped.
-                    For i = 0 To boxes.Length - 1 : boxes(i).SelectedIndex = If(i < 3, i + 1, i + 2) : Next
-                    RaiseClick(frm.btnImport)
+                    run(frm)
                 End Using
-                Assert.Equal("Ann|555-0101||555-0191|ann@getstart.example", Run("SELECT CONCAT_WS('|', FirstName, Phone, cell, Fax, Email) FROM contacts WHERE ClientID=(SELECT ClientID FROM clients WHERE Name='getstart test alpha')"))
             Finally
                 modMain.objPlugin = Nothing
                 sql("INSERT INTO k4 SELECT ClientID, 0 FROM clients WHERE Name LIKE 'getstart test%'")
                 sql("DELETE p FROM permissions p JOIN clients c ON p.PermID=c.Permissions JOIN k4 ON k4.ClientID=c.ClientID AND k4.Permissions<>c.Permissions")
                 sql("DELETE l, ct FROM locations l JOIN k4 ON k4.ClientID=l.ClientID LEFT JOIN contacts ct ON ct.LocationID=l.LocationID")
                 sql("UPDATE clients c JOIN k4 ON k4.ClientID=c.ClientID SET c.Permissions=k4.Permissions")
-                sql("DELETE FROM clients WHERE Name LIKE 'getstart test%'")
+                sql("DELETE FROM clients WHERE Name LIKE 'getstart test%'; DROP TEMPORARY TABLE k4")
             End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GetStarted_ClientImportWithUnmappedColumnsPutsTheContactsPhoneInPhoneAndFaxInFax()
+        Dim csv = IO.Path.Combine(IO.Path.GetTempPath(), "getstart-import.csv")
+        IO.File.WriteAllText(csv, "Company,First,Last,Notes,Email,Phone,Fax,Country,Extra" & vbLf & "getstart test alpha,Ann,Alpha,no note,ann@getstart.example,555-0101,555-0191,Norway,spare" & vbLf)
+        Import(Sub(frm)
+                   ' The file dialog is modal: a timer types the file's name into it and presses Open.
+                   Using picker As New Timer With {.Interval = 200}
+                       AddHandler picker.Tick, Sub()
+                                                   Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
+                                                   If dlg Is Nothing Then Return
+                                                   picker.Stop()
+                                                   dlg.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = csv
+                                                   dlg.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                                               End Sub
+                       picker.Start()
+                       RaiseClick(frm.btnDatasource)
+                   End Using
+                   Dim boxes = {frm.cbxCompany, frm.cbxFirstName, frm.cbxLastName, frm.cbxEmail, frm.cbxPhone, frm.cbxFax, frm.cbxCountry}
+                   ' The file's fourth column (Notes) and its last (Extra) are left unmapped.
+                   For i = 0 To boxes.Length - 1 : boxes(i).SelectedIndex = If(i < 3, i + 1, i + 2) : Next
+                   RaiseClick(frm.btnImport)
+                   Assert.Equal("Ann|555-0101||555-0191|ann@getstart.example", Run("SELECT CONCAT_WS('|', FirstName, Phone, cell, Fax, Email) FROM contacts WHERE ClientID=(SELECT ClientID FROM clients WHERE Name='getstart test alpha')"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GetStarted_ExcelImportTakesEveryRowPastAnEmptyCellWithFieldsLeftUnmapped()
+        ' The second row has no phone; the sheet has no address, city, state or zip to map.
+        Dim xls = IO.Path.Combine(IO.Path.GetTempPath(), "getstart-import.xls")
+        IO.File.WriteAllText(xls, "Company" & vbTab & "First" & vbTab & "Last" & vbTab & "Email" & vbTab & "Phone" & vbLf &
+                                  "getstart test xl1" & vbTab & "Ann" & vbTab & "Alpha" & vbTab & "a@getstart.example" & vbTab & "555-0101" & vbLf &
+                                  "getstart test xl2" & vbTab & "Bob" & vbTab & "Beta" & vbTab & "b@getstart.example" & vbLf &
+                                  "getstart test xl3" & vbTab & "Cy" & vbTab & "Gamma" & vbTab & "c@getstart.example" & vbTab & "555-0303" & vbLf)
+        Using closer As New DialogCloser()
+            Import(Sub(frm)
+                       ' The window lists no columns of an Excel file: they are put in the boxes here.
+                       frm.btnImport.Tag = xls
+                       For Each combo In {frm.cbxAddress1, frm.cbxAddress2, frm.cbxCity, frm.cbxCompany, frm.cbxCountry, frm.cbxEmail, frm.cbxFax, frm.cbxFirstName, frm.cbxLastName, frm.cbxPhone, frm.cbxState, frm.cbxZip}
+                           combo.Items.AddRange({"", "Company", "First", "Last", "Email", "Phone"}) : combo.SelectedIndex = 0
+                       Next
+                       frm.cbxCompany.SelectedIndex = 1 : frm.cbxFirstName.SelectedIndex = 2 : frm.cbxLastName.SelectedIndex = 3 : frm.cbxEmail.SelectedIndex = 4 : frm.cbxPhone.SelectedIndex = 5
+                       RaiseClick(frm.btnImport)
+                       Assert.Equal("getstart test xl1 555-0101|getstart test xl2 |getstart test xl3 555-0303", Run("SELECT IFNULL(GROUP_CONCAT(CONCAT(Name, ' ', Phone) ORDER BY Name SEPARATOR '|'), '') FROM clients WHERE Name LIKE 'getstart test xl%'"))
+                   End Sub)
+            Assert.Equal(0, closer.Closed)
         End Using
     End Sub
 End Class
