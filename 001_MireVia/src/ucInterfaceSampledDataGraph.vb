@@ -245,9 +245,6 @@ Public Class ucInterfaceSampledDataGraph
                     Case 10 ' Zoom in 1:1
                         _graphCurrentZoom = 1
                     Case 9 ' Zoom in 1:100
-                        ' Small fractions round down to 0 on short lists. For example, an end
-                        ' index of 42 gives CInt(0.42) = 0, and the zero case is then handled in
-                        ' the scroll range below.
                         _graphCurrentZoom = CInt(_graphEndIndex * (1 / 100))
                     Case 8 ' Zoom in 1:20
                         _graphCurrentZoom = CInt(_graphEndIndex * (1 / 20))
@@ -268,6 +265,9 @@ Public Class ucInterfaceSampledDataGraph
                     Case 0 ' Zoom out 1:(total delta)
                         _graphCurrentZoom = _graphEndIndex
                 End Select
+                ' Small fractions round down to 0 on short lists (an end index of 42 gives
+                ' CInt(0.42) = 0), so at least one bar slot stays in view.
+                If _graphCurrentZoom < 1 Then _graphCurrentZoom = 1
 
                 ' Set the y-axis min and max
                 zgMainGraph.GraphPane.YAxis.Scale.Min = _graphYMin

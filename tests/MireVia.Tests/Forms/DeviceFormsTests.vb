@@ -105,4 +105,27 @@ Public Class DeviceFormsTests
         Run("DELETE FROM locationbookmarks WHERE LocationID=990778")
         Run("DELETE FROM probeinternal_sampledinterface WHERE DeviceId=990778")
     End Sub
+
+    ''' <summary>A device's interface graph on four interfaces, refreshed; the graph is left open.</summary>
+    Private Function ShownGraph(host As Form) As ucInterfaceSampledDataGraph
+        Run("INSERT INTO probeinternal_sampledinterface (DeviceId, InterfaceIndex, ifInOctects, ifOutOctects) VALUES (990778, 1, 1000, 500), (990778, 2, 2000, 800), (990778, 3, 1500, 300), (990778, 4, 900, 400)")
+        Dim graph As New ucInterfaceSampledDataGraph(990778, "switch", 990778) With {.Dock = DockStyle.Fill}
+        host.Controls.Add(graph)
+        ShowWindow(host)
+        RaiseClick(graph.btnRefreshGraph)
+        Return graph
+    End Function
+
+    <Fact>
+    Public Sub InterfaceGraph_ZoomedInOnFourInterfaces_ScrollsToTheirBars()
+        Using host As New Form With {.Size = New System.Drawing.Size(900, 600)}
+            Dim graph = ShownGraph(host)
+            For i = 1 To 9 : RaiseClick(graph.lblGraphZoomUp) : Next
+            graph.hbarGraphHorizontalScroll.Value = 1
+            ' The page holds the first bar (at 1).
+            Dim scale = graph.zgMainGraph.GraphPane.XAxis.Scale
+            Assert.InRange(1.0, scale.Min, scale.Max)
+        End Using
+        Run("DELETE FROM probeinternal_sampledinterface WHERE DeviceId=990778")
+    End Sub
 End Class
