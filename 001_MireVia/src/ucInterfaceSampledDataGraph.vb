@@ -15,7 +15,7 @@ Public Class ucInterfaceSampledDataGraph
     ''' X bounds of the bar slots and Y bounds of the data. Y starts at 0, so both zero lines are
     ''' always in range.
     ''' </summary>
-    Private _graphStartIndex, _graphEndIndex, _graphYMin, _graphYMax As Integer
+    Private _graphStartIndex, _graphEndIndex As Integer, _graphYMin, _graphYMax As Double
     ''' <summary>
     ''' The width of the visible window in bar slots, derived from the track bar and _graphEndIndex.
     ''' </summary>
@@ -122,14 +122,12 @@ Public Class ucInterfaceSampledDataGraph
                     outOctetsList.Add(outOctects)
 
                     ' The Y range widens to the largest incoming and most negative outgoing value.
-                    ' CInt throws on values beyond the Integer range; the Catch below logs it and
-                    ' the graph stays cleared.
                     If inOctets > _graphYMax Then
-                        _graphYMax = CInt(inOctets)
+                        _graphYMax = inOctets
                     End If
 
                     If outOctects < _graphYMin Then
-                        _graphYMin = CInt(outOctects)
+                        _graphYMin = outOctects
                     End If
                 Next
 

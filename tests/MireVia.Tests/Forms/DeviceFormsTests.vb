@@ -128,4 +128,15 @@ Public Class DeviceFormsTests
         End Using
         Run("DELETE FROM probeinternal_sampledinterface WHERE DeviceId=990778")
     End Sub
+
+    <Fact>
+    Public Sub InterfaceGraph_CounterPastTwoGigabytes_IsDrawn()
+        Using host As New Form With {.Size = New System.Drawing.Size(900, 600)}
+            Dim graph = ShownGraph(host)
+            Run("UPDATE probeinternal_sampledinterface SET ifInOctects=3000000000 WHERE DeviceId=990778 AND InterfaceIndex=2")
+            RaiseClick(graph.btnRefreshGraph)
+            Assert.Equal(2, graph.zgMainGraph.GraphPane.CurveList.Count)
+        End Using
+        Run("DELETE FROM probeinternal_sampledinterface WHERE DeviceId=990778")
+    End Sub
 End Class
