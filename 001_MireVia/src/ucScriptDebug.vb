@@ -29,6 +29,12 @@ Public Class ucScriptDebug
 
         m_Loading = True
 
+        ' Another filter starts both lists afresh, so no script of the old filter stays listed.
+        If itemID <> m_itemID OrElse itemType <> m_itemType OrElse scriptID <> m_scriptID Then
+            lstScripts.Items.Clear()
+            lstRecentScripts.Items.Clear()
+            m_SelectedItem = Nothing
+        End If
         Me.m_itemID = itemID
         Me.m_itemType = itemType
         Me.m_scriptID = scriptID

@@ -28,26 +28,36 @@ Public Class ScriptFormsTests
 
     Private Sub CleanUpDebugRows()
         For Each table In {"h_scripts", "runningscripts", "scripts"}
-            Run("DELETE FROM " & table & " WHERE ScriptID=@p0", DebugID)
+            Run("DELETE FROM " & table & " WHERE ScriptID IN (@p0, @p1)", DebugID, DebugID + 1)
         Next
         Run("DELETE FROM scriptfolders WHERE FolderID=@p0", DebugID)
-        Run("DELETE FROM computers WHERE ComputerID=@p0", DebugID)
+        Run("DELETE FROM computers WHERE ComputerID IN (@p0, @p1)", DebugID, DebugID + 1)
         Run("DELETE FROM locations WHERE LocationID=@p0", DebugID)
         Run("DELETE FROM clients WHERE ClientID=@p0", DebugID)
     End Sub
 
     ''' <summary>
-    ''' A script of a computer of client and location DebugID, running and finished a minute ago;
-    ''' the debug panel filtered by itemType runs until the list has a row (8 s at most).
+    ''' Scripts DebugID (and DebugID+1) running on computers DebugID (and DebugID+1) of client and
+    ''' location DebugID, each logged a minute ago.
     ''' </summary>
-    Private Function DebugPanelRows(itemType As String, recent As Boolean) As Integer
+    Private Sub AddDebugRuns(runs As Integer)
         Run("INSERT INTO clients (ClientID, Name) VALUES (@p0, 'ftest debug client')", DebugID)
         Run("INSERT INTO locations (LocationID, ClientID, Name) VALUES (@p0, @p0, 'ftest debug location')", DebugID)
-        Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID, LastContact) VALUES (@p0, 'ftest debug pc', @p0, @p0, NOW())", DebugID)
         Run("INSERT INTO scriptfolders (FolderID, Name) VALUES (@p0, 'ftest debug folder')", DebugID)
-        Run("INSERT INTO scripts (ScriptID, FolderID, Name) VALUES (@p0, @p0, 'ftest debug script')", DebugID)
-        Run("INSERT INTO runningscripts (ScriptID, ComputerID, Running) VALUES (@p0, @p0, 1)", DebugID)
-        Run("INSERT INTO h_scripts (ScriptID, ComputerID, HistoryDate, ScriptStatus) VALUES (@p0, @p0, NOW() - INTERVAL 1 MINUTE, 3)", DebugID)
+        For id = DebugID To DebugID + runs - 1
+            Run("INSERT INTO computers (ComputerID, Name, ClientID, LocationID, LastContact) VALUES (@p0, CONCAT('ftest debug pc ', @p0), @p1, @p1, NOW())", id, DebugID)
+            Run("INSERT INTO scripts (ScriptID, FolderID, Name) VALUES (@p0, @p1, CONCAT('ftest debug script ', @p0))", id, DebugID)
+            Run("INSERT INTO runningscripts (ScriptID, ComputerID, Running) VALUES (@p0, @p0, 1)", id)
+            Run("INSERT INTO h_scripts (ScriptID, ComputerID, HistoryDate, ScriptStatus) VALUES (@p0, @p0, NOW() - INTERVAL 1 MINUTE, 3)", id)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' One such run; the debug panel filtered by itemType runs until the list has a row (8 s at
+    ''' most).
+    ''' </summary>
+    Private Function DebugPanelRows(itemType As String, recent As Boolean) As Integer
+        AddDebugRuns(1)
         Using host As New Form(), uc As New ucScriptDebug()
             host.Controls.Add(uc)
             ShowWindow(host)
@@ -67,6 +77,24 @@ Public Class ScriptFormsTests
     <Fact>
     Public Sub ScriptDebug_LocationFilterListsTheLocationsRecentScript()
         Assert.Equal(1, DebugPanelRows("Location", True))
+    End Sub
+
+    <Fact>
+    Public Sub ScriptDebug_AnotherAgentFilterListsOnlyThatAgentsScripts()
+        AddDebugRuns(2)
+        Using host As New Form(), uc As New ucScriptDebug()
+            host.Controls.Add(uc)
+            ShowWindow(host)
+            uc.loadScripts(DebugID, "Agent", "")
+            WaitFor(Function() uc.lstRecentScripts.Items.Count > 0)
+            uc.loadScripts(DebugID + 1, "Agent", "")
+            Dim lists = {uc.lstScripts, uc.lstRecentScripts}
+            WaitFor(Function() lists.All(Function(l) l.Items.Cast(Of ListViewItem)().Any(Function(i) i.Text.EndsWith("pc 990526"))))
+            For Each list In lists
+                Assert.EndsWith("script 990526 on ftest debug pc 990526", list.Items.Cast(Of ListViewItem)().Single().Text)
+            Next
+        End Using
+        CleanUpDebugRows()
     End Sub
 
     <Fact>
