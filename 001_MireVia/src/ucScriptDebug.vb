@@ -127,6 +127,10 @@ Public Class ucScriptDebug
                                 End With
                             End If
                         Next
+                        ' Items whose HistoryID no longer comes back have finished, while others run on.
+                        For Each objItem As ListViewItem In lstScripts.Items.Cast(Of ListViewItem).ToList
+                            If newData.Tables(0).Select("HistoryID=" & objItem.Name).Length = 0 Then objItem.Remove()
+                        Next
                     End If
                     newData.Dispose()
                 End If

@@ -98,6 +98,21 @@ Public Class ScriptFormsTests
     End Sub
 
     <Fact>
+    Public Sub ScriptDebug_ScriptThatFinishesLeavesTheRunningListWhileAnotherRuns()
+        AddDebugRuns(2)
+        Using host As New Form(), uc As New ucScriptDebug()
+            host.Controls.Add(uc)
+            ShowWindow(host)
+            uc.loadScripts(DebugID, "Client", "")
+            WaitFor(Function() uc.lstScripts.Items.Count = 2)
+            Run("UPDATE runningscripts SET Running=0 WHERE ScriptID=@p0", DebugID)
+            WaitFor(Function() uc.lstScripts.Items.Count < 2)
+            Assert.EndsWith("script 990526 on ftest debug pc 990526", uc.lstScripts.Items.Cast(Of ListViewItem)().Single().Text)
+        End Using
+        CleanUpDebugRows()
+    End Sub
+
+    <Fact>
     Public Sub ScriptEditor_PluginEnabledConditionListsThePlugins()
         ' Function 225 (If Plugin Enabled) as the cache holds its row: the plugin, then where to jump.
         Dim row As New Hashtable From {{"FunctionID", "225"}, {"Name", "If Plugin Enabled"}, {"Parameters", "2"}, {"FunctionType", "1"},
