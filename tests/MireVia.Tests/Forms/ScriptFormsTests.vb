@@ -113,6 +113,21 @@ Public Class ScriptFormsTests
     End Sub
 
     <Fact>
+    Public Sub ScriptDebug_SelectedScriptOfAnAgentWithoutContactShowsItsLogRow()
+        AddDebugRuns(1)
+        Using host As New Form(), uc As New ucScriptDebug()
+            host.Controls.Add(uc)
+            ShowWindow(host)
+            uc.loadScripts(DebugID, "Agent", "")
+            WaitFor(Function() uc.lstScripts.Items.Count > 0)
+            uc.lstScripts.Items(0).Selected = True
+            WaitFor(Function() uc.lstLogs.Items.Count > 0)
+            Assert.Equal(1, uc.lstLogs.Items.Count)
+        End Using
+        CleanUpDebugRows()
+    End Sub
+
+    <Fact>
     Public Sub ScriptEditor_PluginEnabledConditionListsThePlugins()
         ' Function 225 (If Plugin Enabled) as the cache holds its row: the plugin, then where to jump.
         Dim row As New Hashtable From {{"FunctionID", "225"}, {"Name", "If Plugin Enabled"}, {"Parameters", "2"}, {"FunctionType", "1"},
