@@ -201,7 +201,9 @@ Public Class ucScriptDebug
 
         If where.Length > 0 Then where = " WHERE " & where
         Try
-            Dim newData As DataSet = m_objDB.ExecuteDataTable(m_sqlLogsSelect & where)
+            ' The runningscripts join repeats a log row once per running instance of its script, so
+            ' rows are grouped by their HisID.
+            Dim newData As DataSet = m_objDB.ExecuteDataTable(m_sqlLogsSelect & where & " GROUP BY h_scripts.HisID")
             If newData IsNot Nothing Then
                 If newData.Tables.Count > 0 AndAlso newData.Tables(0).Rows.Count > 0 Then
                     For Each objRow As DataRow In newData.Tables(0).Rows

@@ -113,8 +113,10 @@ Public Class ScriptFormsTests
     End Sub
 
     <Fact>
-    Public Sub ScriptDebug_SelectedScriptOfAnAgentWithoutContactShowsItsLogRow()
+    Public Sub ScriptDebug_SelectedScriptOfAnAgentWithoutContactShowsItsLogRowOnce()
         AddDebugRuns(1)
+        ' The script runs on a second agent too.
+        Run("INSERT INTO runningscripts (ScriptID, ComputerID, Running) VALUES (@p0, @p1, 1)", DebugID, DebugID + 1)
         Using host As New Form(), uc As New ucScriptDebug()
             host.Controls.Add(uc)
             ShowWindow(host)
