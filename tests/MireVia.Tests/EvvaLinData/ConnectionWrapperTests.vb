@@ -35,6 +35,16 @@ Namespace EvvaLinData
         End Sub
 
         <Fact>
+        Public Sub ExecuteSQLCommand_WritesDBNullAndNothingAsNull()
+            For Each value In {DBNull.Value, Nothing}
+                TestDatabase.CreateFactory().ExecuteSQLCommand("INSERT INTO ticketdata (Address, Data) VALUES (@marker, @data)",
+                                                               New Dictionary(Of String, Object) From {{"@marker", _marker}, {"@data", value}})
+            Next
+
+            Assert.Equal(2L, Convert.ToInt64(TestDatabase.Scalar("SELECT COUNT(*) FROM ticketdata WHERE Address = @marker AND Data IS NULL", New MySqlParameter("@marker", _marker))))
+        End Sub
+
+        <Fact>
         Public Sub EventLogs_ReadsRowsOfTheTableWithoutKeyColumn()
             For Each eventId In {7, 8}
                 TestDatabase.Scalar("INSERT INTO eventlogs (ComputerID, LogName, EventID, EventType, Source, TimeGen, Message) VALUES (@id, 'System', @eventId, 1, 'Disk', NOW(), 'bad block')",
