@@ -271,7 +271,7 @@ Namespace Excel
         ''' <summary>A cell by its 1-based row and column; row or column 0 is no cell, as in Excel.</summary>
         Default Public ReadOnly Property Item(row As Integer, column As Integer) As Range
             Get
-                If row < 1 OrElse column < 1 Then Throw New COMException("Exception from HRESULT: 0x800A03EC")
+                If row < 1 OrElse column < 1 Then Throw New COMException("Rows and columns start at 1.")
                 Return New Range(_sheet, row, column)
             End Get
         End Property
