@@ -38,9 +38,10 @@ Public Class ScriptFormsTests
 
     ''' <summary>
     ''' Scripts DebugID (and DebugID+1) running on computers DebugID (and DebugID+1) of client and
-    ''' location DebugID, each logged a minute ago.
+    ''' location DebugID, each logged a minute ago, and a shown debug panel handed to use; the rows
+    ''' are removed afterwards.
     ''' </summary>
-    Private Sub AddDebugRuns(runs As Integer)
+    Private Sub WithDebugPanel(runs As Integer, use As Action(Of ucScriptDebug))
         Run("INSERT INTO clients (ClientID, Name) VALUES (@p0, 'ftest debug client')", DebugID)
         Run("INSERT INTO locations (LocationID, ClientID, Name) VALUES (@p0, @p0, 'ftest debug location')", DebugID)
         Run("INSERT INTO scriptfolders (FolderID, Name) VALUES (@p0, 'ftest debug folder')", DebugID)
@@ -50,6 +51,15 @@ Public Class ScriptFormsTests
             Run("INSERT INTO runningscripts (ScriptID, ComputerID, Running) VALUES (@p0, @p0, 1)", id)
             Run("INSERT INTO h_scripts (ScriptID, ComputerID, HistoryDate, ScriptStatus) VALUES (@p0, @p0, NOW() - INTERVAL 1 MINUTE, 3)", id)
         Next
+        Try
+            Using host As New Form(), uc As New ucScriptDebug()
+                host.Controls.Add(uc)
+                ShowWindow(host)
+                use(uc)
+            End Using
+        Finally
+            CleanUpDebugRows()
+        End Try
     End Sub
 
     ''' <summary>
@@ -57,16 +67,14 @@ Public Class ScriptFormsTests
     ''' most).
     ''' </summary>
     Private Function DebugPanelRows(itemType As String, recent As Boolean) As Integer
-        AddDebugRuns(1)
-        Using host As New Form(), uc As New ucScriptDebug()
-            host.Controls.Add(uc)
-            ShowWindow(host)
-            uc.loadScripts(DebugID, itemType, "")
-            Dim list As ListView = If(recent, uc.lstRecentScripts, uc.lstScripts)
-            WaitFor(Function() list.Items.Count > 0)
-            CleanUpDebugRows()
-            Return list.Items.Count
-        End Using
+        Dim rows As Integer
+        WithDebugPanel(1, Sub(uc)
+                              uc.loadScripts(DebugID, itemType, "")
+                              Dim list As ListView = If(recent, uc.lstRecentScripts, uc.lstScripts)
+                              WaitFor(Function() list.Items.Count > 0)
+                              rows = list.Items.Count
+                          End Sub)
+        Return rows
     End Function
 
     <Fact>
@@ -81,52 +89,40 @@ Public Class ScriptFormsTests
 
     <Fact>
     Public Sub ScriptDebug_AnotherAgentFilterListsOnlyThatAgentsScripts()
-        AddDebugRuns(2)
-        Using host As New Form(), uc As New ucScriptDebug()
-            host.Controls.Add(uc)
-            ShowWindow(host)
-            uc.loadScripts(DebugID, "Agent", "")
-            WaitFor(Function() uc.lstRecentScripts.Items.Count > 0)
-            uc.loadScripts(DebugID + 1, "Agent", "")
-            Dim lists = {uc.lstScripts, uc.lstRecentScripts}
-            WaitFor(Function() lists.All(Function(l) l.Items.Cast(Of ListViewItem)().Any(Function(i) i.Text.EndsWith("pc 990526"))))
-            For Each list In lists
-                Assert.EndsWith("script 990526 on ftest debug pc 990526", list.Items.Cast(Of ListViewItem)().Single().Text)
-            Next
-        End Using
-        CleanUpDebugRows()
+        WithDebugPanel(2, Sub(uc)
+                              uc.loadScripts(DebugID, "Agent", "")
+                              WaitFor(Function() uc.lstRecentScripts.Items.Count > 0)
+                              uc.loadScripts(DebugID + 1, "Agent", "")
+                              Dim lists = {uc.lstScripts, uc.lstRecentScripts}
+                              WaitFor(Function() lists.All(Function(l) l.Items.Cast(Of ListViewItem)().Any(Function(i) i.Text.EndsWith("pc 990526"))))
+                              For Each list In lists
+                                  Assert.EndsWith("script 990526 on ftest debug pc 990526", list.Items.Cast(Of ListViewItem)().Single().Text)
+                              Next
+                          End Sub)
     End Sub
 
     <Fact>
     Public Sub ScriptDebug_ScriptThatFinishesLeavesTheRunningListWhileAnotherRuns()
-        AddDebugRuns(2)
-        Using host As New Form(), uc As New ucScriptDebug()
-            host.Controls.Add(uc)
-            ShowWindow(host)
-            uc.loadScripts(DebugID, "Client", "")
-            WaitFor(Function() uc.lstScripts.Items.Count = 2)
-            Run("UPDATE runningscripts SET Running=0 WHERE ScriptID=@p0", DebugID)
-            WaitFor(Function() uc.lstScripts.Items.Count < 2)
-            Assert.EndsWith("script 990526 on ftest debug pc 990526", uc.lstScripts.Items.Cast(Of ListViewItem)().Single().Text)
-        End Using
-        CleanUpDebugRows()
+        WithDebugPanel(2, Sub(uc)
+                              uc.loadScripts(DebugID, "Client", "")
+                              WaitFor(Function() uc.lstScripts.Items.Count = 2)
+                              Run("UPDATE runningscripts SET Running=0 WHERE ScriptID=@p0", DebugID)
+                              WaitFor(Function() uc.lstScripts.Items.Count < 2)
+                              Assert.EndsWith("script 990526 on ftest debug pc 990526", uc.lstScripts.Items.Cast(Of ListViewItem)().Single().Text)
+                          End Sub)
     End Sub
 
     <Fact>
     Public Sub ScriptDebug_SelectedScriptOfAnAgentWithoutContactShowsItsLogRowOnce()
-        AddDebugRuns(1)
-        ' The script runs on a second agent too.
-        Run("INSERT INTO runningscripts (ScriptID, ComputerID, Running) VALUES (@p0, @p1, 1)", DebugID, DebugID + 1)
-        Using host As New Form(), uc As New ucScriptDebug()
-            host.Controls.Add(uc)
-            ShowWindow(host)
-            uc.loadScripts(DebugID, "Agent", "")
-            WaitFor(Function() uc.lstScripts.Items.Count > 0)
-            uc.lstScripts.Items(0).Selected = True
-            WaitFor(Function() uc.lstLogs.Items.Count > 0)
-            Assert.Equal(1, uc.lstLogs.Items.Count)
-        End Using
-        CleanUpDebugRows()
+        WithDebugPanel(1, Sub(uc)
+                              ' The script runs on a second agent too.
+                              Run("INSERT INTO runningscripts (ScriptID, ComputerID, Running) VALUES (@p0, @p1, 1)", DebugID, DebugID + 1)
+                              uc.loadScripts(DebugID, "Agent", "")
+                              WaitFor(Function() uc.lstScripts.Items.Count > 0)
+                              uc.lstScripts.Items(0).Selected = True
+                              WaitFor(Function() uc.lstLogs.Items.Count > 0)
+                              Assert.Equal(1, uc.lstLogs.Items.Count)
+                          End Sub)
     End Sub
 
     <Fact>
