@@ -325,13 +325,14 @@ Friend Class clsPluginHost
             If CI.Flags <> -9999 Then strSQL = strSQL & "Flags=" & CI.Flags & ","
             If CI.Comment IsNot Nothing Then strSQL = strSQL & "Comment=" & CheckString(CI.Comment, " ", True)
             strSQL = strSQL.TrimEnd(",") & " Where ClientID=" & CI.ClientID
-            objdbtmr.Execute(strSQL)
+            If objdbtmr.Execute(strSQL) = -1 Then Return False
             Try
                 For Each objClientChange As IClient In objPlugin.ClientPlugin
                 Next
             Catch
             End Try
         Catch Ex As Exception
+            Return False
         End Try
         Return True
     End Function
@@ -361,7 +362,7 @@ Friend Class clsPluginHost
             If ci.GUID IsNot Nothing Then strSQL = strSQL & "GUID=" & CheckString(ci.GUID, ",", True)
             If ci.NetBiosName IsNot Nothing Then strSQL = strSQL & "netbiosname=" & CheckString(ci.NetBiosName, " ", True)
             strSQL = strSQL.TrimEnd(",") & " WHERE ContactID=" & ci.ContactID
-            objdbtmr.Execute(strSQL)
+            If objdbtmr.Execute(strSQL) = -1 Then Return False
 
             Try
                 For Each objContactChange As IContact In objPlugin.ContactPlugin
@@ -390,7 +391,7 @@ Friend Class clsPluginHost
         If Ticket.Status <> -9999 Then strSQL = strSQL & "Status=" & Ticket.Status & ","
         If Ticket.CCEmail IsNot Nothing Then strSQL = strSQL & "CCEmail='" & CheckString(Ticket.CCEmail, "", True) & "' "
         strSQL = strSQL.TrimEnd(",") & " where TicketID=" & Ticket.TicketID
-        objdbtmr.Execute(strSQL)
+        If objdbtmr.Execute(strSQL) = -1 Then Return False
         For Each objTicketChange As ITicket In modMain.objPlugin.TicketPlugin
         Next
         Return True

@@ -28,6 +28,22 @@ Public Class PluginHostTests
     End Sub
 
     <Fact>
+    Public Sub SetClientContactTicket_TheDatabaseRefusingSayFalse()
+        Dim host As IControlCenter6 = New clsPluginHost()
+        Dim saved As db = modMain.objdbtmr
+        Using refusing As New db(NewConfig("not the password"))
+            modMain.objdbtmr = refusing
+            Try
+                Assert.False(host.SetClient(New ClientInfo With {.ClientID = 992611, .Phone = "555-0199"}))
+                Assert.False(host.SetContact(New ContactInfo With {.ContactID = 992611, .City = "Springfield"}))
+                Assert.False(host.SetTicket(New TicketInfo With {.TicketID = 992611, .Subject = "ftest refused"}))
+            Finally
+                modMain.objdbtmr = saved
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SetLocationComputerGroupDevice_ChangeTheGivenFieldAndSayTrue()
         Dim host As IControlCenter6 = New clsPluginHost()
         Assert.True(host.SetLocation(New LocationInfo With {.LocationID = 992612, .City = "Shelbyville"}))
