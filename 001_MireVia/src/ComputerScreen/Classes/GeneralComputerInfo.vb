@@ -1003,11 +1003,11 @@ Public Class GeneralComputerInfo
         generalInfo.AgentRunningAsSystemAccount = username IsNot Nothing AndAlso username = "localsystem"
 
         If Not row.IsNull("MaintMode") AndAlso Not row.IsNull("MaintDuration") AndAlso Not row.IsNull("MaintTimeStart") Then
-            ' All three maintenance columns must be present. Field(Of Long) requires MaintDuration
-            ' to arrive as Int64, or it throws InvalidCastException.
+            ' All three maintenance columns must be present. MaintDuration (an INT column) arrives
+            ' as Int32 and goes through Convert like MaintMode.
             generalInfo.ComputerMaintenance = New ComputerMaintenanceSetting() With {
                 .Mode = Convert.ToInt32(If(row.IsNull("MaintMode"), 0, row.Item("MaintMode"))),
-                .Duration = Convert.ToInt32(row.Field(Of Long)("MaintDuration")),
+                .Duration = Convert.ToInt32(row.Item("MaintDuration")),
                 .TimeStart = row.Field(Of DateTime)("MaintTimeStart"),
                 .ComputerID = id
             }
