@@ -436,9 +436,9 @@ Namespace ComputerScreen.ViewModels.Tiles.Data.Maximized
             Dim c = New UserEditModalViewModel(MireVia.ComputerScreen.Classes.Constants.UserEditModalMode.AddUser)
             ' Any result other than Cancel is taken as confirmation.
             If DialogService.ShowDialog(Localizer.GetString("SystemTile", "AddUser"), Services.IDialogService.DialogButtons.OKCancel, c) <> Services.IDialogService.DialogResult.Cancel Then
-                ' Usernames shorter than four characters are rejected before the passwords are
+                ' Passwords shorter than four characters are rejected before the passwords are
                 ' compared. In both cases nothing is sent.
-                If c.Username.Length < 4 Then
+                If c.Password1.Length < 4 Then
                     DialogService.ShowDialog(Localizer.GetString("SystemTile", "PasswordLengthMessage"), Localizer.GetString("Global", "Error"), Services.IDialogService.DialogButtons.OK)
                     Exit Sub
                 ElseIf c.Password1 <> c.Password2
