@@ -1153,7 +1153,7 @@ Public Class GeneralComputerInfo
                     If Not activeData.IsNull("TimeStart") Then
                         Dim mSetting = New ComputerMaintenanceSetting With {
                             .TimeStart = activeData.Field(Of DateTime)("TimeStart"),
-                            .Duration = activeData.Field(Of Integer)("Duration"),
+                            .Duration = Convert.ToInt32(activeData.Item("Duration")),
                             .Mode = activeData.Field(Of Integer)("Mode"),
                             .ComputerID = ComputerId
                         }
