@@ -113,6 +113,19 @@ Public Class ScriptFormsTests
     End Sub
 
     <Fact>
+    Public Sub ScriptDebug_ScriptRunningOnTwoAgentsShowsARowForEachAgent()
+        WithDebugPanel(2, Sub(uc)
+                              ' Script DebugID runs and logs on the second agent too.
+                              Run("INSERT INTO runningscripts (ScriptID, ComputerID, Running) VALUES (@p0, @p1, 1)", DebugID, DebugID + 1)
+                              Run("INSERT INTO h_scripts (ScriptID, ComputerID, HistoryDate, ScriptStatus) VALUES (@p0, @p1, NOW() - INTERVAL 1 MINUTE, 3)", DebugID, DebugID + 1)
+                              uc.loadScripts(DebugID, "Client", DebugID.ToString())
+                              WaitFor(Function() uc.lstScripts.Items.Count = 2)
+                              Dim texts = uc.lstScripts.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text.Substring(i.Text.IndexOf("script "))).OrderBy(Function(t) t)
+                              Assert.Equal({"script 990525 on ftest debug pc 990525", "script 990525 on ftest debug pc 990526"}, texts)
+                          End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ScriptDebug_SelectedScriptOfAnAgentWithoutContactShowsItsLogRowOnce()
         WithDebugPanel(1, Sub(uc)
                               ' The script runs on a second agent too.
