@@ -226,10 +226,12 @@ Partial Public Class LabListView
                     Me.BackColor = New Color
                     If (spl(3).Trim <> "") Then Me.BackColor = Color.FromArgb(CInt("&H" & spl(3).Substring(0, 2)), CInt("&H" & spl(3).Substring(2, 2)), CInt("&H" & spl(3).Substring(4, 2)))
                     Me.Alignment = CType(CInt(spl(4)), HorizontalAlignment)
-                    Me.OnNull = spl(5).Trim
+                    ' Commas split the fields, so a comma inside OnNull, PreFix, Suffix or a condition's
+                    ' value is written as ";;".
+                    Me.OnNull = spl(5).Trim.Replace(";;", ",")
                     Me.FieldDivider = CInt(spl(6).Trim)
-                    Me.PreFix = spl(7)
-                    Me.Suffix = spl(8)
+                    Me.PreFix = spl(7).Replace(";;", ",")
+                    Me.Suffix = spl(8).Replace(";;", ",")
                 End If
                 ' Conditions come in groups of six starting at field 9: comparor, value, font
                 ' style, fore colour, back colour and effect. The fields after the ninth must be a
@@ -251,7 +253,7 @@ Partial Public Class LabListView
                         ElseIf spl(loopIndex + 1).Trim() = "NEXTWEEK()" Then
                             c.CompareValue = DateAdd(DateInterval.WeekOfYear, 1, Now).ToString()
                         Else
-                            c.CompareValue = spl(loopIndex + 1).Trim
+                            c.CompareValue = spl(loopIndex + 1).Trim.Replace(";;", ",")
                         End If
                         c.FontType = Nothing
                         ' Unlike the base style, which skips values below zero, any numeric value

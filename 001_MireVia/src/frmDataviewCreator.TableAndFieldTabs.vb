@@ -612,7 +612,8 @@ Partial Public Class frmDataviewCreator
     ''' The first eight parts are font style ("A" for index 0), two color texts, alignment index,
     ''' null replacement, divisor, prefix and suffix. Each following group of six is: condition
     ''' index plus one, value, font style, two text values, and scope ("2" reads as Row, anything
-    ''' else as Column).
+    ''' else as Column). Commas inside the null replacement, prefix, suffix and condition values are
+    ''' stored as ";;", as in the filter's fill text.
     ''' </summary>
     Private Sub loadFormat(ByVal formatString As String)
 
@@ -628,10 +629,10 @@ Partial Public Class frmDataviewCreator
         textBoxFieldForeColor.Text = formatStringSplit(1)
         textBoxFieldBackColor.Text = formatStringSplit(2)
         comboBoxFieldAlignment.SelectedIndex = CInt(formatStringSplit(3))
-        textBoxFieldNullReplacement.Text = formatStringSplit(4)
+        textBoxFieldNullReplacement.Text = formatStringSplit(4).Replace(";;", ",")
         textBoxFieldDivisor.Text = formatStringSplit(5)
-        textBoxFieldPrefix.Text = formatStringSplit(6)
-        textBoxFieldSuffix.Text = formatStringSplit(7)
+        textBoxFieldPrefix.Text = formatStringSplit(6).Replace(";;", ",")
+        textBoxFieldSuffix.Text = formatStringSplit(7).Replace(";;", ",")
 
         listViewFieldConditions.Items.Clear()
 
@@ -645,7 +646,7 @@ Partial Public Class frmDataviewCreator
                 comboBoxFieldConditionCondition.SelectedIndex = CInt(formatStringSplit(i)) - 1
                 With listViewFieldConditions.Items.Add(comboBoxFieldConditionCondition.Text)
 
-                    .SubItems.Add(formatStringSplit(i + 1))
+                    .SubItems.Add(formatStringSplit(i + 1).Replace(";;", ","))
                     If formatStringSplit(i + 2) = "A" Then
                         comboBoxFieldConditionFontStyle.SelectedIndex = 0
                     Else
@@ -673,7 +674,7 @@ Partial Public Class frmDataviewCreator
     ''' <summary>
     ''' Each condition is written as its condition index plus one, its value, font style ("A" for
     ''' index 0), two text values, and "2" for Row or "1" otherwise. The condition combos are
-    ''' reselected to look up the indexes.
+    ''' reselected to look up the indexes. The free texts have their commas written as ";;".
     ''' </summary>
     Private Function getFormat() As String
         getFormat = ""
@@ -685,14 +686,14 @@ Partial Public Class frmDataviewCreator
         getFormat += textBoxFieldForeColor.Text + ","
         getFormat += textBoxFieldBackColor.Text + ","
         getFormat += CStr(comboBoxFieldAlignment.SelectedIndex) + ","
-        getFormat += textBoxFieldNullReplacement.Text + ","
+        getFormat += textBoxFieldNullReplacement.Text.Replace(",", ";;") + ","
         getFormat += textBoxFieldDivisor.Text + ","
-        getFormat += textBoxFieldPrefix.Text + ","
-        getFormat += textBoxFieldSuffix.Text + ","
+        getFormat += textBoxFieldPrefix.Text.Replace(",", ";;") + ","
+        getFormat += textBoxFieldSuffix.Text.Replace(",", ";;") + ","
         For Each C As ListViewItem In listViewFieldConditions.Items
             comboBoxFieldConditionCondition.SelectedItem = C.SubItems(0).Text
             getFormat += CStr(comboBoxFieldConditionCondition.SelectedIndex + 1) & ","
-            getFormat += C.SubItems(1).Text & ","
+            getFormat += C.SubItems(1).Text.Replace(",", ";;") & ","
             comboBoxFieldConditionFontStyle.SelectedItem = C.SubItems(2).Text
             If comboBoxFieldConditionFontStyle.SelectedIndex = 0 Then
                 getFormat += "A,"
