@@ -83,7 +83,7 @@ Partial Public Class LabListView
                             Dim spl2() As String = s.Split(","c)
                             Dim c As New ConditionalIcon
                             c.Condition = CType(CInt(spl2(0)), Comparors)
-                            c.CompareValue = (spl2(1)).Trim
+                            c.CompareValue = (spl2(1)).Trim.Replace(";;", ",")
                             c.IconIndex = CInt(spl2(2))
                             Conditions.Add(c)
                         ElseIf IsNumeric(s) Then

@@ -254,7 +254,7 @@ Partial Public Class frmDataviewCreator
         With listViewIconControl.Items(CInt(listViewIconControl.Tag))
             .SubItems(0).Text = comboBoxIconColumn.Text
             .SubItems(1).Text = comboBoxIconCondition.Text
-            .SubItems(1).Tag = comboBoxIconCondition.SelectedIndex
+            .SubItems(1).Tag = comboBoxIconCondition.SelectedIndex + 1
             .SubItems(2).Text = textBoxIconValue.Text
             .SubItems(3).Text = toolStripDropDownIconIcon.Tag.ToString
             .ImageIndex = toolStripDropDownIconIcon.Tag.ToString
@@ -462,10 +462,11 @@ Partial Public Class frmDataviewCreator
                 _props.iconControl &= listViewIconControl.Items(0).SubItems(0).Text.Replace("`", "") & "|"
 
                 For Each li As ListViewItem In listViewIconControl.Items
-                    ' The condition is stored as the combo index set by saveIcon. A row that was
-                    ' never saved has no Tag and writes 0.
+                    ' The condition is stored as its Comparors value (the combo index plus one), set
+                    ' by saveIcon or by the load. A row that was never saved has no Tag and writes
+                    ' 0. A comma inside the value is written as ";;".
                     _props.iconControl &= CStr(CInt(li.SubItems(1).Tag)) & ","
-                    _props.iconControl &= li.SubItems(2).Text & ","
+                    _props.iconControl &= li.SubItems(2).Text.Replace(",", ";;") & ","
                     _props.iconControl &= li.SubItems(3).Text & "|"
                 Next
             End If

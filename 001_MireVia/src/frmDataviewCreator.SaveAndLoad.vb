@@ -257,8 +257,9 @@ Partial Public Class frmDataviewCreator
                         listViewIconControl.Items.Clear()
                         ' Stored as "image|column|comparor,value,image|...". Element 0 is the
                         ' toolbar button image, element 1 the column every rule applies to, and
-                        ' each later element one rule. For "3|status|0,Offline,5" the button shows
-                        ' image 3, with one rule on `status`: comparor 0, value Offline, image 5.
+                        ' each later element one rule. For "3|status|1,Offline,5" the button shows
+                        ' image 3, with one rule on `status`: comparor 1 (Equals), value Offline,
+                        ' image 5. A comma inside the value is stored as ";;".
                         Dim IconControlArray As String() = dr("IconControl").ToString.Trim.Split("|")
                         If Not IconControlArray(0) = "" Then
                             toolStripDropDownButtonIcon.Image = objFrmMain.imgListNav.Images(CInt(IconControlArray(0)))
@@ -275,7 +276,7 @@ Partial Public Class frmDataviewCreator
 
                                 With listViewIconControl.Items.Add("`" & IconControlArray(1) & "`")
                                     .SubItems.Add([Enum].GetName(GetType(Comparors), CInt(SplitArray(0)))).Tag = CInt(SplitArray(0))
-                                    .SubItems.Add(SplitArray(1))
+                                    .SubItems.Add(SplitArray(1).Replace(";;", ","))
                                     .SubItems.Add(SplitArray(2))
                                     .ImageIndex = SplitArray(2)
                                 End With
