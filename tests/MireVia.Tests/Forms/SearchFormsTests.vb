@@ -7,7 +7,8 @@ Imports Xunit
 ''' heading (Computers Fast, the quick search's) and a keyword without hits ends; the Advanced tab's
 ''' Search runs the search table and a computer search saved there is loaded for the Searches tree;
 ''' the advanced search control's results, in the lab list, show no count of the hidden plain list;
-''' the dataview creator lists each right once.
+''' the dataview creator lists each right once, keeps the commas in the texts of a column's format
+''' and of an icon rule, and applies the rule's condition to the rows of its set.
 ''' </summary>
 <Collection("Forms")>
 Public Class SearchFormsTests
@@ -121,5 +122,85 @@ Public Class SearchFormsTests
             Assert.Equal(rights, frm.PermissionsCheckedListBox.Items.Count)
             Assert.Contains(frm.treeViewAvailableTables.Nodes.Cast(Of TreeNode)(), Function(n) n.Text = "computers")
         End Using
+    End Sub
+    ''' <summary>
+    ''' A creator with the computers table, its ID column computerid and the name column, which is
+    ''' selected, and only the test's computers in its test view.
+    ''' </summary>
+    Private Shared Sub AddNameColumn(frm As frmDataviewCreator)
+        frm.treeViewAvailableTables.SelectedNode = frm.treeViewAvailableTables.Nodes("computers")
+        frm.tableTreeAddTableToolStripMenuItem.PerformClick()
+        frm.textBoxAdditionalWhere.Text = "computers.ComputerID IN (" & ComputerId & ", " & ComputerId + 1 & ")"
+        For Each field In {"computerid", "name"}
+            frm.treeViewFields.SelectedNode = frm.treeViewFields.Nodes(0).Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = field)
+            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm.treeViewFields, {EventArgs.Empty})
+        Next
+        frm.listViewFields.Items(0).Selected = True
+        frm.checkBoxFieldIDColumn.Checked = True
+        RaiseClick(frm.buttonFieldApply)
+        frm.listViewFields.Items(0).Selected = False
+        frm.listViewFields.Items(1).Selected = True
+    End Sub
+
+    Private Shared Function TestViewRows(frm As frmDataviewCreator, ParamArray ids() As Integer) As ListViewItem()
+        RaiseClick(frm.buttonTest)
+        Dim list = CType(GetType(frmDataviewCreator).GetField("_testingListView", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(frm), LabListView)
+        Try
+            Dim rows = Function() list.MainList.Items.Cast(Of ListViewItem)().Where(Function(i) ids.Contains(CInt(i.Tag))).OrderBy(Function(i) CInt(i.Tag)).ToArray()
+            WaitFor(Function() rows().Length = ids.Length)
+            Return rows()
+        Finally
+            list.FindForm().Close()
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub DataviewCreator_FormatTextsWithCommas_ReloadAndShowInTheTestView()
+        Using frm As New frmDataviewCreator(), closer As New DialogCloser()
+            ShowWindow(frm)
+            AddNameColumn(frm)
+            frm.checkBoxFieldHasFormatControl.Checked = True
+            frm.textBoxFieldPrefix.Text = "Host, "
+            frm.textBoxFieldNullReplacement.Text = "n/a, none"
+            frm.conditionListAddConditionToolStripMenuItem.PerformClick()
+            frm.listViewFieldConditions.Items(0).Selected = True
+            frm.comboBoxFieldConditionCondition.SelectedItem = "InSet"
+            frm.textBoxFieldConditionValue.Text = "STEST-PC1,STEST-PC9"
+            frm.textBoxFieldConditionBackColor.Text = "FF0000"
+            RaiseClick(frm.buttonFieldConditionApply)
+            RaiseClick(frm.buttonFieldApply)
+
+            frm.listViewFields.Items(1).Selected = False
+            frm.listViewFields.Items(1).Selected = True
+            Assert.Equal({"Host, ", "n/a, none", "STEST-PC1,STEST-PC9"}, {frm.textBoxFieldPrefix.Text, frm.textBoxFieldNullReplacement.Text, frm.listViewFieldConditions.Items(0).SubItems(1).Text})
+            Dim name = TestViewRows(frm, ComputerId).Single().SubItems(1)
+            Assert.Equal("Host, STEST-PC1", name.Text)
+            Assert.Equal(Drawing.Color.FromArgb(255, 0, 0).ToArgb(), name.BackColor.ToArgb())
+            Assert.Equal(0, closer.Closed)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DataviewCreator_IconRuleInSet_ShowsItsIconOnTheRowsOfTheSetOnly()
+        Run("INSERT INTO computers (ComputerID, ClientID, Name, LastContact) VALUES (@p0, 0, 'STEST-PC2', NOW())", ComputerId + 1)
+        Try
+            Using frm As New frmDataviewCreator(), closer As New DialogCloser()
+                ShowWindow(frm)
+                AddNameColumn(frm)
+                frm.toolStripDropDownButtonIcon.DropDownItems(3).PerformClick()
+                frm.iconConditionAddConditionToolStripMenuItem.PerformClick()
+                frm.listViewIconControl.Items(0).Selected = True
+                frm.comboBoxIconColumn.SelectedItem = frm.listViewFields.Items(1).Text
+                frm.comboBoxIconCondition.SelectedItem = "InSet"
+                frm.textBoxIconValue.Text = "STEST-PC1,STEST-PC9"
+                frm.toolStripDropDownIconIcon.DropDownItems(5).PerformClick()
+                RaiseClick(frm.buttonIconApply)
+
+                Assert.Equal({5, 3}, TestViewRows(frm, ComputerId, ComputerId + 1).Select(Function(i) i.ImageIndex).ToArray())
+                Assert.Equal(0, closer.Closed)
+            End Using
+        Finally
+            Run("DELETE FROM computers WHERE ComputerID = @p0", ComputerId + 1)
+        End Try
     End Sub
 End Class
