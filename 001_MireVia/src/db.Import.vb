@@ -3,7 +3,8 @@ Imports EvvaLin.Interfaces
 Partial Public Class db
 
     ''' <summary>
-    ''' Imports a comma separated file (fields in quotes, the first line a header and skipped):
+    ''' Imports a file of fields separated by delimiter (a comma unless given; fields in quotes, the
+    ''' first line a header and skipped):
     ''' each line runs insertSql ("Insert ... INTO Table (col1,col2,...) ") with its fields as the
     ''' VALUES, as parameters. leadingValues, when given, goes before every line's fields (SQL text
     ''' of the caller ending in a comma, e.g. "12," for the ClientID column that heads the list).
@@ -11,7 +12,7 @@ Partial Public Class db
     ''' empty slot (a column of the file left unmapped) and the fields past the last slot are left out.
     ''' progress, a ProgressBar, follows the lines. Returns the lines stored.
     ''' </summary>
-    Public Function Import(insertSql As String, fileName As String, leadingValues As String, Optional progress As Object = Nothing) As Integer
+    Public Function Import(insertSql As String, fileName As String, leadingValues As String, Optional progress As Object = Nothing, Optional delimiter As String = ",") As Integer
         Dim stored As Integer = 0
         Dim lines As Integer = IO.File.ReadAllLines(fileName).Length
         Dim bar As ProgressBar = TryCast(progress, ProgressBar)
@@ -22,7 +23,7 @@ Partial Public Class db
         Dim leading As Integer = If(leadingValues = "", 0, leadingValues.TrimEnd().TrimEnd(","c).Split(","c).Length)
         Using parser As New Microsoft.VisualBasic.FileIO.TextFieldParser(fileName)
             parser.TextFieldType = Microsoft.VisualBasic.FileIO.FieldType.Delimited
-            parser.SetDelimiters(",")
+            parser.SetDelimiters(delimiter)
             parser.HasFieldsEnclosedInQuotes = True
             If Not parser.EndOfData Then parser.ReadFields()
             While Not parser.EndOfData

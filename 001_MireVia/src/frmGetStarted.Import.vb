@@ -48,7 +48,7 @@ Partial Public Class frmGetStarted
                     index += 1
                 Next
                 sql = sql.TrimEnd(","c) & ") "
-                objdb.Import(sql, btnImport.Tag.ToString(), "", Nothing)
+                objdb.Import(sql, btnImport.Tag.ToString(), "", Nothing, If(Sep = "", ",", Sep))
             ElseIf Path.GetExtension(btnImport.Tag.ToString()).ToLower() = ".xls" Then 'Excel Отдельная секция т.к. конструкция не похожа больше ни на что
                 If File.Exists(btnImport.Tag.ToString()) Then
                     Dim objExcel As Object = Nothing
