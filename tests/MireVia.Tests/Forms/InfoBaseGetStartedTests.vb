@@ -7,8 +7,9 @@ Imports Xunit
 ''' The search window's Information Base tab finds an entry by a word of it and nothing for a word
 ''' in none; the getting-started wizard's company and contact steps change client 1, its locations
 ''' and contacts 1 and 2 (rows the seed holds); its client import, with a column of the file left
-''' unmapped in the middle and one at the end, gives an imported client's contact the file's phone and fax;
-''' its import of an Excel sheet takes every row, past an empty cell, with fields left unmapped.
+''' unmapped in the middle and one at the end, gives an imported client's contact the file's phone and fax,
+''' and reads the fields with the separator typed; its import of an Excel sheet takes every row, past an
+''' empty cell, with fields left unmapped.
 ''' </summary>
 <Collection("Forms")>
 Public Class InfoBaseGetStartedTests
@@ -101,29 +102,52 @@ Public Class InfoBaseGetStartedTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Picks the file as the import's source. The file dialog is modal: a timer types the file's
+    ''' name into it and presses Open.
+    ''' </summary>
+    Private Shared Sub PickSource(frm As frmGetStarted, file As String)
+        Using picker As New Timer With {.Interval = 200}
+            AddHandler picker.Tick, Sub()
+                                        Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
+                                        If dlg Is Nothing Then Return
+                                        picker.Stop()
+                                        dlg.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                        dlg.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                                    End Sub
+            picker.Start()
+            RaiseClick(frm.btnDatasource)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub GetStarted_ClientImportWithUnmappedColumnsPutsTheContactsPhoneInPhoneAndFaxInFax()
         Dim csv = IO.Path.Combine(IO.Path.GetTempPath(), "getstart-import.csv")
         IO.File.WriteAllText(csv, "Company,First,Last,Notes,Email,Phone,Fax,Country,Extra" & vbLf & "getstart test alpha,Ann,Alpha,no note,ann@getstart.example,555-0101,555-0191,Norway,spare" & vbLf)
         Import(Sub(frm)
-                   ' The file dialog is modal: a timer types the file's name into it and presses Open.
-                   Using picker As New Timer With {.Interval = 200}
-                       AddHandler picker.Tick, Sub()
-                                                   Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
-                                                   If dlg Is Nothing Then Return
-                                                   picker.Stop()
-                                                   dlg.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = csv
-                                                   dlg.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
-                                               End Sub
-                       picker.Start()
-                       RaiseClick(frm.btnDatasource)
-                   End Using
+                   PickSource(frm, csv)
                    Dim boxes = {frm.cbxCompany, frm.cbxFirstName, frm.cbxLastName, frm.cbxEmail, frm.cbxPhone, frm.cbxFax, frm.cbxCountry}
                    ' The file's fourth column (Notes) and its last (Extra) are left unmapped.
                    For i = 0 To boxes.Length - 1 : boxes(i).SelectedIndex = If(i < 3, i + 1, i + 2) : Next
                    RaiseClick(frm.btnImport)
                    Assert.Equal("Ann|555-0101||555-0191|ann@getstart.example", Run("SELECT CONCAT_WS('|', FirstName, Phone, cell, Fax, Email) FROM contacts WHERE ClientID=(SELECT ClientID FROM clients WHERE Name='getstart test alpha')"))
                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GetStarted_ClientImportReadsTheFieldsWithTheSeparatorTyped()
+        Dim csv = IO.Path.Combine(IO.Path.GetTempPath(), "getstart-import-semicolon.csv")
+        IO.File.WriteAllText(csv, "Company;Phone" & vbLf & "getstart test semi1;555-0101" & vbLf & "getstart test semi2;555-0202" & vbLf)
+        Using closer As New DialogCloser()
+            Import(Sub(frm)
+                       frm.txtFSep.Text = ";"
+                       PickSource(frm, csv)
+                       frm.cbxCompany.SelectedIndex = 1 : frm.cbxPhone.SelectedIndex = 2
+                       RaiseClick(frm.btnImport)
+                       Assert.Equal("getstart test semi1 555-0101|getstart test semi2 555-0202", Run("SELECT IFNULL(GROUP_CONCAT(CONCAT(Name, ' ', Phone) ORDER BY Name SEPARATOR '|'), '') FROM clients WHERE Name LIKE 'getstart test semi%'"))
+                   End Sub)
+            Assert.Equal(0, closer.Closed)
+        End Using
     End Sub
 
     <Fact>
