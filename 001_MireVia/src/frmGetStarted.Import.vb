@@ -48,7 +48,11 @@ Partial Public Class frmGetStarted
                     index += 1
                 Next
                 sql = sql.TrimEnd(","c) & ") "
-                objdb.Import(sql, btnImport.Tag.ToString(), "", Nothing, If(Sep = "", ",", Sep))
+                ' Import leaves out a record it cannot store; the records are counted as the window
+                ' counts them (the lines that are not empty, less the header).
+                Dim Records As Integer = File.ReadAllLines(btnImport.Tag.ToString()).Count(Function(l) l.Trim() <> "") - 1
+                Dim Stored As Integer = objdb.Import(sql, btnImport.Tag.ToString(), "", Nothing, If(Sep = "", ",", Sep))
+                If Stored < Records Then MessageBox.Show((Records - Stored) & " of the file's " & Records & " records could not be stored.", Me.Text)
             ElseIf Path.GetExtension(btnImport.Tag.ToString()).ToLower() = ".xls" Then 'Excel Отдельная секция т.к. конструкция не похожа больше ни на что
                 If File.Exists(btnImport.Tag.ToString()) Then
                     Dim objExcel As Object = Nothing
@@ -94,7 +98,7 @@ Partial Public Class frmGetStarted
                                 If cbxState.SelectedIndex = 0 Then sql &= "''," Else sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxState.SelectedIndex), Object).value, ",", True)
                                 sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxCompany.SelectedIndex), Object).value, ",", True)
                                 If cbxZip.SelectedIndex = 0 Then sql &= "'')" Else sql &= CheckString(DirectCast(objworksheet.cells(i + 2, cbxZip.SelectedIndex), Object).value, ")", True)
-                                objdb.Execute(sql)
+                                If objdb.Execute(sql) < 0 Then Throw New Exception("the row could not be stored")
                                 i += 1
                             Loop
                         Catch X As Exception
@@ -104,7 +108,7 @@ Partial Public Class frmGetStarted
                         objWb = Nothing
                         objExcel.quit()
                     Catch x As Exception
-
+                        MessageBox.Show("The sheet could not be read: " & x.Message, Me.Text)
                     End Try
                     objworksheet = Nothing
                     objworksheet = Nothing
@@ -147,13 +151,15 @@ Partial Public Class frmGetStarted
                                 sql &= CheckString(drRow(10).ToString(), ",", True)
                                 sql &= CheckString(drRow(3).ToString(), ",", True)
                                 sql &= CheckString(drRow(11).ToString(), ")", True)
-                                objdb.Execute(sql)
+                                If objdb.Execute(sql) < 0 Then Throw New Exception("a row could not be stored")
                             Next
                         End If
                     Catch ex As Exception
+                        MessageBox.Show("The import stopped: " & ex.Message, Me.Text)
                     End Try
                     myConnection.Close()
                 Catch ex As Exception
+                    MessageBox.Show("The source could not be opened: " & ex.Message, Me.Text)
                 End Try
                 myConnection.Dispose()
                 myConnection = Nothing
@@ -168,12 +174,13 @@ Partial Public Class frmGetStarted
             If Not dsClientsEmpty Is Nothing Then
                 If dsClientsEmpty.Tables(0).Rows.Count > 0 Then
                     For Each drRow As DataRow In dsClientsEmpty.Tables(0).Rows
+                        Dim Failed As String = "client " & drRow("Name").ToString() & " could not be given its permissions, location and contact"
                         '1. Copy permissions
                         Dim _PermID = objdb.GetValue("Select MAX(PermID)+1 from Permissions;", "-9999")
                         Dim _Permissions = objdb.GetValue("Select GROUP_CONCAT(concat('(" & _PermID & ",',ClassID,',',Permission,')')) From Permissions Where PermID=" & sPerm, "-9999")
-                        objdb.Execute("Insert Into Permissions (PermID,ClassID,Permission) Values " & _Permissions)
+                        If objdb.Execute("Insert Into Permissions (PermID,ClassID,Permission) Values " & _Permissions) < 0 Then Throw New Exception(Failed)
                         '2.Assign PermID
-                        objdb.Execute("Update Clients Set Permissions=" & _PermID & " Where ClientID=" & drRow("ClientID").ToString())
+                        If objdb.Execute("Update Clients Set Permissions=" & _PermID & " Where ClientID=" & drRow("ClientID").ToString()) < 0 Then Throw New Exception(Failed)
                         '3. Create a location
                         Dim sql = "Insert into locations (ClientID,Name,Address,Address2,City,State,Zip,Country,Phone,Fax,ContactID,GroupID) Values(" & drRow("ClientID").ToString() & ",'Main office',"
                         sql &= CheckString(drRow("Address1").ToString(), ",", True)
@@ -187,6 +194,7 @@ Partial Public Class frmGetStarted
                         sql &= "0,1);"
 
                         Dim LocID = objdb.ExecuteSQLL(sql)
+                        If LocID = 0 Then Throw New Exception(Failed)
                         '4. Create main contant for the location
                         sql = "Insert into contacts (ClientID,LocationID,firstname,lastname,address1,address2,city,state,zip,phone,fax,email) Values(" & drRow("ClientID").ToString() & "," & LocID & ","
                         sql &= CheckString(drRow("FirstName").ToString(), ",", True)
@@ -201,14 +209,18 @@ Partial Public Class frmGetStarted
                         sql &= CheckString(drRow("Comment").ToString(), " ", True) ' coment instead email
                         sql &= ");"
                         Dim nContactID = objdb.ExecuteSQLL(sql)
+                        If nContactID = 0 Then Throw New Exception(Failed)
                         '5.Update location
-                        objdb.Execute("Update Locations Set ContactID=" & nContactID & " Where LocationID=" & LocID)
+                        If objdb.Execute("Update Locations Set ContactID=" & nContactID & " Where LocationID=" & LocID) < 0 Then Throw New Exception(Failed)
                     Next
                 End If
             End If
             Me.Cursor = Cursors.Default
-        Catch
+        Catch ex As Exception
             Me.Cursor = Cursors.Default
+            ' No transaction spans the import (the pooled connection allows none): what was stored
+            ' before the failure stays, and the message says so.
+            MessageBox.Show("The import stopped: " & ex.Message & vbCrLf & "The clients stored before it stay.", Me.Text)
         End Try
     End Sub
 
