@@ -8,8 +8,9 @@ Imports Xunit
 ''' in none; the getting-started wizard's company and contact steps change client 1, its locations
 ''' and contacts 1 and 2 (rows the seed holds); its client import, with a column of the file left
 ''' unmapped in the middle and one at the end, gives an imported client's contact the file's phone and fax,
-''' and reads the fields with the separator typed; its import of an Excel sheet takes every row, past an
-''' empty cell, with fields left unmapped.
+''' reads the fields with the separator typed, and tells of a record it could not store and of a file it
+''' could not read to the end; its import of an Excel sheet takes every row, past an empty cell, with
+''' fields left unmapped.
 ''' </summary>
 <Collection("Forms")>
 Public Class InfoBaseGetStartedTests
@@ -147,6 +148,27 @@ Public Class InfoBaseGetStartedTests
                        Assert.Equal("getstart test semi1 555-0101|getstart test semi2 555-0202", Run("SELECT IFNULL(GROUP_CONCAT(CONCAT(Name, ' ', Phone) ORDER BY Name SEPARATOR '|'), '') FROM clients WHERE Name LIKE 'getstart test semi%'"))
                    End Sub)
             Assert.Equal(0, closer.Closed)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GetStarted_ClientImportTellsOfARecordItCouldNotStoreAndOfAFileItCouldNotReadToTheEnd()
+        ' The first file's second record lacks its phone; the second file's second record opens a
+        ' quote it never closes.
+        Dim shortRow = IO.Path.Combine(IO.Path.GetTempPath(), "getstart-import-short.csv")
+        Dim openQuote = IO.Path.Combine(IO.Path.GetTempPath(), "getstart-import-quote.csv")
+        IO.File.WriteAllText(shortRow, "Company,Phone" & vbLf & "getstart test short1,555-0101" & vbLf & "getstart test short2" & vbLf)
+        IO.File.WriteAllText(openQuote, "Company,Phone" & vbLf & "getstart test quote1,555-0303" & vbLf & """getstart test quote2,555-0404" & vbLf)
+        Using closer As New DialogCloser()
+            Import(Sub(frm)
+                       For Each file In {shortRow, openQuote}
+                           PickSource(frm, file)
+                           frm.cbxCompany.SelectedIndex = 1 : frm.cbxPhone.SelectedIndex = 2
+                           RaiseClick(frm.btnImport)
+                       Next
+                       Assert.Equal("getstart test quote1|getstart test short1", Run("SELECT IFNULL(GROUP_CONCAT(Name ORDER BY Name SEPARATOR '|'), '') FROM clients WHERE Name LIKE 'getstart test short%' OR Name LIKE 'getstart test quote%'"))
+                   End Sub)
+            Assert.Equal(2, closer.Closed)
         End Using
     End Sub
 
