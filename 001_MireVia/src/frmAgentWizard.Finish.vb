@@ -46,8 +46,9 @@ Partial Public Class frmAgentWizard
                 Alert &= "!!!" & Alert
             End If
 
-            ' An empty or non-numeric interval throws here, before any insert. The Catch then logs
-            ' it and the form still closes with nothing saved. NumberStyles.Integer allows
+            ' An empty or non-numeric interval (such as "3,600", which the interval page lets pass)
+            ' throws here, before any insert. The Catch then tells the user and the form stays open
+            ' with nothing saved. NumberStyles.Integer allows
             ' surrounding spaces and a sign, so " 3600 " becomes "3600", and that normalized
             ' string is what the SQL uses.
             Dim IntervalSeconds As String = Long.Parse(TxtInterval.Text, System.Globalization.NumberStyles.Integer, System.Globalization.CultureInfo.InvariantCulture).ToString(System.Globalization.CultureInfo.InvariantCulture)
@@ -470,8 +471,10 @@ Partial Public Class frmAgentWizard
                     End Select
                 End If
                 ' One row covers the whole client/location/computer selection; this path does not
-                ' expand it per computer.
-                g_Audit.AuditAction(txtAgentName.Text, 23, objDB.ExecuteSQLL(cmdStr), objDB, "")
+                ' expand it per computer. ExecuteSQLL gives 0 when the insert failed.
+                Dim AgentID As Integer = objDB.ExecuteSQLL(cmdStr)
+                If AgentID = 0 Then Throw New Exception("the database did not store it.")
+                g_Audit.AuditAction(txtAgentName.Text, 23, AgentID, objDB, "")
                 cmdStr = Nothing
                 WhereDayNot = Nothing
                 Exit Try
@@ -628,7 +631,7 @@ Partial Public Class frmAgentWizard
                 ' GroupID is the absolute value of mComputerID, so -5 stores group 5. Group
                 ' monitors go through Execute and write no audit entry.
                 cmdStr &= CheckString(txtAgentName.Text, ",", True) & Math.Abs(mComputerID) & ");"
-                objDB.Execute(cmdStr)
+                If objDB.Execute(cmdStr) < 0 Then Throw New Exception("the database did not store it.")
             Else
                 ' Keyed by ComputerID, so a computer matched both by the client filter and by the
                 ' group gets one monitor, not two. Keys are walked in ID order.
@@ -674,7 +677,9 @@ Partial Public Class frmAgentWizard
                     ' Each computer gets its own row, made of the shared prefix plus the name and
                     ' that ComputerID.
                     mStr = String.Format("{0}{1} {2});", cmdStr, CheckString(txtAgentName.Text, ",", True), id)
-                    g_Audit.AuditAction("New Monitor\" & computerlist(id).ToString & "\" & txtAgentName.Text, 20, objDB.ExecuteSQLL(mStr), objDB, "")
+                    Dim AgentID As Integer = objDB.ExecuteSQLL(mStr)
+                    If AgentID = 0 Then Throw New Exception("the database did not store it on " & computerlist(id).ToString & ". The monitors listed before it stay.")
+                    g_Audit.AuditAction("New Monitor\" & computerlist(id).ToString & "\" & txtAgentName.Text, 20, AgentID, objDB, "")
                     mStr = Nothing
                 Next
                 str = Nothing
@@ -682,12 +687,16 @@ Partial Public Class frmAgentWizard
             End If
             cmdStr = Nothing
         Catch ex As Exception
-            ' The user is told the save failed. This method opens no transaction, so rows inserted for
-            ' earlier computers stay when a later one fails.
+            ' The user is told the save failed, and the form stays open with Finish enabled so the
+            ' entry can be corrected and saved again. No transaction spans the inserts (the pooled
+            ' connection allows none), so rows inserted for earlier computers stay when a later one
+            ' fails; the message says so.
             LogEvent(String.Format("Error creating Monitor from Wizard. Ex: {0}", ex.Message))
             MessageBox.Show("The monitor could not be created: " & ex.Message, "Monitor not created", MessageBoxButtons.OK)
+            btnFinish.Enabled = True
+            Exit Sub
         End Try
-        ' Runs after success, after Exit Try, and after a caught error alike.
+        ' Runs after success and after Exit Try.
         FullTreeRefresh()
         btnFinish.Enabled = True
         Me.Close()
