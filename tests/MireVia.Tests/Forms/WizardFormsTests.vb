@@ -5,7 +5,8 @@ Imports Xunit
 ''' <summary>
 ''' The wizards: the kind of check chosen in the device monitor wizard shows on its pages, the
 ''' monitor wizard's alert frequency picks the alert style and a file size typed as its lower
-''' bound stays, the getting-started wizard's "disable e-mail" switches off the mail fields, and
+''' bound stays and its Finish with an interval it cannot read says so and stays open to be
+''' corrected, the getting-started wizard's "disable e-mail" switches off the mail fields, and
 ''' the deployment wizard's Finish writes the script.
 ''' </summary>
 <Collection("Forms")>
@@ -62,6 +63,32 @@ Public Class WizardFormsTests
             Assert.Equal("5", frm.txtFileDirSizeG.Text)
             Assert.Equal("0", frm.txtFileDirSizeL.Text)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub AgentWizard_FinishWithAnIntervalItCannotReadSaysSoAndStaysOpenToBeCorrected()
+        Run("INSERT INTO computers (ComputerID, ClientID, LocationID, Name) VALUES (995971, 1, 1, 'wizard test pc')")
+        Try
+            Using frm As New frmAgentWizard(995971), closer As New DialogCloser()
+                ShowWindow(frm)
+                frm.rbMMF.Checked = True
+                RaiseClick(frm.btnMainNext)
+                frm.txtFileDir.Text = "C:\wizard\test.log" : frm.chkFileDirExists.Checked = True
+                frm.txtAgentName.Text = "wizard test monitor"
+                ' The interval page lets "3,600" pass (it is numeric to IsNumeric).
+                frm.TxtInterval.Text = "3,600"
+                RaiseClick(frm.btnFinish)
+                Assert.Equal(1, closer.Closed)
+                Assert.True(frm.Visible AndAlso frm.btnFinish.Enabled)
+                frm.TxtInterval.Text = "3600"
+                RaiseClick(frm.btnFinish)
+                Assert.True(frm.IsDisposed)
+            End Using
+            Assert.Equal("3600", CStr(Run("SELECT GROUP_CONCAT(`interval`) FROM agents WHERE ComputerID=995971")))
+        Finally
+            Run("DELETE FROM agents WHERE ComputerID=995971")
+            Run("DELETE FROM computers WHERE ComputerID=995971")
+        End Try
     End Sub
 
     <Fact>
