@@ -33,9 +33,8 @@ Partial Public Class db
                 Dim names As New List(Of String)
                 Dim query As New ParameterizedQuery
                 For i As Integer = 0 To slots.Length - leading - 1
-                    If slots(leading + i).Trim() = "" Then Continue For
+                    If slots(leading + i).Trim() = "" OrElse i >= fields.Length Then Continue For
                     columns.Add(slots(leading + i).Trim())
-                    If i >= fields.Length Then Continue For
                     names.Add("@f" & i)
                     query.Parameters.Add(New QueryParameter("@f" & i, fields(i)))
                 Next

@@ -8,8 +8,8 @@ Imports Xunit
 ''' in none; the getting-started wizard's company and contact steps change client 1, its locations
 ''' and contacts 1 and 2 (rows the seed holds); its client import, with a column of the file left
 ''' unmapped in the middle and one at the end, gives an imported client's contact the file's phone and fax,
-''' reads the fields with the separator typed, and tells of a record it could not store and of a file it
-''' could not read to the end; its import of an Excel sheet takes every row, past an empty cell, with
+''' reads the fields with the separator typed, stores a record short of its last fields and tells of a
+''' file it could not read to the end; its import of an Excel sheet takes every row, past an empty cell, with
 ''' fields left unmapped.
 ''' </summary>
 <Collection("Forms")>
@@ -152,7 +152,7 @@ Public Class InfoBaseGetStartedTests
     End Sub
 
     <Fact>
-    Public Sub GetStarted_ClientImportTellsOfARecordItCouldNotStoreAndOfAFileItCouldNotReadToTheEnd()
+    Public Sub GetStarted_ClientImportStoresARecordShortOfAFieldAndTellsOfAFileItCouldNotReadToTheEnd()
         ' The first file's second record lacks its phone; the second file's second record opens a
         ' quote it never closes.
         Dim shortRow = IO.Path.Combine(IO.Path.GetTempPath(), "getstart-import-short.csv")
@@ -166,9 +166,9 @@ Public Class InfoBaseGetStartedTests
                            frm.cbxCompany.SelectedIndex = 1 : frm.cbxPhone.SelectedIndex = 2
                            RaiseClick(frm.btnImport)
                        Next
-                       Assert.Equal("getstart test quote1|getstart test short1", Run("SELECT IFNULL(GROUP_CONCAT(Name ORDER BY Name SEPARATOR '|'), '') FROM clients WHERE Name LIKE 'getstart test short%' OR Name LIKE 'getstart test quote%'"))
+                       Assert.Equal("getstart test quote1|getstart test short1|getstart test short2", Run("SELECT IFNULL(GROUP_CONCAT(Name ORDER BY Name SEPARATOR '|'), '') FROM clients WHERE Name LIKE 'getstart test short%' OR Name LIKE 'getstart test quote%'"))
                    End Sub)
-            Assert.Equal(2, closer.Closed)
+            Assert.Equal(1, closer.Closed)
         End Using
     End Sub
 
