@@ -8,7 +8,7 @@ Imports Xunit
 ''' in none; the getting-started wizard's company and contact steps change client 1, its locations
 ''' and contacts 1 and 2 (rows the seed holds); its client import, with a column of the file left
 ''' unmapped in the middle and one at the end, gives an imported client's contact the file's phone and fax,
-''' reads the fields with the separator typed, stores a record short of its last fields and tells of a
+''' reads the fields with the separator typed, stores a record short of its last field and tells of a
 ''' file it could not read to the end; its import of an Excel sheet takes every row, past an empty cell, with
 ''' fields left unmapped.
 ''' </summary>
@@ -136,37 +136,22 @@ Public Class InfoBaseGetStartedTests
     End Sub
 
     <Fact>
-    Public Sub GetStarted_ClientImportReadsTheFieldsWithTheSeparatorTyped()
-        Dim csv = IO.Path.Combine(IO.Path.GetTempPath(), "getstart-import-semicolon.csv")
-        IO.File.WriteAllText(csv, "Company;Phone" & vbLf & "getstart test semi1;555-0101" & vbLf & "getstart test semi2;555-0202" & vbLf)
-        Using closer As New DialogCloser()
-            Import(Sub(frm)
-                       frm.txtFSep.Text = ";"
-                       PickSource(frm, csv)
-                       frm.cbxCompany.SelectedIndex = 1 : frm.cbxPhone.SelectedIndex = 2
-                       RaiseClick(frm.btnImport)
-                       Assert.Equal("getstart test semi1 555-0101|getstart test semi2 555-0202", Run("SELECT IFNULL(GROUP_CONCAT(CONCAT(Name, ' ', Phone) ORDER BY Name SEPARATOR '|'), '') FROM clients WHERE Name LIKE 'getstart test semi%'"))
-                   End Sub)
-            Assert.Equal(0, closer.Closed)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub GetStarted_ClientImportStoresARecordShortOfAFieldAndTellsOfAFileItCouldNotReadToTheEnd()
-        ' The first file's second record lacks its phone; the second file's second record opens a
-        ' quote it never closes.
-        Dim shortRow = IO.Path.Combine(IO.Path.GetTempPath(), "getstart-import-short.csv")
+    Public Sub GetStarted_ClientImportReadsTheSeparatorTypedAndARecordShortOfAFieldAndTellsOfAFileItCouldNotReadToTheEnd()
+        ' The first file is separated by ';' and its second record lacks its phone; the second
+        ' file's second record opens a quote it never closes.
+        Dim semicolon = IO.Path.Combine(IO.Path.GetTempPath(), "getstart-import-semicolon.csv")
         Dim openQuote = IO.Path.Combine(IO.Path.GetTempPath(), "getstart-import-quote.csv")
-        IO.File.WriteAllText(shortRow, "Company,Phone" & vbLf & "getstart test short1,555-0101" & vbLf & "getstart test short2" & vbLf)
+        IO.File.WriteAllText(semicolon, "Company;Phone" & vbLf & "getstart test semi1;555-0101" & vbLf & "getstart test semi2" & vbLf)
         IO.File.WriteAllText(openQuote, "Company,Phone" & vbLf & "getstart test quote1,555-0303" & vbLf & """getstart test quote2,555-0404" & vbLf)
         Using closer As New DialogCloser()
             Import(Sub(frm)
-                       For Each file In {shortRow, openQuote}
+                       For Each file In {semicolon, openQuote}
+                           frm.txtFSep.Text = If(file = semicolon, ";", ",")
                            PickSource(frm, file)
                            frm.cbxCompany.SelectedIndex = 1 : frm.cbxPhone.SelectedIndex = 2
                            RaiseClick(frm.btnImport)
                        Next
-                       Assert.Equal("getstart test quote1|getstart test short1|getstart test short2", Run("SELECT IFNULL(GROUP_CONCAT(Name ORDER BY Name SEPARATOR '|'), '') FROM clients WHERE Name LIKE 'getstart test short%' OR Name LIKE 'getstart test quote%'"))
+                       Assert.Equal("getstart test quote1 555-0303|getstart test semi1 555-0101|getstart test semi2 ", Run("SELECT IFNULL(GROUP_CONCAT(CONCAT(Name, ' ', Phone) ORDER BY Name SEPARATOR '|'), '') FROM clients WHERE Name LIKE 'getstart test semi%' OR Name LIKE 'getstart test quote%'"))
                    End Sub)
             Assert.Equal(1, closer.Closed)
         End Using
