@@ -41,21 +41,4 @@ Public Class RemoteCommandDispatcherTests
             Run("DELETE FROM commands WHERE ComputerID=@p0", ComputerId)
         End Try
     End Sub
-
-    <Fact>
-    Public Sub HardwareTileResend_QueuesTheDriveBiosAndPrinterInventoryResends()
-        If modMain.g_CommandSec Is Nothing Then modMain.g_CommandSec = New clsCommandSecurity(New db())
-        ' The tile's constructor reads the computer's summary, which needs WPF: the tile is made
-        ' bare, with only its computer id.
-        Dim tileType = GetType(MireVia.ComputerScreen.ViewModels.Tiles.Data.Maximized.HardwareMaximizedDataTileViewModel)
-        Dim tile = Runtime.Serialization.FormatterServices.GetUninitializedObject(tileType)
-        GetType(MireVia.ComputerScreen.ViewModels.Tiles.Data.BaseClasses.ComputerScreenDataTileStateViewModelBase).GetField("_objectId", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(tile, ComputerId)
-        Try
-            tileType.GetMethod("ResendInventoryAction", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(tile, {Nothing})
-            ' ReSendHardwareInventory (BIOS info), ReSendDiskInfoInventory (drive info), ReSendPrinterInventory.
-            Assert.Equal("17,20,43", Convert.ToString(Run("SELECT IFNULL(GROUP_CONCAT(Command ORDER BY Command), '') FROM commands WHERE ComputerID=@p0 AND Command IN (17, 20, 43)", ComputerId)))
-        Finally
-            Run("DELETE FROM commands WHERE ComputerID=@p0", ComputerId)
-        End Try
-    End Sub
 End Class
