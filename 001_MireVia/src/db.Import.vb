@@ -9,7 +9,8 @@ Partial Public Class db
     ''' VALUES, as parameters. leadingValues, when given, goes before every line's fields (SQL text
     ''' of the caller ending in a comma, e.g. "12," for the ClientID column that heads the list).
     ''' The slots of the column list after the leading ones take the line's fields in turn: an
-    ''' empty slot (a column of the file left unmapped) and the fields past the last slot are left out.
+    ''' empty slot (a column of the file left unmapped), a slot past a short line's last field and the
+    ''' fields past the last slot are left out.
     ''' progress, a ProgressBar, follows the lines. Returns the lines stored.
     ''' </summary>
     Public Function Import(insertSql As String, fileName As String, leadingValues As String, Optional progress As Object = Nothing, Optional delimiter As String = ",") As Integer

@@ -123,6 +123,7 @@ Public Class SearchFormsTests
             Assert.Contains(frm.treeViewAvailableTables.Nodes.Cast(Of TreeNode)(), Function(n) n.Text = "computers")
         End Using
     End Sub
+
     ''' <summary>
     ''' A creator with the computers table, its ID column computerid and the name column, which is
     ''' selected, and only the test's computers in its test view.
